@@ -1,0 +1,6 @@
+''' <summary>
+''' Window holding a single PictureBox, PBarra, for the image to be shown.
+''' </summary>
+Public Class FrmExibeBarra
+
+End Class

@@ -1,0 +1,56 @@
+Partial Class FrmNotaFiscalSaida
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TxtStatus As Label
+    Friend WithEvents NomeCliente As TextBox
+    Friend WithEvents NomeProduto As TextBox
+    Friend WithEvents NomeVendedor As ComboBox
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents Label24 As Label
+    Friend WithEvents TxtInformacoesComplementares As TextBox
+    Friend WithEvents Label23 As Label
+    Friend WithEvents TxtTotalNota As TextBox
+    Friend WithEvents Label21 As Label
+    Friend WithEvents TxtValorIcmsSubst As TextBox
+    Friend WithEvents Label22 As Label
+    Friend WithEvents TxtBaseCalculoSubst As TextBox
+    Friend WithEvents Label20 As Label
+    Friend WithEvents TxtValorIcms As TextBox
+    Friend WithEvents Label19 As Label
+    Friend WithEvents TxtBaseCalculoIcms As TextBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents OutrasDespesas As TextBox
+    Friend WithEvents Label17 As Label
+    Friend WithEvents TxtDescontos As TextBox
+    Friend WithEvents Label16 As Label
+    Friend WithEvents TxtTotalProdutos As TextBox
+    Friend WithEvents ConfiguraçãoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CadastroClienteSefazToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents AtualizaNcmCestToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents SomasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Label34 As Label
+    Friend WithEvents BaseCalculoCofins As TextBox
+    Friend WithEvents Label33 As Label
+    Friend WithEvents BaseCalculoPis As TextBox
+    Friend WithEvents Label31 As Label
+    Friend WithEvents TotalConfins As TextBox
+    Friend WithEvents Label32 As Label
+    Friend WithEvents TotalPis As TextBox
+    Friend WithEvents Label30 As Label
+    Friend WithEvents totalipi As TextBox
+    Friend WithEvents Label29 As Label
+    Friend WithEvents FinalidadeEmissao As ComboBox
+    Friend WithEvents Label28 As Label
+    Friend WithEvents FormaEmissao As ComboBox
+    Friend WithEvents Label25 As Label
+    Friend WithEvents Seguro As TextBox
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Frete As TextBox
+    Friend WithEvents CmdNovo As Button
+    Friend WithEvents NumeroPedido As Label
+    Friend WithEvents Label26 As Label
+    Friend WithEvents CodigoNota As TextBox
+    Friend WithEvents ChaveAcesso As TextBox
+    Friend WithEvents CmdBuscaPedido As Button
+    Friend WithEvents CmdExcluirItem As Button
+End Class

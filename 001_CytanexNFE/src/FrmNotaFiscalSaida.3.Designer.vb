@@ -1,0 +1,57 @@
+Partial Class FrmNotaFiscalSaida
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CmdAjustarValores As Button
+    Friend WithEvents Itens As DataGridView
+    Friend WithEvents CmdLancarProduto As Button
+    Friend WithEvents TxtCfop As ComboBox
+    Friend WithEvents TxtValorUnitario As TextBox
+    Friend WithEvents TxtQuantidade As TextBox
+    Friend WithEvents Unidade As ComboBox
+    Friend WithEvents TxtCom As TextBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents CodProduto As TextBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents CodCliente As TextBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents CodVendedor As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Natureza As ComboBox
+    Friend WithEvents Emissao As DateTimePicker
+    Friend WithEvents TextBox2 As TextBox
+    Friend WithEvents MenuStrip1 As MenuStrip
+    Friend WithEvents CmdPesquisaNota As Button
+    Friend WithEvents CmdConfirmaNota As Button
+    Friend WithEvents Label15 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents TxtValorTotal As TextBox
+    Friend WithEvents Label13 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents NumeroNota As TextBox
+    Friend WithEvents Recibo As TextBox
+    Friend WithEvents Label36 As Label
+    Friend WithEvents Protocolo As TextBox
+    Friend WithEvents Label35 As Label
+    Friend WithEvents LinhaAtual As TextBox
+    Friend WithEvents ExibeNumeroPedido As Label
+    Friend WithEvents Label37 As Label
+    Friend WithEvents BaseCalculoIPI As TextBox
+    Friend WithEvents SaidaHora As MaskedTextBox
+    Friend WithEvents Label38 As Label
+    Friend WithEvents Label39 As Label
+    Friend WithEvents CmdHistoricoNFE As Button
+    Friend WithEvents CMDConsultaNfe As Button
+    Friend WithEvents CodPro As TextBox
+    Friend WithEvents Assinar As Button
+    Friend WithEvents Label40 As Label
+    Friend WithEvents Consumidor As ComboBox
+    Friend WithEvents CmdConsultaStatusdoServico As Button
+    Friend WithEvents Contigencia As Label
+End Class

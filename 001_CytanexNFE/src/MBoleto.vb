@@ -1,0 +1,7 @@
+Imports BoletoNet
+
+
+Module MBoleto
+    Sub PlaceholderSub()
+    End Sub
+End Module

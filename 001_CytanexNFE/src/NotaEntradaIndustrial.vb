@@ -1,0 +1,4 @@
+Partial Public Class NotaEntradaIndustrial
+    Implements INotaEntrada
+
+End Class

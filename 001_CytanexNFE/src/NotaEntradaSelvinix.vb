@@ -1,0 +1,4 @@
+Partial Public Class NotaEntradaSelvinix
+    Implements INotaEntrada
+
+End Class

@@ -1,0 +1,76 @@
+Partial Class FrmConfiguracao
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DanfePadraoWindows As CheckBox
+    Friend WithEvents ExibirOperadoraCartao As CheckBox
+    Friend WithEvents TransmitirEmContigencia As CheckBox
+    Friend WithEvents GroupBox8 As GroupBox
+    Friend WithEvents NaoVinculaOrcamento As CheckBox
+    Friend WithEvents ImprimirViaAssinatua As CheckBox
+    Friend WithEvents PesquisaConcomitante As CheckBox
+    Friend WithEvents GroupBox6 As GroupBox
+    Friend WithEvents OptLimitarCredito As CheckBox
+    Friend WithEvents Label34 As Label
+    Friend WithEvents PercMaximo As ComboBox
+    Friend WithEvents QuantidadePadraoUM As CheckBox
+    Friend WithEvents ExigirCadastroCheque As CheckBox
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents MostrarCustoVenda As CheckBox
+    Friend WithEvents NaoRateiaDesconto As CheckBox
+    Friend WithEvents PrecoAlternativo As CheckBox
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents ExibirEstoqueNormal As CheckBox
+    Friend WithEvents BloqueaVendaSemEstoque As CheckBox
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents ImprimirInsumos As CheckBox
+    Friend WithEvents BaixaEstoqueInsumo As CheckBox
+    Friend WithEvents BaixaEstoqueProdutoPrincipal As CheckBox
+    Friend WithEvents EstoqueFiscal As CheckBox
+    Friend WithEvents Estoque As CheckBox
+    Friend WithEvents GroupBox2 As GroupBox
+    Friend WithEvents FrentePDV As CheckBox
+    Friend WithEvents TabPage15 As TabPage
+    Friend WithEvents Label36 As Label
+    Friend WithEvents TxtColunas As TextBox
+    Friend WithEvents LNome As ComboBox
+    Friend WithEvents ModeloImp As ComboBox
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label28 As Label
+    Friend WithEvents CmdSalvaNFCImpressora As Button
+    Friend WithEvents LPadrao As CheckBox
+    Friend WithEvents Label29 As Label
+    Friend WithEvents LPorta As TextBox
+    Friend WithEvents Label30 As Label
+    Friend WithEvents Grid As DataGridView
+
+    Friend WithEvents TabPage16 As TabPage
+    Friend WithEvents Bla12 As GroupBox
+    Friend WithEvents Label41 As Label
+    Friend WithEvents QuantCaracteresCodProdutoBalanca As TextBox
+    Friend WithEvents Toledo As RadioButton
+    Friend WithEvents Filizola As RadioButton
+    Friend WithEvents Label42 As Label
+    Friend WithEvents BitP As TextBox
+    Friend WithEvents BaudRate As ComboBox
+    Friend WithEvents Label43 As Label
+    Friend WithEvents PortaBalanca As ComboBox
+    Friend WithEvents Label44 As Label
+    Friend WithEvents Balanca As CheckBox
+
+    Friend WithEvents GroupBox7 As GroupBox
+    Friend WithEvents Label45 As Label
+    Friend WithEvents ModeloImpressora As ComboBox
+    Friend WithEvents Gaveta As CheckBox
+    Friend WithEvents TabPage17 As TabPage
+    Friend WithEvents OptCodigoBarra As CheckBox
+    Friend WithEvents Label31 As Label
+    Friend WithEvents SenhaTrocaMercadoria As TextBox
+    Friend WithEvents Label32 As Label
+    Friend WithEvents SenhaFechamentoCaixa As TextBox
+    Friend WithEvents Label33 As Label
+    Friend WithEvents SenhaBaixaCR As TextBox
+    Friend WithEvents Label35 As Label
+    Friend WithEvents SenhaReimpressao As TextBox
+    Friend WithEvents Label37 As Label
+    Friend WithEvents SenhaCancelamentoVenda As TextBox
+End Class

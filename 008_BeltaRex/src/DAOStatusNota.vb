@@ -1,0 +1,33 @@
+Imports System.Data.SqlClient
+Imports Dapper
+Public Class DAOStatusNota
+    Inherits DAOGenerico(Of StatusNota)
+
+#Region " Singleton"
+    Dim _IdEmpresa As Long
+    Private Shared instance As DAOStatus
+
+    Public Shared Function Status(idEmpresa As Long) As DAOStatus
+        If instance Is Nothing Then
+            instance = New DAOStatus(idEmpresa)
+        End If
+        Return instance
+    End Function
+#End Region
+    Public Sub New(idEmpresa As Long)
+        MyBase.New(idEmpresa)
+        _IdEmpresa = idEmpresa
+    End Sub
+
+    Public Shadows Function Buscar() As List(Of StatusNota)
+        Return BuscaComSQlDireto()
+    End Function
+
+    Private Function BuscaComSQlDireto() As List(Of StatusNota)
+        Dim qryAutoComp = String.Format("SELECT * from statusnota")
+        Dim lcParamentro As DBParameter
+        lcParamentro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
+        Return SQLConn.Consulta(Of StatusNota)(qryAutoComp, lcParamentro)
+    End Function
+
+End Class

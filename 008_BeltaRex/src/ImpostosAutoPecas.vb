@@ -1,0 +1,124 @@
+Imports CytanexControleErros
+''' <summary>
+''' Storage for the AutoPecas and FENROTRO editions, using SQL Server syntax (IDENTITY, dbo schema).
+''' </summary>
+Public Class ImpostosAutoPecas
+    Implements IImpostos
+    Private ClAcesso As AcessoDados.AcessoDadosST
+    Public Event ErroOcorrido(ByVal Descricao As String)
+
+    ''' <summary>
+    ''' Gets a new ClAcesso on every call. On failure it logs and raises ErroOcorrido but does not
+    ''' rethrow, so the caller carries on.
+    ''' </summary>
+    Public Sub InciciaAcessoBase()
+        Try
+            ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
+            ClAcesso.NomeProjeto = Gl_NomeProjeto
+        Catch ex As Exception
+            Dim CtrlErro As New ControleErro
+            CtrlErro.ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
+            RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " + ex.Message)
+        End Try
+    End Sub
+    Public Function ListaImposto(Estado As String) As List(Of Imposto) Implements IImpostos.ListaImposto
+        Dim Lista As New List(Of Imposto)
+        Try
+            Dim sql = "Select * from Impostos"
+            ' A null or empty Estado lists every state.
+            If Not Estado Is Nothing And Estado <> String.Empty Then
+                ' Single quotes are doubled so the value stays inside the SQL literal, e.g. O'X
+                ' becomes 'O''X'.
+                sql = sql + " WHERE UF='" & Replace(Estado, "'", "''") & "'"
+            End If
+            InciciaAcessoBase()
+            Dim ds As DataSet = ClAcesso.ObtemDataset(sql, "")
+
+            For Each dw As DataRow In ds.Tables(0).Rows
+                Dim Clemp As New Imposto
+                ' Columns are read by name and converted implicitly. A DBNull or missing column
+                ' throws and ends in the Catch.
+                Clemp.ID = dw.Item("ID")
+                Clemp.IBS = dw.Item("IBS")
+                Clemp.CBS = dw.Item("CBS")
+                Clemp.IS_ = dw.Item("IS_")
+                Clemp.UF = dw.Item("UF").ToString()
+
+                Lista.Add(Clemp)
+            Next
+            ClAcesso.Dispose()
+        Catch ex As Exception
+            Dim CtrlErro As New ControleErro
+            CtrlErro.ErroOcorrido("BeltaRex", "EmitenteSelvinix", ex.Message, "", "CriaLista")
+            RaiseEvent ErroOcorrido("Ocorreu o seguinte erro Criando a lista de Emitente:" + ex.Message)
+        End Try
+        ' After an error mid-loop, the rows read so far are still returned, never Nothing.
+        Return Lista
+    End Function
+
+    Public Function VerificaSeTemTabelaCadastrada() As Boolean Implements IImpostos.VerificaSeTemTabelaCadastrada
+        InciciaAcessoBase()
+        Dim sql As String = "SELECT 1 " _
+                            & "FROM INFORMATION_SCHEMA.TABLES " _
+                            & "WHERE TABLE_NAME = Impostos " _
+                            & "AND TABLE_SCHEMA = 'dbo'"
+        Return ClAcesso.ExecutaSql(sql, False, 0L, False)
+    End Function
+    Public Function SalvarImposto(Imposto As Imposto) As Boolean Implements IImpostos.SalvarImposto
+        Dim sql As String = ""
+        ' ID 0 means a new row whose ID is left to IDENTITY. Any other ID updates that row.
+        If Imposto.ID = 0 Then
+            ' Decimals format with the current culture, so a pt-BR comma is swapped for the dot
+            ' SQL expects, e.g. 12,50 becomes 12.50.
+            sql = "INSERT INTO Impostos (IBS, CBS, IS_,UF) VALUES (" & Imposto.IBS.ToString.Replace(",", ".") & ", " & Imposto.CBS.ToString.Replace(",", ".") & ", " & Imposto.IS_.ToString.Replace(",", ".") & ",'" & Replace(Imposto.UF, "'", "''") & "');"
+        Else
+            sql = "UPDATE Impostos SET IBS = " & Imposto.IBS.ToString.Replace(",", ".") & ", CBS = " & Imposto.CBS.ToString.Replace(",", ".") & ", IS_ = " & Imposto.IS_.ToString.Replace(",", ".") & ", UF='" & Replace(Imposto.UF, "'", "''") & "' WHERE ID = " & Imposto.ID & ";"
+        End If
+        InciciaAcessoBase()
+        Return ClAcesso.ExecutaSql(sql, False, 0L, False)
+    End Function
+
+    Public Function ObtemImposto() As Imposto Implements IImpostos.ObtemImposto
+        Dim Clemp As New Imposto
+        Try
+            ' Without WHERE or ORDER BY, the first row the server returns is used.
+            Dim sql = "Select * from Impostos"
+            InciciaAcessoBase()
+            Dim ds As DataSet = ClAcesso.ObtemDataset(sql, "")
+            ' With no rows, a new Imposto with nothing filled in is returned.
+            If ds.Tables(0).Rows.Count > 0 Then
+                Clemp.ID = ds.Tables(0).Rows(0).Item("ID")
+                Clemp.IBS = ds.Tables(0).Rows(0).Item("IBS")
+                Clemp.CBS = ds.Tables(0).Rows(0).Item("CBS")
+                Clemp.IS_ = ds.Tables(0).Rows(0).Item("IS_")
+                Clemp.UF = ds.Tables(0).Rows(0).Item("UF").ToString()
+            End If
+        Catch ex As Exception
+            Dim CtrlErro As New ControleErro
+            CtrlErro.ErroOcorrido("BeltaRex", "EmitenteSelvinix", ex.Message, "", "CriaLista")
+            RaiseEvent ErroOcorrido("Ocorreu o seguinte erro Criando a lista de Emitente:" + ex.Message)
+        End Try
+        Return Clemp
+    End Function
+    Public Function CriarTabelaImpostos() As Boolean Implements IImpostos.CriarTabelaImpostos
+        Dim ok As Boolean = False
+        Try
+            Dim sql As String = ""
+
+            ' DECIMAL(5, 2) holds at most 999.99, so larger rates cannot be stored.
+            sql = "CREATE TABLE Impostos (
+                ID INT IDENTITY(1,1) PRIMARY KEY,
+                IBS DECIMAL(5, 2) NOT NULL,
+                CBS DECIMAL(5, 2) NOT NULL,
+                IS_ DECIMAL(5, 2) NOT NULL,
+                UF CHAR(2) NOT NULL
+            );"
+            InciciaAcessoBase()
+            ok = ClAcesso.ExecutaSql(sql, False, 0L, False)
+        Catch ex As Exception
+            ' Errors here go to a message box instead of ErroOcorrido, and False is returned.
+            MsgBox("Ocorreu o seguinte erro ao criar a tabela de Impostos: " + ex.Message)
+        End Try
+        Return ok
+    End Function
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class OperadoraQualator
+    Implements IOperadora
+
+End Class

@@ -1,0 +1,69 @@
+Public Class ColunasImpostoProduto
+    Public Const TIPO_ACCESS As String = "Access"
+    Public Const TIPO_MYSQL As String = "MySql"
+    Public Const TIPO_SQLSERVER As String = "SqlServer"
+    Public Const TABELA As String = "tblMercadoria"
+    Private ReadOnly _tipo As String
+    Private ReadOnly _existe As Func(Of String, Boolean)
+    Private ReadOnly _executa As Func(Of String, Integer)
+    Public Property ColunaAliquotaPis As String = "AliquotaPis"
+    Public Property ColunaAliquotaCofins As String = "AliquotaCofins"
+    Public Sub New(tipoBanco As String, colunaExiste As Func(Of String, Boolean), executa As Func(Of String, Integer))
+        _tipo = If(tipoBanco, "")
+        _existe = colunaExiste
+        _executa = executa
+    End Sub
+    Public Function Garantir() As List(Of String)
+        Dim criadas As New List(Of String)
+        Dim texto As String
+        Dim num4 As String
+        Dim num2 As String
+        Dim add As String
+        Select Case _tipo
+            Case TIPO_ACCESS
+                texto = "TEXT(4)"
+                num4 = "TEXT(2)"
+                num2 = "DOUBLE"
+                add = "ADD COLUMN"
+            Case TIPO_MYSQL
+                texto = "VARCHAR(4) NULL"
+                num4 = "VARCHAR(2) NULL"
+                num2 = "DECIMAL(9,4) NULL"
+                add = "ADD COLUMN"
+            Case TIPO_SQLSERVER
+                texto = "varchar(4) NULL"
+                num4 = "varchar(2) NULL"
+                num2 = "decimal(9,4) NULL"
+                add = "ADD"
+            Case Else
+                Throw New NotSupportedException("Banco não suportado para as colunas de imposto do produto: " & _tipo)
+        End Select
+        Cria(criadas, "CfopDentro", texto, add)
+        Cria(criadas, "CfopFora", texto, add)
+        Cria(criadas, "CstPisCofins", num4, add)
+
+        ColunaAliquotaPis = Existente({"AliquotaPis", "Aliq_Pis"})
+        If ColunaAliquotaPis = "" Then
+            ColunaAliquotaPis = "AliquotaPis"
+            Cria(criadas, "AliquotaPis", num2, add)
+        End If
+
+        ColunaAliquotaCofins = Existente({"AliquotaCofins", "aliq_cofins"})
+        If ColunaAliquotaCofins = "" Then
+            ColunaAliquotaCofins = "AliquotaCofins"
+            Cria(criadas, "AliquotaCofins", num2, add)
+        End If
+        Return criadas
+    End Function
+    Private Sub Cria(criadas As List(Of String), coluna As String, tipo As String, add As String)
+        If _existe(coluna) Then Return
+        _executa($"ALTER TABLE {TABELA} {add} {coluna} {tipo}")
+        criadas.Add(coluna)
+    End Sub
+    Private Function Existente(nomes As String()) As String
+        For Each n As String In nomes
+            If _existe(n) Then Return n
+        Next
+        Return ""
+    End Function
+End Class

@@ -1,0 +1,4 @@
+Imports CrystalDecisions.CrystalReports.Engine
+Public Class ExibeRel
+
+End Class
