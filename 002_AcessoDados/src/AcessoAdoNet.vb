@@ -662,7 +662,7 @@ L1:
             End If
 
             Using Arq As Object = New System.IO.StreamWriter(Path & Microsoft.VisualBasic.Format(Date.Now, "dd-MM-yyyy") & ".Txt", True)
-                Arq.WriteLine("Função:" & Funcao & "          Hora:" & Format(Date.Now, "HH:mm:ss"))
+                Arq.WriteLine("Função:" & Funcao & "          Hora:" & Microsoft.VisualBasic.Format(Date.Now, "HH:mm:ss"))
                 Arq.WriteLine("-------------------------------------------------------------------")
                 Arq.WriteLine(Descricao)
                 Arq.WriteLine("-------------------------------------------------------------------")

@@ -200,7 +200,7 @@ Public Class Utilitarios
         Dim varNomeArquivo As String
         varNomeArquivo = DirWinSystem()
         Try
-            If Right(varNomeArquivo, 1) <> "\" Then varNomeArquivo = varNomeArquivo & "\"
+            If Right(varNomeArquivo, 1) <> IO.Path.DirectorySeparatorChar Then varNomeArquivo = varNomeArquivo & IO.Path.DirectorySeparatorChar
             varNomeArquivo = varNomeArquivo & NomeProjeto & ".ini"
         Catch EX1 As Exception
             Throw New Exception(String.Format("Erro ao tentar localizar o arquivo de configuração do sistema:{0} {1}Caminho:{2}", (EX1.Message), Chr(13), (EX1.StackTrace)))

@@ -66,7 +66,7 @@ Public Class ControleErro
     ''' <summary>
     ''' Returns False on every path; the log file is written as a side effect.
     ''' </summary>
-    Public Function ErroOcorrido(Sistema As String, Modulo As String, DescricaoErro As String, Sql As String, Operacao As String) As Boolean
+    Public Function ErroOcorrido(Sistema As String, Modulo As String, DescricaoErro As String, Optional Sql As String = "", Optional Operacao As String = "") As Boolean
         Dim Retorno As Boolean = False
         _Sistema = Sistema
         _Modulo = Modulo

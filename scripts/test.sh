@@ -1,0 +1,9 @@
+#!/usr/bin/env bash
+# Builds the solution and runs every test project under Mono and Xvfb (the README's test command).
+set -euo pipefail
+cd "$(dirname "$0")/.."
+if [ -x scripts/db-setup.sh ]; then bash scripts/db-setup.sh; fi
+dotnet build Backend.sln -nologo -v q
+# The stand-in for Kernel32's ini calls (stubs/Kernel32) is found through this path by the test host.
+export LD_LIBRARY_PATH="$PWD/stubs/Kernel32/bin${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+xvfb-run -a dotnet test Backend.sln --no-build -nologo
