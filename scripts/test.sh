@@ -6,4 +6,11 @@ if [ -x scripts/db-setup.sh ]; then bash scripts/db-setup.sh; fi
 dotnet build Backend.sln -nologo -v q
 # The stand-in for Kernel32's ini calls (stubs/Kernel32) is found through this path by the test host.
 export LD_LIBRARY_PATH="$PWD/stubs/Kernel32/bin${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
-xvfb-run -a dotnet test Backend.sln --no-build -nologo
+log=$(mktemp)
+status=0
+xvfb-run -a dotnet test Backend.sln --no-build -nologo 2>&1 | tee "$log" || status=$?
+# One closing line for all the test projects.
+awk '/^(Passed|Failed)!/ { for (i = 1; i <= NF; i++) { if ($i == "Failed:") f += $(i+1); if ($i == "Passed:") p += $(i+1) } }
+     END { printf "%d passed, %d failed\n", p, f }' "$log"
+rm -f "$log"
+exit $status
