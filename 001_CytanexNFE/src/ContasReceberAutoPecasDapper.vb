@@ -235,7 +235,7 @@ Public Class ContasReceberAutoPecasDapper
     ''' Returns the code for a payment type name, or an empty string when no row matches or the
     ''' query fails.
     ''' </summary>
-    Public Function BuscaCodigoTipoMonetario(Nome As String) As String
+    Public Function BuscaCodigoTipoMonetario(Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
         Dim LcResposta As String = ""
 
         Try
@@ -413,4 +413,16 @@ Public Class ContasReceberAutoPecasDapper
         Throw New NotSupportedException()
     End Function
 
+
+    ''' <summary>
+    ''' Every statement runs on the connection given to the constructor; this only makes sure the
+    ''' shared ADO base is started, as the ADO editions do.
+    ''' </summary>
+    Public Sub InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+    End Sub
 End Class

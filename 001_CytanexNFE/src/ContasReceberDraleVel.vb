@@ -240,4 +240,7 @@ Public Class ContasReceberDralevel
 
     Public Function MarcaBoletoCaixa(Codigo As Integer) As Boolean Implements IContasReceber.MarcaBoletoCaixa
     End Function
+
+    Public Function BuscaCodigoTipoMonetario(Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
+    End Function
 End Class

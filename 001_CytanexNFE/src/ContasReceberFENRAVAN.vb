@@ -78,8 +78,6 @@ Public Class ContasReceberFenravan
                     Fornecedor.Codigo = LcCodigo
                     Fornecedor.Acrescimo = Dr("JurosPago").ToString
                     Fornecedor.Cliente = Dr("NomeCli").ToString
-                    ' The lookup returns a Boolean, so this property receives the converted True
-                    ' or False, not the payment code.
                     Fornecedor.CodigoTipoMonetario = BuscaCodigoTipoMonetario(Dr("TipoPag").ToString)
                     Dim LcData As String
                     LcData = Dr("DataReceb").ToString
@@ -134,10 +132,10 @@ Public Class ContasReceberFenravan
 
 
     ''' <summary>
-    ''' Returns CBool of the first matching row's Codigo: "0" gives False and any other number gives
-    ''' True. No matching row, or any exception, gives False.
+    ''' Returns the Codigo of the first matching row. No matching row, or any exception, gives
+    ''' Nothing.
     ''' </summary>
-    Public Function BuscaCodigoTipoMonetario(ByVal Nome As String) As Boolean
+    Public Function BuscaCodigoTipoMonetario(ByVal Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
 
         Dim Dr As IDataReader
         InciciaAcessoBase()
@@ -147,7 +145,7 @@ Public Class ContasReceberFenravan
             Dr = ClAcesso.ObtemDataRead(StrSql, False)
 
             Do While Dr.Read
-                Return CBool(CStr(Dr("Codigo")))
+                Return CStr(Dr("Codigo"))
             Loop
 
 

@@ -18,7 +18,7 @@ Public Class ContasReceberFenravanDapper
     Private ReadOnly _conn As IDbConnection
     Private ReadOnly _trans As IDbTransaction
 
-    Public Property NomeProjeto As String
+    Public Property NomeProjeto As String Implements IContasReceber.NomeProjeto
         Get
             Return GlNomeProjeto
         End Get
@@ -117,7 +117,7 @@ Public Class ContasReceberFenravanDapper
     ''' Returns "" both when no payment form has this name and when the query fails. Only a
     ''' failure sets Erro. If several rows share the name, the first returned wins.
     ''' </summary>
-    Public Function BuscaCodigoTipoMonetario(Nome As String) As String
+    Public Function BuscaCodigoTipoMonetario(Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
         Dim Codigo = ""
         Try
             Dim sql As String = "SELECT Codigo FROM TblFormaPag WHERE nome = @nome"
@@ -304,5 +304,21 @@ Public Class ContasReceberFenravanDapper
 
         Return Result
 
+    End Function
+
+    Public Sub InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' tblContasRec has no mark for a Caixa slip; as in ContasReceberFenravan nothing is written
+    ''' and False is returned.
+    ''' </summary>
+    Public Function MarcaBoletoCaixa(Codigo As Integer) As Boolean Implements IContasReceber.MarcaBoletoCaixa
+        Return False
     End Function
 End Class

@@ -35,7 +35,7 @@ Public Class ContasReceberIndustrial
 
         End Set
     End Property
-    Sub InciciaAcessoBase()
+    Sub InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
         Try
 
             Variaveis.IniciaBase(Nothing, False)
@@ -321,4 +321,20 @@ Public Class ContasReceberIndustrial
         Return retorno
     End Function
 
+
+    ''' <summary>
+    ''' Returns the Codigo of the first payment type with this name, or "" when none matches or
+    ''' the list cannot be read.
+    ''' </summary>
+    Public Function BuscaCodigoTipoMonetario(Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
+        Dim Codigo As String = ""
+        Try
+            Dim Tipos As List(Of TipoMonetario) = New DaoTipoMonetario().PesquisaTipo_Todos()
+            Dim Achados As List(Of TipoMonetario) = Tipos.FindAll(Function(p) p.Nome = Nome)
+            If Achados.Count > 0 Then Codigo = Achados(0).Codigo
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+        Return Codigo
+    End Function
     End Class

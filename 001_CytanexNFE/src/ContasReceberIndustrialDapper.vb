@@ -272,4 +272,27 @@ Public Class ContasReceberIndustrialDapper
         Throw New NotSupportedException()
     End Function
 
+
+    Public Sub InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Returns the Codigo of the first tipoMonetario row with this name, or "" when none matches
+    ''' or the query fails.
+    ''' </summary>
+    Public Function BuscaCodigoTipoMonetario(Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
+        Dim Codigo As String = ""
+        Try
+            Dim Achado As String = _conn.QueryFirstOrDefault(Of String)("SELECT Codigo FROM tipoMonetario WHERE nome = @nome", New With {.nome = Nome}, transaction:=_trans)
+            If Achado IsNot Nothing Then Codigo = Achado
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+        Return Codigo
+    End Function
 End Class

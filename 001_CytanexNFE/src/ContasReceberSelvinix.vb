@@ -510,4 +510,37 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
         Next
 
     End Function
+
+    Private Sub IContasReceber_InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
+        InciciaAcessoBase()
+    End Sub
+
+    ''' <summary>
+    ''' Reverse of the lookup in CriaLista: the CodigoUsuario of the first payment type with this
+    ''' name, or "" when none matches.
+    ''' </summary>
+    Public Function BuscaCodigoTipoMonetario(Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
+        Dim Codigo As String = ""
+        Try
+            Dim Achados As List(Of TipoMonetario) = New DaoTipoMonetario().PesquisaTipo_Todos().FindAll(Function(p) p.Nome = Nome)
+            If Achados.Count > 0 Then Codigo = Achados(0).CodigoUsuario
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+        Return Codigo
+    End Function
+
+    Public Function MarcaBoletoCaixa(Codigo As Integer) As Boolean Implements IContasReceber.MarcaBoletoCaixa
+        MarcaBoletoCaixa = False
+        Try
+            Using db As AcessoDadosST = InciciaAcessoBase()
+                MarcaBoletoCaixa = Dapper.SqlMapper.Execute(db.AbreConexao(False, True), "update alid015 set BoletoCaixa=1 where codigo=@codigo", New With {.codigo = Codigo}) > 0
+            End Using
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+    End Function
+
+    Public Sub Grava_Log_Nosso_Numero(NomeCliente As String, CodCliente As String, Fatura As String, Vencimento As String, Valor As Decimal, NossoNumero As String) Implements IContasReceber.Grava_Log_Nosso_Numero
+    End Sub
 End Class

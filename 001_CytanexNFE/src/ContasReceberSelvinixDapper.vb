@@ -477,4 +477,27 @@ Public Class ContasReceberSelvinixDapper
         Return ret
     End Function
 
+
+    Public Sub InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reverse of the lookup in CriaLista: the CodigoUsuario of the first payment type with this
+    ''' name, or "" when none matches.
+    ''' </summary>
+    Public Function BuscaCodigoTipoMonetario(ByVal Nome As String) As String Implements IContasReceber.BuscaCodigoTipoMonetario
+        Dim Codigo As String = ""
+        Try
+            Dim Achados As List(Of TipoMonetario) = New DaoTipoMonetario().PesquisaTipo_Todos().FindAll(Function(p) p.Nome = Nome)
+            If Achados.Count > 0 Then Codigo = Achados(0).CodigoUsuario
+        Catch ex As Exception
+            Erro = ex.Message
+        End Try
+        Return Codigo
+    End Function
 End Class

@@ -62,7 +62,7 @@ Public Class EmitenteSelvinix
         End Try
         Return Lista
     End Function
-    Private Function InciciaAcessoBase() As BeltaRex.AcessoDados.AcessoDadosST
+    Private Function InciciaAcessoBase() As AcessoDados.AcessoDadosST Implements IEmitente.InciciaAcessoBase
         Dim Aux As String
         Try
             Aux = BeltaRex.Variaveis.RecuperaLocalBaseAccess
@@ -265,6 +265,19 @@ Public Class EmitenteSelvinix
 
         Return ok
     End Function
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements IEmitente.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(ByVal Value As String)
+            If Not String.IsNullOrWhiteSpace(Value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = Value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
 End Class
 
 Public Class EmitenteDralevel
@@ -327,9 +340,9 @@ Public Class EmitenteDralevel
         End Try
         Return Lista
     End Function
-    Public Sub InciciaAcessoBase()
+    Public Function InciciaAcessoBase() As AcessoDados.AcessoDadosST Implements IEmitente.InciciaAcessoBase
         Try
-            Variaveis.IniciaBase(, False)
+            Return Variaveis.IniciaBase(, False)
 
 
         Catch ex As Exception
@@ -340,7 +353,7 @@ Public Class EmitenteDralevel
             Tratamento.LinhaErro = Vetor(1)
             Tratamento.ProcessaErro()
         End Try
-    End Sub
+    End Function
     Public Function RecuperaDadosEmitente() As List(Of Emitente) Implements IEmitente.RecuperaDadosEmitente
         Dim LstEmitente As New List(Of Emitente)
         Dim ClEmitente As New Emitente
@@ -371,4 +384,17 @@ Public Class EmitenteDralevel
     Public Function AtualizaNossoNumero(Conta As String) As Boolean Implements IEmitente.AtualizaNossoNumero
         Return False
     End Function
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements IEmitente.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(ByVal Value As String)
+            If Not String.IsNullOrWhiteSpace(Value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = Value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
 End Class

@@ -10,7 +10,7 @@ Public Class EmitenteAutoPecas : Implements IEmitente
     Protected SistemaImplementado As String
 
 
-    Public Property NomeProjeto As String
+    Public Property NomeProjeto As String Implements IEmitente.NomeProjeto
         Get
             Return GlNomeProjeto
         End Get
@@ -114,4 +114,16 @@ Public Class EmitenteAutoPecas : Implements IEmitente
         Friend Estado As String
         Friend Cod As String
     End Structure
+
+    Public Function InciciaAcessoBase() As AcessoDados.AcessoDadosST Implements IEmitente.InciciaAcessoBase
+        Return Variaveis.IniciaBase()
+    End Function
+
+    Public Function Recupera_Dados_Conta(ID As Long, Conta As String) As List(Of PContaBanco) Implements IEmitente.Recupera_Dados_Conta
+        Return Nothing
+    End Function
+
+    Public Function AtualizaNossoNumero(Conta As String) As Boolean Implements IEmitente.AtualizaNossoNumero
+        Return False
+    End Function
 End Class

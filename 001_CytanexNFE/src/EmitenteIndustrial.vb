@@ -70,10 +70,10 @@ Public Class EmitenteIndustrial
         Return Lista
     End Function
 
-    Public Sub InciciaAcessoBase() Implements IEmitente.InciciaAcessoBase
+    Public Function InciciaAcessoBase() As AcessoDados.AcessoDadosST Implements IEmitente.InciciaAcessoBase
         Try
 
-            Call IniciaBase(Nothing, False)
+            Return IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim tr As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Pos() As String = Split(ex.ToString.ToUpper, "LINE")
@@ -85,7 +85,7 @@ Public Class EmitenteIndustrial
             tr.ProcessaErro()
 
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Returns Nothing after showing a message when the query fails. It also returns Nothing when
@@ -124,4 +124,17 @@ Public Class EmitenteIndustrial
 
     Public Function AtualizaNossoNumero(Conta As String) As Boolean Implements IEmitente.AtualizaNossoNumero
     End Function
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements IEmitente.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(ByVal Value As String)
+            If Not String.IsNullOrWhiteSpace(Value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = Value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
 End Class

@@ -220,7 +220,7 @@ Public Class ExecutorAtualizacoes
 
     Private Shared Sub RegistraAplicada(ByVal conexao As IDbConnection, ByVal banco As AcessoDados.AcessoDadosST.TipodoBanco, ByVal info As InfoScript, ByVal estacao As String, ByVal versaoApp As String, ByVal observacao As String)
         ' Any type other than Estrutura is stored as D.
-        Dim tipo As String = If(info.Tipo = TipoScript.Estrutura, "E", "D")
+        Dim tipo As String = If(info.Tipo = TipoVersaoScript.Estrutura, "E", "D")
         Using cmd = conexao.CreateCommand()
             If banco = AcessoDados.AcessoDadosST.TipodoBanco.Access Then
                 ' OleDb binds ? markers by position, so the names p1 to p7 are ignored and the

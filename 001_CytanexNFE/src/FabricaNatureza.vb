@@ -6,7 +6,7 @@ Public Class FabricaNatureza
     ''' Matching ignores case because the setting is upper-cased first. FENROTRO shares the
     ''' auto-parts handler. Any other value returns Nothing, so callers must check the result.
     ''' </summary>
-    Public Shared Function CriaNatureza() As INfe.INaturezaOperacao
+    Public Shared Function CriaNatureza() As INaturezaOperacao
 
         Select Case UtilNFe.Gl_SistemaImplementado.ToUpper()
             Case "SELVINIX"

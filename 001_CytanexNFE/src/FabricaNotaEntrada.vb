@@ -2,7 +2,7 @@ Imports BeltaRex.UtilNFe
 
 Public MustInherit Class FabricaNotaEntrada
 
-    Public Shared Function CriaNotaFiscal() As INfe.INotaEntrada
+    Public Shared Function CriaNotaFiscal() As INotaEntrada
         ' There is no ToUpper here, so the setting must already be upper case to match. DRALEVEL
         ' and unknown values return Nothing.
         Select Case Gl_SistemaImplementado

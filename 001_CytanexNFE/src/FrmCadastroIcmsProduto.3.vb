@@ -3,11 +3,6 @@ Imports BeltaRex
 Partial Public Class FrmCadastroIcmsProduto
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' All reads and writes of the product's tax rules go through this object.
-    ''' </summary>
-    Private Property Dao_Produto As DAOProduto
-
     Private Sub CmdExcluir_Click_1(sender As Object, e As EventArgs) Handles CmdExcluir.Click
         ' An empty code means no saved rule was loaded from the grid.
         If TxtCodigo.Text.Length = 0 Then

@@ -358,7 +358,7 @@ Public MustInherit Class FabricaNumerosInutilizados
     ''' "Fenravan" and "FENRAVAN" select the same class. Any other name, including an empty one, yields
     ''' Nothing, so callers must check the result before use.
     ''' </summary>
-    Public Shared Function CriaNotaFiscal() As BeltaRex.Inumerosinutilizados
+    Public Shared Function CriaNotaFiscal() As Inumerosinutilizados
         Select Case UtilNFe.Gl_SistemaImplementado.ToUpper
             Case "SELVINIX"
                 Return New InutilizadosSelvinix

@@ -7,12 +7,12 @@ Imports AcessoDados.AcessoDadosST
 ''' NaturezaNotaSaida table.
 ''' </summary>
 Public Class NaturezaAutoPecas
-    Implements INfe.INaturezaOperacao
+    Implements INaturezaOperacao
 
     Protected GlNomeProjeto As String
     Protected SistemaImplementado As String
 
-    Public Property NomeProjeto() As String Implements INfe.INaturezaOperacao.NomeProjeto
+    Public Property NomeProjeto() As String Implements INaturezaOperacao.NomeProjeto
         Get
             Return GlNomeProjeto
         End Get
@@ -45,12 +45,12 @@ Public Class NaturezaAutoPecas
     ''' Maps each row to a NaturezaOperacao. If any row fails, the whole result is Nothing rather
     ''' than a partial list. A query with no rows gives an empty list.
     ''' </summary>
-    Private Function CriaLista(ByVal Dr As DataSet) As List(Of BeltaRex.NaturezaOperacao)
-        Dim Lista As New List(Of BeltaRex.NaturezaOperacao)
+    Private Function CriaLista(ByVal Dr As DataSet) As List(Of NaturezaOperacao)
+        Dim Lista As New List(Of NaturezaOperacao)
         Try
             For j As Integer = 0 To Dr.Tables(0).Rows.Count - 1
                 With Dr.Tables(0).Rows(j)
-                    Dim K As New BeltaRex.NaturezaOperacao
+                    Dim K As New NaturezaOperacao
                     ' Codigo is assigned without a DBNull check, so a null code raises and ends in
                     ' the error path.
                     K.Codigo = .Item("Codigo")
@@ -97,10 +97,10 @@ Public Class NaturezaAutoPecas
     ''' Returns Nothing on error and an empty list when there are no rows. Callers must tell the two
     ''' apart.
     ''' </summary>
-    Public Function ListaTodasNatureza() As List(Of BeltaRex.NaturezaOperacao) Implements INfe.INaturezaOperacao.ListaTodasNatureza
+    Public Function ListaTodasNatureza() As List(Of NaturezaOperacao) Implements INaturezaOperacao.ListaTodasNatureza
         Dim Ds As DataSet
 
-        Dim Lista As New List(Of BeltaRex.NaturezaOperacao)
+        Dim Lista As New List(Of NaturezaOperacao)
 
         Try
             InciciaAcessoBase()
@@ -129,10 +129,10 @@ Public Class NaturezaAutoPecas
 
     End Function
 
-    Public Function PesquisaNatureza_Codigo(ByVal Codigo As Long) As List(Of BeltaRex.NaturezaOperacao) Implements INfe.INaturezaOperacao.PesquisaNatureza_Codigo
+    Public Function PesquisaNatureza_Codigo(ByVal Codigo As Long) As List(Of NaturezaOperacao) Implements INaturezaOperacao.PesquisaNatureza_Codigo
         Dim Ds As DataSet
 
-        Dim Lista As New List(Of BeltaRex.NaturezaOperacao)
+        Dim Lista As New List(Of NaturezaOperacao)
 
         Try
             InciciaAcessoBase()
@@ -160,10 +160,10 @@ Public Class NaturezaAutoPecas
         Return Lista
     End Function
 
-    Public Function PesquisaNatureza_Nome(ByVal Nome As String) As List(Of BeltaRex.NaturezaOperacao) Implements INfe.INaturezaOperacao.PesquisaNatureza_Nome
+    Public Function PesquisaNatureza_Nome(ByVal Nome As String) As List(Of NaturezaOperacao) Implements INaturezaOperacao.PesquisaNatureza_Nome
         Dim Ds As DataSet
 
-        Dim Lista As New List(Of BeltaRex.NaturezaOperacao)
+        Dim Lista As New List(Of NaturezaOperacao)
 
         Try
             InciciaAcessoBase()
@@ -192,10 +192,10 @@ Public Class NaturezaAutoPecas
         Return Lista
     End Function
 
-    Public Function PesquisaNatureza_Origem(ByVal Origem As String) As List(Of BeltaRex.NaturezaOperacao) Implements INfe.INaturezaOperacao.PesquisaNatureza_Origem
+    Public Function PesquisaNatureza_Origem(ByVal Origem As String) As List(Of NaturezaOperacao) Implements INaturezaOperacao.PesquisaNatureza_Origem
         Dim Ds As DataSet
 
-        Dim Lista As New List(Of BeltaRex.NaturezaOperacao)
+        Dim Lista As New List(Of NaturezaOperacao)
 
         Try
             InciciaAcessoBase()
@@ -223,7 +223,7 @@ Public Class NaturezaAutoPecas
         Return Lista
     End Function
 
-    Public Function Exclui(ByVal Codigo As Long) As Boolean Implements INfe.INaturezaOperacao.Exclui
+    Public Function Exclui(ByVal Codigo As Long) As Boolean Implements INaturezaOperacao.Exclui
         ' GlErro is cleared first, so a message left from an earlier call never survives a
         ' success. On failure the method returns False and the reason is in GlErro.
         Exclui = False
@@ -241,7 +241,7 @@ Public Class NaturezaAutoPecas
 
     End Function
 
-    Public Function NaoCalcularDifal(ByVal Codigo As Long, Optional Nome As String = "") As Boolean Implements INfe.INaturezaOperacao.NaoCalcularDifal
+    Public Function NaoCalcularDifal(ByVal Codigo As Long, Optional Nome As String = "") As Boolean Implements INaturezaOperacao.NaoCalcularDifal
         Dim Resultado As Boolean = False
         Try
             Using Cl = Variaveis.IniciaBase(Nothing, False)
@@ -279,7 +279,7 @@ Public Class NaturezaAutoPecas
         Return Resultado
     End Function
 
-    Public Function SalvaNatureza(ByVal Natureza As NaturezaOperacao) As Boolean Implements INfe.INaturezaOperacao.SalvaNatureza
+    Public Function SalvaNatureza(ByVal Natureza As NaturezaOperacao) As Boolean Implements INaturezaOperacao.SalvaNatureza
         SalvaNatureza = False
         GlErro = ""
         Try

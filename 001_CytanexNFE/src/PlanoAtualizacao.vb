@@ -6,7 +6,7 @@ Public Module PlanoAtualizacao
         Dim pendentes = From i In CatalogoScripts.Todos
                         Where CatalogoScripts.NomeRecurso(i, banco) IsNot Nothing
                         Where Not aplicadas.Contains(i.Numero)
-                        Order By If(i.Tipo = TipoScript.Estrutura, 0, 1), i.Numero
+                        Order By If(i.Tipo = TipoVersaoScript.Estrutura, 0, 1), i.Numero
         Return pendentes.ToList()
     End Function
 End Module

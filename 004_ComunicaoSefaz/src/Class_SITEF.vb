@@ -1156,6 +1156,7 @@ Public Class Class_SITEF
                             ' Sorting by Codigo and then Indice writes entries in code order,
                             ' whatever order they arrived in.
                             Dim lista As List(Of Class_Tef_Retorno) = (From p In transacao.Retornos Order By p.Codigo, p.Indice).ToList()
+                            Lista_TefRetorno.AddRange(lista)
 
                             ' The name is built as Tef + type + "_" + document + "_T" +
                             ' three-digit index + "_" + timestamp to the second. AppendText

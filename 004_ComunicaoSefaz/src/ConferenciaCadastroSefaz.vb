@@ -27,6 +27,13 @@ Public Class ConferenciaCadastroSefaz
         _diagnosticoCertificado = diagnosticoCertificado
     End Sub
 
+    ''' <summary>Monta a fachada com o certificado da empresa tirado de <paramref name="provedor"/>,
+    ''' a consulta <see cref="ConsultaCadastroSefaz"/> e a Receita pelo CNPJ.</summary>
+    Public Sub New(ByVal provedor As ProvedorCertificadoSefaz)
+        Me.New(AddressOf provedor.Obter, Function(cert) New ConsultaCadastroSefaz(cert),
+               AddressOf ConsultarReceita, AddressOf provedor.Diagnostico)
+    End Sub
+
     ''' <summary>Para a tela habilitar ou desabilitar o botão de buscar conforme haja
     ''' certificado para a empresa.</summary>
     Public Function TemCertificado(ByVal cnpjEmpresa As String) As Boolean
@@ -97,10 +104,10 @@ Public Class ConferenciaCadastroSefaz
             Dim una = ConsultaCadastroSefaz.UFs.FirstOrDefault(Function(u) u.Sigla = uf)
             If una IsNot Nothing AndAlso una.TemServico Then
                 Dim rUna = consulta.ConsultarUF(una, cnpj)
-                ' Only an Ok status stops here. An unknown UF, a UF without a service or any other
+                ' Only an Encontrado status stops here. An unknown UF, a UF without a service or any other
                 ' status falls through to querying every UF. The single result is wrapped in a
                 ' list so that Avaliar always receives the same shape.
-                If rUna.Status = ResultadoConsultaUFStatus.Ok Then Return New List(Of ResultadoConsultaUF) From {rUna}
+                If rUna.Status = StatusConsultaUF.Encontrado Then Return New List(Of ResultadoConsultaUF) From {rUna}
             End If
         End If
         ' A blank reference UF also ends up here.

@@ -17,6 +17,7 @@ Module Declaracoes
     Public Declare Function ConsisteInscricaoEstadual Lib "DllInscE32.dll" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef Insc As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef UF As String) As Integer
     Public Tef_Online As Boolean = False
     Public Transacao_Tef_Aprovado As Boolean = False
+    Public Lista_TefRetorno As New List(Of Class_Tef_Retorno)
     Public ListaEmitente As New List(Of Emitente)
     Public ListaConfiguracao As New List(Of Configuracao)
     Public Lista_Tef_Config As New PTef_Config

@@ -16,6 +16,7 @@ Public Class Gera_Arquivo_NFe_XML
 
     Public Delegate Sub ChaveGeradaEventHandler(ByVal Chave As String)
     Public Event ChaveGerada As ChaveGeradaEventHandler
+    Public Event DadosInbutilizacao(ByVal Protocolo As String, ByVal Motivo As String)
 
     Private _logger As ILogger
     Private _gerenciadorArquivos As GerenciadorArquivosXML
@@ -46,6 +47,7 @@ Public Class Gera_Arquivo_NFe_XML
     Private _Nome_Projeto As String
     Private _Sistema_Implementado As String
     Private _eFornecedor As Boolean
+    Private _tipoEmissao As String = ""
 
 
     Public Sub New(ByVal Conexao As IDbConnection, ByVal Trans As IDbTransaction)
@@ -155,6 +157,109 @@ Public Class Gera_Arquivo_NFe_XML
     End Function
 
 
+    ''' <summary>
+    ''' Gera o XML da nota em Lista_nota/Lista_nota_Dados (<see cref="GerarNFe"/>) na pasta
+    ''' informada ou, sem ela, na pasta de armazenamento da configuração, onde quem chama o lê
+    ''' como chave &amp; "-nfe.xml".
+    ''' </summary>
+    Public Function GeraArquivoTxt(ByVal TransmirNota As Boolean, ByVal CaminhoArquivo As String, ByVal RecriandoXML As Boolean) As Boolean
+        If String.IsNullOrEmpty(CaminhoArquivo) Then CaminhoArquivo = Variaveis.ConfigSoma.LocalArmazenamento
+        If Not String.IsNullOrEmpty(CaminhoArquivo) Then _contexto.CaminhoLocal = CaminhoArquivo
+        If _tipoEmissao.Length > 0 Then Lista_nota.FomaEmissao = _tipoEmissao
+        Return GerarNFe(Lista_nota, Lista_nota_Dados)
+    End Function
+
+    ''' <summary>
+    ''' Tipo de emissão (tpEmis, "1" normal) das próximas notas geradas por <see cref="GeraArquivoTxt"/>.
+    ''' </summary>
+    Public Sub ConfiguraEmissaoNfe(ByVal TipoEmissao As String)
+        _tipoEmissao = If(TipoEmissao, "")
+    End Sub
+
+    ''' <summary>
+    ''' XML do evento de cancelamento (<see cref="GerarXML.GeraXmlCancelamento"/>), devolvido em XmlGerado.
+    ''' </summary>
+    Public Function CancelaNFe(ByVal NumeroNota As String, ByVal Chave As String, ByVal Protocolo As String, ByVal Motivo As String,
+                               ByVal CodigoEstado As String, ByVal CNPJ As String, ByVal NumeroEvento As String,
+                               ByVal Direta As Boolean, ByRef XmlGerado As String) As Boolean
+        XmlGerado = New GerarXML().GeraXmlCancelamento(Chave, Protocolo, Motivo, CInt(NumeroEvento))
+        _contexto.Dados.NomeArquivoEmProcesso = Chave & "-ped-can.xml"
+        Return XmlGerado.Length > 0
+    End Function
+
+    ''' <summary>
+    ''' XML da consulta da situação da nota (<see cref="GerarXML.GeraXmlConsulta"/>).
+    ''' </summary>
+    Public Function ConsultaNFE(ByVal ChaveAcesso As String, ByVal TipoEmissao As String, ByVal CaminhoArquivo As String, ByVal Direta As Boolean) As String
+        _contexto.Dados.NomeArquivoEmProcesso = ChaveAcesso & "-ped-sit.xml"
+        Return New GerarXML().GeraXmlConsulta(ChaveAcesso)
+    End Function
+
+    ''' <summary>
+    ''' XML da inutilização da faixa Inicio-Final na série da configuração
+    ''' (<see cref="GerarXML.GeraXmlInutilizacao"/>), devolvido em RetornoXML. Sem Direta, a faixa
+    ''' é transmitida aqui mesmo e o protocolo e o motivo voltam pelo evento DadosInbutilizacao;
+    ''' o retorno é True quando a SEFAZ confirma (102).
+    ''' </summary>
+    Public Function InvaslidaNumerosNFE(ByVal Inicio As String, ByVal Final As String, ByVal Justificativa As String,
+                                        ByVal Direta As Boolean, ByRef RetornoXML As String) As Boolean
+        UtilNFe.LeConfiguracaoSomaNFE()
+        Dim chaveInutilizacao As String = ""
+        RetornoXML = New GerarXML().GeraXmlInutilizacao(chaveInutilizacao, "55", Variaveis.ConfigSoma.SerieNfe, Inicio, Final, Justificativa)
+        _contexto.Dados.NomeArquivoEmProcesso = chaveInutilizacao & "-ped-inu.xml"
+        If Direta Then Return RetornoXML.Length > 0
+
+        Dim transmissao As New TransmissaoNFe(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
+        transmissao.AmbienteNFe = If(Variaveis.ConfigSoma.AmientedeTeste, 2, 1)
+        transmissao.Local_Armazenamento = Variaveis.ConfigSoma.LocalArmazenamento
+        Dim resposta As Percistencia.respostaSefaz = transmissao.Inutilizar(Inicio & "-" & Final, RetornoXML)
+        RaiseEvent DadosInbutilizacao(resposta.Protocolo, resposta.Descricao)
+        Return resposta.Codigo = "102"
+    End Function
+
+    ''' <summary>
+    ''' XML do evento Carta de Correção (110110) para a chave, devolvido em XmlGerado: o envelope
+    ''' envEvento da estratégia da versão e o evento com o texto da correção em Motivo.
+    ''' </summary>
+    Public Function ProcessaCartaCorrecao(ByVal Chave As String, ByVal Protocolo As String, ByVal Motivo As String, ByVal NumeroEvento As String,
+                                          ByVal CodigoEstado As String, ByVal Data As String, ByVal Hora As String, ByVal NumeroLote As Integer,
+                                          ByVal Direta As Boolean, ByRef XmlGerado As String) As Boolean
+        Dim sequencia = Right("00" & NumeroEvento, 2)
+        Dim construtor = New GeradorCabecalhoNFe(_contexto.Estrategia, _logger).GerarCabecalhoCartaCorrecao(NumeroLote.ToString())
+        construtor.AbrirTagComAtributos("evento", New Dictionary(Of String, String) From {{"versao", "1.00"}})
+        construtor.AbrirTagComAtributos("infEvento", New Dictionary(Of String, String) From {{"Id", "ID110110" & Chave & sequencia}})
+        construtor.AdicionarElemento("cOrgao", CodigoEstado)
+        construtor.AdicionarElemento("tpAmb", If(Variaveis.ConfigSoma.AmientedeTeste, "2", "1"))
+        ' O CNPJ do emitente ocupa as posições 7 a 20 da chave de acesso.
+        construtor.AdicionarElemento("CNPJ", Chave.Substring(6, 14))
+        construtor.AdicionarElemento("chNFe", Chave)
+        construtor.AdicionarElemento("dhEvento", _contexto.Estrategia.FormatarDataHora(CDate(Data & " " & Hora), True))
+        construtor.AdicionarElemento("tpEvento", "110110")
+        construtor.AdicionarElemento("nSeqEvento", CInt(NumeroEvento).ToString())
+        construtor.AdicionarElemento("verEvento", "1.00")
+        construtor.AbrirTagComAtributos("detEvento", New Dictionary(Of String, String) From {{"versao", "1.00"}})
+        construtor.AdicionarElemento("descEvento", "Carta de Correcao")
+        construtor.AdicionarElemento("xCorrecao", FormatadorXML.LimparTexto(Motivo))
+        construtor.AdicionarElemento("xCondUso", CondicaoUsoCartaCorrecao)
+        construtor.FecharTag("detEvento")
+        construtor.FecharTag("infEvento")
+        construtor.FecharTag("evento")
+        construtor.FecharTag("envEvento")
+        XmlGerado = construtor.Obter()
+        _contexto.Dados.NomeArquivoEmProcesso = Chave & "-ped-cce.xml"
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Texto fixo das condições de uso da Carta de Correção (leiaute do evento 110110).
+    ''' </summary>
+    Private Const CondicaoUsoCartaCorrecao As String =
+        "A Carta de Correcao e disciplinada pelo paragrafo 1o-A do art. 7o do Convenio S/N, de 15 de dezembro de 1970 " &
+        "e pode ser utilizada para regularizacao de erro ocorrido na emissao de documento fiscal, desde que o erro nao " &
+        "esteja relacionado com: I - as variaveis que determinam o valor do imposto tais como: base de calculo, aliquota, " &
+        "diferenca de preco, quantidade, valor da operacao ou da prestacao; II - a correcao de dados cadastrais que " &
+        "implique mudanca do remetente ou do destinatario; III - a data de emissao ou de saida."
+
     Private Sub CarregarDados(nota As Percistencia.NotaFiscal, itens As List(Of NotaFiscalDados))
         _contexto.Dados.Nota = nota
         _contexto.Dados.Itens = itens
@@ -252,7 +357,7 @@ Public Class Gera_Arquivo_NFe_XML
     ''' This lives in the context and is not reset by GerarNFe, so it carries over between calls on
     ''' the same instance.
     ''' </summary>
-    Public Property EhEspelho As Boolean
+    Public Property EspelhoNota As Boolean
         Get
             Return _contexto.Dados.EhEspelho
         End Get

@@ -16,7 +16,7 @@ Friend Class GerarXMLCTe
     Private CNPJ_Emitente As String = ""
 
     Public Event ErroOcorrido(Descricao As String)
-    Private Dados_Nfe As New Percistencia.NotaFiscalCTE
+    Private Dados_Nfe As New NotaFiscalCTE
     Private Const Aspas As String = """"
     Private Texto As String = ""
     Private Naoimprimedatasaida As Boolean = False
@@ -299,7 +299,7 @@ Friend Class GerarXMLCTe
     ''' come from the same call. On any failure it reports the error, raises Chave_Acesso with an
     ''' empty string and returns "".
     ''' </summary>
-    Public Function GeraChave(nota As Percistencia.NotaFiscalCTE) As String
+    Public Function GeraChave(nota As NotaFiscalCTE) As String
         Dim retorno As String = ""
         Dim Cont As Integer
         Dim Soma As Integer
@@ -366,7 +366,7 @@ Friend Class GerarXMLCTe
         RaiseEvent Chave_Acesso(retorno)
         Return retorno
     End Function
-    Public Function GeraArquivoXMLNFCTe(ByVal nota As Percistencia.NotaFiscalCTE, Optional TransmirNota As Boolean = True, Optional RecriandoXML As Boolean = False) As String
+    Public Function GeraArquivoXMLNFCTe(ByVal nota As NotaFiscalCTE, Optional TransmirNota As Boolean = True, Optional RecriandoXML As Boolean = False) As String
         Dim retorno As String = ""
         ' Each group method catches and reports its own errors. A failure inside one group raises
         ' ErroOcorrido but does not stop the others, and the text is still returned. Only

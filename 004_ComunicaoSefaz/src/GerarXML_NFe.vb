@@ -18,7 +18,7 @@ Class GerarXML_NFe
     Public Function Gera_XML_Transmissao(nota As NotaFiscal, Optional TransmirNota As Boolean = True, Optional RecriandoXML As Boolean = False) As String
 
 
-        Dim Cabec As String = ""
+        Dim Cabec As String = New GerarXML().GeraArquivoXMLNFCe(nota, TransmirNota, RecriandoXML)
 
 
         Return Cabec
@@ -62,11 +62,11 @@ Class GerarXML_NFe
 
 
     Public Function Gera_Xml_Cancelamento(Chave As String, Protocolo As String, motivo As String, Optional NumeroEvento As Integer = 1, Optional LcDataEmissao As String = "") As String
-
+        Return New GerarXML().GeraXmlCancelamento(Chave, Protocolo, motivo, NumeroEvento, LcDataEmissao)
     End Function
 
     Public Function Gera_Xml_Inutilizacao(ByRef ChaveInutilizacao As String, Modelo As String, Serie As String, Inicio As String, Final As String, Justificativa As String, Optional LcData_Recriar_Inutilizada As String = "") As String
-
+        Return New GerarXML().GeraXmlInutilizacao(ChaveInutilizacao, Modelo, Serie, Inicio, Final, Justificativa, LcData_Recriar_Inutilizada)
     End Function
 
     ''' <summary>

@@ -192,7 +192,7 @@ Public MustInherit Class AdoBase
 	''' <typeparam name="T"></typeparam>
 	''' <param name="sql"></param>
 	''' <param name="param"></param>
-	Protected Function Query(Of T)(ByVal sql As String, param As Object) As IEnumerable(Of T)
+	Protected Function Query(Of T)(ByVal sql As String, Optional param As Object = Nothing) As IEnumerable(Of T)
 		' Each wrapper reopens a closed connection before running its command.
 		Try
 			If Conexao Is Nothing Then
@@ -274,7 +274,7 @@ Public MustInherit Class AdoBase
 	''' <param name="sql"></param>
 	''' <param name="param"></param>
 	''' <returns>Inteiro com a quantidade de linhas afetadas.</returns>
-	Protected Function Execute(ByVal sql As String, param As Object) As Integer
+	Protected Function Execute(ByVal sql As String, Optional param As Object = Nothing) As Integer
 
 		Try
 			If Conexao Is Nothing Then

@@ -1,3 +1,4 @@
+Imports AcessoDados.Utilitarios
 Imports Dapper
 Imports System.Data
 Imports System.Data.Common

@@ -18,19 +18,21 @@ Public Class ArquivoFenravanAccess
     Private TipoBase As AcessoDados.AcessoAdoNet.TipodoBanco
     Sub New(conn As OleDbConnection, transaction As OleDbTransaction)
         MyBase.New(conn, transaction)
+        Me.Transaction = transaction
         ' An existing ClAcesso is reused only when it already has a connection. TipoBase is read
         ' once and is not refreshed by the methods below.
         If ClAcesso Is Nothing OrElse ClAcesso.ConexaoBase Is Nothing Then
-            ClAcesso = AcessoDados.Variaveis.IniciaBase(Nothing)
+            ClAcesso = Variaveis.IniciaBase(Nothing)
         End If
         TipoBase = ClAcesso.TipoBanco
     End Sub
+    Private ReadOnly Transaction As OleDbTransaction
 
     Public Function Incluir(ArquivoXML As Percistencia.ArquivoXML) As Boolean Implements IArquivoXml.Incluir
         Dim Retorno As Boolean = False
         Dim SqlExec As String = ""
         Try
-            ClAcesso = AcessoDados.Variaveis.IniciaBase(Nothing)
+            ClAcesso = Variaveis.IniciaBase(Nothing)
             ' When the global project name or system is not set, the values from
             ' AcessoDados.Utilitarios are used instead.
             ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto)
@@ -89,7 +91,7 @@ Public Class ArquivoFenravanAccess
             Dim Condicao As New List(Of String)
             Dim Parametros As New List(Of OleDbParameter)
 
-            ClAcesso = AcessoDados.Variaveis.IniciaBase(Nothing)
+            ClAcesso = Variaveis.IniciaBase(Nothing)
             ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(UtilNFe.Gl_SistemaImplementado IsNot Nothing, UtilNFe.Gl_SistemaImplementado, AcessoDados.Utilitarios.SistemaImplementado)
 
@@ -183,7 +185,7 @@ Public Class ArquivoFenravanAccess
         Dim Retorno As Boolean = False
         Dim SqlExec As String = ""
         Try
-            ClAcesso = AcessoDados.Variaveis.IniciaBase(Nothing)
+            ClAcesso = Variaveis.IniciaBase(Nothing)
             ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(UtilNFe.Gl_SistemaImplementado IsNot Nothing, UtilNFe.Gl_SistemaImplementado, AcessoDados.Utilitarios.SistemaImplementado)
             ClAcesso.AbreConexao(False, True)
@@ -237,7 +239,7 @@ Public Class ArquivoFenravanAccess
         Dim Retorno As Boolean = False
         Dim SqlExec As String = ""
         Try
-            ClAcesso = AcessoDados.Variaveis.IniciaBase(Nothing)
+            ClAcesso = Variaveis.IniciaBase(Nothing)
             ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(UtilNFe.Gl_SistemaImplementado IsNot Nothing, UtilNFe.Gl_SistemaImplementado, AcessoDados.Utilitarios.SistemaImplementado)
             ClAcesso.AbreConexao(False, True)

@@ -376,8 +376,8 @@ Partial Public Class ClienteIndustrial
                 For LnI = 0 To Cidade.Count - 1
                     ' The Cidade column holds the city code until it is replaced with the name. A
                     ' client whose code has no city keeps the code.
-                    If CriaLista(LnC).Cidade = Cidade(LnI).Codigo Then
-                        CriaLista(LnC).Cidade = Cidade(LnI).Nome
+                    If CriaLista.Item(LnC).Cidade = Cidade(LnI).Codigo Then
+                        CriaLista.Item(LnC).Cidade = Cidade(LnI).Nome
                         Exit For
                     End If
                 Next

@@ -18,7 +18,7 @@ Partial Public Class ClienteSelvinix
         Try
             Dim StrConexao As String = Variaveis.RecuperaLocalBaseAccess()
 
-            Dim acessodados = AcessoDadosST.CriaInstancia(NomeInstancia, AcessoDadosST.TipodoBanco.Acess, "",
+            Dim acessodados = AcessoDadosST.CriaInstancia(NomeInstancia, AcessoDadosST.TipodoBanco.Access, "",
             StrConexao, "", "", "")
 
             Utilitarios.tipoBanco = acessodados.TipoBanco

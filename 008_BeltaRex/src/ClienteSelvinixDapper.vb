@@ -18,7 +18,11 @@ Public Class ClienteSelvinixDapper
     ''' </summary>
     Sub New(ByVal conn As IDbConnection, ByVal trans As IDbTransaction)
         MyBase.New(conn, trans)
+        Connection = conn
+        Transaction = trans
     End Sub
+    Private ReadOnly Connection As IDbConnection
+    Private ReadOnly Transaction As IDbTransaction
     ''' <summary>
     ''' Copies each row into a new Cliente with fixed defaults: Pais is always "BRASIL",
     ''' NaoCobrarBoleto is always True, and non-numeric limits become 0.

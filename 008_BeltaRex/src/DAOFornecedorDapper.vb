@@ -13,7 +13,11 @@ Public Class FornecedorlidisDapper
 
     Public Sub New(conn As IDbConnection, trans As IDbTransaction)
         MyBase.New(conn, trans)
+        Me.conn = conn
+        tran = trans
     End Sub
+    Private ReadOnly conn As IDbConnection
+    Private ReadOnly tran As IDbTransaction
 
     ''' <summary>
     ''' Maps Alid002 rows by column name. Any failure discards the whole list and returns Nothing,
@@ -63,7 +67,7 @@ Public Class FornecedorlidisDapper
 
             ' The query is buffered, so all rows are read before mapping. Nothing for timeout and
             ' command type keeps the provider defaults.
-            Dim dados = Query(Of Object)(conn, sql1, New With {.cnpj = CNPJ}, tran, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(conn, sql1, New With {.cnpj = CNPJ}, tran, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -85,7 +89,7 @@ Public Class FornecedorlidisDapper
 
             ' Codes are stored as five zero-padded characters. Right keeps the last five, so 42
             ' becomes "00042" and 123456 becomes "23456".
-            Dim dados = Query(Of Object)(conn, sql1, New With {.Codigo = Right("00000" & Codigo, 5)}, tran, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(conn, sql1, New With {.Codigo = Right("00000" & Codigo, 5)}, tran, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -103,7 +107,7 @@ Public Class FornecedorlidisDapper
 
             Dim sql1 As String = "Select * from Alid002 where cpf = @cpf"
 
-            Dim dados = Query(Of Object)(conn, sql1, New With {.cpf = CPF}, tran, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(conn, sql1, New With {.cpf = CPF}, tran, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -121,7 +125,7 @@ Public Class FornecedorlidisDapper
 
             ' Prefix match on the upper-cased name, so "abc" looks for RAZAOSOC starting with
             ' "ABC". If Nome is Nothing, the method returns Nothing.
-            Dim dados = Query(Of Object)(conn, sql1, New With {.nome = Nome.ToUpper & "%"}, tran, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(conn, sql1, New With {.nome = Nome.ToUpper & "%"}, tran, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -137,7 +141,7 @@ Public Class FornecedorlidisDapper
 
             Dim sql1 As String = "Select * from Alid002 order by Nome"
 
-            Dim dados = Query(Of Object)(conn, sql1, Nothing, tran, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(conn, sql1, Nothing, tran, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -253,7 +257,7 @@ Public Class FornecedorlidisDapper
 
             sql1 = sql1 & " order by RAZAOSOC"
 
-            Dim dados = Query(Of Object)(conn, sql1, pars, tran, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(conn, sql1, pars, tran, True, Nothing, Nothing).ToList
 
 
             result = CriaListaCliente(dados)
@@ -336,7 +340,7 @@ Public Class FornecedorIndustrialDapper
 
             Dim sql1 As String = "Select * from Fornecedor where cgc = @cnpj"
 
-            Dim dados = Query(Of Object)(_conn, sql1, New With {.cnpj = CNPJ}, _trans, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(_conn, sql1, New With {.cnpj = CNPJ}, _trans, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -355,7 +359,7 @@ Public Class FornecedorIndustrialDapper
 
             ' This layout stores the code as a number, so it is passed without the padding used
             ' for Alid002.
-            Dim dados = Query(Of Object)(_conn, sql1, New With {.Codigo = Codigo}, _trans, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(_conn, sql1, New With {.Codigo = Codigo}, _trans, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -372,7 +376,7 @@ Public Class FornecedorIndustrialDapper
 
             Dim sql1 As String = "Select * from Fornecedor where cpf = @cpf"
 
-            Dim dados = Query(Of Object)(_conn, sql1, New With {.cpf = CPF}, _trans, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(_conn, sql1, New With {.cpf = CPF}, _trans, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -388,7 +392,7 @@ Public Class FornecedorIndustrialDapper
 
             Dim sql1 As String = "Select * from Fornecedor where RAZAOSOC like @nome"
 
-            Dim dados = Query(Of Object)(_conn, sql1, New With {.nome = Nome.ToUpper & "%"}, _trans, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(_conn, sql1, New With {.nome = Nome.ToUpper & "%"}, _trans, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -404,7 +408,7 @@ Public Class FornecedorIndustrialDapper
 
             Dim sql1 As String = "Select * from Fornecedor order by RAZAOSOC"
 
-            Dim dados = Query(Of Object)(_conn, sql1, Nothing, _trans, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(_conn, sql1, Nothing, _trans, True, Nothing, Nothing).ToList
 
 
             result = CriaLista(dados)
@@ -504,7 +508,7 @@ Public Class FornecedorIndustrialDapper
 
             sql1 = sql1 & " order by RAZAOSOC"
 
-            Dim dados = Query(Of Object)(_conn, sql1, pars, _trans, True, Nothing, Nothing).ToList
+            Dim dados = SqlMapper.Query(Of Object)(_conn, sql1, pars, _trans, True, Nothing, Nothing).ToList
 
 
             result = CriaListaCliente(dados)

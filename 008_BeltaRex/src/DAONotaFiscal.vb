@@ -14,14 +14,14 @@ Public Class DAONotaFiscal
     Private _Erro As String
     ''' <summary>
     ''' A Nothing conn falls back to the connection from
-    ''' AcessoDados.Variaveis.IniciaBase(Nothing). The transaction is kept as given and is
+    ''' Variaveis.IniciaBase(Nothing). The transaction is kept as given and is
     ''' read-only, so every later call uses it.
     ''' </summary>
     Public Sub New(ByVal conn As IDbConnection, ByVal transaction As IDbTransaction)
         Erro = ""
 
         If conn Is Nothing = True Then
-            _conn = AcessoDados.Variaveis.IniciaBase(Nothing).ConexaoBase
+            _conn = Variaveis.IniciaBase(Nothing).ConexaoBase
         Else
             _conn = conn
         End If
@@ -175,7 +175,7 @@ Public Class DAONotaFiscal
         ' If there is no usable connection, one is opened from a new base. It replaces _conn
         ' for this and every later call on this instance.
         If _conn Is Nothing OrElse String.IsNullOrEmpty(_conn.ConnectionString) Then
-            Using GBanco = AcessoDados.Variaveis.IniciaBase(Nothing)
+            Using GBanco = Variaveis.IniciaBase(Nothing)
                 GBanco.AbreConexao(False, True)
                 _conn = GBanco.ConexaoBase
             End Using

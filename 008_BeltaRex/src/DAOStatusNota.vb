@@ -5,11 +5,11 @@ Public Class DAOStatusNota
 
 #Region " Singleton"
     Dim _IdEmpresa As Long
-    Private Shared instance As DAOStatus
+    Private Shared instance As DAOStatusNota
 
-    Public Shared Function Status(idEmpresa As Long) As DAOStatus
+    Public Shared Function Status(idEmpresa As Long) As DAOStatusNota
         If instance Is Nothing Then
-            instance = New DAOStatus(idEmpresa)
+            instance = New DAOStatusNota(idEmpresa)
         End If
         Return instance
     End Function

@@ -110,7 +110,7 @@ Public Class EmitenteSelvinix
             strLocalBase = Variaveis.RecuperaLocalBaseAccess
             TpBanco = AcessoDadosST.TipodoBanco.Access
             Dim ClAcessoTemp As AcessoDadosST
-            ClAcessoTemp = AcessoDadosST.CriaInstancia(NomeInstancia, TpBanco, , strLocalBase)
+            ClAcessoTemp = AcessoDadosST.CriaInstancia(NomeInstancia, TpBanco, "", strLocalBase, "", "", "")
             ' This sets a shared value, so any code that later reads Utilitarios.tipoBanco sees
             ' Access.
             Utilitarios.tipoBanco = ClAcessoTemp.TipoBanco

@@ -14,8 +14,12 @@ Public Class EmitenteSelvinixDapper
 
   Sub New(conn As IDbConnection, trans As IDbTransaction)
 		MyBase.New(conn, trans)
+		cnn = conn
+		Me.trans = trans
 
   End Sub
+  Private ReadOnly cnn As IDbConnection
+  Private ReadOnly trans As IDbTransaction
 
   Public Function Salva_Municipio_Conveniado() As Boolean Implements IEmitente.Salva_Municipio_Conveniado
 		Throw New NotImplementedException()

@@ -23,4 +23,13 @@ Public Class Fornecedor
     Public Property Obs As String
 
 
+    ' The supplier as 008's Fornecedor* repositories and IFornecedor fill it.
+    Public Property Codigo As Long
+    Public Property Nome As String
+    Public Property CNPJ As String
+    Public Property CPF As String
+    Public Property InscricaoEstaduas As String
+    Public Property Endereco As String
+    Public Property Numero As String
+    Public Property Estado As String
 End Class

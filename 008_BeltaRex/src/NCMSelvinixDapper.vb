@@ -40,7 +40,7 @@ Public Class NCMSelvinixDapper
             If Not linhas Is Nothing AndAlso linhas.Count > 0 Then
                 Dim linha As Object = linhas.FirstOrDefault
                 res.Aliquota = If(linha.aliqNac Is Nothing, 0D, CDec(linha.aliqNac))
-                res.bqo = If(linha.NCM Is Nothing, "", linha.NCM.ToString)
+                res.NCM = If(linha.NCM Is Nothing, "", linha.NCM.ToString)
                 res.Nome = If(linha.descricao Is Nothing, "", linha.descricao.ToString)
                 res.CEST = If(linha.CEST Is Nothing, "", linha.CEST.ToString)
             End If

@@ -57,7 +57,7 @@ Public Class NCMAutoPecas
                 ' CDec throws on a DBNull aliqNac and sends the call to the Catch. The other
                 ' columns become "" through ToString.
                 Nc.Aliquota = CDec(Ds.Tables(0).Rows(0).Item("aliqNac"))
-                Nc.bqo = Ds.Tables(0).Rows(0).Item("NCM").ToString
+                Nc.NCM = Ds.Tables(0).Rows(0).Item("NCM").ToString
                 Nc.Nome = Ds.Tables(0).Rows(0).Item("descricao").ToString
                 Nc.CEST = Ds.Tables(0).Rows(0).Item("CEST").ToString
             End If
@@ -127,7 +127,7 @@ Public Class NcmIndustral
                 ' A DBNull aliqNac makes CDec throw. The other columns become "" through
                 ' ToString.
                 Nc.Aliquota = CDec(Ds.Tables(0).Rows(0).Item("aliqNac"))
-                Nc.bqo = Ds.Tables(0).Rows(0).Item("NCM").ToString
+                Nc.NCM = Ds.Tables(0).Rows(0).Item("NCM").ToString
                 Nc.Nome = Ds.Tables(0).Rows(0).Item("descricao").ToString
                 Nc.CEST = Ds.Tables(0).Rows(0).Item("CEST").ToString
             End If
@@ -196,7 +196,7 @@ Public Class NcmSelvinix
                 ' A DBNull aliqNac makes CDec throw. The other columns become "" through
                 ' ToString.
                 Nc.Aliquota = CDec(Ds.Tables(0).Rows(0).Item("aliqNac"))
-                Nc.bqo = Ds.Tables(0).Rows(0).Item("NCM").ToString
+                Nc.NCM = Ds.Tables(0).Rows(0).Item("NCM").ToString
                 Nc.Nome = Ds.Tables(0).Rows(0).Item("descricao").ToString
                 Nc.CEST = Ds.Tables(0).Rows(0).Item("CEST").ToString
             End If
@@ -266,7 +266,7 @@ Public Class NcmFenravan
                 ' A DBNull aliqNac makes CDec throw. The other columns become "" through
                 ' ToString.
                 Nc.Aliquota = CDec(Ds.Tables(0).Rows(0).Item("aliqNac"))
-                Nc.bqo = Ds.Tables(0).Rows(0).Item("NCM").ToString
+                Nc.NCM = Ds.Tables(0).Rows(0).Item("NCM").ToString
                 Nc.Nome = Ds.Tables(0).Rows(0).Item("descricao").ToString
                 Nc.CEST = Ds.Tables(0).Rows(0).Item("CEST").ToString
             End If

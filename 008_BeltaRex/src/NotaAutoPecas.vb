@@ -32,8 +32,12 @@ Public Class NotaAutoPecas
     End Property
     Public Sub New(conn As SqlConnection, trans As SqlTransaction)
         MyBase.New(conn, trans)
+        Me.conn = conn
+        Me.trans = trans
 
     End Sub
+    Private ReadOnly conn As SqlConnection
+    Private ReadOnly trans As SqlTransaction
     Public Function BuscaCarta(NumeroNota As String) As List(Of CartaCorrecao) Implements INotaFiscal.BuscaCarta
         Dim Lista = New List(Of CartaCorrecao)
         Try
@@ -1765,7 +1769,7 @@ Public Class NotaAutoPecas
     Public Sub CriarCampos(lAcesso As AcessoDados.AcessoDadosST) Implements INotaFiscal.CriarCampos
         Dim lista As New Dictionary(Of String, String)
         lista.Add("BaseIbsCbs", "money")
-        Call VerificadorCampos.VerificaOuCriaMultiplosCampos(conn, "dadosNfSaida", lista)
+        Call VerificadorCampos.VerificaOuCriaMultiplosCampos(lAcesso, "dadosNfSaida", lista)
     End Sub
 
 End Class

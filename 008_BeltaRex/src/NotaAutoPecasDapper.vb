@@ -19,10 +19,14 @@ Public Class NotaAutoPecasDapper
 
     Public Sub New(ByVal conn As SqlClient.SqlConnection, ByVal trans As SqlClient.SqlTransaction)
         MyBase.New(conn, trans)
+        Me.conn = conn
+        Me.trans = trans
         Me.Dao_CLiente = New DAOCliente(NomeProjeto, SistemaImplementado)
         Me.Dao_Vendedor = New DAOVendedor
         Me.List_Vendedor = New List(Of Vendedor)
     End Sub
+    Private ReadOnly conn As SqlClient.SqlConnection
+    Private ReadOnly trans As SqlClient.SqlTransaction
 
     Private _Erro As String
     ''' <summary>
@@ -79,7 +83,7 @@ Public Class NotaAutoPecasDapper
         Dim Campos As New Dictionary(Of String, String)
         Campos.Add("BaseIbsCbs", "money")
         'criar campos
-        Call VerificadorCampos.VerificaOuCriaMultiplosCampos(Conexao, "dadosNfSaida", Campos)
+        Call VerificadorCampos.VerificaOuCriaMultiplosCampos(lAcesso, "dadosNfSaida", Campos)
     End Sub
 
     ''' <summary>

@@ -22,11 +22,16 @@ Public Class NotaFenravan
     ''' </summary>
     Public Sub New(conn As IDbConnection, trans As IDbTransaction)
         MyBase.New(conn, trans)
+        _conexao = conn
+        _transacao = trans
         If _acesso Is Nothing OrElse _acesso.ConexaoBase Is Nothing Then
             _acesso = Variaveis.IniciaBase(Nothing)
         End If
         TipoBase = _acesso.TipoBanco
     End Sub
+    Private _acesso As AcessoDadosST
+    Private _conexao As SqlClient.SqlConnection
+    Private _transacao As SqlClient.SqlTransaction
     Dim _Erro As String
     Public Property Erro As String Implements INotaFiscal.Erro
         Get

@@ -43,6 +43,7 @@ Public Class NotaFenravanAccess
     ' Construtor que recebe uma OleDbConnection e uma transação
     Public Sub New(conn As OleDbConnection, transaction As OleDbTransaction)
         MyBase.New(conn, transaction)
+        ConexaoBase = conn
         If String.IsNullOrWhiteSpace(GlNomeProjeto) Then
             GlNomeProjeto = UtilNFe.Gl_NomeProjeto
         End If
@@ -59,6 +60,7 @@ Public Class NotaFenravanAccess
 
         TipoBase = ClAcesso.TipoBanco
     End Sub
+    Private ConexaoBase As IDbConnection
 
 
     ''' <summary>
@@ -71,7 +73,7 @@ Public Class NotaFenravanAccess
 
             Dim Sql = "Select * from cartacorrecao where notafiscal='" & Replace(NumeroNota, "'", "''") & "' order by id desc"
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     ' With OleDb, a command on a connection that has a pending local transaction
                     ' must carry that transaction, or execution fails. The same step comes before
                     ' every Fill in this class.
@@ -205,7 +207,7 @@ Public Class NotaFenravanAccess
         Dim LcRetorno As String = ""
         Dim Sql = "Select * from cartacorrecao where notafiscal='" & Replace(NotaFiscal, "'", "''") & "' order by sequencia desc"
         Using Ds = New DataSet
-            Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+            Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                 If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                     DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                 End If
@@ -254,7 +256,7 @@ Public Class NotaFenravanAccess
             Sql = "Select codnota from NotaFiscalSaida where codnota='" & NumeroNota & "' and tiponota='Nfe' and Serie=" & NumeroSql(Serie) & " and Modelo='" & Replace(Modelo, "'", "''") & "'"
 
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1145,7 +1147,7 @@ Public Class NotaFenravanAccess
                     ClAcesso.AbreConexao(False, True)
                     ConexaoBase = ClAcesso.ConexaoBase
                 End If
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1316,7 +1318,7 @@ Public Class NotaFenravanAccess
                     ClAcesso.AbreConexao(False, True)
                     ConexaoBase = ClAcesso.ConexaoBase
                 End If
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1345,7 +1347,7 @@ Public Class NotaFenravanAccess
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             Dim Sql = "Select * from NotaFiscalSaida where codcliente=" & Codigo_Cliente
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1375,7 +1377,7 @@ Public Class NotaFenravanAccess
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             Dim Sql = "Select * from NotaFiscalSaida where Codigo=" & Codigo
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1405,7 +1407,7 @@ Public Class NotaFenravanAccess
             Dim Sql = "Select * from NotaFiscalSaida WHERE (emissao Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#)"
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1464,7 +1466,7 @@ Public Class NotaFenravanAccess
             Sql = Sql & Filtro & " order by NotaFiscalSaida.codnota "
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1573,7 +1575,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Sql = Sql & Filtro & " order by codnota desc"
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1602,7 +1604,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1633,7 +1635,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
         Dim LcSql = "Select * from numeronota"
         Dim LcRetorno As Boolean = False
         Using Ds = New DataSet
-            Using DataAdapter As IDataAdapter = CreateAdapter(LcSql, ConexaoBase)
+            Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(LcSql, ConexaoBase)
                 If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                     DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                 End If
@@ -1699,7 +1701,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Dim Sql = "Select * from NotaFiscalSaida where codnota='" & Replace(NumeroNota, "'", "''") & "' and serie=" & NumeroSql(Serie)
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1862,7 +1864,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Sql += " Order by codigo"
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1907,7 +1909,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Sql += " order by codigo desc"
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -1934,7 +1936,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
         Dim LcRetorno As String = ""
         Dim Sql = "Select * from numeronota"
         Using Ds = New DataSet
-            Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+            Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                 If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                     DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                 End If
@@ -2014,7 +2016,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             ' matches model "X".
             Dim Sql = "Select * from NotaFiscalSaida where codnota='" & NumeroNota & "' and tiponota='Nfe' and finalidadeEmissao='" & Replace(finalidade, "'", "''") & "' and Modelo='" & LcModelo(0).Trim.Replace("'", "''") & "'"
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -2081,7 +2083,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
         Dim LcRetorno As Integer = 0
         Dim Sql = "SELECT Count(NotaFiscalSaida.codigo) AS ContarDecodigo FROM NotaFiscalSaida;"
         Using Ds = New DataSet
-            Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+            Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                 If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                     DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                 End If
@@ -2105,7 +2107,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
         Try
             Dim sql = "Select * from ArquivoXml where nf='" & Replace(NumeroNFE, "'", "''") & "' order by codigo"
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -2130,7 +2132,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
         Dim arquivos() As Byte
         Using Ds As New DataSet()
             Dim Sql As String = ""
-            Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+            Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -2180,7 +2182,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             ' "in (3,7,9)"; an empty or text entry makes the method return Nothing.
             Dim Sql = "Select * from NotaFiscalSaida where Codigo in (" & String.Join(",", Array.ConvertAll(Of String, String)(Codigos.Split(","c), Function(c) NumeroSql(c))) & ")"
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(Sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -2232,7 +2234,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Dim sql = "Select enderecoschema from configuracaotransmissao"
 
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -2278,7 +2280,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Dim sql = "Select enderecoschema from configuracaotransmissao"
 
             Using Ds = New DataSet
-                Using DataAdapter As IDataAdapter = CreateAdapter(sql, ConexaoBase)
+                Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(sql, ConexaoBase)
                     If Transacao IsNot Nothing AndAlso TypeOf DataAdapter Is OleDbDataAdapter Then
                         DirectCast(DataAdapter, OleDbDataAdapter).SelectCommand.Transaction = TryCast(Transacao, OleDbTransaction)
                     End If
@@ -2317,7 +2319,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
     ''' Only SQL Server and OleDb connections are supported. Callers attach Transacao to the select
     ''' command only when the adapter is OleDb.
     ''' </summary>
-    Private Function CreateAdapter(sql As String, conn As IDbConnection) As IDataAdapter
+    Private Function CreateAdapter(sql As String, conn As IDbConnection) As System.Data.Common.DbDataAdapter
         If TypeOf conn Is System.Data.SqlClient.SqlConnection Then
             Return New System.Data.SqlClient.SqlDataAdapter(sql, CType(conn, System.Data.SqlClient.SqlConnection))
         ElseIf TypeOf conn Is OleDbConnection Then

@@ -8,7 +8,6 @@ Partial Public Class NotaFenravanAccessDapper
 
 
 
-    Public Property Erro As String Implements INotaFiscal.Erro
 
 
 
@@ -338,7 +337,7 @@ Partial Public Class NotaFenravanAccessDapper
                 NovaNota.Data = item("data")
                 NovaNota.Libera = item("libera")
                 NovaNota.nf = item("nf").ToString
-                NovaNota.Cliente = item.GetValorString("cliente")
+                NovaNota.Cliente = GetValorString(item, "cliente")
                 NovaNota.Retorno = item("Retorno").ToString
                 List_Nota.Add(NovaNota)
             Next

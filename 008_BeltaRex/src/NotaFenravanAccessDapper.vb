@@ -46,6 +46,14 @@ Partial Public Class NotaFenravanAccessDapper
     ''' </summary>
     Sub New(conn As OleDbConnection, transaction As OleDbTransaction)
         MyBase.New(conn, transaction)
+        Me.conn = conn
+        Me.transaction = transaction
+        Me.Connection = conn
+        Conexaosql = conn
+        Cn = conn
+        Tran = transaction
+        MyconA = conn
+        MytransA = transaction
         If String.IsNullOrWhiteSpace(GlNomeProjeto) Then
             GlNomeProjeto = UtilNFe.Gl_NomeProjeto
         End If
@@ -60,6 +68,14 @@ Partial Public Class NotaFenravanAccessDapper
         ' TipoBase is the database type that GravaCarta passes to AcertaSql.
         Me.TipoBase = Me.ClAcesso.TipoBanco
     End Sub
+    Private ReadOnly conn As OleDbConnection
+    Private ReadOnly transaction As OleDbTransaction
+    Private ReadOnly Connection As IDbConnection
+    Private ReadOnly Conexaosql As IDbConnection
+    Private Cn As IDbConnection
+    Private ReadOnly Tran As IDbTransaction
+    Private MyconA As IDbConnection
+    Private ReadOnly MytransA As IDbTransaction
     Public Function BuscaCarta(NumeroNota As String) As List(Of CartaCorrecao) Implements INotaFiscal.BuscaCarta
         Dim Lista As New List(Of CartaCorrecao)
         Try
@@ -228,7 +244,7 @@ Partial Public Class NotaFenravanAccessDapper
         Return Retorno
     End Function
 
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements Percistencia.INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim Resultado As Boolean = False
         Try
             Dim Sql As String

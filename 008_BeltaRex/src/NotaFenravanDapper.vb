@@ -38,6 +38,8 @@ Partial Public Class NotaFenravanDapper
     Sub New(conn As IDbConnection, trans As IDbTransaction)
 
         MyBase.New(conn, trans)
+        bjm = conn
+        bjl = trans
 
         Dao_CLiente = New DAOCliente(Gl_NomeProjeto, Gl_SistemaImplementado)
         Dao_Vendedor = New DAOVendedor()
@@ -49,6 +51,9 @@ Partial Public Class NotaFenravanDapper
 
         TipoBase = bjn.TipoBanco
     End Sub
+    Private bjn As AcessoDadosST
+    Private bjm As IDbConnection
+    Private bjl As IDbTransaction
 
     ''' <summary>
     ''' Lists correction letters of a note, newest id first. Protocolo is always empty. Any failure

@@ -56,12 +56,16 @@ Public Class NotaIndustrial
     ''' </summary>
     Sub New(conn As MySqlConnection, trans As MySqlTransaction)
         MyBase.New(conn, trans)
+        Me.conn = conn
+        Me.trans = trans
         Dao_CLiente = New DAOCliente(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
         Dao_Vendedor = New DAOVendedor()
         ' The vendor list starts empty. Searches reload it before mapping rows, and a method that
         ' skips the reload leaves vendor names blank on a new instance.
         List_Vendedor = New List(Of Vendedor)
     End Sub
+    Private ReadOnly conn As MySqlConnection
+    Private ReadOnly trans As MySqlTransaction
 
     ''' <summary>
     ''' Returns the invoice's correction letters, newest first by id. Errors are swallowed, so the
@@ -2080,7 +2084,7 @@ Public Class NotaIndustrial
         Dim campos As Dictionary(Of String, String) = New Dictionary(Of String, String) From {
             {"BaseIbsCbs", "money"}
         }
-        VerificadorCampos.VerificaOuCriaMultiplosCampos(MyBase.Conexao, "dadosNfSaida", campos)
+        VerificadorCampos.VerificaOuCriaMultiplosCampos(lAcesso, "dadosNfSaida", campos)
     End Sub
 
 End Class

@@ -58,7 +58,11 @@ Partial Public Class NotaIndustrialDapper
     ''' </summary>
     Public Sub New(conn As MySqlConnection, trans As MySqlTransaction)
         MyBase.New(conn, trans)
+        Dbc = conn
+        Dbt = trans
     End Sub
+    Private ReadOnly Dbc As MySqlConnection
+    Private ReadOnly Dbt As MySqlTransaction
 
 
     ''' <param name="NumeroNota">numero</param>
@@ -1045,6 +1049,6 @@ Partial Public Class NotaIndustrialDapper
         ' exist.
         lcampos.Add("BaseIbsCbs", "money")
 
-        VerificadorCampos.VerificaOuCriaMultiplosCampos(Conexao, "dadosNfSaida", lcampos)
+        VerificadorCampos.VerificaOuCriaMultiplosCampos(lAcesso, "dadosNfSaida", lcampos)
     End Sub
 End Class

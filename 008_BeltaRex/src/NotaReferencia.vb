@@ -120,6 +120,10 @@ Public Class NotaReferencia
             _IE = Value
         End Set
     End Property
+    ''' <summary>
+    ''' IBGE code of UF, filled by the NF-e writers before the reference is written.
+    ''' </summary>
+    Public Property CodigoEstado As String
     Public Property CodNota() As Integer
         Get
             Return _CodNota

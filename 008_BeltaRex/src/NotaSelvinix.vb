@@ -35,7 +35,11 @@ Public Class NotaSelvinix
 
     Public Sub New(ByVal conn As MySqlClient.MySqlConnection, ByVal trans As MySqlClient.MySqlTransaction)
         MyBase.New(conn, trans)
+        adoConn = conn
+        adoTrans = trans
     End Sub
+    Private ReadOnly adoConn As MySqlClient.MySqlConnection
+    Private ReadOnly adoTrans As MySqlClient.MySqlTransaction
 
     ''' <param name="NumeroNota"> Reveberar a carta de correção com base no numero da nota.</param>
     Public Function BuscaCarta(ByVal NumeroNota As String) As List(Of CartaCorrecao) Implements INotaFiscal.BuscaCarta

@@ -53,9 +53,13 @@ Public Class NotaSelvinixDapper
     ''' </summary>
     Public Sub New(ByVal conn As MySqlConnection, ByVal trans As MySqlTransaction)
         MyBase.New(conn, trans)
+        Me.conn = conn
+        Me.transaction = trans
         Dao_CLiente = New DAOCliente(Gl_NomeProjeto, Gl_SistemaImplementado)
         Dao_Vendedor = New DAOVendedor()
     End Sub
+    Private ReadOnly conn As MySqlConnection
+    Private ReadOnly transaction As MySqlTransaction
     ''' <summary>
     ''' Lists the correction letters of one note, newest first by id. Protocolo is always empty
     ''' here, and any error leaves only the items already read in the list.
@@ -1330,7 +1334,7 @@ Public Class NotaSelvinixDapper
                     ' Each item insert must affect exactly one row. Otherwise the loop stops with
                     ' an exception, and the items already inserted stay in the open transaction.
                     If Not Retorno Then
-                        Throw New Exception(ErroOcorrido)
+                        Throw New Exception(Erro)
                     End If
 
                 Else

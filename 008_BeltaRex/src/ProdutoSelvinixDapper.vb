@@ -1167,4 +1167,10 @@ Public Class ProdutoSelvinixDapper
             Erro = ex.Message
         End Try
     End Sub
+    ''' <summary>
+    ''' This edition keeps no accounting product list, as in its ADO class.
+    ''' </summary>
+    Public Function Lista_Produto_Contabil(Optional EstoqueFiscal As Boolean = False) As List(Of Produto) Implements IProduto.Lista_Produto_Contabil
+        Return New List(Of Produto)
+    End Function
 End Class

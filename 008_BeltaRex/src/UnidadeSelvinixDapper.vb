@@ -15,7 +15,11 @@ Public Class UnidadeSelvinixDapper
 
     Sub New(conn As IDbConnection, trans As IDbTransaction)
         MyBase.New(conn, trans)
+        Me.conn = conn
+        Me.trans = trans
     End Sub
+    Private ReadOnly conn As IDbConnection
+    Private ReadOnly trans As IDbTransaction
 
     ''' <summary>
     ''' Columns are read by name through UtilNFe.GetValorString. The code column here is "Cod", not

@@ -1645,9 +1645,8 @@ Public Class UtilNFe
     End Function
 
     ''' <summary>
-    ''' Express SQL is returned unchanged. The MySQL types get #date# conversion, 1/0 booleans and
-    ''' NOLOCK removal. VistaDBX gets the conversions but keeps NOLOCK. Any other type returns
-    ''' Nothing.
+    ''' SQL Server SQL is returned unchanged. MySQL gets #date# conversion, 1/0 booleans and
+    ''' NOLOCK removal. Any other type returns Nothing.
     ''' </summary>
     Public Shared Function AcertaSql(Sql As String, varTipoBanco As AcessoDados.AcessoDadosST.TipodoBanco) As String
 
@@ -1655,7 +1654,7 @@ Public Class UtilNFe
 
         Select Case varTipoBanco
 
-            Case AcessoDados.AcessoDadosST.TipodoBanco.Express
+            Case AcessoDados.AcessoDadosST.TipodoBanco.SqlServer
                 sql_ = Sql
 
             Case AcessoDados.AcessoDadosST.TipodoBanco.MySql
@@ -1663,13 +1662,6 @@ Public Class UtilNFe
                 sql_ = AcertaSqlMySql(Sql, varTipoBanco)
                 sql_ = Regex.Replace(sql_, "(NOLOCK)", "", RegexOptions.IgnoreCase)
 
-            Case AcessoDados.AcessoDadosST.TipodoBanco.Mysql_prod
-
-                sql_ = AcertaSqlMySql(Sql, varTipoBanco)
-                sql_ = Regex.Replace(sql_, "(NOLOCK)", "", RegexOptions.IgnoreCase)
-
-            Case AcessoDados.AcessoDadosST.TipodoBanco.VistaDBX
-                sql_ = AcertaSqlMySql(Sql, varTipoBanco)
 
         End Select
 
@@ -1702,10 +1694,8 @@ Public Class UtilNFe
                 If PosicaoFinal > 0 Then
                     trecho = Mid(Sql, PosicaoInicial + 1, PosicaoFinal - PosicaoInicial - 1)
                     Select Case varTipoBanco
-                        Case AcessoDados.AcessoDadosST.TipodoBanco.Express
+                        Case AcessoDados.AcessoDadosST.TipodoBanco.SqlServer
                             Return Sql
-                        Case AcessoDados.AcessoDadosST.TipodoBanco.VistaDBX
-                            Data = GeraDataMySql(trecho)
                         Case AcessoDados.AcessoDadosST.TipodoBanco.MySql
                             Data = GeraDataMySql(trecho)
                     End Select

@@ -24,8 +24,12 @@ Public Class configuracoesSelvinixDapper
     End Property
     Public Sub New(ByVal conn As IDbConnection, ByVal trans As IDbTransaction)
         MyBase.New(conn, trans)
+        DapperConn = conn
+        DapperTransaction = trans
 
     End Sub
+    Private ReadOnly DapperConn As IDbConnection
+    Private ReadOnly DapperTransaction As IDbTransaction
 
     Public Function BuscaCOnfiguracoesEmail() As configuracoesEmail Implements IConfiguracoes.BuscaCOnfiguracoesEmail
         Dim Email As New configuracoesEmail

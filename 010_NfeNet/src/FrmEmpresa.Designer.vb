@@ -55,7 +55,7 @@ Partial Class FrmEmpresa
         Me.Label3 = New System.Windows.Forms.Label()
         Me.LbCodigo = New System.Windows.Forms.Label()
         Me.TabControl1 = New System.Windows.Forms.TabControl()
-        Me.CNPJ = New BeltaRex.DecisaoPersistencia.TextBoxCNPJ()
+        Me.CNPJ = New BeltaRex.CytanexPersistencia.TextBoxCNPJ()
         Me.TabPage1.SuspendLayout()
         Me.TabControl1.SuspendLayout()
         Me.SuspendLayout()
@@ -469,5 +469,5 @@ Partial Class FrmEmpresa
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents Endereco As System.Windows.Forms.TextBox
-    Friend WithEvents CNPJ As BeltaRex.DecisaoPersistencia.TextBoxCNPJ
+    Friend WithEvents CNPJ As BeltaRex.CytanexPersistencia.TextBoxCNPJ
 End Class

@@ -40,7 +40,7 @@ Partial Class FrmResponsavelTecnico
         Me.Label13 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.LbCodigo = New System.Windows.Forms.Label()
-        Me.CNPJ = New BeltaRex.DecisaoPersistencia.TextBoxCNPJ()
+        Me.CNPJ = New BeltaRex.CytanexPersistencia.TextBoxCNPJ()
         Me.TabControl1.SuspendLayout()
         Me.TabPage1.SuspendLayout()
         Me.SuspendLayout()
@@ -290,5 +290,5 @@ Partial Class FrmResponsavelTecnico
     Friend WithEvents Label2 As Label
     Friend WithEvents hash_CSRT As TextBox
     Friend WithEvents CSRT As TextBox
-    Friend WithEvents CNPJ As BeltaRex.DecisaoPersistencia.TextBoxCNPJ
+    Friend WithEvents CNPJ As BeltaRex.CytanexPersistencia.TextBoxCNPJ
 End Class

@@ -84,10 +84,10 @@ Public Class ControlaBoleto
             mvarlinhaDigitavel = value
             Select Case UCase(mvarBoletodoBanco)
                 Case UCase("Itau")
-                    ClControlaBolItau.EspecieDoc = value
+                    ClControlaBolItau.linhaDigitavel = value
                 Case UCase("Bradesco")
 
-                    ClControlaBolBRadesco.EspecieDoc = value
+                    ClControlaBolBRadesco.linhaDigitavel = value
 
             End Select
         End Set

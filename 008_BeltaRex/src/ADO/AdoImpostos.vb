@@ -1,3 +1,4 @@
+Imports AcessoDados.Utilitarios
 Imports System.Text.RegularExpressions
 Imports AcessoDados
 Imports Dapper

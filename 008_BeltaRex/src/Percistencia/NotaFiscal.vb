@@ -47,7 +47,7 @@ Public Class NotaFiscal
     ''' Lists and nested detail objects start as Nothing, so callers must assign them before adding
     ''' items or reading their members.
     ''' </summary>
-    Public Property ListaNFReferenciada As List(Of NotaRefereciada)
+    Public Property ListaNFReferenciada As List(Of NotaReferencia)
 
     Public Property Emitente As DadosEmitente
     Public Property Destinatario As DadosDestinatario

@@ -11,7 +11,7 @@ End Class
 ''' Every member has an initial value except Lista_CFOP, so a new instance starts with empty text
 ''' and zero figures.
 ''' </summary>
-Public Class PProduto_Imposto
+Public Class PProduto_ImpostoNota
 
     Public Property IdImposto As Integer = 0
     Public Property IdProduto As Integer = 0

@@ -102,7 +102,7 @@ namespace ZXing.Fakes
         /// <summary>
         /// Binds this shim instance
         /// </summary>
-        public ShimBarcodeReaderGeneric<T> Bind(global::ZXing.Fakes.IBarcodeReaderGeneric<T> target)
+        public ShimBarcodeReaderGeneric<T> Bind(global::ZXing.IBarcodeReaderGeneric<T> target)
         {
             // The cast to object forces a reference comparison, so a user-defined equality
             // operator on the target's type cannot hide a null. The check throws before anything
@@ -115,7 +115,7 @@ namespace ZXing.Fakes
             // Binding routes the members of this interface on the shimmed instance to the given
             // target. The three type arguments fix the shimmed type, this shim type and the
             // interface being bound.
-            global::Microsoft.QualityTools.Testing.Fakes.Shims.ShimRuntime.Bind<global::ZXing.BarcodeReaderGeneric<T>, global::ZXing.Fakes.ShimBarcodeReaderGeneric<T>, global::ZXing.Fakes.IBarcodeReaderGeneric<T>>(this, target);
+            global::Microsoft.QualityTools.Testing.Fakes.Shims.ShimRuntime.Bind<global::ZXing.BarcodeReaderGeneric<T>, global::ZXing.Fakes.ShimBarcodeReaderGeneric<T>, global::ZXing.IBarcodeReaderGeneric<T>>(this, target);
             // Returning this lets callers chain several Bind calls or continue configuring other
             // shims.
             return this;
@@ -124,7 +124,7 @@ namespace ZXing.Fakes
         /// <summary>
         /// Binds this shim instance
         /// </summary>
-        public ShimBarcodeReaderGeneric<T> Bind(global::ZXing.Fakes.IMultipleBarcodeReaderGeneric<T> target)
+        public ShimBarcodeReaderGeneric<T> Bind(global::ZXing.IMultipleBarcodeReaderGeneric<T> target)
         {
             // Same null guard as the other overload. It runs first, so a null target never reaches
             // the runtime.
@@ -135,7 +135,7 @@ namespace ZXing.Fakes
 
             // This overload binds the multiple-decode interface instead, so a single shim can
             // serve both interfaces when Bind is called once for each.
-            global::Microsoft.QualityTools.Testing.Fakes.Shims.ShimRuntime.Bind<global::ZXing.BarcodeReaderGeneric<T>, global::ZXing.Fakes.ShimBarcodeReaderGeneric<T>, global::ZXing.Fakes.IMultipleBarcodeReaderGeneric<T>>(this, target);
+            global::Microsoft.QualityTools.Testing.Fakes.Shims.ShimRuntime.Bind<global::ZXing.BarcodeReaderGeneric<T>, global::ZXing.Fakes.ShimBarcodeReaderGeneric<T>, global::ZXing.IMultipleBarcodeReaderGeneric<T>>(this, target);
             return this;
         }
 

@@ -3,7 +3,7 @@ namespace ZXing.Fakes
     using ZXing;
     using ZXing.Common;
     using ZXing.Rendering;
-    using ZXing.Rendering.SvgRenderer;
+    using static ZXing.Rendering.SvgRenderer;
     using Microsoft.QualityTools.Testing.Fakes;
     using Microsoft.QualityTools.Testing.Fakes.Shims;
     using Microsoft.QualityTools.Testing.Fakes.Instances;

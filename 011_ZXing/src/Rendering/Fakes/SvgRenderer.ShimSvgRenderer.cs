@@ -32,7 +32,7 @@ namespace ZXing.Rendering.Fakes
         /// Binds the shim to a specific instance.
         /// </summary>
         /// <param name="target">The instance to bind this shim to.</param>
-        public ShimSvgRenderer Bind(global::ZXing.IBarcodeRenderer<global::ZXing.Rendering.SvgRenderer.SvgImage> target)
+        public ShimSvgRenderer Bind(global::ZXing.Rendering.IBarcodeRenderer<global::ZXing.Rendering.SvgRenderer.SvgImage> target)
         {
             if (target == null)
             {
@@ -44,7 +44,7 @@ namespace ZXing.Rendering.Fakes
             // The runtime is given this shim, the target and the IBarcodeRenderer<SvgImage>
             // interface together. This runs only after the null check, so a null target never
             // reaches it.
-            global::Microsoft.QualityTools.Testing.Fakes.Shims.ShimRuntime.Bind<global::ZXing.Rendering.SvgRenderer, global::ZXing.Rendering.Fakes.ShimSvgRenderer, global::ZXing.IBarcodeRenderer<global::ZXing.Rendering.SvgRenderer.SvgImage>>(this, target);
+            global::Microsoft.QualityTools.Testing.Fakes.Shims.ShimRuntime.Bind<global::ZXing.Rendering.SvgRenderer, global::ZXing.Rendering.Fakes.ShimSvgRenderer, global::ZXing.Rendering.IBarcodeRenderer<global::ZXing.Rendering.SvgRenderer.SvgImage>>(this, target);
 
             // Returns the same shim so that further detours can be set in one expression.
             return this;

@@ -88,5 +88,52 @@ namespace ZXing.OneD.RSS.Fakes
                 this.___instanceObserver = value;
             }
         }
+        
+        /// <summary>Implementation of ZXing.OneD.RSS.AbstractRSSReader.decodeRow(System.Int32,ZXing.Common.BitArray,System.Collections.Generic.IDictionary`2<ZXing.DecodeHintType,System.Object>)</summary>
+        public override global::ZXing.Result decodeRow(int rowNumber, global::ZXing.Common.BitArray row, global::System.Collections.Generic.IDictionary<global::ZXing.DecodeHintType, object> hints) {
+            IStubObserver observer = ((IStubObservable)(this)).InstanceObserver;
+            if ((observer != null)) {
+                observer.Enter(typeof(global::ZXing.OneD.RSS.AbstractRSSReader), new FakesDelegates.Func<int, global::ZXing.Common.BitArray, global::System.Collections.Generic.IDictionary<global::ZXing.DecodeHintType, object>, global::ZXing.Result>(this.decodeRow), rowNumber, row, hints);
+            }
+            var expectation = this.DecodeRowInt32BitArrayIDictionaryOfDecodeHintTypeObject;
+            if ((expectation != null)) {
+                return expectation(rowNumber, row, hints);
+            }
+            return ((IStub)(this)).InstanceBehavior.Result<StubAbstractRSSReader, global::ZXing.Result>(this, "decodeRow");
+        }
+        
+        /// <summary>Implementation of ZXing.OneD.RSS.AbstractRSSReader.Reset()</summary>
+        public override void reset() {
+            IStubObserver observer = ((IStubObservable)(this)).InstanceObserver;
+            if ((observer != null)) {
+                observer.Enter(typeof(global::ZXing.OneD.RSS.AbstractRSSReader), new FakesDelegates.Action(this.reset));
+            }
+            var expectation = this.Reset;
+            if ((expectation != null)) {
+                expectation();
+                return;
+            }
+            if (this.___callBase) {
+                base.reset();
+                return;
+            }
+            ((IStub)(this)).InstanceBehavior.VoidResult<StubAbstractRSSReader>(this, "reset");
+        }
+        
+        /// <summary>Implementation of ZXing.Reader.decode(ZXing.BinaryBitmap,System.Collections.Generic.IDictionary`2<ZXing.DecodeHintType,System.Object>)</summary>
+        public override global::ZXing.Result decode(global::ZXing.BinaryBitmap image, global::System.Collections.Generic.IDictionary<global::ZXing.DecodeHintType, object> hints) {
+            IStubObserver observer = ((IStubObservable)(this)).InstanceObserver;
+            if ((observer != null)) {
+                observer.Enter(typeof(global::ZXing.OneD.RSS.AbstractRSSReader), new FakesDelegates.Func<global::ZXing.BinaryBitmap, global::System.Collections.Generic.IDictionary<global::ZXing.DecodeHintType, object>, global::ZXing.Result>(this.decode), image, hints);
+            }
+            var expectation = this.DecodeBinaryBitmapIDictionaryOfDecodeHintTypeObject;
+            if ((expectation != null)) {
+                return expectation(image, hints);
+            }
+            if (this.___callBase) {
+                return base.decode(image, hints);
+            }
+            return ((IStub)(this)).InstanceBehavior.Result<StubAbstractRSSReader, global::ZXing.Result>(this, "decode");
+        }
     }
 }

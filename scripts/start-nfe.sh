@@ -1,0 +1,45 @@
+#!/bin/sh
+# Starts the main program (010 NFe.exe, edition FENRAVAN) on this machine:
+#   1. MariaDB with database nfe (scripts/db-setup.sh),
+#   2. the local stand-ins for the SEFAZ services and the licence service (stubs/SefazLocal),
+#      when built, with the licence host named by the code pointed at 127.0.0.1,
+#   3. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
+#      UniNfeConfig.xml are read beside the exe).
+# Usage: scripts/start-nfe.sh            (NFE_EXE=... to run another build)
+set -e
+
+HERE=$(cd "$(dirname "$0")/.." && pwd)
+EXE=${NFE_EXE:-$HERE/010_NfeNet/src/bin/Debug/NFe.exe}
+STUB=${SEFAZ_EXE:-$HERE/stubs/SefazLocal/bin/Debug/SefazLocal.exe}
+DATA=$HERE/010_NfeNet/src
+
+sh "$HERE/scripts/db-setup.sh"
+
+if [ ! -f "$EXE" ]; then
+    echo "start-nfe: $EXE not built (dotnet build 010_NfeNet/src/NfeNet.vbproj)" >&2
+    exit 1
+fi
+DIR=$(dirname "$EXE")
+
+# The data files the start reads beside the exe, when the build did not copy them.
+for f in Nfe_Net.ini ConfiguracaoSoma.txt UniNfeConfig.xml; do
+    [ -f "$DIR/$f" ] || cp "$DATA/$f" "$DIR/$f"
+done
+
+STUB_PID=
+if [ -f "$STUB" ]; then
+    # The licence service address is fixed in the code (001 ControleBloqueioNFe): its host is
+    # pointed at this machine for the run.
+    for h in www.servicobloqueio.example; do
+        grep -q "[[:space:]]$h\$" /etc/hosts 2>/dev/null || echo "127.0.0.1 $h" >> /etc/hosts || true
+    done
+    mono "$STUB" --data "${SEFAZ_DATA:-$HERE/stubs/SefazLocal/data}" &
+    STUB_PID=$!
+    trap 'kill $STUB_PID 2>/dev/null || true' EXIT INT TERM
+    sleep 1
+else
+    echo "start-nfe: $STUB not built; SEFAZ services unavailable" >&2
+fi
+
+cd "$DIR"
+xvfb-run -a mono "$EXE"
