@@ -1,8 +1,10 @@
 #!/bin/sh
 # Starts the main program (010 NFe.exe, edition FENRAVAN) on this machine:
-#   1. MariaDB with database nfe (scripts/db-setup.sh),
+#   1. MariaDB with database nfe (scripts/db-setup.sh) and a test signing certificate stored in it
+#      (scripts/cert-setup.sh),
 #   2. the local stand-ins for the SEFAZ services and the licence service (stubs/SefazLocal),
-#      when built, with the licence host named by the code pointed at 127.0.0.1,
+#      when built; the hosts the code names (licence service, the two hosts pinged before a
+#      transmission) are pointed at 127.0.0.1 in /etc/hosts for the run,
 #   3. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
 #      UniNfeConfig.xml are read beside the exe).
 # Usage: scripts/start-nfe.sh            (NFE_EXE=... to run another build)
@@ -14,6 +16,7 @@ STUB=${SEFAZ_EXE:-$HERE/stubs/SefazLocal/bin/Debug/SefazLocal.exe}
 DATA=$HERE/010_NfeNet/src
 
 sh "$HERE/scripts/db-setup.sh"
+sh "$HERE/scripts/cert-setup.sh"
 
 if [ ! -f "$EXE" ]; then
     echo "start-nfe: $EXE not built (dotnet build 010_NfeNet/src/NfeNet.vbproj)" >&2
@@ -28,9 +31,9 @@ done
 
 STUB_PID=
 if [ -f "$STUB" ]; then
-    # The licence service address is fixed in the code (001 ControleBloqueioNFe): its host is
-    # pointed at this machine for the run.
-    for h in www.servicobloqueio.example; do
+    # Fixed in the code: the licence service host (001 ControleBloqueioNFe) and the hosts pinged
+    # before a transmission (004 Utilitarios.InternetConectada).
+    for h in www.servicobloqueio.example www.google.com www.globo.com; do
         grep -q "[[:space:]]$h\$" /etc/hosts 2>/dev/null || echo "127.0.0.1 $h" >> /etc/hosts || true
     done
     mono "$STUB" --data "${SEFAZ_DATA:-$HERE/stubs/SefazLocal/data}" &

@@ -127,7 +127,7 @@ Public Class PedidoIndustrial
     ''' are merged per product, description and unit. Example: lines of 2 at 10.00 and 3 at 12.00
     ''' give QTDE 5 and Total 56.00.
     ''' </summary>
-    Public Function Lista_Dados_Produto(Numero_Pedido As String) As List(Of PedidoClienteDados)
+    Public Function Lista_Dados_Produto(Numero_Pedido As String) As List(Of PedidoClienteDados) Implements IPedidoCliente.Lista_Dados_Produto
         Dim Lista As List(Of PedidoClienteDados) = New List(Of PedidoClienteDados)
         Dim Dt As DataSet
         Try
@@ -225,7 +225,7 @@ Public Class PedidoIndustrial
     ''' <summary>
     ''' All blocked orders, with no date or status filter.
     ''' </summary>
-    Public Function ListaPedido_Todos_Bloqueado() As List(Of PedidoCliente)
+    Public Function ListaPedido_Todos_Bloqueado() As List(Of PedidoCliente) Implements IPedidoCliente.ListaPedido_Todos_Bloqueado
         Dim lista As List(Of PedidoCliente) = New List(Of PedidoCliente)
         Dim Dt As DataSet = New DataSet
         Try
@@ -248,7 +248,7 @@ Public Class PedidoIndustrial
         Return lista
     End Function
 
-    Public Function ListaPedido_Todos_Em_Aberto() As List(Of PedidoCliente)
+    Public Function ListaPedido_Todos_Em_Aberto() As List(Of PedidoCliente) Implements IPedidoCliente.ListaPedido_Todos_Em_Aberto
         Dim lista As List(Of PedidoCliente) = New List(Of PedidoCliente)
         Dim Dt As DataSet = New DataSet
         Try
@@ -272,7 +272,7 @@ Public Class PedidoIndustrial
 
         Return lista
     End Function
-    Public Function ListaPedido_Todos_Faturado() As List(Of PedidoCliente)
+    Public Function ListaPedido_Todos_Faturado() As List(Of PedidoCliente) Implements IPedidoCliente.ListaPedido_Todos_Faturado
         Dim lista As List(Of PedidoCliente) = New List(Of PedidoCliente)
         Dim Dt As DataSet = New DataSet
         Try
@@ -297,7 +297,7 @@ Public Class PedidoIndustrial
     ''' <summary>
     ''' Codigo may be a comma-separated list, matched against the codigo column.
     ''' </summary>
-    Public Function PesquisaOrcamento_Codigo(Codigo As String) As List(Of PedidoCliente)
+    Public Function PesquisaOrcamento_Codigo(Codigo As String) As List(Of PedidoCliente) Implements IPedidoCliente.PesquisaOrcamento_Codigo
         Dim Lista As List(Of PedidoCliente) = New List(Of PedidoCliente)
         Dim Dt As DataSet = New DataSet
         Try
@@ -322,7 +322,7 @@ Public Class PedidoIndustrial
     ''' <summary>
     ''' Exact match on NUMNF. Single quotes are doubled so the value stays inside the SQL string.
     ''' </summary>
-    Public Function PesquisaOrcamento_Numero_Pedido(Numero_Pedido As String, Optional Tipo As Integer = 0) As List(Of PedidoCliente)
+    Public Function PesquisaOrcamento_Numero_Pedido(Numero_Pedido As String, Optional Tipo As Integer = 0) As List(Of PedidoCliente) Implements IPedidoCliente.PesquisaOrcamento_Numero_Pedido
         Dim Lista As List(Of PedidoCliente) = New List(Of PedidoCliente)
         Dim Dt As DataSet = New DataSet
         Try
@@ -348,7 +348,7 @@ Public Class PedidoIndustrial
     ''' <summary>
     ''' Filters on the emission date DTEMIS. Between includes both DataI and DataF.
     ''' </summary>
-    Public Function PesquisaOrcamento_Periodo_Vencimento(DataI As Date, DataF As Date, Optional Tipo As Integer = 0) As List(Of PedidoCliente)
+    Public Function PesquisaOrcamento_Periodo_Vencimento(DataI As Date, DataF As Date, Optional Tipo As Integer = 0) As List(Of PedidoCliente) Implements IPedidoCliente.PesquisaOrcamento_Periodo_Vencimento
         Dim lista As List(Of PedidoCliente) = New List(Of PedidoCliente)
         Dim Dt As DataSet = New DataSet
         Try
@@ -412,7 +412,7 @@ Public Class PedidoIndustrial
     ''' Combines the date range, the exact order number and a customer name substring with And. An
     ''' empty Numero_Pedido or Cliente adds no condition.
     ''' </summary>
-    Public Function PesquisaOrcamento_Geral(Numero_Pedido As String, DataI As Date, DataF As Date, Cliente As String, Optional Tipo As Integer = 0, Optional _NFe_NaoEmitido As Boolean = False, Optional _NFe_Emitido As Boolean = False, Optional _NFCe_NaoEmitido As Boolean = False, Optional _NFCe_Emitido As Boolean = False, Optional _Incluir_Orcamento As Boolean = False) As List(Of PedidoCliente)
+    Public Function PesquisaOrcamento_Geral(Numero_Pedido As String, DataI As Date, DataF As Date, Cliente As String, Optional Tipo As Integer = 0, Optional _NFe_NaoEmitido As Boolean = False, Optional _NFe_Emitido As Boolean = False, Optional _NFCe_NaoEmitido As Boolean = False, Optional _NFCe_Emitido As Boolean = False, Optional _Incluir_Orcamento As Boolean = False) As List(Of PedidoCliente) Implements IPedidoCliente.PesquisaOrcamento_Geral
         Dim Lista As List(Of PedidoCliente) = New List(Of PedidoCliente)
         Dim Dt As DataSet = New DataSet
         Dim Clausula As String = ""
@@ -465,6 +465,19 @@ Public Class PedidoIndustrial
         Return Lista
     End Function
 
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements IPedidoCliente.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(value As String)
+            If Not String.IsNullOrWhiteSpace(value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
 End Class
 
 Public Class PedidoDralevel

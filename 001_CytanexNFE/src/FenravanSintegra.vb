@@ -1019,7 +1019,7 @@ Public Class FenravanSintegra
         ''' Builds 60D records from ALTERACA sales summed by date, product, description, tax code
         ''' and CAIXA, leaving out the rows described as Desconto.
         ''' </summary>
-        Public Function GeraRegistro60_Resumo_diario(DataI As Date, Dataf As Date) As List(Of Registro60RD)
+        Public Function GeraRegistro60_Resumo_diario(DataI As Date, Dataf As Date) As List(Of Registro60RD) Implements ICupomFiscal.GeraRegistro60_Resumo_diario
             Dim local As New List(Of Registro60RD)
             Try
                 Dim DT As New DataSet
@@ -1090,7 +1090,7 @@ Public Class FenravanSintegra
         ''' the lines of a coupon are numbered 1, 2, 3 only when they come back next to each other;
         ''' the query orders by data alone.
         ''' </summary>
-        Public Function GeraRegistro60I(DataI As Date, Dataf As Date) As List(Of Registro60I)
+        Public Function GeraRegistro60I(DataI As Date, Dataf As Date) As List(Of Registro60I) Implements ICupomFiscal.GeraRegistro60I
             Dim local As New List(Of Registro60I)
             Try
                 Dim DT As New DataSet
@@ -1166,7 +1166,7 @@ Public Class FenravanSintegra
         ''' of DataI. Errors are swallowed here: no ErroEncontrado is raised and the rows built so
         ''' far are returned.
         ''' </summary>
-        Public Function GeraRegistro60RM(DataI As Date, Dataf As Date) As List(Of Registro60RM)
+        Public Function GeraRegistro60RM(DataI As Date, Dataf As Date) As List(Of Registro60RM) Implements ICupomFiscal.GeraRegistro60RM
             Dim local As New List(Of Registro60RM)
             Try
                 Dim DT As New DataSet

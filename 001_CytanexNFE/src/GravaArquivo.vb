@@ -192,4 +192,21 @@ Public Class GravaArquivo : Implements IGravaArquivo
 
         Return result
     End Function
+
+    ''' <summary>
+    ''' Removes every row with this NF and Tipo, across all events, as GravaArquivoDapper.Exclui
+    ''' does. Returns False when nothing matched or on error.
+    ''' </summary>
+    Public Function Exclui(NF As String, Tipo As Integer) As Boolean Implements IGravaArquivo.Exclui
+        Try
+            Variaveis.IniciaBase()
+            Return Dapper.SqlMapper.Execute(ClAcesso.AbreConexao(False, True), "DELETE FROM ArquivoXml WHERE NF = @NF AND Tipo = @Tipo", New With {NF, Tipo}) > 0
+        Catch ex As Exception
+            Dim t As TratamentoErro = TratamentoErro.IniciaControleErro()
+            t.DescricaoErro = ex.ToString & vbCr & vbCr
+            t.Metodo = "GravaArquivo.Exclui" & vbCr
+            t.ProcessaErro()
+            Return False
+        End Try
+    End Function
 End Class

@@ -109,7 +109,7 @@ Public Class GravaArquivoDapper
 
     End Function
 
-    Function Lista(NF As String, Tipo As Integer, evento As Integer, DataI As String, DataF As String) As List(Of Grava_Arquivo)
+    Function Lista(NF As String, Tipo As Integer, evento As Integer, DataI As String, DataF As String) As List(Of Grava_Arquivo) Implements IGravaArquivo.Lista
         Dim listaArquivos As New List(Of Grava_Arquivo)
         Try
             Dim sql As String = "SELECT Codigo, NF, Tipo, Arquivo, Evento, Data FROM ArquivoXml WHERE NF = @NF AND Tipo = @Tipo"

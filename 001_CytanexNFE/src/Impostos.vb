@@ -67,7 +67,7 @@ Public Class DifalPadraoFenravanAccess : Inherits AdoBase
         End If
     End Function
 
-    Public Function Lista() As DataSet
+    Public Function Lista() As DataSet Implements IDifalPadrao.Lista
         Dim Ds As New DataSet
         Dim sqlA As String =
     "SELECT Id, CFOP, CST, Estado, PerInterEstadual, PerInterno, PerFCP, CalculoPorDentro, DataCriacao " &

@@ -9,7 +9,7 @@ Public Class InutilizacaoAutoPecas
     Protected SistemaImplementado As String
 
 
-    Public Property NomeProjeto As String
+    Public Property NomeProjeto As String Implements Inumerosinutilizados.NomeProjeto
         Get
             Return GlNomeProjeto
         End Get
@@ -26,7 +26,7 @@ Public Class InutilizacaoAutoPecas
 
     End Sub
 
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements Inumerosinutilizados.InciciaAcessoBase
         Try
             IniciaBase()
         Catch ex As Exception

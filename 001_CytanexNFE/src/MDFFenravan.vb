@@ -57,7 +57,7 @@ Public Class MDFFenravan
         Return Numero.ToString(CultureInfo.InvariantCulture)
     End Function
 
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements IMDF.InciciaAcessoBase
         ' Errors here are logged and swallowed, so the caller goes on and fails later at the first
         ' database call instead.
         Try
@@ -76,7 +76,7 @@ Public Class MDFFenravan
 
     End Sub
 
-    Public Function ListaDados(Optional ID As Integer = 0, Optional IDNota As Integer = 0) As List(Of MDFDados)
+    Public Function ListaDados(Optional ID As Integer = 0, Optional IDNota As Integer = 0) As List(Of MDFDados) Implements IMDF.ListaDados
         Dim ListaGeral As New List(Of MDFDados)
         Dim Drx As IDataReader
         Try
@@ -605,7 +605,7 @@ Public Class MDFFenravan
     ''' 42 back. A missing row, non-numeric text or a result of 0 gives 1. This method has no
     ''' handler, so errors reach the caller.
     ''' </summary>
-    Public Function Busca_Numero_MDF() As Integer
+    Public Function Busca_Numero_MDF() As Integer Implements IMDF.Busca_Numero_MDF
         InciciaAcessoBase()
         Dim Ds As DataSet
         Dim Dif As Integer = 0
@@ -630,7 +630,7 @@ Public Class MDFFenravan
         Variaveis.ClAcesso.ExecutaSql(Str_Sql, False, 0, False)
         Return NumeroCTe
     End Function
-    Public Function Grava_Numero_MDF(ByVal Numero As Integer) As Boolean
+    Public Function Grava_Numero_MDF(ByVal Numero As Integer) As Boolean Implements IMDF.Grava_Numero_MDF
         Grava_Numero_MDF = False
     End Function
 End Class

@@ -25,7 +25,7 @@ Public Class NaturezaAutoPecas
     End Property
 
 
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
         Try
             IniciaBase(Nothing, False)
         Catch ex As Exception

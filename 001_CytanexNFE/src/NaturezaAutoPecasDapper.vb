@@ -16,7 +16,7 @@ Public Class NaturezaAutoPecasDapper
   Private _trans As SqlTransaction
 
   Private Const TableName As String = "NaturezaNotaSaida"
-  Public Property NomeProjeto As String
+  Public Property NomeProjeto As String Implements INaturezaOperacao.NomeProjeto
     Get
       Return GlNomeProjeto
     End Get
@@ -207,4 +207,19 @@ Public Class NaturezaAutoPecasDapper
     End Try
   End Function
 
+
+    ''' <summary>
+    ''' Queries here run on the connection given to the constructor; this only starts the shared
+    ''' ADO base, as the ADO editions do.
+    ''' </summary>
+    Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
+            Erro.DescricaoErro = ex.ToString & vbCr & vbCr
+            Erro.Metodo = "NaturezaAutoPecasDapper.InciciaAcessoBase" & vbCr
+            Erro.ProcessaErro()
+        End Try
+    End Sub
 End Class

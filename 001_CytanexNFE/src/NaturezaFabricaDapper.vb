@@ -144,4 +144,32 @@ Public Class NaturezaFabricaDapper
   Public Function NaoCalcularDifal(ByVal Codigo As Long, Optional Nome As String = "") As Boolean Implements INaturezaOperacao.NaoCalcularDifal
     Return False
   End Function
+
+    ''' <summary>
+    ''' Queries here run on the connection given to the constructor; this only starts the shared
+    ''' ADO base, as the ADO editions do.
+    ''' </summary>
+    Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
+            Erro.DescricaoErro = ex.ToString & vbCr & vbCr
+            Erro.Metodo = "NaturezaFabricaDapper.InciciaAcessoBase" & vbCr
+            Erro.ProcessaErro()
+        End Try
+    End Sub
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements INaturezaOperacao.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(value As String)
+            If Not String.IsNullOrWhiteSpace(value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
 End Class

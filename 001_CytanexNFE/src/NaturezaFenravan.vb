@@ -28,7 +28,7 @@ Public Class NaturezaFenravan
     ''' <summary>
     ''' Errors are written to the error log and are not rethrown to the caller.
     ''' </summary>
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
         Try
             Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception

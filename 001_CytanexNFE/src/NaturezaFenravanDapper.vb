@@ -226,4 +226,19 @@ Public Class NaturezaFenravanDapper : Implements INaturezaOperacao
         Return SalvouNaturezas
     End Function
 #End Region
+
+    ''' <summary>
+    ''' Queries here run on the connection given to the constructor; this only starts the shared
+    ''' ADO base, as the ADO editions do.
+    ''' </summary>
+    Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
+            Erro.DescricaoErro = ex.ToString & vbCr & vbCr
+            Erro.Metodo = "NaturezaFenravanDapper.InciciaAcessoBase" & vbCr
+            Erro.ProcessaErro()
+        End Try
+    End Sub
 End Class

@@ -29,7 +29,7 @@ Public Class NaturezaSelvinix
     ''' After the error is reported this returns Nothing, so a caller's next use of the result
     ''' fails inside its own Try.
     ''' </summary>
-    Public Function InciciaAcessoBase() As AcessoDadosST Implements INaturezaOperacao.InciciaAcessoBase
+    Public Function InciciaAcessoBase() As AcessoDadosST
         Try
             Return Variaveis.IniciaBase(Nothing, True)
 
@@ -453,6 +453,10 @@ Public Class NaturezaSelvinix
 
     End Function
 
+
+    Private Sub INaturezaOperacao_InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
+        InciciaAcessoBase()
+    End Sub
 End Class
 
 Public Class NaturezaDralevel

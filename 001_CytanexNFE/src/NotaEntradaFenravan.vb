@@ -6,7 +6,7 @@ Imports AcessoDados
 ''' </summary>
 Public Class NotaEntradaFenravan
     Implements INotaEntrada
-    Private Function CriarLista(dr As IDataReader) As List(Of NFEntrada)
+    Friend Function CriarLista(dr As IDataReader) As List(Of NFEntrada)
         Dim lista As New List(Of NFEntrada)
         Dim nfeAlter As Boolean = False
         Try
@@ -216,7 +216,7 @@ Public Class NotaEntradaFenravan
     ''' <summary>
     ''' Line items are numbered from 1 in read order, which follows CodCompra.
     ''' </summary>
-    Private Function CriarListaDados(dr As IDataReader) As List(Of NFEntradaDados)
+    Friend Function CriarListaDados(dr As IDataReader) As List(Of NFEntradaDados)
         Dim lista As New List(Of NFEntradaDados)
         Dim Cont As Long = 1
         Try

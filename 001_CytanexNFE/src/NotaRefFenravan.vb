@@ -12,7 +12,7 @@ Public Class NotaRefFenravan
     End Sub
 
 
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements INotaRef.InciciaAcessoBase
         Try
             IniciaBase()
         Catch ex As Exception

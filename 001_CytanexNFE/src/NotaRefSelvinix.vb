@@ -16,7 +16,7 @@ Public Class NotaRefSelvinix
     ''' Failures here are logged and not rethrown, so the caller carries on without being told the
     ''' base did not open.
     ''' </summary>
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements INotaRef.InciciaAcessoBase
         Try
             IniciaBase()
         Catch ex As Exception

@@ -58,4 +58,32 @@ Public Class NumerosInutilizadosFenravanDapper
             Pesquisa_Inutilizacao = numeros
         End Try
     End Function
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements Inumerosinutilizados.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(value As String)
+            If Not String.IsNullOrWhiteSpace(value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Queries here run on the connection given to the constructor; this only starts the shared
+    ''' ADO base, as the ADO editions do.
+    ''' </summary>
+    Public Sub InciciaAcessoBase() Implements Inumerosinutilizados.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
+            Erro.DescricaoErro = ex.ToString & vbCr & vbCr
+            Erro.Metodo = "NumerosInutilizadosFenravanDapper.InciciaAcessoBase" & vbCr
+            Erro.ProcessaErro()
+        End Try
+    End Sub
 End Class

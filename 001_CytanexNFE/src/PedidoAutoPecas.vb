@@ -12,7 +12,7 @@ Public Class PedidoAutoPecas
     Private DAO_Cliente As New BeltaRex.DAOCliente(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
     Private DAO_Vendedor As New BeltaRex.DAOVendedor
 
-    Public Property NomeProjeto As String
+    Public Property NomeProjeto As String Implements IPedidoCliente.NomeProjeto
         Get
 
             Return GlNomeProjeto

@@ -533,4 +533,17 @@ Public Class PedidoSelvinix
 
     End Function
 
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements IPedidoCliente.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(value As String)
+            If Not String.IsNullOrWhiteSpace(value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
 End Class

@@ -15,7 +15,7 @@ Public Class TipoMonetarioFenravan
     ''' set, so later changes to UtilNFe.Gl_NomeProjeto are not seen until the property is set
     ''' again.
     ''' </summary>
-    Public Property NomeProjeto As String
+    Public Property NomeProjeto As String Implements ITipoMonetario.NomeProjeto
         Get
 
             Return GlNomeProjeto
@@ -29,7 +29,7 @@ Public Class TipoMonetarioFenravan
         End Set
     End Property
 
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements ITipoMonetario.InciciaAcessoBase
 
         Try
 

@@ -8,7 +8,7 @@ Public Class TipoMonetarioIndustrial
     ''' <summary>
     ''' Failures here are logged and not rethrown, so the caller goes on to run its query.
     ''' </summary>
-    Public Sub InciciaAcessoBase()
+    Public Sub InciciaAcessoBase() Implements ITipoMonetario.InciciaAcessoBase
 
         Try
 
@@ -98,4 +98,17 @@ Public Class TipoMonetarioIndustrial
     End Function
 
 
+
+    Protected GlNomeProjeto As String
+    Public Property NomeProjeto As String Implements ITipoMonetario.NomeProjeto
+        Get
+            Return GlNomeProjeto
+        End Get
+        Set(value As String)
+            If Not String.IsNullOrWhiteSpace(value) Then
+                BeltaRex.UtilNFe.Gl_NomeProjeto = value
+            End If
+            GlNomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
+        End Set
+    End Property
 End Class

@@ -144,4 +144,19 @@ Public Class TransportadoraDapper
 
         Return _ret
     End Function
+
+    ''' <summary>
+    ''' Queries here run on the connection given to the constructor; this only starts the shared
+    ''' ADO base, as the ADO editions do.
+    ''' </summary>
+    Public Sub InciciaAcessoBase() Implements ITransportadora.InciciaAcessoBase
+        Try
+            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+        Catch ex As Exception
+            Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
+            Erro.DescricaoErro = ex.ToString & vbCr & vbCr
+            Erro.Metodo = "TransportadoraDapper.InciciaAcessoBase" & vbCr
+            Erro.ProcessaErro()
+        End Try
+    End Sub
 End Class

@@ -13,14 +13,14 @@ Public Class Class_Tef_Cupom
     Public Property Transacoes As New List(Of Class_TefTransacao)
 
     ''' <summary>
-    ''' O nome da função SiTef do cupom, com os nomes que a tela usa para os códigos 2, 3 e 13.
+    ''' O nome da função SiTef do cupom, com os nomes que a tela usa para os códigos 2, 3 e 122.
     ''' </summary>
     Public ReadOnly Property FuncaoDescricao As String
         Get
             Select Case FuncaoCodigo
                 Case 2 : Return "Cartão Débito"
                 Case 3 : Return "Cartão Crédito"
-                Case 13 : Return "Pix"
+                Case 122 : Return "Pix"
                 Case Else : Return "Função " & FuncaoCodigo.ToString()
             End Select
         End Get

@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Xml
 Imports BeltaRex.Variaveis
+Imports BeltaRex.UtilNFe
 Imports BeltaRex.Variaveis.Declaracoes
 Imports BeltaRex.Envio_Email
 Imports System.Data.OleDb

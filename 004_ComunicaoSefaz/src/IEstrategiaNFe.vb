@@ -11,5 +11,5 @@ Public Interface IEstrategiaNFe
     Sub AdicionarCabecalhoCartaCorrecao(construtor As ConstrutorXMLNFe, lote As String)
     Function SuportaFCP() As Boolean
     Function SuportaIBSCBS() As Boolean
-    Function FormatarDataHora(data As Date, comFuso As Boolean) As String
+    Function FormatarDataHora(data As Date, incluirHora As Boolean) As String
 End Interface

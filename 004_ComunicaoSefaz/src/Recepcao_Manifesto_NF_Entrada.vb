@@ -195,7 +195,7 @@ Public Class Recepcao_Manifesto_NF_Entrada
         Dim _XmlString As String = Retorno.innerxml
 
 
-        Dim NSU_Arquivo As New BeltaRex.ADO.ADOArquivos_Recebidos_Sefaz(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
+        Dim NSU_Arquivo As New BeltaRex.ArquivosRecebidosSefazDapper(BeltaRex.Variaveis.IniciaBase().ConexaoBase, Nothing)
 
 
         ' The inner XML has no single root, so it is wrapped in retDistDFeInt. The repeated
@@ -637,7 +637,7 @@ Public Class Recepcao_Manifesto_NF_Entrada
 
         Try
 
-            Dim ACabecalhoNFe As New BeltaRex.ADO.ADOArquivos_Recebidos_Sefaz(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
+            Dim ACabecalhoNFe As New BeltaRex.ArquivosRecebidosSefazDapper(BeltaRex.Variaveis.IniciaBase().ConexaoBase, Nothing)
 
             ACabecalhoNFe.Lista(LcId, "", "")
 

@@ -200,7 +200,7 @@ Public Class Transmissao_BaixarNFe
         Dim PosicaoRetEvento As Integer = InStr(Retorno.innerxml.ToString, "<retEvento")
         Dim W_Resposta As String = Retorno.innerxml
 
-        Dim WAdoNotas_Sefaz As New ADO.ADOArquivos_Recebidos_Sefaz(GlNomeProjeto, SistemaImplementado)
+        Dim WAdoNotas_Sefaz As New BeltaRex.ArquivosRecebidosSefazDapper(BeltaRex.Variaveis.IniciaBase().ConexaoBase, Nothing)
 
         ' The children arrive as sibling fragments. Removing their own xmlns and wrapping them in
         ' one root that declares the namespace gives a single loadable document.

@@ -346,6 +346,19 @@ Partial Public Class NotaFenravanAccessDapper
     ''' Returns the invoice with this code as a list, which is empty when none matches. On
     ''' failure it returns Nothing.
     ''' </summary>
+    Public Function Pesquisa_Periodo_Numero_NFe(NFe_Inicio As Integer, NFe_Final As Integer) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Periodo_Numero_NFe
+        Try
+            List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
+
+            Dim sp As String = "Select * from NotaFiscalSaida where codnota between ? and ? order by codnota"
+            Dim Lista As IEnumerable(Of Object) = SqlMapper.Query(MyconA, sp, New DynamicParameters(New With {.NFeInicio = NFe_Inicio, .NFeFinal = NFe_Final}), MytransA, True)
+            Return CriaLista(Lista)
+        Catch ex As Exception
+            Erro = ex.Message
+            Throw
+        End Try
+    End Function
+
     Public Function Pesquisa_Codigo(Codigo As Long) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Codigo
         Dim lt As New List(Of Percistencia.NotaFiscal)
         Dim sp As String

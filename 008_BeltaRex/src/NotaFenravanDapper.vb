@@ -1394,6 +1394,21 @@ Partial Public Class NotaFenravanDapper
         Return L
     End Function
 
+    Public Function Pesquisa_Periodo_Numero_NFe(NFe_Inicio As Integer, NFe_Final As Integer) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Periodo_Numero_NFe
+        Try
+            List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
+
+            Dim Sql As String = "Select * from NotaFiscalSaida where codnota between @NFeInicio and @NFeFinal order by codnota"
+            Sql = AcertaSql(Sql, TipoBase)
+            Dim Linhas = bjm.Query(Sql, New With {.NFeInicio = NFe_Inicio, .NFeFinal = NFe_Final}, transaction:=bjl, buffered:=True)
+
+            Return CriaLista(Linhas)
+        Catch ex As Exception
+            Erro = ex.Message
+            Throw
+        End Try
+    End Function
+
     Public Function Pesquisa_Periodo_Emissao(DataI As Date, DataF As Date) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Periodo_Emissao
         Dim L As List(Of Percistencia.NotaFiscal) = New List(Of Percistencia.NotaFiscal)
 

@@ -583,6 +583,19 @@ Partial Public Class NotaIndustrialDapper
         Return res
     End Function
 
+    Public Function Pesquisa_Periodo_Numero_NFe(NFe_Inicio As Integer, NFe_Final As Integer) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Periodo_Numero_NFe
+        Try
+            List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
+
+            Dim sql As String = "SELECT * FROM NotaFiscalSaida WHERE codnota BETWEEN @nfeinicio AND @nfefinal ORDER BY codnota"
+            Dim data = Dbc.Query(Of Percistencia.NotaFiscal)(sql, New With {.nfeinicio = NFe_Inicio, .nfefinal = NFe_Final}, Dbt)
+            Return data.ToList
+        Catch ex As Exception
+            Erro = ex.Message
+            Throw
+        End Try
+    End Function
+
     Public Function Pesquisa_Periodo_Emissao(DataI As Date, DataF As Date) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Periodo_Emissao
         Dim res As New List(Of Percistencia.NotaFiscal)
         Try

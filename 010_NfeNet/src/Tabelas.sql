@@ -554,7 +554,9 @@ CREATE TABLE IF NOT EXISTS Configuracao (
   SistemaInativo TINYINT(1) DEFAULT 0,
   UltimaAtualizacao DATETIME NULL,
   UtilizaTef TINYINT(1) DEFAULT 0,
-  VersaoAPP VARCHAR(150)
+  VersaoAPP VARCHAR(150),
+  DataBackup DATETIME NULL,
+  DataBackupEmailEnviado DATETIME NULL
 );
 CREATE TABLE IF NOT EXISTS Configuracaogeral (
   Baixa_Estoque_Aplicacao TINYINT(1) DEFAULT 0

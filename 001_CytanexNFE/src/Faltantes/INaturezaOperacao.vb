@@ -1,5 +1,3 @@
-Imports AcessoDados
-
 ''' <summary>
 ''' Natureza de operação of each edition (Natureza*, Natureza*Dapper).
 ''' </summary>
@@ -7,7 +5,7 @@ Public Interface INaturezaOperacao
 
     Property NomeProjeto As String
 
-    Function InciciaAcessoBase() As AcessoDadosST
+    Sub InciciaAcessoBase()
 
     Function ListaTodasNatureza() As List(Of NaturezaOperacao)
 

@@ -1,0 +1,207 @@
+// Stand-in, not the real service: a local replacement of the SEFAZ NF-e web services (status,
+// autorizacao, evento, inutilizacao, consulta) and of the licence service WsNFe.asmx, for runs and
+// tests on this machine. It listens on 127.0.0.1 only (the licence host named by the code is
+// pointed at 127.0.0.1 by the run's hosts file). Every answer is computed from the request; the
+// notes it authorises, their events and the inutilised ranges are kept in the data folder, so a
+// consulta, a cancel or a carta de correcao answers from them. The licence service always refuses.
+//
+//   mono SefazLocal.exe [--port 8910] [--data DIR] [--licence PREFIX ...]
+//
+// NF-e services: http://127.0.0.1:<port>/ws/<Service> (the WebServiceSefaz rows of Tabelas.sql),
+// SOAP 1.2, payload in nfeDadosMsg, answer in nfeResultMsg.
+// Licence: <prefix>WsNFe.asmx, SOAP 1.1 (namespace http://tempuri.org/).
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Net;
+using System.Text;
+using System.Threading;
+using System.Xml.Linq;
+
+namespace SefazLocal
+{
+    internal static class Program
+    {
+        private static int Main(string[] args)
+        {
+            int port = 8910;
+            string data = "data";
+            var licence = new List<string>();
+            for (int i = 0; i < args.Length - 1; i++)
+            {
+                if (args[i] == "--port") port = int.Parse(args[++i]);
+                else if (args[i] == "--data") data = args[++i];
+                else if (args[i] == "--licence") licence.Add(args[++i]);
+            }
+            if (licence.Count == 0)
+            {
+                licence.Add("http://localhost:3585/webservice/");
+                licence.Add("http://www.servicobloqueio.example:80/webservice/");
+            }
+
+            var nfe = new NFeServices(new Store(data));
+            int started = 0;
+            started += Listen("http://127.0.0.1:" + port + "/ws/", nfe.Handle);
+            foreach (var prefix in licence) started += Listen(prefix, Licenca.Handle);
+            if (started == 0) return 1;
+            Thread.Sleep(Timeout.Infinite);
+            return 0;
+        }
+
+        private static int Listen(string prefix, Func<string, string, Resposta> handler)
+        {
+            var listener = new HttpListener();
+            listener.Prefixes.Add(prefix);
+            try
+            {
+                listener.Start();
+            }
+            catch (Exception ex)
+            {
+                Console.Error.WriteLine("SefazLocal: " + prefix + " not started: " + ex.Message);
+                return 0;
+            }
+            Console.WriteLine("SefazLocal: listening on " + prefix);
+            new Thread(() =>
+            {
+                while (true)
+                {
+                    var ctx = listener.GetContext();
+                    ThreadPool.QueueUserWorkItem(_ => Answer(ctx, handler));
+                }
+            }) { IsBackground = true }.Start();
+            return 1;
+        }
+
+        private static void Answer(HttpListenerContext ctx, Func<string, string, Resposta> handler)
+        {
+            Resposta r;
+            try
+            {
+                string body;
+                using (var reader = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
+                    body = reader.ReadToEnd();
+                r = handler(ctx.Request.Url.AbsolutePath, body);
+            }
+            catch (Exception ex)
+            {
+                r = Soap.Falha12(ex.Message);
+            }
+            var bytes = Encoding.UTF8.GetBytes(r.Corpo);
+            ctx.Response.StatusCode = r.Status;
+            ctx.Response.ContentType = r.Tipo;
+            ctx.Response.ContentLength64 = bytes.Length;
+            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
+            ctx.Response.Close();
+        }
+    }
+
+    internal sealed class Resposta
+    {
+        public int Status = 200;
+        public string Tipo = "application/soap+xml; charset=utf-8";
+        public string Corpo = "";
+    }
+
+    internal static class Soap
+    {
+        public static readonly XNamespace S12 = "http://www.w3.org/2003/05/soap-envelope";
+        public static readonly XNamespace S11 = "http://schemas.xmlsoap.org/soap/envelope/";
+
+        /// <summary>The first element inside the SOAP Body, whatever the SOAP version.</summary>
+        public static XElement Conteudo(string body)
+        {
+            var doc = XDocument.Parse(body);
+            foreach (var e in doc.Root.Elements())
+                if (e.Name.LocalName == "Body")
+                    foreach (var c in e.Elements()) return c;
+            throw new InvalidDataException("SOAP Body vazio");
+        }
+
+        public static Resposta Envelope12(XElement conteudo)
+        {
+            var env = new XElement(S12 + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", S12),
+                new XElement(S12 + "Body", conteudo));
+            return new Resposta { Corpo = "<?xml version=\"1.0\" encoding=\"utf-8\"?>" + env.ToString(SaveOptions.DisableFormatting) };
+        }
+
+        public static Resposta Envelope11(XElement conteudo)
+        {
+            var env = new XElement(S11 + "Envelope", new XAttribute(XNamespace.Xmlns + "soap", S11),
+                new XElement(S11 + "Body", conteudo));
+            return new Resposta { Tipo = "text/xml; charset=utf-8", Corpo = "<?xml version=\"1.0\" encoding=\"utf-8\"?>" + env.ToString(SaveOptions.DisableFormatting) };
+        }
+
+        public static Resposta Falha12(string motivo)
+        {
+            var r = Envelope12(new XElement(S12 + "Fault",
+                new XElement(S12 + "Code", new XElement(S12 + "Value", "soap:Receiver")),
+                new XElement(S12 + "Reason", new XElement(S12 + "Text", new XAttribute(XNamespace.Xml + "lang", "pt"), motivo))));
+            r.Status = 500;
+            return r;
+        }
+
+        public static Resposta Falha11(string motivo)
+        {
+            var r = Envelope11(new XElement(S11 + "Fault", new XElement("faultcode", "soap:Server"), new XElement("faultstring", motivo)));
+            r.Status = 500;
+            return r;
+        }
+    }
+
+    /// <summary>
+    /// Licence service (WsNFe.asmx): always refuses. BloqueioNfe answers the CNPJ asked as blocked
+    /// with a limit date already past and no notes left; the writing methods answer "not done".
+    /// </summary>
+    internal static class Licenca
+    {
+        private static readonly XNamespace T = "http://tempuri.org/";
+
+        public static Resposta Handle(string path, string body)
+        {
+            if (!path.EndsWith("/WsNFe.asmx", StringComparison.OrdinalIgnoreCase))
+                return Soap.Falha11("Servico desconhecido: " + path);
+            var pedido = Soap.Conteudo(body);
+            string metodo = pedido.Name.LocalName;
+            object resultado;
+            switch (metodo)
+            {
+                case "BloqueioNfe":
+                    string cnpj = Texto(pedido, "CNPJ");
+                    resultado = new object[]
+                    {
+                        new XElement(T + "Nome", ""),
+                        new XElement(T + "CNPJ", cnpj),
+                        new XElement(T + "Bloqueado", "true"),
+                        new XElement(T + "DataLimite", DateTime.Today.AddDays(-1).ToString("dd/MM/yy")),
+                        new XElement(T + "NumeroNotasEmitir", "0"),
+                        new XElement(T + "EQualator", "0"),
+                        new XElement(T + "Telefone", ""),
+                        new XElement(T + "Email", ""),
+                        new XElement(T + "UltimaEmitida", ""),
+                        new XElement(T + "DataUltima", ""),
+                        new XElement(T + "Hora", "")
+                    };
+                    break;
+                case "IncluirBloqueioNfe":
+                    resultado = "0";
+                    break;
+                case "AlterarQuantidadeNota":
+                case "AlteraUltimaEmissaoNFe":
+                case "IncluiNossoNumeroReceita":
+                    resultado = "false";
+                    break;
+                default:
+                    return Soap.Falha11("Metodo nao disponivel: " + metodo);
+            }
+            return Soap.Envelope11(new XElement(T + metodo + "Response", new XElement(T + metodo + "Result", resultado)));
+        }
+
+        private static string Texto(XElement e, string nome)
+        {
+            foreach (var d in e.Descendants())
+                if (d.Name.LocalName == nome) return d.Value;
+            return "";
+        }
+    }
+}
