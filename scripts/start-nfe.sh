@@ -2,9 +2,11 @@
 # Starts the main program (010 NFe.exe, edition FENRAVAN) on this machine:
 #   1. MariaDB with database nfe (scripts/db-setup.sh) and a test signing certificate stored in it
 #      (scripts/cert-setup.sh),
-#   2. the local stand-ins for the SEFAZ services and the licence service (stubs/SefazLocal),
-#      when built; the hosts the code names (licence service, the two hosts pinged before a
-#      transmission) are pointed at 127.0.0.1 in /etc/hosts for the run,
+#   2. the local stand-ins for the SEFAZ services, the IBPT API and the licence service
+#      (stubs/SefazLocal), when built; the hosts the code names (licence service, the two hosts
+#      pinged before a transmission, the https hosts of stubs/SefazLocal/hosts.txt: MDF-e, consulta
+#      cadastro, IBPT) are pointed at 127.0.0.1 in /etc/hosts for the run, with a local certificate
+#      Mono trusts for the https ones (stubs/SefazLocal/tls-setup.sh),
 #   3. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
 #      UniNfeConfig.xml are read beside the exe).
 # Usage: scripts/start-nfe.sh            (NFE_EXE=... to run another build)
@@ -31,11 +33,13 @@ done
 
 STUB_PID=
 if [ -f "$STUB" ]; then
-    # Fixed in the code: the licence service host (001 ControleBloqueioNFe) and the hosts pinged
-    # before a transmission (004 Utilitarios.InternetConectada).
-    for h in www.servicobloqueio.example www.google.com www.globo.com; do
+    # Fixed in the code: the licence service host (001 ControleBloqueioNFe), the hosts pinged
+    # before a transmission (004 Utilitarios.InternetConectada) and the https hosts of hosts.txt.
+    for h in www.servicobloqueio.example www.google.com www.globo.com \
+             $(sed 's/#.*//' "$HERE/stubs/SefazLocal/hosts.txt"); do
         grep -q "[[:space:]]$h\$" /etc/hosts 2>/dev/null || echo "127.0.0.1 $h" >> /etc/hosts || true
     done
+    sh "$HERE/stubs/SefazLocal/tls-setup.sh" || echo "start-nfe: no https for the stand-in" >&2
     mono "$STUB" --data "${SEFAZ_DATA:-$HERE/stubs/SefazLocal/data}" &
     STUB_PID=$!
     trap 'kill $STUB_PID 2>/dev/null || true' EXIT INT TERM

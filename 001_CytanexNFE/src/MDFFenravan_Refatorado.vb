@@ -12,8 +12,8 @@ Public Class MDFFenravan_Refatorado
   Protected GlNomeProjeto As String
   Protected SistemaImplementado As String
 
-  Private mdfDao As Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper
-  Private mdfDadosDao As Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDadosDapper
+  Private mdfDao As Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper
+  Private mdfDadosDao As Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDadosDapper
 
   Public Property NomeProjeto As String Implements IMDF.NomeProjeto
     Get
@@ -61,7 +61,7 @@ Public Class MDFFenravan_Refatorado
           conn.Open()
         End If
 
-        mdfDadosDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDadosDapper(conn, Nothing)
+        mdfDadosDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDadosDapper(conn, Nothing)
 
         If ID > 0 Then
           Dim dado As MDFDados = mdfDadosDao.BuscaPorCodigo(ID)
@@ -107,7 +107,7 @@ Public Class MDFFenravan_Refatorado
         ' header insert or update.
         Dim Trans As IDbTransaction = conn.BeginTransaction()
         Try
-          mdfDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper(conn, Trans)
+          mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(conn, Trans)
 
           If MDF.Codigo = 0 Then
             Dim IDVenda As Integer = mdfDao.Insere(MDF)
@@ -161,7 +161,7 @@ Public Class MDFFenravan_Refatorado
     Try
       ' This replaces the shared mdfDadosDao field with one bound to the caller's connection and
       ' transaction.
-      mdfDadosDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDadosDapper(Conn, Trans)
+      mdfDadosDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDadosDapper(Conn, Trans)
 
       For i As Integer = 0 To Lista.Count - 1
 
@@ -191,7 +191,7 @@ Public Class MDFFenravan_Refatorado
   ''' </summary>
   Public Function GravaChaveAcesso(ByVal ID_MDF As Integer, ByVal Chave As String) As Boolean Implements IMDF.GravaChaveAcesso
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaChaveAcesso = mdfDao.GravaChaveAcesso(ID_MDF, Chave)
 
@@ -204,7 +204,7 @@ Public Class MDFFenravan_Refatorado
     Lista = New List(Of MDF)
 
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Lista = mdfDao.Lista(IDNota, Chave, EmissaoI, EmissaoF, Cliente)
 
@@ -215,7 +215,7 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function GravaProtocoloAutorizacao(ByVal ID_MDF As Integer, ByVal Protocolo As String) As Boolean Implements IMDF.GravaProtocoloAutorizacao
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaProtocoloAutorizacao = mdfDao.GravaProtocoloAutorizacao(ID_MDF, Protocolo)
 
@@ -226,7 +226,7 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function GravaStatus(ByVal ID_MDF As Integer, ByVal Status As String) As Boolean Implements IMDF.GravaStatus
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaStatus = mdfDao.GravaStatus(ID_MDF, Status)
 
@@ -240,7 +240,7 @@ Public Class MDFFenravan_Refatorado
   ''' </summary>
   Public Function Busca_Numero_MDF() As Integer Implements IMDF.Busca_Numero_MDF
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Busca_Numero_MDF = mdfDao.BuscaNumeroMDF()
 
@@ -251,7 +251,7 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function Grava_Numero_MDF(ByVal Numero As Integer) As Boolean Implements IMDF.Grava_Numero_MDF
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Cytanex.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Grava_Numero_MDF = mdfDao.GravaNumeroMDF(Numero)
 

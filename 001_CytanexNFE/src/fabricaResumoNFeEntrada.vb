@@ -1,5 +1,5 @@
 Public Class fabricaResumoNFeEntrada
-    Shared Function Criafornecedor() As IResumoNFeEntrada
+    Shared Function Criafornecedor() As Interfaces.IResumoNFeEntrada
         ' AUTOPECAS is accepted here but not by the order factory; any other unlisted name returns
         ' Nothing, so callers must check.
         Select Case BeltaRex.UtilNFe.Gl_SistemaImplementado.ToUpper

@@ -1,5 +1,6 @@
 Imports BeltaRex.Percistencia
 Imports DecisaoControleErros
+Imports BeltaRex
 Partial Friend Class GerarXML
     ''' <summary>
     ''' Writes one NFref per referenced document. A null or empty list writes nothing, and a

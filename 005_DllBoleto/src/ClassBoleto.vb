@@ -66,14 +66,14 @@ Public Class ClassBoleto
 
     End Function
     ''' <summary>
-    ''' When both flags are set, the Sicoob occurrences replace the Itau ones. With no flag set, or
-    ''' on an exception, an empty list is returned.
+    ''' Itau and Sicoob both take the occurrence list of InstrucaoSicoob (its entries are marked
+    ''' Banco "Itau"). With no flag set, or on an exception, an empty list is returned.
     ''' </summary>
     Public Function Carrega_Instrucoes() As List(Of OcorrenciaRemessa)
         Carrega_Instrucoes = New List(Of OcorrenciaRemessa)
         Try
             If Itau Then
-                Dim Ins As New InstrucaoItau
+                Dim Ins As New InstrucaoSicoob
                 Carrega_Instrucoes = Ins.PreencheOcorrencia
 
             End If

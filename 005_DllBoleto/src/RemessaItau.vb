@@ -468,7 +468,7 @@ Public Class RemessaItau
 
             ' When called from GeraRemessa, ListaBoleto is the last slip of the list, so the
             ' folder comes from that slip, not from the first one used for the header.
-            oEscrevendo = New StreamWriter(ListaBoleto.Lista_Emitente.ArquivoRemessa & "\" & "Remessa.txt", False)
+            oEscrevendo = New StreamWriter(Path.Combine(ListaBoleto.Lista_Emitente.ArquivoRemessa, "Remessa.txt"), False)
             bolAberto = True
 
             intX = 0

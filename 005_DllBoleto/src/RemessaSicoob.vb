@@ -441,7 +441,7 @@ Public Class RemessaSicoob
             ' The folder comes from ListaBoleto, which after the loop holds the last boleto in the
             ' list; False truncates any existing Remessa.txt, and StreamWriter writes UTF-8
             ' without a byte-order mark.
-            oArquivo = New StreamWriter(ListaBoleto.Lista_Emitente.ArquivoRemessa & "\Remessa.txt", False)
+            oArquivo = New StreamWriter(Path.Combine(ListaBoleto.Lista_Emitente.ArquivoRemessa, "Remessa.txt"), False)
             LcArquivo = True
             Dim i As Integer = 0
             For i = 0 To _Lista.Count - 1

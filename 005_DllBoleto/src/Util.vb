@@ -200,7 +200,7 @@ Friend Module Util
                 Directory.CreateDirectory(LcDado)
             End If
 
-            LcDado = LcDado & "\" & CodigoBarra & ".png"
+            LcDado = Path.Combine(LcDado, CodigoBarra & ".png")
 
             If File.Exists(LcDado) = True Then
                 File.Delete(LcDado)

@@ -12,6 +12,7 @@
 //  NFeConsultaProtocolo4 consSitNFe   -> retConsSitNFe 100/101 with the recorded protNFe and events, or 217
 //  NFeDistribuicaoDFe    distDFeInt   -> retDistDFeInt 138 with docZip (procNFe) of the notes recorded for
 //                                        the recipient CNPJ, or 137
+//  CadConsultaCadastro4  ConsCad      -> retConsCad (see ConsultaCadastro.cs)
 // Other services answer a SOAP fault saying they are not replaced here.
 using System;
 using System.Globalization;
@@ -25,17 +26,24 @@ namespace SefazLocal
         private static readonly XNamespace N = "http://www.portalfiscal.inf.br/nfe";
         private static readonly XNamespace Ds = "http://www.w3.org/2000/09/xmldsig#";
         private const string VerAplic = "SefazLocal_1.0";
+        private static readonly string[] Nomes =
+        {
+            "NFeStatusServico4", "NFeAutorizacao4", "NFeRecepcaoEvento4", "NFeInutilizacao4", "NFeConsultaProtocolo4",
+            "NFeDistribuicaoDFe", "CadConsultaCadastro4"
+        };
         private readonly Store _store;
+        private readonly ConsultaCadastro _cadastro;
 
-        public NFeServices(Store store)
+        public NFeServices(Store store, ConsultaCadastro cadastro)
         {
             _store = store;
+            _cadastro = cadastro;
         }
 
-        public Resposta Handle(string path, string body)
+        /// <summary>servico: the last segment of the path (any case, without ".asmx").</summary>
+        public Resposta Handle(string servico, string body)
         {
-            string servico = path.TrimEnd('/');
-            servico = servico.Substring(servico.LastIndexOf('/') + 1);
+            servico = Nomes.FirstOrDefault(n => string.Equals(n, servico, StringComparison.OrdinalIgnoreCase)) ?? servico;
             var conteudo = Soap.Conteudo(body);
             bool soap11 = conteudo.Parent.Name.Namespace == Soap.S11;
             var msg = conteudo.DescendantsAndSelf().FirstOrDefault(e => e.Name.LocalName == "nfeDadosMsg");
@@ -55,6 +63,7 @@ namespace SefazLocal
                     case "NFeInutilizacao4": retorno = Inutilizacao(dados); break;
                     case "NFeConsultaProtocolo4": retorno = Consulta(dados); break;
                     case "NFeDistribuicaoDFe": retorno = Distribuicao(dados); break;
+                    case "CadConsultaCadastro4": retorno = _cadastro.Consulta(dados); break;
                     default: return Soap.Falha12("Servico " + servico + " nao disponivel nesta replica local da SEFAZ");
                 }
             }
@@ -67,14 +76,14 @@ namespace SefazLocal
             return soap11 ? Soap.Envelope11(resposta) : Soap.Envelope12(resposta);
         }
 
-        private static string V(XElement e, string nome)
+        internal static string V(XElement e, string nome)
         {
             if (e == null) return "";
             var d = e.Descendants().FirstOrDefault(x => x.Name.LocalName == nome);
             return d == null ? "" : d.Value.Trim();
         }
 
-        private static string Agora()
+        internal static string Agora()
         {
             return DateTimeOffset.UtcNow.ToOffset(TimeSpan.FromHours(-3)).ToString("yyyy-MM-ddTHH:mm:sszzz", CultureInfo.InvariantCulture);
         }

@@ -1,18 +1,26 @@
 // Stand-in, not the real service: a local replacement of the SEFAZ NF-e web services (status,
-// autorizacao, evento, inutilizacao, consulta) and of the licence service WsNFe.asmx, for runs and
-// tests on this machine. It listens on 127.0.0.1 only (the licence host named by the code is
-// pointed at 127.0.0.1 by the run's hosts file). Every answer is computed from the request; the
-// notes it authorises, their events and the inutilised ranges are kept in the data folder, so a
-// consulta, a cancel or a carta de correcao answers from them. The licence service always refuses.
+// autorizacao, evento, inutilizacao, consulta, distribuicao, consulta cadastro), of the MDF-e
+// services (MDFeRecepcaoSinc, MDFeRecepcaoEvento), of the IBPT rates API and of the licence service
+// WsNFe.asmx, for runs and tests on this machine. It listens on this machine only (the hosts named by
+// the code are pointed at 127.0.0.1 by the run's hosts file). Every answer is computed from the
+// request; the notes and MDF-e it authorises, their events and the inutilised ranges are kept in the
+// data folder, so a consulta, a cancel or a carta de correcao answers from them. The taxpayer
+// register (Tabelas/Cadastro.xml) and the IBPT rates (Tabelas/Ibpt.csv) are small files shipped with
+// it. The licence service always refuses.
 //
-//   mono SefazLocal.exe [--port 8910] [--data DIR] [--licence PREFIX ...]
+//   mono SefazLocal.exe [--port 8910] [--data DIR] [--licence PREFIX ...] [--https-port 443] [--hosts FILE]
 //
-// NF-e services: http://127.0.0.1:<port>/ws/<Service> (the WebServiceSefaz rows of Tabelas.sql),
-// SOAP 1.2, payload in nfeDadosMsg, answer in nfeResultMsg.
+// SEFAZ services: http://127.0.0.1:<port>/ws/<Service> (the WebServiceSefaz rows of Tabelas.sql),
+// SOAP 1.2; NF-e payload in nfeDadosMsg, answer in nfeResultMsg; MDF-e payload in mdfeDadosMsg.
+// IBPT: http://127.0.0.1:<port>/api/v1/produtos?token=&cnpj=&codigo=&uf=&ex= (JSON).
+// The same services on https://<host>:<https-port>/<the path the code names> for each host of the
+// hosts file (hosts.txt beside the exe) that resolves to this machine, when the certificate Mono's
+// HttpListener reads (~/.config/.mono/httplistener/<https-port>.cer/.pvk, made by tls-setup.sh) exists.
 // Licence: <prefix>WsNFe.asmx, SOAP 1.1 (namespace http://tempuri.org/).
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Net;
 using System.Text;
 using System.Threading;
@@ -24,14 +32,18 @@ namespace SefazLocal
     {
         private static int Main(string[] args)
         {
-            int port = 8910;
+            int port = 8910, httpsPort = 443;
             string data = "data";
+            string tabelas = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tabelas");
+            string hosts = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "hosts.txt");
             var licence = new List<string>();
             for (int i = 0; i < args.Length - 1; i++)
             {
                 if (args[i] == "--port") port = int.Parse(args[++i]);
                 else if (args[i] == "--data") data = args[++i];
                 else if (args[i] == "--licence") licence.Add(args[++i]);
+                else if (args[i] == "--https-port") httpsPort = int.Parse(args[++i]);
+                else if (args[i] == "--hosts") hosts = args[++i];
             }
             if (licence.Count == 0)
             {
@@ -39,16 +51,51 @@ namespace SefazLocal
                 licence.Add("http://www.servicobloqueio.example:80/webservice/");
             }
 
-            var nfe = new NFeServices(new Store(data));
+            var store = new Store(data);
+            var servicos = new Servicos(new NFeServices(store, new ConsultaCadastro(Path.Combine(tabelas, "Cadastro.xml"))),
+                new MDFeServices(store), new Ibpt(Path.Combine(tabelas, "Ibpt.csv")));
             int started = 0;
-            started += Listen("http://127.0.0.1:" + port + "/ws/", nfe.Handle);
-            foreach (var prefix in licence) started += Listen(prefix, Licenca.Handle);
+            started += Listen("http://127.0.0.1:" + port + "/ws/", servicos.Handle);
+            started += Listen("http://127.0.0.1:" + port + "/api/", servicos.Handle);
+            started += ListenHttps(hosts, httpsPort, servicos.Handle);
+            foreach (var prefix in licence) started += Listen(prefix, (url, body) => Licenca.Handle(url.AbsolutePath, body));
             if (started == 0) return 1;
             Thread.Sleep(Timeout.Infinite);
             return 0;
         }
 
-        private static int Listen(string prefix, Func<string, string, Resposta> handler)
+        /// <summary>
+        /// The hosts the code names with https (one a line in the hosts file, # starts a comment), each
+        /// only when it resolves to this machine, on the https port; none without the certificate.
+        /// </summary>
+        private static int ListenHttps(string hosts, int port, Func<Uri, string, Resposta> handler)
+        {
+            if (!File.Exists(hosts)) return 0;
+            string cer = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ".mono", "httplistener", port + ".cer");
+            if (!File.Exists(cer))
+            {
+                Console.Error.WriteLine("SefazLocal: https not started: no certificate " + cer + " (run tls-setup.sh)");
+                return 0;
+            }
+            int started = 0;
+            foreach (var linha in File.ReadAllLines(hosts))
+            {
+                string host = linha.Split('#')[0].Trim();
+                if (host.Length == 0) continue;
+                IPAddress[] enderecos;
+                try { enderecos = Dns.GetHostAddresses(host); }
+                catch (Exception) { enderecos = new IPAddress[0]; }
+                if (enderecos.Length == 0 || !enderecos.All(IPAddress.IsLoopback))
+                {
+                    Console.Error.WriteLine("SefazLocal: " + host + " does not resolve to this machine (hosts file); not served");
+                    continue;
+                }
+                started += Listen("https://" + host + ":" + port + "/", handler);
+            }
+            return started;
+        }
+
+        private static int Listen(string prefix, Func<Uri, string, Resposta> handler)
         {
             var listener = new HttpListener();
             listener.Prefixes.Add(prefix);
@@ -73,7 +120,7 @@ namespace SefazLocal
             return 1;
         }
 
-        private static void Answer(HttpListenerContext ctx, Func<string, string, Resposta> handler)
+        private static void Answer(HttpListenerContext ctx, Func<Uri, string, Resposta> handler)
         {
             Resposta r;
             try
@@ -81,7 +128,7 @@ namespace SefazLocal
                 string body;
                 using (var reader = new StreamReader(ctx.Request.InputStream, Encoding.UTF8))
                     body = reader.ReadToEnd();
-                r = handler(ctx.Request.Url.AbsolutePath, body);
+                r = handler(ctx.Request.Url, body);
             }
             catch (Exception ex)
             {
@@ -93,6 +140,35 @@ namespace SefazLocal
             ctx.Response.ContentLength64 = bytes.Length;
             ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
             ctx.Response.Close();
+        }
+    }
+
+    /// <summary>
+    /// Picks the service by the path: /api/v1/produtos is IBPT; else the last segment, whatever its
+    /// case and with or without ".asmx", so the paths of the URLs the code names reach the same
+    /// services as /ws/&lt;Service&gt;.
+    /// </summary>
+    internal sealed class Servicos
+    {
+        private readonly NFeServices _nfe;
+        private readonly MDFeServices _mdfe;
+        private readonly Ibpt _ibpt;
+
+        public Servicos(NFeServices nfe, MDFeServices mdfe, Ibpt ibpt)
+        {
+            _nfe = nfe;
+            _mdfe = mdfe;
+            _ibpt = ibpt;
+        }
+
+        public Resposta Handle(Uri url, string body)
+        {
+            if (url.AbsolutePath.EndsWith("/api/v1/produtos", StringComparison.OrdinalIgnoreCase)) return _ibpt.Handle(url.Query);
+            string nome = url.AbsolutePath.TrimEnd('/');
+            nome = nome.Substring(nome.LastIndexOf('/') + 1);
+            if (nome.EndsWith(".asmx", StringComparison.OrdinalIgnoreCase)) nome = nome.Substring(0, nome.Length - 5);
+            if (nome.StartsWith("MDFe", StringComparison.OrdinalIgnoreCase)) return _mdfe.Handle(nome, body);
+            return _nfe.Handle(nome, body);
         }
     }
 

@@ -50,8 +50,8 @@ Public Class FRMDadosTransp
     Private Sub FRMDadosTransp_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         LeiauteTela.Aplicar(Me, LeiauteDadosTransp.Mapa)
         Try
-            For Each Tipo As TipoMonetario In New DaoTipoMonetario().PesquisaTipo_Todos()
-                FormaPag.Items.Add(Tipo.Nome)
+            For Each TipoMon As TipoMonetario In New DaoTipoMonetario().PesquisaTipo_Todos()
+                FormaPag.Items.Add(TipoMon.Nome)
             Next
         Catch ex As Exception
         End Try
@@ -310,7 +310,7 @@ Public Class FRMDadosTransp
 
     Private Function Conexao() As IDbConnection
         If BeltaRex.Variaveis.ClAcesso Is Nothing OrElse BeltaRex.Variaveis.ClAcesso.ConexaoBase Is Nothing Then
-            BeltaRex.Variaveis.ClAcesso = IniciaBase(BeltaRex.Variaveis.ClAcesso, False)
+            BeltaRex.Variaveis.ClAcesso = Variaveis.IniciaBase(BeltaRex.Variaveis.ClAcesso, False)
         End If
         Return BeltaRex.Variaveis.ClAcesso.ConexaoBase
     End Function

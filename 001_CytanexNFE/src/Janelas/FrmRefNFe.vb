@@ -80,7 +80,7 @@ Public Class FrmRefNFe
                 MsgBox("Informe o número do documento.", MsgBoxStyle.Information, "Aviso")
                 Exit Sub
             End If
-            If Referencia.UF.Length > 0 Then Referencia.CodigoEstado = RecuperaCodigoIBGEEstado(Referencia.UF)
+            If Referencia.UF.Length > 0 Then Referencia.CodigoEstado = Variaveis.RecuperaCodigoIBGEEstado(Referencia.UF)
         End If
         _Lista.Add(Referencia)
         MostraLista()

@@ -1,7 +1,7 @@
 Imports BeltaRex
 Imports Dapper
 
-Namespace Cytanex.NFE.DAO.Dapper
+Namespace Decisao.NFE.DAO.Dapper
 ''' <summary>
 ''' Rows of MDFDados are the invoices carried by one manifest. They are grouped by CodigoMDF, and
 ''' each row has its own Codigo.

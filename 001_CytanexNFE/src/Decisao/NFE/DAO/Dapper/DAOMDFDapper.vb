@@ -1,7 +1,7 @@
 Imports BeltaRex
 Imports Dapper
 
-Namespace Cytanex.NFE.DAO.Dapper
+Namespace Decisao.NFE.DAO.Dapper
 ''' <summary>
 ''' Reads and writes manifest headers in table MDF. Rows are keyed by Codigo.
 ''' </summary>

@@ -50,5 +50,5 @@ Partial Class ExibeRel
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents Crystal As CrystalDecisions.Windows.Forms.CrystalReportViewer
+    Public WithEvents Crystal As CrystalDecisions.Windows.Forms.CrystalReportViewer
 End Class
