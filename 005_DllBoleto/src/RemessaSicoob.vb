@@ -377,9 +377,9 @@ Public Class RemessaSicoob
         Try
             RaiseEvent DescricaoProcessamento("Gerando registro Trailer:")
             Dim Item As String
-            ' Counts every line already built, including the file header, plus this one; with two
-            ' boletos that is 2 headers + 6 segments + 1 = 9.
-            Dim NumeroSeq As Integer = _Lista.Count + 1
+            ' Counts the lines of the lot: its header, the segments and this trailer (the file
+            ' header is not in the lot); with two boletos that is 1 + 6 + 1 = 8.
+            Dim NumeroSeq As Integer = _Lista.Count
             Item = "756"
             Item = Item + "0001"
             Item = Item + "5"
@@ -419,7 +419,8 @@ Public Class RemessaSicoob
             Item = Item + "9999"
             Item = Item + "9"
             Item = Item + AcertaString(" ", 9)
-            Item = Item + AcertaNumero(NumeroSeq, 6, 0)
+            ' One lot per file (lot "0001").
+            Item = Item + AcertaNumero(1, 6, 0)
             Item = Item + AcertaNumero(NumeroSeq, 6, 0)
             Item = Item + "000000"
             Item = Item + AcertaString(" ", 205)
