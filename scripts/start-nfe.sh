@@ -2,11 +2,13 @@
 # Starts the main program (010 NFe.exe, edition FENRAVAN) on this machine:
 #   1. MariaDB with database nfe (scripts/db-setup.sh) and a test signing certificate stored in it
 #      (scripts/cert-setup.sh),
-#   2. the local stand-ins for the SEFAZ services, the IBPT API and the licence service
-#      (stubs/SefazLocal), when built; the hosts the code names (licence service, the two hosts
+#   2. the local stand-ins for the SEFAZ services, the IBPT API, the licence service and the update
+#      service (stubs/SefazLocal), when built; the hosts the code names (licence service, the two hosts
 #      pinged before a transmission, the https hosts of stubs/SefazLocal/hosts.txt: MDF-e, consulta
-#      cadastro, IBPT) are pointed at 127.0.0.1 in /etc/hosts for the run, with a local certificate
-#      Mono trusts for the https ones (stubs/SefazLocal/tls-setup.sh),
+#      cadastro, IBPT, update service) are pointed at 127.0.0.1 in /etc/hosts for the run, with a local
+#      certificate Mono trusts for the https ones (stubs/SefazLocal/tls-setup.sh); the update
+#      service's FTP download is served by vsftpd from the same versions folder (SEFAZ_VERSIONS,
+#      <version>.zip files; stubs/SefazLocal/ftp-setup.sh),
 #   3. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
 #      UniNfeConfig.xml are read beside the exe).
 # Usage: scripts/start-nfe.sh            (NFE_EXE=... to run another build)
@@ -40,7 +42,9 @@ if [ -f "$STUB" ]; then
         grep -q "[[:space:]]$h\$" /etc/hosts 2>/dev/null || echo "127.0.0.1 $h" >> /etc/hosts || true
     done
     sh "$HERE/stubs/SefazLocal/tls-setup.sh" || echo "start-nfe: no https for the stand-in" >&2
-    mono "$STUB" --data "${SEFAZ_DATA:-$HERE/stubs/SefazLocal/data}" &
+    VERSOES=${SEFAZ_VERSIONS:-$HERE/stubs/SefazLocal/ftp/Atualizacao}
+    sh "$HERE/stubs/SefazLocal/ftp-setup.sh" "$VERSOES" || echo "start-nfe: no FTP for the update service" >&2
+    mono "$STUB" --data "${SEFAZ_DATA:-$HERE/stubs/SefazLocal/data}" --versions "$VERSOES" &
     STUB_PID=$!
     trap 'kill $STUB_PID 2>/dev/null || true' EXIT INT TERM
     sleep 1

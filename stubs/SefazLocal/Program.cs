@@ -1,14 +1,15 @@
 // Stand-in, not the real service: a local replacement of the SEFAZ NF-e web services (status,
 // autorizacao, evento, inutilizacao, consulta, distribuicao, consulta cadastro), of the MDF-e
 // services (MDFeRecepcaoSinc, MDFeRecepcaoEvento), of the IBPT rates API and of the licence service
-// WsNFe.asmx, for runs and tests on this machine. It listens on this machine only (the hosts named by
-// the code are pointed at 127.0.0.1 by the run's hosts file). Every answer is computed from the
-// request; the notes and MDF-e it authorises, their events and the inutilised ranges are kept in the
-// data folder, so a consulta, a cancel or a carta de correcao answers from them. The taxpayer
-// register (Tabelas/Cadastro.xml) and the IBPT rates (Tabelas/Ibpt.csv) are small files shipped with
-// it. The licence service always refuses.
+// WsNFe.asmx and of the update service WsNFeAtualiza.asmx, for runs and tests on this machine. It
+// listens on this machine only (the hosts named by the code are pointed at 127.0.0.1 by the run's
+// hosts file). Every answer is computed from the request; the notes and MDF-e it authorises, their
+// events and the inutilised ranges are kept in the data folder, so a consulta, a cancel or a carta de
+// correcao answers from them. The taxpayer register (Tabelas/Cadastro.xml) and the IBPT rates
+// (Tabelas/Ibpt.csv) are small files shipped with it. The licence service always refuses. The update
+// service answers from the versions folder (<version>.zip; Atualizacao.cs).
 //
-//   mono SefazLocal.exe [--port 8910] [--data DIR] [--licence PREFIX ...] [--https-port 443] [--hosts FILE]
+//   mono SefazLocal.exe [--port 8910] [--data DIR] [--versions DIR] [--licence PREFIX ...] [--https-port 443] [--hosts FILE]
 //
 // SEFAZ services: http://127.0.0.1:<port>/ws/<Service> (the WebServiceSefaz rows of Tabelas.sql),
 // SOAP 1.2; NF-e payload in nfeDadosMsg, answer in nfeResultMsg; MDF-e payload in mdfeDadosMsg.
@@ -17,6 +18,8 @@
 // hosts file (hosts.txt beside the exe) that resolves to this machine, when the certificate Mono's
 // HttpListener reads (~/.config/.mono/httplistener/<https-port>.cer/.pvk, made by tls-setup.sh) exists.
 // Licence: <prefix>WsNFe.asmx, SOAP 1.1 (namespace http://tempuri.org/).
+// Update: the path ending in WsNFeAtualiza.asmx on the same listeners as the SEFAZ services (the code
+// names https://www.updates.example/webservice/WsNFeAtualiza.asmx), SOAP 1.1.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -34,6 +37,7 @@ namespace SefazLocal
         {
             int port = 8910, httpsPort = 443;
             string data = "data";
+            string versoes = Path.Combine("ftp", "Atualizacao");
             string tabelas = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Tabelas");
             string hosts = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "hosts.txt");
             var licence = new List<string>();
@@ -41,6 +45,7 @@ namespace SefazLocal
             {
                 if (args[i] == "--port") port = int.Parse(args[++i]);
                 else if (args[i] == "--data") data = args[++i];
+                else if (args[i] == "--versions") versoes = args[++i];
                 else if (args[i] == "--licence") licence.Add(args[++i]);
                 else if (args[i] == "--https-port") httpsPort = int.Parse(args[++i]);
                 else if (args[i] == "--hosts") hosts = args[++i];
@@ -53,7 +58,7 @@ namespace SefazLocal
 
             var store = new Store(data);
             var servicos = new Servicos(new NFeServices(store, new ConsultaCadastro(Path.Combine(tabelas, "Cadastro.xml"))),
-                new MDFeServices(store), new Ibpt(Path.Combine(tabelas, "Ibpt.csv")));
+                new MDFeServices(store), new Ibpt(Path.Combine(tabelas, "Ibpt.csv")), new Atualizacao(versoes, data));
             int started = 0;
             started += Listen("http://127.0.0.1:" + port + "/ws/", servicos.Handle);
             started += Listen("http://127.0.0.1:" + port + "/api/", servicos.Handle);
@@ -146,19 +151,21 @@ namespace SefazLocal
     /// <summary>
     /// Picks the service by the path: /api/v1/produtos is IBPT; else the last segment, whatever its
     /// case and with or without ".asmx", so the paths of the URLs the code names reach the same
-    /// services as /ws/&lt;Service&gt;.
+    /// services as /ws/&lt;Service&gt;; WsNFeAtualiza is the update service.
     /// </summary>
     internal sealed class Servicos
     {
         private readonly NFeServices _nfe;
         private readonly MDFeServices _mdfe;
         private readonly Ibpt _ibpt;
+        private readonly Atualizacao _atualizacao;
 
-        public Servicos(NFeServices nfe, MDFeServices mdfe, Ibpt ibpt)
+        public Servicos(NFeServices nfe, MDFeServices mdfe, Ibpt ibpt, Atualizacao atualizacao)
         {
             _nfe = nfe;
             _mdfe = mdfe;
             _ibpt = ibpt;
+            _atualizacao = atualizacao;
         }
 
         public Resposta Handle(Uri url, string body)
@@ -168,6 +175,7 @@ namespace SefazLocal
             nome = nome.Substring(nome.LastIndexOf('/') + 1);
             if (nome.EndsWith(".asmx", StringComparison.OrdinalIgnoreCase)) nome = nome.Substring(0, nome.Length - 5);
             if (nome.StartsWith("MDFe", StringComparison.OrdinalIgnoreCase)) return _mdfe.Handle(nome, body);
+            if (nome.Equals("WsNFeAtualiza", StringComparison.OrdinalIgnoreCase)) return _atualizacao.Handle(body);
             return _nfe.Handle(nome, body);
         }
     }
