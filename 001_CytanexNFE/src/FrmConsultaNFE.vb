@@ -354,7 +354,7 @@ Public Class FrmConsultaNFE
         Me.Cursor = Cursors.Default
         Me.Text = AntText
     End Sub
-    Public Function LancaComissao(ListNotas As Percistencia.NotaFiscal, ListaDadosNota As List(Of Percistencia.NotaFiscalDados)) As Boolean
+    Public Function LancaComissao(ListNotas As Percistencia.NotaFiscal, ListaDadosNota As List(Of NotaFiscalDados)) As Boolean
 
         Dim Resultado As Boolean = False
 

@@ -1,6 +1,5 @@
 Imports Cytanex.DAO
 Imports BeltaRex
-Imports BeltaRex
 
 Public Class FrmPesquisaVales
 

@@ -13,8 +13,8 @@ Public Class ArquivosRecebidosSefazDapper
         MyBase.New(conn, transaction)
     End Sub
 
-    Public Function Lista(Optional Id As Integer = 0, Optional EmissaoI As String = "", Optional EmissaoF As String = "") As List(Of Arquivos_Recebidos_Sefaz)
-        Lista = New List(Of Arquivos_Recebidos_Sefaz)
+    Public Function Lista(Optional Id As Integer = 0, Optional EmissaoI As String = "", Optional EmissaoF As String = "") As List(Of Percistencia.Arquivos_Recebidos_Sefaz)
+        Lista = New List(Of Percistencia.Arquivos_Recebidos_Sefaz)
         Try
             Dim sql As New Text.StringBuilder("Select * from Arquivos_Recebidos_Sefaz(nolock) ")
 
@@ -47,12 +47,12 @@ Public Class ArquivosRecebidosSefazDapper
                 sql.Append(" where ").Append(Where.ToString).Append(" order by id")
             End If
 
-            Lista = Me.Query(Of Arquivos_Recebidos_Sefaz)(sql.ToString(), Parametros).ToList
+            Lista = Me.Query(Of Percistencia.Arquivos_Recebidos_Sefaz)(sql.ToString(), Parametros).ToList
         Catch ex As Exception
             Call New ControleErro().ErroOcorrido("BeltaRex", "ArquivosRecebidosSefazDapper", ex.Message, "", "Lista")
         End Try
     End Function
-    Public Function Incluir(Cabecalho As Arquivos_Recebidos_Sefaz) As Boolean
+    Public Function Incluir(Cabecalho As Percistencia.Arquivos_Recebidos_Sefaz) As Boolean
         Incluir = False
         Try
             Dim Insert As String = "Insert Into Arquivos_Recebidos_Sefaz(cStat,Emissao,Motivo,UltNSU,maxNSU,Arquivo)Values (@cStat,@Emissao,@Motivo,@UltNSU,@maxNSU,@Arquivo)"

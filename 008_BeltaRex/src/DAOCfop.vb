@@ -1,3 +1,4 @@
+Imports BeltaRex.Percistencia
 Imports System.Data.SqlClient
 Imports Dapper
 

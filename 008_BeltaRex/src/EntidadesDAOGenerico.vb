@@ -1,13 +1,5 @@
 ' Rows read by the DAOGenerico family; Dapper fills them by column name from the family's SQL.
 
-Public Class Cfop
-    Public Property IdCFOP As Long
-    Public Property IdCodigo As Long
-    Public Property CodigoCFOP As String
-    Public Property Natureza As String
-    Public Property Nome As String
-End Class
-
 Public Class CodigosCFOP
     Public Property CodigoCFOP As String
     Public Property IdEmpresa As Long

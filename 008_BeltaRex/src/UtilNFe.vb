@@ -954,8 +954,8 @@ Public Class UtilNFe
         Dim LvCaminho As String = Application.StartupPath
         Dim dsConfig As New DataSet
 
-        If Right(LvCaminho, 1) <> "\" Then
-            LvCaminho = LvCaminho & "\"
+        If Right(LvCaminho, 1) <> IO.Path.DirectorySeparatorChar Then
+            LvCaminho = LvCaminho & IO.Path.DirectorySeparatorChar
         End If
 
         LvCaminho &= "UniNfeConfig.xml"
@@ -1131,8 +1131,8 @@ Public Class UtilNFe
     Public Shared Sub LeConfiguracaoSomaNFE()
         Dim LvCaminho As String = Application.StartupPath
 
-        If Right(LvCaminho, 1) <> "\" Then
-            LvCaminho = LvCaminho & "\"
+        If Right(LvCaminho, 1) <> IO.Path.DirectorySeparatorChar Then
+            LvCaminho = LvCaminho & IO.Path.DirectorySeparatorChar
         End If
 
         LvCaminho = LvCaminho & "ConfiguracaoSoma.txt"
@@ -1645,8 +1645,8 @@ Public Class UtilNFe
     End Function
 
     ''' <summary>
-    ''' SQL Server SQL is returned unchanged. MySQL gets #date# conversion, 1/0 booleans and
-    ''' NOLOCK removal. Any other type returns Nothing.
+    ''' Access SQL is returned unchanged. MySQL and SQL Server get #date# conversion, 1/0 booleans
+    ''' and "(NOLOCK)" removal. Any other type returns Nothing.
     ''' </summary>
     Public Shared Function AcertaSql(Sql As String, varTipoBanco As AcessoDados.AcessoDadosST.TipodoBanco) As String
 
@@ -1654,14 +1654,18 @@ Public Class UtilNFe
 
         Select Case varTipoBanco
 
-            Case AcessoDados.AcessoDadosST.TipodoBanco.SqlServer
+            Case AcessoDados.AcessoDadosST.TipodoBanco.Access
                 sql_ = Sql
 
             Case AcessoDados.AcessoDadosST.TipodoBanco.MySql
 
                 sql_ = AcertaSqlMySql(Sql, varTipoBanco)
-                sql_ = Regex.Replace(sql_, "(NOLOCK)", "", RegexOptions.IgnoreCase)
+                sql_ = Regex.Replace(sql_, Regex.Escape("(NOLOCK)"), "", RegexOptions.IgnoreCase)
 
+            Case AcessoDados.AcessoDadosST.TipodoBanco.SqlServer
+
+                sql_ = AcertaSqlMySql(Sql, varTipoBanco)
+                sql_ = Regex.Replace(sql_, Regex.Escape("(NOLOCK)"), "", RegexOptions.IgnoreCase)
 
         End Select
 
@@ -1694,7 +1698,7 @@ Public Class UtilNFe
                 If PosicaoFinal > 0 Then
                     trecho = Mid(Sql, PosicaoInicial + 1, PosicaoFinal - PosicaoInicial - 1)
                     Select Case varTipoBanco
-                        Case AcessoDados.AcessoDadosST.TipodoBanco.SqlServer
+                        Case AcessoDados.AcessoDadosST.TipodoBanco.Access
                             Return Sql
                         Case AcessoDados.AcessoDadosST.TipodoBanco.MySql
                             Data = GeraDataMySql(trecho)

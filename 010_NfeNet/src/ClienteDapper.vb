@@ -19,7 +19,7 @@ Public Class ClienteDapper
     Public Property Erro As String = ""
 
     ''' <summary>
-    ''' The connection and transaction are handed to AdoBase, and every query here passes _trans so
+    ''' The connection and transaction are handed to AdoBase, and every query here passes Transacao so
     ''' it joins that transaction.
     ''' </summary>
     Public Sub New(conn As IDbConnection, transaction As IDbTransaction)
@@ -206,7 +206,7 @@ Public Class ClienteDapper
             Criterio &= " ORDER BY NomeCliente"
             ' Dapper's untyped Query yields rows that implement IDictionary(Of String, Object),
             ' which is the shape CriaLista reads.
-            Dim Dados = Me._conn.Query(Criterio, Validacao, transaction:=Me._trans).Cast(Of IDictionary(Of String, Object))()
+            Dim Dados = Me.Conexao.Query(Criterio, Validacao, transaction:=Me.Transacao).Cast(Of IDictionary(Of String, Object))()
 
             Clientes = CriaLista(Dados)
 
@@ -288,7 +288,7 @@ Public Class ClienteDapper
             End If
 
             ' Unlike Lista, no ORDER BY is added, so the row order is left to the database.
-            Dim Dados = Me._conn.Query(Criterio, Validacao, transaction:=Me._trans).Cast(Of IDictionary(Of String, Object))()
+            Dim Dados = Me.Conexao.Query(Criterio, Validacao, transaction:=Me.Transacao).Cast(Of IDictionary(Of String, Object))()
 
 
             Lista = CriaLista(Dados)
@@ -363,7 +363,7 @@ Public Class ClienteDapper
             Validacao.Add("EmailFinanceiro", Cliente.EmailFinanceiro)
             Validacao.Add("inscricaosuframa", Cliente.inscricaosuframa)
 
-            Dim Linhas As Integer = Me._conn.Execute(Criterio, Validacao, transaction:=Me._trans)
+            Dim Linhas As Integer = Me.Conexao.Execute(Criterio, Validacao, transaction:=Me.Transacao)
             ' True only when a row was written; a failed insert leaves Retorno False and the
             ' reason in Erro.
             If Linhas > 0 Then
@@ -434,7 +434,7 @@ Public Class ClienteDapper
 
             Validacao.Add("Codigo", Cliente.Codigo)
 
-            Dim Linhas As Integer = Me._conn.Execute(Criterio, Validacao, transaction:=Me._trans)
+            Dim Linhas As Integer = Me.Conexao.Execute(Criterio, Validacao, transaction:=Me.Transacao)
             ' No client with this Codigo gives False without setting Erro, so a stale message may
             ' still be there.
             If Linhas > 0 Then
@@ -458,7 +458,7 @@ Public Class ClienteDapper
             Dim Validacao As New DynamicParameters
             Validacao.Add("Codigo", Codigo)
 
-            Dim Linhas As Integer = Me._conn.Execute(Criterio, Validacao, transaction:=Me._trans)
+            Dim Linhas As Integer = Me.Conexao.Execute(Criterio, Validacao, transaction:=Me.Transacao)
             ' Deleting a code that does not exist returns False and leaves Erro unchanged.
             If Linhas > 0 Then
                 Retorno = True

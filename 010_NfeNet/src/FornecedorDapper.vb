@@ -108,7 +108,7 @@ Public Class FornecedorDapper
 
             ' Buffered, so every row is read before the reader closes. Dapper's dynamic rows
             ' implement IDictionary(Of String, Object), which is what makes the Cast work.
-            _Lista = Me._conn.Query(sql, parametros, Me._trans, True).Cast(Of IDictionary(Of String, Object))()
+            _Lista = Me.Conexao.Query(sql, parametros, Me.Transacao, True).Cast(Of IDictionary(Of String, Object))()
 
             c = CriaLista(_Lista)
         Catch ex As Exception
@@ -144,7 +144,7 @@ Public Class FornecedorDapper
             Parametros.Add("Email", Lc.Email)
             Parametros.Add("Obs", Lc.Obs)
             ' True when at least one row is affected. An exception gives False and sets Erro.
-            If Me._conn.Execute(Sql, Parametros, Me._trans) > 0 Then Result = True
+            If Me.Conexao.Execute(Sql, Parametros, Me.Transacao) > 0 Then Result = True
         Catch ex As Exception
             Erro = ex.Message
         End Try
@@ -175,7 +175,7 @@ Public Class FornecedorDapper
             Parametros.Add("Fax", Lc.Fax)
             Parametros.Add("Email", Lc.Email)
             Parametros.Add("CodFornecedor", Lc.CodFornecedor)
-            If Me._conn.Execute(Sql, Parametros, Me._trans) > 0 Then Result = True
+            If Me.Conexao.Execute(Sql, Parametros, Me.Transacao) > 0 Then Result = True
         Catch ex As Exception
             Erro = ex.Message
         End Try
@@ -191,7 +191,7 @@ Public Class FornecedorDapper
             Dim Sql As String = "DELETE FROM tblFornecedor WHERE CodFornecedor = @Codigo"
             Dim Parametros As New DynamicParameters
             Parametros.Add("Codigo", Codigo)
-            If Me._conn.Execute(Sql, Parametros, Me._trans) > 0 Then Result = True
+            If Me.Conexao.Execute(Sql, Parametros, Me.Transacao) > 0 Then Result = True
         Catch ex As Exception
             Erro = ex.Message
         End Try

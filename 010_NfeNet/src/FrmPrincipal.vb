@@ -347,9 +347,9 @@ Public Class FrmPrincipal
 
     Sub VerificaSeTemBase()
         Dim St1 As String = Application.ExecutablePath
-        Dim i As Integer = St1.LastIndexOf("\")
+        Dim i As Integer = St1.LastIndexOf(IO.Path.DirectorySeparatorChar)
         St1 = St1.Substring(0, i)
-        If Strings.Right(St1, 1) <> "\" Then St1 = St1 & "\"
+        If Strings.Right(St1, 1) <> IO.Path.DirectorySeparatorChar Then St1 = St1 & IO.Path.DirectorySeparatorChar
         St1 = St1 & "nfe.mdb"
 
         Dim CopiaBase As Boolean = False
@@ -376,9 +376,9 @@ Public Class FrmPrincipal
     Sub AcertaConfig()
 
         Dim St1 As String = Application.ExecutablePath
-        Dim i As Integer = St1.LastIndexOf("\")
+        Dim i As Integer = St1.LastIndexOf(IO.Path.DirectorySeparatorChar)
         St1 = St1.Substring(0, i)
-        If Strings.Right(St1, 1) <> "\" Then St1 = St1 & "\"
+        If Strings.Right(St1, 1) <> IO.Path.DirectorySeparatorChar Then St1 = St1 & IO.Path.DirectorySeparatorChar
 
         Dim CopiaArquivo As Boolean = False
         If Not Directory.Exists("c:\config") Then
@@ -520,9 +520,9 @@ Public Class FrmPrincipal
 
     Private Function ExisteTabelas() As Boolean
         Dim St1 As String = Application.ExecutablePath
-        Dim i As Integer = St1.LastIndexOf("\")
+        Dim i As Integer = St1.LastIndexOf(IO.Path.DirectorySeparatorChar)
         St1 = St1.Substring(0, i)
-        If Strings.Right(St1, 1) <> "\" Then St1 = St1 & "\"
+        If Strings.Right(St1, 1) <> IO.Path.DirectorySeparatorChar Then St1 = St1 & IO.Path.DirectorySeparatorChar
         St1 = St1 & "Tabelas.sql"
 
         Return (File.Exists(St1))

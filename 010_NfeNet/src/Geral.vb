@@ -96,7 +96,7 @@ Public Module Geral
     Public Sub AjustaConfiguracaoRegimeNovo()
         Dim caminho As String = Application.StartupPath
         ' StartupPath normally has no trailing backslash, so one is added before the file name.
-        If Right(caminho, 1) <> "\" Then caminho &= "\"
+        If Right(caminho, 1) <> IO.Path.DirectorySeparatorChar Then caminho &= IO.Path.DirectorySeparatorChar
         caminho &= "ConfiguracaoSoma.txt"
         Dim valorLinha As String = ""
 
@@ -442,10 +442,10 @@ Public Module Geral
             Dim caminho As String = System.Windows.Forms.Application.ExecutablePath
             ' Cuts the executable file name, leaving its folder without a trailing backslash; the
             ' next line adds one.
-            Dim lastIndex As Integer = caminho.LastIndexOf("\")
+            Dim lastIndex As Integer = caminho.LastIndexOf(IO.Path.DirectorySeparatorChar)
             caminho = caminho.Substring(0, lastIndex)
 
-            If Right(caminho, 1) <> "\" Then caminho &= "\"
+            If Right(caminho, 1) <> IO.Path.DirectorySeparatorChar Then caminho &= IO.Path.DirectorySeparatorChar
 
             caminho &= "Ncm.sql"
 
@@ -483,10 +483,10 @@ Public Module Geral
         Try
             caminho = System.Windows.Forms.Application.ExecutablePath
 
-            Dim lastIndex As Integer = caminho.LastIndexOf("\")
+            Dim lastIndex As Integer = caminho.LastIndexOf(IO.Path.DirectorySeparatorChar)
             caminho = caminho.Substring(0, lastIndex)
 
-            If Right(caminho, 1) <> "\" Then caminho &= "\"
+            If Right(caminho, 1) <> IO.Path.DirectorySeparatorChar Then caminho &= IO.Path.DirectorySeparatorChar
 
             caminho &= "Tabelas.sql"
 

@@ -667,7 +667,7 @@ Public Class ImportaXML
             End If
             Icms.TipoCalculoIPI = ""
             Icms.ValorPorUnidade = 0
-            Icms._AlíquotaICMS = dados.AliquotaICMS.ToString
+            Icms.AliquotaICMS = dados.AliquotaICMS.ToString
             DaoProduto.Grava_Icms_Produto(Icms)
             ListaIcms = DaoProduto.Lista_IcmsProduto(LcodigoProduto, Estado, 0, "", dados.CFOP, "")
             If ListaIcms.Count > 0 Then
@@ -723,7 +723,7 @@ Public Class ImportaXML
                         ' code and takes its exit tax rule for the destination state and CFOP.
                         If CodigoProduto = 0 Then
                             If GlSistemaImplementado.ToUpper = "AUTOPECAS" Then
-                                Dim ListaProduto As List(Of Produto) = DaoProduto.PesquisaProduto_CodigoManual(DadosNota(I).CodProduto)
+                                Dim ListaProduto As List(Of BeltaRex.Produto) = DaoProduto.PesquisaProduto_CodigoManual(DadosNota(I).CodProduto)
 
                                 If ListaProduto.Count > 0 Then
                                     CodigoProduto = ListaProduto.Item(0).Codigo
@@ -1642,7 +1642,7 @@ Public Class ImportaXML
             ' first space is taken as the file name inside the chosen folder.
             PartesNomeArquivo = Me.Arquivo.CheckedItems.Item(I).ToString.Split(" ")
             Arquivo = Pasta.Text
-            If Microsoft.VisualBasic.Right(Arquivo, 1) <> "\" Then Arquivo = Arquivo & "\"
+            If Microsoft.VisualBasic.Right(Arquivo, 1) <> IO.Path.DirectorySeparatorChar Then Arquivo = Arquivo & IO.Path.DirectorySeparatorChar
             Arquivo = Arquivo & PartesNomeArquivo(0)
 
 
