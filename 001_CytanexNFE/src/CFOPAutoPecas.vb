@@ -48,7 +48,7 @@ Public Class CFOPAutoPecas
             dr = ClAcesso.ObtemDataRead(StrSql, False)
             ' Only the first row in CFOP order is added, even when every row matches.
             If dr.Read Then
-                cfop.yi = dr.Item("CFOP")
+                cfop.CFOP = dr.Item("CFOP")
                 cfop.Descricao = dr.Item("Descricao").ToString
                 cllCfop.Add(cfop)
             End If
@@ -86,8 +86,13 @@ Public Class CFOPAutoPecasDapper
         Me.New(Nothing, Nothing)
     End Sub
 
+    Private _conn As SqlClient.SqlConnection
+    Private _trans As SqlClient.SqlTransaction
+
     Public Sub New(conn As SqlClient.SqlConnection, trans As SqlClient.SqlTransaction)
         MyBase.New(conn, trans)
+        _conn = conn
+        _trans = trans
     End Sub
 
     ''' <summary>
@@ -135,7 +140,7 @@ Public Class CFOPAutoPecasDapper
                 ' As in the reader version, only the first matching row is returned.
                 If dr.Read Then
                     Dim cfop As CFOP = New CFOP
-                    cfop.yi = dr("CFOP")
+                    cfop.CFOP = dr("CFOP")
                     cfop.Descricao = dr("Descricao").ToString
                     cllCfop.Add(cfop)
                 End If

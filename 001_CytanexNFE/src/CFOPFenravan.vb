@@ -45,7 +45,7 @@ Public Class CFOPFenravan
             Using acesso = IniciaBase(Nothing, False)
                 Using dr = acesso.ObtemDataRead(StrSql, False)
                     If dr.Read Then
-                        cfop.yi = dr.Item("CFOP")
+                        cfop.CFOP = dr.Item("CFOP")
                         cfop.Descricao = dr.Item("Descricao").ToString
                         cllCfop.Add(cfop)
                     End If

@@ -44,7 +44,7 @@ Public Class CFOPIndustral
             ' The list simply stays empty.
             If Ds.Tables(0).Rows.Count > 0 Then
                 ' ToString keeps yi a string whatever the column type.
-                cfop.yi = Ds.Tables(0).Rows(0).Item("CFOP").ToString
+                cfop.CFOP = Ds.Tables(0).Rows(0).Item("CFOP").ToString
                 cfop.Descricao = Ds.Tables(0).Rows(0).Item("Descricao").ToString
                 cllCfop.Add(cfop)
             End If

@@ -28,7 +28,7 @@ Public Class CFOPIndustralDapper
         Try
             For Each item In dados
                 Dim lisCFOP = New CFOP
-                lisCFOP.yi = If(item.yi Is Nothing, String.Empty, item.yi.ToString())
+                lisCFOP.CFOP = If(item.CFOP Is Nothing, String.Empty, item.CFOP.ToString())
                 lisCFOP.Descricao = If(item.Descricao Is Nothing, String.Empty, item.Descricao.ToString())
                 CllCFOP.Add(lisCFOP)
             Next

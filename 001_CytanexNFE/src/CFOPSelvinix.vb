@@ -42,7 +42,7 @@ Public Class CFOPSelvinix
             StrSql &= " order by CFOP"
             dr = ClAcesso.ObtemDataRead(StrSql, False)
             If dr.Read Then
-                cfop.yi = dr.Item("CFOP")
+                cfop.CFOP = dr.Item("CFOP")
                 cfop.Descricao = dr.Item("Descricao").ToString
                 cllCfop.Add(cfop)
             End If

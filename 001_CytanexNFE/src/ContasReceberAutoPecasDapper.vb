@@ -420,7 +420,7 @@ Public Class ContasReceberAutoPecasDapper
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Erro = ex.Message
         End Try

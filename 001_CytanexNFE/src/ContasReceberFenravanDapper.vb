@@ -308,7 +308,7 @@ Public Class ContasReceberFenravanDapper
 
     Public Sub InciciaAcessoBase() Implements IContasReceber.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Erro = ex.Message
         End Try

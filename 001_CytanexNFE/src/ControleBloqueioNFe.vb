@@ -147,7 +147,7 @@ Public Class ControleBloqueioNFe
 
     Function NumeroNotasEmitidas() As Integer
         Try
-            Dim Lista As List(Of NotaFiscal) = dao.Pesquisa_Nota_Geral("", "", "", "", False, "", False, False, False, False, False, False)
+            Dim Lista As List(Of Percistencia.NotaFiscal) = dao.Pesquisa_Nota_Geral("", "", "", "", False, "", False, False, False, False, False, False)
             Return Lista.Count
 
         Catch ex As Exception

@@ -69,7 +69,7 @@ Public Class EmitenteSelvinix
             Dim AcessoDadosDBB As AcessoDados.AcessoDadosST
             ' The instance is named by NomeInstancia and points at the Access file path held in
             ' Variaveis.
-            AcessoDadosDBB = AcessoDados.AcessoDadosST.CriaInstancia(NomeInstancia, AcessoDados.AcessoDadosST.TipodoBanco.AccessDB, "", Aux, "", "")
+            AcessoDadosDBB = AcessoDados.AcessoDadosST.CriaInstancia(NomeInstancia, AcessoDados.AcessoDadosST.TipodoBanco.Access, "", Aux, "", "")
             ' The database type is recorded in Utilitarios before the connection is opened.
             AcessoDados.Utilitarios.tipoBanco = AcessoDadosDBB.TipoBanco
             AcessoDadosDBB.AbreConexao(False, True)

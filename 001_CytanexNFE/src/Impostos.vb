@@ -30,6 +30,7 @@ Public Class DifalPadraoFenravanAccess : Inherits AdoBase
         End Set
     End Property
     Protected _conn As Common.DbConnection
+    Protected _trans As IDbTransaction
 
     ''' <summary>
     ''' When conn is Nothing or has no connection string, the shared base connection is used

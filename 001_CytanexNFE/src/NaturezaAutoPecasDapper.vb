@@ -214,7 +214,7 @@ Public Class NaturezaAutoPecasDapper
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr

@@ -233,7 +233,7 @@ Public Class NaturezaFenravanDapper : Implements INaturezaOperacao
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr

@@ -231,7 +231,7 @@ Public Class NaturezaIndustrialDapper
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr
@@ -520,7 +520,7 @@ Public Class NaturezaSelvinixDapper
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements INaturezaOperacao.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr

@@ -49,7 +49,7 @@ Public Class NotaRefAutoPecas
             ' Only a connection created here is opened. A connection passed in must already be
             ' open.
             If conn Is Nothing Then
-                conn = Cytanex.BeltaRex.Variaveis.IniciaBase(Nothing, False).ConexaoBase
+                conn = Variaveis.IniciaBase(Nothing, False).ConexaoBase
                 conn.Open()
             End If
             ' The command is taken as SqlCommand, so conn must be a SqlClient connection or this
@@ -183,7 +183,7 @@ Public Class NotaRefAutoPecas
         Try
 
             If conn Is Nothing Then
-                conn = Cytanex.BeltaRex.Variaveis.IniciaBase(Nothing, False).ConexaoBase
+                conn = Variaveis.IniciaBase(Nothing, False).ConexaoBase
                 conn.Open()
             End If
 

@@ -135,7 +135,7 @@ Public Class NotaRefSelvinixDapper
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements INotaRef.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr

@@ -78,7 +78,7 @@ Public Class NumerosInutilizadosFenravanDapper
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements Inumerosinutilizados.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr

@@ -74,8 +74,8 @@ Public Class PedidoFenravan
                         tmp.Natureza = .Item("TipoVenda").ToString
                         tmp.NumeroOrcamento = .Item("CodVenda").ToString
                         tmp.Status = .Item("VendaConfirmada").ToString
-                        tmp.ValorNota = CCur(.Item("TotalVendas").ToString)
-                        tmp.ValorProduto = CCur(.Item("TotalProduto").ToString)
+                        tmp.ValorNota = CDec(.Item("TotalVendas").ToString)
+                        tmp.ValorProduto = CDec(.Item("TotalProduto").ToString)
                         tmp.Vendedor = CLng(.Item("CodVendedor").ToString)
                         tmp.NomeCliente = .Item("Cliente").ToString
                         tmp.NomeVendedor = .Item("NomeFunc").ToString

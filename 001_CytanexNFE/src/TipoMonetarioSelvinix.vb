@@ -135,7 +135,7 @@ Public Class TipoMonetarioSelvinix
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements ITipoMonetario.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr

@@ -151,7 +151,7 @@ Public Class TransportadoraDapper
     ''' </summary>
     Public Sub InciciaAcessoBase() Implements ITransportadora.InciciaAcessoBase
         Try
-            Call BeltaRex.Variaveis.IniciaBase(Nothing, False)
+            Call Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim Erro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro()
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr

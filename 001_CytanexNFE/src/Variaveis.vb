@@ -1,3 +1,4 @@
+Imports ComunicaoSefaz
 Imports System.Xml
 Imports System.IO
 
@@ -12,6 +13,103 @@ Public Module Variaveis
     Public Declare Function ConsisteInscricaoEstadual Lib "DllInscE32.dll" ( _
     ByVal Insc As String, _
     ByVal UF As String) As Integer
+
+    ' The code of 001 also names the shared settings of BeltaRex.Variaveis (008) through this
+    ' module's name; these members are those same settings.
+    Public Property StrSql As String
+        Get
+            Return BeltaRex.Variaveis.StrSql
+        End Get
+        Set(value As String)
+            BeltaRex.Variaveis.StrSql = value
+        End Set
+    End Property
+
+    Public Property ClAcesso As AcessoDados.AcessoDadosST
+        Get
+            Return BeltaRex.Variaveis.ClAcesso
+        End Get
+        Set(value As AcessoDados.AcessoDadosST)
+            BeltaRex.Variaveis.ClAcesso = value
+        End Set
+    End Property
+
+    Public ReadOnly Property ConfigSoma As BeltaRex.Variaveis.DadosSoma
+        Get
+            Return BeltaRex.Variaveis.ConfigSoma
+        End Get
+    End Property
+
+    Public Property GlErro As String
+        Get
+            Return BeltaRex.Variaveis.GlErro
+        End Get
+        Set(value As String)
+            BeltaRex.Variaveis.GlErro = value
+        End Set
+    End Property
+
+    Public Property GlMD5 As String
+        Get
+            Return BeltaRex.Variaveis.GlMD5
+        End Get
+        Set(value As String)
+            BeltaRex.Variaveis.GlMD5 = value
+        End Set
+    End Property
+
+    Public Property GlNomeArquivoNotaEmProcesso As String
+        Get
+            Return BeltaRex.Variaveis.GlNomeArquivoNotaEmProcesso
+        End Get
+        Set(value As String)
+            BeltaRex.Variaveis.GlNomeArquivoNotaEmProcesso = value
+        End Set
+    End Property
+
+    Public Property GlPastaAplicativo As String
+        Get
+            Return BeltaRex.Variaveis.GlPastaAplicativo
+        End Get
+        Set(value As String)
+            BeltaRex.Variaveis.GlPastaAplicativo = value
+        End Set
+    End Property
+
+    Public Property Ativa_Depuracao As Boolean
+        Get
+            Return BeltaRex.Variaveis.Ativa_Depuracao
+        End Get
+        Set(value As Boolean)
+            BeltaRex.Variaveis.Ativa_Depuracao = value
+        End Set
+    End Property
+
+    Public Property GlListaNota As BeltaRex.Percistencia.NotaFiscal
+        Get
+            Return BeltaRex.Variaveis.GlListaNota
+        End Get
+        Set(value As BeltaRex.Percistencia.NotaFiscal)
+            BeltaRex.Variaveis.GlListaNota = value
+        End Set
+    End Property
+
+    Public Property GlListaDadosNota As List(Of BeltaRex.NotaFiscalDados)
+        Get
+            Return BeltaRex.Variaveis.GlListaDadosNota
+        End Get
+        Set(value As List(Of BeltaRex.NotaFiscalDados))
+            BeltaRex.Variaveis.GlListaDadosNota = value
+        End Set
+    End Property
+
+    Public Function acertaNumero(ByVal Numero As String, ByVal CasasDecimais As Integer) As String
+        Return BeltaRex.Variaveis.acertaNumero(Numero, CasasDecimais)
+    End Function
+
+    Public Function IniciaBaseAccess() As AcessoDados.AcessoDadosST
+        Return BeltaRex.Variaveis.IniciaBaseAccess()
+    End Function
 
     Public Sub VerificaPastas()
 
@@ -144,7 +242,7 @@ Public Module Variaveis
         Cminhox = Cminhox.Substring(0, PosBarra)
         If Microsoft.VisualBasic.Right(Cminhox, 1) <> "\"c Then Cminhox &= "\"
 
-        Dim DAEmpresa As New BeltaRex.DAOEmitente()
+        Dim DAEmpresa As New DAOEmitente()
 
         Dim Emit = DAEmpresa.RecuperaDadosEmitente()
 
@@ -952,7 +1050,7 @@ Public Module Variaveis
     End Function
 
     ''' <returns>Tupla (conexão, transação)</returns>
-    Public Function GetConexao() As (IDbConnection, IDbTransaction)
+    Public Function GetConexao() As (conexao As IDbConnection, Trans As IDbTransaction)
         Dim conexao As IDbConnection = Nothing
         Dim transacao As IDbTransaction = Nothing
 

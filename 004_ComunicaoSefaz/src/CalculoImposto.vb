@@ -1077,8 +1077,8 @@ Public Class CalculoImposto
                     For count = 0 To Dados_NFCe.ListaNFReferenciada.Count - 1
                         ' Referenced invoices with a blank state keep their CodigoEstado. This
                         ' step runs only when no error was found.
-                        If Dados_NFCe.ListaNFReferenciada.Item(count).Estado.Length > 0 Then
-                            Dados_NFCe.ListaNFReferenciada.Item(count).CodigoEstado = RecuperaCodigoIBGEEstado(Dados_NFCe.ListaNFReferenciada.Item(count).Estado)
+                        If Dados_NFCe.ListaNFReferenciada.Item(count).UF.Length > 0 Then
+                            Dados_NFCe.ListaNFReferenciada.Item(count).CodigoEstado = RecuperaCodigoIBGEEstado(Dados_NFCe.ListaNFReferenciada.Item(count).UF)
                         End If
                     Next
                 End If

@@ -325,7 +325,7 @@ Public Class ControlaArquivoXML
             ' other value leaves nfeSchemaPath empty, Schemas.Add rejects the empty path, and the
             ' result is an "Erro durante a validação" message.
             Select Case Operacao
-                Case Percistencia.TipoServico.NFe
+                Case Percistencia.TipoServico.TransmitirNFe
                     TipoArquivoPrincipal = "nfe_v4.00.xsd"
                     TipoArquivoP = "tiposBasico_v4.00.xsd"
                     Dim TipoArquivoC1 As String = "procNFe_v4.00.xsd"
@@ -334,11 +334,11 @@ Public Class ControlaArquivoXML
                     nfeSchemaPath_P = System.IO.Path.Combine(LocalArquivoSchema, TipoArquivoP)
                     Dim nfeSchemaPath_C1 As String = System.IO.Path.Combine(LocalArquivoSchema, TipoArquivoC1)
 
-                Case Percistencia.TipoServico.Cancelamento
+                Case Percistencia.TipoServico.CancelarNFe
                     TipoArquivoPrincipal = "envEvento_v1.00.xsd"
                     nfeSchemaPath = System.IO.Path.Combine(LocalArquivoSchema, TipoArquivoPrincipal)
 
-                Case Percistencia.TipoServico.Inutilizacao
+                Case Percistencia.TipoServico.InutilizarNumeroNFe
                     TipoArquivoPrincipal = "inutNFe_v4.00.xsd"
                     Dim TipoArquivoC As String = "leiauteNFe_v4.00.xsd"
                     TipoArquivoP = "tiposBasico_v4.00.xsd"
@@ -349,7 +349,7 @@ Public Class ControlaArquivoXML
                     nfeSchemaPath_P = System.IO.Path.Combine(LocalArquivoSchema, TipoArquivoP)
                     Dim nfeSchemaPath_C1 As String = System.IO.Path.Combine(LocalArquivoSchema, TipoArquivoC1)
 
-                Case Percistencia.TipoServico.ConsultaSituacao
+                Case Percistencia.TipoServico.ConsultarNFe
                     TipoArquivoPrincipal = "consSitNFe_v4.00.xsd"
                     Dim TipoArquivoC As String = "leiauteNFe_v4.00.xsd"
                     TipoArquivoP = "tiposBasico_v4.00.xsd"
@@ -369,7 +369,7 @@ Public Class ControlaArquivoXML
 
             ' Cancelamento registers the event schema and the signature schema only. The other
             ' operations also register tiposBasico_v4.00.xsd in the same namespace.
-            If Operacao = TipoServico.Cancelamento Then
+            If Operacao = TipoServico.CancelarNFe Then
                 settings.Schemas.Add("http://www.portalfiscal.inf.br/nfe", nfeSchemaPath)
                 settings.Schemas.Add("http://www.w3.org/2000/09/xmldsig#", signatureSchemaPath)
 
@@ -539,7 +539,7 @@ Public Class ControlaArquivoXML
             ' Every path starts as the schema folder with a trailing "\" and each Case appends a
             ' file name. A path that a Case does not touch keeps only the folder.
             Select Case Operacao
-                Case Percistencia.TipoServico.NFe
+                Case Percistencia.TipoServico.TransmitirNFe
                     nfeSchemaPath += "nfe_v4.00.xsd"
                     nfeSchemaPath_C += "leiauteNFe_v4.00.xsd"
                     nfeSchemaPath_P += "tiposBasico_v4.00.xsd"
@@ -547,10 +547,10 @@ Public Class ControlaArquivoXML
                     nfeSchemaPath_P1 += "DFeTiposBasicos_v1.00.xsd"
                     nfeSchemaPath_C1 += "procNFe_v4.00.xsd"
 
-                Case Percistencia.TipoServico.Cancelamento
+                Case Percistencia.TipoServico.CancelarNFe
                     nfeSchemaPath += "envEventoCancNFe_v1.00.xsd"
 
-                Case Percistencia.TipoServico.CartaCancelamento
+                Case Percistencia.TipoServico.CancelarNFCe_Substituicao
                     nfeSchemaPath += "eventoCancSubst_v1.00.xsd"
                     nfeSchemaPath_C += "leiauteNFe_v4.00.xsd"
                     nfeSchemaPath_P += "tiposBasico_v4.00.xsd"
@@ -558,7 +558,7 @@ Public Class ControlaArquivoXML
                     nfeSchemaPath_P1 += "DFeTiposBasicos_v1.00.xsd"
                     nfeSchemaPath_C1 += "procNFe_v4.00.xsd"
 
-                Case Percistencia.TipoServico.Inutilizacao
+                Case Percistencia.TipoServico.InutilizarNumeroNFe
                     nfeSchemaPath += "inutNFe_v4.00.xsd"
                     nfeSchemaPath_C += "leiauteNFe_v4.00.xsd"
                     nfeSchemaPath_P += "tiposBasico_v4.00.xsd"
@@ -566,7 +566,7 @@ Public Class ControlaArquivoXML
                     nfeSchemaPath_P1 += "DFeTiposBasicos_v1.00.xsd"
                     nfeSchemaPath_C1 += "procNFe_v4.00.xsd"
 
-                Case Percistencia.TipoServico.Carta
+                Case Percistencia.TipoServico.CartaCorrecao
 
                     nfeSchemaPath += "envCCe_v1.00.xsd"
 
@@ -574,7 +574,7 @@ Public Class ControlaArquivoXML
 
                     nfeSchemaPath += "consCad_v2.00.xsd"
 
-                Case Percistencia.TipoServico.ConsultaSituacao
+                Case Percistencia.TipoServico.ConsultarNFe
                     nfeSchemaPath += "consSitNFe_v4.00.xsd"
                     nfeSchemaPath_C += "leiauteNFe_v4.00.xsd"
                     nfeSchemaPath_P += "tiposBasico_v4.00.xsd"
@@ -582,7 +582,7 @@ Public Class ControlaArquivoXML
                     nfeSchemaPath_P1 += "DFeTiposBasicos_v1.00.xsd"
                     nfeSchemaPath_C1 += "procNFe_v4.00.xsd"
 
-                Case Percistencia.TipoServico.Nao_Definido
+                Case Percistencia.TipoServico.NaoSelecionado
                     nfeSchemaPath += "nfe_v4.00.xsd"
                     nfeSchemaPath_C += "leiauteNFe_v4.00.xsd"
                     nfeSchemaPath_P += "tiposBasico_v4.00.xsd"
@@ -590,26 +590,26 @@ Public Class ControlaArquivoXML
                     nfeSchemaPath_P1 += "DFeTiposBasicos_v1.00.xsd"
                     nfeSchemaPath_C1 += "procNFe_v4.00.xsd"
 
-                Case Percistencia.TipoServico.Carta_1
+                Case Percistencia.TipoServico.CancelarNFCe
                     nfeSchemaPath += "envEventoCancNFe_v1.00.xsd"
 
-                Case Percistencia.TipoServico.ConsultaSituacao_1
+                Case Percistencia.TipoServico.ConsultarNFCe
                     nfeSchemaPath += "consSitNFe_v4.00.xsd"
 
-                Case Percistencia.TipoServico.Inutilizacao_1
+                Case Percistencia.TipoServico.InutilizarNumeroNFCe
                     nfeSchemaPath += "inutNFe_v4.00.xsd"
 
-                Case Percistencia.TipoServico.ConsStatusNFe
+                Case Percistencia.TipoServico.StatusNFe
 
                 Case Percistencia.TipoServico.ConsultaDest
 
-                Case Percistencia.TipoServico.DownloadXML
+                Case Percistencia.TipoServico.DownloadXMLEntrada
 
                 Case Percistencia.TipoServico.VersaoDados
 
-                Case Percistencia.TipoServico.NFeDist
+                Case Percistencia.TipoServico.RecuperarXMLEntrada
 
-                Case Percistencia.TipoServico.Manifestacao
+                Case Percistencia.TipoServico.ManifestoNFe
 
                 Case Percistencia.TipoServico.ConsultaRecibo
 
@@ -637,7 +637,7 @@ Public Class ControlaArquivoXML
 
                 Dim cacheSchema As XmlSchemaCollection = New XmlSchemaCollection()
 
-                If (Not Operacao = Percistencia.TipoServico.Carta And Not Operacao = Percistencia.TipoServico.ConsultaSituacao_1) Then
+                If (Not Operacao = Percistencia.TipoServico.CartaCorrecao And Not Operacao = Percistencia.TipoServico.ConsultarNFCe) Then
 
                     cacheSchema.Add("http://www.portalfiscal.inf.br/nfe",
                                     nfeSchemaPath)
@@ -660,7 +660,7 @@ Public Class ControlaArquivoXML
 
                     ' ConsultaSituacao_1 gets only its main schema, without the signature or
                     ' basic-type files that the other operations register.
-                    If Operacao = Percistencia.TipoServico.ConsultaSituacao_1 Then
+                    If Operacao = Percistencia.TipoServico.ConsultarNFCe Then
 
                         cacheSchema.Add("http://www.portalfiscal.inf.br/nfe",
                                     nfeSchemaPath)
@@ -1607,20 +1607,20 @@ Public Class ControlaArquivoXML
             ' leaves nfeSchemaPath as the folder, the File.Exists check fails, and the "não foi
             ' encontrado" message is returned and logged.
             Select Case Operacao
-                Case Percistencia.TipoServico.MDFe
+                Case Percistencia.TipoServico.TransmitirMDFe
                     nfeSchemaPath += "mdfe_v3.00.xsd"
                     nfeSchemaPath_C += "leiauteDistMDFe_v3.00.xsd"
                     nfeSchemaPath_P += "mdfeTiposBasico_v3.00.xsd"
                     nfeSchemaPath_S += "xmldsig-core-schema_v1.01.xsd"
                     nfeSchemaPath_Par += "procMDFe_v3.00.xsd"
 
-                Case Percistencia.TipoServico.Cancelamento_1
+                Case Percistencia.TipoServico.CancelarMDFe
                     nfeSchemaPath += "evCancMDFe_v3.00.xsd"
                     nfeSchemaPath_C += "leiauteDistMDFe_v3.00.xsd"
                     nfeSchemaPath_P += "tiposBasicoMDFe_v3.00.xsd"
                     nfeSchemaPath_S += "xmldsig-core-schema_v1.01.xsd"
 
-                Case Percistencia.TipoServico.Encerramento_1
+                Case Percistencia.TipoServico.EncerrarMDFe
                     nfeSchemaPath += "evEncMDFe_v3.00.xsd"
                     nfeSchemaPath_C += "leiauteDistMDFe_v3.00.xsd"
                     nfeSchemaPath_P += "mdfeTiposBasico_v3.00.xsd"

@@ -164,7 +164,7 @@ Public Class DevolucaoNFe
             Dim _Ado As New ADO.AdoArquivoXML(GlNomeProjeto, SistemaImplementado, Declaracoes.GlSigla)
 
             Dim lTipoServico As Percistencia.TipoServico
-            lTipoServico = Percistencia.TipoServico.NF_Saida
+            lTipoServico = Percistencia.TipoServico.TransmitirNFe
             Dim Lista As New List(Of ArquivoXML)
 
             Lista = _Ado.Recuperar("", "", "", lTipoServico, _Chave_Acesso, "")

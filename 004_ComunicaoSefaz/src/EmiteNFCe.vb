@@ -122,8 +122,8 @@ Public Class EmiteNFCe
                 ' Estado missing from the table yields an empty CodigoEstado.
                 If Dados_NFCe.ListaNFReferenciada IsNot Nothing Then
                     For I As Integer = 0 To Dados_NFCe.ListaNFReferenciada.Count - 1
-                        If Dados_NFCe.ListaNFReferenciada(I).Estado.Length > 0 Then
-                            Dados_NFCe.ListaNFReferenciada(I).CodigoEstado = RecuperaCodigoIBGEEstado(Dados_NFCe.ListaNFReferenciada(I).Estado)
+                        If Dados_NFCe.ListaNFReferenciada(I).UF.Length > 0 Then
+                            Dados_NFCe.ListaNFReferenciada(I).CodigoEstado = RecuperaCodigoIBGEEstado(Dados_NFCe.ListaNFReferenciada(I).UF)
                         End If
                     Next
                 End If

@@ -46,18 +46,18 @@ Public Class FrmRecuperaXML
       Dim Selecao As String = ""
       ' Each later option adds a comma only when the list is not empty, so the list never starts
       ' with a comma.
-      If NotasEmitidas.Checked Then Selecao = BeltaRex.Percistencia.TipoServico.NotaServico
+      If NotasEmitidas.Checked Then Selecao = BeltaRex.Percistencia.TipoServico.TransmitirNFe
       If NotasCanceladas.Checked Then
         If Selecao.Length > 0 Then
           Selecao &= ","
         End If
-        Selecao &= BeltaRex.Percistencia.TipoServico.CancelamentoNotaServico
+        Selecao &= BeltaRex.Percistencia.TipoServico.CancelarNFe
       End If
       If Inutilizados.Checked Then
         If Selecao.Length > 0 Then
           Selecao &= ","
         End If
-        Selecao &= BeltaRex.Percistencia.TipoServico.Inutilizacao
+        Selecao &= BeltaRex.Percistencia.TipoServico.InutilizarNumeroNFe
       End If
       If ContigenciaNaoTransmitida.Checked Then
         If Selecao.Length > 0 Then
@@ -65,16 +65,16 @@ Public Class FrmRecuperaXML
         End If
         ' The same TipoServico value is matched again when the file is named, so this checkbox and
         ' the "Contigencia Nao Trans" file name must keep using the same value.
-        Selecao &= BeltaRex.Percistencia.TipoServico.ConsultaCadastroContribuinte
+        Selecao &= BeltaRex.Percistencia.TipoServico.CadastroContribuinte
       End If
       If NFeEntrada.Checked Then
         If Selecao.Length > 0 Then
           Selecao &= ","
         End If
-        Selecao &= BeltaRex.Percistencia.TipoServico.NF_Entrada
+        Selecao &= BeltaRex.Percistencia.TipoServico.DownloadXMLEntrada
       End If
 
-      Dim ArquivoXML As List(Of BeltaRex.Percistencia.ArquivoXML) = ADO.Recuperar(Format(Inicio.Value, "dd/MM/yyyy"), Format(Final.Value, "dd/MM/yyyy"), "", BeltaRex.Percistencia.TipoServico.None, "", Selecao)
+      Dim ArquivoXML As List(Of BeltaRex.Percistencia.ArquivoXML) = ADO.Recuperar(Format(Inicio.Value, "dd/MM/yyyy"), Format(Final.Value, "dd/MM/yyyy"), "", BeltaRex.Percistencia.TipoServico.NaoSelecionado, "", Selecao)
 
 
       ' Any exception in this loop jumps to the empty Catch, so the files after it are not written
@@ -89,15 +89,15 @@ Public Class FrmRecuperaXML
           NomeArquivo &= "\"
         End If
         Select Case ArquivoXML(I).Operacao
-          Case BeltaRex.Percistencia.TipoServico.NotaServico
+          Case BeltaRex.Percistencia.TipoServico.TransmitirNFe
             NomeArquivo &= ArquivoXML(I).NumeroNF & ".Xml"
-          Case BeltaRex.Percistencia.TipoServico.CancelamentoNotaServico
+          Case BeltaRex.Percistencia.TipoServico.CancelarNFe
             NomeArquivo &= "Cancelamento - " & ArquivoXML(I).NumeroNF & ".Xml"
-          Case BeltaRex.Percistencia.TipoServico.Inutilizacao
+          Case BeltaRex.Percistencia.TipoServico.InutilizarNumeroNFe
             NomeArquivo &= "Inutilizacao - " & ArquivoXML(I).NumeroNF & ".Xml"
-          Case BeltaRex.Percistencia.TipoServico.ConsultaCadastroContribuinte
+          Case BeltaRex.Percistencia.TipoServico.CadastroContribuinte
             NomeArquivo &= "Contigencia Nao Trans - " & ArquivoXML(I).NumeroNF & ".Xml"
-          Case BeltaRex.Percistencia.TipoServico.NF_Entrada
+          Case BeltaRex.Percistencia.TipoServico.DownloadXMLEntrada
             ' Incoming invoices go into an "Entradas" subfolder, which is created the first time
             ' one is saved.
             NomeArquivo &= "Entradas"
@@ -109,8 +109,8 @@ Public Class FrmRecuperaXML
 
 
           Case BeltaRex.Percistencia.TipoServico.ReconstruirRegistros
-          Case BeltaRex.Percistencia.TipoServico.CancelamentEvento
-          Case BeltaRex.Percistencia.TipoServico.PesquisaChaveNoSefaz
+          Case BeltaRex.Percistencia.TipoServico.CancelarNFe
+          Case BeltaRex.Percistencia.TipoServico.ConsultarNFe
         End Select
         ' A file already present under the same name is overwritten, so two records of one kind
         ' with the same NumeroNF leave only the last one.

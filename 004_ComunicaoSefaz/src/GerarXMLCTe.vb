@@ -781,28 +781,28 @@ Friend Class GerarXMLCTe
                 If Dados_Nfe.ListaNFReferenciada.Count <= 0 Then
                     With Dados_Nfe.ListaNFReferenciada
                         For I = 0 To .Count - 1
-                            If .Item(I).TipoDocumento = 0 Or .Item(I).TipoDocumento = 1 Then
+                            If .Item(I).Tipo = 0 Or .Item(I).Tipo = 1 Then
                                 Texto += "<NFref>"
                                 Texto = Texto & "<refNFe>" & .Item(I).ChaveAcesso & "</refNFe>"
                                 Texto = Texto & "</NFref>"
-                            ElseIf .Item(I).TipoDocumento = 0 Then
+                            ElseIf .Item(I).Tipo = 0 Then
                                 Texto += "<NFref>"
                                 Texto += "<refNF>"
                                 Texto += "<cUF>" & .Item(I).CodigoEstado & "</cUF>"
-                                Texto += "<AAMM>" & .Item(I).AnoMes.Trim.Replace("/", "") & "</AAMM>"
+                                Texto += "<AAMM>" & .Item(I).MesAno.Trim.Replace("/", "") & "</AAMM>"
                                 Texto += "<CNPJ>" & .Item(I).CNPJ.Trim.Replace("/", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "") & "</CNPJ>"
                                 Texto += "<mod>" & .Item(I).Modelo.Trim & "</mod>"
                                 Texto += "<serie>" & .Item(I).Serie.Trim & "</serie>"
-                                Texto += "<nNF>" & .Item(I).NumeroNota.Trim & "</nNF>"
+                                Texto += "<nNF>" & .Item(I).Numero.Trim & "</nNF>"
                                 Texto += "</refNF>"
                                 Texto += "</NFref>"
-                            ElseIf .Item(I).TipoDocumento = 3 Then
+                            ElseIf .Item(I).Tipo = 3 Then
                                 CNPJ = .Item(I).CNPJ.Trim.Replace("/", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "")
                                 Cpf = .Item(I).CPF.Trim.Replace("/", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "")
                                 Texto += "<NFref>"
                                 Texto += "<refNFP>"
                                 Texto += "<cUF>" & .Item(I).CodigoEstado & "</cUF>"
-                                Texto += "<AAMM>" & .Item(I).AnoMes.Trim.Replace("/", "") & "</AAMM>"
+                                Texto += "<AAMM>" & .Item(I).MesAno.Trim.Replace("/", "") & "</AAMM>"
                                 ' A CNPJ is preferred over a CPF. An empty state registration is
                                 ' written as ISENTO.
                                 If CNPJ.Length > 0 Then
@@ -810,21 +810,21 @@ Friend Class GerarXMLCTe
                                 Else
                                     Texto += "<CPF>" & Cpf & "</CPF>"
                                 End If
-                                If .Item(I).IsncricaoEstadual.Length = 0 Then
+                                If .Item(I).IE.Length = 0 Then
                                     Texto += "<IE>ISENTO</IE>"
                                 Else
-                                    Texto += "<IE>" & .Item(I).IsncricaoEstadual.Trim.Replace("/", "") & "</IE>"
+                                    Texto += "<IE>" & .Item(I).IE.Trim.Replace("/", "") & "</IE>"
                                 End If
                                 Texto += "<mod>" & .Item(I).Modelo.Trim & "</mod>"
                                 Texto += "<serie>" & .Item(I).Serie.Trim & "</serie>"
-                                Texto += "<nNF>" & .Item(I).NumeroNota.Trim & "</nNF>"
+                                Texto += "<nNF>" & .Item(I).Numero.Trim & "</nNF>"
                                 Texto += "</<refNFP>"
                                 Texto += "</NFref>"
-                            ElseIf .Item(I).TipoDocumento = 4 Then
+                            ElseIf .Item(I).Tipo = 4 Then
                                 Texto += "<NFref>"
                                 Texto += "<refECF>"
                                 Texto += "<mod>" & .Item(I).Modelo.Trim & "</mod>"
-                                Texto += "<nECF>" & .Item(I).NumeroNota.Trim & "</nECF>"
+                                Texto += "<nECF>" & .Item(I).Numero.Trim & "</nECF>"
                                 Texto += "<nCOO>" & .Item(I).Serie.Trim & "</nCOO>"
                                 Texto += "</refECF>"
                                 Texto += "</NFref>"

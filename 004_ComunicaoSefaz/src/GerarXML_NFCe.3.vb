@@ -13,32 +13,32 @@ Partial Friend Class GerarXML_NFCe
                     For I = 0 To arr.Count - 1
                         ' Types 0 and 1 reference an electronic note by access key, 3 writes
                         ' refNFP, 4 writes refECF; other types add nothing.
-                        If arr(I).TipoDocumento = 0 Or arr(I).TipoDocumento = 1 Then
+                        If arr(I).Tipo = 0 Or arr(I).Tipo = 1 Then
                             Texto += "<NFref>"
                             Texto += "<refNFe>" & arr(I).ChaveAcesso & "</refNFe>"
                             Texto += "</NFref>"
-                        ElseIf arr(I).TipoDocumento = 0 Then
+                        ElseIf arr(I).Tipo = 0 Then
                             Texto += "<NFref>"
                             Texto += "<refNF>"
                             Texto += "<cUF>" & arr(I).CodigoEstado & "</cUF>"
                             ' Example: "24/05" becomes "2405".
-                            Texto += "<AAMM>" & arr(I).AnoMes.Trim().Replace("/", "") & "</AAMM>"
+                            Texto += "<AAMM>" & arr(I).MesAno.Trim().Replace("/", "") & "</AAMM>"
                             ' Strips separators, e.g. "12.345.678/0001-90" becomes
                             ' "12345678000190".
                             Texto += "<CNPJ>" & arr(I).CNPJ.Trim().Replace("/", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "") & "</CNPJ>"
                             Texto += "<mod>" & arr(I).Modelo.Trim & "</mod>"
                             Texto += "<serie>" & arr(I).Serie.Trim & "</serie>"
-                            Texto += "<nNF>" & arr(I).NumeroNota.Trim & "</nNF>"
+                            Texto += "<nNF>" & arr(I).Numero.Trim & "</nNF>"
                             Texto += "</refNF>"
                             Texto += "</NFref>"
-                        ElseIf arr(I).TipoDocumento = 3 Then
+                        ElseIf arr(I).Tipo = 3 Then
                             Dim CNPJ_V = arr(I).CNPJ.Trim().Replace("/", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "")
                             Dim CPF_V = arr(I).CPF.Trim().Replace("/", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "")
 
                             Texto += "<NFref>"
                             Texto += "<refNFP>"
                             Texto += "<cUF>" & arr(I).CodigoEstado & "</cUF>"
-                            Texto += "<AAMM>" & arr(I).AnoMes.Trim().Replace("/", "") & "</AAMM>"
+                            Texto += "<AAMM>" & arr(I).MesAno.Trim().Replace("/", "") & "</AAMM>"
                             ' CNPJ takes precedence; CPF is written only when the cleaned CNPJ is
                             ' empty, even if CPF is empty too.
                             If CNPJ_V.Length > 0 Then
@@ -49,22 +49,22 @@ Partial Friend Class GerarXML_NFCe
 
                             ' Checks the untrimmed value, so an all-space entry takes the else
                             ' branch and trims to an empty IE.
-                            If arr(I).IsncricaoEstadual.Length = 0 Then
+                            If arr(I).IE.Length = 0 Then
                                 Texto += "<IE>ISENTO</IE>"
                             Else
-                                Texto += "<IE>" & arr(I).IsncricaoEstadual.Trim().Replace("/", "") & "</IE>"
+                                Texto += "<IE>" & arr(I).IE.Trim().Replace("/", "") & "</IE>"
                             End If
                             Texto += "<mod>" & arr(I).Modelo.Trim & "</mod>"
                             Texto += "<serie>" & arr(I).Serie.Trim & "</serie>"
-                            Texto += "<nNF>" & arr(I).NumeroNota.Trim & "</nNF>"
+                            Texto += "<nNF>" & arr(I).Numero.Trim & "</nNF>"
                             Texto += "</refNFP>"
                             Texto += "</NFref>"
-                        ElseIf arr(I).TipoDocumento = 4 Then
+                        ElseIf arr(I).Tipo = 4 Then
                             Texto += "<NFref>"
                             Texto += "<refECF>"
                             Texto += "<mod>" & arr(I).Modelo.Trim & "</mod>"
                             ' NumeroNota fills nECF and Serie fills nCOO.
-                            Texto += "<nECF>" & arr(I).NumeroNota.Trim & "</nECF>"
+                            Texto += "<nECF>" & arr(I).Numero.Trim & "</nECF>"
                             Texto += "<nCOO>" & arr(I).Serie.Trim & "</nCOO>"
                             Texto += "</refECF>"
                             Texto += "</NFref>"

@@ -71,7 +71,7 @@ Public Class Recepcao_Manifesto_NF_Entrada
 
             Dim UrlWebService As String = ""
             Dim _ConWeb As New BeltaRex.ADO.AdoWebService(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado, "")
-            Dim ListaWeb As List(Of BeltaRex.Percistencia.WebService) = _ConWeb.Lista("", True, False, False, BeltaRex.Percistencia.TipoServico.DistribuicaoNFe)
+            Dim ListaWeb As List(Of BeltaRex.Percistencia.WebService) = _ConWeb.Lista("", True, False, False, BeltaRex.Percistencia.TipoServico.RecuperarXMLEntrada)
 
             If ListaWeb.Count = 0 Then
                 Throw New Exception("Não foi encontrado o Endereço do WebService para verificação do Status do SEFAZ")

@@ -74,7 +74,7 @@ Public Class Recepcao_NF_Entrada_Chave
                 Throw New Exception("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente")
             End If
             ' PASSO 2 - VERIFICA SE ESTÁ CADASTRADO O WEB-SERVICE.
-            ListaWebService = MyAdoWebSErvice.Lista("AN", True, False, False, TipoServico.RecepcaoPorChaveEntrada)
+            ListaWebService = MyAdoWebSErvice.Lista("AN", True, False, False, TipoServico.ManifestoNFe)
             If ListaWebService.Count = 0 Then
                 RaiseEvent onResposta_Recepcao_NF_Entrada_Chave("", "", "", "WebService não cadastrado", "", "")
                 Throw New Exception("Não foi encontrado o Endereço do WebService para Recuperar o XML de entrada")
@@ -146,7 +146,7 @@ NovaTentativa:
                     NumeroNFE = ChaveAcesso.Substring(25, 9)
                     NumeroNFE = CInt(NumeroNFE)
                     Numero_NF_Resp = NumeroNFE
-                    Grava_XML_Base_Dados(XmlDocx, NumeroNFE, ChaveAcesso, TipoServico.DownloadNFe, 1, TipoServico.DownloadNFe)
+                    Grava_XML_Base_Dados(XmlDocx, NumeroNFE, ChaveAcesso, TipoServico.DownloadXMLEntrada, 1, TipoServico.DownloadXMLEntrada)
                     Ret = True
                 Else
                     If PegaNumero = 0 Then
@@ -234,7 +234,7 @@ NovaTentativa:
                 Throw New Exception("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente")
             End If
             ' PASSO 2 - VERIFICA SE ESTÁ CADASTRADO O WEB-SERVICE.
-            ListaWebService = MyAdoWebSErvice.Lista("AN", True, False, False, TipoServico.DownloadNFe)
+            ListaWebService = MyAdoWebSErvice.Lista("AN", True, False, False, TipoServico.DownloadXMLEntrada)
             If ListaWebService.Count = 0 Then
                 Throw New Exception("Não foi encontrado o Endereço do WebService para Recuperar o XML de entrada")
             Else

@@ -113,11 +113,11 @@ Public Class TransmissaoCTE
 
             If Modelo = "55" Then
 
-                LcLista = Clwebservice.Lista(ListaEmitente(0).Estado, OhomologaXml, IIf(OhomologaXml, False, True), EmContigencia, TipoServico.Status_de_Servico_NFe)
+                LcLista = Clwebservice.Lista(ListaEmitente(0).Estado, OhomologaXml, IIf(OhomologaXml, False, True), EmContigencia, TipoServico.StatusNFe)
 
             ElseIf Modelo = "65" Then
 
-                LcLista = Clwebservice.Lista(ListaEmitente(0).Estado, OhomologaXml, IIf(OhomologaXml, False, True), EmContigencia, TipoServico.Status_de_Servico_NFCe)
+                LcLista = Clwebservice.Lista(ListaEmitente(0).Estado, OhomologaXml, IIf(OhomologaXml, False, True), EmContigencia, TipoServico.StatusNFCe)
 
             End If
 
@@ -215,7 +215,7 @@ Public Class TransmissaoCTE
             End If
 
             Dim ListaWs As List(Of WebService) = Clwebservice.Lista(ListaEmitente(0).Estado, OhomologaXml, IIf(OhomologaXml, False, True), EmContigencia,
-                                               TipoServico.Autorizacao_de_NFCe)
+                                               TipoServico.TransmitirNFCTe)
 
             If ListaWs.Count = 0 Then
                 Grava_Log_Resposta("Não foi encontrado o Endereço do WebService para verificação do Status do SEFAZ", DadosNFCe.NumeroNF)
@@ -261,7 +261,7 @@ Public Class TransmissaoCTE
 
             ' Validation runs on the signed document. A non-empty message is logged and thrown, so
             ' an invalid XML is never sent.
-            Dim Mensagem As String = LcControl.ValidaArquivoXML(LcArquivoAssinado, TipoServico.Autorizacao_de_NFCe)
+            Dim Mensagem As String = LcControl.ValidaArquivoXML(LcArquivoAssinado, TipoServico.TransmitirNFCTe)
 
             If Mensagem.Trim.Length = 0 Then
                 Mensagem = "Xml gerado com sucesso, nenhum erro encontrado"
@@ -301,7 +301,7 @@ Public Class TransmissaoCTE
                 GravaArquivoXmlLocal(LcArquivoAssinado, ChaveAcesso)
                 GravaArquivoXmlLocal(LcArquivoAssinado, NomeArquivo, True)
 
-                GravaXMLBase(LcArquivoAssinado, DadosNFCe.NumeroNF, TipoServico.Autorizacao_de_NFCe, 0, TipoServico.Autorizacao_de_NFCe)
+                GravaXMLBase(LcArquivoAssinado, DadosNFCe.NumeroNF, TipoServico.TransmitirNFCTe, 0, TipoServico.TransmitirNFCTe)
 
             End If
         Catch ex As Exception
@@ -381,7 +381,7 @@ Public Class TransmissaoCTE
 
         Return Funcionou
     End Function
-    Function GravaXMLBase(ByVal ArquivoXML As XmlDocument, ByVal NumeroNFCe As String, ByVal operacao As TipoServico, Optional ByVal NumeroEvento As Integer = 0, Optional ByVal OperacaoAnterior As TipoServico = TipoServico.Autorizacao_de_NFe) As Boolean
+    Function GravaXMLBase(ByVal ArquivoXML As XmlDocument, ByVal NumeroNFCe As String, ByVal operacao As TipoServico, Optional ByVal NumeroEvento As Integer = 0, Optional ByVal OperacaoAnterior As TipoServico = TipoServico.TransmitirNFe) As Boolean
         Dim Inseriu As Boolean = False
 
         Dim ObjDados As New AdoArquivoXML(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
@@ -424,7 +424,7 @@ Public Class TransmissaoCTE
             Dados.Data = Format(Date.Now, "dd/MM/yyyy")
             Dados.ID = 0
             Dados.NumeroNF = NumeroNFCe
-            Dados.Operacao = TipoServico.ZERO
+            Dados.Operacao = TipoServico.TransmitirNFe
             Dados.NumeroEvento = 0
             Dados.ChaveAcesso = ChaveAcesso
 

@@ -74,7 +74,7 @@ Public Class TransmissaoMDFe
             End If
 
             ' The endpoint actually used is one of the fixed SVRS addresses below.
-            AdoWebService.Lista(Lista.Emitente.Estado, Producao, IIf(Producao, False, True), False, TipoServico.RecepcaoMDFe_Envio)
+            AdoWebService.Lista(Lista.Emitente.Estado, Producao, IIf(Producao, False, True), False, TipoServico.TransmitirMDFe)
             If Producao Then
                 endereco = "https://mdfe.svrs.rs.gov.br/ws/MDFeRecepcaoSinc/MDFeRecepcaoSinc.asmx" ' webservice Producao
                 ' TipoAmbiente is rewritten before the XML is generated, so the tpAmb in the
@@ -201,7 +201,7 @@ Public Class TransmissaoMDFe
                 ' This returns True only for cStat 100; every other code throws. So the database
                 ' write happens only for an authorized MDF-e.
                 If Processa_Retorno_Transmissao_MDFe(Lista, doc, xmlAssinado) Then
-                    Utilitarios.Grava_XML_Base_Dados(xmlAssinado, Lista.NumeroNF, Lista.ChaveAcesso, TipoServico.RecepcaoMDFe_Envio, 0, TipoServico.RecepcaoMDFe_Envio)
+                    Utilitarios.Grava_XML_Base_Dados(xmlAssinado, Lista.NumeroNF, Lista.ChaveAcesso, TipoServico.TransmitirMDFe, 0, TipoServico.TransmitirMDFe)
                 End If
 
                 request = Nothing
@@ -355,7 +355,7 @@ Public Class TransmissaoMDFe
             Throw New Exception("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente")
         End If
 
-        Dim Lista As List(Of Percistencia.WebService) = AdoWebService.Lista(UF, True, False, False, TipoServico.ConsultaCadastroContribuinte)
+        Dim Lista As List(Of Percistencia.WebService) = AdoWebService.Lista(UF, True, False, False, TipoServico.CadastroContribuinte)
 
         If Lista.Count = 0 Then
             Throw New Exception("Não foi encontrado o Endereço do WebService para verificação do Status do SEFAZ")
@@ -505,7 +505,7 @@ Public Class TransmissaoMDFe
             Throw New Exception("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente")
         End If
 
-        AdoWebService.Lista(Lista.Emitente.Estado, Producao, IIf(Producao, False, True), False, TipoServico.RecepcaoMDFe_Cancelar)
+        AdoWebService.Lista(Lista.Emitente.Estado, Producao, IIf(Producao, False, True), False, TipoServico.CancelarMDFe)
         If Producao Then
             endereco = "https://mdfe.svrs.rs.gov.br/ws/MDFeRecepcaoEvento/MDFeRecepcaoEvento.asmx" ' webservice Producao
         Else
@@ -569,7 +569,7 @@ Public Class TransmissaoMDFe
             Throw New Exception("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente")
         End If
 
-        AdoWebService.Lista(EstadoEmitente, Producao, IIf(Producao, False, True), False, TipoServico.RecepcaoMDFe_Cancelar)
+        AdoWebService.Lista(EstadoEmitente, Producao, IIf(Producao, False, True), False, TipoServico.CancelarMDFe)
         If Producao Then
             endereco = "https://mdfe.svrs.rs.gov.br/ws/MDFeRecepcaoEvento/MDFeRecepcaoEvento.asmx" ' webservice Producao
         Else
@@ -862,7 +862,7 @@ Public Class TransmissaoMDFe
             ArquivoXML.ID = 0
             ArquivoXML.NumeroNF = NumeroNFCe
 
-            ArquivoXML.Operacao = TipoServico.ConsultaStatusSefaz
+            ArquivoXML.Operacao = TipoServico.StatusNFe
             ArquivoXML.NumeroEvento = 0
             ArquivoXML.ChaveAcesso = ChaveAcesso
 

@@ -191,7 +191,7 @@ Public Class TransmissaoNFSe
                 ' once by the invoice number.
                 GravaArquivoXmlLocal(docRecuperaDados, DadosNFSe.Item3)
                 GravaArquivoXmlLocal(docRecuperaDados, Nome_Arquivo_XML, True)
-                Utilitarios.Grava_XML_Base_Dados(docRecuperaDados, Lista_NFSe.Numero, DadosNFSe.Item3, TipoServico.NFSe, 0, TipoServico.NFSe)
+                Utilitarios.Grava_XML_Base_Dados(docRecuperaDados, Lista_NFSe.Numero, DadosNFSe.Item3, TipoServico.TransmitirNFSe, 0, TipoServico.TransmitirNFSe)
 
                 Motivo = "Autorizado o uso da NFS-e"
                 Numero = "100"

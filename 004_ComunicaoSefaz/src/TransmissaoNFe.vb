@@ -124,10 +124,10 @@ Public Class TransmissaoNFe
 
             'Recupera o WebService a ser utilizado 
             If EmContigencia = False Then
-                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NfeStatusServico)
+                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.StatusNFe)
 
             Else
-                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NfeStatusServicoEmContigencia)
+                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.StatusNFeContigencia)
             End If
 
 
@@ -215,10 +215,10 @@ Public Class TransmissaoNFe
 
             'Recupera o WebService a ser utilizado 
             If EmContigencia = False Then
-                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NfeRecepcao)
+                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.TransmitirNFe)
 
             Else
-                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NfeRecepcaoEmContigencia)
+                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.TransmitirNFeContigencia)
             End If
 
 
@@ -302,7 +302,7 @@ Public Class TransmissaoNFe
                         _Mes_Emissao = Format(Date.Now, "dd/MM/yyyy")
                     End If
 
-                    Dim _NomeArquivos = UtilNFe.Get_Caminho_NFe_Completo(TipoServico.NfeRecepcao, ChaveAcesso, _Mes_Emissao, NumeroNFe, 0, False, _Chave_Acesso)
+                    Dim _NomeArquivos = UtilNFe.Get_Caminho_NFe_Completo(TipoServico.TransmitirNFe, ChaveAcesso, _Mes_Emissao, NumeroNFe, 0, False, _Chave_Acesso)
                     Retorno_Sefaz.NomeArquivoXml = _NomeArquivos.Item2
                     Retorno_Sefaz.NomeArquivoXmlChave = _NomeArquivos.Item1
 
@@ -315,7 +315,7 @@ Public Class TransmissaoNFe
                     If SistemaImplementado.ToUpper <> "SELVINIX" Then
 
                         'Grava o arquivo Procesado em banco de dados
-                        Call Grava_XML_Base_Dados(xmlASS, NumeroNFe, ChaveAcesso, TipoServico.NfeRecepcao, 0, TipoServico.NfeRetRecepcao)
+                        Call Grava_XML_Base_Dados(xmlASS, NumeroNFe, ChaveAcesso, TipoServico.TransmitirNFe, 0, TipoServico.TransmitirNFe)
                     End If
 
                     'Nota Processada com sucesso
@@ -387,9 +387,9 @@ Public Class TransmissaoNFe
 
             'Recupera o WebService a ser utilizado 
             If EmContigencia = False Then
-                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NFeConsultaProtocolo)
+                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.ConsultarNFe)
             Else
-                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NFeConsultaProtocoloEmContigencia)
+                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.ConsuntaPrococoloContigencia)
             End If
             'Verifica se foi recupeado o WebService a ser consultado
             If ListaWs.Count = 0 Then
@@ -427,7 +427,7 @@ Public Class TransmissaoNFe
             Dim docNaoAssinado As XmlDocument = doc
 
             'Validar o arquivo XML da Consulta antes de Assinar a msg
-            Dim retorno As String = ClArquivoXml.ValidaArquivoXML(docNaoAssinado, TipoServico.NFeConsultaProtocolo)
+            Dim retorno As String = ClArquivoXml.ValidaArquivoXML(docNaoAssinado, TipoServico.ConsultarNFe)
 
             If retorno.Trim.Length = 0 Then
                 retorno = "Xml gerado com sucesso, nenhum erro encontrado"
@@ -501,10 +501,10 @@ Public Class TransmissaoNFe
             End If
 
             If EmContigencia = False Then
-                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NFeCancelarNota)
+                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.CancelarNFe)
 
             Else
-                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.NFeCancelarNotaEmContigencia)
+                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), EmContigencia, TipoServico.CancelarNFeContigencia)
             End If
 
             'Verifica se foi recupeado o WebService a ser cosultado
@@ -595,7 +595,7 @@ Public Class TransmissaoNFe
                 GravaCopiaCancelamentoEnviados(xmlAss, ChaveAcesso)
 
                 'Grava o arquivo Procesado em banco de dados
-                Call Grava_XML_Base_Dados(xmlAss, "Canc-" + NumeroNFe, ChaveAcesso, TipoServico.NFeCancelarNota, 0, TipoServico.NFeCancelarNota)
+                Call Grava_XML_Base_Dados(xmlAss, "Canc-" + NumeroNFe, ChaveAcesso, TipoServico.CancelarNFe, 0, TipoServico.CancelarNFe)
 
                 'Nota Processada com sucesso
                 RetornoSefaz.Tipo = 1
@@ -657,7 +657,7 @@ Public Class TransmissaoNFe
             End If
 
             'Recupera o WebService a ser utilizado 
-            Dim RegWs As List(Of WebService) = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), False, TipoServico.NfeInutilizaNota)
+            Dim RegWs As List(Of WebService) = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), False, TipoServico.InutilizarNumeroNFe)
 
 
             'Verifica se foi recupeado o WebService a ser cosultado
@@ -747,7 +747,7 @@ Public Class TransmissaoNFe
                 GravaCopiaInutilizacaoEnviados(xmlAss, NumeroNFe)
 
                 'Grava o arquivo Procesado em banco de dados
-                Call Grava_XML_Base_Dados(xmlAss, "Inut-" + NumeroNFe, ChaveAcesso, TipoServico.NfeRecepcao, 0, TipoServico.NfeRecepcao)
+                Call Grava_XML_Base_Dados(xmlAss, "Inut-" + NumeroNFe, ChaveAcesso, TipoServico.TransmitirNFe, 0, TipoServico.TransmitirNFe)
 
                 'Nota Processada com sucesso
                 RetornoSefaz.Tipo = 1
@@ -798,7 +798,7 @@ Public Class TransmissaoNFe
             Homologacao = (AmbienteNFe = 1)
 
             'Recupera o WebService a ser utilizado 
-            RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), False, TipoServico.NfeMenifesto)
+            RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), False, TipoServico.ManifestoNFe)
 
             'Verifica se foi recupeado o WebService a ser consultado
             If RegWs.Count = 0 Then
@@ -970,9 +970,9 @@ Public Class TransmissaoNFe
             'Recupera o WebService a ser utilizado 
             Dim RegWs As New List(Of WebService)
             If Not ContigenciaNFCe Then
-                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.NfeMenifesto)
+                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.ManifestoNFe)
             Else
-                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.NfeCartaCorrecaoEmContigencia)
+                RegWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.CartaCorrecaoContigencia)
             End If
 
 
@@ -1045,7 +1045,7 @@ Public Class TransmissaoNFe
 
             RetornoManifesto.NomeArquivoXml = ""
             If Com_Erro Then
-                Dim _NomeArquivos = UtilNFe.Get_Caminho_NFe_Completo(TipoServico.NfeMenifesto, ChaveAcesso, Emissao, NumeroNFe, NumeroEvento, False, "")
+                Dim _NomeArquivos = UtilNFe.Get_Caminho_NFe_Completo(TipoServico.ManifestoNFe, ChaveAcesso, Emissao, NumeroNFe, NumeroEvento, False, "")
                 RetornoManifesto.NomeArquivoXml = _NomeArquivos.Item2
                 RetornoManifesto.NomeArquivoXmlChave = _NomeArquivos.Item1
 
@@ -1053,7 +1053,7 @@ Public Class TransmissaoNFe
                 GravaArquivoXmlLocal(xmlAss, _NomeArquivos.Item1, ChaveAcesso, False)
 
                 'Grava o arquivo Procesado em banco de dados
-                Call Grava_XML_Base_Dados(xmlAss, RetornoManifesto.NomeArquivoXmlChave, ChaveAcesso, TipoServico.NfeRecepcao, 0, TipoServico.NfeRecepcao)
+                Call Grava_XML_Base_Dados(xmlAss, RetornoManifesto.NomeArquivoXmlChave, ChaveAcesso, TipoServico.TransmitirNFe, 0, TipoServico.TransmitirNFe)
 
                 'Nota Processada com sucesso
                 RetornoManifesto.Tipo = 1
@@ -1121,9 +1121,9 @@ Public Class TransmissaoNFe
 
             Dim ListaWs As New List(Of WebService)
             If Not ContigenciaNFCe Then
-                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.NfeCartaCorrecao)
+                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.CartaCorrecao)
             Else
-                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.NfeCartaCorrecaoEmContigencia)
+                ListaWs = AdoWs.Lista(Declaracoes.ListaEmitente(0).Estado, Homologacao, IIf(Homologacao, False, True), ContigenciaNFCe, TipoServico.CartaCorrecaoContigencia)
             End If
 
 
@@ -1160,7 +1160,7 @@ Public Class TransmissaoNFe
             GravaArquivoXmlLocal(xmlAss, "CC-" + NumeroNFe + "-Assinado", ChaveAcesso, True)
 
             'Valida o Arquivo Assinado
-            Dim retorno As String = ClArquivoXML.ValidaArquivoXML(xmlAss, TipoServico.NFeCartaCorrecao)
+            Dim retorno As String = ClArquivoXML.ValidaArquivoXML(xmlAss, TipoServico.CartaCorrecao)
             If retorno.Trim.Length <> 0 Then
                 GravaArquivoErroLocal(retorno, "CC-" + NumeroNFe + "-ErroValidacao", False, True, False, "", "NFe")
                 'Grava em banco de dados para futura consulta do arquivo XML
@@ -1209,7 +1209,7 @@ Public Class TransmissaoNFe
 
             RetornoSefaz.NomeArquivoXml = ""
             If Com_Erro Then
-                Dim _NomeArquivos = UtilNFe.Get_Caminho_NFe_Completo(TipoServico.NFeCartaCorrecao, ChaveAcesso, Emissao, NumeroNFe, NumeroEvento, False, "")
+                Dim _NomeArquivos = UtilNFe.Get_Caminho_NFe_Completo(TipoServico.CartaCorrecao, ChaveAcesso, Emissao, NumeroNFe, NumeroEvento, False, "")
                 RetornoSefaz.NomeArquivoXml = _NomeArquivos.Item2
                 RetornoSefaz.NomeArquivoXmlChave = _NomeArquivos.Item1
 
@@ -1217,7 +1217,7 @@ Public Class TransmissaoNFe
                 GravaArquivoXmlLocal(xmlAss, _NomeArquivos.Item1, ChaveAcesso, False)
 
                 'Grava o arquivo Procesado em banco de dados
-                Call Grava_XML_Base_Dados(xmlAss, NumeroNFe, ChaveAcesso, TipoServico.NfeRecepcao, 0, TipoServico.NfeRecepcao)
+                Call Grava_XML_Base_Dados(xmlAss, NumeroNFe, ChaveAcesso, TipoServico.TransmitirNFe, 0, TipoServico.TransmitirNFe)
 
                 'Nota Processada com sucesso
                 RetornoSefaz.Tipo = 1

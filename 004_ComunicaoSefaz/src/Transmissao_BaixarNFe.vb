@@ -109,7 +109,7 @@ Public Class Transmissao_BaixarNFe
                                               W_Ambiente,
                                               IIf(W_Ambiente = True, False, True),
                                                            False,
-                                                           Percistencia.TipoServico.RecuperaNFe_Sefaz)
+                                                           Percistencia.TipoServico.RecuperarXMLEntrada)
 
             If W_ListaEnd.Count = 0 Then
                 Throw New Exception("Não foi encontrado o Endereço do WebService para verificação do Status do SEFAZ")

@@ -259,7 +259,7 @@ Friend Class Utilitarios
         Return Retorno
     End Function
 
-    Public Shared Function Grava_XML_Base_Dados(ByVal ArquivoXML As XmlDocument, ByVal NumeroNFCe As String, ByVal ChaveAcesso As String, ByVal operacao As Percistencia.TipoServico, Optional ByVal NumeroEvento As Integer = 0, Optional ByVal OperacaoAnterior As Percistencia.TipoServico = Percistencia.TipoServico.Nota) As Boolean
+    Public Shared Function Grava_XML_Base_Dados(ByVal ArquivoXML As XmlDocument, ByVal NumeroNFCe As String, ByVal ChaveAcesso As String, ByVal operacao As Percistencia.TipoServico, Optional ByVal NumeroEvento As Integer = 0, Optional ByVal OperacaoAnterior As Percistencia.TipoServico = Percistencia.TipoServico.TransmitirNFe) As Boolean
         Dim Retorno As Boolean = False
         Try
             Dim AdoXML As New ADO.AdoArquivoXML(UtilNFe.Gl_SistemaImplementado, UtilNFe.Gl_SistemaImplementado, GlSigla)

@@ -20,28 +20,28 @@ Partial Friend Class GerarXML
                         For i = 0 To .Count - 1
 
                             ' Types 0 and 1 are written identically, as a bare access key.
-                            If .Item(i).TipoDocumento = 0 Or .Item(i).TipoDocumento = 1 Then
+                            If .Item(i).Tipo = 0 Or .Item(i).Tipo = 1 Then
 
                                 Texto &= "<NFref>"
                                 Texto &= "<refNFe>" & .Item(i).ChaveAcesso & "</refNFe>"
                                 Texto &= "</NFref>"
 
-                            ElseIf .Item(i).TipoDocumento = 2 Then
+                            ElseIf .Item(i).Tipo = 2 Then
 
                                 Texto &= "<NFref>"
                                 Texto &= "<refNF>"
                                 Texto &= "<cUF>" & .Item(i).CodigoEstado & "</cUF>"
-                                Texto &= "<AAMM>" & .Item(i).AnoMes.Trim.Replace("/", "") & "</AAMM>"
+                                Texto &= "<AAMM>" & .Item(i).MesAno.Trim.Replace("/", "") & "</AAMM>"
                                 ' Punctuation is stripped so only digits remain, for example
                                 ' "12.345.678/0001-90" becomes "12345678000190".
                                 Texto &= "<CNPJ>" & .Item(i).CNPJ.Trim().Replace("/", "").Replace(".", "").Replace("-", "").Replace("\", "").Replace(",", "") & "</CNPJ>"
                                 Texto &= "<mod>" & .Item(i).Modelo.Trim() & "</mod>"
                                 Texto &= "<serie>" & .Item(i).Serie.Trim() & "</serie>"
-                                Texto &= "<nNF>" & .Item(i).NumeroNota.Trim() & "</nNF>"
+                                Texto &= "<nNF>" & .Item(i).Numero.Trim() & "</nNF>"
                                 Texto &= "</refNF>"
                                 Texto &= "</NFref>"
 
-                            ElseIf .Item(i).TipoDocumento = 3 Then
+                            ElseIf .Item(i).Tipo = 3 Then
 
                                 ' These fields are read before any element is written, so a null
                                 ' CNPJ or CPF throws while the NFref for this item is still
@@ -55,7 +55,7 @@ Partial Friend Class GerarXML
                                 Texto &= "<NFref>"
                                 Texto &= "<refNFP>"
                                 Texto &= "<cUF>" & .Item(i).CodigoEstado & "</cUF>"
-                                Texto &= "<AAMM>" & .Item(i).AnoMes.Trim.Replace("/", "") & "</AAMM>"
+                                Texto &= "<AAMM>" & .Item(i).MesAno.Trim.Replace("/", "") & "</AAMM>"
 
                                 ' CNPJ wins when both are filled. CPF is written even when it is
                                 ' empty.
@@ -67,22 +67,22 @@ Partial Friend Class GerarXML
 
                                 ' An empty inscription is written as ISENTO instead of an empty
                                 ' element.
-                                If .Item(i).IsncricaoEstadual.Length = 0 Then
+                                If .Item(i).IE.Length = 0 Then
                                     Texto &= "<IE>ISENTO</IE>"
                                 Else
-                                    Texto &= "<IE>" & .Item(i).IsncricaoEstadual.Trim().Replace("/", "") & "</IE>"
+                                    Texto &= "<IE>" & .Item(i).IE.Trim().Replace("/", "") & "</IE>"
                                 End If
 
                                 Texto &= "<mod>" & .Item(i).Modelo.Trim() & "</mod>"
                                 Texto &= "<serie>" & .Item(i).Serie.Trim() & "</serie>"
-                                Texto &= "<nNF>" & .Item(i).NumeroNota.Trim() & "</nNF>"
+                                Texto &= "<nNF>" & .Item(i).Numero.Trim() & "</nNF>"
                                 Texto &= "</refNFP>"
                                 Texto &= "</NFref>"
-                            ElseIf .Item(i).TipoDocumento = 4 Then
+                            ElseIf .Item(i).Tipo = 4 Then
                                 Texto &= "<NFref>"
                                 Texto &= "<refECF>"
                                 Texto &= "<mod>" & .Item(i).Modelo.Trim() & "</mod>"
-                                Texto &= "<nECF>" & .Item(i).NumeroNota.Trim() & "</nECF>"
+                                Texto &= "<nECF>" & .Item(i).Numero.Trim() & "</nECF>"
                                 ' For ECF references, Serie carries the COO number and NumeroNota
                                 ' carries the ECF number.
                                 Texto &= "<nCOO>" & .Item(i).Serie.Trim() & "</nCOO>"

@@ -114,6 +114,16 @@ Public Class UtilNFe
         Return If(IsNumeric(valor.ToString()), CInt(valor.ToString()), 0)
     End Function
 
+    Public Shared Function GetValorBool(Linha As IDictionary(Of String, Object), chave As String) As Boolean
+        Dim valor = GetValor(Linha, chave)
+        If valor Is Nothing OrElse IsDBNull(valor) Then
+            Return False
+        End If
+
+        ' Bit and tinyint columns come back as numbers, Access' Yes/No as Boolean.
+        Return If(IsNumeric(valor.ToString()), CDec(valor.ToString()) <> 0, CBool(valor))
+    End Function
+
     Public Shared Function GetValorString(Linha As IDictionary(Of String, Object), chave As String) As String
         Dim valor = GetValor(Linha, chave)
         If valor Is Nothing Then

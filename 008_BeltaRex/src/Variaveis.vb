@@ -366,6 +366,7 @@ Public Module Variaveis
         Dim CaminhoRetorno As String
         Dim CaminhoErro As String
         Dim caminhoSoValidar As String
+        Dim Ambiente As String
 
     End Structure
     Public Structure EstadosFederacao

@@ -1,5 +1,5 @@
 ''' <summary>
-''' What goes into the tax bases of an item, the same switches as Variaveis.ConfigSoma
+''' What goes into the tax bases of an item, the same switches as BeltaRex.Variaveis.ConfigSoma
 ''' (FrmNotaFiscalSaida.ConfiguracaoCalculoDaEmpresa copies them). A new instance has them all
 ''' off: bases are the item total alone.
 ''' </summary>

@@ -36,19 +36,19 @@ Public Class DAONatureza
     End Function
 
     ''' <summary>
-    ''' The CFOP of the nature for the note's destination (first character of the text: 1 inside
-    ''' the state, 2 another state, 3 abroad). A side left blank falls back to CFOPPadrao.
+    ''' The natures whose CFOP for the note's destination fits the note's operation type,
+    ''' destination and purpose (CompatibilidadeNatureza.Serve).
+    ''' </summary>
+    Public Function ListaCompativel(ByVal TipoOperacao As String, ByVal DestinoOperacao As String, ByVal Finalidade As String) As List(Of NaturezaOperacao)
+        Return ListaTodasNatureza().FindAll(Function(n) ComunicaoSefaz.CompatibilidadeNatureza.Serve(n.Origem, CfopDaNota(n, DestinoOperacao), TipoOperacao, DestinoOperacao, Finalidade))
+    End Function
+
+    ''' <summary>
+    ''' The CFOP of the nature for the note's destination (1 inside the state, 2 another state,
+    ''' 3 abroad); a side left blank falls back to CFOPPadrao.
     ''' </summary>
     Public Shared Function CfopDaNota(ByVal Natureza As NaturezaOperacao, ByVal Destino As String) As String
-        Dim Cfop As String = ""
-        Select Case Left(Destino & "", 1)
-            Case "1" : Cfop = Natureza.CfopDentro
-            Case "2" : Cfop = Natureza.CfopFora
-            Case "3" : Cfop = Natureza.CfopExterior
-        End Select
-        Cfop = ComunicaoSefaz.CompatibilidadeNatureza.Normaliza(Cfop & "")
-        If Cfop = "" Then Cfop = ComunicaoSefaz.CompatibilidadeNatureza.Normaliza(Natureza.CFOPPadrao & "")
-        Return Cfop
+        Return ComunicaoSefaz.CompatibilidadeNatureza.ResolverCfop(Natureza.CfopDentro, Natureza.CfopFora, Natureza.CfopExterior, Natureza.CFOPPadrao, Destino)
     End Function
 
 End Class

@@ -23,7 +23,7 @@ Public Class GeraXmlMDF
     Public Function GeraArquivoMDF() As Boolean
         Try
             UtilNFe.LeXMLConfiguracao()
-            Dim Pasta As String = Variaveis.ConfiguracaoNFE.Caminhoenviar
+            Dim Pasta As String = BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviar
             If Pasta Is Nothing OrElse Pasta.Length = 0 Then Pasta = Application.StartupPath
             NomeArquivo = IO.Path.Combine(Pasta, _MDF.NumeroMDF & "-mdf.xml")
             Using Escritor As New IO.StreamWriter(NomeArquivo, False, New Text.UTF8Encoding(False))

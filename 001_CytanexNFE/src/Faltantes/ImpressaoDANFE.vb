@@ -40,7 +40,7 @@ Public Class ImpressaoDANFE
     ''' </summary>
     Public Function Gera_Nome_Arquivo_Auxiliar(ByVal Chave As String, ByVal DataSaida As String) As String
         UtilNFe.LeXMLConfiguracao()
-        Dim Pasta As String = Variaveis.ConfiguracaoNFE.Caminhoenviados & ""
+        Dim Pasta As String = BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviados & ""
         If Pasta.Length > 0 AndAlso Microsoft.VisualBasic.Right(Pasta, 1) <> "\" Then Pasta &= "\"
         Dim Mes As Date = If(IsDate(DataSaida), CDate(DataSaida), Date.Today)
         Return Pasta & "Autorizados\" & Format(Mes, "yyyyMM") & "\" & Chave & "-aux.xml"

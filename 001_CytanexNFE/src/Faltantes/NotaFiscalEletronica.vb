@@ -37,8 +37,8 @@ Public Class NotaFiscalEletronica
     ''' </summary>
     Public Sub Le_ConfiguracaoXML(ByRef PastaEnvio As String, ByRef PastaEnviados As String)
         UtilNFe.LeXMLConfiguracao()
-        PastaEnvio = Variaveis.ConfiguracaoNFE.Caminhoenviar & ""
-        PastaEnviados = Variaveis.ConfiguracaoNFE.Caminhoenviados & ""
+        PastaEnvio = BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviar & ""
+        PastaEnviados = BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviados & ""
     End Sub
 
     Public Function EfetuaConsultaNFE(ByVal Chave As String, ByVal TipoEmissao As String) As RespostaProcessamento
@@ -91,7 +91,7 @@ Public Class NotaFiscalEletronica
         Dim Estado As String = If(Emitentes IsNot Nothing AndAlso Emitentes.Count > 0, Emitentes(0).Estado, "")
         Dim Pedido As New XElement(XName.Get("consStatServ", Namespace_NFe),
                                    New XAttribute("versao", "4.00"),
-                                   New XElement(XName.Get("tpAmb", Namespace_NFe), If(Variaveis.ConfigSoma.AmientedeTeste, "2", "1")),
+                                   New XElement(XName.Get("tpAmb", Namespace_NFe), If(BeltaRex.Variaveis.ConfigSoma.AmientedeTeste, "2", "1")),
                                    New XElement(XName.Get("cUF", Namespace_NFe), New CalculoImposto(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado).RecuperaCodigoIBGEEstado(Estado)),
                                    New XElement(XName.Get("xServ", Namespace_NFe), "STATUS"))
         Dim Retorno As XmlDocument = Troca(Format(Now, "yyyyMMddTHHmmss") & "-ped-sta.xml", Pedido.ToString)
@@ -119,7 +119,7 @@ Public Class NotaFiscalEletronica
     End Function
 
     Private Function RetornoDe(ByVal NomePedido As String) As String
-        Return Variaveis.ConfiguracaoNFE.CaminhoRetorno & NomePedido.Replace("-ped-", "-")
+        Return BeltaRex.Variaveis.ConfiguracaoNFE.CaminhoRetorno & NomePedido.Replace("-ped-", "-")
     End Function
 
     ''' <summary>
@@ -130,7 +130,7 @@ Public Class NotaFiscalEletronica
         UtilNFe.LeXMLConfiguracao()
         Dim Resposta As String = RetornoDe(NomePedido)
         If IO.File.Exists(Resposta) Then IO.File.Delete(Resposta)
-        IO.File.WriteAllText(Variaveis.ConfiguracaoNFE.Caminhoenviar & NomePedido, Xml, New Text.UTF8Encoding(False))
+        IO.File.WriteAllText(BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviar & NomePedido, Xml, New Text.UTF8Encoding(False))
         Dim Limite As Date = Now.AddSeconds(TempoEspera)
         Do While Now < Limite
             If IO.File.Exists(Resposta) Then

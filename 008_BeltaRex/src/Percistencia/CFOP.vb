@@ -4,6 +4,7 @@ Namespace Percistencia
 ''' </summary>
 Public Class CFOP
     Public Property id As Integer
+    Public Property CFOP As String
     Public Property bqm As Integer
     Public Property ListaCST As String
     Public Property Descricao As String

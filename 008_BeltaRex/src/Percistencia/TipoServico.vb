@@ -39,5 +39,10 @@ Namespace Percistencia
         CartaCorrecaoContigencia = 29
         ConsultarConvenioMunicipio = 30
         TransmitirNFSe = 31
+        ' Named by 004's validation and stored-XML screens, with no endpoint of their own.
+        ConsultaDest = 32
+        VersaoDados = 33
+        ConsultaRecibo = 34
+        ReconstruirRegistros = 35
     End Enum
 End Namespace

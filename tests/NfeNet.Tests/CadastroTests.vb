@@ -1,0 +1,79 @@
+Imports Nfe_Net
+Imports Xunit
+
+''' <summary>
+''' The Cadastro menu's register windows, each over its DAO and the database: a record typed in and
+''' launched is listed, a double-clicked row comes back into the fields, its change is saved, and
+''' the window's delete removes it.
+''' </summary>
+Public Class CadastroTests
+
+    Private Shared Function Linha(Janela As Form, Campo As String, Valor As String) As Integer
+        Dim Grid = Controle(Of DataGridView)(Janela, "Grid")
+        For I = 0 To Grid.Rows.Count - 1
+            Dim Item = Grid.Rows(I).DataBoundItem
+            If CStr(Item.GetType().GetProperty(Campo).GetValue(Item)) = Valor Then Return I
+        Next
+        Return -1
+    End Function
+
+    <Theory>
+    <InlineData(GetType(FrmCliente), "Nome")>
+    <InlineData(GetType(FrmFuncionario), "NomeFunc")>
+    <InlineData(GetType(FrmFornecedor), "RazaoSocial")>
+    <InlineData(GetType(FrmCidade), "Nome")>
+    <InlineData(GetType(FrmGrupo), "RazaoSocial")>
+    <InlineData(GetType(FrmCst), "Nome")>
+    <InlineData(GetType(FrmTipoDoc), "DscTipoDoc")>
+    <InlineData(GetType(FrmTipoMonetario), "Nome")>
+    <InlineData(GetType(FrmProdutoNfe), "Descricao")>
+    <InlineData(GetType(FrmMarca), "DscMarcaFab")>
+    <InlineData(GetType(FrmCedente), "Nome_Emitente")>
+    Public Sub JanelaIncluiAlteraEExclui(Tipo As Type, Campo As String)
+        Prepara()
+        Dim Nome = "Teste " & Tipo.Name & " " & Now.Ticks
+        Using Janela = CType(Activator.CreateInstance(Tipo), Form)
+            Janela.Show()
+            Controle(Of Control)(Janela, Campo).Text = Nome
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+            Dim I = Linha(Janela, Campo, Nome)
+            Assert.True(I >= 0, "incluído e listado")
+
+            Chama(Controle(Of DataGridView)(Janela, "Grid"), "OnCellDoubleClick", New DataGridViewCellEventArgs(1, I))
+            Assert.Equal(Nome, Controle(Of Control)(Janela, Campo).Text)
+            Controle(Of Control)(Janela, Campo).Text = Nome & " alterado"
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+            Assert.Equal(-1, Linha(Janela, Campo, Nome))
+            I = Linha(Janela, Campo, Nome & " alterado")
+            Assert.True(I >= 0, "alterado")
+
+            ' FrmCedente has no delete (ICedente has none); the others delete through their DAO.
+            If Tipo IsNot GetType(FrmCedente) Then
+                Dim Registro = Controle(Of DataGridView)(Janela, "Grid").Rows(I).DataBoundItem
+                Assert.True(CBool(Chama(Janela, "Excluir", Registro)))
+                Chama(Janela, "CarregaGrid")
+                Assert.Equal(-1, Linha(Janela, Campo, Nome & " alterado"))
+            End If
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClienteAbertoPeloCodigoVemNaTela()
+        Prepara()
+        Dim Dao As New AdoCliente
+        Dim Nome = "Cliente do codigo " & Now.Ticks
+        Assert.True(Dao.Incluir(New cliente With {.Nome = Nome, .TipoCliente = "Jurídico", .CNPJ = "11222333000181", .CPF = "", .Endereco = "", .InscricaoEstadual = "",
+                                                   .Numero = "", .Complemento = "", .Bairro = "", .Cidade = "", .Estado = "", .CEP = "", .Email = "", .Contato = "",
+                                                   .rg = "", .fone1 = "", .fone2 = "", .fax = "", .foneC = "", .enderecoC = "", .complementoC = "", .bairroC = "",
+                                                   .cidadeC = "", .estadoC = "", .cepC = "", .Tempo = "", .fantasia = "", .Pais = "", .CodigoIBGEPais = "",
+                                                   .CodCidade = "", .TipoContribuinte = "", .EmailFinanceiro = "", .inscricaosuframa = ""}), Dao.Erro)
+        Dim Codigo = Dao.Lista(0, Nome)(0).Codigo
+        Using Janela As New FrmCliente(CStr(Codigo))
+            Janela.Show()
+            Assert.Equal(Nome, Controle(Of TextBox)(Janela, "Nome").Text)
+            ' AdoCliente reads a company's CNPJ into CPF, the field the window shows it in.
+            Assert.Equal("11222333000181", Controle(Of TextBox)(Janela, "CPF").Text)
+        End Using
+        Dao.Excluir(CInt(Codigo))
+    End Sub
+End Class
