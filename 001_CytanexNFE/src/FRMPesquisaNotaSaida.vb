@@ -220,7 +220,7 @@ Public Class FRMPesquisaNotaSaida
                                     Or Nota.Status.ToUpper.Contains("CANCELAD") _
                                 Or Nota.Status.ToUpper.Contains("INUTI") Then
 
-                                    Call UtilNFe.Recupera_NFe_Base_Dados(linha.Cells("NumeroNota").Value, TipoServico.Consultar, Chave, linha.Cells("Cliente").Value)
+                                    Call UtilNFe.Recupera_NFe_Base_Dados(linha.Cells("NumeroNota").Value, TipoServico.ConsultarNFe, Chave, linha.Cells("Cliente").Value)
                                 End If
 
                             Next

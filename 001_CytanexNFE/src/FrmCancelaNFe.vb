@@ -1,4 +1,5 @@
 Imports AcessoDados
+Imports ComunicaoSefaz
 Imports BeltaRex
 Imports BeltaRex.ADO
 Imports BeltaRex.Percistencia
@@ -662,9 +663,9 @@ Public Class FrmCancelaNFe
             ClTransmite = New ComunicaoSefaz.TransmissaoNFe(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
             ' AmientedeTeste chooses homologation; otherwise production is used.
             If BeltaRex.Variaveis.ConfigSoma.AmientedeTeste Then
-                ClTransmite.AmbienteNFe = ComunicaoSefaz.TipoAmbiente.Homologacao
+                ClTransmite.AmbienteNFe = BeltaRex.TipoAmbiente.Homologacao
             Else
-                ClTransmite.AmbienteNFe = ComunicaoSefaz.TipoAmbiente.Producao
+                ClTransmite.AmbienteNFe = BeltaRex.TipoAmbiente.Producao
             End If
             ClTransmite.Local_Armazenamento = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
             ' An exception during transmission is swallowed, and the response created at the start

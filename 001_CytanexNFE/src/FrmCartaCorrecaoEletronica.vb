@@ -222,10 +222,10 @@ Public Class FrmCartaCorrecaoEletronica
                         DaoNota.GravaNumeroEvento(0, CInt(Sequencia.Text), Chave.Text)
                         Dim Caminho_Arquivo As (Nome As String, Pasta As String)
                         Caminho_Arquivo = Nothing
-                        Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.Arq_Carta_Correcao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
+                        Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.CartaCorrecao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
                         Dim NomeCarta_no_Destino = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
 
-                        If Right(NomeCarta_no_Destino, 1) <> "\" Then
+                        If Strings.Right(NomeCarta_no_Destino, 1) <> "\" Then
                             NomeCarta_no_Destino = NomeCarta_no_Destino & "\"
                         End If
                         NomeCarta_no_Destino = NomeCarta_no_Destino & "Autorizados\"
@@ -331,7 +331,7 @@ Public Class FrmCartaCorrecaoEletronica
         Dim transmissaoDireta As Boolean = Variaveis.Transmissao_Direta()
         Dim AdoGravaArquivo As New AdoGravaArquivo
         If AdoGravaArquivo.Lista(Nfe.Text, 2, CInt(Sequencia.Text), "", "").Count = 0 Then
-            Dim Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.Arq_Carta_Correcao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
+            Dim Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.CartaCorrecao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
             Dim Arquivo_NFe As String = Caminho_Arquivo.Item1
 
             If Not File.Exists(Arquivo_NFe) Then
@@ -371,12 +371,12 @@ Public Class FrmCartaCorrecaoEletronica
 
         Dim CartaEmail As String = ""
 
-        Dim Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.Arq_Carta_Correcao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
+        Dim Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.CartaCorrecao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
         If Variaveis.Transmissao_Direta() = False Then
             Dim NFe_Email As String = Caminho_Arquivo.Item1
             If NFe_Email.Length = 0 Then
                 Dim NomeCarta_no_Destino = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
-                If Right(NomeCarta_no_Destino, 1) <> "\" Then
+                If Strings.Right(NomeCarta_no_Destino, 1) <> "\" Then
                     NomeCarta_no_Destino = NomeCarta_no_Destino & "\"
                 End If
                 NomeCarta_no_Destino = NomeCarta_no_Destino & "Autorizados\"
@@ -410,7 +410,7 @@ Public Class FrmCartaCorrecaoEletronica
     Private Sub CmdImprimir_Click(sender As Object, e As EventArgs) Handles CmdImprimir.Click
         Dim DanfeCarta As New ImpressaoDANFE
         Dim transmissaoDireta As Boolean = Variaveis.Transmissao_Direta()
-        Dim Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.Arq_Carta_Correcao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
+        Dim Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.CartaCorrecao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
         SalvaCarta(Sequencia.Text)
         caminho.Text = Caminho_Arquivo.Item1
         ImpressaoDANFE.ImprimeCartaCorrecao(Caminho_Arquivo.Item1)

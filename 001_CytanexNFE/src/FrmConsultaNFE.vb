@@ -471,7 +471,7 @@ Public Class FrmConsultaNFE
             NumeroNFe = Integer.Parse(NumeroNFe)
 
             Dim NomeArquivo As (Caminho As String, nome As String)
-            NomeArquivo = Get_Caminho_NFe_Completo(Percistencia.TipoServico.NFe, ChaveAcesso, Format(DataEmissao, "dd/MM/yyyy"), NumeroNFe, 0, False, "")
+            NomeArquivo = Get_Caminho_NFe_Completo(Percistencia.TipoServico.TransmitirNFe, ChaveAcesso, Format(DataEmissao, "dd/MM/yyyy"), NumeroNFe, 0, False, "")
 
 
             Dim ArquivoXML As XmlDocument = RecuperaXmlAssinado(NumeroNFe, DataEmissao)
@@ -618,7 +618,7 @@ Public Class FrmConsultaNFE
                 End If
                 'Vamos verificar se o arquivo existe
                 Dim NomeArquivo As (caminho As String, nome As String)
-                NomeArquivo = Get_Caminho_NFe_Completo(Percistencia.TipoServico.NFe, ChaveAcesso, Format(DataEmissao, "dd/MM/yyyy"), NumeroNota, 0, False, "")
+                NomeArquivo = Get_Caminho_NFe_Completo(Percistencia.TipoServico.TransmitirNFe, ChaveAcesso, Format(DataEmissao, "dd/MM/yyyy"), NumeroNota, 0, False, "")
 
                 ' Regeneration runs only when one of the two nfeProc copies is missing. When both
                 ' exist, nothing is rewritten.

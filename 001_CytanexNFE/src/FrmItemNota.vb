@@ -113,7 +113,7 @@ Public Class FrmItemNota
         MontaCampos()
         MostraValores()
 
-        _abertoManual = (item.ModoCalculo = ModoCalculoItem.Manual)
+        _abertoManual = (item.ModoCalculo = ModoCalculoItem.ManualNoCalculado)
         ' Setting Checked raises CheckedChanged, which unlocks the calculated boxes, so this needs
         ' the boxes already built.
         If _abertoManual Then ChkEditarCalculados.Checked = True

@@ -391,7 +391,7 @@ Partial Public Class FrmNotaFiscalSaida
         '#####################################
         If Validadados() = True Then
             AjustaValores()
-            Dao_NotaFiscal = New BeltaRex.DAONotaFiscal(ClAcesso.ConexaoBase)
+            Dao_NotaFiscal = New BeltaRex.DAONotaFiscal(ClAcesso.ConexaoBase, Nothing)
             If Dao_NotaFiscal.Grava_Nota(Nota_Fiscal, List_NotaDados) = True Then
                 ' The saved Codigo and number are written back to the form, so the form shows the
                 ' saved record.

@@ -1,6 +1,7 @@
 Imports System.Data.SqlClient
 Imports AcessoDados
 Imports BeltaRex
+Imports BeltaRex.UtilNFe
 Imports BeltaRex.Percistencia
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.CrystalReports.Engine

@@ -248,7 +248,7 @@ Partial Public Class FrmNotaFiscalSaida
                 ' Items calculated per item take their values from the item itself. An item in
                 ' Manual mode keeps the stored bases and values unchanged.
                 If ItemCalculadoPeloItem(List_NotaDados(indice)) Then
-                    If List_NotaDados(indice).ModoCalculo <> ModoCalculoItem.Manual Then
+                    If List_NotaDados(indice).ModoCalculo <> ModoCalculoItem.ManualNoCalculado Then
                         RecalculaItem(indice)
                     End If
                     With List_NotaDados(indice)

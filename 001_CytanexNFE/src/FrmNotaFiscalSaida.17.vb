@@ -1,4 +1,5 @@
 Imports System.Data.OleDb
+Imports ComunicaoSefaz
 Imports System.IO
 Imports Boleto2Net
 Imports System.Linq
@@ -285,10 +286,10 @@ Partial Public Class FrmNotaFiscalSaida
                 MsgBox("Verificando bloqueio",, Nothing)
             End If
 
-            ' lv runs on a thread-pool thread and the load does not wait for it. An exception
-            ' inside lv is not caught by this Try, and any control it touches must be reached
+            ' VerBloqueio runs on a thread-pool thread and the load does not wait for it. An exception
+            ' inside VerBloqueio is not caught by this Try, and any control it touches must be reached
             ' through the UI thread.
-            ThreadPool.QueueUserWorkItem(Sub() lv())
+            ThreadPool.QueueUserWorkItem(Sub() VerBloqueio())
 
             If BeltaRex.Variaveis.Ativa_Depuracao = True Then
                 MsgBox("Verificando finalidade de emissão",, Nothing)

@@ -312,8 +312,8 @@ Partial Public Class FrmNotaFiscalSaida
                             If Not ajustou_PIS_COFINS Then
                                 ' A Nothing CST is treated as empty. Only the first 2 characters
                                 ' are kept.
-                                List_NotaDados(z).CstCofins = Left(If(List_Cfop(Index).SituacaoTributariaConfins, "").Trim, 2)
-                                List_NotaDados(z).CstPis = Left(If(List_Cfop(Index).SituacaoTributariaPIS, "").Trim, 2)
+                                List_NotaDados(z).CstCofins = Strings.Left(If(List_Cfop(Index).SituacaoTributariaConfins, "").Trim, 2)
+                                List_NotaDados(z).CstPis = Strings.Left(If(List_Cfop(Index).SituacaoTributariaPIS, "").Trim, 2)
                             End If
 
                             If List_NotaDados(z).Pis > 0 Then
@@ -362,7 +362,7 @@ Partial Public Class FrmNotaFiscalSaida
                                 Throw New Exception("Cliente não encontrado")
                             End If
 
-                            If Left(Consumidor.Text, 1) = 0 Then
+                            If Strings.Left(Consumidor.Text, 1) = 0 Then
                                 'é consumidor final?
                                 Dim cst_temp As String() = List_Cfop(Index).CST.Split("-")
                                 cst_temp(0) = cst_temp(0).ToUpper.Replace("ICMS", "").Trim

@@ -48,7 +48,7 @@ Partial Public Class FrmNotaFiscalSaida
                 ' Errors from a previous run are cleared so only current problems stay in the Erro
                 ' column.
                 item.Erro = ""
-                If item.ModoCalculo = ModoCalculoItem.Manual Then item.ModoCalculo = ModoCalculoItem.Automatico
+                If item.ModoCalculo = ModoCalculoItem.ManualNoCalculado Then item.ModoCalculo = ModoCalculoItem.Padrao
 
                 Dim List_Produto = Dao_PRoduto.PesquisaProdutos_Codigo(item.CodProduto)
                 If List_Produto Is Nothing OrElse List_Produto.Count = 0 Then

@@ -453,8 +453,8 @@ Partial Public Class FrmNotaFiscalSaida
                                 LcDadosTransp.cnpj.Text = DadosTransp.CNPJTransportadora
                                 LcDadosTransp.inscricao.Text = DadosTransp.IETransportadora
                                 ' Address with district and municipality are cut to 60 characters.
-                                LcDadosTransp.endereco.Text = Left(DadosTransp.EndTransportadora & " - " & DadosTransp.BairroTransportadora, 60)
-                                LcDadosTransp.municipio.Text = Left(DadosTransp.MunicipioTransportadora, 60)
+                                LcDadosTransp.endereco.Text = Strings.Left(DadosTransp.EndTransportadora & " - " & DadosTransp.BairroTransportadora, 60)
+                                LcDadosTransp.municipio.Text = Strings.Left(DadosTransp.MunicipioTransportadora, 60)
                                 LcDadosTransp.uf.Text = DadosTransp.EstadoTransportadora
                                 LcDadosTransp.Placa.Text = DadosTransp.Placa
                                 LcDadosTransp.UFVeiculo.Text = DadosTransp.EstadoVeiculo
@@ -801,7 +801,7 @@ Partial Public Class FrmNotaFiscalSaida
 
                         'Calculo para diferencança de Icms
 
-                        If BeltaRex.Variaveis.ConfigSoma.NaoCalculaDifal = False And PermiteDifalNaNota() = True And Left(Consumidor.Text, 1) = "1" And DestinoOperacao.Text = "2 - Operação Interestadual" And Left(List_Cliente(0).TipoContribuinte, 1) = "9" Then
+                        If BeltaRex.Variaveis.ConfigSoma.NaoCalculaDifal = False And PermiteDifalNaNota() = True And Strings.Left(Consumidor.Text, 1) = "1" And DestinoOperacao.Text = "2 - Operação Interestadual" And Strings.Left(List_Cliente(0).TipoContribuinte, 1) = "9" Then
                             Dim Msg_Icms_Estadual As String = " "
                             Msg_Icms_Estadual += "Valores totais do ICMS Interestadual: DIFAL da UF destino " & Format(Nota_Fiscal.ValorTotalICMSDestino, "Currency")
                             If Nota_Fiscal.ValorTotalFCP > 0D Then

@@ -274,10 +274,10 @@ Partial Public Class FrmNotaFiscalSaida
     Public Sub RecalculaItem(indice As Integer)
         If List_NotaDados Is Nothing OrElse indice < 0 OrElse
                 indice >= List_NotaDados.Count Then Exit Sub
-        ' Items in Editado mode are never recalculated here; every other item is switched to
-        ' Pelo_Item first.
-        If List_NotaDados(indice).ModoCalculo = ModoCalculoItem.Editado Then Exit Sub ' o usuario ja ajustou: nao sobrescreve
-        List_NotaDados(indice).ModoCalculo = ModoCalculoItem.Pelo_Item
+        ' Items in ManualNoCalculado mode are never recalculated here; every other item is switched to
+        ' CalculadoPeloItem first.
+        If List_NotaDados(indice).ModoCalculo = ModoCalculoItem.ManualNoCalculado Then Exit Sub ' o usuario ja ajustou: nao sobrescreve
+        List_NotaDados(indice).ModoCalculo = ModoCalculoItem.CalculadoPeloItem
         CalculoItemNota.Recalcular(List_NotaDados(indice), ConfiguracaoCalculoDaEmpresa())
 
         ' The destination state is taken from the first client, or is empty when there is no
@@ -297,15 +297,15 @@ Partial Public Class FrmNotaFiscalSaida
     End Sub
 
     Private Function ItemCalculadoPeloItem(it As NotaFiscalDados) As Boolean
-        ' This is also true for Editado items, not only Pelo_Item.
-        Return it IsNot Nothing AndAlso it.ModoCalculo <> ModoCalculoItem.Nao_Calculado
+        ' This is also true for ManualNoCalculado items, not only CalculadoPeloItem.
+        Return it IsNot Nothing AndAlso it.ModoCalculo <> ModoCalculoItem.Padrao
     End Function
 
     ''' <summary>
     '''  Marca o item como nao calculado.
     ''' </summary>
     Private Sub EsqueceCalculoDoItem(it As NotaFiscalDados)
-        If it IsNot Nothing Then it.ModoCalculo = ModoCalculoItem.Nao_Calculado
+        If it IsNot Nothing Then it.ModoCalculo = ModoCalculoItem.Padrao
     End Sub
 
     ''' <summary>
@@ -402,12 +402,12 @@ Partial Public Class FrmNotaFiscalSaida
             EsqueceCalculoDoItem(List_NotaDados(indice))
             List_NotaDados(indice) = frm.Resultado
 
-            ' Only when the dialog reports edited computed fields does the item stay Editado and
-            ' survive recalculation; otherwise Nao_Calculado lets RecalculaItem recompute it
+            ' Only when the dialog reports edited computed fields does the item stay ManualNoCalculado and
+            ' survive recalculation; otherwise Padrao lets RecalculaItem recompute it
             ' below.
             frm.Resultado.ModoCalculo = If(frm.CalculadosEditados,
-                                        ModoCalculoItem.Editado,
-                                        ModoCalculoItem.Nao_Calculado)
+                                        ModoCalculoItem.ManualNoCalculado,
+                                        ModoCalculoItem.Padrao)
         End Using
         ' This is reached only when the dialog closed with OK.
         AtualizaDepoisDoItem(indice)
@@ -420,10 +420,10 @@ Partial Public Class FrmNotaFiscalSaida
         If indice < 0 Then Exit Sub
         ' Commits the edited value before the item is recalculated and the grid refilled.
         Itens.EndEdit()
-        ' A direct grid edit drops the Editado mark, so the new cell values are recalculated
+        ' A direct grid edit drops the ManualNoCalculado mark, so the new cell values are recalculated
         ' instead of kept as typed.
-        If List_NotaDados(indice).ModoCalculo = ModoCalculoItem.Editado Then
-            List_NotaDados(indice).ModoCalculo = ModoCalculoItem.Nao_Calculado
+        If List_NotaDados(indice).ModoCalculo = ModoCalculoItem.ManualNoCalculado Then
+            List_NotaDados(indice).ModoCalculo = ModoCalculoItem.Padrao
         End If
         AtualizaDepoisDoItem(indice)
 

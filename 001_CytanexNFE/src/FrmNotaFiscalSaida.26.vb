@@ -40,7 +40,7 @@ Partial Public Class FrmNotaFiscalSaida
 
             AtualizaNaturezasCompativeis(False)
 
-            For Each item In Natureza.DataSource
+            For Each item As Object In Natureza.DataSource
                 ' Like compares case-sensitively by default, so the name is upper-cased first. The
                 ' first nature starting with DEVOLU wins. If none matches, Natureza keeps its
                 ' current text.
@@ -55,7 +55,7 @@ Partial Public Class FrmNotaFiscalSaida
             PesquisarFornecedor.Text = "SIM"
             PreencheDadosCliente(False)
 
-            For Each item In Lista.Itens
+            For Each item As Object In Lista.Itens
                 PesquisarFornecedor.Text = "SIM"
                 CodProduto.Text = item.CodMercadoria
                 PreencheDadosProduto()
@@ -190,7 +190,7 @@ Partial Public Class FrmNotaFiscalSaida
         ' la actualización hoy, ofrece (tentar) la baixa automaticamente.
         Try
             Dim ado As New BeltaRex.AdoNcmCest()
-            Dim vigencia = ado.Vencida()
+            Dim vigencia = ado.Vigencia()
             If Not vigencia.Vencida Then Return
 
             Dim cfg = ComunicaoSefaz.ConfiguracaoIbpt.Ler()

@@ -1,5 +1,6 @@
 Imports BeltaRex.Util
 Imports BeltaRex
+Imports BeltaRex.UtilNFe
 Imports BeltaRex.Percistencia
 Imports CrystalDecisions.Shared
 Imports CrystalDecisions.CrystalReports.Engine
@@ -24,11 +25,11 @@ Partial Public Class FrmNotaFiscalSaida
 
         ' Only the first character of each text is compared, so entries like "1 - ..." match by
         ' their leading digit. Appending "" keeps Left from receiving Nothing.
-        If Left(FinalidadeEmissao.Text & "", 1) <> "4" Then
+        If Strings.Left(FinalidadeEmissao.Text & "", 1) <> "4" Then
             ' With no customer loaded the type is empty, so none of the three CFOP rules below can
             ' match.
-            Dim tipo = If(List_Cliente IsNot Nothing AndAlso List_Cliente.Count > 0, Left(List_Cliente(0).TipoContribuinte & "", 1), "")
-            Dim destino = Left(DestinoOperacao.Text & "", 1)
+            Dim tipo = If(List_Cliente IsNot Nothing AndAlso List_Cliente.Count > 0, Strings.Left(List_Cliente(0).TipoContribuinte & "", 1), "")
+            Dim destino = Strings.Left(DestinoOperacao.Text & "", 1)
 
             ' Natures are checked in list order, so when several qualify the first in the list is
             ' returned.

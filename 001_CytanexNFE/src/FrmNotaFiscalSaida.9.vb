@@ -61,7 +61,7 @@ Partial Public Class FrmNotaFiscalSaida
                 List_Produto = Dao_PRoduto.PesquisaProdutos_Codigo(List_Dados(li_Cont).CodProduto)
 
                 ' Verifica se o imposto está cadastrado
-                List_Cfop = BuscaImpostoCadastro(List_Dados(li_Cont).CodigoImposto, List_Dados(li_Cont).CodProduto, List_Cliente(0).Estado, List_Dados(li_Cont).CFOP)
+                List_Cfop = BuscaImpostoCadastro(List_Dados(li_Cont).CodigoImposto, List_Dados(li_Cont).CodProduto, List_Cliente(0).Estado, List_Dados(li_Cont).CFOP, "")
 
                 ' When nothing is registered, searches by tax code if there is one (greater than
                 ' 0), otherwise by product, always for the recipient's state.

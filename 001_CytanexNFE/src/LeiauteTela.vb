@@ -421,7 +421,7 @@ Public NotInheritable Class LeiauteTela
             Dim y = If(Titulo <> "" OrElse NoTitulo.Count > 0, deTitulo + CInt(4 * Esc), Pad)
             _topoLinhas = y
             Dim fim = y
-            For Each linha In Linhas
+            For Each linha As List(Of BlocoTela) In Linhas
                 Dim visibles As New List(Of BlocoTela)
                 For Each b In linha
                     If b.TemAlgoVisivel() Then
@@ -1093,7 +1093,7 @@ Public NotInheritable Class LeiauteTela
                 ' 1) Cada cartão: organiza na sua largura e guarda a altura do título e das linhas.
                 Dim alturaTitulo As New Dictionary(Of CartaoTela, Integer)
                 Dim pesoCorpoTotal = 0
-                For Each linha In porLinha
+                For Each linha As List(Of LinhaOrganizada) In porLinha
                     Dim pesoTotal = linha.Sum(Function(li) li.Cartao.Peso)
                     For Each li In linha
                         ' Card width is shared by weight after the gaps. Example: w = 1000, vgap
@@ -1106,7 +1106,7 @@ Public NotInheritable Class LeiauteTela
 
                 ' 2) Soma a altura fixa das linhas; o que sobra da página vai para os corpos.
                 Dim cursorBase = 0
-                For Each linha In porLinha
+                For Each linha As List(Of LinhaOrganizada) In porLinha
                     cursorBase += linha.Max(Function(li) alturaTitulo(li.Cartao)) + vgap
                 Next
                 ' Spare height goes to the bodies. It is never less than hMinimo per unit of body
@@ -1117,7 +1117,7 @@ Public NotInheritable Class LeiauteTela
                 Dim y = gap
                 Dim sobraRest = sobraCorpo
                 Dim pesoCorpoRest = pesoCorpoTotal
-                For Each linha In porLinha
+                For Each linha As List(Of LinhaOrganizada) In porLinha
                     Dim pesoTotal = linha.Sum(Function(li) li.Cartao.Peso)
                     Dim altura As Integer
                     If linha.Any(Function(li) li.Corpo IsNot Nothing) Then

@@ -190,7 +190,7 @@ Public Class FRMDadosTransp
                 Transportadora.Text = Lista(0).Nome
                 cnpj.Text = If(String.IsNullOrEmpty(Lista(0).CNPJ), Lista(0).CPF, Lista(0).CNPJ)
                 inscricao.Text = Lista(0).InscricaoEstaduas
-                endereco.Text = Left(Lista(0).Endereco & ", " & Lista(0).Numero & " - " & Lista(0).Bairro, 60)
+                endereco.Text = Strings.Left(Lista(0).Endereco & ", " & Lista(0).Numero & " - " & Lista(0).Bairro, 60)
                 municipio.Text = Lista(0).Cidade
                 uf.Text = Lista(0).Estado
             End If
@@ -377,7 +377,7 @@ Public Class FRMDadosTransp
             Dao.GravaChaveAcesso(Lista_nota.Codigo, Lista_nota.ChaveAcesso)
             Dim Xml As String = File.ReadAllText(Path.Combine(Application.StartupPath, Gerador.NomeArquivoXML))
             ' Forms 6 and 7 are the SVC contingencies, sent to the contingency service.
-            Dim Forma As String = Left(If(Lista_nota.FomaEmissao, "1"), 1)
+            Dim Forma As String = Strings.Left(If(Lista_nota.FomaEmissao, "1"), 1)
             Transmite(Xml, Forma = "6" OrElse Forma = "7")
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
@@ -490,7 +490,7 @@ Public Class FRMDadosTransp
         Using LcCon As IDbConnection = Resultado.Item1
             Try
                 Dim DaoProduto As New BeltaRex.DAOProdutoDapper(LcCon, Resultado.Item2)
-                Dim Entrada As Boolean = Left(Lista_nota.TipoOperacao, 1) = "0"
+                Dim Entrada As Boolean = Strings.Left(Lista_nota.TipoOperacao, 1) = "0"
                 If BaixaEstoque Then
                     Variaveis.GeraLog("Movimentando o Estoque Função:CmdConfirmar_Click", Lista_nota.NumeroNota)
                     If Entrada Then
@@ -500,7 +500,7 @@ Public Class FRMDadosTransp
                     End If
                 End If
 
-                If Not Entrada AndAlso Left(Lista_nota.FinalidadeEmissao, 1) = "1" Then
+                If Not Entrada AndAlso Strings.Left(Lista_nota.FinalidadeEmissao, 1) = "1" Then
                     If Lista_nota.Condicao_Pagamento.Length > 0 Then
                         Variaveis.GeraLog("Gerando contas a Receber Função:CmdConfirmar_Click", Lista_nota.NumeroNota)
                         Dim DaoReceber As New DAOContasReceberDapper(LcCon, Resultado.Item2)

@@ -74,7 +74,7 @@ Public Class FrmRefNFe
                 MsgBox("Informe a chave de acesso com 44 dígitos.", MsgBoxStyle.Information, "Aviso")
                 Exit Sub
             End If
-            Referencia.CodigoEstado = Left(Referencia.ChaveAcesso, 2)
+            Referencia.CodigoEstado = Strings.Left(Referencia.ChaveAcesso, 2)
         Else
             If Referencia.Numero.Length = 0 Then
                 MsgBox("Informe o número do documento.", MsgBoxStyle.Information, "Aviso")
