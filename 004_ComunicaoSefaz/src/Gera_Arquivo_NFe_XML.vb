@@ -112,15 +112,10 @@ Public Class Gera_Arquivo_NFe_XML
 
             _geradorIdentificacao.Gerar(cabecalho, _contexto)
 
-            ' The generators write only the inner fields. The caller opens and closes emit and
-            ' dest around them.
-            cabecalho.AbrirTag("emit")
+            ' The generators open and close emit and dest themselves.
             _geradorEmitente.Gerar(cabecalho, _contexto.Dados.Emitente, _contexto.Dados.CidadeEmitente)
-            cabecalho.FecharTag("emit")
 
-            cabecalho.AbrirTag("dest")
             _geradorDestinatario.Gerar(cabecalho, _contexto.Dados.Cliente, _contexto.Dados.CidadeCliente)
-            cabecalho.FecharTag("dest")
 
             _geradorItens.GerrarTodosItens(cabecalho, _contexto)
 

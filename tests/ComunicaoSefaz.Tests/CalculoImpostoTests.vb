@@ -15,7 +15,8 @@ Public Class CalculoImpostoTests
             .ICMS = New Percistencia.DadosICMS With {.CST = "20", .AliquotaICMS = 18D, .PercentualReducaoBaseCalculo = 40D}
         }
 
-        Call New CalculoImposto("", "").CalcularImposto(produto, "SP")
+        BancoLocal.Prepara()
+        Call New CalculoImposto(BancoLocal.NomeProjeto, "FENRAVAN").CalcularImposto(produto, "SP")
 
         Dim baseEsperada = Math.Round(200D - 200D * 40D / 100D, 2)
         Assert.Equal(baseEsperada, produto.ICMS.BaseCalculo)

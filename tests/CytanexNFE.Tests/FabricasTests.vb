@@ -17,7 +17,7 @@ Public Class FabricasTests
         Assert.IsType(Of ComissaoFenravan)(FabricaComissao.CriaComissao())
         Assert.IsType(Of NaturezaFenravan)(FabricaNatureza.CriaNatureza())
         Assert.IsType(Of CFOPFenravan)(FabricaCFOP.CriaFabricaCFOP())
-        Assert.IsType(Of emitenteFenravan)(FabricaEmitente.CriaEmitente())
+        Assert.IsType(Of Cytanex.NFE.emitenteFenravan)(Cytanex.NFE.FabricaEmitente.CriaEmitente())
         Assert.IsType(Of NotaEntradaFenravan)(FabricaNotaEntrada.CriaNotaFiscal())
         Assert.IsType(Of InutilizadosFenravan)(FabricaNumerosInutilizados.CriaNotaFiscal())
         Assert.IsType(Of TipoMonetarioFenravan)(FabricaTipoMonetario.CriaTipoMonetario())

@@ -14,7 +14,7 @@ Public Module Ambiente
     Public Sub Prepara()
         Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
         If Preparado Then Return
-        Dim Origem = Path.GetDirectoryName(GetType(Ambiente).Assembly.Location)
+        Dim Origem = AppDomain.CurrentDomain.BaseDirectory
         For Each Arquivo In {"Nfe_Net.ini", "ConfiguracaoSoma.txt", "UniNfeConfig.xml"}
             File.Copy(Path.Combine(Origem, Arquivo), Path.Combine(Application.StartupPath, Arquivo), True)
         Next

@@ -96,7 +96,7 @@ Public Class ImportacaoTests
             Assert.Equal(CnpjFormatado, Gravado.CPF)
             Assert.Equal("30.130-000", Gravado.CEP)
             Assert.Equal("Belo Horizonte", Gravado.Cidade)
-            New AdoCliente().Excluir(Codigo)
+            Call New AdoCliente().Excluir(Codigo)
         End Using
         File.Delete(Arquivo)
     End Sub

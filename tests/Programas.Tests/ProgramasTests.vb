@@ -49,7 +49,7 @@ Public Class ProgramasTests
 
     <Fact>
     Public Sub TesteEncodingPassaAoLadoDoNFe()
-        Dim Raiz = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(ProgramasTests).Assembly.Location), "..", "..", "..", ".."))
+        Dim Raiz = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
         Dim Exe = Path.Combine(Raiz, "010_NfeNet", "src", "bin", "Debug", "TesteEncoding.exe")
         Dim Info As New ProcessStartInfo("mono", """" & Exe & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using P = Process.Start(Info)

@@ -1,0 +1,81 @@
+Imports System.Xml
+Imports BeltaRex
+Imports ComunicaoSefaz
+Imports Xunit
+
+''' <summary>
+''' The NF-e 4.00 XML built for a note by the pieces Gera_Arquivo_NFe_XML.GerarNFe chains
+''' (strategy header, ide, emit, dest, det, total, transp/cobr/exporta), checked against the
+''' note's own items.
+''' </summary>
+Public Class XmlNFeTests
+
+    Private Const Chave As String = "35250111222333000181550010000012341000012344"
+
+    Private Shared Function Item(codigo As Long, nome As String, quantidade As Decimal, unitario As Decimal, aliquota As Decimal) As NotaFiscalDados
+        Dim total = quantidade * unitario
+        Return New NotaFiscalDados With {
+            .CodProduto = codigo, .NomeProduto = nome, .ClassificacaoFiscal = "84713012", .CFOP = "5102", .CST = "00",
+            .Unidade = "UN", .Quantidade = quantidade, .ValorUnitario = unitario, .ValorTotal = total,
+            .BaseIcms = total, .Icms = aliquota, .ValorIcms = Math.Round(total * aliquota / 100D, 2),
+            .CstPis = "07", .CstCofins = "07"}
+    End Function
+
+    <Fact>
+    Public Sub NotaGeraOsGruposEOsTotaisDosItens()
+        BancoLocal.Prepara()
+        Dim logger As New LoggerConsole()
+        Dim estrategia As New EstrategiaNFe400()
+        Dim contexto As New ContextoNFe With {.Estrategia = estrategia}
+        contexto.Dados.Nota = New Percistencia.NotaFiscal With {
+            .NumeroNota = "1234", .Modelo = "55", .Natureza = "VENDA", .Emissao = New Date(2025, 1, 10),
+            .TipoOperacao = "1 - Saida", .FomaEmissao = "1-Normal", .FinalidadeEmissao = "1", .ConsumidorFinal = "0",
+            .ValorProduto = 250D, .frete = 10D, .Desconto = 5D}
+        contexto.Dados.Itens = New List(Of NotaFiscalDados) From {
+            Item(1, "TECLADO", 2D, 50D, 18D),
+            Item(2, "MONITOR", 1D, 150D, 18D)}
+        contexto.Dados.Emitente = New Percistencia.Emitente With {
+            .CNPJ = "11.222.333/0001-81", .Nome = "EMPRESA TESTE", .Endereco = "RUA A", .Numero = "10",
+            .Bairro = "CENTRO", .CEP = "01001-000", .Estado = "SP", .InscricaoEstaduas = "110042490114"}
+        contexto.Dados.Cliente = New Percistencia.Cliente With {
+            .CNPJ = "45.997.418/0001-53", .Nome = "CLIENTE TESTE", .Endereco = "RUA B", .Numero = "20",
+            .Bairro = "CENTRO", .CEP = "01002-000", .Pais = "BRASIL", .Estado = "SP"}
+        contexto.Dados.CidadeEmitente = New Percistencia.Cidade With {.Nome = "SAO PAULO", .Estado = "SP", .IBGECidade = "3550308"}
+        contexto.Dados.CidadeCliente = contexto.Dados.CidadeEmitente
+        contexto.Dados.ChaveAcesso = Chave
+
+        Call New CalculadorTotalizadores(logger, estrategia).Calcular(contexto)
+        Dim construtor = New GeradorCabecalhoNFe(estrategia, logger).GerarCabecalhoNFe(Chave)
+        Call New GeradorIdentificacaoNFe(logger, estrategia).Gerar(construtor, contexto)
+        Call New GeradorEmitenteNFe(logger).Gerar(construtor, contexto.Dados.Emitente, contexto.Dados.CidadeEmitente)
+        Call New GeradorDestinatarioNFe(logger).Gerar(construtor, contexto.Dados.Cliente, contexto.Dados.CidadeCliente)
+        Call New GeradorItensNFe(logger, New DAOProduto(), New DAONcm(), estrategia).GerrarTodosItens(construtor, contexto)
+        Call New GeradorTotalizadoresNFe(logger, estrategia).Gerar(construtor, contexto)
+        Dim complemento As New GeradorComplementoNFe(logger)
+        complemento.GerarTransporte(construtor, contexto)
+        complemento.GerarCobranca(construtor, contexto)
+        complemento.GerarExportacao(construtor, contexto)
+        construtor.FecharTag("infNFe").FecharTag("NFe")
+
+        Dim documento As New XmlDocument()
+        documento.LoadXml(construtor.Obter())
+        Dim ns As New XmlNamespaceManager(documento.NameTable)
+        ns.AddNamespace("n", "http://www.portalfiscal.inf.br/nfe")
+        Dim valor = Function(caminho As String) documento.SelectSingleNode(caminho, ns)?.InnerText
+
+        Assert.Equal("NFe" & Chave, documento.SelectSingleNode("/n:NFe/n:infNFe/@Id", ns).Value)
+        Assert.Equal("11222333000181", valor("/n:NFe/n:infNFe/n:emit/n:CNPJ"))
+        Assert.Equal("45997418000153", valor("/n:NFe/n:infNFe/n:dest/n:CNPJ"))
+        Dim itens = documento.SelectNodes("/n:NFe/n:infNFe/n:det", ns)
+        Assert.Equal(2, itens.Count)
+        Assert.Equal("2", itens(1).Attributes("nItem").Value)
+        Assert.Equal("MONITOR", itens(1).SelectSingleNode("n:prod/n:xProd", ns).InnerText)
+
+        ' Totals are what the items sum to, written with two decimals and a dot.
+        Dim icms = contexto.Dados.Itens.Sum(Function(i) i.ValorIcms)
+        Assert.Equal(icms.ToString("F2", Globalization.CultureInfo.InvariantCulture), valor("/n:NFe/n:infNFe/n:total/n:ICMSTot/n:vICMS"))
+        Assert.Equal("250.00", valor("/n:NFe/n:infNFe/n:total/n:ICMSTot/n:vProd"))
+        Assert.Equal((250D + 10D - 5D).ToString("F2", Globalization.CultureInfo.InvariantCulture), valor("/n:NFe/n:infNFe/n:total/n:ICMSTot/n:vNF"))
+    End Sub
+
+End Class
