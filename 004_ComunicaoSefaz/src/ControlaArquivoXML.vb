@@ -183,8 +183,8 @@ Public Class ControlaArquivoXML
                 Throw New Exception("Não foi configurado o local dos arquivos schema.")
             End If
 
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             ' Update the file paths to the appropriate schemas for inutNFe
@@ -245,8 +245,8 @@ Public Class ControlaArquivoXML
                 Throw New Exception("Não foi configurado o local dos arquivos schema.")
             End If
 
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
 
@@ -310,8 +310,8 @@ Public Class ControlaArquivoXML
                 Throw New Exception("Não foi configurado o local dos arquivos schema.")
             End If
 
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             Dim TipoArquivoPrincipal As String = ""
@@ -436,8 +436,8 @@ Public Class ControlaArquivoXML
             If String.IsNullOrEmpty(LocalArquivoSchema) Then
                 Throw New Exception("Não foi configurado o local dos arquivos schema.")
             End If
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             ' Carrega o XML a partir de uma string
@@ -520,8 +520,8 @@ Public Class ControlaArquivoXML
                     Else
                         nfeSchemaPath = Configuracao(0).EnderecoSchema
 
-                        If Right(nfeSchemaPath, 1) <> "\" Then
-                            nfeSchemaPath += "\"
+                        If Right(nfeSchemaPath, 1) <> IO.Path.DirectorySeparatorChar Then
+                            nfeSchemaPath += IO.Path.DirectorySeparatorChar
                         End If
 
                         nfeSchemaPath_C = nfeSchemaPath
@@ -536,7 +536,7 @@ Public Class ControlaArquivoXML
 
             End If
 
-            ' Every path starts as the schema folder with a trailing "\" and each Case appends a
+            ' Every path starts as the schema folder with a trailing separator and each Case appends a
             ' file name. A path that a Case does not touch keeps only the folder.
             Select Case Operacao
                 Case Percistencia.TipoServico.TransmitirNFe
@@ -732,8 +732,8 @@ Public Class ControlaArquivoXML
             End If
 
             ' Garantir que o caminho da pasta termine com a barra invertida
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             ' Carregar os schemas nomeados
@@ -807,8 +807,8 @@ Public Class ControlaArquivoXML
             End If
 
             ' Garantir que o caminho da pasta termine com a barra invertida
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             ' Carregar os schemas nomeados
@@ -1515,8 +1515,8 @@ Public Class ControlaArquivoXML
                 Throw New Exception("Não foi configurado o local dos arquivos schema.")
             End If
 
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             Dim nfeSchemaPath As String = System.IO.Path.Combine(LocalArquivoSchema, "mdfe_v3.00.xsd")
@@ -1592,8 +1592,8 @@ Public Class ControlaArquivoXML
 
             Dim LocalArquivoSchema As String = Configuracao_MDFe(0).LocalArquivoSchema_MFDe
 
-            If Right(LocalArquivoSchema, 1) <> "\" Then
-                LocalArquivoSchema += "\"
+            If Right(LocalArquivoSchema, 1) <> IO.Path.DirectorySeparatorChar Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             nfeSchemaPath = LocalArquivoSchema
@@ -1715,8 +1715,8 @@ Public Class ControlaArquivoXML
                 Throw New Exception("Não foi configurado o local dos arquivos schema.")
             End If
 
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             ' Encerramento registers only the two event schemas under the mdfe namespace; no
@@ -1773,8 +1773,8 @@ Public Class ControlaArquivoXML
                 Throw New Exception("Não foi configurado o local dos arquivos schema.")
             End If
 
-            If Not LocalArquivoSchema.EndsWith("\") Then
-                LocalArquivoSchema += "\"
+            If Not LocalArquivoSchema.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                LocalArquivoSchema += IO.Path.DirectorySeparatorChar
             End If
 
             Dim nfeSchemaPath As String = System.IO.Path.Combine(LocalArquivoSchema, "evCancMDFe_v3.00.xsd")

@@ -10,15 +10,35 @@ Imports System.Reflection
 ''' </summary>
 Public Module Ambiente
     Private Preparado As Boolean
+    <ThreadStatic> Private Guarda As Timer
+    ''' <summary>
+    ''' The message boxes the program showed during the tests, answered Yes by the guard.
+    ''' </summary>
+    Public ReadOnly Avisos As New Concurrent.ConcurrentQueue(Of String)
 
     Public Sub Prepara()
         Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        If Guarda Is Nothing Then
+            ' The windows confirm and report through modal message boxes; the guard answers them
+            ' (Yes) as a user would, so a test goes on instead of waiting.
+            Guarda = New Timer With {.Interval = 200}
+            AddHandler Guarda.Tick, AddressOf Responde
+            Guarda.Start()
+        End If
         If Preparado Then Return
         Dim Origem = AppDomain.CurrentDomain.BaseDirectory
         For Each Arquivo In {"Nfe_Net.ini", "ConfiguracaoSoma.txt", "UniNfeConfig.xml"}
             File.Copy(Path.Combine(Origem, Arquivo), Path.Combine(Application.StartupPath, Arquivo), True)
         Next
         Preparado = True
+    End Sub
+
+    Private Sub Responde(sender As Object, e As EventArgs)
+        For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name.Contains("MessageBox")).ToList()
+            Dim Texto = Caixa.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Avisos.Enqueue(Caixa.Text & ": " & If(Texto Is Nothing, "", CStr(Texto.GetValue(Caixa))))
+            Caixa.DialogResult = DialogResult.Yes
+        Next
     End Sub
 
     Public Function Controle(Of T As Control)(Janela As Form, Nome As String) As T

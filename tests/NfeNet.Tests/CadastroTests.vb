@@ -37,7 +37,7 @@ Public Class CadastroTests
             Controle(Of Control)(Janela, Campo).Text = Nome
             Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
             Dim I = Linha(Janela, Campo, Nome)
-            Assert.True(I >= 0, "incluído e listado")
+            Assert.True(I >= 0, "incluído e listado " & String.Join(" | ", Avisos))
 
             Chama(Controle(Of DataGridView)(Janela, "Grid"), "OnCellDoubleClick", New DataGridViewCellEventArgs(1, I))
             Assert.Equal(Nome, Controle(Of Control)(Janela, Campo).Text)
@@ -45,13 +45,12 @@ Public Class CadastroTests
             Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
             Assert.Equal(-1, Linha(Janela, Campo, Nome))
             I = Linha(Janela, Campo, Nome & " alterado")
-            Assert.True(I >= 0, "alterado")
+            Assert.True(I >= 0, "alterado " & String.Join(" | ", Avisos))
 
-            ' FrmCedente has no delete (ICedente has none); the others delete through their DAO.
+            ' FrmCedente has no delete (ICedente has none); the others delete after the confirmation.
             If Tipo IsNot GetType(FrmCedente) Then
-                Dim Registro = Controle(Of DataGridView)(Janela, "Grid").Rows(I).DataBoundItem
-                Assert.True(CBool(Chama(Janela, "Excluir", Registro)))
-                Chama(Janela, "CarregaGrid")
+                Chama(Controle(Of DataGridView)(Janela, "Grid"), "OnCellDoubleClick", New DataGridViewCellEventArgs(1, I))
+                Controle(Of Button)(Janela, "CmdExcluir").PerformClick()
                 Assert.Equal(-1, Linha(Janela, Campo, Nome & " alterado"))
             End If
         End Using
