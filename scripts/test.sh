@@ -8,7 +8,7 @@ dotnet build Backend.sln -nologo -v q
 export LD_LIBRARY_PATH="$PWD/stubs/Kernel32/bin${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 log=$(mktemp)
 status=0
-xvfb-run -a dotnet test Backend.sln --no-build -nologo 2>&1 | tee "$log" || status=$?
+xvfb-run -a dotnet test Backend.sln --no-build -nologo -m:1 2>&1 | tee "$log" || status=$?
 # One closing line for all the test projects.
 awk '/^(Passed|Failed)!/ { for (i = 1; i <= NF; i++) { if ($i == "Failed:") f += $(i+1); if ($i == "Passed:") p += $(i+1) } }
      END { printf "%d passed, %d failed\n", p, f }' "$log"

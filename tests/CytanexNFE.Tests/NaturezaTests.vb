@@ -8,11 +8,15 @@ Imports Cytanex.NFE
 ''' </summary>
 Public Class NaturezaTests
 
+    ''' <summary>
+    ''' The ini named after the project (here its own name, apart from the program's) beside the
+    ''' test host, pointing at the local MariaDB.
+    ''' </summary>
     Private Shared Sub PreparaBase()
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
-        BeltaRex.UtilNFe.Gl_NomeProjeto = "Nfe_Net"
-        AcessoDados.Utilitarios.NomeProjeto = "Nfe_Net"
-        File.WriteAllText(Path.Combine(Application.StartupPath, "Nfe_Net.ini"),
+        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
+        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
+        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
             "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
             "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
     End Sub

@@ -25,12 +25,14 @@ Public Module Ambiente
             AddHandler Guarda.Tick, AddressOf Responde
             Guarda.Start()
         End If
-        If Preparado Then Return
-        Dim Origem = AppDomain.CurrentDomain.BaseDirectory
-        For Each Arquivo In {"Nfe_Net.ini", "ConfiguracaoSoma.txt", "UniNfeConfig.xml"}
-            File.Copy(Path.Combine(Origem, Arquivo), Path.Combine(Application.StartupPath, Arquivo), True)
-        Next
-        Preparado = True
+        SyncLock Avisos
+            If Preparado Then Return
+            Dim Origem = AppDomain.CurrentDomain.BaseDirectory
+            For Each Arquivo In {"Nfe_Net.ini", "ConfiguracaoSoma.txt", "UniNfeConfig.xml"}
+                File.Copy(Path.Combine(Origem, Arquivo), Path.Combine(Application.StartupPath, Arquivo), True)
+            Next
+            Preparado = True
+        End SyncLock
     End Sub
 
     Private Sub Responde(sender As Object, e As EventArgs)

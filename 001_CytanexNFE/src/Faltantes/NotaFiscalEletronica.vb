@@ -92,7 +92,7 @@ Public Class NotaFiscalEletronica
         Dim Pedido As New XElement(XName.Get("consStatServ", Namespace_NFe),
                                    New XAttribute("versao", "4.00"),
                                    New XElement(XName.Get("tpAmb", Namespace_NFe), If(BeltaRex.Variaveis.ConfigSoma.AmientedeTeste, "2", "1")),
-                                   New XElement(XName.Get("cUF", Namespace_NFe), New CalculoImposto(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado).RecuperaCodigoIBGEEstado(Estado)),
+                                   New XElement(XName.Get("cUF", Namespace_NFe), Variaveis.RecuperaCodigoIBGEEstado(Estado)),
                                    New XElement(XName.Get("xServ", Namespace_NFe), "STATUS"))
         Dim Retorno As XmlDocument = Troca(Format(Now, "yyyyMMddTHHmmss") & "-ped-sta.xml", Pedido.ToString)
         Return Retorno IsNot Nothing AndAlso Campo(Retorno, "cStat") = "107"
