@@ -4,6 +4,13 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 if [ -x scripts/db-setup.sh ]; then bash scripts/db-setup.sh; fi
 dotnet build Backend.sln -nologo -v q
+# The servers' tests (tests/Servidores.Tests): a signing certificate in the database, the hosts the code names
+# pointed at this machine, and the local certificate authority that Mono trusts.
+bash scripts/cert-setup.sh
+for h in www.google.com www.globo.com $(sed 's/#.*//' stubs/SefazLocal/hosts.txt); do
+    grep -q "[[:space:]]$h\$" /etc/hosts || echo "127.0.0.1 $h" >> /etc/hosts
+done
+sh stubs/SefazLocal/tls-setup.sh
 # The stand-in for Kernel32's ini calls (stubs/Kernel32) is found through this path by the test host.
 export LD_LIBRARY_PATH="$PWD/stubs/Kernel32/bin${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 log=$(mktemp)

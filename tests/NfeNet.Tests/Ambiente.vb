@@ -2,6 +2,9 @@ Imports System.Globalization
 Imports System.IO
 Imports System.Reflection
 
+' WinForms under Mono is not thread-safe: the tests that open windows run one at a time.
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' What NFe finds beside NFe.exe when it runs: its ini (database on the local MariaDB),
 ''' ConfiguracaoSoma.txt and UniNfeConfig.xml. The program reads them from Application.StartupPath,
@@ -18,6 +21,8 @@ Public Module Ambiente
 
     Public Sub Prepara()
         Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        While Avisos.TryDequeue(Nothing)
+        End While
         If Guarda Is Nothing Then
             ' The windows confirm and report through modal message boxes; the guard answers them
             ' (Yes) as a user would, so a test goes on instead of waiting.

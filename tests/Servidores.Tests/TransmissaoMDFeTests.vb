@@ -1,0 +1,85 @@
+Imports BeltaRex
+Imports ComunicaoSefaz
+Imports Xunit
+
+''' <summary>
+''' The jobs of TransmissaoMDFe against the local SEFAZ replacement: the taxpayer register
+''' consulta (address from WebServiceSefaz, CadastroContribuinte) and the MDF-e transmission (fixed
+''' https host of the homologation environment, pointed here by the run's hosts file).
+''' </summary>
+<Collection("Servidores")>
+Public Class TransmissaoMDFeTests
+    Private ReadOnly Servidor As ServidorLocal
+
+    Public Sub New(Servidor As ServidorLocal)
+        Me.Servidor = Servidor
+        Servidor.Prepara()
+    End Sub
+
+    <Fact>
+    Public Sub ConsultaCadastroDoEmitenteTrazONomeEAInscricaoDoCadastroDaEmpresa()
+        Dim Transmissao As New TransmissaoMDFe(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
+        Dim Dados As DadosContribuinte = Nothing
+        AddHandler Transmissao.onRetornoConsultaContribuinte, Sub(D) Dados = D
+        Dim Empresa = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
+        Dim Cnpj = UtilNFe.AcertaCamposNumero(Empresa.CNPJ)
+
+        Transmissao.Consulta_Contribuinte(Cnpj, Empresa.Estado, Cnpj)
+
+        Assert.True(Dados IsNot Nothing, Servidor.Log)
+        Assert.Equal("111", Dados.cStat)
+        Dim Cadastro = Assert.Single(Dados.Cadastros)
+        Assert.Equal(Cnpj, Cadastro.CNPJ)
+        Assert.Equal(Empresa.Nome, Cadastro.xNome)
+        Assert.Equal(UtilNFe.AcertaCamposNumero(Empresa.InscricaoEstaduas), Cadastro.IE)
+        Assert.Equal("1", Cadastro.cSit)
+    End Sub
+
+    ''' <summary>
+    ''' A road MDF-e of the emitter's own vehicle carrying one note, filled as
+    ''' FrmNotaFiscalMDFe.Gera_Lista_MDFe fills it from the window, generated, signed and sent by
+    ''' Transmite_MDFe.
+    ''' </summary>
+    <Fact>
+    Public Sub MDFeAutorizadoComAChaveDoEmitenteENumero()
+        Dim Emitente = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
+        Dim Cidade = New DAOCliente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Busca_Cidade(0, Emitente.Estado, Emitente.Cidade)(0)
+        Emitente.IBGE_Municipio = Cidade.IBGECidade
+        Dim Configuracao = New ADO.AdoConfiguracao(ServidorLocal.NomeProjeto, ServidorLocal.Sistema, "").RecuperaConfiguracao_MDFe()(0)
+        Dim Manifesto As New Percistencia.NotaFiscal_MDFe With {
+            .TipoAmbiente = If(Configuracao.Homologacao_MDFe, 2, 1), .NumeroNF = "701", .Emissao = Date.Today, .Hora = "",
+            .TipoTransporte = "1", .Modelo = "58", .Serie = "1", .TipoEmissao = "1",
+            .NomeMunicipio_Carregamento = Cidade.Nome, .CidadeOrigem = Cidade.Nome, .UFOrigem = Cidade.Estado,
+            .CidadeDestino = Cidade.Nome, .UFDestino = Cidade.Estado, .IBGE_Municipio_Carregamento = Cidade.IBGECidade,
+            .Lista_Percursos = New List(Of Percistencia.Cidade) From {Cidade},
+            .RNTRC_Transportadora = Configuracao.RNTRC, .RNTRC_Responsavel = Configuracao.RNTRC, .CIOT = Configuracao.CIOT,
+            .CNPJ_CPF_Responsavel = Emitente.CNPJ, .Tipo_Proprietario_Veiculo = 0,
+            .IE_Propietario_Veiculo = Emitente.InscricaoEstaduas, .CNPJ_CPF_Propietario_Veiculo = Emitente.CNPJ,
+            .Nome_Proprietario_Veiculo = Emitente.Nome, .RNTRC_propietario_Veiculo = Configuracao.RNTRC,
+            .Placa_Veiculo = "ABC1D23", .Renavam = "12345678901", .UF_Veiculo = "MG", .Peso_Veiculo_Vazio = 5000D,
+            .Capacidade_Maxima_Veiculo = 12000D, .Capacidade_Maxima_M3_Veiculo = 40D,
+            .Motorista_Veiculo = "JOSE DA SILVA", .CPF_Motorista_Veiculo = "529.982.247-25",
+            .Lista_NFe_Referenciadas = New List(Of Percistencia.NFe) From {New Percistencia.NFe With {
+                .ChaveAcesso = "31250111222333000181550010000005011000005014", .Cidade = Cidade.Nome, .UF = Cidade.Estado,
+                .IBGE_Cidade = Cidade.IBGECidade, .IBGE_Estado = Cidade.IBGEEstado}},
+            .Quant_NFe_Vinculado = 1, .Unid_Medida_Carga = "KG", .Cod_Unid_Medida_Carga = "01", .Peso_Carga = 800D, .ValorTotal = 250D,
+            .Emitente = Emitente, .ChaveAcesso = "", .Protocolo = "", .Status = "", .Retorno_Sefaz = "",
+            .Produto_Predominante = New Percistencia.Produto_Predominate, .Informacao_Lotacao = New Percistencia.Informacao_Lotacao,
+            .Informacao_Pagamento = New Percistencia.Informacao_Pagamento}
+        Dim Transmissao As New TransmissaoMDFe(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
+        Dim Codigo As String = "", Protocolo As String = ""
+        AddHandler Transmissao.onRespostaSefaz, Sub(C, P, Ch, M, D, Q) Codigo = C & " " & M
+        AddHandler Transmissao.onProtocolo, Sub(P) Protocolo = P
+
+        Assert.True(Transmissao.Transmite_MDFe(Manifesto), Codigo & " " & Servidor.Log)
+
+        Assert.StartsWith("100", Codigo)
+        Assert.Matches("^1\d{14}$", Protocolo)
+        ' Key: cUF of the emitter's city, AAMM, CNPJ, model 58, series, number, emission type, cMDF, DV.
+        Dim Chave = Manifesto.ChaveAcesso
+        Assert.Equal(Cidade.IBGECidade.Substring(0, 2), Chave.Substring(0, 2))
+        Assert.Equal(UtilNFe.AcertaCamposNumero(Emitente.CNPJ), Chave.Substring(6, 14))
+        Assert.Equal("58001000000701", Chave.Substring(20, 14))
+    End Sub
+
+End Class
