@@ -3,6 +3,7 @@ Imports BeltaRex
 Imports System.Net.Mail
 Imports AcessoDados
 Imports Cytanex.NFE.Boleto_Net
+Imports BeltaRex.Percistencia
 
 Public Class FrmGeraBoleto
     Dim LcProjeto As String = "Selvinix"
@@ -323,7 +324,7 @@ Public Class FrmGeraBoleto
     End Function
     Function Cliente_Existe(codigo_Cliente As String) As Boolean
         Cliente_Existe = True
-        Dim DAOCliente As New DAOCliente
+        Dim DAOCliente As New DAOCliente(LcProjeto, LcImplementado)
         DAOCliente.Nome_Projeto = LcProjeto
         DAOCliente.Sistema_Implementado = LcImplementado
         Dim Clientes As List(Of Cliente) = DAOCliente.PesquisaCliente_Codigo(CLng(codigo_Cliente))
@@ -337,7 +338,7 @@ Public Class FrmGeraBoleto
 
     Function Get_Email_Destino(Codigo_Cliente As String) As String
         Get_Email_Destino = ""
-        Dim DAOCliente As New DAOCliente
+        Dim DAOCliente As New DAOCliente(LcProjeto, LcImplementado)
         DAOCliente.Nome_Projeto = LcProjeto
         DAOCliente.Sistema_Implementado = LcImplementado
         Dim Clientes As List(Of Cliente) = DAOCliente.PesquisaCliente_Codigo(CLng(Codigo_Cliente))
@@ -350,7 +351,7 @@ Public Class FrmGeraBoleto
 
     Function Get_Email_Financeiro(Codigo_Cliente As String) As String
         Get_Email_Financeiro = ""
-        Dim DAOCliente As New DAOCliente
+        Dim DAOCliente As New DAOCliente(LcProjeto, LcImplementado)
         DAOCliente.Nome_Projeto = LcProjeto
         DAOCliente.Sistema_Implementado = LcImplementado
         Dim Clientes As List(Of Cliente) = DAOCliente.PesquisaCliente_Codigo(CLng(Codigo_Cliente))

@@ -1,7 +1,8 @@
 #!/bin/sh
 # Stand-in set-up, not part of the program: the local certificates that let the SefazLocal
 # stand-in answer on https for the hosts the code names (hosts.txt), for runs and tests on this
-# machine only. Makes once a local certificate authority (tls/ca.pem) and a server certificate for
+# machine only. Makes once a local certificate authority (ca.pem, kept per user outside the checkout, so that
+# every checkout of the machine shares the one authority Mono trusts) and a server certificate for
 # every host of hosts.txt signed by it (made again when the list changes), puts the server
 # certificate where Mono's HttpListener reads it for the https port
 # (~/.config/.mono/httplistener/<port>.cer and .pvk), and adds the authority to the current user's
@@ -11,14 +12,14 @@
 set -e
 HERE=$(cd "$(dirname "$0")" && pwd)
 PORT=${SEFAZ_HTTPS_PORT:-443}
-DIR=$HERE/tls
+DIR=${SEFAZ_TLS_DIR:-${XDG_CONFIG_HOME:-$HOME/.config}/sefazlocal-tls}
 MONO=${XDG_CONFIG_HOME:-$HOME/.config}/.mono/httplistener
 mkdir -p "$DIR" "$MONO"
 
 SAN=$(sed 's/#.*//' "$HERE/hosts.txt" | awk 'NF { printf "%sDNS:%s", (n++ ? "," : ""), $1 }')
 
 if [ ! -f "$DIR/ca.pem" ]; then
-    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/O=SefazLocal/CN=SefazLocal CA de teste" \
+    openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/O=SefazLocal/CN=SefazLocal CA de teste $(date +%s)" \
         -addext "basicConstraints=critical,CA:TRUE" -addext "keyUsage=critical,keyCertSign,cRLSign" \
         -keyout "$DIR/ca.key" -out "$DIR/ca.pem" 2>/dev/null
     rm -f "$DIR/server.pem"
