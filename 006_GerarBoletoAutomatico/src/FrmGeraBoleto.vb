@@ -437,15 +437,16 @@ Public Class FrmGeraBoleto
 
 
         UtilNFe.LeXMLConfiguracao()
-        ' Splits the last slip's path at the final backslash; for "C:\Boletos\1234-1.pdf" the
+        ' Splits the last slip's path at the final folder separator; for "C:\Boletos\1234-1.pdf" the
         ' folder is "C:\Boletos\" and the name prefix before the first dash is "1234".
-        Dim Caminho = Nome_Arquivo.Substring(0, Nome_Arquivo.LastIndexOf("\") + 1)
-        Dim Nome = Nome_Arquivo.Substring(Nome_Arquivo.LastIndexOf("\") + 1)
+        Dim Caminho = Nome_Arquivo.Substring(0, Nome_Arquivo.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
+        Dim Nome = Nome_Arquivo.Substring(Nome_Arquivo.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
         Dim Lista_Nome = Nome.Split("-"c)
         Nome = Lista_Nome(0)
-        Dim FileMask As String = "*.PDF"
-        ' The mask resolves to "*.PDF" in the top folder only; every PDF whose name contains the
-        ' prefix, ignoring case, is attached, so "51234.pdf" also matches "1234".
+        Dim FileMask As String = "*.pdf"
+        ' The mask resolves to "*.pdf" (BoletosBancario's file names) in the top folder only; every
+        ' PDF whose name contains the prefix, ignoring case, is attached, so "51234.pdf" also
+        ' matches "1234".
         Dim files = From f In System.IO.Directory.GetFiles(Caminho, "*" & If(FileMask.StartsWith("*"), FileMask.Substring(1), FileMask), System.IO.SearchOption.TopDirectoryOnly)
                     Where f.ToLower.Contains(Nome.ToLower)
                     Select New IO.FileInfo(f)

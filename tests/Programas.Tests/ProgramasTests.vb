@@ -7,10 +7,6 @@ Imports Xunit
 ''' </summary>
 Public Class ProgramasTests
 
-    Private Shared Function Controle(Of T As Control)(Janela As Form, Nome As String) As T
-        Return DirectCast(Janela.Controls.Find(Nome, True)(0), T)
-    End Function
-
     ''' <summary>
     ''' Bradesco's digit of carteira + nosso número: modulo 11 with weights 2 to 7 from the right;
     ''' remainder 0 gives "0", remainder 1 gives "P", else 11 minus the remainder.
@@ -26,6 +22,7 @@ Public Class ProgramasTests
 
     <Fact>
     Public Sub CalcularDigitoMostraODigitoBradesco()
+        IniciaGuarda()
         ' One number of each kind of result: a digit, "P" and "0".
         Dim Numeros As New List(Of String) From {"123"}
         For Each Alvo In {"P", "0"}
