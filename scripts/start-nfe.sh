@@ -53,4 +53,5 @@ else
 fi
 
 cd "$DIR"
-xvfb-run -a mono "$EXE"
+# The program reads numbers and dates the Brazilian way.
+LANG=pt_BR.UTF-8 xvfb-run -a mono "$EXE"
