@@ -34,7 +34,7 @@ Public Class BoletoAutomaticoTests
         End Using
     End Sub
 
-    <Fact>
+    <Fact(Skip:="SELVINIX reads payment types (TipoMonetarioSelvinix, alid008) and customers through Access/OleDb, which Mono has not (001 ContasReceberSelvinix.CriaLista)")>
     Public Sub FiltrarListaAsReceitasDasNotas()
         Prepara()
         Dim Nota = CInt(Now.Ticks Mod 100000) + 500000
