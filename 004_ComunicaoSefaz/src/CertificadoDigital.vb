@@ -71,6 +71,9 @@ Public Class CertificadoDigital
             xmlDsigC14NTransformXml = New XmlDsigC14NTransform
             Reference.AddTransform(xmlDsigC14NTransformXml)
 
+            ' The SEFAZ signature schema (xmldsig-core-schema_v1.01) fixes SHA-1 and RSA-SHA1.
+            Reference.DigestMethod = "http://www.w3.org/2000/09/xmldsig#sha1"
+            SignedXml.SignedInfo.SignatureMethod = "http://www.w3.org/2000/09/xmldsig#rsa-sha1"
             SignedXml.AddReference(Reference)
             keyInfo = New System.Security.Cryptography.Xml.KeyInfo()
             keyInfo.AddClause(New System.Security.Cryptography.Xml.KeyInfoX509Data(_Certificado))

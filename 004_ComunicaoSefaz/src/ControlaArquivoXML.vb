@@ -865,6 +865,16 @@ Public Class ControlaArquivoXML
     End Function
 
     ''' <summary>
+    ''' The schema folder as a full path of this machine, which the schema set reads as a file URI.
+    ''' Where "\" is no separator (Linux), the configured C:\Schemas is the folder C:/Schemas under the
+    ''' working folder; on Windows the path is kept as it is.
+    ''' </summary>
+    Private Shared Function CaminhoLocal(Caminho As String) As String
+        If String.IsNullOrEmpty(Caminho) Then Return Caminho
+        Return Path.GetFullPath(Caminho.Replace("\"c, Path.DirectorySeparatorChar))
+    End Function
+
+    ''' <summary>
     ''' Errors are logged, not thrown, and Configuracao keeps its previous value.
     ''' </summary>
     Private Sub RecuperaConfiguracao()
@@ -872,6 +882,7 @@ Public Class ControlaArquivoXML
         Try
             Dim AdoServico As New AdoConfiguracao(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
             Configuracao = AdoServico.RecuperaConfiguracao()
+            Configuracao.ForEach(Sub(c) c.EnderecoSchema = CaminhoLocal(c.EnderecoSchema))
 
 
         Catch ex As Exception
@@ -888,6 +899,7 @@ Public Class ControlaArquivoXML
         Try
             Dim AdoServico As New AdoConfiguracao(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
             Configuracao_MDFe = AdoServico.RecuperaConfiguracao_MDFe()
+            Configuracao_MDFe.ForEach(Sub(c) c.LocalArquivoSchema_MFDe = CaminhoLocal(c.LocalArquivoSchema_MFDe))
 
 
         Catch ex As Exception
@@ -904,6 +916,7 @@ Public Class ControlaArquivoXML
         Try
             Dim AdoServico As New AdoConfiguracao(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
             Configuracao_NFSe = AdoServico.RecuperaConfiguracao_NFSe()
+            Configuracao_NFSe.ForEach(Sub(c) c.LocalArquivoSchema_NFSe = CaminhoLocal(c.LocalArquivoSchema_NFSe))
 
 
         Catch ex As Exception

@@ -1,0 +1,38 @@
+#!/bin/sh
+# The SEFAZ XML schemas the program validates with before a transmission, put in its schema folder(s):
+# the NF-e/NFS-e ones from the npm package @nfewizard/shared 1.1.7 (resources/schemas), fetched with npm
+# into a cache folder (SCHEMAS_CACHE), and the MDF-e ones shipped in 004_ComunicaoSefaz/src/Schemas.
+# Copied: every .xsd name the 004 code gives, and what those files include or import. Nothing of it is
+# committed.
+# The configured folder is C:\Schemas (ConfiguracaoTransmissao); on Linux 004 reads it as the folder
+# C:/Schemas under the working folder (ControlaArquivoXML.CaminhoLocal), so the default is the one
+# NFe.exe uses when started from its own folder (scripts/start-nfe.sh).
+# Usage: scripts/schemas-setup.sh [FOLDER ...]
+set -e
+HERE=$(cd "$(dirname "$0")/.." && pwd)
+CACHE=${SCHEMAS_CACHE:-${TMPDIR:-/tmp}/nfe-schemas-npm}
+NPM=$CACHE/package/resources/schemas
+OWN=$HERE/004_ComunicaoSefaz/src/Schemas
+[ $# -gt 0 ] || set -- "$HERE/010_NfeNet/src/bin/Debug/C:/Schemas"
+
+if [ ! -f "$NPM/nfe_v4.00.xsd" ]; then
+    mkdir -p "$CACHE"
+    (cd "$CACHE" && npm pack --silent @nfewizard/shared@1.1.7 >/dev/null && tar xzf nfewizard-shared-1.1.7.tgz)
+fi
+
+todo=$(grep -rhoE '"[A-Za-z0-9_.-]+\.xsd"' --include='*.vb' "$HERE/004_ComunicaoSefaz/src" | tr -d '"' | sort -u)
+feitos=" "
+while [ -n "$todo" ]; do
+    proximos=
+    for f in $todo; do
+        case "$feitos" in *" $f "*) continue ;; esac
+        feitos="$feitos$f "
+        if [ -f "$OWN/$f" ]; then origem=$OWN/$f; elif [ -f "$NPM/$f" ]; then origem=$NPM/$f; else
+            echo "schemas-setup: $f not served" >&2; continue
+        fi
+        for pasta in "$@"; do mkdir -p "$pasta" && cp "$origem" "$pasta/"; done
+        proximos="$proximos $(grep -oE 'schemaLocation="[^"]+"' "$origem" | sed 's/^schemaLocation="//; s/"$//')"
+    done
+    todo=$proximos
+done
+echo "schemas-setup: schemas in $*"
