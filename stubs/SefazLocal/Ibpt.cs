@@ -111,7 +111,7 @@ namespace SefazLocal
             return d.ToString(CultureInfo.InvariantCulture);
         }
 
-        private static string Texto(string s)
+        internal static string Texto(string s)
         {
             var sb = new StringBuilder();
             foreach (char c in s ?? "")
@@ -123,7 +123,7 @@ namespace SefazLocal
             return sb.ToString();
         }
 
-        private static Resposta Json(int status, string corpo)
+        internal static Resposta Json(int status, string corpo)
         {
             return new Resposta { Status = status, Tipo = "application/json; charset=utf-8", Corpo = corpo };
         }

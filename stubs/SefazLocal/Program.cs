@@ -1,13 +1,15 @@
 // Stand-in, not the real service: a local replacement of the SEFAZ NF-e web services (status,
 // autorizacao, evento, inutilizacao, consulta, distribuicao, consulta cadastro), of the MDF-e
 // services (MDFeRecepcaoSinc, MDFeRecepcaoEvento), of the IBPT rates API and of the licence service
-// WsNFe.asmx and of the update service WsNFeAtualiza.asmx, for runs and tests on this machine. It
+// WsNFe.asmx, of the update service WsNFeAtualiza.asmx and of the public CNPJ (ReceitaWS) and CEP (ViaCEP)
+// look-ups, for runs and tests on this machine. It
 // listens on this machine only (the hosts named by the code are pointed at 127.0.0.1 by the run's
 // hosts file). Every answer is computed from the request; the notes and MDF-e it authorises, their
 // events and the inutilised ranges are kept in the data folder, so a consulta, a cancel or a carta de
 // correcao answers from them. The taxpayer register (Tabelas/Cadastro.xml) and the IBPT rates
 // (Tabelas/Ibpt.csv) are small files shipped with it. The licence service always refuses. The update
-// service answers from the versions folder (<version>.zip; Atualizacao.cs).
+// service answers from the versions folder (<version>.zip; Atualizacao.cs). The CNPJ look-up answers from
+// the register, the CEP look-up from Tabelas/Cep.csv (ConsultaPublica.cs).
 //
 //   mono SefazLocal.exe [--port 8910] [--data DIR] [--versions DIR] [--licence PREFIX ...] [--https-port 443] [--hosts FILE]
 //
@@ -58,7 +60,8 @@ namespace SefazLocal
 
             var store = new Store(data);
             var servicos = new Servicos(new NFeServices(store, new ConsultaCadastro(Path.Combine(tabelas, "Cadastro.xml"))),
-                new MDFeServices(store), new Ibpt(Path.Combine(tabelas, "Ibpt.csv")), new Atualizacao(versoes, data));
+                new MDFeServices(store), new Ibpt(Path.Combine(tabelas, "Ibpt.csv")), new Atualizacao(versoes, data),
+                new ConsultaPublica(Path.Combine(tabelas, "Cadastro.xml"), Path.Combine(tabelas, "Cep.csv")));
             int started = 0;
             started += Listen("http://127.0.0.1:" + port + "/ws/", servicos.Handle);
             started += Listen("http://127.0.0.1:" + port + "/api/", servicos.Handle);
@@ -151,7 +154,8 @@ namespace SefazLocal
     /// <summary>
     /// Picks the service by the path: /api/v1/produtos is IBPT; else the last segment, whatever its
     /// case and with or without ".asmx", so the paths of the URLs the code names reach the same
-    /// services as /ws/&lt;Service&gt;; WsNFeAtualiza is the update service.
+    /// services as /ws/&lt;Service&gt;; WsNFeAtualiza is the update service; /v1/cnpj/&lt;CNPJ&gt; is the CNPJ
+    /// look-up and /ws/&lt;CEP&gt;/json the CEP look-up.
     /// </summary>
     internal sealed class Servicos
     {
@@ -159,9 +163,11 @@ namespace SefazLocal
         private readonly MDFeServices _mdfe;
         private readonly Ibpt _ibpt;
         private readonly Atualizacao _atualizacao;
+        private readonly ConsultaPublica _publica;
 
-        public Servicos(NFeServices nfe, MDFeServices mdfe, Ibpt ibpt, Atualizacao atualizacao)
+        public Servicos(NFeServices nfe, MDFeServices mdfe, Ibpt ibpt, Atualizacao atualizacao, ConsultaPublica publica)
         {
+            _publica = publica;
             _nfe = nfe;
             _mdfe = mdfe;
             _ibpt = ibpt;
@@ -171,6 +177,9 @@ namespace SefazLocal
         public Resposta Handle(Uri url, string body)
         {
             if (url.AbsolutePath.EndsWith("/api/v1/produtos", StringComparison.OrdinalIgnoreCase)) return _ibpt.Handle(url.Query);
+            var partes = url.AbsolutePath.Trim('/').Split('/');
+            if (partes.Length == 3 && partes[0] == "v1" && partes[1] == "cnpj") return _publica.Cnpj(partes[2]);
+            if (partes.Length == 3 && partes[0] == "ws" && partes[2] == "json") return _publica.Cep(partes[1]);
             string nome = url.AbsolutePath.TrimEnd('/');
             nome = nome.Substring(nome.LastIndexOf('/') + 1);
             if (nome.EndsWith(".asmx", StringComparison.OrdinalIgnoreCase)) nome = nome.Substring(0, nome.Length - 5);
