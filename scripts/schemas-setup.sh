@@ -28,7 +28,7 @@ while [ -n "$todo" ]; do
         case "$feitos" in *" $f "*) continue ;; esac
         feitos="$feitos$f "
         if [ -f "$OWN/$f" ]; then origem=$OWN/$f; elif [ -f "$NPM/$f" ]; then origem=$NPM/$f; else
-            echo "schemas-setup: $f not served" >&2; continue
+            echo "schemas-setup: $f: no package serves it and none is shipped" >&2; continue
         fi
         for pasta in "$@"; do mkdir -p "$pasta" && cp "$origem" "$pasta/"; done
         proximos="$proximos $(grep -oE 'schemaLocation="[^"]+"' "$origem" | sed 's/^schemaLocation="//; s/"$//')"
