@@ -9,13 +9,16 @@
 #      certificate Mono trusts for the https ones (stubs/SefazLocal/tls-setup.sh); the update
 #      service's FTP download is served by vsftpd from the same versions folder (SEFAZ_VERSIONS,
 #      <version>.zip files; stubs/SefazLocal/ftp-setup.sh),
-#   3. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
+#   3. the local SQL Server stand-in (stubs/SqlServerLocal) on 127.0.0.1:1433, handing on to MariaDB:
+#      Nfe_Net.ini names TipoBanco=SQLSERVER (the FENRAVAN edition's SqlClient classes),
+#   4. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
 #      UniNfeConfig.xml are read beside the exe).
 # Usage: scripts/start-nfe.sh            (NFE_EXE=... to run another build)
 set -e
 
 HERE=$(cd "$(dirname "$0")/.." && pwd)
 EXE=${NFE_EXE:-$HERE/010_NfeNet/src/bin/Debug/NFe.exe}
+SQLSRV=${SQLSERVER_EXE:-$HERE/stubs/SqlServerLocal/bin/Debug/SqlServerLocal.exe}
 STUB=${SEFAZ_EXE:-$HERE/stubs/SefazLocal/bin/Debug/SefazLocal.exe}
 DATA=$HERE/010_NfeNet/src
 
@@ -34,6 +37,17 @@ for f in Nfe_Net.ini ConfiguracaoSoma.txt UniNfeConfig.xml; do
 done
 
 STUB_PID=
+SQLSRV_PID=
+# Both stand-ins end with this script, each by its own PID.
+trap 'kill $STUB_PID $SQLSRV_PID 2>/dev/null || true' EXIT INT TERM
+if [ -f "$SQLSRV" ]; then
+    mono "$SQLSRV" &
+    SQLSRV_PID=$!
+    sleep 2
+else
+    echo "start-nfe: $SQLSRV not built; no SQL Server on 127.0.0.1:1433" >&2
+fi
+
 if [ -f "$STUB" ]; then
     # Fixed in the code: the licence service host (001 ControleBloqueioNFe), the hosts pinged
     # before a transmission (004 Utilitarios.InternetConectada) and the https hosts of hosts.txt.
@@ -46,7 +60,6 @@ if [ -f "$STUB" ]; then
     sh "$HERE/stubs/SefazLocal/ftp-setup.sh" "$VERSOES" || echo "start-nfe: no FTP for the update service" >&2
     mono "$STUB" --data "${SEFAZ_DATA:-$HERE/stubs/SefazLocal/data}" --versions "$VERSOES" &
     STUB_PID=$!
-    trap 'kill $STUB_PID 2>/dev/null || true' EXIT INT TERM
     sleep 1
 else
     echo "start-nfe: $STUB not built; SEFAZ services unavailable" >&2

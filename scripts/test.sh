@@ -4,6 +4,13 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 if [ -x scripts/db-setup.sh ]; then bash scripts/db-setup.sh; fi
 dotnet build Backend.sln -nologo -v q
+# The local SQL Server stand-in (stubs/SqlServerLocal) that Nfe_Net.ini names, ended by its PID on exit.
+sqlsrv=stubs/SqlServerLocal/bin/Debug/SqlServerLocal.exe
+[ -f "$sqlsrv" ] || dotnet build stubs/SqlServerLocal/SqlServerLocal.csproj -nologo -v q
+mono "$sqlsrv" &
+sqlsrv_pid=$!
+trap 'kill $sqlsrv_pid 2>/dev/null || true' EXIT
+for i in 1 2 3 4 5 6 7 8 9 10; do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.5; done
 # The servers' tests (tests/Servidores.Tests): a signing certificate in the database, the hosts the code names
 # pointed at this machine, and the local certificate authority that Mono trusts.
 bash scripts/cert-setup.sh
