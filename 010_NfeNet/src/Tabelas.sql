@@ -9,7 +9,8 @@
 # Tables and columns are the ones the code names in its SQL (INSERT/UPDATE/SELECT/WHERE) and
 # the columns it reads from the rows. The server runs with lower_case_table_names=1 (the code
 # spells one table several ways) and without strict sql_mode (see scripts/db-setup.sh).
-# Yes/No columns are TINYINT(1), as Access returns them as booleans.
+# Yes/No columns are BIT(1), SQL Server's bit: a VB True written as -1 is stored as 1 (non-strict
+# sql_mode), and the SQL Server stand-in (stubs/SqlServerLocal) returns them as booleans.
 #
 # Two names are reserved words in MariaDB (configuracoes.SSL, cst.Mod) and are written with
 # their table name; the columns of Municipios with spaces in their names come from a
@@ -19,7 +20,7 @@
 # Impostos (Impostos*.CriarTabelaImpostos), ImpostoGeral (ADOImpostoGeralRepository).
 #
 CREATE TABLE IF NOT EXISTS Alid001 (
-  Ativo TINYINT(1) DEFAULT 0,
+  Ativo BIT(1) DEFAULT 0,
   Bairro VARCHAR(150),
   CEP VARCHAR(150),
   CGC VARCHAR(150),
@@ -121,7 +122,7 @@ CREATE TABLE IF NOT EXISTS Alid009 (
   CST_Cupom VARCHAR(150),
   custoaltocusto DOUBLE DEFAULT 0,
   custobaixocusto DOUBLE DEFAULT 0,
-  Desativar TINYINT(1) DEFAULT 0,
+  Desativar BIT(1) DEFAULT 0,
   descon VARCHAR(150),
   FABRICANTE VARCHAR(150),
   Grupo VARCHAR(150),
@@ -130,7 +131,7 @@ CREATE TABLE IF NOT EXISTS Alid009 (
   ImpostoTotal VARCHAR(150),
   ipi DOUBLE DEFAULT 0,
   ItemNovo VARCHAR(150),
-  liberado TINYINT(1) DEFAULT 0,
+  liberado BIT(1) DEFAULT 0,
   local1 VARCHAR(150),
   local2 VARCHAR(150),
   lucro VARCHAR(150),
@@ -208,7 +209,7 @@ CREATE TABLE IF NOT EXISTS Alid050 (
   tiponota VARCHAR(60),
   TipoOperacao VARCHAR(60),
   TIPOTRANS VARCHAR(60),
-  transmitida TINYINT(1) DEFAULT 0,
+  transmitida BIT(1) DEFAULT 0,
   TRANSP VARCHAR(150),
   UFMUNIC VARCHAR(150),
   UFTRANS VARCHAR(150),
@@ -284,7 +285,7 @@ CREATE TABLE IF NOT EXISTS alid052 (
   PRIMARY KEY (codigo)
 );
 CREATE TABLE IF NOT EXISTS Alid200 (
-  Ativo TINYINT(1) DEFAULT 0,
+  Ativo BIT(1) DEFAULT 0,
   Codigo BIGINT NOT NULL AUTO_INCREMENT,
   nome VARCHAR(150),
   COMISSAO DOUBLE DEFAULT 0,
@@ -362,7 +363,7 @@ CREATE TABLE IF NOT EXISTS CabecalhoEvento (
 );
 CREATE TABLE IF NOT EXISTS CabecalhoNFe (
   Arquivo LONGTEXT,
-  Baixado TINYINT(1) DEFAULT 0,
+  Baixado BIT(1) DEFAULT 0,
   ChaveAcesso VARCHAR(150),
   CNPJ VARCHAR(150),
   CPF VARCHAR(150),
@@ -371,7 +372,7 @@ CREATE TABLE IF NOT EXISTS CabecalhoNFe (
   Emissao DATETIME NULL,
   Id BIGINT NOT NULL AUTO_INCREMENT,
   IE VARCHAR(150),
-  Lancado TINYINT(1) DEFAULT 0,
+  Lancado BIT(1) DEFAULT 0,
   NSU BIGINT DEFAULT 0,
   NumeroNF BIGINT DEFAULT 0,
   Protocolo VARCHAR(150),
@@ -404,13 +405,13 @@ CREATE TABLE IF NOT EXISTS cClass (
   dIniVig DATETIME NULL,
   Identificacao BIGINT DEFAULT 0,
   Identificação BIGINT DEFAULT 0,
-  ind_CredPres TINYINT(1) DEFAULT 0,
-  ind_gTribRegular TINYINT(1) DEFAULT 0,
-  ind_RedutorBC TINYINT(1) DEFAULT 0,
-  indMono TINYINT(1) DEFAULT 0,
-  indMonoDif TINYINT(1) DEFAULT 0,
-  indMonoRet TINYINT(1) DEFAULT 0,
-  indMonoReten TINYINT(1) DEFAULT 0,
+  ind_CredPres BIT(1) DEFAULT 0,
+  ind_gTribRegular BIT(1) DEFAULT 0,
+  ind_RedutorBC BIT(1) DEFAULT 0,
+  indMono BIT(1) DEFAULT 0,
+  indMonoDif BIT(1) DEFAULT 0,
+  indMonoRet BIT(1) DEFAULT 0,
+  indMonoReten BIT(1) DEFAULT 0,
   LC21425 VARCHAR(150),
   LcRedacao LONGTEXT,
   NomecClassTrib VARCHAR(150),
@@ -443,11 +444,11 @@ CREATE TABLE IF NOT EXISTS CEST (
 CREATE TABLE IF NOT EXISTS Cfop (
   cfop VARCHAR(150),
   CodigoCFOP BIGINT DEFAULT 0,
-  Comunicacao TINYINT(1) DEFAULT 0,
-  Consumidor TINYINT(1) DEFAULT 0,
+  Comunicacao BIT(1) DEFAULT 0,
+  Consumidor BIT(1) DEFAULT 0,
   descricao LONGTEXT,
-  Devolucao TINYINT(1) DEFAULT 0,
-  Entrada TINYINT(1) DEFAULT 0,
+  Devolucao BIT(1) DEFAULT 0,
+  Entrada BIT(1) DEFAULT 0,
   id BIGINT NOT NULL AUTO_INCREMENT,
   idCSTCSOSN BIGINT DEFAULT 0,
   idempresa BIGINT DEFAULT 0,
@@ -455,10 +456,10 @@ CREATE TABLE IF NOT EXISTS Cfop (
   ListaCST VARCHAR(150),
   ListaCSTSimples VARCHAR(150),
   NOME VARCHAR(150),
-  Padrao TINYINT(1) DEFAULT 0,
+  Padrao BIT(1) DEFAULT 0,
   qtdBase DOUBLE DEFAULT 0,
-  Saida TINYINT(1) DEFAULT 0,
-  Transporte TINYINT(1) DEFAULT 0,
+  Saida BIT(1) DEFAULT 0,
+  Transporte BIT(1) DEFAULT 0,
   PRIMARY KEY (id)
 );
 CREATE TABLE IF NOT EXISTS cidade (
@@ -470,7 +471,7 @@ CREATE TABLE IF NOT EXISTS cidade (
   Nome VARCHAR(150)
 );
 CREATE TABLE IF NOT EXISTS Cliente (
-  Ativo TINYINT(1) DEFAULT 0,
+  Ativo BIT(1) DEFAULT 0,
   Bairro VARCHAR(150),
   CEP VARCHAR(150),
   cgc VARCHAR(150),
@@ -509,7 +510,7 @@ CREATE TABLE IF NOT EXISTS COMPRAS (
   DESPESAS VARCHAR(150),
   DUPLICATAS VARCHAR(150),
   EMISSAO DATETIME NULL,
-  EMITIDA TINYINT(1) DEFAULT 0,
+  EMITIDA BIT(1) DEFAULT 0,
   ESPECIE VARCHAR(150),
   FORNECEDOR VARCHAR(150),
   FRETE DOUBLE DEFAULT 0,
@@ -535,11 +536,11 @@ CREATE TABLE IF NOT EXISTS COMPRAS (
   VOLUMES VARCHAR(150)
 );
 CREATE TABLE IF NOT EXISTS Configuracao (
-  atualizandoversao TINYINT(1) DEFAULT 0,
-  BloqueaVendaSemEstoqueNF TINYINT(1) DEFAULT 0,
-  ExigirCadastroCheque TINYINT(1) DEFAULT 0,
-  LimitarCredito TINYINT(1) DEFAULT 0,
-  MostrarCustoVenda TINYINT(1) DEFAULT 0,
+  atualizandoversao BIT(1) DEFAULT 0,
+  BloqueaVendaSemEstoqueNF BIT(1) DEFAULT 0,
+  ExigirCadastroCheque BIT(1) DEFAULT 0,
+  LimitarCredito BIT(1) DEFAULT 0,
+  MostrarCustoVenda BIT(1) DEFAULT 0,
   PercDescontoMaximo DOUBLE DEFAULT 0,
   QuantCaracteresCodProdutoBalanca DOUBLE DEFAULT 0,
   QuantidadePadraoUM DOUBLE DEFAULT 0,
@@ -551,23 +552,23 @@ CREATE TABLE IF NOT EXISTS Configuracao (
   SenhaReimpressao VARCHAR(150),
   SenhaSupervidor VARCHAR(150),
   SenhaTrocaMercadoria VARCHAR(150),
-  SistemaInativo TINYINT(1) DEFAULT 0,
+  SistemaInativo BIT(1) DEFAULT 0,
   UltimaAtualizacao DATETIME NULL,
-  UtilizaTef TINYINT(1) DEFAULT 0,
+  UtilizaTef BIT(1) DEFAULT 0,
   VersaoAPP VARCHAR(150),
   DataBackup DATETIME NULL,
   DataBackupEmailEnviado DATETIME NULL
 );
 CREATE TABLE IF NOT EXISTS Configuracaogeral (
-  Baixa_Estoque_Aplicacao TINYINT(1) DEFAULT 0
+  Baixa_Estoque_Aplicacao BIT(1) DEFAULT 0
 );
 CREATE TABLE IF NOT EXISTS configuracaotransmissao (
   CIOT VARCHAR(150),
   EnderecoSchema VARCHAR(150),
-  GravaArquivoXmlLocal TINYINT(1) DEFAULT 0,
-  Homologacao TINYINT(1) DEFAULT 0,
-  Homologacao_MDFe TINYINT(1) DEFAULT 0,
-  Homologacao_NFSe TINYINT(1) DEFAULT 0,
+  GravaArquivoXmlLocal BIT(1) DEFAULT 0,
+  Homologacao BIT(1) DEFAULT 0,
+  Homologacao_MDFe BIT(1) DEFAULT 0,
+  Homologacao_NFSe BIT(1) DEFAULT 0,
   LocalArquivoSchema VARCHAR(150),
   LocalArquivoSchema_MFDe VARCHAR(150),
   LocalArquivoSchema_NFSe VARCHAR(150),
@@ -579,18 +580,18 @@ CREATE TABLE IF NOT EXISTS configuracaotransmissao (
 );
 CREATE TABLE IF NOT EXISTS configuracoes (
   EmailEnvio VARCHAR(150),
-  HoraProgramada VARCHAR(30),
+  HoraProgramada VARCHAR(30) DEFAULT '18:00:00',
   id BIGINT DEFAULT 0,
   LocalImagemLocal VARCHAR(150),
   LocalImagemServidor VARCHAR(150),
   LocalTxtLocal VARCHAR(150),
   LocalTxtServidor VARCHAR(150),
   Maquina VARCHAR(150),
-  MaquinaAuto TINYINT(1) DEFAULT 0,
+  MaquinaAuto VARCHAR(150),
   PortaSMTP VARCHAR(150),
   senha VARCHAR(150),
   ServidorSMPT VARCHAR(150),
-  configuracoes.SSL TINYINT(1) DEFAULT 0,
+  configuracoes.SSL BIT(1) DEFAULT 0,
   UsuarioEmail VARCHAR(150)
 );
 CREATE TABLE IF NOT EXISTS contabancaria (
@@ -656,8 +657,8 @@ CREATE TABLE IF NOT EXISTS contasacado (
 CREATE TABLE IF NOT EXISTS CST (
   cst VARCHAR(150),
   id BIGINT NOT NULL AUTO_INCREMENT,
-  Padrao TINYINT(1) DEFAULT 0,
-  SimplesNacional TINYINT(1) DEFAULT 0,
+  Padrao BIT(1) DEFAULT 0,
+  SimplesNacional BIT(1) DEFAULT 0,
   AproveitaCredito VARCHAR(150),
   CalculaDiferimento VARCHAR(150),
   CalculaST VARCHAR(150),
@@ -806,7 +807,7 @@ CREATE TABLE IF NOT EXISTS departamento (
   nome VARCHAR(150)
 );
 CREATE TABLE IF NOT EXISTS DifalPadrao (
-  CalculoPorDentro TINYINT(1) DEFAULT 0,
+  CalculoPorDentro BIT(1) DEFAULT 0,
   CFOP VARCHAR(150),
   CST VARCHAR(150),
   DataCriacao DATETIME NULL,
@@ -832,7 +833,7 @@ CREATE TABLE IF NOT EXISTS Empresa (
   Cidade VARCHAR(150),
   codigo BIGINT NOT NULL AUTO_INCREMENT,
   complemento VARCHAR(150),
-  ConvenioMunicipal TINYINT(1) DEFAULT 0,
+  ConvenioMunicipal BIT(1) DEFAULT 0,
   Email VARCHAR(150),
   Endereco VARCHAR(150),
   Estado VARCHAR(150),
@@ -840,7 +841,7 @@ CREATE TABLE IF NOT EXISTS Empresa (
   Fone VARCHAR(150),
   InscricaoEstadual VARCHAR(150),
   InscricaoMunicipal VARCHAR(150),
-  Matriz TINYINT(1) DEFAULT 0,
+  Matriz BIT(1) DEFAULT 0,
   Numero VARCHAR(60),
   Razao VARCHAR(150),
   Responsavel VARCHAR(150),
@@ -862,7 +863,7 @@ CREATE TABLE IF NOT EXISTS Empresa (
   cnac VARCHAR(150),
   opcao VARCHAR(150),
   CRT VARCHAR(60),
-  UsarReformaTributaria TINYINT(1) DEFAULT 0,
+  UsarReformaTributaria BIT(1) DEFAULT 0,
   PRIMARY KEY (codigo)
 );
 CREATE TABLE IF NOT EXISTS entradanf (
@@ -935,7 +936,7 @@ CREATE TABLE IF NOT EXISTS Fornecedor (
   Complemento VARCHAR(150),
   cpf VARCHAR(150),
   Estado VARCHAR(150),
-  ETransportadora TINYINT(1) DEFAULT 0,
+  ETransportadora BIT(1) DEFAULT 0,
   Fone1 VARCHAR(150),
   RAZAOSOC VARCHAR(150),
   END VARCHAR(150),
@@ -965,7 +966,7 @@ CREATE TABLE IF NOT EXISTS HistoricoNFE (
   Cliente VARCHAR(150),
   codigo BIGINT NOT NULL AUTO_INCREMENT,
   data DATETIME NULL,
-  Libera TINYINT(1) DEFAULT 0,
+  Libera BIT(1) DEFAULT 0,
   maquina VARCHAR(150),
   nf BIGINT DEFAULT 0,
   Retorno LONGTEXT,
@@ -1004,7 +1005,7 @@ CREATE TABLE IF NOT EXISTS ImpostoEstado (
   PRIMARY KEY (id)
 );
 CREATE TABLE IF NOT EXISTS InformacoesComplementares (
-  Ativo TINYINT(1) DEFAULT 0,
+  Ativo BIT(1) DEFAULT 0,
   DataAlteracao DATETIME NULL,
   DataCriacao DATETIME NULL,
   Descricao LONGTEXT,
@@ -1028,7 +1029,7 @@ CREATE TABLE IF NOT EXISTS ItensEntradaNf (
   codigo BIGINT NOT NULL AUTO_INCREMENT,
   codigopesquisa VARCHAR(60),
   codpeca VARCHAR(60),
-  Desativar TINYINT(1) DEFAULT 0,
+  Desativar BIT(1) DEFAULT 0,
   nome VARCHAR(150),
   PRIMARY KEY (codigo)
 );
@@ -1084,8 +1085,8 @@ CREATE TABLE IF NOT EXISTS NaturezaNotaSaida (
   codigo BIGINT NOT NULL AUTO_INCREMENT,
   entrada DATETIME NULL,
   ImprimeFornecedor VARCHAR(150),
-  NaoCalcularDifal TINYINT(1) DEFAULT 0,
-  NaoGeraFinaceiro TINYINT(1) DEFAULT 0,
+  NaoCalcularDifal BIT(1) DEFAULT 0,
+  NaoGeraFinaceiro BIT(1) DEFAULT 0,
   nome VARCHAR(150),
   origem VARCHAR(60),
   PRIMARY KEY (codigo)
@@ -1099,7 +1100,7 @@ CREATE TABLE IF NOT EXISTS NaturezaOficial (
   CstIpi VARCHAR(150),
   CstPisCofins VARCHAR(150),
   DescricaoOficial LONGTEXT,
-  Devolucao TINYINT(1) DEFAULT 0,
+  Devolucao BIT(1) DEFAULT 0,
   Grupo VARCHAR(150),
   Id BIGINT NOT NULL AUTO_INCREMENT,
   NomeNfe VARCHAR(150),
@@ -1114,13 +1115,13 @@ CREATE TABLE IF NOT EXISTS naturezaoperacao (
   CfopFora VARCHAR(150),
   CFOPPadrao VARCHAR(150),
   codigo BIGINT NOT NULL AUTO_INCREMENT,
-  LancaReceita TINYINT(1) DEFAULT 0,
-  NaoCalcularDifal TINYINT(1) DEFAULT 0,
-  NaoGeraFinaceiro TINYINT(1) DEFAULT 0,
+  LancaReceita BIT(1) DEFAULT 0,
+  NaoCalcularDifal BIT(1) DEFAULT 0,
+  NaoGeraFinaceiro BIT(1) DEFAULT 0,
   nome VARCHAR(150),
   NomeNfe VARCHAR(150),
   origem VARCHAR(60),
-  UsarFornecedor TINYINT(1) DEFAULT 0,
+  UsarFornecedor BIT(1) DEFAULT 0,
   PRIMARY KEY (codigo)
 );
 CREATE TABLE IF NOT EXISTS ncm (
@@ -1129,6 +1130,7 @@ CREATE TABLE IF NOT EXISTS ncm (
   chave VARCHAR(150),
   descricao LONGTEXT,
   estadual VARCHAR(150),
+  ex VARCHAR(60),
   fonte VARCHAR(150),
   id BIGINT NOT NULL AUTO_INCREMENT,
   importadosfederal VARCHAR(150),
@@ -1163,7 +1165,7 @@ CREATE TABLE IF NOT EXISTS NotaFiscalSaida (
   baseicmssubst DOUBLE DEFAULT 0,
   baseicmssubstit DOUBLE DEFAULT 0,
   BasePIS DOUBLE DEFAULT 0,
-  CalculaDifalPorDentro TINYINT(1) DEFAULT 0,
+  CalculaDifalPorDentro BIT(1) DEFAULT 0,
   cep VARCHAR(150),
   CGCCPFTRAN VARCHAR(150),
   ChaveAcesso VARCHAR(150),
@@ -1173,14 +1175,14 @@ CREATE TABLE IF NOT EXISTS NotaFiscalSaida (
   codigo BIGINT NOT NULL AUTO_INCREMENT,
   codnota BIGINT DEFAULT 0,
   CondPag VARCHAR(150),
-  ConsumidorFinal TINYINT(1) DEFAULT 0,
+  ConsumidorFinal BIT(1) DEFAULT 0,
   DataCancelamento DATETIME NULL,
   DataHoraRecibo DATETIME NULL,
   datasaida DATETIME NULL,
   DESCONTO DOUBLE DEFAULT 0,
   DestinoOperacao INT DEFAULT 0,
   dias INT DEFAULT 0,
-  EFORNECEDOR TINYINT(1) DEFAULT 0,
+  EFORNECEDOR BIT(1) DEFAULT 0,
   emissao DATETIME NULL,
   enderecoentrega VARCHAR(150),
   ENDTRANS VARCHAR(150),
@@ -1192,7 +1194,7 @@ CREATE TABLE IF NOT EXISTS NotaFiscalSaida (
   horasaida VARCHAR(30),
   informacoes LONGTEXT,
   INSCEST VARCHAR(150),
-  LiberadaSefaz TINYINT(1) DEFAULT 0,
+  LiberadaSefaz BIT(1) DEFAULT 0,
   localentrega VARCHAR(150),
   Maquina VARCHAR(150),
   Modelo VARCHAR(60),
@@ -1216,16 +1218,16 @@ CREATE TABLE IF NOT EXISTS NotaFiscalSaida (
   qntdTransportadora DOUBLE DEFAULT 0,
   QuantidadeParcela INT DEFAULT 0,
   RNTC VARCHAR(150),
-  romaneiogerado TINYINT(1) DEFAULT 0,
+  romaneiogerado BIT(1) DEFAULT 0,
   seguro DOUBLE DEFAULT 0,
   serie VARCHAR(60),
-  Sintegra TINYINT(1) DEFAULT 0,
+  Sintegra BIT(1) DEFAULT 0,
   status VARCHAR(60),
   TipoAtendimento VARCHAR(60),
   TipoNota VARCHAR(60),
   TipoOperacao VARCHAR(60),
   TIPOTRANS VARCHAR(60),
-  transmitida TINYINT(1) DEFAULT 0,
+  transmitida BIT(1) DEFAULT 0,
   TRANSP VARCHAR(150),
   transportadora VARCHAR(150),
   UFMUNIC VARCHAR(150),
@@ -1335,7 +1337,7 @@ CREATE TABLE IF NOT EXISTS orcamento (
   doc VARCHAR(150),
   Documento VARCHAR(150),
   DTEMIS DATETIME NULL,
-  NFeEmitida TINYINT(1) DEFAULT 0,
+  NFeEmitida BIT(1) DEFAULT 0,
   Status VARCHAR(60),
   PRIMARY KEY (codigo)
 );
@@ -1346,7 +1348,7 @@ CREATE TABLE IF NOT EXISTS Pis_Cofins (
   Id BIGINT NOT NULL AUTO_INCREMENT,
   Descricao LONGTEXT,
   EditaAliquota VARCHAR(150),
-  Padrao TINYINT(1) DEFAULT 0,
+  Padrao BIT(1) DEFAULT 0,
   PRIMARY KEY (Id)
 );
 CREATE TABLE IF NOT EXISTS Produto (
@@ -1401,7 +1403,7 @@ CREATE TABLE IF NOT EXISTS produtoimposto (
   MotivoDesoneracao VARCHAR(150),
   Origem VARCHAR(60),
   origemProduto VARCHAR(60),
-  Padrao TINYINT(1) DEFAULT 0,
+  Padrao BIT(1) DEFAULT 0,
   PercentualMargemvalorAgregadoIcmsSubstituicao DOUBLE DEFAULT 0,
   PercentualReducaoBaseCalculo DOUBLE DEFAULT 0,
   PercentualReducaoBaseCalculoSubstituicao DOUBLE DEFAULT 0,
@@ -1449,12 +1451,12 @@ CREATE TABLE IF NOT EXISTS Produtos (
   PRIMARY KEY (Codigo)
 );
 CREATE TABLE IF NOT EXISTS proposta (
-  Bloqueado TINYINT(1) DEFAULT 0,
+  Bloqueado BIT(1) DEFAULT 0,
   CLiente VARCHAR(150),
   codigo BIGINT NOT NULL AUTO_INCREMENT,
   DTEMIS DATETIME NULL,
-  faturado TINYINT(1) DEFAULT 0,
-  Liberado TINYINT(1) DEFAULT 0,
+  faturado BIT(1) DEFAULT 0,
+  Liberado BIT(1) DEFAULT 0,
   NUMNF BIGINT DEFAULT 0,
   Previsao DATETIME NULL,
   Vendedor VARCHAR(150),
@@ -1565,13 +1567,13 @@ CREATE TABLE IF NOT EXISTS subproposta (
   QTDE DOUBLE DEFAULT 0,
   QTDUM DOUBLE DEFAULT 0,
   UNIMED VARCHAR(150),
-  Bloqueado TINYINT(1) DEFAULT 0,
+  Bloqueado BIT(1) DEFAULT 0,
   CLIENTE VARCHAR(150),
   Codigo BIGINT NOT NULL AUTO_INCREMENT,
   DESCONTO DOUBLE DEFAULT 0,
   DTEMIS DATETIME NULL,
   InfComplementar LONGTEXT,
-  Liberado TINYINT(1) DEFAULT 0,
+  Liberado BIT(1) DEFAULT 0,
   NATUREZA VARCHAR(150),
   NomeCliente VARCHAR(150),
   NomeVendedor VARCHAR(150),
@@ -1579,7 +1581,7 @@ CREATE TABLE IF NOT EXISTS subproposta (
   Total DOUBLE DEFAULT 0,
   ValorNota DOUBLE DEFAULT 0,
   Vendedor VARCHAR(150),
-  faturado TINYINT(1) DEFAULT 0,
+  faturado BIT(1) DEFAULT 0,
   formapag VARCHAR(150),
   status VARCHAR(60),
   valorproduto DOUBLE DEFAULT 0,
@@ -1587,12 +1589,12 @@ CREATE TABLE IF NOT EXISTS subproposta (
 );
 CREATE TABLE IF NOT EXISTS tblCliente (
   admissao DATETIME NULL,
-  Ativo TINYINT(1) DEFAULT 0,
-  Avulso TINYINT(1) DEFAULT 0,
+  Ativo BIT(1) DEFAULT 0,
+  Avulso BIT(1) DEFAULT 0,
   Bairro VARCHAR(150),
   bairroC VARCHAR(150),
   BairroE VARCHAR(150),
-  Boleto TINYINT(1) DEFAULT 0,
+  Boleto BIT(1) DEFAULT 0,
   CEP VARCHAR(150),
   cepC VARCHAR(150),
   CepE VARCHAR(150),
@@ -1607,7 +1609,7 @@ CREATE TABLE IF NOT EXISTS tblCliente (
   Complemento VARCHAR(150),
   complementoC VARCHAR(150),
   Contato VARCHAR(150),
-  Contrato TINYINT(1) DEFAULT 0,
+  Contrato BIT(1) DEFAULT 0,
   CPF VARCHAR(150),
   CreditoUtilizado DOUBLE DEFAULT 0,
   DataNasc DATETIME NULL,
@@ -1616,7 +1618,7 @@ CREATE TABLE IF NOT EXISTS tblCliente (
   Email VARCHAR(150),
   EmailFinanceiro VARCHAR(150),
   EndTrab VARCHAR(150),
-  excluido TINYINT(1) DEFAULT 0,
+  excluido BIT(1) DEFAULT 0,
   fantasia VARCHAR(150),
   fax VARCHAR(150),
   fone1 VARCHAR(150),
@@ -1631,17 +1633,17 @@ CREATE TABLE IF NOT EXISTS tblCliente (
   LimiteCredito DOUBLE DEFAULT 0,
   localtrabalho VARCHAR(150),
   mae VARCHAR(150),
-  NFMensal TINYINT(1) DEFAULT 0,
+  NFMensal BIT(1) DEFAULT 0,
   NomeCliente VARCHAR(150),
   Numero VARCHAR(60),
   NumeroE VARCHAR(60),
   ObsServico LONGTEXT,
   Pai VARCHAR(150),
   Pais VARCHAR(150),
-  Recibo TINYINT(1) DEFAULT 0,
+  Recibo BIT(1) DEFAULT 0,
   Renda DOUBLE DEFAULT 0,
   RendaFamiliar DOUBLE DEFAULT 0,
-  RetemImposto TINYINT(1) DEFAULT 0,
+  RetemImposto BIT(1) DEFAULT 0,
   rg VARCHAR(150),
   rua VARCHAR(150),
   ruaC VARCHAR(150),
@@ -1701,15 +1703,15 @@ CREATE TABLE IF NOT EXISTS TblFormaPag (
   DescricaoNFE VARCHAR(150),
   Nome VARCHAR(150),
   Valor DOUBLE DEFAULT 0,
-  AVista TINYINT(1) DEFAULT 0,
-  Cartao TINYINT(1) DEFAULT 0,
-  Cheque TINYINT(1) DEFAULT 0,
-  Quitado TINYINT(1) DEFAULT 0,
+  AVista BIT(1) DEFAULT 0,
+  Cartao BIT(1) DEFAULT 0,
+  Cheque BIT(1) DEFAULT 0,
+  Quitado BIT(1) DEFAULT 0,
   PRIMARY KEY (Codigo)
 );
 CREATE TABLE IF NOT EXISTS tblFornecedor (
   Atividade VARCHAR(150),
-  ativo TINYINT(1) DEFAULT 0,
+  ativo BIT(1) DEFAULT 0,
   Bairro VARCHAR(150),
   CEP VARCHAR(150),
   CGC VARCHAR(150),
@@ -1734,7 +1736,7 @@ CREATE TABLE IF NOT EXISTS tblFornecedor (
   PRIMARY KEY (CodFornecedor)
 );
 CREATE TABLE IF NOT EXISTS tblFuncionario (
-  Ativo TINYINT(1) DEFAULT 0,
+  Ativo BIT(1) DEFAULT 0,
   Bairro VARCHAR(150),
   CEP VARCHAR(150),
   Cidade VARCHAR(150),
@@ -1750,7 +1752,7 @@ CREATE TABLE IF NOT EXISTS tblFuncionario (
   Fone1 VARCHAR(150),
   Fone2 VARCHAR(150),
   Funcao VARCHAR(150),
-  Inss VARCHAR(150),
+  Inss DOUBLE DEFAULT 0,
   Naturalidade VARCHAR(150),
   Nome VARCHAR(150),
   NomeFunc VARCHAR(150),
@@ -1758,14 +1760,14 @@ CREATE TABLE IF NOT EXISTS tblFuncionario (
   Obs LONGTEXT,
   RG VARCHAR(150),
   Rua VARCHAR(150),
-  Salario VARCHAR(150),
+  Salario DOUBLE DEFAULT 0,
   ValorDaComicao DOUBLE DEFAULT 0,
   PRIMARY KEY (CodFuncionario)
 );
 CREATE TABLE IF NOT EXISTS tblGrupos (
   Contagem BIGINT NOT NULL AUTO_INCREMENT PRIMARY KEY,
-  LancaComissao TINYINT(1) DEFAULT 0,
-  MaterialPesado TINYINT(1) DEFAULT 0,
+  LancaComissao BIT(1) DEFAULT 0,
+  MaterialPesado BIT(1) DEFAULT 0,
   RazaoSocial VARCHAR(150),
   Valor DOUBLE DEFAULT 0,
   ValorPL DOUBLE DEFAULT 0
@@ -1778,7 +1780,7 @@ CREATE TABLE IF NOT EXISTS tblMDFe (
   Autorizacao_Cancelamento VARCHAR(150),
   Autorizacao_Encerramento VARCHAR(150),
   Barra VARCHAR(150),
-  Cancelado TINYINT(1) DEFAULT 0,
+  Cancelado BIT(1) DEFAULT 0,
   Capacidade_Maxima_M3_Veiculo DOUBLE DEFAULT 0,
   Capacidade_Maxima_Veiculo DOUBLE DEFAULT 0,
   CEPCarrega VARCHAR(150),
@@ -1790,7 +1792,7 @@ CREATE TABLE IF NOT EXISTS tblMDFe (
   CPF_Motorista_Veiculo VARCHAR(150),
   DataAutorizacao DATETIME NULL,
   Emissao DATETIME NULL,
-  Encerrado TINYINT(1) DEFAULT 0,
+  Encerrado BIT(1) DEFAULT 0,
   Hora VARCHAR(30),
   id BIGINT NOT NULL AUTO_INCREMENT,
   IE_Propietario_Veiculo VARCHAR(150),
@@ -1820,7 +1822,7 @@ CREATE TABLE IF NOT EXISTS tblMDFe (
   Tipo_Proprietario_Veiculo VARCHAR(60),
   TipoCarga VARCHAR(60),
   TipoTransporte VARCHAR(60),
-  Transmitida TINYINT(1) DEFAULT 0,
+  Transmitida BIT(1) DEFAULT 0,
   UF_Veiculo VARCHAR(150),
   UFDestino VARCHAR(150),
   UFOrigem VARCHAR(150),
@@ -1844,7 +1846,7 @@ CREATE TABLE IF NOT EXISTS tblMDFe_NFeReferencia (
 CREATE TABLE IF NOT EXISTS tblmercadoria (
   ipi DOUBLE DEFAULT 0,
   MargemAplicada DOUBLE DEFAULT 0,
-  ativo TINYINT(1) DEFAULT 0,
+  ativo BIT(1) DEFAULT 0,
   Barra VARCHAR(150),
   CBS DOUBLE DEFAULT 0,
   cCLASStRIB VARCHAR(150),
@@ -1863,10 +1865,10 @@ CREATE TABLE IF NOT EXISTS tblmercadoria (
   PrecoVenda DOUBLE DEFAULT 0,
   QuantFiscal DOUBLE DEFAULT 0,
   Quantidade DOUBLE DEFAULT 0,
-  servico TINYINT(1) DEFAULT 0,
+  servico BIT(1) DEFAULT 0,
   SubGrupo BIGINT DEFAULT 0,
   Unidade VARCHAR(150),
-  UsarVenda TINYINT(1) DEFAULT 0,
+  UsarVenda BIT(1) DEFAULT 0,
   Aliquota DOUBLE DEFAULT 0,
   Balanca VARCHAR(150),
   CEST VARCHAR(150),
@@ -1887,7 +1889,7 @@ CREATE TABLE IF NOT EXISTS tblmercadoria (
   PercCusto DOUBLE DEFAULT 0,
   PercVenda DOUBLE DEFAULT 0,
   Pesavel VARCHAR(150),
-  PrecoAlternativo TINYINT(1) DEFAULT 0,
+  PrecoAlternativo BIT(1) DEFAULT 0,
   PrecoCusto DOUBLE DEFAULT 0,
   PrecoFiscal DOUBLE DEFAULT 0,
   PrecoFob DOUBLE DEFAULT 0,
@@ -1943,7 +1945,7 @@ CREATE TABLE IF NOT EXISTS tblNFEProduto (
   Emissao DATETIME NULL,
   Entrada DATETIME NULL,
   Especie VARCHAR(150),
-  Finalizado TINYINT(1) DEFAULT 0,
+  Finalizado BIT(1) DEFAULT 0,
   Frete DOUBLE DEFAULT 0,
   IcmsNota DOUBLE DEFAULT 0,
   NumNFE BIGINT DEFAULT 0,
@@ -1960,7 +1962,7 @@ CREATE TABLE IF NOT EXISTS tblNFSe (
   AliqMunicipal DOUBLE DEFAULT 0,
   Ambiente VARCHAR(60),
   Autorizacao_Cancelamento VARCHAR(150),
-  Cancelado TINYINT(1) DEFAULT 0,
+  Cancelado BIT(1) DEFAULT 0,
   cCLASStRIB VARCHAR(150),
   ChaveAcessoDPS VARCHAR(150),
   ChaveAcessoNFDs VARCHAR(150),
@@ -1982,14 +1984,14 @@ CREATE TABLE IF NOT EXISTS tblNFSe (
   PercISSRetido DOUBLE DEFAULT 0,
   Protocolo_Cancelamento VARCHAR(150),
   QRCode LONGTEXT,
-  RetemISS TINYINT(1) DEFAULT 0,
+  RetemISS BIT(1) DEFAULT 0,
   Serie VARCHAR(60),
   Status VARCHAR(60),
   Total_Trib_Estadual DOUBLE DEFAULT 0,
   Total_Trib_Federal DOUBLE DEFAULT 0,
   Total_Trib_Municipal DOUBLE DEFAULT 0,
   TotalNF DOUBLE DEFAULT 0,
-  Transmitida TINYINT(1) DEFAULT 0,
+  Transmitida BIT(1) DEFAULT 0,
   ValorISSRetido DOUBLE DEFAULT 0,
   ValorServicos DOUBLE DEFAULT 0,
   xNBS LONGTEXT,
@@ -2012,7 +2014,7 @@ CREATE TABLE IF NOT EXISTS tblNotaFiscalEntrada (
   Entrada DATETIME NULL,
   Especie VARCHAR(150),
   Filial VARCHAR(150),
-  Finalizado TINYINT(1) DEFAULT 0,
+  Finalizado BIT(1) DEFAULT 0,
   FormaPag VARCHAR(150),
   Frete DOUBLE DEFAULT 0,
   Icms DOUBLE DEFAULT 0,
@@ -2020,7 +2022,7 @@ CREATE TABLE IF NOT EXISTS tblNotaFiscalEntrada (
   Indice INT DEFAULT 0,
   Intervalo VARCHAR(150),
   MARCA VARCHAR(150),
-  MeiaNota TINYINT(1) DEFAULT 0,
+  MeiaNota BIT(1) DEFAULT 0,
   MODELO VARCHAR(60),
   NumNFE BIGINT DEFAULT 0,
   NumParcelas BIGINT DEFAULT 0,
@@ -2031,7 +2033,7 @@ CREATE TABLE IF NOT EXISTS tblNotaFiscalEntrada (
   ProtocoloAutorizacao VARCHAR(150),
   Seguro DOUBLE DEFAULT 0,
   Serie VARCHAR(60),
-  Sintegra TINYINT(1) DEFAULT 0,
+  Sintegra BIT(1) DEFAULT 0,
   SubIcms VARCHAR(150),
   SubIcmsE VARCHAR(150),
   TotalMerc DOUBLE DEFAULT 0,
@@ -2045,7 +2047,7 @@ CREATE TABLE IF NOT EXISTS tblNotaFiscalEntrada (
   PRIMARY KEY (CodNFE)
 );
 CREATE TABLE IF NOT EXISTS tblProducao (
-  Cancelado TINYINT(1) DEFAULT 0,
+  Cancelado BIT(1) DEFAULT 0,
   Codigo BIGINT NOT NULL AUTO_INCREMENT,
   Emissao DATETIME NULL,
   Pedido VARCHAR(150),
@@ -2072,7 +2074,7 @@ CREATE TABLE IF NOT EXISTS tblProducaoPedido (
   PRIMARY KEY (Codigo)
 );
 CREATE TABLE IF NOT EXISTS TblSubGrupo (
-  Contagem VARCHAR(150),
+  Contagem BIGINT NOT NULL AUTO_INCREMENT PRIMARY KEY,
   Descricao LONGTEXT,
   Grupo VARCHAR(150)
 );
@@ -2091,19 +2093,19 @@ CREATE TABLE IF NOT EXISTS tblTef_Transacoes (
   Valor DOUBLE DEFAULT 0
 );
 CREATE TABLE IF NOT EXISTS tblTefClisitef (
-  Ambiente_Teste TINYINT(1) DEFAULT 0,
+  Ambiente_Teste BIT(1) DEFAULT 0,
   CodLoja VARCHAR(60),
-  DescontoSemAlterarPDV TINYINT(1) DEFAULT 0,
+  DescontoSemAlterarPDV BIT(1) DEFAULT 0,
   EmpresaCnpj VARCHAR(150),
   EnderecoProxy VARCHAR(150),
-  Excluido TINYINT(1) DEFAULT 0,
-  HabilitarCodBarra TINYINT(1) DEFAULT 0,
+  Excluido BIT(1) DEFAULT 0,
+  HabilitarCodBarra BIT(1) DEFAULT 0,
   Inicio_Ambiente_Teste DATETIME NULL,
-  MantemConexaoAtiva TINYINT(1) DEFAULT 0,
+  MantemConexaoAtiva BIT(1) DEFAULT 0,
   PinPadMensagem VARCHAR(150),
   PinPadPorta VARCHAR(150),
   PinPadTipo VARCHAR(150),
-  QRCodePinPad TINYINT(1) DEFAULT 0,
+  QRCodePinPad BIT(1) DEFAULT 0,
   Recarga_TipoConfirmacao VARCHAR(150),
   RecargaMulticoncessionaria VARCHAR(150),
   SoftwareHouseCnpj VARCHAR(150),
@@ -2116,46 +2118,46 @@ CREATE TABLE IF NOT EXISTS tblTefClisitef (
   URLTLS VARCHAR(150)
 );
 CREATE TABLE IF NOT EXISTS TblTEFConfig (
-  AmbienteTeste TINYINT(1) DEFAULT 0,
-  BaixaEstoqueInsumo TINYINT(1) DEFAULT 0,
-  BaixaEstoqueProdutoPrincipal TINYINT(1) DEFAULT 0,
+  AmbienteTeste BIT(1) DEFAULT 0,
+  BaixaEstoqueInsumo BIT(1) DEFAULT 0,
+  BaixaEstoqueProdutoPrincipal BIT(1) DEFAULT 0,
   BaudRate VARCHAR(150),
   BitP VARCHAR(150),
   ClientePadrao VARCHAR(150),
   Codigo BIGINT NOT NULL AUTO_INCREMENT,
-  DanfePadraoWindows TINYINT(1) DEFAULT 0,
+  DanfePadraoWindows BIT(1) DEFAULT 0,
   Estoque DOUBLE DEFAULT 0,
   EstoqueFiscal VARCHAR(150),
-  ExibirEstoqueNormal TINYINT(1) DEFAULT 0,
-  ExibirOperadoraCartao TINYINT(1) DEFAULT 0,
-  Filizola TINYINT(1) DEFAULT 0,
-  FrentePDV TINYINT(1) DEFAULT 0,
-  ImprimirInsumo TINYINT(1) DEFAULT 0,
-  ImprimirViaAssinatua TINYINT(1) DEFAULT 0,
+  ExibirEstoqueNormal BIT(1) DEFAULT 0,
+  ExibirOperadoraCartao BIT(1) DEFAULT 0,
+  Filizola BIT(1) DEFAULT 0,
+  FrentePDV BIT(1) DEFAULT 0,
+  ImprimirInsumo BIT(1) DEFAULT 0,
+  ImprimirViaAssinatua BIT(1) DEFAULT 0,
   JustificativaCancelamento VARCHAR(150),
   JustificativaContigencia VARCHAR(150),
   LocalArmazenamentoXML VARCHAR(150),
   MensagemRodape LONGTEXT,
   ModeloImpressora VARCHAR(60),
   ModeloNFC VARCHAR(60),
-  ModoAutoComEstoque TINYINT(1) DEFAULT 0,
-  ModoAutoEstoqueExistente TINYINT(1) DEFAULT 0,
-  NaoPermitirContigencia TINYINT(1) DEFAULT 0,
-  NaoRateiaDesconto TINYINT(1) DEFAULT 0,
-  NaoVinculaOrcamento TINYINT(1) DEFAULT 0,
-  PesquisaConcomitante TINYINT(1) DEFAULT 0,
+  ModoAutoComEstoque BIT(1) DEFAULT 0,
+  ModoAutoEstoqueExistente BIT(1) DEFAULT 0,
+  NaoPermitirContigencia BIT(1) DEFAULT 0,
+  NaoRateiaDesconto BIT(1) DEFAULT 0,
+  NaoVinculaOrcamento BIT(1) DEFAULT 0,
+  PesquisaConcomitante BIT(1) DEFAULT 0,
   PortaBalanca VARCHAR(150),
-  PrecoAlternativo TINYINT(1) DEFAULT 0,
-  QuestionarImpressao TINYINT(1) DEFAULT 0,
+  PrecoAlternativo BIT(1) DEFAULT 0,
+  QuestionarImpressao BIT(1) DEFAULT 0,
   TempoEspera VARCHAR(150),
   Tentativas VARCHAR(150),
-  Toledo TINYINT(1) DEFAULT 0,
-  TransmissaoUNIFE TINYINT(1) DEFAULT 0,
-  TransmitirEmContigencia TINYINT(1) DEFAULT 0,
-  UsaBalanca TINYINT(1) DEFAULT 0,
-  UsaGaveta TINYINT(1) DEFAULT 0,
-  UsaSenhaSupervisor TINYINT(1) DEFAULT 0,
-  UtilizaTef TINYINT(1) DEFAULT 0,
+  Toledo BIT(1) DEFAULT 0,
+  TransmissaoUNIFE BIT(1) DEFAULT 0,
+  TransmitirEmContigencia BIT(1) DEFAULT 0,
+  UsaBalanca BIT(1) DEFAULT 0,
+  UsaGaveta BIT(1) DEFAULT 0,
+  UsaSenhaSupervisor BIT(1) DEFAULT 0,
+  UtilizaTef BIT(1) DEFAULT 0,
   VersaoXML VARCHAR(150),
   PRIMARY KEY (Codigo)
 );
@@ -2170,11 +2172,11 @@ CREATE TABLE IF NOT EXISTS tblTipoDoc (
   CFOP VARCHAR(150),
   CodTipoDoc BIGINT NOT NULL AUTO_INCREMENT PRIMARY KEY,
   Descricao LONGTEXT,
-  Despesa TINYINT(1) DEFAULT 0,
+  Despesa BIT(1) DEFAULT 0,
   DscTipoDoc VARCHAR(150),
-  NLancaCaixa TINYINT(1) DEFAULT 0,
+  NLancaCaixa BIT(1) DEFAULT 0,
   NomeAbreviado VARCHAR(150),
-  Receita TINYINT(1) DEFAULT 0
+  Receita BIT(1) DEFAULT 0
 );
 CREATE TABLE IF NOT EXISTS tblTransportadora (
   Bairro VARCHAR(150),
@@ -2202,7 +2204,7 @@ CREATE TABLE IF NOT EXISTS tblVendas (
   CodVendedor BIGINT DEFAULT 0,
   DataVenda DATETIME NULL,
   Desconto DOUBLE DEFAULT 0,
-  Faturado TINYINT(1) DEFAULT 0,
+  Faturado BIT(1) DEFAULT 0,
   TipoVenda VARCHAR(60),
   TotalProduto DOUBLE DEFAULT 0,
   TotalVendas DOUBLE DEFAULT 0,
@@ -2245,7 +2247,7 @@ CREATE TABLE IF NOT EXISTS Usuario (
   PRIMARY KEY (codigo)
 );
 CREATE TABLE IF NOT EXISTS Vales (
-  baixado TINYINT(1) DEFAULT 0,
+  baixado BIT(1) DEFAULT 0,
   CLIENTE VARCHAR(150),
   codigo BIGINT NOT NULL AUTO_INCREMENT,
   DTEMIS DATETIME NULL,
@@ -2268,9 +2270,9 @@ CREATE TABLE IF NOT EXISTS valesprodutos (
 CREATE TABLE IF NOT EXISTS webservicesefaz (
   Endereco VARCHAR(150),
   Estado VARCHAR(150),
-  Homologacao TINYINT(1) DEFAULT 0,
+  Homologacao BIT(1) DEFAULT 0,
   Id BIGINT NOT NULL AUTO_INCREMENT,
-  Producao TINYINT(1) DEFAULT 0,
+  Producao BIT(1) DEFAULT 0,
   Servico INT DEFAULT 0,
   PRIMARY KEY (Id)
 );
@@ -2297,6 +2299,62 @@ CREATE TABLE IF NOT EXISTS statusnota (
   PRIMARY KEY (Id)
 );
 #
+# A database loaded by an earlier version of this file gets the same columns: Yes/No columns as
+# BIT(1) (a -1 already stored becomes 1), tblFuncionario.Salario/Inss numeric, TblSubGrupo.Contagem
+# its auto-increment key (rows without one are numbered), ncm.ex, configuracoes.MaquinaAuto (a
+# machine name) and HoraProgramada (read as text; 18:00:00 is what the program writes by default).
+ALTER TABLE Alid001 MODIFY COLUMN IF EXISTS Ativo BIT(1) DEFAULT 0;
+ALTER TABLE Alid009 MODIFY COLUMN IF EXISTS Desativar BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS liberado BIT(1) DEFAULT 0;
+ALTER TABLE Alid050 MODIFY COLUMN IF EXISTS transmitida BIT(1) DEFAULT 0;
+ALTER TABLE Alid200 MODIFY COLUMN IF EXISTS Ativo BIT(1) DEFAULT 0;
+ALTER TABLE CabecalhoNFe MODIFY COLUMN IF EXISTS Baixado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Lancado BIT(1) DEFAULT 0;
+ALTER TABLE cClass MODIFY COLUMN IF EXISTS ind_CredPres BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ind_gTribRegular BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ind_RedutorBC BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS indMono BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS indMonoDif BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS indMonoRet BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS indMonoReten BIT(1) DEFAULT 0;
+ALTER TABLE Cfop MODIFY COLUMN IF EXISTS Comunicacao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Consumidor BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Devolucao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Entrada BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Padrao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Saida BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Transporte BIT(1) DEFAULT 0;
+ALTER TABLE Cliente MODIFY COLUMN IF EXISTS Ativo BIT(1) DEFAULT 0;
+ALTER TABLE COMPRAS MODIFY COLUMN IF EXISTS EMITIDA BIT(1) DEFAULT 0;
+ALTER TABLE Configuracao MODIFY COLUMN IF EXISTS atualizandoversao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS BloqueaVendaSemEstoqueNF BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ExigirCadastroCheque BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS LimitarCredito BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS MostrarCustoVenda BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS SistemaInativo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UtilizaTef BIT(1) DEFAULT 0;
+ALTER TABLE Configuracaogeral MODIFY COLUMN IF EXISTS Baixa_Estoque_Aplicacao BIT(1) DEFAULT 0;
+ALTER TABLE configuracaotransmissao MODIFY COLUMN IF EXISTS GravaArquivoXmlLocal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Homologacao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Homologacao_MDFe BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Homologacao_NFSe BIT(1) DEFAULT 0;
+ALTER TABLE configuracoes MODIFY COLUMN IF EXISTS configuracoes.SSL BIT(1) DEFAULT 0;
+ALTER TABLE CST MODIFY COLUMN IF EXISTS Padrao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS SimplesNacional BIT(1) DEFAULT 0;
+ALTER TABLE DifalPadrao MODIFY COLUMN IF EXISTS CalculoPorDentro BIT(1) DEFAULT 0;
+ALTER TABLE Empresa MODIFY COLUMN IF EXISTS ConvenioMunicipal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Matriz BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UsarReformaTributaria BIT(1) DEFAULT 0;
+ALTER TABLE Fornecedor MODIFY COLUMN IF EXISTS ETransportadora BIT(1) DEFAULT 0;
+ALTER TABLE HistoricoNFE MODIFY COLUMN IF EXISTS Libera BIT(1) DEFAULT 0;
+ALTER TABLE InformacoesComplementares MODIFY COLUMN IF EXISTS Ativo BIT(1) DEFAULT 0;
+ALTER TABLE ItensEntradaNf MODIFY COLUMN IF EXISTS Desativar BIT(1) DEFAULT 0;
+ALTER TABLE NaturezaNotaSaida MODIFY COLUMN IF EXISTS NaoCalcularDifal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NaoGeraFinaceiro BIT(1) DEFAULT 0;
+ALTER TABLE NaturezaOficial MODIFY COLUMN IF EXISTS Devolucao BIT(1) DEFAULT 0;
+ALTER TABLE naturezaoperacao MODIFY COLUMN IF EXISTS LancaReceita BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NaoCalcularDifal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NaoGeraFinaceiro BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UsarFornecedor BIT(1) DEFAULT 0;
+ALTER TABLE NotaFiscalSaida MODIFY COLUMN IF EXISTS CalculaDifalPorDentro BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ConsumidorFinal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS EFORNECEDOR BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS LiberadaSefaz BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS romaneiogerado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Sintegra BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS transmitida BIT(1) DEFAULT 0;
+ALTER TABLE orcamento MODIFY COLUMN IF EXISTS NFeEmitida BIT(1) DEFAULT 0;
+ALTER TABLE Pis_Cofins MODIFY COLUMN IF EXISTS Padrao BIT(1) DEFAULT 0;
+ALTER TABLE produtoimposto MODIFY COLUMN IF EXISTS Padrao BIT(1) DEFAULT 0;
+ALTER TABLE proposta MODIFY COLUMN IF EXISTS Bloqueado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS faturado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Liberado BIT(1) DEFAULT 0;
+ALTER TABLE subproposta MODIFY COLUMN IF EXISTS Bloqueado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Liberado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS faturado BIT(1) DEFAULT 0;
+ALTER TABLE tblCliente MODIFY COLUMN IF EXISTS Ativo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Avulso BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Boleto BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Contrato BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS excluido BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NFMensal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Recibo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS RetemImposto BIT(1) DEFAULT 0;
+ALTER TABLE TblFormaPag MODIFY COLUMN IF EXISTS AVista BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Cartao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Cheque BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Quitado BIT(1) DEFAULT 0;
+ALTER TABLE tblFornecedor MODIFY COLUMN IF EXISTS ativo BIT(1) DEFAULT 0;
+ALTER TABLE tblFuncionario MODIFY COLUMN IF EXISTS Ativo BIT(1) DEFAULT 0;
+ALTER TABLE tblGrupos MODIFY COLUMN IF EXISTS LancaComissao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS MaterialPesado BIT(1) DEFAULT 0;
+ALTER TABLE tblMDFe MODIFY COLUMN IF EXISTS Cancelado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Encerrado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Transmitida BIT(1) DEFAULT 0;
+ALTER TABLE tblmercadoria MODIFY COLUMN IF EXISTS ativo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS servico BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UsarVenda BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS PrecoAlternativo BIT(1) DEFAULT 0;
+ALTER TABLE tblNFEProduto MODIFY COLUMN IF EXISTS Finalizado BIT(1) DEFAULT 0;
+ALTER TABLE tblNFSe MODIFY COLUMN IF EXISTS Cancelado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS RetemISS BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Transmitida BIT(1) DEFAULT 0;
+ALTER TABLE tblNotaFiscalEntrada MODIFY COLUMN IF EXISTS Finalizado BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS MeiaNota BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Sintegra BIT(1) DEFAULT 0;
+ALTER TABLE tblProducao MODIFY COLUMN IF EXISTS Cancelado BIT(1) DEFAULT 0;
+ALTER TABLE tblTefClisitef MODIFY COLUMN IF EXISTS Ambiente_Teste BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS DescontoSemAlterarPDV BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Excluido BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS HabilitarCodBarra BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS MantemConexaoAtiva BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS QRCodePinPad BIT(1) DEFAULT 0;
+ALTER TABLE TblTEFConfig MODIFY COLUMN IF EXISTS AmbienteTeste BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS BaixaEstoqueInsumo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS BaixaEstoqueProdutoPrincipal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS DanfePadraoWindows BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ExibirEstoqueNormal BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ExibirOperadoraCartao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Filizola BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS FrentePDV BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ImprimirInsumo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ImprimirViaAssinatua BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ModoAutoComEstoque BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS ModoAutoEstoqueExistente BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NaoPermitirContigencia BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NaoRateiaDesconto BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NaoVinculaOrcamento BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS PesquisaConcomitante BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS PrecoAlternativo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS QuestionarImpressao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Toledo BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS TransmissaoUNIFE BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS TransmitirEmContigencia BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UsaBalanca BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UsaGaveta BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UsaSenhaSupervisor BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS UtilizaTef BIT(1) DEFAULT 0;
+ALTER TABLE tblTipoDoc MODIFY COLUMN IF EXISTS Despesa BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS NLancaCaixa BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Receita BIT(1) DEFAULT 0;
+ALTER TABLE tblVendas MODIFY COLUMN IF EXISTS Faturado BIT(1) DEFAULT 0;
+ALTER TABLE Vales MODIFY COLUMN IF EXISTS baixado BIT(1) DEFAULT 0;
+ALTER TABLE webservicesefaz MODIFY COLUMN IF EXISTS Homologacao BIT(1) DEFAULT 0, MODIFY COLUMN IF EXISTS Producao BIT(1) DEFAULT 0;
+ALTER TABLE tblFuncionario MODIFY COLUMN IF EXISTS Salario DOUBLE DEFAULT 0, MODIFY COLUMN IF EXISTS Inss DOUBLE DEFAULT 0;
+ALTER TABLE TblSubGrupo MODIFY Contagem BIGINT NOT NULL AUTO_INCREMENT, ADD PRIMARY KEY IF NOT EXISTS (Contagem);
+ALTER TABLE ncm ADD COLUMN IF NOT EXISTS ex VARCHAR(60);
+ALTER TABLE configuracoes MODIFY COLUMN IF EXISTS MaquinaAuto VARCHAR(150), MODIFY COLUMN IF EXISTS HoraProgramada VARCHAR(30) DEFAULT '18:00:00';
+UPDATE configuracoes SET HoraProgramada='18:00:00' WHERE HoraProgramada IS NULL;
+#
 # Rows a first start needs. Each insert leaves rows already there alone (fixed key with
 # INSERT IGNORE, or only when the table is still empty), so the file can run again.
 #
@@ -2314,8 +2372,8 @@ SELECT 0,'6.01.10',0,0,0,1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Configuraca
 INSERT INTO ConfiguracaoGeral (Baixa_Estoque_Aplicacao)
 SELECT 0 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM ConfiguracaoGeral);
 # E-mail settings (Arquivo > Configuracao E-mail): the local SMTP peer.
-INSERT INTO configuracoes (id,ServidorSMPT,PortaSMTP,UsuarioEmail,senha,EmailEnvio,configuracoes.SSL,Maquina,MaquinaAuto)
-SELECT 1,'127.0.0.1','2525','nfe@localhost','','nfe@localhost',0,'',0 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM configuracoes);
+INSERT INTO configuracoes (id,ServidorSMPT,PortaSMTP,UsuarioEmail,senha,EmailEnvio,configuracoes.SSL,Maquina,MaquinaAuto,HoraProgramada)
+SELECT 1,'127.0.0.1','2525','nfe@localhost','','nfe@localhost',0,'','','18:00:00' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM configuracoes);
 # Transmission settings: test environment (homologacao), schema and XML folders.
 INSERT INTO ConfiguracaoTransmissao (GravaArquivoXmlLocal,Homologacao,LocalArquivoSchema,LocalArquivoXML,EnderecoSchema,LocalArquivoXMLNFe,Homologacao_MDFe,LocalArquivoSchema_MFDe,LocalArquivoXML_MDFe,RNTRC,CIOT,Homologacao_NFSe,LocalArquivoSchema_NFSe,LocalArquivoXML_NFSe)
 SELECT 1,1,'C:\\Schemas','C:\\UNIFE\\Gerados','C:\\Schemas','C:\\UNIFE\\Gerados',1,'C:\\Schemas','C:\\UNIFE\\Gerados','','',1,'C:\\Schemas','C:\\UNIFE\\Gerados' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM ConfiguracaoTransmissao);
