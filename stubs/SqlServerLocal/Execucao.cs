@@ -17,6 +17,7 @@ namespace SqlServerLocal
         private long _transacoes;
         private byte[] _transacao;        // descriptor of the open transaction, null when none
         public readonly string Banco;
+        public static bool Registra;
 
         public Execucao(string host, int porta, string usuario, string senha, string banco)
         {
@@ -73,7 +74,9 @@ namespace SqlServerLocal
             bool resultados = false;
             try
             {
-                using (var cmd = new MySqlCommand(TSql.ParaMariaDB(sql), _db))
+                string texto = TSql.ParaMariaDB(sql);
+                if (Registra) Console.Error.WriteLine("T-SQL:   {0}\nMariaDB: {1}", sql, texto);
+                using (var cmd = new MySqlCommand(texto, _db))
                 {
                     if (pars != null) cmd.Parameters.AddRange(pars.ToArray());
                     using (var r = cmd.ExecuteReader())

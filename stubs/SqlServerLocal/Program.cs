@@ -7,7 +7,8 @@
 // the reset flag of pooled connections, transaction-manager requests and attention. T-SQL is turned
 // into MariaDB's dialect by TSql.ParaMariaDB before it runs.
 //
-//   mono SqlServerLocal.exe [--port 1433] [--mysql-host 127.0.0.1] [--mysql-port 3306]
+//   mono SqlServerLocal.exe [--port 1433] [--mysql-host 127.0.0.1] [--mysql-port 3306] [--log]
+// --log writes each statement, as received and as run on MariaDB, to the standard error.
 using System;
 using System.Net;
 using System.Net.Sockets;
@@ -21,6 +22,7 @@ namespace SqlServerLocal
         {
             int port = 1433, mysqlPort = 3306;
             string mysqlHost = "127.0.0.1";
+            Execucao.Registra = Array.IndexOf(args, "--log") >= 0;
             for (int i = 0; i < args.Length - 1; i++)
             {
                 if (args[i] == "--port") port = int.Parse(args[++i]);
