@@ -7,6 +7,7 @@ using System.Data;
 using System.Globalization;
 using System.Numerics;
 using System.Text;
+using System.Text.RegularExpressions;
 using MySql.Data.MySqlClient;
 
 namespace SqlServerLocal
@@ -72,9 +73,9 @@ namespace SqlServerLocal
         {
             long linhas = -1;
             bool resultados = false;
+            string texto = TSql.ParaMariaDB(sql);
             try
             {
-                string texto = TSql.ParaMariaDB(sql);
                 if (Registra) Console.Error.WriteLine("T-SQL:   {0}\nMariaDB: {1}", sql, texto);
                 using (var cmd = new MySqlCommand(texto, _db))
                 {
@@ -102,9 +103,17 @@ namespace SqlServerLocal
             }
             catch (MySqlException ex)
             {
+                if (Registra) Console.Error.WriteLine("Error:   {0}", ex.Message);
                 o.Erro(ex.Number == 0 ? 50000 : ex.Number, 16, ex.Message);
                 if (done == Saida.DONE) o.Done(Saida.DONE, Saida.ERROR, 0, 0);
                 return false;
+            }
+            // A COMMIT or ROLLBACK inside the text ends the client's transaction too: tell it, as SQL Server does.
+            if (_transacao != null && Regex.IsMatch(texto, @"\b(COMMIT|ROLLBACK)\b", RegexOptions.IgnoreCase)
+                && Convert.ToInt32(new MySqlCommand("SELECT @@in_transaction", _db).ExecuteScalar()) == 0)
+            {
+                o.EnvChange((byte)(Regex.IsMatch(texto, @"\bROLLBACK\b", RegexOptions.IgnoreCase) ? 10 : 9), (byte[])null, _transacao);
+                _transacao = null;
             }
             bool contou = linhas > 0 || (linhas == 0 && !resultados);
             if (done == Saida.DONE) o.Done(Saida.DONE, contou ? Saida.COUNT : (ushort)0, contou ? Saida.CMD_DML : (ushort)0, contou ? linhas : 0);

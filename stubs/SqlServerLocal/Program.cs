@@ -8,7 +8,7 @@
 // into MariaDB's dialect by TSql.ParaMariaDB before it runs.
 //
 //   mono SqlServerLocal.exe [--port 1433] [--mysql-host 127.0.0.1] [--mysql-port 3306] [--log]
-// --log writes each statement, as received and as run on MariaDB, to the standard error.
+// --log writes each statement, as received and as run on MariaDB, and MariaDB's errors to the standard error.
 using System;
 using System.Net;
 using System.Net.Sockets;
