@@ -74,6 +74,8 @@ namespace SqlServerLocal
             long linhas = -1;
             bool resultados = false;
             string texto = TSql.ParaMariaDB(sql);
+            // A MariaDB connection closed by the server (wait_timeout) is opened again; any transaction it had is gone.
+            if (_db.State != ConnectionState.Open) { _db.Close(); _db.Open(); _transacao = null; }
             try
             {
                 if (Registra) Console.Error.WriteLine("T-SQL:   {0}\nMariaDB: {1}", sql, texto);
