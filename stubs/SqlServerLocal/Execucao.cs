@@ -281,9 +281,11 @@ namespace SqlServerLocal
                         decimal d = Convert.ToDecimal(v);
                         string digitos = Math.Abs(Math.Round(d, _esc)).ToString("F" + _esc, CultureInfo.InvariantCulture).Replace(".", "");
                         byte[] mag = BigInteger.Parse(digitos, CultureInfo.InvariantCulture).ToByteArray();
-                        w.Write(_tam);
+                        // Each value carries its own length: one wider than the column's precision is still whole.
+                        int tam = Math.Max(_tam, mag.Length <= 4 ? 5 : mag.Length <= 8 ? 9 : mag.Length <= 12 ? 13 : 17);
+                        w.Write((byte)tam);
                         w.Write((byte)(d < 0 ? 0 : 1));
-                        for (int i = 0; i < _tam - 1; i++) w.Write(i < mag.Length ? mag[i] : (byte)0);
+                        for (int i = 0; i < tam - 1; i++) w.Write(i < mag.Length ? mag[i] : (byte)0);
                         break;
                     }
                 case 0x6F:
