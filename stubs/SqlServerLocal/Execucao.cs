@@ -255,7 +255,8 @@ namespace SqlServerLocal
         public void Valor(Saida o, object v)
         {
             var w = o.W;
-            if (v is DateTime dt0 && _tipo == 0x6F && dt0 < new DateTime(1753, 1, 1)) v = null;  // zero dates: no date
+            // MariaDB's zero dates (read as DateTime.MinValue) and dates before datetime's range: no date.
+            if (v is DateTime dt0 && (dt0 == DateTime.MinValue || (_tipo == 0x6F && dt0 < new DateTime(1753, 1, 1)))) v = null;
             if (v == null)
             {
                 if (_tipo == 0xA5 || _tipo == 0xE7) { if (_max) w.Write(ulong.MaxValue); else w.Write((ushort)0xFFFF); }
