@@ -97,7 +97,7 @@ namespace SqlServerLocal
                                 for (int i = 0; i < cols.Length; i++) cols[i].Valor(o, r.IsDBNull(i) ? null : r.GetValue(i));
                                 n++;
                             }
-                            o.Done(Saida.DONEINPROC == done ? done : Saida.DONE, Saida.MORE | Saida.COUNT, Saida.CMD_SELECT, n);
+                            o.Done(done, Saida.MORE | Saida.COUNT, Saida.CMD_SELECT, n);
                         } while (r.NextResult());
                         linhas = r.RecordsAffected;
                     }
@@ -107,20 +107,31 @@ namespace SqlServerLocal
             {
                 if (Registra) Console.Error.WriteLine("Error:   {0}", ex.Message);
                 o.Erro(ex.Number == 0 ? 50000 : ex.Number, 16, ex.Message);
+                FimDaTransacao(o, true, texto);
                 if (done == Saida.DONE) o.Done(Saida.DONE, Saida.ERROR, 0, 0);
                 return false;
             }
-            // A COMMIT or ROLLBACK inside the text ends the client's transaction too: tell it, as SQL Server does.
-            if (_transacao != null && Regex.IsMatch(texto, @"\b(COMMIT|ROLLBACK)\b", RegexOptions.IgnoreCase)
-                && Convert.ToInt32(new MySqlCommand("SELECT @@in_transaction", _db).ExecuteScalar()) == 0)
-            {
-                o.EnvChange((byte)(Regex.IsMatch(texto, @"\bROLLBACK\b", RegexOptions.IgnoreCase) ? 10 : 9), (byte[])null, _transacao);
-                _transacao = null;
-            }
+            FimDaTransacao(o, false, texto);
             bool contou = linhas > 0 || (linhas == 0 && !resultados);
             if (done == Saida.DONE) o.Done(Saida.DONE, contou ? Saida.COUNT : (ushort)0, contou ? Saida.CMD_DML : (ushort)0, contou ? linhas : 0);
             else if (contou) o.Done(done, Saida.MORE | Saida.COUNT, Saida.CMD_DML, linhas);
             return true;
+        }
+
+        // A COMMIT or ROLLBACK inside the text, or an error after which MariaDB rolled back (deadlock), ends
+        // the client's transaction too: the client is told, as SQL Server does.
+        private void FimDaTransacao(Saida o, bool erro, string texto)
+        {
+            if (_transacao == null || (!erro && !Regex.IsMatch(texto, @"\b(COMMIT|ROLLBACK)\b", RegexOptions.IgnoreCase))) return;
+            try
+            {
+                using (var cmd = new MySqlCommand("SELECT @@in_transaction", _db))
+                    if (Convert.ToInt32(cmd.ExecuteScalar()) != 0) return;
+            }
+            catch (MySqlException) { }
+            bool rollback = erro || Regex.IsMatch(texto, @"\bROLLBACK\b", RegexOptions.IgnoreCase);
+            o.EnvChange((byte)(rollback ? 10 : 9), (byte[])null, _transacao);
+            _transacao = null;
         }
 
         // Transaction-manager request: begin (5), commit (7), rollback (8), save (9).
