@@ -6,7 +6,7 @@ if [ -x scripts/db-setup.sh ]; then bash scripts/db-setup.sh; fi
 dotnet build Backend.sln -nologo -v q
 # The local SQL Server stand-in (stubs/SqlServerLocal) that Nfe_Net.ini names, ended by its PID on exit.
 sqlsrv=stubs/SqlServerLocal/bin/Debug/SqlServerLocal.exe
-[ -f "$sqlsrv" ] || dotnet build stubs/SqlServerLocal/SqlServerLocal.csproj -nologo -v q
+dotnet build stubs/SqlServerLocal/SqlServerLocal.csproj -nologo -v q
 mono "$sqlsrv" &
 sqlsrv_pid=$!
 trap 'kill $sqlsrv_pid 2>/dev/null || true' EXIT
