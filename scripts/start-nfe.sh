@@ -30,6 +30,7 @@ if [ ! -f "$EXE" ]; then
     exit 1
 fi
 DIR=$(dirname "$EXE")
+sh "$HERE/scripts/schemas-setup.sh" "$DIR/C:/Schemas" || echo "start-nfe: no SEFAZ schemas" >&2
 
 # The data files the start reads beside the exe, when the build did not copy them.
 for f in Nfe_Net.ini ConfiguracaoSoma.txt UniNfeConfig.xml; do

@@ -4,9 +4,10 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 if [ -x scripts/db-setup.sh ]; then bash scripts/db-setup.sh; fi
 dotnet build Backend.sln -nologo -v q
+# The SEFAZ schemas (npm), in the schema folder of NFe.exe and of the tests that validate with them.
+sh scripts/schemas-setup.sh "$PWD/010_NfeNet/src/bin/Debug/C:/Schemas" "$PWD/tests/ComunicaoSefaz.Tests/bin/Debug/C:/Schemas"
 # The local SQL Server stand-in (stubs/SqlServerLocal) that Nfe_Net.ini names, ended by its PID on exit.
 sqlsrv=stubs/SqlServerLocal/bin/Debug/SqlServerLocal.exe
-dotnet build stubs/SqlServerLocal/SqlServerLocal.csproj -nologo -v q
 mono "$sqlsrv" &
 sqlsrv_pid=$!
 trap 'kill $sqlsrv_pid 2>/dev/null || true' EXIT

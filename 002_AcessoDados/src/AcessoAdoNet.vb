@@ -252,7 +252,7 @@ Public Class AcessoAdoNet
                 Exit Select
             Case TipodoBanco.SqlServer
                 Retorno = "Server=" & varServidor & ";Database=" & varBancoDados &
-                         ";User Id=" & varUsuario & ";Password=" & varSenha & ";MultipleActiveResultSets=True;TransparentNetworkIPResolution = False"
+                         ";User Id=" & varUsuario & ";Password=" & varSenha & ";MultipleActiveResultSets=True"
                 Exit Select
 
         End Select

@@ -51,7 +51,7 @@ Public Class DapperContext
 
         Try
 
-            ObtemStringConexao = $"Server={"SERVER"};Database={"NOMEBASE"};User Id={"USERBASE"};Password={"SENHA"};MultipleActiveResultSets=True;TransparentNetworkIPResolution=False"
+            ObtemStringConexao = $"Server={"SERVER"};Database={"NOMEBASE"};User Id={"USERBASE"};Password={"SENHA"};MultipleActiveResultSets=True"
             Dim strSenha = If(String.IsNullOrEmpty(_Senha_Banco), "ALTERAR_SENHA", _Senha_Banco)
 
             ObtemStringConexao = ObtemStringConexao.Replace("SERVER", _IP_Servidor).Replace("USERBASE", _User_Banco).Replace("SENHA", strSenha).Replace("PORTA", _Porta_Banco).Replace("NOMEBASE", _Nome_Banco)
