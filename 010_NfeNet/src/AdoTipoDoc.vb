@@ -165,7 +165,7 @@ Public Class AdoTipoDoc
         ' A zero Codigo returns False without running a delete.
         If Codigo <> 0 Then
             Try
-                StrSql = "Delete * from TblTipoDoc "
+                StrSql = "Delete from TblTipoDoc "
                 StrSql += " Where CodTipoDoc=" & Codigo
 
                 ClUtil.IniciaBase()

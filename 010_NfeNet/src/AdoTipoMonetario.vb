@@ -159,7 +159,7 @@ Public Class AdoTipoMonetario
 
             Try
 
-                StrSql = "Delete * from TblFormaPag "
+                StrSql = "Delete from TblFormaPag "
                 StrSql &= " Where Codigo=" & Codigo
 
                 ClUtil.IniciaBase()
