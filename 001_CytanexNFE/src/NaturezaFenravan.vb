@@ -77,9 +77,9 @@ Public Class NaturezaFenravan
                     linhaNatureza.Nome = !nome.ToString()
                     linhaNatureza.Origem = !Origem.ToString()
                     linhaNatureza.CFOPPadrao = !CFOPPadrao.ToString()
-                    ' A DBNull flag defaults to False.
+                    ' A DBNull flag defaults to False. The column holds the inverse, as SalvaNatureza writes it.
                     If Not IsDBNull(!LancaReceita) Then
-                        linhaNatureza.LancaReceita = !LancaReceita
+                        linhaNatureza.LancaReceita = Not CBool(!LancaReceita)
                     Else
                         linhaNatureza.LancaReceita = False
                     End If
