@@ -455,14 +455,15 @@ Public Class BoletoSicoob
 
     End Function
     ''' <summary>
-    ''' Days since 2000-07-03 plus 1000, so 2000-07-04 gives 1001. The barcode assumes 4 digits,
-    ''' which holds only for results from 1000 to 9999.
+    ''' Days since 2000-07-03 plus 1000, so 2000-07-04 gives 1001. From 2025-02-22 the count
+    ''' restarts at 1000, keeping the 4 digits of the barcode.
     ''' </summary>
     Private Function FatorVencimento(LcVencimento As Date) As Long
 
         Dim LcDado As Long = 0
         Try
             Dim DataBase As New DateTime(2000, 7, 3, 0, 0, 0)
+            If LcVencimento >= New DateTime(2025, 2, 22) Then DataBase = New DateTime(2025, 2, 22)
 
             LcDado = DateDiff(DateInterval.Day, DataBase, LcVencimento) + 1000
 

@@ -453,8 +453,8 @@ Public Class RemessaItau
 
     ''' <summary>
     ''' Writes _Lista to Remessa.txt in the ArquivoRemessa folder of the current slip, replacing any
-    ''' existing file. Each line passes through Util.Tira_Acento and ends with the platform line
-    ''' break. Failures are swallowed and reported only as False.
+    ''' existing file. Each line passes through Util.Tira_Acento and ends with CR LF, as the
+    ''' layout takes it. Failures are swallowed and reported only as False.
     ''' </summary>
     Public Function EscreveArquivo() As Boolean
         Dim intX As Integer
@@ -473,7 +473,7 @@ Public Class RemessaItau
 
             intX = 0
             For intX = 0 To _Lista.Count - 1
-                oEscrevendo.WriteLine(Util.Tira_Acento(_Lista(intX)))
+                oEscrevendo.Write(Util.Tira_Acento(_Lista(intX)) & vbCrLf)
             Next
 
             oEscrevendo.Close()

@@ -446,7 +446,7 @@ Public Class RemessaSicoob
             LcArquivo = True
             Dim i As Integer = 0
             For i = 0 To _Lista.Count - 1
-                oArquivo.WriteLine(Tira_Acento(_Lista.Item(i)))
+                oArquivo.Write(Tira_Acento(_Lista.Item(i)) & vbCrLf)
             Next
             oArquivo.Close()
             ' Cleared after a normal close so that Finally closes the writer only when an

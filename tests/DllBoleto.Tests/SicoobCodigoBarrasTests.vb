@@ -1,0 +1,32 @@
+Imports DllBoleto
+Imports Xunit
+
+' The slip tests open windows (the preview), and WinForms under Mono is not thread-safe: one test at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' A Sicoob slip due after 22/02/2025: its barcode keeps 44 digits, with the due-date factor
+''' counted again from 1000 at that date.
+''' </summary>
+Public Class SicoobCodigoBarrasTests
+
+    <Fact>
+    Public Sub CodigoDeBarrasCom44DigitosEFatorReiniciado()
+        UsaCulturaBrasileira()
+        Dim cedente = Dados.Cedente(PastaTemporaria())
+        cedente.Agencia = "3069"
+        Dim boleto = Dados.Boleto(cedente, Pagador("98.765.432/0001-10"), "1234", 150.25D, "0-Isento", 0D)
+        boleto.Vencimento = CStr(New Date(2026, 12, 15))
+        Dim gerador As New BoletoSicoob
+
+        Using New FechaJanelas()
+            gerador.GeraBoleto(New List(Of PBoleto) From {boleto})
+        End Using
+
+        Dim barra = Assert.Single(gerador.Lista_de_Boleto).Barra
+        Dim fator = (New Date(2026, 12, 15) - New Date(2025, 2, 22)).Days + 1000
+        Assert.Equal(44, barra.Length)
+        Assert.Equal("7569" & fator & Dados.Valor(150.25D, 10), barra.Remove(4, 1).Substring(0, 18))
+    End Sub
+
+End Class
