@@ -101,9 +101,10 @@ Public Class Config
 
         varNomeArquivo = Utilitarios.NomeArquivoIni
 
-        ' An empty flag value leaves eDescriptog False, and every key below is read with that
-        ' flag.
-        Dim eDescriptog As Boolean = IIf(ClIni.Leini(varNomeArquivo, "DESCRIPTOGRAFADO", "CRIPTOGRAFIA", False).Length > 0, ClIni.Leini(varNomeArquivo, "DESCRIPTOGRAFADO", "CRIPTOGRAFIA", False), False)
+        ' The flag is read plain, as GrvaIni writes it; anything but "S" leaves eDescriptog False,
+        ' and every key below is read with that flag.
+        Dim eDescriptog As Boolean = ClIni.Leini(varNomeArquivo, "ConfigBanco", "DESCRIPTOGRAFADO", True) = "S"
+        OptDescrip.Checked = eDescriptog
 
         Servidor.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Servidor", eDescriptog)
         Porta.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Porta", eDescriptog)

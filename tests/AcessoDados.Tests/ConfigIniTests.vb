@@ -1,0 +1,34 @@
+Imports System.IO
+Imports System.Reflection
+Imports AcessoDados
+Imports Xunit
+
+' The tests of this project write the same ini file (the project name is set once per process).
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The Config window opened on a plain ini (DESCRIPTOGRAFADO=S, as the programs ship it) shows
+''' the box ticked and the fields as written, and saving it unchanged keeps the ini plain.
+''' </summary>
+Public Class ConfigIniTests
+
+    <Fact>
+    Public Sub JanelaLeIniSemCriptografia()
+        Utilitarios.NomeProjeto = "TesteAcessoDados"
+        File.WriteAllText(Utilitarios.NomeArquivoIni(), "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf &
+            "Servidor=127.0.0.1" & vbCrLf & "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
+        Using Janela As New Config With {.NomeProjeto = "TesteAcessoDados"}
+            Janela.Show()
+            Assert.True(DirectCast(Janela.Controls.Find("OptDescrip", True)(0), CheckBox).Checked)
+            Assert.True(DirectCast(Janela.Controls.Find("OptMySql", True)(0), RadioButton).Checked)
+            Assert.Equal({"127.0.0.1", "3306", "nfe", "nfe", "nfe"},
+                         {"Servidor", "Porta", "Usuario", "Senha", "BancoDados"}.Select(Function(N) Janela.Controls.Find(N, True)(0).Text).ToArray())
+            GetType(Config).GetMethod("GrvaIni", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Janela, Nothing)
+        End Using
+        Dim Acesso As New AcessoDadosST
+        Acesso.LerConfiguracao()
+        Assert.Equal({"127.0.0.1", "nfe"}, {Acesso.Servidor, Acesso.BancoDados})
+        Assert.Contains("DESCRIPTOGRAFADO=S", File.ReadAllText(Utilitarios.NomeArquivoIni()))
+        File.Delete(Utilitarios.NomeArquivoIni())
+    End Sub
+End Class
