@@ -1117,9 +1117,10 @@ Public Module Variaveis
 
             Cl.NomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
             Cl.AbreConexao(Le_Configuracao, True)
-            ' This global is set only after AbreConexao succeeds. A failed open leaves the
-            ' previous tipoBanco in place.
+            ' These globals are set only after AbreConexao succeeds. A failed open leaves the
+            ' previous tipoBanco and ClAcesso in place.
             AcessoDados.Utilitarios.tipoBanco = Cl.TipoBanco
+            ClAcesso = Cl
             Return Cl
         Catch ex As Exception
             ' Only the message and stack trace text are kept. The original exception is not
