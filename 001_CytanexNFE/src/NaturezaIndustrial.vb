@@ -59,9 +59,9 @@ Public Class NaturezaIndustrial
                 Rg.Origem = Dr.Tables(0).Rows(i)("Origem").ToString
 
                 Rg.CFOPPadrao = Dr.Tables(0).Rows(i)("CFOPPadrao").ToString
-                ' A null flag reads as False.
+                ' A null flag reads as False; the column holds the inverse, as SalvaNatureza writes it.
                 If Not IsDBNull(Dr.Tables(0).Rows(i)("LancaReceita")) Then
-                    Rg.LancaReceita = CBool(Dr.Tables(0).Rows(i)("LancaReceita"))
+                    Rg.LancaReceita = Not CBool(Dr.Tables(0).Rows(i)("LancaReceita"))
                 Else
                     Rg.LancaReceita = False
                 End If

@@ -48,8 +48,7 @@ Public Class CadastroTests
             Assert.True(I >= 0, "alterado " & String.Join(" | ", Avisos))
 
             ' FrmCedente has no delete (ICedente has none); the others delete after the confirmation.
-            ' FrmTipoDoc and FrmTipoMonetario delete with "Delete * from", which MariaDB rejects.
-            If Tipo IsNot GetType(FrmCedente) AndAlso Tipo IsNot GetType(FrmTipoDoc) AndAlso Tipo IsNot GetType(FrmTipoMonetario) Then
+            If Tipo IsNot GetType(FrmCedente) Then
                 Chama(Controle(Of DataGridView)(Janela, "Grid"), "OnCellDoubleClick", New DataGridViewCellEventArgs(1, I))
                 Controle(Of Button)(Janela, "CmdExcluir").PerformClick()
                 Assert.Equal(-1, Linha(Janela, Campo, Nome & " alterado"))
