@@ -88,9 +88,11 @@ namespace SqlServerLocal
             // "Delete * from" (010 AdoTipoDoc.vb:168, AdoTipoMonetario.vb:162).
             s = Regex.Replace(s, @"#(\d{1,2})/(\d{1,2})/(\d{2}|\d{4})(\s+\d{1,2}:\d{2}(?::\d{2})?)?#", m =>
             {
-                int ano = int.Parse(m.Groups[3].Value);
+                int mes = int.Parse(m.Groups[1].Value), dia = int.Parse(m.Groups[2].Value), ano = int.Parse(m.Groups[3].Value);
                 if (ano < 100) ano += ano < 30 ? 2000 : 1900;
-                return string.Format("'{0:D4}-{1:D2}-{2:D2}{3}'", ano, int.Parse(m.Groups[1].Value), int.Parse(m.Groups[2].Value), m.Groups[4].Value);
+                // As Access, a month past 12 is read day first (010 AdoFuncionario.vb:145 writes the form's dd/MM/yy).
+                if (mes > 12) { int d = mes; mes = dia; dia = d; }
+                return string.Format("'{0:D4}-{1:D2}-{2:D2}{3}'", ano, mes, dia, m.Groups[4].Value);
             });
             s = Regex.Replace(s, @"#(\d{1,2}:\d{2}(?::\d{2})?)#", "'$1'");
             s = Regex.Replace(s, @"\bDELETE\s+\*\s+FROM\b", "DELETE FROM", I);
