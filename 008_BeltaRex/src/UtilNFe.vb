@@ -1710,7 +1710,7 @@ Public Class UtilNFe
                     Select Case varTipoBanco
                         Case AcessoDados.AcessoDadosST.TipodoBanco.Access
                             Return Sql
-                        Case AcessoDados.AcessoDadosST.TipodoBanco.MySql
+                        Case AcessoDados.AcessoDadosST.TipodoBanco.MySql, AcessoDados.AcessoDadosST.TipodoBanco.SqlServer
                             Data = GeraDataMySql(trecho)
                     End Select
                     TrechoAnterior = Mid(Sql, 1, PosicaoInicial - 1)
