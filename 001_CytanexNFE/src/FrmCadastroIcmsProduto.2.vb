@@ -151,7 +151,7 @@ Partial Public Class FrmCadastroIcmsProduto
         iniciaSistema()
         Item.AutoGenerateColumns = False
         ' Only the product filter is set. The other filters are passed blank or zero.
-        Item.DataSource = Dao_Produto.Lista_IcmsProduto(TxtCodProduto.Text, "", 0, "", "", "")
+        Item.DataSource = Dao_Produto.Lista_IcmsProduto(Val(TxtCodProduto.Text), "", 0, "", "", "")
         Item.SelectionMode = DataGridViewSelectionMode.FullRowSelect
 
         CarregaComboICMS()

@@ -18,7 +18,7 @@ Public Class FrmListaArquivoContigencia
             PathDir = PathDir & "Contigencia\"            'Carrega os Arquivo da NF-e Gerada
             For Each arquivo As String In System.IO.Directory.GetFiles(PathDir, "*")
                 Dim PartesDoArquivo As String()
-                PartesDoArquivo = arquivo.ToString().Split("\"c)
+                PartesDoArquivo = arquivo.ToString().Split(IO.Path.DirectorySeparatorChar)
                 ' Only the file name is listed, so handlers receive the name without the folder.
                 Arquivos.Items.Add(PartesDoArquivo(PartesDoArquivo.Length - 1))
 

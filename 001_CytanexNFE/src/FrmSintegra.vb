@@ -190,8 +190,8 @@ Public Class FrmSintegra
         Dim Cam As String = System.Windows.Forms.Application.ExecutablePath
         ' The path is built the same way as in LeLocalDBF, so both read and write the same
         ' localDBF.txt next to the executable.
-        Cam = Cam.Substring(0, Cam.LastIndexOf("\"))
-        If Microsoft.VisualBasic.Right(Cam, 1) <> "\" Then Cam = Cam & "\"
+        Cam = Cam.Substring(0, Cam.LastIndexOf(IO.Path.DirectorySeparatorChar))
+        If Microsoft.VisualBasic.Right(Cam, 1) <> IO.Path.DirectorySeparatorChar Then Cam = Cam & IO.Path.DirectorySeparatorChar
         Cam = Cam & "localDBF.txt"
 
         If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
@@ -206,8 +206,8 @@ Public Class FrmSintegra
 
     Public Sub LeLocalDBF()
         Dim Cam As String = System.Windows.Forms.Application.ExecutablePath
-        Cam = Cam.Substring(0, Cam.LastIndexOf("\"))
-        If Microsoft.VisualBasic.Right(Cam, 1) <> "\" Then Cam = Cam & "\"
+        Cam = Cam.Substring(0, Cam.LastIndexOf(IO.Path.DirectorySeparatorChar))
+        If Microsoft.VisualBasic.Right(Cam, 1) <> IO.Path.DirectorySeparatorChar Then Cam = Cam & IO.Path.DirectorySeparatorChar
         Cam = Cam & "localDBF.txt"
 
         If File.Exists(Cam) Then

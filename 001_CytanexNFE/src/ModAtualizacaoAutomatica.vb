@@ -252,7 +252,7 @@ Public Module ModAtualizacaoAutomatica
             Dim PastaVersao As String = Pasta_Versao_Atualizacao()
             If Estacao_Precisa_Instalar(Application.StartupPath, PastaVersao, LcVersaoWS) Then
                 Instala_Pacote_Da_Versao(PastaVersao, NomeAPP)
-                System.IO.File.Create(Application.StartupPath & "\" & LcVersaoWS & ".txt").Dispose()
+                System.IO.File.Create(Application.StartupPath & IO.Path.DirectorySeparatorChar & LcVersaoWS & ".txt").Dispose()
                 Atualizou = True
             End If
             frmAguarde.Close()
@@ -276,7 +276,7 @@ Public Module ModAtualizacaoAutomatica
             Dim PastaVersao As String = Pasta_Versao_Atualizacao()
             If Estacao_Precisa_Instalar(Application.StartupPath, PastaVersao, LcVersaoWS) Then
                 Instala_Pacote_Da_Versao(PastaVersao, NomeAPP)
-                System.IO.File.Create(Application.StartupPath & "\" & LcVersaoWS & ".txt").Dispose()
+                System.IO.File.Create(Application.StartupPath & IO.Path.DirectorySeparatorChar & LcVersaoWS & ".txt").Dispose()
                 Atualizou = True
             End If
             frmAguarde.Close()
@@ -390,7 +390,7 @@ Public Module ModAtualizacaoAutomatica
             LcVersaoWS = LcVersaoWS.Replace(".zip", "")
             Dim PastaVersao As String = Pasta_Versao_Atualizacao()
             If Not Directory.Exists(PastaVersao) Then Directory.CreateDirectory(PastaVersao)
-            Dim Download As String = PastaVersao & "\" & LcVersaoWS & ".zip"
+            Dim Download As String = PastaVersao & IO.Path.DirectorySeparatorChar & LcVersaoWS & ".zip"
             If File.Exists(Download) Then File.Delete(Download)
 
             Dim FrmDownFTP As New FrmFTPDownload
@@ -411,7 +411,7 @@ Public Module ModAtualizacaoAutomatica
             Dim WsNFEAutualiza As New Cytanex.NFE.WS.WsNFeAtualiza
             WsNFEAutualiza.Url = LcWSAtualizacaoFenravan
             WsNFEAutualiza.Atualuza_Dados_WService_UltimaAtualizacao(LcCNPJ, LcVersaoWS)
-            Dim ArquivoVerificador As String = PastaVersao & "\" & LcVersaoWS & ".txt"
+            Dim ArquivoVerificador As String = PastaVersao & IO.Path.DirectorySeparatorChar & LcVersaoWS & ".txt"
 
             If Not File.Exists(ArquivoVerificador) Then
                 Using fs As FileStream = File.Create(ArquivoVerificador)
@@ -436,7 +436,7 @@ Public Module ModAtualizacaoAutomatica
 
             If Directory.Exists(PastaAtualizacao) Then
 
-                Dim ArquivoVerificador As String = Pasta_Versao_Atualizacao() & "\" & LcVersaoWS & ".txt"
+                Dim ArquivoVerificador As String = Pasta_Versao_Atualizacao() & IO.Path.DirectorySeparatorChar & LcVersaoWS & ".txt"
 
                 If File.Exists(ArquivoVerificador) Then Existe = True
 

@@ -53,6 +53,15 @@ Partial Class FrmPrincipal
         Me.ResponsávelTécnicoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem9 = New System.Windows.Forms.ToolStripSeparator()
         Me.DIFALPadrãoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImpostosPorProdutoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ImpostosIbsCbsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TestarCNPJAlfanuméricoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ExportarXMLSaídaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.RecuperarXMLToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.BaixarNFeSefazToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DownloadXMLEntradaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ManifestoDestinatárioToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ComissãoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.FiscalToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.NotaFiscalEntradaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripSeparator()
@@ -136,7 +145,7 @@ Partial Class FrmPrincipal
         '
         'CadastroToolStripMenuItem
         '
-        Me.CadastroToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClientesToolStripMenuItem, Me.FuncionáriosToolStripMenuItem, Me.FornecedorToolStripMenuItem, Me.TransportadoraToolStripMenuItem, Me.CidadesToolStripMenuItem, Me.DadosEmissãoBoletoToolStripMenuItem, Me.ToolStripMenuItem1, Me.GruposToolStripMenuItem, Me.SubGrupoToolStripMenuItem, Me.ProdutoToolStripMenuItem, Me.MarcaFabricanteToolStripMenuItem, Me.CSTToolStripMenuItem, Me.InformaçõesComplementaresToolStripMenuItem, Me.TipoDocumentoCFOPToolStripMenuItem, Me.ToolStripMenuItem2, Me.TipoMonetarioToolStripMenuItem, Me.ToolStripMenuItem5, Me.NaturezaDeOperaçãoParaNotaFiscalDeSaídaToolStripMenuItem, Me.ToolStripMenuItem6, Me.EmpresaToolStripMenuItem, Me.ResponsávelTécnicoToolStripMenuItem, Me.ToolStripMenuItem9, Me.DIFALPadrãoToolStripMenuItem})
+        Me.CadastroToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClientesToolStripMenuItem, Me.FuncionáriosToolStripMenuItem, Me.FornecedorToolStripMenuItem, Me.TransportadoraToolStripMenuItem, Me.CidadesToolStripMenuItem, Me.DadosEmissãoBoletoToolStripMenuItem, Me.ToolStripMenuItem1, Me.GruposToolStripMenuItem, Me.SubGrupoToolStripMenuItem, Me.ProdutoToolStripMenuItem, Me.MarcaFabricanteToolStripMenuItem, Me.CSTToolStripMenuItem, Me.InformaçõesComplementaresToolStripMenuItem, Me.TipoDocumentoCFOPToolStripMenuItem, Me.ToolStripMenuItem2, Me.TipoMonetarioToolStripMenuItem, Me.ToolStripMenuItem5, Me.NaturezaDeOperaçãoParaNotaFiscalDeSaídaToolStripMenuItem, Me.ToolStripMenuItem6, Me.EmpresaToolStripMenuItem, Me.ResponsávelTécnicoToolStripMenuItem, Me.ToolStripMenuItem9, Me.DIFALPadrãoToolStripMenuItem, Me.ImpostosPorProdutoToolStripMenuItem, Me.ImpostosIbsCbsToolStripMenuItem, Me.TestarCNPJAlfanuméricoToolStripMenuItem})
         Me.CadastroToolStripMenuItem.Name = "CadastroToolStripMenuItem"
         Me.CadastroToolStripMenuItem.Size = New System.Drawing.Size(80, 24)
         Me.CadastroToolStripMenuItem.Text = "&Cadastro"
@@ -275,9 +284,27 @@ Partial Class FrmPrincipal
         Me.DIFALPadrãoToolStripMenuItem.Size = New System.Drawing.Size(399, 24)
         Me.DIFALPadrãoToolStripMenuItem.Text = "DIFAL Padrão"
         '
+        'ImpostosPorProdutoToolStripMenuItem
+        '
+        Me.ImpostosPorProdutoToolStripMenuItem.Name = "ImpostosPorProdutoToolStripMenuItem"
+        Me.ImpostosPorProdutoToolStripMenuItem.Size = New System.Drawing.Size(399, 24)
+        Me.ImpostosPorProdutoToolStripMenuItem.Text = "Impostos por Produto"
+        '
+        'ImpostosIbsCbsToolStripMenuItem
+        '
+        Me.ImpostosIbsCbsToolStripMenuItem.Name = "ImpostosIbsCbsToolStripMenuItem"
+        Me.ImpostosIbsCbsToolStripMenuItem.Size = New System.Drawing.Size(399, 24)
+        Me.ImpostosIbsCbsToolStripMenuItem.Text = "IBS/CBS/IS por Estado"
+        '
+        'TestarCNPJAlfanuméricoToolStripMenuItem
+        '
+        Me.TestarCNPJAlfanuméricoToolStripMenuItem.Name = "TestarCNPJAlfanuméricoToolStripMenuItem"
+        Me.TestarCNPJAlfanuméricoToolStripMenuItem.Size = New System.Drawing.Size(399, 24)
+        Me.TestarCNPJAlfanuméricoToolStripMenuItem.Text = "Testar CNPJ Alfanumérico"
+        '
         'FiscalToolStripMenuItem
         '
-        Me.FiscalToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NotaFiscalEntradaToolStripMenuItem, Me.ToolStripMenuItem3, Me.NotaFiscalEletronicaToolStripMenuItem, Me.CancelarNotaFiscalToolStripMenuItem, Me.InutilizarNúmeroNFeToolStripMenuItem, Me.ImportaçãoViaXMLToolStripMenuItem, Me.MDFeToolStripMenuItem, Me.ToolStripMenuItem8, Me.SintegraToolStripMenuItem})
+        Me.FiscalToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NotaFiscalEntradaToolStripMenuItem, Me.ToolStripMenuItem3, Me.NotaFiscalEletronicaToolStripMenuItem, Me.CancelarNotaFiscalToolStripMenuItem, Me.InutilizarNúmeroNFeToolStripMenuItem, Me.ImportaçãoViaXMLToolStripMenuItem, Me.ExportarXMLSaídaToolStripMenuItem, Me.RecuperarXMLToolStripMenuItem, Me.BaixarNFeSefazToolStripMenuItem, Me.DownloadXMLEntradaToolStripMenuItem, Me.ManifestoDestinatárioToolStripMenuItem, Me.MDFeToolStripMenuItem, Me.ToolStripMenuItem8, Me.SintegraToolStripMenuItem})
         Me.FiscalToolStripMenuItem.Name = "FiscalToolStripMenuItem"
         Me.FiscalToolStripMenuItem.Size = New System.Drawing.Size(57, 24)
         Me.FiscalToolStripMenuItem.Text = "&Fiscal"
@@ -319,6 +346,36 @@ Partial Class FrmPrincipal
         Me.ImportaçãoViaXMLToolStripMenuItem.Size = New System.Drawing.Size(229, 24)
         Me.ImportaçãoViaXMLToolStripMenuItem.Text = "Importação via XML"
         '
+        'ExportarXMLSaídaToolStripMenuItem
+        '
+        Me.ExportarXMLSaídaToolStripMenuItem.Name = "ExportarXMLSaídaToolStripMenuItem"
+        Me.ExportarXMLSaídaToolStripMenuItem.Size = New System.Drawing.Size(229, 24)
+        Me.ExportarXMLSaídaToolStripMenuItem.Text = "Exportar XML de Saída"
+        '
+        'RecuperarXMLToolStripMenuItem
+        '
+        Me.RecuperarXMLToolStripMenuItem.Name = "RecuperarXMLToolStripMenuItem"
+        Me.RecuperarXMLToolStripMenuItem.Size = New System.Drawing.Size(229, 24)
+        Me.RecuperarXMLToolStripMenuItem.Text = "Recuperar XML"
+        '
+        'BaixarNFeSefazToolStripMenuItem
+        '
+        Me.BaixarNFeSefazToolStripMenuItem.Name = "BaixarNFeSefazToolStripMenuItem"
+        Me.BaixarNFeSefazToolStripMenuItem.Size = New System.Drawing.Size(229, 24)
+        Me.BaixarNFeSefazToolStripMenuItem.Text = "Baixar NF-e da SEFAZ"
+        '
+        'DownloadXMLEntradaToolStripMenuItem
+        '
+        Me.DownloadXMLEntradaToolStripMenuItem.Name = "DownloadXMLEntradaToolStripMenuItem"
+        Me.DownloadXMLEntradaToolStripMenuItem.Size = New System.Drawing.Size(229, 24)
+        Me.DownloadXMLEntradaToolStripMenuItem.Text = "Download XML de Entrada"
+        '
+        'ManifestoDestinatárioToolStripMenuItem
+        '
+        Me.ManifestoDestinatárioToolStripMenuItem.Name = "ManifestoDestinatárioToolStripMenuItem"
+        Me.ManifestoDestinatárioToolStripMenuItem.Size = New System.Drawing.Size(229, 24)
+        Me.ManifestoDestinatárioToolStripMenuItem.Text = "Manifesto do Destinatário"
+        '
         'MDFeToolStripMenuItem
         '
         Me.MDFeToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GerarMDFeToolStripMenuItem, Me.GerarEventoMDFeToolStripMenuItem})
@@ -352,7 +409,7 @@ Partial Class FrmPrincipal
         '
         'RelátoriosToolStripMenuItem
         '
-        Me.RelátoriosToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClientesToolStripMenuItem1, Me.FornecedorToolStripMenuItem1, Me.ProdutosToolStripMenuItem, Me.ToolStripMenuItem4, Me.NotaFiscalEntradaToolStripMenuItem1, Me.NotaFiscaleToolStripMenuItem, Me.RankingProdutosVendidosToolStripMenuItem, Me.ToolStripMenuItem7, Me.InutilizaçãoDeNúmerosToolStripMenuItem, Me.PosisãoContabilToolStripMenuItem})
+        Me.RelátoriosToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClientesToolStripMenuItem1, Me.FornecedorToolStripMenuItem1, Me.ProdutosToolStripMenuItem, Me.ToolStripMenuItem4, Me.NotaFiscalEntradaToolStripMenuItem1, Me.NotaFiscaleToolStripMenuItem, Me.RankingProdutosVendidosToolStripMenuItem, Me.ToolStripMenuItem7, Me.InutilizaçãoDeNúmerosToolStripMenuItem, Me.PosisãoContabilToolStripMenuItem, Me.ComissãoToolStripMenuItem})
         Me.RelátoriosToolStripMenuItem.Name = "RelátoriosToolStripMenuItem"
         Me.RelátoriosToolStripMenuItem.Size = New System.Drawing.Size(88, 24)
         Me.RelátoriosToolStripMenuItem.Text = "&Relátorios"
@@ -415,6 +472,12 @@ Partial Class FrmPrincipal
         Me.PosisãoContabilToolStripMenuItem.Name = "PosisãoContabilToolStripMenuItem"
         Me.PosisãoContabilToolStripMenuItem.Size = New System.Drawing.Size(260, 24)
         Me.PosisãoContabilToolStripMenuItem.Text = "Posisão Contabil"
+        '
+        'ComissãoToolStripMenuItem
+        '
+        Me.ComissãoToolStripMenuItem.Name = "ComissãoToolStripMenuItem"
+        Me.ComissãoToolStripMenuItem.Size = New System.Drawing.Size(260, 24)
+        Me.ComissãoToolStripMenuItem.Text = "Comissão"
         '
         'StatusStrip1
         '
@@ -580,6 +643,15 @@ Partial Class FrmPrincipal
     Friend WithEvents GerarEventoMDFeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents DIFALPadrãoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImpostosPorProdutoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImpostosIbsCbsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TestarCNPJAlfanuméricoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportarXMLSaídaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RecuperarXMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BaixarNFeSefazToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DownloadXMLEntradaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManifestoDestinatárioToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ComissãoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
     Friend WithEvents AtualizarVersãoToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents InformaçõesComplementaresToolStripMenuItem As ToolStripMenuItem

@@ -79,9 +79,9 @@ Public Class FrmPrincipal
         Dim i As Double
 
         Caminho = Application.ExecutablePath
-        Caminho = Caminho.Substring(0, Caminho.LastIndexOf("\"))
+        Caminho = Caminho.Substring(0, Caminho.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
-        Caminho = Caminho & "\FenravanNet.exe 12 " & GlUsuario & " FENRAVAN"
+        Caminho = Caminho & IO.Path.DirectorySeparatorChar & "FenravanNet.exe 12 " & GlUsuario & " FENRAVAN"
 
         i = Shell(Caminho, AppWinStyle.NormalFocus)
 
@@ -620,7 +620,7 @@ Public Class FrmPrincipal
     End Sub
 
     Function E_So_Para_Importar() As Boolean
-        Return File.Exists(Application.StartupPath & "\SoImportar.txt")
+        Return File.Exists(Application.StartupPath & IO.Path.DirectorySeparatorChar & "SoImportar.txt")
     End Function
     Sub AcertarASPermissoes()
         Dim St As String = Application.ExecutablePath
@@ -818,9 +818,9 @@ Public Class FrmPrincipal
         Dim i As Double
 
         Caminho = Application.ExecutablePath
-        Caminho = Caminho.Substring(0, Caminho.LastIndexOf("\"))
+        Caminho = Caminho.Substring(0, Caminho.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
-        Caminho = Caminho & "\FenravanSintegra.exe"
+        Caminho = Caminho & IO.Path.DirectorySeparatorChar & "FenravanSintegra.exe"
 
         i = Shell(Caminho, AppWinStyle.NormalFocus)
 
@@ -832,9 +832,9 @@ Public Class FrmPrincipal
         Dim i As Double
 
         Caminho = Application.ExecutablePath
-        Caminho = Caminho.Substring(0, Caminho.LastIndexOf("\"))
+        Caminho = Caminho.Substring(0, Caminho.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
-        Caminho = Caminho & "\FenravanNet.exe 18 " & GlUsuario & " FENRAVAN"
+        Caminho = Caminho & IO.Path.DirectorySeparatorChar & "FenravanNet.exe 18 " & GlUsuario & " FENRAVAN"
 
         i = Shell(Caminho, AppWinStyle.NormalFocus)
 
@@ -854,9 +854,9 @@ Public Class FrmPrincipal
         Dim i As Double
 
         Caminho = Application.ExecutablePath
-        Caminho = Caminho.Substring(0, Caminho.LastIndexOf("\"))
+        Caminho = Caminho.Substring(0, Caminho.LastIndexOf(IO.Path.DirectorySeparatorChar))
 
-        Caminho = Caminho & "\FenravanNet.exe 34 Usuario FENRAVAN FENRAVAN"
+        Caminho = Caminho & IO.Path.DirectorySeparatorChar & "FenravanNet.exe 34 Usuario FENRAVAN FENRAVAN"
 
         i = Shell(Caminho, AppWinStyle.NormalFocus)
 
@@ -914,7 +914,7 @@ Public Class FrmPrincipal
 
 
         Dim CaminhoEXE As String = Application.ExecutablePath
-        Dim Arquivo As String = CaminhoEXE.Substring(CaminhoEXE.LastIndexOf("\") + 1)
+        Dim Arquivo As String = CaminhoEXE.Substring(CaminhoEXE.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
 
         If Inicia_Processo_Atualizacao_PermissaoUso("6.01.10", Arquivo) Then
             Call String.Format("O processo de atualização foi Finalizado. O sistema será encerrado.{0} Abra novamente para usar a Nova Versão.", vbCrLf)
@@ -929,6 +929,64 @@ Public Class FrmPrincipal
 
     Private Sub FrmFinalizar_FinalizarAPP() Handles FrmFinalizar.FinalizarAPP
         End
+    End Sub
+
+    Private Sub ImpostosPorProdutoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImpostosPorProdutoToolStripMenuItem.Click
+        Dim Frm As New FrmCadastroIcmsProduto
+        Frm.Nome_do_Projeto = "FENRAVAN"
+        Frm.Sistema_Implementado = Geral.GlSistemaImplementado
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub ImpostosIbsCbsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImpostosIbsCbsToolStripMenuItem.Click
+        Dim Frm As New FrmCadastroNovoImposto("FENRAVAN", Geral.GlSistemaImplementado)
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub TestarCNPJAlfanuméricoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestarCNPJAlfanuméricoToolStripMenuItem.Click
+        Dim Frm As New FrmTesterCNPJAlfanumerico
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub ExportarXMLSaídaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportarXMLSaídaToolStripMenuItem.Click
+        Dim Frm As New FrmExportaXMLsaida
+        Frm.Nome_do_Projeto = "FENRAVAN"
+        Frm.Sistema_Implementado = Geral.GlSistemaImplementado
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub RecuperarXMLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RecuperarXMLToolStripMenuItem.Click
+        Dim Frm As New FrmRecuperaXML
+        Frm.GLNomeProgeto = "FENRAVAN"
+        Frm.SistemaImplementado = Geral.GlSistemaImplementado
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub BaixarNFeSefazToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BaixarNFeSefazToolStripMenuItem.Click
+        Dim Frm As New FrmBaixa_NFe_Sefaz
+        Frm.NomeProjeto = "FENRAVAN"
+        Frm.Sistema_Implementado = Geral.GlSistemaImplementado
+        Frm.ListaFornecedor = New AdoFornecedor().Lista(0, "", AdoFornecedor.Classificacao.Nome, False, "")
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub DownloadXMLEntradaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DownloadXMLEntradaToolStripMenuItem.Click
+        Dim Frm As New FrmDownloadXMLEntrada
+        Frm.NomeProjeto = "FENRAVAN"
+        Frm.Sistema_Implementado = Geral.GlSistemaImplementado
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub ManifestoDestinatárioToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManifestoDestinatárioToolStripMenuItem.Click
+        Dim Frm As New FrmManifestoCliente("FENRAVAN", Geral.GlSistemaImplementado)
+        Frm.Show(Me)
+    End Sub
+
+    Private Sub ComissãoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComissãoToolStripMenuItem.Click
+        Dim Frm As New FrmIniciaComissao
+        Frm.Nome_do_Projeto = "FENRAVAN"
+        Frm.Sistema_Implementado = Geral.GlSistemaImplementado
+        Frm.Show(Me)
     End Sub
 
     Private Sub InformaçõesComplementaresToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles InformaçõesComplementaresToolStripMenuItem.Click
