@@ -1,0 +1,11 @@
+''' <summary>
+''' FenravanSintegra.exe, which NFe's menu Fiscal > Sintegra starts from its own folder: 001's
+''' FrmSintegra for the FENRAVAN edition, writing into the folder NFe's start creates for it.
+''' </summary>
+Module Inicio
+    Sub Main()
+        BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"
+        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        Application.Run(New Cytanex.NFE.FrmSintegra With {.Local_Sintegra = "C:\Sintegra"})
+    End Sub
+End Module
