@@ -503,8 +503,10 @@ Partial Public Class FrmCadastroIcmsProduto
         ' Any CRT text starting with "1" maps to 1. Anything else, including no configuration,
         ' maps to 3.
         dados.CrtEmitente = If(BeltaRex.Variaveis.ConfigSoma.CRT IsNot Nothing AndAlso BeltaRex.Variaveis.ConfigSoma.CRT.StartsWith("1"), 1, 3)
-        ' Falls back to an empty UF when the emitter state is not configured.
-        dados.UfEmitente = If(BeltaRex.Variaveis.ConfigSoma.FerderacaoEmitente, "")
+        ' The setting holds the state as FRMConfiguracaoNFE writes it ("31-Minas Gerais"); the check
+        ' compares initials ("MG"). Falls back to an empty UF when the emitter state is not configured.
+        BeltaRex.Variaveis.CarregaEstados()
+        dados.UfEmitente = BeltaRex.Variaveis.Estados.Find(Function(Uf) Uf.Codigo = If(BeltaRex.Variaveis.ConfigSoma.FerderacaoEmitente, "").Split("-"c)(0).Trim).Nome
         dados.Abrangencia = Me.TxtEstado.Text
         dados.Origem = Me.TxtOrigem.Text
         dados.Cfop = Me.TxtCFOP.Text

@@ -1,0 +1,188 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+Imports Cytanex.NFE
+
+''' <summary>
+''' The 001 windows NFe's menu (or FenravanSintegra.exe) now opens, each doing its job for the
+''' FENRAVAN edition against the MariaDB base named in the ini beside the test host.
+''' </summary>
+<Collection("Janelas")>
+Public Class JanelasFiscaisTests
+    Private Shared ReadOnly Avisos As New Concurrent.ConcurrentQueue(Of String)
+    <ThreadStatic> Private Shared Guarda As Timer
+
+    ''' <summary>
+    ''' The ini (as NaturezaTests writes it), the pt-BR culture the program runs on, and a guard that
+    ''' answers the windows' message boxes (Yes) and keeps their text.
+    ''' </summary>
+    Public Sub New()
+        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
+        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
+        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
+            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
+            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
+        ' The program's ConfiguracaoSoma.txt, read beside the exe (010_NfeNet/src, above the test's bin).
+        Dim Acima = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not File.Exists(Path.Combine(Acima.FullName, "010_NfeNet", "src", "ConfiguracaoSoma.txt"))
+            Acima = Acima.Parent
+        End While
+        File.Copy(Path.Combine(Acima.FullName, "010_NfeNet", "src", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        While Avisos.TryDequeue(Nothing)
+        End While
+        If Guarda Is Nothing Then
+            Guarda = New Timer With {.Interval = 200}
+            AddHandler Guarda.Tick, AddressOf Responde
+            Guarda.Start()
+        End If
+    End Sub
+
+    Private Shared Sub Responde(sender As Object, e As EventArgs)
+        For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name.Contains("MessageBox")).ToList()
+            Dim Texto = Caixa.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+            Avisos.Enqueue(Caixa.Text & ": " & If(Texto Is Nothing, "", CStr(Texto.GetValue(Caixa))))
+            Caixa.DialogResult = DialogResult.Yes
+        Next
+        ' The fiscal check before a tax rule is launched: its findings are kept and launched anyway.
+        For Each Conferencia In Application.OpenForms.OfType(Of FrmValidacaoFiscal)().ToList()
+            For Each Linha As DataGridViewRow In Todos(Conferencia).OfType(Of DataGridView)().SelectMany(Function(G) G.Rows.Cast(Of DataGridViewRow)())
+                Avisos.Enqueue(String.Join(" / ", Linha.Cells.Cast(Of DataGridViewCell)().Select(Function(C) CStr(C.Value))))
+            Next
+        Next
+        For Each Botao In Application.OpenForms.OfType(Of FrmValidacaoFiscal)().SelectMany(Function(F) Todos(F)).OfType(Of Button)().Where(Function(B) B.Text = "Lançar assim mesmo").ToList()
+            Botao.PerformClick()
+        Next
+    End Sub
+
+    Private Shared Function Todos(Pai As Control) As IEnumerable(Of Control)
+        Return Pai.Controls.Cast(Of Control)().SelectMany(Function(C) {C}.Concat(Todos(C)))
+    End Function
+
+    Private Shared Function Controle(Of T As Control)(Janela As Form, Nome As String) As T
+        Return DirectCast(Janela.Controls.Find(Nome, True)(0), T)
+    End Function
+
+    ''' <summary>A control the window keeps in a field and adds without a Name (FrmTesterCNPJAlfanumerico).</summary>
+    Private Shared Function Campo(Of T As Control)(Janela As Form, Nome As String) As T
+        Return DirectCast(Janela.GetType().GetField("_" & Nome, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Janela), T)
+    End Function
+
+    ''' <summary>
+    ''' A tax rule typed for a product (Cadastro > Impostos por Produto, given the product as its
+    ''' CodigoProduto) passes the fiscal check, is launched and listed.
+    ''' </summary>
+    <Fact>
+    Public Sub ImpostoPorProdutoLancadoEListado()
+        Dim Produto As String = CStr(900000 + Now.Ticks Mod 99999)
+        ' The rule's CFOP in the CFOP catalogue (table Cfop), which the fiscal check requires.
+        Using Conexao As New MySql.Data.MySqlClient.MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso)
+            Conexao.Open()
+            Using Comando As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO Cfop (cfop, descricao) SELECT @Cfop, @Descricao FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Cfop WHERE cfop = @Cfop)", Conexao)
+                Comando.Parameters.AddWithValue("@Cfop", "5102")
+                Comando.Parameters.AddWithValue("@Descricao", "Venda de mercadoria adquirida ou recebida de terceiros")
+                Comando.ExecuteNonQuery()
+            End Using
+        End Using
+        Using Janela As New FrmCadastroIcmsProduto
+            Janela.CodigoProduto = Produto
+            Janela.Show()
+            ' A sale inside the emitter's state (MG) by a Simples Nacional company, PIS/COFINS exempt.
+            Controle(Of Control)(Janela, "TxtEstado").Text = "MG"
+            Controle(Of Control)(Janela, "TxtCFOP").Text = "5102"
+            Controle(Of Control)(Janela, "TxtCST").Text = "ICMS 102 - Tributada SEM permissao de credito"
+            Controle(Of Control)(Janela, "CbPIS").Text = "07 - Operação Isenta da Contribuição"
+            Controle(Of Control)(Janela, "CbConfins").Text = "07 - Operação Isenta da Contribuição"
+            Controle(Of Button)(Janela, "CmdLancar").PerformClick()
+            Dim Regras = CType(Controle(Of DataGridView)(Janela, "Item").DataSource, IEnumerable(Of BeltaRex.IcmsProduto)).ToList()
+            Assert.True(Regras.Count = 1, String.Join(" | ", Avisos))
+            Assert.Equal("MG", Regras(0).Estado)
+            Assert.Equal("5102", Regras(0).CFOP)
+            Dim Dao As New BeltaRex.DAOProduto
+            Dao.Exclui_ICMS_Produto(Regras(0).Codigo)
+        End Using
+    End Sub
+
+    ''' <summary>The IBS/CBS/IS rates of a state (Cadastro > IBS/CBS/IS por Estado) are saved and listed.</summary>
+    <Fact>
+    Public Sub ImpostoNovoDoEstadoSalvoEListado()
+        Dim Ado As New BeltaRex.AdoImpostosNovo("CytanexNFETestes", "FENRAVAN")
+        Using Janela As New FrmCadastroNovoImposto("CytanexNFETestes", "FENRAVAN")
+            Janela.Show()
+            Dim Existente = Ado.ListaImposto("EX").FirstOrDefault()
+            Controle(Of Control)(Janela, "ID").Text = If(Existente Is Nothing, "", CStr(Existente.ID))
+            Controle(Of Control)(Janela, "Estado").Text = "EX"
+            Controle(Of Control)(Janela, "IBS").Text = "0,1"
+            Controle(Of Control)(Janela, "CBS").Text = "0,9"
+            Controle(Of Control)(Janela, "TxtIS").Text = "0"
+            Controle(Of Button)(Janela, "CmdSalvar").PerformClick()
+            Dim Listados = CType(Controle(Of DataGridView)(Janela, "GridImpostos").DataSource, List(Of BeltaRex.Imposto))
+            Dim Salvo = Listados.Where(Function(I) I.UF = "EX").ToList()
+            Assert.True(Salvo.Count = 1, String.Join(" | ", Avisos))
+            Assert.Equal(0.9D, CDec(Salvo(0).CBS))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' FenravanSintegra.exe's window shows the third party's base folder chosen before, kept in
+    ''' localDBF.txt beside the program.
+    ''' </summary>
+    <Fact>
+    Public Sub SintegraMostraAPastaDaBaseDeTerceiro()
+        Dim Arquivo = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "localDBF.txt")
+        File.WriteAllText(Arquivo, "/dados/terceiro" & vbCrLf)
+        Try
+            Using Janela As New FrmSintegra
+                Janela.Show()
+                Assert.Equal("/dados/terceiro", Controle(Of TextBox)(Janela, "BaseTerceiro").Text)
+            End Using
+        Finally
+            File.Delete(Arquivo)
+        End Try
+    End Sub
+
+    ''' <summary>Relatórios > Comissão opens the commission report window with the sellers to choose.</summary>
+    <Fact>
+    Public Sub IniciaComissaoAbreORelatorio()
+        Using Janela As New FrmIniciaComissao With {.Nome_do_Projeto = "CytanexNFETestes", .Sistema_Implementado = "FENRAVAN"}
+            Janela.Show()
+            Controle(Of Button)(Janela, "Button1").PerformClick()
+            Dim Relatorio = Application.OpenForms.OfType(Of FrmRelComissao)().Single()
+            Try
+                Assert.Equal("FENRAVAN", Relatorio.Sistema_Implementado)
+                Assert.NotNull(Controle(Of ComboBox)(Relatorio, "Vendedor").DataSource)
+            Finally
+                Relatorio.Close()
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The choice "só gravar" or "gravar e finalizar" reaches the window that asked.</summary>
+    <Fact>
+    Public Sub SelecionaGravaNotaDevolveAEscolha()
+        Dim Escolhas As New List(Of Boolean)
+        For Each Finalizar In {False, True}
+            Using Janela As New FrmSelecionaGravaNota
+                AddHandler Janela.Gravar_NFe, Sub(SoGravar) Escolhas.Add(SoGravar)
+                Janela.Show()
+                Controle(Of RadioButton)(Janela, If(Finalizar, "Finalizar", "SoGravar")).Checked = True
+                Controle(Of Button)(Janela, "CmdGravar").PerformClick()
+            End Using
+        Next
+        Assert.Equal({True, False}, Escolhas)
+    End Sub
+
+    ''' <summary>An alphanumeric CNPJ typed in the tester is normalised, formatted and checked.</summary>
+    <Fact>
+    Public Sub TesterCNPJAlfanumericoValidaEFormata()
+        Using Janela As New FrmTesterCNPJAlfanumerico
+            Janela.Show()
+            Campo(Of TextBox)(Janela, "txtEntrada").Text = "11222333000181"
+            Campo(Of Button)(Janela, "btnTestar").PerformClick()
+            Assert.Equal("11222333000181", Campo(Of TextBox)(Janela, "txtNormalizado").Text)
+            Assert.Equal("11.222.333/0001-81", Campo(Of TextBox)(Janela, "txtFormatado").Text)
+            Assert.True(Campo(Of CheckBox)(Janela, "chkValido").Checked)
+        End Using
+    End Sub
+End Class
