@@ -277,10 +277,10 @@ Public Class FrmBaixa_NFe_Sefaz
                         ' two-digit month followed by the four-digit year of DataAutorizacao.
                         ' Example: an invoice authorised in March goes under a folder named "03"
                         ' plus the year.
-                        If Not System.IO.Directory.Exists(System.IO.Directory.Exists(Local & "\" & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy"))) Then
-                            System.IO.Directory.CreateDirectory(Local & "\" & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy"))
+                        If Not System.IO.Directory.Exists(System.IO.Directory.Exists(Local & IO.Path.DirectorySeparatorChar & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy"))) Then
+                            System.IO.Directory.CreateDirectory(Local & IO.Path.DirectorySeparatorChar & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy"))
                         End If
-                        Salva_Arquivo_XML(Lista_NFe(c).Arquivo, Local & "\" & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy") & "\" & Lista_NFe(c).ChaveAcesso & ".xml")
+                        Salva_Arquivo_XML(Lista_NFe(c).Arquivo, Local & IO.Path.DirectorySeparatorChar & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy") & IO.Path.DirectorySeparatorChar & Lista_NFe(c).ChaveAcesso & ".xml")
                     End If
                 Next c
                 If MsgBox("Arquivos XML gerados com sucesso em: " & Local & vbLf & vbLf & "Abrir Local do Arquivo ? ", MsgBoxStyle.YesNo, "Atenção") = vbYes Then

@@ -85,8 +85,8 @@ Public Class FrmRecuperaXML
         Arquivo.LoadXml(ArquivoXML(I).Arquivo)
         ' This appends the separator only when it is missing, so "C:\XML" and "C:\XML\" both give
         ' "C:\XML\123.Xml".
-        If Microsoft.VisualBasic.Strings.Right(NomeArquivo, 1) <> "\" Then
-          NomeArquivo &= "\"
+        If Microsoft.VisualBasic.Strings.Right(NomeArquivo, 1) <> IO.Path.DirectorySeparatorChar Then
+          NomeArquivo &= IO.Path.DirectorySeparatorChar
         End If
         Select Case ArquivoXML(I).Operacao
           Case BeltaRex.Percistencia.TipoServico.TransmitirNFe
@@ -104,7 +104,7 @@ Public Class FrmRecuperaXML
             If Not IO.Directory.Exists(NomeArquivo) Then
               IO.Directory.CreateDirectory(NomeArquivo)
             End If
-            NomeArquivo &= "\"
+            NomeArquivo &= IO.Path.DirectorySeparatorChar
             NomeArquivo &= ArquivoXML(I).NumeroNF & ".Xml"
 
 
