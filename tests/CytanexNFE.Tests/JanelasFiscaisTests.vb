@@ -200,6 +200,27 @@ Public Class JanelasFiscaisTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The contingency list of the invoice window shows the names of the XMLs kept in the storage
+    ''' folder's Contigencia (LocalArmazenamento of ConfiguracaoSoma.txt, a name under Linux).
+    ''' </summary>
+    <Fact>
+    Public Sub ContingenciaListaOsArquivosPeloNome()
+        BeltaRex.UtilNFe.LeConfiguracaoSomaNFE()
+        Dim Pasta = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento & "\Contigencia\"
+        Directory.CreateDirectory(Pasta)
+        Dim Nome = "31261245997418000153550010000070041123456789-nfe.xml"
+        File.WriteAllText(Path.Combine(Pasta, Nome), "<NFe/>")
+        Try
+            Using Janela As New FrmListaArquivoContigencia
+                Janela.Show()
+                Assert.Contains(Nome, Controle(Of ListBox)(Janela, "Arquivos").Items.Cast(Of String)())
+            End Using
+        Finally
+            File.Delete(Path.Combine(Pasta, Nome))
+        End Try
+    End Sub
+
     ''' <summary>An alphanumeric CNPJ typed in the tester is normalised, formatted and checked.</summary>
     <Fact>
     Public Sub TesterCNPJAlfanumericoValidaEFormata()
