@@ -640,8 +640,9 @@ Partial Public Class FrmDifalPadrao
 
     Private Shared Function UfEmitente() As String
         Try
-            ' Blank when the configuration cannot be read.
-            Return If(Variaveis.ConfigSoma.FerderacaoEmitente, "").Trim()
+            ' Blank when the configuration cannot be read. The setting holds "31-Minas Gerais"; the checks compare initials ("MG").
+            BeltaRex.Variaveis.CarregaEstados()
+            Return BeltaRex.Variaveis.Estados.Find(Function(Uf) Uf.Codigo = If(Variaveis.ConfigSoma.FerderacaoEmitente, "").Split("-"c)(0).Trim).Nome
         Catch
             Return ""
         End Try

@@ -894,7 +894,9 @@ Public Class FrmImpostoGeral
 
     Private Shared Function UfEmitente() As String
         Try
-            Return If(Variaveis.ConfigSoma.FerderacaoEmitente, "").Trim()
+            ' The setting holds "31-Minas Gerais"; the checks compare initials ("MG").
+            BeltaRex.Variaveis.CarregaEstados()
+            Return BeltaRex.Variaveis.Estados.Find(Function(Uf) Uf.Codigo = If(Variaveis.ConfigSoma.FerderacaoEmitente, "").Split("-"c)(0).Trim).Nome
         Catch
             Return ""
         End Try

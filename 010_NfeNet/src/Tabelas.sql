@@ -2298,6 +2298,15 @@ CREATE TABLE IF NOT EXISTS statusnota (
   Descricao LONGTEXT,
   PRIMARY KEY (Id)
 );
+# IBS/CBS/IS per state (FrmCadastroNovoImposto).
+CREATE TABLE IF NOT EXISTS Impostos (
+  ID INT NOT NULL AUTO_INCREMENT,
+  IBS DECIMAL(5,2) NOT NULL,
+  CBS DECIMAL(5,2) NOT NULL,
+  IS_ DECIMAL(5,2) NOT NULL,
+  UF VARCHAR(2) NOT NULL,
+  PRIMARY KEY (ID)
+);
 #
 # A database loaded by an earlier version of this file gets the same columns: Yes/No columns as
 # BIT(1) (a -1 already stored becomes 1), tblFuncionario.Salario/Inss numeric, TblSubGrupo.Contagem
@@ -2364,6 +2373,9 @@ VALUES (1,'EMPRESA DE TESTE LTDA','EMPRESA TESTE','RUA DA BAHIA','1000','SALA 1'
 # The company's city, in the city table and in the municipality list.
 INSERT INTO Alid005 (Cod,Nome,Estado,CodigoIBGEMunicipio,CodigoIBGEEstado)
 SELECT 1,'BELO HORIZONTE','MG','3106200','31' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Alid005 WHERE CodigoIBGEMunicipio='3106200');
+# The city of the register's company 11444777000161 (stubs/SefazLocal), for Empresa's CNPJ look-up.
+INSERT INTO Alid005 (Cod,Nome,Estado,CodigoIBGEMunicipio,CodigoIBGEEstado)
+SELECT 2,'SAO PAULO','SP','3550308','35' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Alid005 WHERE CodigoIBGEMunicipio='3550308');
 INSERT INTO Municipios
 SELECT 'BELO HORIZONTE','MG','3106200' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Municipios);
 # General configuration (one row; the update check writes SistemaInativo and VersaoAPP into it).
