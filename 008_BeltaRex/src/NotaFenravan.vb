@@ -822,9 +822,9 @@ Public Class NotaFenravan
         Dim EmissaoLiberada() As String = Nota.FomaEmissao.Split("-")
 
         Dim StrSql As String = ""
-        ' Any leading value other than 0 selects the contingency counter NumeroNFEScan when a
-        ' number has to be generated; 0 keeps the NumeroNFE counter.
-        If CSng(EmissaoLiberada(0)) <> 0 Then
+        ' Any leading value other than 1 (normal issue) selects the contingency counter
+        ' NumeroNFEScan when a number has to be generated; 1 keeps the NumeroNFE counter.
+        If CSng(EmissaoLiberada(0)) <> 1 Then
             contigencia = True
         End If
 
