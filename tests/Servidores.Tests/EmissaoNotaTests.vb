@@ -60,17 +60,15 @@ Public Class EmissaoNotaTests
     End Function
 
     ''' <summary>FRMDadosTransp as FrmNotaFiscalSaida opens it, "Gravar" clicked.</summary>
-    Private Function Gravada(Nota As Percistencia.NotaFiscal, Itens As List(Of NotaFiscalDados)) As FRMDadosTransp
+    Private Function Gravada(Nota As Percistencia.NotaFiscal, Itens As List(Of NotaFiscalDados), Parcelas As Integer) As FRMDadosTransp
         UtilNFe.LeConfiguracaoSomaNFE()
         Dim Janela As New FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
         Campo(Janela, "Fornecedor").Text = "NÃO"
         Janela.Valor_Total_Nota = Nota.ValorNota
         Janela.Show()
+        ' The instalments as the window spreads them when the term sale is chosen.
+        Campo(Janela, "Parcelas").Text = CStr(Parcelas)
         Campo(Janela, "CondPag").Text = "1 - A Prazo"
-        Campo(Janela, "Parcelas").Text = "1"
-        Campo(Janela, "Dias1").Text = "30"
-        Campo(Janela, "Vencimento1").Text = Format(Date.Today.AddDays(30), "dd/MM/yy")
-        Campo(Janela, "Valor1").Text = FormatNumber(Nota.ValorNota, 2)
         CType(Campo(Janela, "CmdSoGravar"), Button).PerformClick()
         Return Janela
     End Function
@@ -81,7 +79,7 @@ Public Class EmissaoNotaTests
         Dim Anterior = CLng(New DAONotaFiscal(Nothing, Nothing).Busca_Numero_Atual_Nfe(False))
         Dim Nota = NovaNota(Itens)
 
-        Using Janela = Gravada(Nota, Itens)
+        Using Janela = Gravada(Nota, Itens, 1)
             Assert.True(Nota.Codigo > 0, Servidor.Log)
         End Using
 
@@ -94,6 +92,74 @@ Public Class EmissaoNotaTests
         Dim Salvos = Dao.Busca_Dados_Nota(Nota.Codigo)
         Assert.True(Salvos IsNot Nothing, Servidor.Log)
         Assert.Equal({"TECLADO", "MONITOR"}, Salvos.Select(Function(I) I.NomeProduto).ToArray())
+    End Sub
+
+    ''' <summary>The base connection, as FRMDadosTransp.Conexao gives it.</summary>
+    Private Shared Function Conexao() As IDbConnection
+        If BeltaRex.Variaveis.ClAcesso Is Nothing OrElse BeltaRex.Variaveis.ClAcesso.ConexaoBase Is Nothing Then
+            BeltaRex.Variaveis.ClAcesso = Cytanex.NFE.Variaveis.IniciaBase(BeltaRex.Variaveis.ClAcesso, False)
+        End If
+        Return BeltaRex.Variaveis.ClAcesso.ConexaoBase
+    End Function
+
+    Private Shared Function Itens() As List(Of NotaFiscalDados)
+        Return New List(Of NotaFiscalDados) From {Item(1, "TECLADO", 2D, 50D), Item(2, "MONITOR", 1D, 150D)}
+    End Function
+
+    ''' <summary>
+    ''' What "Confirmar" runs after the licence check (FRMDadosTransp.CmdConfirmar_Click and
+    ''' Transmite): the XML generated and signed in a transaction, its key recorded, the XML sent
+    ''' and the answer recorded on the note. Returns the answer.
+    ''' </summary>
+    Private Function Transmitida(Nota As Percistencia.NotaFiscal, Lista As List(Of NotaFiscalDados), ByRef Protocolo As String) As Percistencia.respostaSefaz
+        Dim Conexoes = Cytanex.NFE.Variaveis.GetConexao()
+        Dim Gerador As New Gera_Arquivo_NFe_XML(Conexoes.Item1, Conexoes.Item2)
+        Gerador.Nome_Projeto = UtilNFe.Gl_NomeProjeto
+        Gerador.Sistema_Implementado = UtilNFe.Gl_SistemaImplementado
+        Gerador.eFornecedor = Nota.efornecedor
+        Dim Gerou = Gerador.GerarNFe(Nota, Lista)
+        If Gerou Then Conexoes.Item2.Commit() Else Conexoes.Item2.Rollback()
+        Conexoes.Item1.Close()
+        Assert.True(Gerou, Servidor.Log)
+        Nota.ChaveAcesso = Gerador.Chave_Acesso
+        Dim Dao As New DAONotaFiscal(Conexao(), Nothing)
+        Dao.GravaChaveAcesso(Nota.Codigo, Nota.ChaveAcesso)
+        Dim Xml As String = File.ReadAllText(Path.Combine(Application.StartupPath, Gerador.NomeArquivoXML))
+
+        UtilNFe.LeConfiguracaoSomaNFE()
+        Dim Transmissao As New TransmissaoNFe(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
+        Transmissao.AmbienteNFe = If(BeltaRex.Variaveis.ConfigSoma.AmientedeTeste, 2, 1)
+        Transmissao.Local_Armazenamento = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
+        Dim ProtocoloSefaz As String = ""
+        AddHandler Transmissao.onResposta_TransmissaoNFe, Sub(Codigo, ProtocoloNFE, Chave, Motivo, QrCode, Data) ProtocoloSefaz = If(ProtocoloNFE, "")
+        Dim Resposta = Transmissao.Transmitir(Nota.NumeroNota, Xml, False)
+        If Resposta.Tipo = 1 Then
+            Dao.RegistraProtocolo_Status_Recibo(Nota.Codigo, "Autorizado o uso da NF-e", Nota.NumeroNota, ProtocoloSefaz, If(Nota.NumeroRecibo, ""), Nota.ChaveAcesso)
+            Dao.GravaTransmitida(Nota.Codigo)
+        Else
+            Dao.GravaStatus(Nota.Codigo, Resposta.Codigo & " - " & Resposta.Descricao, Nota.ChaveAcesso)
+        End If
+        Protocolo = ProtocoloSefaz
+        Return Resposta
+    End Function
+
+    <Fact>
+    Public Sub ConfirmarTransmiteERegistraStatusEProtocoloNaNota()
+        Dim Lista = Itens()
+        Dim Nota = NovaNota(Lista)
+        ' GeradorComplementoNFe.GerarDuplicatas reads all ten due dates: ten instalments.
+        Gravada(Nota, Lista, 10).Dispose()
+        Dim Protocolo As String = ""
+
+        Dim Resposta = Transmitida(Nota, Lista, Protocolo)
+
+        Assert.True(Resposta.Codigo = "100", Resposta.Codigo & " " & Resposta.Descricao & " " & Servidor.Log)
+        Dim Salva = New DAONotaFiscal(Nothing, Nothing).Pesquisa_Codigo(Nota.Codigo)(0)
+        Assert.Equal("Autorizado o uso da NF-e", Salva.Status)
+        Assert.Matches("^1\d{14}$", Salva.Protocolo)
+        Assert.Equal(Protocolo, Salva.Protocolo)
+        Assert.Equal(44, Salva.ChaveAcesso.Length)
+        Assert.True(Salva.Transmitida)
     End Sub
 
 End Class
