@@ -2,6 +2,7 @@ Imports System.IO
 Imports BeltaRex
 Imports ComunicaoSefaz
 Imports Cytanex.NFE
+Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
@@ -161,5 +162,75 @@ Public Class EmissaoNotaTests
         Assert.Equal(44, Salva.ChaveAcesso.Length)
         Assert.True(Salva.Transmitida)
     End Sub
+
+    ''' <summary>
+    ''' "E-mail" of the authorised note (FRMDadosTransp.CmdEmail_Click, then "Enviar" in FRMEnviarEmail)
+    ''' through the SMTP server of the e-mail settings (table configuracoes), here a local SMTP peer.
+    ''' </summary>
+    <Fact>
+    Public Sub EmailDaNotaAutorizadaChegaComOXml()
+        Dim Lista = Itens()
+        Dim Nota = NovaNota(Lista)
+        Gravada(Nota, Lista, 10).Dispose()
+        Dim Protocolo As String = ""
+        Assert.Equal("100", Transmitida(Nota, Lista, Protocolo).Codigo)
+
+        ' The SMTP peer: aiosmtpd (Debian package python3-aiosmtpd) keeping what it receives in a maildir.
+        Dim Caixa = Path.Combine(Path.GetTempPath(), "emissao-" & Guid.NewGuid().ToString("N"))
+        Dim Escuta As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        Escuta.Start()
+        Dim Porta = CType(Escuta.LocalEndpoint, Net.IPEndPoint).Port
+        Escuta.Stop()
+        Dim Peer = Process.Start(New ProcessStartInfo("/usr/bin/python3",
+            $"-m aiosmtpd -n -l 127.0.0.1:{Porta} -c aiosmtpd.handlers.Mailbox ""{Caixa}""") With {.UseShellExecute = False})
+        Dim PortaOriginal = Configuracao("PortaSMTP", CStr(Porta))
+        Try
+            EsperaPorta(Porta)
+            Using Janela As New FRMEnviarEmail
+                Dim Caminhos = UtilNFe.Get_Caminho_NFe_Completo(0, Nota.ChaveAcesso, CStr(Nota.Emissao), Nota.NumeroNota, 0, False, Nota.NomeCliente)
+                Campo(Janela, "Arquivo").Text = If(File.Exists(Caminhos.Item1), Caminhos.Item1, Caminhos.Item2)
+                Janela.Show()
+                Campo(Janela, "Para").Text = "compras@cliente.example"
+                CType(Campo(Janela, "CmdEnviaEmail"), Button).PerformClick()
+            End Using
+
+            Dim Recebidos = If(Directory.Exists(Path.Combine(Caixa, "new")), Directory.GetFiles(Path.Combine(Caixa, "new")), New String() {})
+            Assert.True(Recebidos.Length = 1, Servidor.Log)
+            Dim Mensagem = File.ReadAllText(Recebidos(0))
+            Assert.Contains("To: compras@cliente.example", Mensagem)
+            Assert.Contains(Nota.ChaveAcesso & "-procNFe.xml", Mensagem)
+        Finally
+            Configuracao("PortaSMTP", PortaOriginal)
+            If Not Peer.HasExited Then Peer.Kill()
+            Peer.WaitForExit(5000)
+            If Directory.Exists(Caixa) Then Directory.Delete(Caixa, True)
+        End Try
+    End Sub
+
+    Private Shared Sub EsperaPorta(Porta As Integer)
+        For Tentativa = 1 To 50
+            Try
+                Using Cliente As New Net.Sockets.TcpClient()
+                    Cliente.Connect(Net.IPAddress.Loopback, Porta)
+                    Return
+                End Using
+            Catch ex As Net.Sockets.SocketException
+                Threading.Thread.Sleep(200)
+            End Try
+        Next
+        Throw New TimeoutException("aiosmtpd did not listen on " & Porta)
+    End Sub
+
+    ''' <summary>Sets a column of the e-mail settings (table configuracoes); returns its old value.</summary>
+    Private Shared Function Configuracao(Coluna As String, Valor As String) As String
+        Using Banco As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
+            Banco.Open()
+            Dim Antigo = CStr(New MySqlCommand("SELECT " & Coluna & " FROM configuracoes", Banco).ExecuteScalar())
+            Dim Comando As New MySqlCommand("UPDATE configuracoes SET " & Coluna & " = @Valor", Banco)
+            Comando.Parameters.AddWithValue("@Valor", Valor)
+            Comando.ExecuteNonQuery()
+            Return Antigo
+        End Using
+    End Function
 
 End Class
