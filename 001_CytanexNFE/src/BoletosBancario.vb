@@ -385,6 +385,8 @@ Public Class BoletosBancario
     ''' because the loop, the client lookup and the error log all read it.
     ''' </summary>
     Public Sub GerarBoleto(LcCaminho As String, Optional SoComDataMaior210225 As Boolean = False)
+        ' The PDFs of the new layouts (GeraLayoutBoletoCaixa) go to the same folder.
+        mvarCaminho_Arquivo_PDF = LcCaminho
         Try
             If Not _Receita Is Nothing Then
                 If Not _Receita.NossoNumero Is Nothing Then

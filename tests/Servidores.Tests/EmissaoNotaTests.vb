@@ -233,4 +233,64 @@ Public Class EmissaoNotaTests
         End Using
     End Function
 
+    ''' <summary>
+    ''' "Emitir boleto" of the authorised note (FRMDadosTransp.CmdEmiteBoleto_Click): with the Caixa
+    ''' boleto chosen in the settings (ConfiguracaoSoma.txt Boleto) and the company's Caixa account
+    ''' (table ContaBancaria), BoletosBancario makes the boleto of each instalment through Boleto.Net
+    ''' and the Crystal report CryCaixaBoleto, exported as a file.
+    ''' </summary>
+    <Fact>
+    Public Sub BoletoDaParcelaDaNotaAutorizada()
+        Dim Lista = Itens()
+        Dim Nota = NovaNota(Lista)
+        Gravada(Nota, Lista, 10).Dispose()
+        Dim Protocolo As String = ""
+        Assert.Equal("100", Transmitida(Nota, Lista, Protocolo).Codigo)
+
+        Dim Soma = Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt")
+        Dim SomaOriginal = File.ReadAllText(Soma)
+        Dim Pasta = Path.Combine(Path.GetTempPath(), "emissao-boletos-" & Guid.NewGuid().ToString("N"))
+        Dim Conta As Long
+        Using Banco As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
+            Banco.Open()
+            Dim Comando As New MySqlCommand("INSERT INTO ContaBancaria (NOME, Banco, CodigoBanco, Agencia, DVAgencia, Conta, DigitoConta, Carteira, CodConvenio, EspecieDoc, NossoNumero, NumRemessa, Mora, Dias, PadraoBoleto) " &
+                                            "VALUES (@Nome, 'CEF', 104, '1234', 0, '56789', '0', 'RG', 123456, 'DM', 1, 1, 0, 0, 0)", Banco)
+            Comando.Parameters.AddWithValue("@Nome", "CAIXA DOS TESTES DE EMISSAO")
+            Comando.ExecuteNonQuery()
+            Conta = Comando.LastInsertedId
+        End Using
+        Dim Fecha As New Timer With {.Interval = 300}
+        AddHandler Fecha.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(F) TypeOf F Is Visualizar).ToList().ForEach(Sub(F) F.Close())
+        Try
+            File.WriteAllText(Soma, SomaOriginal.Replace("Boleto=" & vbCrLf, "Boleto=CEF  - A4" & vbCrLf).Replace("Boleto=" & vbLf, "Boleto=CEF  - A4" & vbLf))
+            Fecha.Start()
+            Directory.CreateDirectory(Pasta)
+            Dim Boleto As New BoletosBancario
+            Boleto.NomeProjeto = UtilNFe.Gl_NomeProjeto
+            Boleto.NotaFiscal = Nota
+            Boleto.InciciaAcessoBase()
+            Boleto.GerarBoleto(Pasta)
+
+            ' One file per instalment in the folder given; the last one is kept for the e-mail. What the
+            ' report was handed: the last instalment, its value, the customer and the digitable line.
+            Assert.Equal(10, Directory.GetFiles(Pasta).Length)
+            Assert.Equal(Pasta, Path.GetDirectoryName(Boleto.Nome_Completo_Arquivo_Boleto))
+            Dim Dados = File.ReadAllText(Boleto.Nome_Completo_Arquivo_Boleto)
+            Assert.Contains("NumeroDoc=" & Nota.NumeroNota & "/10;", Dados)
+            Assert.Contains("ValorDocumento=R$ 25,00;", Dados)
+            Assert.Contains("Pagador=CLIENTE DOS SERVIDORES LTDA;", Dados)
+            Assert.Matches("Barra=104\d{2}\.\d{5} \d{5}\.\d{6} \d{5}\.\d{6} \d \d{14};", Dados)
+        Finally
+            Fecha.Stop()
+            File.WriteAllText(Soma, SomaOriginal)
+            Using Banco As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
+                Banco.Open()
+                Dim Comando As New MySqlCommand("DELETE FROM ContaBancaria WHERE Codigo = @Codigo", Banco)
+                Comando.Parameters.AddWithValue("@Codigo", Conta)
+                Comando.ExecuteNonQuery()
+            End Using
+            If Directory.Exists(Pasta) Then Directory.Delete(Pasta, True)
+        End Try
+    End Sub
+
 End Class
