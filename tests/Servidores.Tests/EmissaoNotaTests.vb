@@ -9,7 +9,7 @@ Imports Xunit
 ''' The issue of an NF-e (edition FENRAVAN) on the local SQL Server replacement, as FRMDadosTransp
 ''' runs it: "Gravar" saves the note; behind the licence refusal of "Confirmar", the XML generated
 ''' and signed (Gera_Arquivo_NFe_XML), transmitted (TransmissaoNFe) and its answer recorded on the
-''' note (DAONotaFiscal), then the DANFE, the boleto and the e-mail of the documents.
+''' note (DAONotaFiscal), then the boleto of the instalments and the e-mail of the documents.
 ''' The project's ini names the SQL Server (127.0.0.1:1433) while these tests run.
 ''' </summary>
 <Collection("Servidores")>
@@ -49,7 +49,7 @@ Public Class EmissaoNotaTests
         Dim Total = Itens.Sum(Function(I) I.ValorTotal)
         Return New Percistencia.NotaFiscal With {
             .NumeroNota = "", .Modelo = "55", .Natureza = "VENDA NO ESTADO", .Emissao = Date.Now, .Cliente = Servidor.CodigoCliente(),
-            .NomeCliente = "CLIENTE DOS SERVIDORES LTDA", .TipoOperacao = "1 - Saida", .FomaEmissao = "1-Normal",
+            .NomeCliente = "CLIENTE DOS SERVIDORES LTDA", .TipoOperacao = "1 - Saida", .FomaEmissao = "1- Normal",
             .FinalidadeEmissao = "1- NF-e normal", .ConsumidorFinal = "0", .DestinoOperacao = "1 - Operação Interna",
             .TipoAtendimento = "1", .Status = "Em Lançamento", .ChaveAcesso = "", .Protocolo = "", .NumeroRecibo = "",
             .NumeroPedido = "", .ExibeNumeroPedido = "", .CodicaoPagamento = "", .LocalEntrega = "", .CepTransp = "", .FoneTransp = "",
