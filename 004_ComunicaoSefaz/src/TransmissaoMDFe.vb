@@ -497,9 +497,8 @@ Public Class TransmissaoMDFe
         ' Event type code paired with FuncaoEvento; the two must change together.
         Dim TipoEvento = "110111"
 
-        ' Always production, so the event goes to the production endpoint whatever
-        ' Lista.TipoAmbiente holds.
-        Producao = True
+        ' The environment of the MDF-e settings (Homologacao_MDFe), read by the constructor.
+        Producao = (Declaracoes.Ambiente = 1)
         If Utilitarios.InternetConectada() = False Then
             Grava_Log_Resposta("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente", Lista.NumeroNF, Lista.ChaveAcesso)
             Throw New Exception("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente")
@@ -509,7 +508,7 @@ Public Class TransmissaoMDFe
         If Producao Then
             endereco = "https://mdfe.svrs.rs.gov.br/ws/MDFeRecepcaoEvento/MDFeRecepcaoEvento.asmx" ' webservice Producao
         Else
-            endereco = "https://mdfe.svrs.rs.gov.br/ws/MDFeRecepcaoEvento/MDFeRecepcaoEvento.asmx" ' webservice homologacao
+            endereco = "https://mdfe-homologacao.svrs.rs.gov.br/ws/MDFeRecepcaoEvento/MDFeRecepcaoEvento.asmx" ' webservice homologacao
         End If
 
         Utilitarios.SetaSegurancaNet()
@@ -519,7 +518,7 @@ Public Class TransmissaoMDFe
 
 
         ClGeraArquivoXml = New GerarXML_MDFe(Lista)
-        Dim StringXmlCancelamento As String = ClGeraArquivoXml.GeraXML_Cancelamento(CodigoIBGE(Lista.Emitente.Estado), CodigoUF, Lista.Emitente.CNPJ, Lista.ChaveAcesso, TipoEvento, NumeroEvento, Lista.Protocolo, FuncaoEvento, Justificativa)
+        Dim StringXmlCancelamento As String = ClGeraArquivoXml.GeraXML_Cancelamento(CodigoIBGE(Lista.Emitente.Estado), CInt(IIf(Producao, 1, 2)), Lista.Emitente.CNPJ, Lista.ChaveAcesso, TipoEvento, NumeroEvento, Lista.Protocolo, FuncaoEvento, Justificativa)
 
         xmlDoc.LoadXml(StringXmlCancelamento)
         GravaArquivoXmlLocal(xmlDoc, Lista.NumeroNF + "-Canc", True)
@@ -562,8 +561,8 @@ Public Class TransmissaoMDFe
         Dim FuncaoEvento As String = "Encerramento"
         Dim TipoEvento = "110112"
 
-        ' Always production; tpAmb is therefore passed as 1 below.
-        Producao = True
+        ' The environment of the MDF-e settings (Homologacao_MDFe); tpAmb follows it below.
+        Producao = (Declaracoes.Ambiente = 1)
         If Utilitarios.InternetConectada() = False Then
             Grava_Log_Resposta("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente", NumeroMDFe, ChaveAcesso)
             Throw New Exception("Internet não Conectada: Verifique a sua Conexão com a internet, e tente novamente")
