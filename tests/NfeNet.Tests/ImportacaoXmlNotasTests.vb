@@ -1,0 +1,93 @@
+Imports System.IO
+Imports Nfe_Net
+Imports Xunit
+
+''' <summary>
+''' Importação via XML by use of the ImportaXML window (FENRAVAN, on the SQL Server stand-in that
+''' Nfe_Net.ini names): a folder with two authorised NF-e (nfeProc) is listed, both files are ticked
+''' and imported; the notes, their items and their customers are written and the window ends with
+''' "Processo Terminado!".
+''' </summary>
+Public Class ImportacaoXmlNotasTests
+
+    Private Shared Function NotaXml(Numero As String, Chave As String, Cnpj As String) As XElement
+        Dim Nfe = <nfeProc versao="4.00">
+                      <NFe>
+                          <infNFe Id=<%= "NFe" & Chave %> versao="4.00">
+                              <ide><cUF>31</cUF><cNF>12345678</cNF><natOp>Venda de mercadoria</natOp><mod>55</mod><serie>1</serie>
+                                  <nNF><%= Numero %></nNF><dhEmi>2024-03-15T10:20:30-03:00</dhEmi><tpNF>1</tpNF><idDest>1</idDest>
+                                  <cMunFG>3106200</cMunFG><tpImp>1</tpImp><tpEmis>1</tpEmis><cDV>9</cDV><tpAmb>2</tpAmb><finNFe>1</finNFe>
+                                  <indFinal>0</indFinal><indPres>1</indPres><procEmi>0</procEmi><verProc>1.0</verProc></ide>
+                              <emit><CNPJ>99888777000166</CNPJ><xNome>Emitente Teste</xNome><IE>0620000000001</IE><CRT>1</CRT>
+                                  <enderEmit><xLgr>Rua A</xLgr><nro>1</nro><xBairro>Centro</xBairro><cMun>3106200</cMun><xMun>Belo Horizonte</xMun>
+                                      <UF>MG</UF><CEP>30110000</CEP><cPais>1058</cPais><xPais>BRASIL</xPais></enderEmit></emit>
+                              <dest><CNPJ><%= Cnpj %></CNPJ><xNome><%= "Cliente Importado " & Numero %></xNome>
+                                  <enderDest><xLgr>Avenida B</xLgr><nro>200</nro><xBairro>Funcionarios</xBairro><cMun>3106200</cMun>
+                                      <xMun>Belo Horizonte</xMun><UF>MG</UF><CEP>30130000</CEP><cPais>1058</cPais><xPais>BRASIL</xPais></enderDest>
+                                  <indIEDest>1</indIEDest><IE>0621111111111</IE></dest>
+                              <det nItem="1">
+                                  <prod><cProd><%= "IMP" & Numero %></cProd><cEAN>SEM GTIN</cEAN><xProd><%= "Produto importado " & Numero %></xProd>
+                                      <NCM>84713012</NCM><CFOP>5102</CFOP><uCom>UN</uCom><qCom>3.0000</qCom><vUnCom>10.0000</vUnCom><vProd>30.00</vProd>
+                                      <cEANTrib>SEM GTIN</cEANTrib><uTrib>UN</uTrib><qTrib>3.0000</qTrib><vUnTrib>10.0000</vUnTrib><indTot>1</indTot></prod>
+                                  <imposto><ICMS><ICMS00><orig>0</orig><CST>00</CST><modBC>3</modBC><vBC>30.00</vBC><pICMS>18.00</pICMS><vICMS>5.40</vICMS></ICMS00></ICMS>
+                                      <PIS><PISAliq><CST>01</CST><vBC>30.00</vBC><pPIS>0.65</pPIS><vPIS>0.20</vPIS></PISAliq></PIS>
+                                      <COFINS><COFINSAliq><CST>01</CST><vBC>30.00</vBC><pCOFINS>3.00</pCOFINS><vCOFINS>0.90</vCOFINS></COFINSAliq></COFINS></imposto>
+                              </det>
+                              <total><ICMSTot><vBC>30.00</vBC><vICMS>5.40</vICMS><vICMSDeson>0.00</vICMSDeson><vFCP>0.00</vFCP><vBCST>0.00</vBCST>
+                                  <vST>0.00</vST><vFCPST>0.00</vFCPST><vFCPSTRet>0.00</vFCPSTRet><vProd>30.00</vProd><vFrete>0.00</vFrete><vSeg>0.00</vSeg>
+                                  <vDesc>0.00</vDesc><vII>0.00</vII><vIPI>0.00</vIPI><vIPIDevol>0.00</vIPIDevol><vPIS>0.20</vPIS><vCOFINS>0.90</vCOFINS>
+                                  <vOutro>0.00</vOutro><vNF>30.00</vNF></ICMSTot></total>
+                              <transp><modFrete>9</modFrete></transp>
+                          </infNFe>
+                      </NFe>
+                      <protNFe versao="4.00"><infProt><tpAmb>2</tpAmb><verAplic>SVRS</verAplic><chNFe><%= Chave %></chNFe>
+                          <dhRecbto>2024-03-15T10:21:00-03:00</dhRecbto><nProt>131240000000002</nProt><digVal>x</digVal><cStat>100</cStat>
+                          <xMotivo>Autorizado o uso da NF-e</xMotivo></infProt></protNFe>
+                  </nfeProc>
+        Dim Ns As XNamespace = "http://www.portalfiscal.inf.br/nfe"
+        For Each E In Nfe.DescendantsAndSelf()
+            E.Name = Ns + E.Name.LocalName
+        Next
+        Return Nfe
+    End Function
+
+    Private Shared Function Valor(Sql As String, Chave As String) As Object
+        Using Conexao As New SqlClient.SqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso),
+              Comando As New SqlClient.SqlCommand(Sql, Conexao)
+            Comando.Parameters.AddWithValue("@Chave", Chave)
+            Conexao.Open()
+            Return Comando.ExecuteScalar()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub DuasNotasDoXmlImportadasComItensEClientes()
+        Prepara()
+        Dim Pasta = Path.Combine(Path.GetTempPath(), "importa-xml-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Pasta)
+        Dim Base = CStr(Now.Ticks Mod 10000000)
+        Dim Chaves As New List(Of String)
+        For Each Numero In {Base & "1", Base & "2"}
+            Dim Chave = "3124039988877700016655001" & Numero.PadLeft(9, "0"c) & "123456789"
+            NotaXml(Numero, Chave, "22333" & Numero.PadLeft(9, "0"c)).Save(Path.Combine(Pasta, Chave & "-procNFe.xml"))
+            Chaves.Add(Chave)
+        Next
+
+        Using Janela As New ImportaXML
+            Janela.Show()
+            Controle(Of TextBox)(Janela, "Pasta").Text = Pasta
+            Janela.FiltraArquivos()
+            Chama(Janela, "CmdSelecionarTodos_Click", Janela, EventArgs.Empty)
+            Chama(Janela, "CmdImportar_Click", Janela, EventArgs.Empty)
+        End Using
+
+        Assert.Contains(Avisos, Function(A) A.Contains("Processo Terminado!"))
+        For Each Chave In Chaves
+            Dim Numero = CInt(Chave.Substring(25, 9)).ToString()
+            Assert.Equal(Numero, CStr(Valor("SELECT CodNota FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave", Chave)))
+            Assert.Equal("Produto importado " & Numero, CStr(Valor("SELECT d.NomeProduto FROM dadosNfSaida d INNER JOIN NotaFiscalSaida n ON n.Codigo = d.Codnota WHERE n.ChaveAcesso = @Chave", Chave)))
+            Assert.Equal("Cliente Importado " & Numero, CStr(Valor("SELECT c.NomeCliente FROM tblCliente c INNER JOIN NotaFiscalSaida n ON n.CodCliente = c.CodCliente WHERE n.ChaveAcesso = @Chave", Chave)))
+        Next
+        Directory.Delete(Pasta, True)
+    End Sub
+End Class
