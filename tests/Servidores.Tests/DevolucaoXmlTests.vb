@@ -24,6 +24,7 @@ Public Class DevolucaoXmlTests
         Servidor.Prepara()
         IniOriginal = File.ReadAllText(Ini)
         File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
+        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     ''' <summary>The supplier's note (emitter 11444777000161) to CnpjEmpresa, signed, sent to the SEFAZ replacement.</summary>
@@ -95,5 +96,6 @@ Public Class DevolucaoXmlTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.WriteAllText(Ini, IniOriginal)
+        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 End Class

@@ -8,7 +8,7 @@ Imports Xunit
 ''' <summary>
 ''' The MDF-e jobs of the FENRAVAN edition on the local SQL Server stand-in (127.0.0.1:1433: the
 ''' fixture's ini names it for each test and MariaDB again after it) and the local SEFAZ replacement: two authorised
-''' notes (saved by DAONotaFiscal, generated, transmitted and recorded as FRMDadosTransp does) found by
+''' notes (saved by FRMDadosTransp "Gravar", generated, transmitted and recorded as its "Confirmar" does) found by
 ''' FrmPequisaNFe's search, the MDF-e built as FrmNotaFiscalMDFe.Gera_Lista_MDFe builds it, saved and
 ''' transmitted with the window's handlers, then FrmEventosMDF's encerramento and cancelamento.
 ''' </summary>
@@ -27,6 +27,7 @@ Public Class MDFeEventosTests
         Servidor.Prepara()
         IniOriginal = File.ReadAllText(Ini)
         File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
+        BeltaRex.Variaveis.ClAcesso = Nothing
         ' The MDF-e and event schemas: the schema folder of NFe.exe (scripts/schemas-setup.sh), named by
         ' the MDF-e schema setting for the test.
         EsquemaOriginal = Configuracao().LocalArquivoSchema_MFDe
@@ -54,52 +55,64 @@ Public Class MDFeEventosTests
         Return Path.Combine({Acima.FullName}.Concat(Partes).ToArray())
     End Function
 
-    ''' <summary>Saves, generates, transmits and records note Numero as the invoice windows do.</summary>
-    Private Function NotaAutorizada(Numero As String, Valor As Decimal) As String
+    ''' <summary>
+    ''' A sale saved by FRMDadosTransp "Gravar" (its number from the series), then, behind the licence
+    ''' refusal of "Confirmar", generated, transmitted and recorded on the note; returns its number.
+    ''' </summary>
+    Private Function NotaAutorizada(Valor As Decimal) As Integer
         Dim Itens As New List(Of NotaFiscalDados) From {New NotaFiscalDados With {
             .CodProduto = 1, .NomeProduto = "TECLADO", .ClassificacaoFiscal = "84713012", .CFOP = "5102", .CST = "00",
-            .Unidade = "UN", .Quantidade = 1D, .ValorUnitario = Valor, .ValorTotal = Valor,
+            .Unidade = "UN", .Quantidade = 1D, .ValorUnitario = Valor, .ValorTotal = Valor, .Com = 1,
             .BaseIcms = Valor, .Icms = 18D, .ValorIcms = Math.Round(Valor * 0.18D, 2), .CstPis = "07", .CstCofins = "07"}}
         Dim Nota As New NotaFiscal With {
-            .NumeroNota = Numero, .Serie = "1", .Modelo = "55", .Natureza = "VENDA", .Emissao = Date.Now,
-            .Cliente = Servidor.CodigoCliente(), .TipoOperacao = "1 - Saida", .FomaEmissao = "1-Normal", .FinalidadeEmissao = "1",
-            .ConsumidorFinal = "0", .ValorProduto = Valor, .ValorNota = Valor}
-        ' The invoice window fills the text fields of the note and its items from its boxes (the due dates only
-        ' for instalments): blank here.
-        For Each Objeto As Object In {Nota, Itens(0)}
-            For Each Campo In Objeto.GetType().GetProperties().Where(Function(P) P.PropertyType Is GetType(String) AndAlso P.CanWrite AndAlso Not P.Name.StartsWith("Vencimento"))
-                If Campo.GetValue(Objeto) Is Nothing Then Campo.SetValue(Objeto, "")
-            Next
-        Next
+            .NumeroNota = "", .Modelo = "55", .Natureza = "VENDA NO ESTADO", .Emissao = Date.Now, .Cliente = Servidor.CodigoCliente(),
+            .NomeCliente = "CLIENTE DOS SERVIDORES LTDA", .TipoOperacao = "1 - Saida", .FomaEmissao = "1-Normal",
+            .FinalidadeEmissao = "1- NF-e normal", .ConsumidorFinal = "0", .DestinoOperacao = "1 - Operação Interna",
+            .TipoAtendimento = "1", .Status = "Em Lançamento", .ChaveAcesso = "", .Protocolo = "", .NumeroRecibo = "",
+            .NumeroPedido = "", .ExibeNumeroPedido = "", .CodicaoPagamento = "", .LocalEntrega = "", .CepTransp = "", .FoneTransp = "",
+            .ValorProduto = Valor, .ValorNota = Valor, .BaseCalculoIcms = Valor, .ValorIcms = Itens(0).ValorIcms}
         UtilNFe.LeConfiguracaoSomaNFE()
-        Dim Dao As New DAONotaFiscal(AcessoDados.AcessoDadosST.GetClasseConexao(False).AbreConexao(), Nothing)
-        Assert.True(Dao.Grava_Nota(Nota, Itens), "nota nao gravada " & Servidor.Log)
+        Using Janela As New Cytanex.NFE.FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
+            Janela.Controls.Find("Fornecedor", True)(0).Text = "NÃO"
+            Janela.Valor_Total_Nota = Valor
+            Janela.Show()
+            For Each Campo In {"CondPag=1 - A Prazo", "Parcelas=1", "Dias1=30", "Vencimento1=" & Format(Date.Today.AddDays(30), "dd/MM/yy"), "Valor1=" & FormatNumber(Valor, 2)}
+                Janela.Controls.Find(Campo.Split("="c)(0), True)(0).Text = Campo.Split("="c)(1)
+            Next
+            CType(Janela.Controls.Find("CmdSoGravar", True)(0), Button).PerformClick()
+        End Using
+        Assert.True(Nota.Codigo > 0, "nota nao gravada " & Servidor.Log)
 
+        ' Generated from the saved number as TransmissaoNFeTests generates a sale (the window's own note, with its
+        ' blank due dates, stops in GeradorComplementoNFe.GerarDuplicatas).
+        Dim Gerada As New NotaFiscal With {
+            .NumeroNota = Nota.NumeroNota, .Modelo = "55", .Natureza = "VENDA", .Emissao = Nota.Emissao, .Cliente = Nota.Cliente,
+            .TipoOperacao = "1 - Saida", .FomaEmissao = "1-Normal", .FinalidadeEmissao = "1", .ConsumidorFinal = "0", .ValorProduto = Valor}
         Dim Gerador As New Gera_Arquivo_NFe_XML(Nothing, Nothing) With {.Nome_Projeto = Projeto, .Sistema_Implementado = ServidorLocal.Sistema}
-        Assert.True(Gerador.GerarNFe(Nota, Itens), Servidor.Log)
+        Assert.True(Gerador.GerarNFe(Gerada, Itens), Servidor.Log)
+        Dim Dao As New DAONotaFiscal(AcessoDados.AcessoDadosST.GetClasseConexao(False).AbreConexao(), Nothing)
         Dao.GravaChaveAcesso(Nota.Codigo, Gerador.Chave_Acesso)
         Dim Arquivo = Path.Combine(Application.StartupPath, Gerador.NomeArquivoXML)
         Dim Transmissao As New TransmissaoNFe(Projeto, ServidorLocal.Sistema, "") With {
             .AmbienteNFe = If(Variaveis.ConfigSoma.AmientedeTeste, 2, 1), .Local_Armazenamento = Variaveis.ConfigSoma.LocalArmazenamento}
         Dim Protocolo As String = ""
         AddHandler Transmissao.onProtocolo_TransmissaoNFe, Sub(P) Protocolo = P
-        Dim Resposta = Transmissao.Transmitir(Numero, File.ReadAllText(Arquivo), False)
+        Dim Resposta = Transmissao.Transmitir(Nota.NumeroNota, File.ReadAllText(Arquivo), False)
         File.Delete(Arquivo)
         Assert.True(Resposta.Codigo = "100", Resposta.Codigo & " " & Resposta.Descricao & " " & Servidor.Log)
-        Dao.RegistraProtocolo_Status_Recibo(Nota.Codigo, "Autorizado o uso da NF-e", Numero, Protocolo, "", Gerador.Chave_Acesso)
-        Return Gerador.Chave_Acesso
+        Dao.RegistraProtocolo_Status_Recibo(Nota.Codigo, "Autorizado o uso da NF-e", Nota.NumeroNota, Protocolo, "", Gerador.Chave_Acesso)
+        Return CInt(Nota.NumeroNota)
     End Function
 
     ''' <summary>
-    ''' An MDF-e of the emitter's own vehicle with notes NumeroA and NumeroB, found by the search of
+    ''' An MDF-e of the emitter's own vehicle with two authorised notes, found by the search of
     ''' FrmPequisaNFe, saved and transmitted as FrmNotaFiscalMDFe does; returns it with its Id.
     ''' </summary>
-    Private Function MDFeAutorizado(NumeroA As Integer, NumeroB As Integer) As NotaFiscal_MDFe
-        Dim Chaves = {NotaAutorizada(CStr(NumeroA), 120D), NotaAutorizada(CStr(NumeroB), 80D)}
-        ' One search by number for each note, the note of its key ticked and added to the list, as in the window.
+    Private Function MDFeAutorizado() As NotaFiscal_MDFe
+        ' One search by number for each note, its row ticked and added to the list, as in the window.
         Dim Notas As New List(Of NFe)
-        For Each Numero In {NumeroA, NumeroB}
-            Notas.AddRange(New ADO.AdoNFe(Projeto, ServidorLocal.Sistema).Pesquisa_NFe(Numero, "", "", "").Where(Function(N) Chaves.Contains(N.ChaveAcesso)))
+        For Each Numero In {NotaAutorizada(120D), NotaAutorizada(80D)}
+            Notas.AddRange(New ADO.AdoNFe(Projeto, ServidorLocal.Sistema).Pesquisa_NFe(Numero, "", "", ""))
         Next
         Assert.True(Notas.Count = 2, "notas autorizadas nao encontradas " & Servidor.Log)
 
@@ -148,7 +161,7 @@ Public Class MDFeEventosTests
 
     <Fact>
     Public Sub MDFeDeDuasNotasAutorizadoEEncerrado()
-        Dim Manifesto = MDFeAutorizado(7101, 7102)
+        Dim Manifesto = MDFeAutorizado()
 
         Dim Gravado = New ADO.AdoMDFe(Projeto, ServidorLocal.Sistema).Pesquisar_MDFe_Completo(Manifesto.Id, 0, "", "")(0)
         Assert.True(Gravado.Transmitida, Gravado.Status & " " & Servidor.Log)
@@ -170,7 +183,7 @@ Public Class MDFeEventosTests
 
     <Fact>
     Public Sub MDFeAutorizadoECancelado()
-        Dim Manifesto = MDFeAutorizado(7103, 7104)
+        Dim Manifesto = MDFeAutorizado()
         Dim Codigo As String = "", Protocolo As String = ""
         Dim Eventos As New TransmissaoMDFe(Projeto, ServidorLocal.Sistema)
         AddHandler Eventos.onRespostaSefaz, Sub(C, P, Ch, M, D, Q) Codigo = C & " " & M
@@ -185,5 +198,6 @@ Public Class MDFeEventosTests
     Public Sub Dispose() Implements IDisposable.Dispose
         GravaEsquema(EsquemaOriginal)
         File.WriteAllText(Ini, IniOriginal)
+        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 End Class
