@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The devolução by XML of the FENRAVAN edition (FrmNotaFiscalSaida "Devolução por XML" ->
-''' FrmGera_Itens_Devolucao_NFE -> DevolucaoNFe) on the SQL Server stand-in (the fixture's ini names
+''' FrmGera_Itens_Devolucao_NFE, "Buscar XML" -> DevolucaoNFe) on the SQL Server stand-in (the fixture's ini names
 ''' it for the test) and the local SEFAZ replacement: a supplier's note issued to the company,
 ''' recorded at the SEFAZ replacement first and kept nowhere here, is found by its key: the ciência
 ''' da operação is sent, the XML downloaded and recorded, and its data come back for the return.
@@ -79,15 +79,19 @@ Public Class DevolucaoXmlTests
         Dim Empresa = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
         Dim Chave = NotaDoFornecedor(UtilNFe.AcertaCamposNumero(Empresa.CNPJ), CStr(Now.Ticks Mod 100000000))
 
-        Dim Dados = New DevolucaoNFe(ServidorLocal.NomeProjeto, ServidorLocal.Sistema, "").Gera_Dados_Completo_Devolucao_NFe(Chave)
+        ' The window FrmNotaFiscalSaida's "Devolução por XML" opens: the key typed, "Buscar XML" clicked.
+        Using Janela As New FrmGera_Itens_Devolucao_NFE(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
+            Janela.Show()
+            Janela.Controls.Find("ChaveAcesso", True)(0).Text = Chave
+            CType(Janela.Controls.Find("CmdBuscaXML", True)(0), Button).PerformClick()
 
-        Assert.True(Dados.Count = 1, "sem dados " & Servidor.Log)
-        Dim Nota = Dados(0)
-        Assert.Equal(Chave, Nota.ChaveAcesso)
-        Assert.Equal("11444777000161", Nota.CNPJ)
-        Dim Item = Assert.Single(Nota.Itens)
-        Assert.Equal("PECA DO FORNECEDOR", Item.Descricao)
-        Assert.Equal(4D, Item.Quantidade)
+            Assert.True(Janela.Controls.Find("Razao", True)(0).Text = "FORNECEDOR DE TESTE LTDA", "sem dados " & Servidor.Log)
+            Assert.Equal("11444777000161", UtilNFe.AcertaCamposNumero(Janela.Controls.Find("CNPJ", True)(0).Text))
+            Dim Itens = CType(Janela.Controls.Find("GridN", True)(0), DataGridView)
+            Assert.Equal(1, Itens.Rows.Count)
+            Assert.Equal("PECA DO FORNECEDOR", CStr(Itens.Rows(0).Cells("GDescricao").Value))
+            Assert.Equal(4D, CDec(Itens.Rows(0).Cells("GQuantidade").Value))
+        End Using
         ' The downloaded XML is recorded as an incoming note's file.
         Dim Gravado = New ADO.AdoArquivoXML(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Recuperar("", "", "", Percistencia.TipoServico.DownloadXMLEntrada, Chave, "")
         Assert.True(Gravado.Count = 1, "sem xml gravado")
