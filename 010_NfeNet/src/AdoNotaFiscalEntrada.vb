@@ -162,10 +162,8 @@ Public Class AdoNotaFiscalEntrada
             ' added at the same place in both lists. For example, DiferencialCMS fills
             ' DiferencaICMS, and DiferencialCMSE fills DiferencaICMSE.
             StrSql = "Insert into tblNotaFiscalEntrada (Entrada,Emissao,CodFornec,NumNFE,Especie,Serie,CodFiscal,Frete,OutrasDesp,Seguro,BaseCalcIcms,Icms,BaseCalcSIcms,SubIcmsE,ValorIpiE,SubIcms,ValorIpi,NumParcelas,PrimeiraParc,Intervalo,FormaPag,TotalMerc,TotalNFE,BaseCalcIcmsE,IcmsE,TotalMercE,TotalNFEE,MODELO,OPERACAO,VOLUMES,MARCA,DiferencaICMS,DiferencaICMSE,MeiaNota,Finalizado,PercDesconto,Desconto,Indice,CFOP,Sintegra,Filial,ChaveAcesso,ProtocoloAutorizacao) values("
-            ' Unlike the filter in Lista, these dates are concatenated with their default text
-            ' form and not formatted as month/day/year.
-            StrSql &= "#" & LcNotaFiscalEntrada.Entrada & "#,"
-            StrSql &= "#" & LcNotaFiscalEntrada.Emissao & "#,"
+            StrSql &= "#" & Format(LcNotaFiscalEntrada.Entrada, "MM/dd/yyyy") & "#,"
+            StrSql &= "#" & Format(LcNotaFiscalEntrada.Emissao, "MM/dd/yyyy") & "#,"
             StrSql &= LcNotaFiscalEntrada.CodFornec & ","
             StrSql &= "'" & TrataAspas(LcNotaFiscalEntrada.NumNFE) & "',"
             StrSql &= "'" & TrataAspas(LcNotaFiscalEntrada.Especie) & "',"
@@ -250,8 +248,8 @@ Public Class AdoNotaFiscalEntrada
             If LcNotaFiscalEntrada.COMPLEMENT4 Is Nothing Then LcNotaFiscalEntrada.COMPLEMENT4 = ""
 
             StrSql = "Update tblNotaFiscalEntrada set "
-            StrSql &= "Entrada=#" & LcNotaFiscalEntrada.Entrada & "#,"
-            StrSql &= "Emissao=#" & LcNotaFiscalEntrada.Emissao & "#,"
+            StrSql &= "Entrada=#" & Format(LcNotaFiscalEntrada.Entrada, "MM/dd/yyyy") & "#,"
+            StrSql &= "Emissao=#" & Format(LcNotaFiscalEntrada.Emissao, "MM/dd/yyyy") & "#,"
             StrSql &= "CodFornec=" & LcNotaFiscalEntrada.CodFornec & ","
             StrSql &= "NumNFE='" & TrataAspas(LcNotaFiscalEntrada.NumNFE) & "',"
             StrSql &= "Especie='" & TrataAspas(LcNotaFiscalEntrada.Especie) & "',"

@@ -10,7 +10,7 @@ Public Class JanelasTests
     ' On MariaDB the save stops in AdoNotaFiscalEntrada (not this window): Incluir writes the dates
     ' in the culture's order where AcertaSql expects month/day, and the note saved is not read back
     ' through Geral.ClAcesso in the same run; see the report of the windows' branch.
-    <Fact(Skip:="AdoNotaFiscalEntrada.Incluir: dates in the culture's order; the saved note is not read back on MariaDB")>
+    <Fact>
     Public Sub NotaEntradaSalvaENumerada()
         Prepara()
         Dim Numero = (Now.Ticks Mod 1000000).ToString
