@@ -494,14 +494,12 @@ Public Module Variaveis
 
         CaminhoArq = BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviados
         If Microsoft.VisualBasic.Right(CaminhoArq, 1) <> "\" Then CaminhoArq &= "\"
-        CaminhoArq &= "Autorizados\"
         ' ListNotas is read here, before the Try, so it must not be Nothing even though it is
-        ' declared Optional. The folder is the yyyyMM of the emission date.
-        CaminhoArq &= Format(ListNotas.Emissao, "yyyyMM") & "\"
+        ' declared Optional. The folder is the yyyyMM of the emission date, where TransmissaoNFe
+        ' files the authorised XML (UtilNFe.Get_Caminho_NFe_Completo).
+        Caminhosematributo = Path.Combine(CaminhoArq, "Autorizados", Format(ListNotas.Emissao, "yyyyMM"))
 
-        Caminhosematributo = CaminhoArq
-
-        CaminhoArq &= ListNotas.ChaveAcesso & "-procNFe.xml"
+        CaminhoArq = Path.Combine(Caminhosematributo, ListNotas.ChaveAcesso & "-procNFe.xml")
 
         Try
 

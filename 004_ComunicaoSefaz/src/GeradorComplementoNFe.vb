@@ -43,87 +43,85 @@ Public Class GeradorComplementoNFe
         _logger.LogInfo("Gerando informações de transporte")
 
         Dim nota = contexto.Dados.Nota
-        ' transp is written when either the freight type or the carrier name is present.
-        If Not String.IsNullOrEmpty(nota.TipoTrans) OrElse Not String.IsNullOrEmpty(nota.Transportadora) Then
-            construtor.AbrirTag("transp")
+        ' transp is required; with no freight type and no carrier it carries modFrete 9 alone.
+        construtor.AbrirTag("transp")
 
-            ' modFrete is the first character of TipoTrans. Left returns "" for an empty or
-            ' Nothing string, and in that case "9" is used.
-            Dim modalidade = Left(nota.TipoTrans, 1)
-            construtor.AdicionarElemento("modFrete", If(String.IsNullOrEmpty(modalidade), "9", modalidade))
+        ' modFrete is the first character of TipoTrans. Left returns "" for an empty or
+        ' Nothing string, and in that case "9" is used.
+        Dim modalidade = Left(nota.TipoTrans, 1)
+        construtor.AdicionarElemento("modFrete", If(String.IsNullOrEmpty(modalidade), "9", modalidade))
 
-            If Not String.IsNullOrEmpty(nota.Transportadora) Then
-                construtor.AbrirTag("transporta")
+        If Not String.IsNullOrEmpty(nota.Transportadora) Then
+            construtor.AbrirTag("transporta")
 
-                ' A formatted document of 14 characters goes out as CNPJ. Any other length,
-                ' including empty, is written as CPF.
-                Dim cnpj = FormatadorXML.FormatarDocumento(nota.CNPJTrans)
-                If cnpj.Length = 14 Then
-                    construtor.AdicionarElemento("CNPJ", cnpj)
-                Else
-                    Dim cpf = FormatadorXML.FormatarDocumento(nota.CNPJTrans)
-                    construtor.AdicionarElemento("CPF", cpf)
-                End If
-
-                construtor.AdicionarElemento("xNome", FormatadorXML.LimparTexto(nota.Transportadora))
-
-                If Not String.IsNullOrEmpty(nota.InscricaoTransp) Then
-                    construtor.AdicionarElemento("IE", FormatadorXML.LimparTexto(nota.InscricaoTransp))
-                End If
-
-                If Not String.IsNullOrEmpty(nota.EndTrans) Then
-                    construtor.AdicionarElemento("xEnder", FormatadorXML.LimparTexto(nota.EndTrans))
-                End If
-
-                If Not String.IsNullOrEmpty(nota.MunicipioTrans) Then
-                    construtor.AdicionarElemento("xMun", FormatadorXML.LimparTexto(nota.MunicipioTrans))
-                End If
-
-                If Not String.IsNullOrEmpty(nota.UFTrans) Then
-                    construtor.AdicionarElemento("UF", nota.UFTrans)
-                End If
-
-                construtor.FecharTag("transporta")
+            ' A formatted document of 14 characters goes out as CNPJ. Any other length,
+            ' including empty, is written as CPF.
+            Dim cnpj = FormatadorXML.FormatarDocumento(nota.CNPJTrans)
+            If cnpj.Length = 14 Then
+                construtor.AdicionarElemento("CNPJ", cnpj)
+            Else
+                Dim cpf = FormatadorXML.FormatarDocumento(nota.CNPJTrans)
+                construtor.AdicionarElemento("CPF", cpf)
             End If
 
-            If Not String.IsNullOrEmpty(nota.PlacaTrans) Then
-                construtor.AbrirTag("veicTransp")
-                ' Hyphens are stripped from the plate, e.g. "ABC-1234" becomes "ABC1234".
-                construtor.AdicionarElemento("placa", FormatadorXML.LimparTexto(nota.PlacaTrans.Replace("-", "")))
+            construtor.AdicionarElemento("xNome", FormatadorXML.LimparTexto(nota.Transportadora))
 
-                If Not String.IsNullOrEmpty(nota.UFVeiculo) Then
-                    construtor.AdicionarElemento("UF", nota.UFVeiculo)
-                End If
-
-                If Not String.IsNullOrEmpty(nota.RNTC) Then
-                    construtor.AdicionarElemento("RNTC", FormatadorXML.LimparTexto(nota.RNTC))
-                End If
-
-                construtor.FecharTag("veicTransp")
+            If Not String.IsNullOrEmpty(nota.InscricaoTransp) Then
+                construtor.AdicionarElemento("IE", FormatadorXML.LimparTexto(nota.InscricaoTransp))
             End If
 
-            ' vol is written if either volume or weight is present. esp is written only
-            ' together with qVol.
-            If Not String.IsNullOrEmpty(nota.Volume) OrElse Not String.IsNullOrEmpty(nota.Peso) Then
-                construtor.AbrirTag("vol")
-
-                If Not String.IsNullOrEmpty(nota.Volume) Then
-                    ' Comma decimal separators become dots, e.g. "1,5" becomes "1.5".
-                    construtor.AdicionarElemento("qVol", nota.Volume.Replace(",", "."))
-                    construtor.AdicionarElemento("esp", nota.Especie)
-                End If
-
-                If Not String.IsNullOrEmpty(nota.Peso) Then
-                    ' CDec follows the current culture and throws on non-numeric text. Net and
-                    ' gross weight both get the same value, with three decimals.
-                    construtor.AdicionarElementoDecimal("pesoL", CDec(nota.Peso), 3)
-                    construtor.AdicionarElementoDecimal("pesoB", CDec(nota.Peso), 3)
-                End If
-
-                construtor.FecharTag("vol")
+            If Not String.IsNullOrEmpty(nota.EndTrans) Then
+                construtor.AdicionarElemento("xEnder", FormatadorXML.LimparTexto(nota.EndTrans))
             End If
-            construtor.FecharTag("transp")
+
+            If Not String.IsNullOrEmpty(nota.MunicipioTrans) Then
+                construtor.AdicionarElemento("xMun", FormatadorXML.LimparTexto(nota.MunicipioTrans))
+            End If
+
+            If Not String.IsNullOrEmpty(nota.UFTrans) Then
+                construtor.AdicionarElemento("UF", nota.UFTrans)
+            End If
+
+            construtor.FecharTag("transporta")
         End If
+
+        If Not String.IsNullOrEmpty(nota.PlacaTrans) Then
+            construtor.AbrirTag("veicTransp")
+            ' Hyphens are stripped from the plate, e.g. "ABC-1234" becomes "ABC1234".
+            construtor.AdicionarElemento("placa", FormatadorXML.LimparTexto(nota.PlacaTrans.Replace("-", "")))
+
+            If Not String.IsNullOrEmpty(nota.UFVeiculo) Then
+                construtor.AdicionarElemento("UF", nota.UFVeiculo)
+            End If
+
+            If Not String.IsNullOrEmpty(nota.RNTC) Then
+                construtor.AdicionarElemento("RNTC", FormatadorXML.LimparTexto(nota.RNTC))
+            End If
+
+            construtor.FecharTag("veicTransp")
+        End If
+
+        ' vol is written if either volume or weight is present. esp is written only
+        ' together with qVol.
+        If Not String.IsNullOrEmpty(nota.Volume) OrElse Not String.IsNullOrEmpty(nota.Peso) Then
+            construtor.AbrirTag("vol")
+
+            If Not String.IsNullOrEmpty(nota.Volume) Then
+                ' Comma decimal separators become dots, e.g. "1,5" becomes "1.5".
+                construtor.AdicionarElemento("qVol", nota.Volume.Replace(",", "."))
+                construtor.AdicionarElemento("esp", nota.Especie)
+            End If
+
+            If Not String.IsNullOrEmpty(nota.Peso) Then
+                ' CDec follows the current culture and throws on non-numeric text. Net and
+                ' gross weight both get the same value, with three decimals.
+                construtor.AdicionarElementoDecimal("pesoL", CDec(nota.Peso), 3)
+                construtor.AdicionarElementoDecimal("pesoB", CDec(nota.Peso), 3)
+            End If
+
+            construtor.FecharTag("vol")
+        End If
+        construtor.FecharTag("transp")
 
     End Sub
 
@@ -145,14 +143,26 @@ Public Class GeradorComplementoNFe
             GerarDuplicatas(construtor, nota)
             construtor.FecharTag("cobr")
         End If
+
+        ' pag follows cobr and is required: the note's value in one payment, by the means whose
+        ' two-digit code opens FormaPagamanto, "01" when it names none.
+        Dim meio = Left(nota.FormaPagamanto, 2)
+        construtor.AbrirTag("pag")
+        construtor.AbrirTag("detPag")
+        If Left(nota.Condicao_Pagamento, 1) = "0" OrElse Left(nota.Condicao_Pagamento, 1) = "1" Then
+            construtor.AdicionarElemento("indPag", Left(nota.Condicao_Pagamento, 1))
+        End If
+        construtor.AdicionarElemento("tPag", If(meio Like "##", meio, "01"))
+        construtor.AdicionarElementoDecimal("vPag", nota.ValorNota, 2)
+        construtor.FecharTag("detPag")
+        construtor.FecharTag("pag")
     End Sub
 
     Private Sub GerarDuplicatas(construtor As ConstrutorXMLNFe, nota As NotaFiscal)
-        ' All ten dates are converted up front, so a value CDate cannot convert fails the
-        ' whole call, even in a slot that is never used.
-        Dim vencimentos() As Date = {
-            CDate(nota.Vencimento1), CDate(nota.Vencimento2), CDate(nota.Vencimento3), CDate(nota.Vencimento4), CDate(nota.Vencimento5),
-            CDate(nota.Vencimento6), CDate(nota.Vencimento7), CDate(nota.Vencimento8), CDate(nota.Vencimento9), CDate(nota.Vencimento10)
+        ' A date is converted only in a slot that is used; unused slots hold no date.
+        Dim vencimentos() As String = {
+            nota.Vencimento1, nota.Vencimento2, nota.Vencimento3, nota.Vencimento4, nota.Vencimento5,
+            nota.Vencimento6, nota.Vencimento7, nota.Vencimento8, nota.Vencimento9, nota.Vencimento10
         }
         Dim valores() As Decimal = {
             nota.ValorPromissoria1, nota.ValorPromissoria2, nota.ValorPromissoria3, nota.ValorPromissoria4, nota.ValorPromissoria5,
@@ -164,11 +174,11 @@ Public Class GeradorComplementoNFe
         For nI As Decimal = 0 To Math.Min(nota.QuantidadeParcela - 1, 9D)
             ' A slot with a zero value or the default date is skipped but keeps its number. If
             ' slot 2 is skipped, the output is "001" then "003".
-            If valores(CInt(nI)) > 0 AndAlso vencimentos(CInt(nI)) <> Nothing Then
+            If valores(CInt(nI)) > 0 AndAlso CDate(vencimentos(CInt(nI))) <> Nothing Then
                 construtor.AbrirTag("dup")
                 ' Numbering is one-based and zero-padded: index 0 becomes "001".
                 construtor.AdicionarElemento("nDup", (nI + 1).ToString("000"))
-                construtor.AdicionarElemento("dVenc", vencimentos(CInt(nI)).ToString("yyyy-MM-dd"))
+                construtor.AdicionarElemento("dVenc", CDate(vencimentos(CInt(nI))).ToString("yyyy-MM-dd"))
                 construtor.AdicionarElementoDecimal("vDup", valores(CInt(nI)), 2)
                 construtor.FecharTag("dup")
             End If

@@ -64,11 +64,11 @@ Public Class GeradorEmitenteNFe
 
         If Not String.IsNullOrEmpty(emitente.InscricaoMunicipal) Then
             construtor.AdicionarElemento("IM", FormatadorXML.LimparTexto(emitente.InscricaoMunicipal))
-        End If
 
-        If Not String.IsNullOrEmpty(emitente.CNAC) Then
-            ' The CNAE element takes its value from the CNAC property.
-            construtor.AdicionarElemento("CNAE", FormatadorXML.LimparTexto(emitente.CNAC))
+            If Not String.IsNullOrEmpty(emitente.CNAC) Then
+                ' The CNAE element takes its value from the CNAC property; the schema has it only after IM.
+                construtor.AdicionarElemento("CNAE", FormatadorXML.LimparTexto(emitente.CNAC))
+            End If
         End If
 
         ' CRT is always "1", whatever the issuer data holds.

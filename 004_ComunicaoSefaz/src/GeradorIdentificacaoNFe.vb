@@ -46,7 +46,7 @@ Public Class GeradorIdentificacaoNFe
 
 
         ' Série
-        construtor.AdicionarElemento("serie", If(contexto.Dados.Emitentes?.Count > 0, "001", "001"))
+        construtor.AdicionarElemento("serie", CStr(Val(Variaveis.ConfigSoma.SerieNfe)))
 
         ' Número da Nota
         construtor.AdicionarElemento("nNF", nota.NumeroNota)
@@ -96,7 +96,7 @@ Public Class GeradorIdentificacaoNFe
         End If
 
         ' Tipo de Ambiente (1=Produção, 2=Homologação)
-        construtor.AdicionarElemento("tpAmb", "1")
+        construtor.AdicionarElemento("tpAmb", If(Variaveis.ConfigSoma.AmientedeTeste, "2", "1"))
 
         ' Finalidade da NFe (1=Normal, 2=Complementar, 3=Ajuste, 4=Devolução)
         Dim finNFe = ObterFinalidade(nota.FinalidadeEmissao)

@@ -38,15 +38,12 @@ Public Class GeradorTotalizadoresNFe
         ' Desoneration, FCP and IS amounts come from contexto.Impostos; the other values come
         ' from the note itself.
         construtor.AdicionarElementoDecimal("vICMSDeson", impostos.ValorDesoneracaoICMS, 2)
+        ' The items write no FCP of their own, so vFCP is zero.
+        construtor.AdicionarElementoDecimal("vFCP", 0, 2)
         construtor.AdicionarElementoDecimal("vBCST", nota.BaseCalculoIcmsSubst, 2)
         construtor.AdicionarElementoDecimal("vST", nota.ValorIcmsSubst, 2)
-
-        ' FCP (campos opcionais - apenas para UF que suportam)
-        If _estrategia.SuportaFCP() Then
-            ' Both FCP fields are written or left out together, depending on the strategy.
-            construtor.AdicionarElementoDecimal("vFCPST", impostos.ValorFCPST, 2)
-            construtor.AdicionarElementoDecimal("vFCPSTRet", impostos.ValorFCPSTRetido, 2)
-        End If
+        construtor.AdicionarElementoDecimal("vFCPST", impostos.ValorFCPST, 2)
+        construtor.AdicionarElementoDecimal("vFCPSTRet", impostos.ValorFCPSTRetido, 2)
 
         construtor.AdicionarElementoDecimal("vProd", nota.ValorProduto, 2)
         construtor.AdicionarElementoDecimal("vFrete", nota.frete, 2)
@@ -55,13 +52,7 @@ Public Class GeradorTotalizadoresNFe
         ' vII is always 0.
         construtor.AdicionarElementoDecimal("vII", 0, 2)
         construtor.AdicionarElementoDecimal("vIPI", nota.ValorIPI, 2)
-
-        If _estrategia.SuportaFCP() Then
-            ' vIPIDevol follows the same SuportaFCP switch as the FCP fields rather than a
-            ' switch of its own.
-            Dim ipiDevolucao As Decimal = CalcularTotalIPIDevolucao(contexto)
-            construtor.AdicionarElementoDecimal("vIPIDevol", ipiDevolucao, 2)
-        End If
+        construtor.AdicionarElementoDecimal("vIPIDevol", CalcularTotalIPIDevolucao(contexto), 2)
 
         construtor.AdicionarElementoDecimal("vPIS", nota.ValorPIS, 2)
         construtor.AdicionarElementoDecimal("vCOFINS", nota.ValorCofins, 2)

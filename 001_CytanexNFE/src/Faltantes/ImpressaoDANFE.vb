@@ -43,21 +43,20 @@ Public Class ImpressaoDANFE
         Dim Pasta As String = BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviados & ""
         If Pasta.Length > 0 AndAlso Microsoft.VisualBasic.Right(Pasta, 1) <> "\" Then Pasta &= "\"
         Dim Mes As Date = If(IsDate(DataSaida), CDate(DataSaida), Date.Today)
-        Return Pasta & "Autorizados\" & Format(Mes, "yyyyMM") & "\" & Chave & "-aux.xml"
+        Return IO.Path.Combine(Pasta, "Autorizados", Format(Mes, "yyyyMM"), Chave & "-aux.xml")
     End Function
 
     ''' <summary>
-    ''' Writes Pasta\Chave-aux.xml with the key, the exit date and hour and the complement text.
+    ''' Writes Chave-aux.xml in folder Pasta with the key, the exit date and hour and the complement text.
     ''' </summary>
     Public Sub GeraDocAuxiliar(ByVal DataSaida As String, ByVal HoraSaida As String, ByVal Chave As String, ByVal Pasta As String, Optional ByVal Complemento As String = "")
-        If Pasta.Length > 0 AndAlso Microsoft.VisualBasic.Right(Pasta, 1) <> "\" Then Pasta &= "\"
         If Pasta.Length > 0 AndAlso Not IO.Directory.Exists(Pasta) Then IO.Directory.CreateDirectory(Pasta)
         Dim Doc As New XElement("DocAuxiliar",
                                 New XElement("Chave", Chave),
                                 New XElement("DataSaida", DataSaida & ""),
                                 New XElement("HoraSaida", HoraSaida & ""),
                                 New XElement("Complemento", Complemento & ""))
-        Doc.Save(Pasta & Chave & "-aux.xml")
+        Doc.Save(IO.Path.Combine(Pasta, Chave & "-aux.xml"))
     End Sub
 
 End Class
