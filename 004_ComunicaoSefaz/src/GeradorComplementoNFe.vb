@@ -2,7 +2,8 @@ Imports BeltaRex
 Imports BeltaRex.Percistencia
 
 ''' <summary>
-''' Writes the optional NF-e groups. Each method writes nothing when its source data is empty.
+''' Writes the NF-e groups after the totals: transp and pag always, the others only when their
+''' source data is present.
 ''' </summary>
 Public Class GeradorComplementoNFe
 
