@@ -55,12 +55,12 @@ Public Class GeradorComplementoNFe
         If Not String.IsNullOrEmpty(nota.Transportadora) Then
             construtor.AbrirTag("transporta")
 
-            ' A formatted document of 14 characters goes out as CNPJ. Any other length,
-            ' including empty, is written as CPF.
+            ' A formatted document of 14 characters goes out as CNPJ, any other non-empty one as
+            ' CPF; a carrier without a document gets neither.
             Dim cnpj = FormatadorXML.FormatarDocumento(nota.CNPJTrans)
             If cnpj.Length = 14 Then
                 construtor.AdicionarElemento("CNPJ", cnpj)
-            Else
+            ElseIf cnpj.Length > 0 Then
                 Dim cpf = FormatadorXML.FormatarDocumento(nota.CNPJTrans)
                 construtor.AdicionarElemento("CPF", cpf)
             End If
@@ -103,14 +103,14 @@ Public Class GeradorComplementoNFe
         End If
 
         ' vol is written if either volume or weight is present. esp is written only
-        ' together with qVol.
+        ' together with qVol, when there is one.
         If Not String.IsNullOrEmpty(nota.Volume) OrElse Not String.IsNullOrEmpty(nota.Peso) Then
             construtor.AbrirTag("vol")
 
             If Not String.IsNullOrEmpty(nota.Volume) Then
                 ' Comma decimal separators become dots, e.g. "1,5" becomes "1.5".
                 construtor.AdicionarElemento("qVol", nota.Volume.Replace(",", "."))
-                construtor.AdicionarElemento("esp", nota.Especie)
+                If Not String.IsNullOrEmpty(nota.Especie) Then construtor.AdicionarElemento("esp", nota.Especie)
             End If
 
             If Not String.IsNullOrEmpty(nota.Peso) Then
