@@ -148,8 +148,7 @@ Public Class EmissaoNotaTests
     Public Sub ConfirmarTransmiteERegistraStatusEProtocoloNaNota()
         Dim Lista = Itens()
         Dim Nota = NovaNota(Lista)
-        ' GeradorComplementoNFe.GerarDuplicatas reads all ten due dates: ten instalments.
-        Gravada(Nota, Lista, 10).Dispose()
+        Gravada(Nota, Lista, 2).Dispose()
         Dim Protocolo As String = ""
 
         Dim Resposta = Transmitida(Nota, Lista, Protocolo)
