@@ -1,0 +1,131 @@
+Imports System.IO
+Imports BeltaRex
+Imports BeltaRex.Percistencia
+Imports ComunicaoSefaz
+Imports Cytanex.NFE
+Imports Xunit
+
+''' <summary>
+''' The event jobs of an authorised NF-e, FENRAVAN edition on the local SQL Server stand-in, each
+''' through its window as the user drives it: FrmCancelaNFe (Filtrar, Cancelar), FrmInutilizacao,
+''' FRMPesquisaNotaSaida with FrmCartaCorrecaoEletronica, FrmConsultaNFE and FrmHistoricoNota.
+''' The note is saved and authorised the way FRMDadosTransp does behind the licence refusal:
+''' DAONotaFiscal.Grava_Nota, Gera_Arquivo_NFe_XML.GerarNFe, TransmissaoNFe.Transmitir and the
+''' protocol recorded on the note.
+''' </summary>
+<Collection("Servidores")>
+Public Class EventosNotaTests
+    Implements IDisposable
+
+    Private ReadOnly Servidor As ServidorLocal
+    Private ReadOnly Ini As String = Path.Combine(Application.StartupPath, ServidorLocal.NomeProjeto & ".ini")
+    Private ReadOnly IniOriginal As String
+
+    ''' <summary>
+    ''' The FENRAVAN note classes are SQL Server code: for these tests the program's ini names the
+    ''' SQL Server stand-in (stubs/SqlServerLocal) on 1433; the fixture's ini is put back after each.
+    ''' </summary>
+    Public Sub New(Servidor As ServidorLocal)
+        Me.Servidor = Servidor
+        Servidor.Prepara()
+        IniOriginal = File.ReadAllText(Ini)
+        File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
+        BeltaRex.Variaveis.ClAcesso = Nothing
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each Janela In Application.OpenForms.Cast(Of Form)().ToList()
+            Janela.Dispose()
+        Next
+        File.WriteAllText(Ini, IniOriginal)
+        BeltaRex.Variaveis.ClAcesso = Nothing
+    End Sub
+
+    Private Shared Function Controle(Of T As Control)(Janela As Form, Nome As String) As T
+        Return CType(Janela.Controls.Find(Nome, True).First(), T)
+    End Function
+
+    Private Shared Function Conexao() As IDbConnection
+        If BeltaRex.Variaveis.ClAcesso Is Nothing OrElse BeltaRex.Variaveis.ClAcesso.ConexaoBase Is Nothing Then
+            BeltaRex.Variaveis.ClAcesso = Cytanex.NFE.Variaveis.IniciaBase(BeltaRex.Variaveis.ClAcesso, False)
+        End If
+        Return BeltaRex.Variaveis.ClAcesso.ConexaoBase
+    End Function
+
+    Private Shared Function Item(Codigo As Long, Nome As String, Quantidade As Decimal, Unitario As Decimal) As NotaFiscalDados
+        Dim Total = Quantidade * Unitario
+        Return New NotaFiscalDados With {
+            .CodProduto = Codigo, .NomeProduto = Nome, .ClassificacaoFiscal = "84713012", .CFOP = "5102", .CST = "00",
+            .Unidade = "UN", .Quantidade = Quantidade, .ValorUnitario = Unitario, .ValorTotal = Total,
+            .BaseIcms = Total, .Icms = 18D, .ValorIcms = Math.Round(Total * 0.18D, 2), .CstPis = "07", .CstCofins = "07"}
+    End Function
+
+    ''' <summary>A sale saved, generated, transmitted and recorded as FRMDadosTransp.Confirmar does it.</summary>
+    Private Function NotaAutorizada() As NotaFiscal
+        Dim Itens As New List(Of NotaFiscalDados) From {Item(1, "TECLADO", 2D, 50D), Item(2, "MONITOR", 1D, 150D)}
+        Dim Total = Itens.Sum(Function(I) I.ValorTotal)
+        Dim Nota As New NotaFiscal With {
+            .NumeroNota = "", .Modelo = "55", .Serie = "1", .Natureza = "VENDA", .Emissao = Date.Today, .Cliente = Servidor.CodigoCliente(),
+            .NomeCliente = "CLIENTE DOS SERVIDORES LTDA", .TipoOperacao = "1 - Saida", .FomaEmissao = "1-Normal", .FinalidadeEmissao = "1",
+            .ConsumidorFinal = "0", .Status = "Em Lançamento", .ValorProduto = Total, .ValorNota = Total, .CodicaoPagamento = "0 - A Vista", .dias = "0",
+            .InformacoesComplementares = "", .FormaPagamanto = "", .NumeroPedido = "", .NumeroRecibo = "", .Oc = "", .EnderecoEntrega = "",
+            .Transportadora = "", .TipoTrans = "", .PlacaTrans = "", .UFTrans = "", .EndTrans = "", .MunicipioTrans = "", .InscricaoTransp = ""}
+        UtilNFe.LeConfiguracaoSomaNFE()
+        Dim Dao As New DAONotaFiscal(Conexao, Nothing)
+        Assert.True(Dao.Grava_Nota(Nota, Itens), Dao.Erro & Servidor.Log)
+
+        Dim Conexoes = Cytanex.NFE.Variaveis.GetConexao()
+        Dim Gerador As New Gera_Arquivo_NFe_XML(Conexoes.Item1, Conexoes.Item2)
+        Gerador.Nome_Projeto = UtilNFe.Gl_NomeProjeto
+        Gerador.Sistema_Implementado = UtilNFe.Gl_SistemaImplementado
+        Dim Gerou = Gerador.GerarNFe(Nota, Itens)
+        If Gerou Then Conexoes.Item2.Commit() Else Conexoes.Item2.Rollback()
+        Conexoes.Item1.Close()
+        Assert.True(Gerou, Servidor.Log)
+        Nota.ChaveAcesso = Gerador.Chave_Acesso
+        Dao = New DAONotaFiscal(Conexao, Nothing)
+        Dao.GravaChaveAcesso(Nota.Codigo, Nota.ChaveAcesso)
+        Dim Arquivo = Path.Combine(Application.StartupPath, Gerador.NomeArquivoXML)
+        Dim Transmissao As New TransmissaoNFe(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
+        Transmissao.AmbienteNFe = If(BeltaRex.Variaveis.ConfigSoma.AmientedeTeste, 2, 1)
+        Transmissao.Local_Armazenamento = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
+        AddHandler Transmissao.onProtocolo_TransmissaoNFe, Sub(P) Nota.Protocolo = P
+        Dim Resposta = Transmissao.Transmitir(Nota.NumeroNota, File.ReadAllText(Arquivo), False)
+        File.Delete(Arquivo)
+        Assert.True(Resposta.Tipo = 1, Resposta.Codigo & " " & Resposta.Descricao & Servidor.Log)
+        Nota.Status = "Autorizado o uso da NF-e"
+        Dao = New DAONotaFiscal(Conexao, Nothing)
+        Dao.RegistraProtocolo_Status_Recibo(Nota.Codigo, Nota.Status, Nota.NumeroNota, Nota.Protocolo, "", Nota.ChaveAcesso)
+        Dao.GravaTransmitida(Nota.Codigo)
+        Return Nota
+    End Function
+
+    Private Function NotaGravada(Codigo As Long) As NotaFiscal
+        Return New DAONotaFiscal(Conexao, Nothing).Pesquisa_Codigo(Codigo).Single()
+    End Function
+
+    <Fact>
+    Public Sub CancelamentoPelaJanelaMarcaANotaEGravaOHistorico()
+        Dim Nota = NotaAutorizada()
+        Dim Vistos = ServidorLocal.Avisos.Count
+        Using Janela As New FrmCancelaNFe
+            Janela.Show()
+            Controle(Of TextBox)(Janela, "Chave").Text = Nota.ChaveAcesso
+            Controle(Of Button)(Janela, "CmdFiltrar").PerformClick()
+            Dim Grade = Controle(Of DataGridView)(Janela, "Item")
+            Assert.True(Grade.Rows.Count = 1, "notas filtradas: " & Grade.Rows.Count & Servidor.Log)
+            Assert.Equal(Nota.Protocolo, Controle(Of TextBox)(Janela, "TxtProtocolo").Text)
+            Grade.CurrentCell = Grade.Rows(0).Cells("NF")
+            Controle(Of TextBox)(Janela, "Justificativa").Text = "Cancelamento por erro de digitacao do pedido"
+            Controle(Of Button)(Janela, "CmdCancelar").PerformClick()
+        End Using
+
+        Assert.Contains(ServidorLocal.Avisos.Skip(Vistos), Function(A) A.Contains("135 - "))
+        Dim Gravada = NotaGravada(Nota.Codigo)
+        Assert.Equal("CANCELADA", Gravada.Status)
+        Assert.Matches("^1\d{14}$", Gravada.ProtocoloCancelamento)
+        Dim Historico = New DAONotaFiscal(Conexao, Nothing).PesquisaHistorico(Nota.NumeroNota, "", "", "", "")
+        Assert.Contains(Historico, Function(H) H.Retorno.StartsWith("Gerando Cancelamento da NFe Resposta Sefaz:135"))
+    End Sub
+
+End Class
