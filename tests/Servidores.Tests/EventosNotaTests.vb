@@ -60,20 +60,31 @@ Public Class EventosNotaTests
             .BaseIcms = Total, .Icms = 18D, .ValorIcms = Math.Round(Total * 0.18D, 2), .CstPis = "07", .CstCofins = "07"}
     End Function
 
-    ''' <summary>A sale saved, generated, transmitted and recorded as FRMDadosTransp.Confirmar does it.</summary>
-    Private Function NotaAutorizada() As NotaFiscal
-        Dim Itens As New List(Of NotaFiscalDados) From {Item(1, "TECLADO", 2D, 50D), Item(2, "MONITOR", 1D, 150D)}
+    ''' <summary>
+    ''' A sale saved as FRMDadosTransp.Gravar does, under a number of its own (from the clock: the
+    ''' database is shared with other runs).
+    ''' </summary>
+    Private Function NotaSalva(Optional Itens As List(Of NotaFiscalDados) = Nothing) As NotaFiscal
+        If Itens Is Nothing Then Itens = New List(Of NotaFiscalDados) From {Item(1, "TECLADO", 2D, 50D), Item(2, "MONITOR", 1D, 150D)}
         Dim Total = Itens.Sum(Function(I) I.ValorTotal)
+        UtilNFe.LeConfiguracaoSomaNFE()
+        Dim Dao As New DAONotaFiscal(Conexao, Nothing)
+        Threading.Thread.Sleep(20)
         Dim Nota As New NotaFiscal With {
-            .NumeroNota = "", .Modelo = "55", .Serie = "1", .Natureza = "VENDA", .Emissao = Date.Today, .Cliente = Servidor.CodigoCliente(),
-            .NomeCliente = "CLIENTE DOS SERVIDORES LTDA", .TipoOperacao = "1 - Saida", .FomaEmissao = "1-Normal", .FinalidadeEmissao = "1",
+            .NumeroNota = "5" & Date.Now.ToString("HHmmssff"), .Modelo = "55", .Serie = "1", .Natureza = "VENDA", .Emissao = Date.Today, .Cliente = Servidor.CodigoCliente(),
+            .NomeCliente = "CLIENTE DOS SERVIDORES LTDA", .TipoOperacao = "1 - Saida", .FomaEmissao = "1- Normal", .FinalidadeEmissao = "1",
             .ConsumidorFinal = "0", .Status = "Em Lançamento", .ValorProduto = Total, .ValorNota = Total, .CodicaoPagamento = "0 - A Vista", .dias = "0",
             .InformacoesComplementares = "", .FormaPagamanto = "", .NumeroPedido = "", .NumeroRecibo = "", .Oc = "", .EnderecoEntrega = "",
             .Transportadora = "", .TipoTrans = "", .PlacaTrans = "", .UFTrans = "", .EndTrans = "", .MunicipioTrans = "", .InscricaoTransp = ""}
-        UtilNFe.LeConfiguracaoSomaNFE()
-        Dim Dao As New DAONotaFiscal(Conexao, Nothing)
         Assert.True(Dao.Grava_Nota(Nota, Itens), Dao.Erro & Servidor.Log)
+        Return Nota
+    End Function
 
+    ''' <summary>The sale then generated, transmitted and recorded as FRMDadosTransp.Confirmar does it.</summary>
+    Private Function NotaAutorizada() As NotaFiscal
+        Dim Itens As New List(Of NotaFiscalDados) From {Item(1, "TECLADO", 2D, 50D), Item(2, "MONITOR", 1D, 150D)}
+        Dim Nota = NotaSalva(Itens)
+        Dim Dao As DAONotaFiscal
         Dim Conexoes = Cytanex.NFE.Variaveis.GetConexao()
         Dim Gerador As New Gera_Arquivo_NFe_XML(Conexoes.Item1, Conexoes.Item2)
         Gerador.Nome_Projeto = UtilNFe.Gl_NomeProjeto
@@ -126,6 +137,25 @@ Public Class EventosNotaTests
         Assert.Matches("^1\d{14}$", Gravada.ProtocoloCancelamento)
         Dim Historico = New DAONotaFiscal(Conexao, Nothing).PesquisaHistorico(Nota.NumeroNota, "", "", "", "")
         Assert.Contains(Historico, Function(H) H.Retorno.StartsWith("Gerando Cancelamento da NFe Resposta Sefaz:135"))
+    End Sub
+
+    <Fact>
+    Public Sub InutilizacaoPelaJanelaGravaAFaixaEMarcaANota()
+        Dim Nota = NotaSalva()
+        Dim Vistos = ServidorLocal.Avisos.Count
+        Using Janela As New FrmInutilizacao
+            Janela.Show()
+            Controle(Of TextBox)(Janela, "Inicial").Text = Nota.NumeroNota
+            Controle(Of TextBox)(Janela, "Final").Text = Nota.NumeroNota
+            Controle(Of TextBox)(Janela, "Justificativa").Text = "Numeracao pulada por falha no sistema"
+            Controle(Of Button)(Janela, "CmdConfirma").PerformClick()
+        End Using
+
+        Assert.True(ServidorLocal.Avisos.Skip(Vistos).Any(Function(A) A.Contains("Inutilização efetuada com sucesso!")), Servidor.Log)
+        Dim Faixa = New DAONumerosInutilizados().Pesquisa_Inutilizacao(Date.Today.ToString("dd/MM/yyyy"), Date.Today.ToString("dd/MM/yyyy")).
+            Single(Function(F) F.Inicio = Nota.NumeroNota)
+        Assert.Matches("^1\d{14}$", Faixa.Protocolo)
+        Assert.Equal("INUTILIZADA", NotaGravada(Nota.Codigo).Status)
     End Sub
 
 End Class
