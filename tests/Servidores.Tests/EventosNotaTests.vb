@@ -34,9 +34,6 @@ Public Class EventosNotaTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each Janela In Application.OpenForms.Cast(Of Form)().ToList()
-            Janela.Dispose()
-        Next
         File.WriteAllText(Ini, IniOriginal)
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
@@ -156,6 +153,53 @@ Public Class EventosNotaTests
             Single(Function(F) F.Inicio = Nota.NumeroNota)
         Assert.Matches("^1\d{14}$", Faixa.Protocolo)
         Assert.Equal("INUTILIZADA", NotaGravada(Nota.Codigo).Status)
+    End Sub
+
+    <Fact>
+    Public Sub CartaDeCorrecaoDaNotaPesquisadaGuardaASequencia()
+        Dim Nota = NotaAutorizada()
+        Dim Escolhida As String = ""
+        Using Pesquisa As New FRMPesquisaNotaSaida
+            AddHandler Pesquisa.Nota_Fiscal_Selecionada, Sub(Codigo, Duplicar) Escolhida = Codigo
+            Pesquisa.Show()
+            Controle(Of TextBox)(Pesquisa, "TxtNumeroNota").Text = Nota.NumeroNota
+            Controle(Of Button)(Pesquisa, "CmdFiltrar").PerformClick()
+            Dim Grade = Controle(Of DataGridView)(Pesquisa, "Itens")
+            Assert.True(Grade.Rows.Count = 1, "notas achadas: " & Grade.Rows.Count & Servidor.Log)
+            Grade.CurrentCell = Grade.Rows(0).Cells("NumeroNota")
+            Pesquisa.Finaliza()
+        End Using
+        Assert.Equal(CStr(Nota.Codigo), Escolhida)
+
+        ' FrmNotaFiscalSaida (CmdCartaCorrecao) opens the letter with the chosen note's data.
+        Dim Escolha = NotaGravada(CLng(Escolhida))
+        ' The letter's schema is looked for in the schema folder (ControlaArquivoXML checks that
+        ' it is there); the fixture's small set has none.
+        File.WriteAllText(Path.Combine(New DAONotaFiscal(Conexao, Nothing).Recupera_Local_Schema(), "envCCe_v1.00.xsd"),
+            "<xs:schema xmlns:xs=""http://www.w3.org/2001/XMLSchema"" targetNamespace=""http://www.portalfiscal.inf.br/nfe"" " &
+            "elementFormDefault=""qualified""><xs:element name=""envEvento"" type=""xs:anyType""/></xs:schema>")
+        Dim Vistos = ServidorLocal.Avisos.Count
+        Using Carta As New FrmCartaCorrecaoEletronica
+            Controle(Of TextBox)(Carta, "Sequencia").Text = CStr(Escolha.NumeroEvento + 1)
+            Controle(Of TextBox)(Carta, "Chave").Text = Escolha.ChaveAcesso
+            Controle(Of TextBox)(Carta, "Protocolo").Text = Escolha.Protocolo
+            Controle(Of Label)(Carta, "NumeroNota").Text = Escolhida
+            Controle(Of Label)(Carta, "Nfe").Text = Escolha.NumeroNota
+            Controle(Of Label)(Carta, "CodCliente").Text = CStr(Escolha.Cliente)
+            Controle(Of TextBox)(Carta, "DataNota").Text = Escolha.Emissao.ToString("dd/MM/yyyy")
+            Controle(Of Label)(Carta, "Emissao").Text = Escolha.Emissao.ToString("dd/MM/yyyy")
+            Carta.Show()
+            Controle(Of RichTextBox)(Carta, "Ocorrencia").Text = "Quantidade do segundo item corrigida para 1 unidade"
+            Controle(Of Button)(Carta, "CmdEnviar").PerformClick()
+        End Using
+
+        Assert.True(ServidorLocal.Avisos.Skip(Vistos).Any(Function(A) A.Contains("e lançamentos Confirmados.")), Servidor.Log)
+        Dim Dao As New DAONotaFiscal(Conexao, Nothing)
+        Dim Gravada = Dao.BuscaCarta(Escolhida).Single()
+        Assert.Equal("1", Gravada.Sequencia)
+        Assert.Equal(Nota.ChaveAcesso, Gravada.Chave)
+        Assert.Equal(1, NotaGravada(Nota.Codigo).NumeroEvento)
+        Assert.Equal("2", Dao.BuscaSequencia(Escolhida))
     End Sub
 
 End Class
