@@ -200,6 +200,8 @@ Public Class EventosNotaTests
         Assert.Equal(Nota.ChaveAcesso, Gravada.Chave)
         Assert.Equal(1, NotaGravada(Nota.Codigo).NumeroEvento)
         Assert.Equal("2", Dao.BuscaSequencia(Escolhida))
+        ' The letter's XML filed under the note's number and its sequence.
+        Assert.Single(New AdoGravaArquivo().Lista(Nota.NumeroNota, 2, 1, "", ""))
     End Sub
 
 End Class
