@@ -105,6 +105,7 @@ Public Class EventosNotaTests
         Dao = New DAONotaFiscal(Conexao, Nothing)
         Dao.RegistraProtocolo_Status_Recibo(Nota.Codigo, Nota.Status, Nota.NumeroNota, Nota.Protocolo, "", Nota.ChaveAcesso)
         Dao.GravaTransmitida(Nota.Codigo)
+        Dao.GravaHistorico(0, Nota.NumeroNota, Nota.ChaveAcesso, "Transmissão da NF-e Resposta Sefaz:" & Resposta.Codigo & " - " & Resposta.Descricao, True, CStr(Nota.Cliente))
         Return Nota
     End Function
 
@@ -202,6 +203,31 @@ Public Class EventosNotaTests
         Assert.Equal("2", Dao.BuscaSequencia(Escolhida))
         ' The letter's XML filed under the note's number and its sequence.
         Assert.Single(New AdoGravaArquivo().Lista(Nota.NumeroNota, 2, 1, "", ""))
+    End Sub
+
+    <Fact>
+    Public Sub HistoricoPeloNumeroLevaAConsultaPelaChave()
+        Dim Nota = NotaAutorizada()
+        Using Historico As New FrmHistoricoNota
+            Historico.Show()
+            Controle(Of TextBox)(Historico, "Nfe").Text = Nota.NumeroNota
+            Controle(Of Button)(Historico, "CmdFiltrar").PerformClick()
+            Dim Grade = Controle(Of DataGridView)(Historico, "DataGrid")
+            Assert.True(Grade.Rows.Count = 1, "historicos: " & Grade.Rows.Count & Servidor.Log)
+            Assert.StartsWith("Transmissão da NF-e Resposta Sefaz:100", CStr(Grade.Rows(0).Cells("GrRetorno").Value))
+            Grade.CurrentCell = Grade.Rows(0).Cells("GrNf")
+            Controle(Of Button)(Historico, "CmdConsultar").PerformClick()
+
+            Dim Consulta = Application.OpenForms.OfType(Of FrmConsultaNFE)().Single()
+            Assert.Equal(Nota.ChaveAcesso, Controle(Of TextBox)(Consulta, "Chave").Text)
+            Controle(Of Button)(Consulta, "CmdConsultar").PerformClick()
+            Assert.True(Controle(Of TextBox)(Consulta, "CodigoResposta").Text = "100", Controle(Of TextBox)(Consulta, "MSG").Text & Servidor.Log)
+            Assert.Equal(Nota.Protocolo, Controle(Of TextBox)(Consulta, "Protocolo").Text)
+            Consulta.Dispose()
+        End Using
+        Dim Gravada = NotaGravada(Nota.Codigo)
+        Assert.Equal("Autorizado o uso da NF-e", Gravada.Status)
+        Assert.Equal(Nota.Protocolo, Gravada.Protocolo)
     End Sub
 
 End Class
