@@ -105,6 +105,7 @@ Public Class EventosNotaTests
         Dao = New DAONotaFiscal(Conexao, Nothing)
         Dao.RegistraProtocolo_Status_Recibo(Nota.Codigo, Nota.Status, Nota.NumeroNota, Nota.Protocolo, "", Nota.ChaveAcesso)
         Dao.GravaTransmitida(Nota.Codigo)
+        ' A new history row takes code 0 (GravaHistorico updates the row of any other code).
         Dao.GravaHistorico(0, Nota.NumeroNota, Nota.ChaveAcesso, "Transmissão da NF-e Resposta Sefaz:" & Resposta.Codigo & " - " & Resposta.Descricao, True, CStr(Nota.Cliente))
         Return Nota
     End Function
