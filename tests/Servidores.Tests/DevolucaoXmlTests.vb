@@ -7,7 +7,7 @@ Imports Xunit
 ''' <summary>
 ''' The devolução by XML of the FENRAVAN edition (FrmNotaFiscalSaida "Devolução por XML" ->
 ''' FrmGera_Itens_Devolucao_NFE, "Buscar XML" -> DevolucaoNFe) on the SQL Server stand-in (the fixture's ini names
-''' it for the test) and the local SEFAZ replacement: a supplier's note issued to the company,
+''' it) and the local SEFAZ replacement: a supplier's note issued to the company,
 ''' recorded at the SEFAZ replacement first and kept nowhere here, is found by its key: the ciência
 ''' da operação is sent, the XML downloaded and recorded, and its data come back for the return.
 ''' </summary>
@@ -16,14 +16,10 @@ Public Class DevolucaoXmlTests
     Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
-    Private ReadOnly Ini As String = Path.Combine(Application.StartupPath, ServidorLocal.NomeProjeto & ".ini")
-    Private ReadOnly IniOriginal As String
 
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        IniOriginal = File.ReadAllText(Ini)
-        File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
@@ -99,7 +95,6 @@ Public Class DevolucaoXmlTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        File.WriteAllText(Ini, IniOriginal)
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 End Class

@@ -10,26 +10,20 @@ Imports Xunit
 ''' runs it: "Gravar" saves the note; behind the licence refusal of "Confirmar", the XML generated
 ''' and signed (Gera_Arquivo_NFe_XML), transmitted (TransmissaoNFe) and its answer recorded on the
 ''' note (DAONotaFiscal), then the boleto of the instalments and the e-mail of the documents.
-''' The project's ini names the SQL Server (127.0.0.1:1433) while these tests run.
 ''' </summary>
 <Collection("Servidores")>
 Public Class EmissaoNotaTests
     Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
-    Private ReadOnly Ini As String = Path.Combine(Application.StartupPath, ServidorLocal.NomeProjeto & ".ini")
-    Private ReadOnly IniOriginal As String
 
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        IniOriginal = File.ReadAllText(Ini)
-        File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        File.WriteAllText(Ini, IniOriginal)
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 

@@ -18,23 +18,18 @@ Public Class EventosNotaTests
     Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
-    Private ReadOnly Ini As String = Path.Combine(Application.StartupPath, ServidorLocal.NomeProjeto & ".ini")
-    Private ReadOnly IniOriginal As String
 
     ''' <summary>
-    ''' The FENRAVAN note classes are SQL Server code: for these tests the program's ini names the
-    ''' SQL Server stand-in (stubs/SqlServerLocal) on 1433; the fixture's ini is put back after each.
+    ''' The FENRAVAN note classes are SQL Server code: the fixture's ini names the SQL Server stand-in
+    ''' (stubs/SqlServerLocal) on 1433; each test starts from a fresh shared connection.
     ''' </summary>
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        IniOriginal = File.ReadAllText(Ini)
-        File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        File.WriteAllText(Ini, IniOriginal)
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 

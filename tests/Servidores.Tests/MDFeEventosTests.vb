@@ -6,8 +6,8 @@ Imports ComunicaoSefaz
 Imports Xunit
 
 ''' <summary>
-''' The MDF-e jobs of the FENRAVAN edition on the local SQL Server stand-in (127.0.0.1:1433: the
-''' fixture's ini names it for each test and MariaDB again after it) and the local SEFAZ replacement: two authorised
+''' The MDF-e jobs of the FENRAVAN edition on the local SQL Server stand-in (127.0.0.1:1433, which the
+''' fixture's ini names) and the local SEFAZ replacement: two authorised
 ''' notes (saved by FRMDadosTransp "Gravar", generated, transmitted and recorded as its "Confirmar" does) found by
 ''' FrmPequisaNFe's search, the MDF-e built as FrmNotaFiscalMDFe.Gera_Lista_MDFe builds it, saved and
 ''' transmitted with the window's handlers, then FrmEventosMDF's encerramento and cancelamento.
@@ -17,16 +17,12 @@ Public Class MDFeEventosTests
     Implements IDisposable
 
     Private Const Projeto As String = ServidorLocal.NomeProjeto
-    Private ReadOnly Ini As String = Path.Combine(Application.StartupPath, Projeto & ".ini")
-    Private ReadOnly IniOriginal As String
     Private ReadOnly Servidor As ServidorLocal
     Private ReadOnly EsquemaOriginal As String
 
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        IniOriginal = File.ReadAllText(Ini)
-        File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
         BeltaRex.Variaveis.ClAcesso = Nothing
         ' The MDF-e and event schemas: the schema folder of NFe.exe (scripts/schemas-setup.sh), named by
         ' the MDF-e schema setting for the test.
@@ -197,7 +193,6 @@ Public Class MDFeEventosTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         GravaEsquema(EsquemaOriginal)
-        File.WriteAllText(Ini, IniOriginal)
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 End Class

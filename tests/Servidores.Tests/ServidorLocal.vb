@@ -7,7 +7,7 @@ Imports Xunit
 
 ''' <summary>
 ''' What the transmission jobs need on this machine, set up once for the tests of this project:
-''' the program's ini (the local MariaDB) and its ConfiguracaoSoma.txt / UniNfeConfig.xml beside the
+''' the program's ini (the local SQL Server stand-in, 127.0.0.1:1433) and its ConfiguracaoSoma.txt / UniNfeConfig.xml beside the
 ''' test host; the local SEFAZ replacement (stubs/SefazLocal) started with mono on a free port and
 ''' a data folder of its own, and ended by its process id; for the run, the settings that name the
 ''' SEFAZ addresses (WebServiceSefaz) and the schema folder (ConfiguracaoTransmissao.EnderecoSchema)
@@ -32,8 +32,8 @@ Public Class ServidorLocal
     Public Sub New()
         Dim Origem = AppDomain.CurrentDomain.BaseDirectory
         File.WriteAllText(Path.Combine(Application.StartupPath, NomeProjeto & ".ini"),
-            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf &
-            "Servidor=127.0.0.1" & vbCrLf & "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf &
+            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=SQLSERVER" & vbCrLf &
+            "Servidor=127.0.0.1" & vbCrLf & "Porta=1433" & vbCrLf & "Usuario=nfe" & vbCrLf &
             "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
         For Each Arquivo In {"ConfiguracaoSoma.txt", "UniNfeConfig.xml"}
             File.Copy(Path.Combine(Origem, "Programa", Arquivo), Path.Combine(Application.StartupPath, Arquivo), True)

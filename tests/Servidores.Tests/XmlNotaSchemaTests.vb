@@ -17,20 +17,14 @@ Public Class XmlNotaSchemaTests
     Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
-    Private ReadOnly Ini As String = Path.Combine(Application.StartupPath, ServidorLocal.NomeProjeto & ".ini")
-    Private ReadOnly IniOriginal As String
 
-    ''' <summary>The project's ini names the local SQL Server (127.0.0.1:1433) while the test runs.</summary>
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        IniOriginal = File.ReadAllText(Ini)
-        File.WriteAllText(Ini, IniOriginal.Replace("TipoBanco=MYSQL", "TipoBanco=SQLSERVER").Replace("Porta=3306", "Porta=1433"))
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        File.WriteAllText(Ini, IniOriginal)
         BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 

@@ -445,7 +445,7 @@ Public Class FRMDadosTransp
         Catch ex As Exception
             RespostaSefaz = ex.Message
             Status = "Falha na transmissão"
-            Dao.GravaHistorico(Lista_nota.Codigo, Lista_nota.NumeroNota, Lista_nota.ChaveAcesso, "Transmissão da NF-e: " & ex.Message, False, CStr(Lista_nota.Cliente))
+            Dao.GravaHistorico(0, Lista_nota.NumeroNota, Lista_nota.ChaveAcesso, "Transmissão da NF-e: " & ex.Message, False, CStr(Lista_nota.Cliente))
             RaiseEvent Dados_XML(Lista_nota.ChaveAcesso, Status, Lista_nota.NumeroNota, "", "")
             MsgBox("Falha na transmissão da NF-e:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Aviso")
             Exit Sub
@@ -466,7 +466,7 @@ Public Class FRMDadosTransp
             Status = Resposta.Codigo & " - " & Resposta.Descricao
             Dao.GravaStatus(Lista_nota.Codigo, Status, Lista_nota.ChaveAcesso)
         End If
-        Dao.GravaHistorico(Lista_nota.Codigo, Lista_nota.NumeroNota, Lista_nota.ChaveAcesso, "Transmissão da NF-e Resposta Sefaz:" & Resposta.Codigo & " - " & Resposta.Descricao, Autorizada, CStr(Lista_nota.Cliente))
+        Dao.GravaHistorico(0, Lista_nota.NumeroNota, Lista_nota.ChaveAcesso, "Transmissão da NF-e Resposta Sefaz:" & Resposta.Codigo & " - " & Resposta.Descricao, Autorizada, CStr(Lista_nota.Cliente))
         RaiseEvent Dados_XML(Lista_nota.ChaveAcesso, Status, Lista_nota.NumeroNota, ProtocoloSefaz, If(Lista_nota.NumeroRecibo, ""))
         If FrmNotaFiscal IsNot Nothing AndAlso Autorizada Then FrmNotaFiscal.CmdDanfe.Enabled = True
         MsgBox(RespostaSefaz, If(Autorizada, MsgBoxStyle.Information, MsgBoxStyle.Exclamation), "Resposta da SEFAZ")
