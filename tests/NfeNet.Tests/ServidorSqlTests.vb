@@ -22,7 +22,7 @@ Public Class ServidorSqlTests
     ''' <summary>A note for two products, its text fields filled as FRMDadosTransp's PreencheNota leaves them (a cash sale: no instalment dates).</summary>
     Private Shared Function Nota(Itens As List(Of NotaFiscalDados)) As NotaFiscal
         Dim N As New NotaFiscal With {.Codigo = 0, .NumeroNota = "", .Emissao = Date.Today, .Natureza = "VENDA", .Cliente = 1,
-            .NomeCliente = "CLIENTE SERVIDOR SQL", .FomaEmissao = "0 - Normal", .FinalidadeEmissao = "1", .Modelo = "55",
+            .NomeCliente = "CLIENTE SERVIDOR SQL", .FomaEmissao = "1- Normal", .FinalidadeEmissao = "1", .Modelo = "55",
             .Status = "Digitacao", .ValorProduto = 150.5D, .ValorNota = 150.5D}
         For Each Objeto In {N}.Cast(Of Object)().Concat(Itens)
             For Each P In Objeto.GetType().GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite AndAlso Not X.Name.StartsWith("Vencimento"))

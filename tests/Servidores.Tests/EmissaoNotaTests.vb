@@ -216,8 +216,7 @@ Public Class EmissaoNotaTests
 
     ''' <summary>Sets a column of the e-mail settings (table configuracoes); returns its old value.</summary>
     Private Shared Function Configuracao(Coluna As String, Valor As String) As String
-        Using Banco As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
-            Banco.Open()
+        Using Banco = ServidorLocal.Banco()
             Dim Antigo = CStr(New MySqlCommand("SELECT " & Coluna & " FROM configuracoes", Banco).ExecuteScalar())
             Dim Comando As New MySqlCommand("UPDATE configuracoes SET " & Coluna & " = @Valor", Banco)
             Comando.Parameters.AddWithValue("@Valor", Valor)
@@ -244,8 +243,7 @@ Public Class EmissaoNotaTests
         Dim SomaOriginal = File.ReadAllText(Soma)
         Dim Pasta = Path.Combine(Path.GetTempPath(), "emissao-boletos-" & Guid.NewGuid().ToString("N"))
         Dim Conta As Long
-        Using Banco As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
-            Banco.Open()
+        Using Banco = ServidorLocal.Banco()
             Dim Comando As New MySqlCommand("INSERT INTO ContaBancaria (NOME, Banco, CodigoBanco, Agencia, DVAgencia, Conta, DigitoConta, Carteira, CodConvenio, EspecieDoc, NossoNumero, NumRemessa, Mora, Dias, PadraoBoleto) " &
                                             "VALUES (@Nome, 'CEF', 104, '1234', 0, '56789', '0', 'RG', 123456, 'DM', 1, 1, 0, 0, 0)", Banco)
             Comando.Parameters.AddWithValue("@Nome", "CAIXA DOS TESTES DE EMISSAO")
@@ -276,8 +274,7 @@ Public Class EmissaoNotaTests
         Finally
             Fecha.Stop()
             File.WriteAllText(Soma, SomaOriginal)
-            Using Banco As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
-                Banco.Open()
+            Using Banco = ServidorLocal.Banco()
                 Dim Comando As New MySqlCommand("DELETE FROM ContaBancaria WHERE Codigo = @Codigo", Banco)
                 Comando.Parameters.AddWithValue("@Codigo", Conta)
                 Comando.ExecuteNonQuery()

@@ -103,8 +103,9 @@ Public Class ServidorLocal
         End Using
     End Sub
 
-    Private Shared Function Banco() As MySqlConnection
-        Dim Conexao As New MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso)
+    ''' <summary>The MariaDB database behind the SQL Server stand-in, opened, for the tests' own settings.</summary>
+    Friend Shared Function Banco() As MySqlConnection
+        Dim Conexao As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
         Conexao.Open()
         Return Conexao
     End Function

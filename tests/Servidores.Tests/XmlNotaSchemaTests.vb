@@ -92,8 +92,7 @@ Public Class XmlNotaSchemaTests
 
     ''' <summary>Runs Acao with the schema folder of the settings (ConfiguracaoTransmissao) at Pasta.</summary>
     Private Shared Function ComSchemas(Pasta As String, Acao As Func(Of String)) As String
-        Using Banco As New MySqlConnection("Server=127.0.0.1;Port=3306;Database=nfe;Uid=nfe;Pwd=nfe")
-            Banco.Open()
+        Using Banco = ServidorLocal.Banco()
             Dim Antigo = CStr(New MySqlCommand("SELECT EnderecoSchema FROM ConfiguracaoTransmissao", Banco).ExecuteScalar())
             Dim Comando As New MySqlCommand("UPDATE ConfiguracaoTransmissao SET EnderecoSchema = @Valor", Banco)
             Comando.Parameters.AddWithValue("@Valor", Pasta)
