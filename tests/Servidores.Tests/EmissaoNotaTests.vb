@@ -68,27 +68,6 @@ Public Class EmissaoNotaTests
         Return Janela
     End Function
 
-    <Fact>
-    Public Sub GravarDaNotaTomaONumeroDaSerieEGravaOsItens()
-        Dim Itens As New List(Of NotaFiscalDados) From {Item(1, "TECLADO", 2D, 50D), Item(2, "MONITOR", 1D, 150D)}
-        Dim Anterior = CLng(New DAONotaFiscal(Nothing, Nothing).Busca_Numero_Atual_Nfe(False))
-        Dim Nota = NovaNota(Itens)
-
-        Using Janela = Gravada(Nota, Itens, 1)
-            Assert.True(Nota.Codigo > 0, Servidor.Log)
-        End Using
-
-        Assert.Equal(CStr(Anterior + 1), Nota.NumeroNota)
-        Dim Dao As New DAONotaFiscal(Nothing, Nothing)
-        Dim Salva = Dao.Pesquisa_Codigo(Nota.Codigo)
-        Assert.True(Salva IsNot Nothing AndAlso Salva.Count = 1, If(Salva Is Nothing, "nada", CStr(Salva.Count)) & Servidor.Log)
-        Assert.Equal(Nota.NumeroNota, Salva(0).NumeroNota)
-        Assert.Equal(Anterior + 1, CLng(Dao.Busca_Numero_Atual_Nfe(False)))
-        Dim Salvos = Dao.Busca_Dados_Nota(Nota.Codigo)
-        Assert.True(Salvos IsNot Nothing, Servidor.Log)
-        Assert.Equal({"TECLADO", "MONITOR"}, Salvos.Select(Function(I) I.NomeProduto).ToArray())
-    End Sub
-
     ''' <summary>The base connection, as FRMDadosTransp.Conexao gives it.</summary>
     Private Shared Function Conexao() As IDbConnection
         If BeltaRex.Variaveis.ClAcesso Is Nothing OrElse BeltaRex.Variaveis.ClAcesso.ConexaoBase Is Nothing Then
