@@ -13,14 +13,12 @@ Imports Xunit
 ''' </summary>
 <Collection("Servidores")>
 Public Class DevolucaoXmlTests
-    Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
 
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     ''' <summary>The supplier's note (emitter 11444777000161) to CnpjEmpresa, signed, sent to the SEFAZ replacement.</summary>
@@ -92,9 +90,5 @@ Public Class DevolucaoXmlTests
         Dim Gravado = New ADO.AdoArquivoXML(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Recuperar("", "", "", Percistencia.TipoServico.DownloadXMLEntrada, Chave, "")
         Assert.True(Gravado.Count = 1, "sem xml gravado")
         Assert.Contains(Chave, Gravado(0).Arquivo)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 End Class

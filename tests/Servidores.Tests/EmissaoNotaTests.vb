@@ -13,18 +13,12 @@ Imports Xunit
 ''' </summary>
 <Collection("Servidores")>
 Public Class EmissaoNotaTests
-    Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
 
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        BeltaRex.Variaveis.ClAcesso = Nothing
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     Private Shared Function Item(Codigo As Long, Nome As String, Quantidade As Decimal, Unitario As Decimal) As NotaFiscalDados

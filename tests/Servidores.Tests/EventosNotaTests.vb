@@ -15,7 +15,6 @@ Imports Xunit
 ''' </summary>
 <Collection("Servidores")>
 Public Class EventosNotaTests
-    Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
 
@@ -26,11 +25,6 @@ Public Class EventosNotaTests
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        BeltaRex.Variaveis.ClAcesso = Nothing
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     Private Shared Function Controle(Of T As Control)(Janela As Form, Nome As String) As T

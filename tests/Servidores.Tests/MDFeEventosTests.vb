@@ -23,7 +23,6 @@ Public Class MDFeEventosTests
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        BeltaRex.Variaveis.ClAcesso = Nothing
         ' The MDF-e and event schemas: the schema folder of NFe.exe (scripts/schemas-setup.sh), named by
         ' the MDF-e schema setting for the test.
         EsquemaOriginal = Configuracao().LocalArquivoSchema_MFDe
@@ -193,6 +192,5 @@ Public Class MDFeEventosTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         GravaEsquema(EsquemaOriginal)
-        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 End Class

@@ -213,6 +213,8 @@ Public Class ServidorLocal
         ' The program formats and parses dates and numbers the Brazilian way (dd/MM/yyyy), as on
         ' the machines it was made for.
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        ' Each test starts from a fresh shared connection of the program (BeltaRex.Variaveis.ClAcesso).
+        BeltaRex.Variaveis.ClAcesso = Nothing
         If Guarda Is Nothing Then
             Guarda = New Timer With {.Interval = 200}
             AddHandler Guarda.Tick, AddressOf FechaAvisos

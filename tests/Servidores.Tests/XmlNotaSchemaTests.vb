@@ -14,18 +14,12 @@ Imports Xunit
 ''' </summary>
 <Collection("Servidores")>
 Public Class XmlNotaSchemaTests
-    Implements IDisposable
 
     Private ReadOnly Servidor As ServidorLocal
 
     Public Sub New(Servidor As ServidorLocal)
         Me.Servidor = Servidor
         Servidor.Prepara()
-        BeltaRex.Variaveis.ClAcesso = Nothing
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        BeltaRex.Variaveis.ClAcesso = Nothing
     End Sub
 
     Private Shared Function Campo(Janela As Form, Nome As String) As Control
