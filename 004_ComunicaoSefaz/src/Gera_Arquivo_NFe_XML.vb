@@ -32,6 +32,7 @@ Public Class Gera_Arquivo_NFe_XML
     Private _daoEmitente As New DAOEmitente(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
     Private _daoProduto As New DAOProduto()
     Private _daoNota As DAONotaFiscal
+    Private _daoResponsavel As ResponsavelTecnicoDapper
 
     Private _geradorCabecalho As GeradorCabecalhoNFe
     Private _geradorIdentificacao As GeradorIdentificacaoNFe
@@ -53,9 +54,10 @@ Public Class Gera_Arquivo_NFe_XML
     Public Sub New(ByVal Conexao As IDbConnection, ByVal Trans As IDbTransaction)
 
 
-        ' Only the invoice DAO gets the caller's connection and transaction. The other DAOs open
-        ' their own access.
+        ' Only the invoice DAO and the responsible party's get the caller's connection and
+        ' transaction. The other DAOs open their own access.
         _daoNota = New DAONotaFiscal(Conexao, Trans)
+        _daoResponsavel = New ResponsavelTecnicoDapper(If(Conexao, Variaveis.IniciaBase(Nothing).ConexaoBase), Trans)
         _logger = New LoggerConsole()
         _gerenciadorArquivos = New GerenciadorArquivosXML(_logger)
         _fabricaEstrategias = New FabricaEstrategias(_logger)
@@ -123,7 +125,9 @@ Public Class Gera_Arquivo_NFe_XML
 
             _geradorComplemento.GerarTransporte(cabecalho, _contexto)
             _geradorComplemento.GerarCobranca(cabecalho, _contexto)
+            _geradorComplemento.GerarInformacoesComplementares(cabecalho, _contexto)
             _geradorComplemento.GerarExportacao(cabecalho, _contexto)
+            If Variaveis.ConfigSoma.ResponsavelTecnico Then _geradorComplemento.GerarResponsavelTecnico(cabecalho, _daoResponsavel.Lista().FirstOrDefault())
 
             cabecalho.FecharTag("infNFe")
             cabecalho.FecharTag("NFe")

@@ -1,0 +1,98 @@
+Imports System.IO
+Imports System.Xml
+Imports BeltaRex
+Imports ComunicaoSefaz
+Imports MySql.Data.MySqlClient
+Imports Xunit
+
+''' <summary>
+''' The text typed as the note's complementary information and, with "Informar o Responsável
+''' Técnico" on (ConfigSoma.ResponsavelTecnico), the registered responsible party reach the NF-e
+''' XML of Gera_Arquivo_NFe_XML.GerarNFe (infAdic/infCpl, infRespTec), which still passes the SEFAZ
+''' schemas once signed (as XmlNotaSchemaTests checks it).
+''' </summary>
+<Collection("Servidores")>
+Public Class ComplementoNotaTests
+
+    Private ReadOnly Servidor As ServidorLocal
+
+    Public Sub New(Servidor As ServidorLocal)
+        Me.Servidor = Servidor
+        Servidor.Prepara()
+    End Sub
+
+    <Fact>
+    Public Sub InformacaoComplementarEResponsavelTecnicoVaoAoXmlValido()
+        Dim Schemas = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../010_NfeNet/src/bin/Debug/C:/Schemas"))
+        Assert.True(File.Exists(Path.Combine(Schemas, "nfe_v4.00.xsd")), "sh scripts/schemas-setup.sh: " & Schemas)
+        Dim Nota As New Percistencia.NotaFiscal With {
+            .NumeroNota = "9018", .Modelo = "55", .Natureza = "VENDA NO ESTADO", .Emissao = Date.Now, .Cliente = Servidor.CodigoCliente(),
+            .TipoOperacao = "1 - Saida", .FomaEmissao = "1- Normal", .FinalidadeEmissao = "1- NF-e normal", .ConsumidorFinal = "0",
+            .DestinoOperacao = "1 - Operação Interna", .TipoAtendimento = "1", .ValorProduto = 100D, .ValorNota = 100D,
+            .BaseCalculoIcms = 100D, .ValorIcms = 18D, .InformacoesComplementares = "PEDIDO 4471 - ENTREGAR NO DEPOSITO"}
+        Dim Itens As New List(Of NotaFiscalDados) From {New NotaFiscalDados With {
+            .CodProduto = 1, .NomeProduto = "TECLADO", .ClassificacaoFiscal = "84713012", .CFOP = "5102", .CST = "00", .Unidade = "UN",
+            .Quantidade = 1D, .ValorUnitario = 100D, .ValorTotal = 100D, .Com = 1, .BaseIcms = 100D, .Icms = 18D, .ValorIcms = 18D,
+            .CstPis = "07", .CstCofins = "07"}}
+
+        Dim Inserido As Object = Nothing
+        Dim Cnpj As String
+        Using Banco = ServidorLocal.Banco()
+            If CLng(New MySqlCommand("SELECT COUNT(*) FROM ResponsavelTecnico", Banco).ExecuteScalar()) = 0 Then
+                Call New MySqlCommand("INSERT INTO ResponsavelTecnico (Empresa,Cnpj,Telefone,Responsavel,Email,CSRT,hash_CSRT) " &
+                                 "VALUES ('SOFTWARE HOUSE LTDA','11.444.777/0001-61','(31) 3222-0000','FULANO DE TAL','suporte@localhost','','')", Banco).ExecuteNonQuery()
+                Inserido = New MySqlCommand("SELECT LAST_INSERT_ID()", Banco).ExecuteScalar()
+            End If
+            Cnpj = CStr(New MySqlCommand("SELECT Cnpj FROM ResponsavelTecnico ORDER BY codigo LIMIT 1", Banco).ExecuteScalar())
+        End Using
+        Dim Gerador As Gera_Arquivo_NFe_XML
+        Dim Gerou As Boolean
+        Try
+            Dim Conexoes = Cytanex.NFE.Variaveis.GetConexao()
+            Gerador = New Gera_Arquivo_NFe_XML(Conexoes.Item1, Conexoes.Item2)
+            ' "Informar o Responsável Técnico" on, as the generator holds it once ConfiguracaoSoma.txt is read.
+            Variaveis.ConfigSoma.ResponsavelTecnico = True
+            Gerou = Gerador.GerarNFe(Nota, Itens)
+            Conexoes.Item2.Rollback()
+            Conexoes.Item1.Close()
+        Finally
+            Variaveis.ConfigSoma.ResponsavelTecnico = False
+            If Inserido IsNot Nothing Then
+                Using Banco = ServidorLocal.Banco()
+                    Dim Apaga As New MySqlCommand("DELETE FROM ResponsavelTecnico WHERE codigo = @Codigo", Banco)
+                    Apaga.Parameters.AddWithValue("@Codigo", Inserido)
+                    Apaga.ExecuteNonQuery()
+                End Using
+            End If
+        End Try
+        Assert.True(Gerou, Servidor.Log)
+        Dim Arquivo = Path.Combine(Application.StartupPath, Gerador.NomeArquivoXML)
+        Dim Documento As New XmlDocument
+        Documento.Load(Arquivo)
+        File.Delete(Arquivo)
+        Dim Certificado As New CertificadoDigital(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
+        Dim Emitente = New ADO.DAOEmitente(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado).RecuperaDadosEmitente("", "")(0)
+        Dim Assinado = Certificado.Assinar(Certificado.RecuperaCertificado(Emitente.CNPJ, ""), Documento, "infNFe")
+
+        Dim Erros As String
+        Using Banco = ServidorLocal.Banco()
+            Dim Antigo = New MySqlCommand("SELECT EnderecoSchema FROM ConfiguracaoTransmissao", Banco).ExecuteScalar()
+            Dim Comando As New MySqlCommand("UPDATE ConfiguracaoTransmissao SET EnderecoSchema = @Valor", Banco)
+            Comando.Parameters.AddWithValue("@Valor", Schemas)
+            Comando.ExecuteNonQuery()
+            Try
+                Erros = New ControlaArquivoXML().ValidaArquivoXML(Assinado)
+            Finally
+                Comando.Parameters("@Valor").Value = Antigo
+                Comando.ExecuteNonQuery()
+            End Try
+        End Using
+
+        Assert.True(Erros = "", Erros & Assinado.OuterXml)
+        Dim Ns As New XmlNamespaceManager(Assinado.NameTable)
+        Ns.AddNamespace("n", "http://www.portalfiscal.inf.br/nfe")
+        Assert.Equal("PEDIDO 4471 - ENTREGAR NO DEPOSITO", Assinado.SelectSingleNode("//n:infAdic/n:infCpl", Ns)?.InnerText)
+        Assert.Equal(New String(Cnpj.Where(AddressOf Char.IsDigit).ToArray()), Assinado.SelectSingleNode("//n:infRespTec/n:CNPJ", Ns)?.InnerText)
+    End Sub
+
+End Class
