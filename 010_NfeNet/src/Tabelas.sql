@@ -1663,12 +1663,18 @@ CREATE TABLE IF NOT EXISTS tblContasRec (
   Acrescimo DOUBLE DEFAULT 0,
   BoletoGerado VARCHAR(150),
   Codigo BIGINT NOT NULL AUTO_INCREMENT,
+  CodigoCR BIGINT DEFAULT 0,
   ContaEnviado VARCHAR(150),
+  DataLancamento DATETIME NULL,
   DataPagamento DATETIME NULL,
+  DataReceb DATETIME NULL,
   Documento VARCHAR(150),
   EnvioBoleto VARCHAR(150),
-  NF BIGINT DEFAULT 0,
+  JurosPago DOUBLE DEFAULT 0,
+  NF VARCHAR(150),
+  NomeCli VARCHAR(150),
   NossoNumero VARCHAR(150),
+  Recebimento DOUBLE DEFAULT 0,
   TipoPag VARCHAR(60),
   Valor DOUBLE DEFAULT 0,
   ValorPago DOUBLE DEFAULT 0,
@@ -2368,6 +2374,8 @@ ALTER TABLE ArquivoXml MODIFY COLUMN IF EXISTS Arquivo LONGBLOB;
 # ResponsavelTecnico's Codigo and empresa spelled as ResponsavelTecnicoDapper.Lista reads them (Dapper's row names
 # are case-sensitive).
 ALTER TABLE ResponsavelTecnico CHANGE COLUMN IF EXISTS codigo Codigo BIGINT NOT NULL AUTO_INCREMENT, CHANGE COLUMN IF EXISTS Empresa empresa VARCHAR(150);
+# The FENRAVAN receivables as ContasReceberFenravan(Dapper) read them: NF is the instalment "note/NN" as text.
+ALTER TABLE tblContasRec MODIFY COLUMN IF EXISTS NF VARCHAR(150), ADD COLUMN IF NOT EXISTS CodigoCR BIGINT DEFAULT 0, ADD COLUMN IF NOT EXISTS JurosPago DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS NomeCli VARCHAR(150), ADD COLUMN IF NOT EXISTS DataLancamento DATETIME NULL, ADD COLUMN IF NOT EXISTS DataReceb DATETIME NULL, ADD COLUMN IF NOT EXISTS Recebimento DOUBLE DEFAULT 0;
 ALTER TABLE configuracoes MODIFY COLUMN IF EXISTS MaquinaAuto VARCHAR(150), MODIFY COLUMN IF EXISTS HoraProgramada VARCHAR(30) DEFAULT '18:00:00';
 UPDATE configuracoes SET HoraProgramada='18:00:00' WHERE HoraProgramada IS NULL;
 #
