@@ -30,7 +30,7 @@ Public Class FrmExportaXMLsaida
         End Set
     End Property
     Private Sub CmdFiltrar_Click(sender As Object, e As EventArgs) Handles CmdFiltrar.Click
-        Dim DAO As New DAONotaFiscal(ClAcesso.ConexaoBase, Nothing)
+        Dim DAO As New DAONotaFiscal(Variaveis.IniciaBase(ClAcesso, False).ConexaoBase, Nothing)
         Try
             Lista = DAO.Pesquisa_Para_Recuperar_XML(NFe.Text, Cliente.Text, DataI.Text, DataF.Text)
             Itens.AutoGenerateColumns = False
@@ -81,7 +81,7 @@ Public Class FrmExportaXMLsaida
     End Sub
 
     Sub RecuperaArquivo(NumeroNFE As String, Pasta As String)
-        Dim DAO As New DAONotaFiscal(ClAcesso.ConexaoBase, Nothing)
+        Dim DAO As New DAONotaFiscal(Variaveis.IniciaBase(ClAcesso, False).ConexaoBase, Nothing)
         DAO.RecuperaArquivo(NumeroNFE, Pasta, ChkAgrupa.Checked)
     End Sub
 

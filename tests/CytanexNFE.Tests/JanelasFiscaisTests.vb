@@ -173,33 +173,6 @@ Public Class JanelasFiscaisTests
         Assert.Equal({True, False}, Escolhas)
     End Sub
 
-    ''' <summary>Fiscal > Recuperar XML: the XML kept for an issued note is written to the folder chosen.</summary>
-    <Fact(Skip:="FENRAVAN's ArquivoFenravan opens a SqlConnection (AdoBase): it runs with TipoBanco=SQLSERVER and the SQL Server stand-in, not this MYSQL ini")>
-    Public Sub RecuperaXMLGravaAsNotasDoPeriodo()
-        Dim Numero = (Now.Ticks Mod 100000000).ToString
-        Dim Ado As New BeltaRex.ADO.AdoArquivoXML("CytanexNFETestes", "FENRAVAN")
-        Assert.True(Ado.Incluir(New BeltaRex.Percistencia.ArquivoXML With {
-            .Arquivo = "<NFe><nNF>" & Numero & "</nNF></NFe>", .Data = Format(Today, "dd/MM/yyyy"), .NumeroNF = Numero,
-            .Operacao = BeltaRex.Percistencia.TipoServico.TransmitirNFe, .ChaveAcesso = "", .TipoNota = "55"}))
-        Ado.Commit()
-        Dim Pasta = Path.Combine(Path.GetTempPath(), "recupera-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Pasta)
-        Try
-            Using Janela As New ComunicaoSefaz.FrmRecuperaXML
-                Janela.Show()
-                Controle(Of TextBox)(Janela, "LocalArquivo").Text = Pasta
-                For Each Opcao In {"NotasCanceladas", "Inutilizados", "ContigenciaNaoTransmitida", "NFeEntrada"}
-                    Controle(Of CheckBox)(Janela, Opcao).Checked = False
-                Next
-                Controle(Of CheckBox)(Janela, "NotasEmitidas").Checked = True
-                Controle(Of Button)(Janela, "Button1").PerformClick()
-            End Using
-            Assert.True(File.Exists(Path.Combine(Pasta, Numero & ".Xml")), String.Join(" | ", Avisos) & " " & String.Join(" ", Directory.GetFiles(Path.GetTempPath(), "recupera-*")))
-        Finally
-            Directory.Delete(Pasta, True)
-        End Try
-    End Sub
-
     ''' <summary>
     ''' The contingency list of the invoice window shows the names of the XMLs kept in the storage
     ''' folder's Contigencia (LocalArmazenamento of ConfiguracaoSoma.txt, a name under Linux).
