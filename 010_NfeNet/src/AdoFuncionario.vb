@@ -142,7 +142,7 @@ Public Class AdoFuncionario
             StrSql &= "DataDemissao,ValorDaComicao,Ativo,Obs,Salario,Inss)values("
             StrSql &= "'" & TrataAspas(Lc.NomeFunc) & "',"
             If IsDate(Lc.DataNasci) Then
-                StrSql &= "#" & Lc.DataNasci & "#,"
+                StrSql &= "#" & Format(CDate(Lc.DataNasci), "MM/dd/yy") & "#,"
             Else
                 StrSql &= "Null,"
             End If
@@ -195,7 +195,7 @@ Public Class AdoFuncionario
                 StrSql = "Update tblfuncionario set "
                 StrSql &= "NomeFunc='" & TrataAspas(Lc.NomeFunc) & "',"
                 If IsDate(Lc.DataNasci) Then
-                    StrSql &= "DataNasci=#" & Lc.DataNasci & "#,"
+                    StrSql &= "DataNasci=#" & Format(CDate(Lc.DataNasci), "MM/dd/yy") & "#,"
                 Else
                     StrSql &= "DataNasci=Null,"
                 End If

@@ -4,6 +4,7 @@
 // of the forms below passes unchanged. Each rule names the code that sends the form (file:line).
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Text.RegularExpressions;
 
 namespace SqlServerLocal
@@ -90,8 +91,6 @@ namespace SqlServerLocal
             {
                 int mes = int.Parse(m.Groups[1].Value), dia = int.Parse(m.Groups[2].Value), ano = int.Parse(m.Groups[3].Value);
                 if (ano < 100) ano += ano < 30 ? 2000 : 1900;
-                // As Access, a month past 12 is read day first (010 AdoFuncionario.vb:145 writes the form's dd/MM/yy).
-                if (mes > 12) { int d = mes; mes = dia; dia = d; }
                 return string.Format("'{0:D4}-{1:D2}-{2:D2}{3}'", ano, mes, dia, m.Groups[4].Value);
             });
             s = Regex.Replace(s, @"#(\d{1,2}:\d{2}(?::\d{2})?)#", "'$1'");
@@ -106,6 +105,29 @@ namespace SqlServerLocal
             s = Regex.Replace(s, @"\bSET\s+(?:XACT_ABORT|NOCOUNT|LOCK_TIMEOUT)\s+[^;]*;?", "", I);
             s = Regex.Replace(s, @"\bFROM\s+sys\.tables\s+WHERE\s+name\s*=",
                 "FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME =", I);
+
+            // 'dd/MM/yy' text given to tblfuncionario's DataAdmissao and DataDemissao (010 AdoFuncionario.vb:165, :170,
+            // :218, :223): read day first, as SQL Server with a Portuguese login (DATEFORMAT dmy) reads it, and handed on
+            // as 'yyyy-MM-dd' (MariaDB would read it year first).
+            Match f = Regex.Match(s, @"^\s*(?:INSERT\s+INTO\s+tblfuncionario\s*\(([^)]*)\)\s*VALUES\s*\(([^)]*)\)|UPDATE\s+tblfuncionario\s+SET\s)", I);
+            if (f.Success)
+            {
+                var pares = f.Groups[1].Success
+                    ? f.Groups[1].Value.Split(',').Zip(f.Groups[2].Value.Split(','), (c, v) => c.Trim() + "=" + v.Trim())
+                    : Regex.Matches(s, @"\w+\s*=\s*\u0001\d+\u0002").Cast<Match>().Select(a => a.Value);
+                foreach (string par in pares)
+                {
+                    Match d = Regex.Match(par, @"^(?:DataAdmissao|DataDemissao)\s*=\s*\u0001(\d+)\u0002$", RegexOptions.IgnoreCase);
+                    if (!d.Success) continue;
+                    int n = int.Parse(d.Groups[1].Value);
+                    lits[n] = Regex.Replace(lits[n], @"^'(\d{1,2})/(\d{1,2})/(\d{2}|\d{4})'$", m =>
+                    {
+                        int ano = int.Parse(m.Groups[3].Value);
+                        if (ano < 100) ano += ano < 50 ? 2000 : 1900;
+                        return string.Format("'{0:D4}-{1:D2}-{2:D2}'", ano, int.Parse(m.Groups[2].Value), int.Parse(m.Groups[1].Value));
+                    });
+                }
+            }
 
             return Regex.Replace(s, "\u0001(\\d+)\u0002", m => lits[int.Parse(m.Groups[1].Value)]);
         }
