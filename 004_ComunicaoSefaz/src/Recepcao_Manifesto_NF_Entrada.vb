@@ -195,7 +195,7 @@ Public Class Recepcao_Manifesto_NF_Entrada
         Dim _XmlString As String = Retorno.innerxml
 
 
-        Dim NSU_Arquivo As New BeltaRex.ArquivosRecebidosSefazDapper(BeltaRex.Variaveis.IniciaBase().ConexaoBase, Nothing)
+        Dim NSU_Arquivo As New BeltaRex.ArquivosRecebidosSefazDapper(BeltaRex.Variaveis.IniciaBase().AbreConexao(), Nothing)
 
 
         ' The inner XML has no single root, so it is wrapped in retDistDFeInt. The repeated

@@ -6,10 +6,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The windows of NFe's Fiscal menu that talk to SEFAZ about the notes issued to the company, each
-''' against the local SEFAZ replacement: the manifestação do destinatário (FrmManifestoCliente) and the
-''' download of one note by its key (FrmDownloadXMLEntrada). FrmBaixa_NFe_Sefaz (the DFe distribution)
-''' has no test here: its list (ADOCabecalhoNFe.Lista) begins with a T-SQL UPDATE ... FROM that MariaDB
-''' rejects.
+''' against the local SEFAZ replacement: the manifestação do destinatário (FrmManifestoCliente), the
+''' DFe distribution (FrmBaixa_NFe_Sefaz) and the download of one note by its key (FrmDownloadXMLEntrada).
 ''' A supplier's note to the company is what SEFAZ would hold: it is put in the replacement's store.
 ''' </summary>
 <Collection("Servidores")>
@@ -70,6 +68,32 @@ Public Class JanelasSefazTests
             Controle(Of ComboBox)(Janela, "CbCodigo").Text = "210210 – Ciencia da Operacao"
             Controle(Of Button)(Janela, "CmdManifestar").PerformClick()
             Assert.StartsWith("135", Controle(Of Control)(Janela, "Resposta").Text & " " & Servidor.Log)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Fiscal > Baixar NF-e Sefaz: "Baixar" fetches the notes distributed to the company, saves their
+    ''' headers (CabecalhoNFe) and lists them. The replacement numbers its documents (NSU) from 1 in
+    ''' each run, so the company's last NSU starts from 0.
+    ''' </summary>
+    <Fact>
+    Public Sub BaixaListaAsNotasDistribuidas()
+        Dim Chave = NotaDoFornecedor(7005, "275.50")
+        Using Conexao = ServidorLocal.Banco()
+            For Each Comando_Sql In {"UPDATE NSU SET UltimoNSU = 0", "DELETE FROM CabecalhoNFe WHERE ChaveAcesso = '" & Chave & "'"}
+                Using Comando As New MySql.Data.MySqlClient.MySqlCommand(Comando_Sql, Conexao)
+                    Comando.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Using Janela As New FrmBaixa_NFe_Sefaz With {.NomeProjeto = ServidorLocal.NomeProjeto, .Sistema_Implementado = ServidorLocal.Sistema}
+            Janela.Show()
+            Controle(Of Button)(Janela, "CmdBaixar").PerformClick()
+            Dim Linhas = Controle(Of DataGridView)(Janela, "GridC").Rows.Cast(Of DataGridViewRow)()
+            Dim Linha = Linhas.SingleOrDefault(Function(L) CStr(L.Cells("GChaveAcesso").Value) = Chave)
+            Assert.True(Linha IsNot Nothing, Servidor.Log)
+            Assert.Equal(7005, CInt(Linha.Cells("GNumeroNF").Value))
+            Assert.Equal(275.5D, CDec(Linha.Cells("GValorTotal").Value))
         End Using
     End Sub
 
