@@ -261,7 +261,7 @@ Public Class TransmissaoNFe
             Else
                 GravaArquivoErroLocal(retorno, NumeroNFe + "-ErroValidacaoLocal", True)
                 'Grava em banco de dados para futura consulta do arquivo XML
-                Utilitarios.Grava_Log_Resposta(retorno, NumeroNFe, "NFe", ChaveAcesso)
+                Utilitarios.Grava_Log_Resposta(retorno, NumeroNFe, ChaveAcesso, "NFe")
 
                 Throw New Exception(retorno)
             End If
@@ -1164,7 +1164,7 @@ Public Class TransmissaoNFe
             If retorno.Trim.Length <> 0 Then
                 GravaArquivoErroLocal(retorno, "CC-" + NumeroNFe + "-ErroValidacao", False, True, False, "", "NFe")
                 'Grava em banco de dados para futura consulta do arquivo XML
-                Utilitarios.Grava_Log_Resposta(retorno, "CC-" + NumeroNFe, "NFe", ChaveAcesso)
+                Utilitarios.Grava_Log_Resposta(retorno, "CC-" + NumeroNFe, ChaveAcesso, "NFe")
 
                 Throw New Exception(retorno)
             End If
