@@ -865,9 +865,9 @@ Public Class ControlaArquivoXML
     End Function
 
     ''' <summary>
-    ''' The schema folder as a full path of this machine, which the schema set reads as a file URI.
-    ''' Where "\" is no separator (Linux), the configured C:\Schemas is the folder C:/Schemas under the
-    ''' working folder; on Windows the path is kept as it is.
+    ''' A configured folder (schemas, XML files) as a full path of this machine; the schema set reads
+    ''' it as a file URI. Where "\" is no separator (Linux), the configured C:\Schemas is the folder
+    ''' C:/Schemas under the working folder; on Windows the path is kept as it is.
     ''' </summary>
     Private Shared Function CaminhoLocal(Caminho As String) As String
         If String.IsNullOrEmpty(Caminho) Then Return Caminho
@@ -1346,6 +1346,7 @@ Public Class ControlaArquivoXML
 
             Else
                 ' ----------------- Grava via Parametros
+                LcLocalArquivo = CaminhoLocal(LcLocalArquivo)
 
                 If LcChave.Length = 0 Then
                     LcChave = Format(DateTime.Now(), "ddMMyyyy-HHmmss")
@@ -1358,8 +1359,8 @@ Public Class ControlaArquivoXML
                     Catch ex As Exception
                     End Try
                 End If
-                If Right(LcLocalArquivo, 1) <> "\" Then
-                    LcLocalArquivo &= "\"
+                If Right(LcLocalArquivo, 1) <> Path.DirectorySeparatorChar Then
+                    LcLocalArquivo &= Path.DirectorySeparatorChar
                 End If
 
                 If (Not Log) And (Not Entrada) Then
@@ -1394,7 +1395,7 @@ Public Class ControlaArquivoXML
                     Directory.CreateDirectory(LcLocalArquivo)
                 End If
 
-                LcLocalArquivo &= "\"
+                LcLocalArquivo &= Path.DirectorySeparatorChar
 
                 Dim hora As String = ""
 
@@ -1417,9 +1418,9 @@ Public Class ControlaArquivoXML
                 End If
 
                 ' For a plain Entrada no separator is added, because the path already ends with
-                ' "\" after the month folder, so the file lands directly in the month folder.
+                ' the separator after the month folder, so the file lands directly in the month folder.
                 If Not Entrada Then
-                    LcLocalArquivo &= "\"
+                    LcLocalArquivo &= Path.DirectorySeparatorChar
                 End If
 
                 If Entrada Then

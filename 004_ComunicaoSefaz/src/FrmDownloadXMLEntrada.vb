@@ -77,10 +77,10 @@ Public Class FrmDownloadXMLEntrada
             Select Case modeloDFe
                 Case "55"
                     If ClTransmite.RecuperaXML_Entrada_Chave(ChaveAcesso.Text, CaminhoSalvar) Then
-                        ' Turns the folder into the full file path, such as folder\MMyyyy\key.xml,
+                        ' Turns the folder into the full file path, such as folder/MMyyyy/key.xml,
                         ' with the month first and the year in four digits. The form closes right
                         ' after, so the path is never appended twice.
-                        CaminhoSalvar += "\" + Format(Date.Now, "MMyyyy") + "\" + ChaveAcesso.Text + ".xml"
+                        CaminhoSalvar = IO.Path.Combine(CaminhoSalvar, Format(Date.Now, "MMyyyy"), ChaveAcesso.Text + ".xml")
                         RaiseEvent ArquivoXML(CaminhoSalvar)
                         Me.Close()
                     End If
@@ -88,7 +88,7 @@ Public Class FrmDownloadXMLEntrada
 
                 Case Else
                     If ClTransmite.RecuperaXML_Entrada_Chave(ChaveAcesso.Text, CaminhoSalvar) Then
-                        CaminhoSalvar += "\" + Format(Date.Now, "MMyyyy") + "\" + ChaveAcesso.Text + ".xml"
+                        CaminhoSalvar = IO.Path.Combine(CaminhoSalvar, Format(Date.Now, "MMyyyy"), ChaveAcesso.Text + ".xml")
                         RaiseEvent ArquivoXML(CaminhoSalvar)
                         Me.Close()
                     End If

@@ -110,13 +110,12 @@ Public Class JanelasSefazTests
             Controle(Of Button)(Janela, "CmdConfirmar").PerformClick()
         End Using
         Try
-            Assert.True(File.Exists(Arquivo), Arquivo & " " & Servidor.Log)
-            Assert.Contains(Chave, File.ReadAllText(Arquivo))
+            Dim Gravado = Path.Combine(Destino, Format(Date.Now, "MMyyyy"), Chave & ".xml")
+            Assert.True(File.Exists(Gravado), Arquivo & " " & Servidor.Log)
+            Assert.Equal(Gravado, Arquivo)
+            Assert.Contains(Chave, File.ReadAllText(Gravado))
         Finally
-            ' ControlaArquivoXML joins the folder, month and key with "\", one name beside the folder under Linux.
-            For Each Nome In Directory.GetFileSystemEntries(Path.GetTempPath(), Path.GetFileName(Destino) & "*")
-                If File.Exists(Nome) Then File.Delete(Nome) Else Directory.Delete(Nome, True)
-            Next
+            If Directory.Exists(Destino) Then Directory.Delete(Destino, True)
         End Try
     End Sub
 End Class
