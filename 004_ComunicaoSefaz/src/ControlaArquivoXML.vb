@@ -865,9 +865,9 @@ Public Class ControlaArquivoXML
     End Function
 
     ''' <summary>
-    ''' A configured folder (schemas, XML files) as a full path of this machine; the schema set reads
-    ''' it as a file URI. Where "\" is no separator (Linux), the configured C:\Schemas is the folder
-    ''' C:/Schemas under the working folder; on Windows the path is kept as it is.
+    ''' The schema folder as a full path of this machine, which the schema set reads as a file URI.
+    ''' Where "\" is no separator (Linux), the configured C:\Schemas is the folder C:/Schemas under the
+    ''' working folder; on Windows the path is kept as it is.
     ''' </summary>
     Private Shared Function CaminhoLocal(Caminho As String) As String
         If String.IsNullOrEmpty(Caminho) Then Return Caminho
@@ -1346,7 +1346,6 @@ Public Class ControlaArquivoXML
 
             Else
                 ' ----------------- Grava via Parametros
-                LcLocalArquivo = CaminhoLocal(LcLocalArquivo)
 
                 If LcChave.Length = 0 Then
                     LcChave = Format(DateTime.Now(), "ddMMyyyy-HHmmss")
