@@ -74,13 +74,14 @@ Public Class JanelasSefazTests
     ''' <summary>
     ''' Fiscal > Baixar NF-e Sefaz: "Baixar" fetches the notes distributed to the company, saves their
     ''' headers (CabecalhoNFe) and lists them. The replacement numbers its documents (NSU) from 1 in
-    ''' each run, so the company's last NSU starts from 0.
+    ''' each run, so the company's last NSU starts from 0, and the headers of earlier runs (the test
+    ''' supplier's) are dropped.
     ''' </summary>
     <Fact>
     Public Sub BaixaListaAsNotasDistribuidas()
         Dim Chave = NotaDoFornecedor(7005, "275.50")
         Using Conexao = ServidorLocal.Banco()
-            For Each Comando_Sql In {"UPDATE NSU SET UltimoNSU = 0", "DELETE FROM CabecalhoNFe WHERE ChaveAcesso = '" & Chave & "'"}
+            For Each Comando_Sql In {"UPDATE NSU SET UltimoNSU = 0", "DELETE FROM CabecalhoNFe WHERE CNPJ = '45997418000153'"}
                 Using Comando As New MySql.Data.MySqlClient.MySqlCommand(Comando_Sql, Conexao)
                     Comando.ExecuteNonQuery()
                 End Using
