@@ -917,6 +917,9 @@ Public Class TransmissaoNFe
             If NodeEvento("xMotivo") IsNot Nothing Then
                 mensagem = NodeEvento("xMotivo").InnerText
             End If
+            If NodeEvento("nProt") IsNot Nothing Then
+                ProtocoloNFE = NodeEvento("nProt").InnerText
+            End If
 
         Next
 

@@ -67,7 +67,9 @@ Public Class JanelasSefazTests
             Controle(Of TextBox)(Janela, "txtChave").Text = Chave
             Controle(Of ComboBox)(Janela, "CbCodigo").Text = "210210 – Ciencia da Operacao"
             Controle(Of Button)(Janela, "CmdManifestar").PerformClick()
-            Assert.StartsWith("135", Controle(Of Control)(Janela, "Resposta").Text & " " & Servidor.Log)
+            Dim Resposta = Controle(Of Control)(Janela, "Resposta").Text
+            Assert.StartsWith("135", Resposta & " " & Servidor.Log)
+            Assert.Contains("Protocolo: 131", Resposta)
         End Using
     End Sub
 
