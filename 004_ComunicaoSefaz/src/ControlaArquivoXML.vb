@@ -1358,8 +1358,8 @@ Public Class ControlaArquivoXML
                     Catch ex As Exception
                     End Try
                 End If
-                If Right(LcLocalArquivo, 1) <> "\" Then
-                    LcLocalArquivo &= "\"
+                If Right(LcLocalArquivo, 1) <> Path.DirectorySeparatorChar Then
+                    LcLocalArquivo &= Path.DirectorySeparatorChar
                 End If
 
                 If (Not Log) And (Not Entrada) Then
@@ -1394,7 +1394,7 @@ Public Class ControlaArquivoXML
                     Directory.CreateDirectory(LcLocalArquivo)
                 End If
 
-                LcLocalArquivo &= "\"
+                LcLocalArquivo &= Path.DirectorySeparatorChar
 
                 Dim hora As String = ""
 
@@ -1417,9 +1417,9 @@ Public Class ControlaArquivoXML
                 End If
 
                 ' For a plain Entrada no separator is added, because the path already ends with
-                ' "\" after the month folder, so the file lands directly in the month folder.
+                ' the separator after the month folder, so the file lands directly in the month folder.
                 If Not Entrada Then
-                    LcLocalArquivo &= "\"
+                    LcLocalArquivo &= Path.DirectorySeparatorChar
                 End If
 
                 If Entrada Then
