@@ -48,7 +48,7 @@ Public Class EmissaoNotaTests
         Return Janela.Controls.Find(Nome, True).Single()
     End Function
 
-    ''' <summary>FRMDadosTransp as FrmNotaFiscalSaida opens it, "Gravar" clicked.</summary>
+    ''' <summary>FRMDadosTransp as FrmNotaFiscalSaida opens it, "Gravar" clicked and "Só gravar" chosen.</summary>
     Private Function Gravada(Nota As Percistencia.NotaFiscal, Itens As List(Of NotaFiscalDados), Parcelas As Integer) As FRMDadosTransp
         UtilNFe.LeConfiguracaoSomaNFE()
         Dim Janela As New FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
@@ -58,7 +58,7 @@ Public Class EmissaoNotaTests
         ' The instalments as the window spreads them when the term sale is chosen.
         Campo(Janela, "Parcelas").Text = CStr(Parcelas)
         Campo(Janela, "CondPag").Text = "1 - A Prazo"
-        CType(Campo(Janela, "CmdSoGravar"), Button).PerformClick()
+        GravaNotaTests.Gravar(Janela, False)
         Return Janela
     End Function
 

@@ -74,7 +74,7 @@ Public Class MDFeEventosTests
             For Each Campo In {"CondPag=1 - A Prazo", "Parcelas=1", "Dias1=30", "Vencimento1=" & Format(Date.Today.AddDays(30), "dd/MM/yy"), "Valor1=" & FormatNumber(Valor, 2)}
                 Janela.Controls.Find(Campo.Split("="c)(0), True)(0).Text = Campo.Split("="c)(1)
             Next
-            CType(Janela.Controls.Find("CmdSoGravar", True)(0), Button).PerformClick()
+            GravaNotaTests.Gravar(Janela, False)
         End Using
         Assert.True(Nota.Codigo > 0, "nota nao gravada " & Servidor.Log)
 

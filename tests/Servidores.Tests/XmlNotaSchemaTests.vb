@@ -46,7 +46,7 @@ Public Class XmlNotaSchemaTests
             .NumeroPedido = "", .ExibeNumeroPedido = "", .CodicaoPagamento = "", .LocalEntrega = "", .CepTransp = "", .FoneTransp = "",
             .ValorProduto = 250D, .ValorNota = 250D, .BaseCalculoIcms = 250D, .ValorIcms = 45D}
 
-        ' FRMDadosTransp as FrmNotaFiscalSaida opens it: two instalments on term, "Gravar".
+        ' FRMDadosTransp as FrmNotaFiscalSaida opens it: two instalments on term, "Gravar" ("Só gravar").
         UtilNFe.LeConfiguracaoSomaNFE()
         Using Janela As New FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
             Campo(Janela, "Fornecedor").Text = "NÃO"
@@ -54,7 +54,7 @@ Public Class XmlNotaSchemaTests
             Janela.Show()
             Campo(Janela, "Parcelas").Text = "2"
             Campo(Janela, "CondPag").Text = "1 - A Prazo"
-            CType(Campo(Janela, "CmdSoGravar"), Button).PerformClick()
+            GravaNotaTests.Gravar(Janela, False)
         End Using
         Assert.True(Nota.Codigo > 0, Servidor.Log)
 

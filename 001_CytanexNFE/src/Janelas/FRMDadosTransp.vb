@@ -328,21 +328,46 @@ Public Class FRMDadosTransp
         End If
         RaiseEvent GeradoCodNota(Lista_nota.Codigo)
 
-        Dim DaoRef As New DaoNotaRef
-        DaoRef.Excluir(CInt(Lista_nota.Codigo))
-        If Lista_Ref IsNot Nothing AndAlso Lista_Ref.Count > 0 Then
-            For Each Referencia As NotaReferencia In Lista_Ref
-                Referencia.CodNota = CInt(Lista_nota.Codigo)
-            Next
-            DaoRef.incluir(Lista_Ref)
-        End If
+        ' The references are replaced in a transaction of their own, committed here: without one,
+        ' the reference class begins it on the shared connection and leaves it open.
+        Dim Resultado = Variaveis.GetConexao()
+        Using LcCon As IDbConnection = Resultado.Item1
+            Dim DaoRef As New DaoNotaRef
+            DaoRef.Excluir(CInt(Lista_nota.Codigo), LcCon, Resultado.Item2)
+            If Lista_Ref IsNot Nothing AndAlso Lista_Ref.Count > 0 Then
+                For Each Referencia As NotaReferencia In Lista_Ref
+                    Referencia.CodNota = CInt(Lista_nota.Codigo)
+                Next
+                DaoRef.incluir(Lista_Ref, LcCon, Resultado.Item2)
+            End If
+            Resultado.Item2.Commit()
+        End Using
         Return True
     End Function
 
+    ''' <summary>
+    ''' "Gravar" asks FrmSelecionaGravaNota whether to save only or to finish the note; closing it
+    ''' without its button saves nothing.
+    ''' </summary>
     Private Sub CmdSoGravar_Click(sender As Object, e As EventArgs) Handles CmdSoGravar.Click
         If Not ValidaParcelas() Then Exit Sub
+        Using Frm As New FrmSelecionaGravaNota
+            AddHandler Frm.Gravar_NFe, AddressOf Gravar_NFe
+            Frm.ShowDialog(Me)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Saves the note; to finish it (SoGravar False) it is also marked transmitted and posted as an
+    ''' authorised note is (LancaVenda).
+    ''' </summary>
+    Private Sub Gravar_NFe(SoGravar As Boolean)
         Try
             If GravaNota() Then
+                If Not SoGravar Then
+                    Call New DAONotaFiscal(Conexao, Nothing).GravaTransmitida(Lista_nota.Codigo)
+                    LancaVenda()
+                End If
                 RaiseEvent Dados_XML(If(Lista_nota.ChaveAcesso, ""), If(Lista_nota.Status, "Em Lançamento"), Lista_nota.NumeroNota, If(Lista_nota.Protocolo, ""), If(Lista_nota.NumeroRecibo, ""))
                 MsgBox("Nota Gravada com Sucesso.", MsgBoxStyle.Information, "Aviso")
             End If
