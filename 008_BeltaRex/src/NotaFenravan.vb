@@ -2379,8 +2379,8 @@ Public Class NotaFenravan
             End Using
             If ds.Tables(0).Rows.Count > 0 Then
 
-                If Microsoft.VisualBasic.Right(Pasta, 1) <> "\" Then
-                    Pasta &= "\"
+                If Microsoft.VisualBasic.Right(Pasta, 1) <> IO.Path.DirectorySeparatorChar Then
+                    Pasta &= IO.Path.DirectorySeparatorChar
                 End If
                 If AgrupaMes Then
                     ' With AgrupaMes the file goes into a subfolder named from the emission
@@ -2388,7 +2388,7 @@ Public Class NotaFenravan
                     Pasta &= Format(CDate(ds.Tables(0).Rows(0).Item("Emissao").ToString), "yyyyMM")
                     If Directory.Exists(Pasta) = False Then Directory.CreateDirectory(Pasta)
 
-                    Pasta &= "\"
+                    Pasta &= IO.Path.DirectorySeparatorChar
 
 
 

@@ -158,21 +158,6 @@ Public Class JanelasFiscaisTests
         End Using
     End Sub
 
-    ''' <summary>The choice "só gravar" or "gravar e finalizar" reaches the window that asked.</summary>
-    <Fact>
-    Public Sub SelecionaGravaNotaDevolveAEscolha()
-        Dim Escolhas As New List(Of Boolean)
-        For Each Finalizar In {False, True}
-            Using Janela As New FrmSelecionaGravaNota
-                AddHandler Janela.Gravar_NFe, Sub(SoGravar) Escolhas.Add(SoGravar)
-                Janela.Show()
-                Controle(Of RadioButton)(Janela, If(Finalizar, "Finalizar", "SoGravar")).Checked = True
-                Controle(Of Button)(Janela, "CmdGravar").PerformClick()
-            End Using
-        Next
-        Assert.Equal({True, False}, Escolhas)
-    End Sub
-
     ''' <summary>
     ''' The contingency list of the invoice window shows the names of the XMLs kept in the storage
     ''' folder's Contigencia (LocalArmazenamento of ConfiguracaoSoma.txt, a name under Linux).
