@@ -7,6 +7,8 @@ Module Inicio
     Sub Main(Argumentos As String())
         BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        ' The database settings of NFe.exe's folder (Nfe_Net.ini), named as NFe.exe names them.
+        Call New Nfe_Net.Util().IniciaBase()
         Dim Codigo As String = If(Argumentos.Length > 0, Argumentos(0), "")
         Select Case Codigo
             Case "12"

@@ -41,8 +41,8 @@ Public Class FenravanProgramasTests
 
     <Fact>
     Public Sub FenravanNetAbreAJanelaDoCodigo()
-        Assert.Equal("FrmNotaEntrada", Executa("FenravanNet", "12", "", "FENRAVAN"))
         Assert.Equal("FrmCadastroTransportadora", Executa("FenravanNet", "34", "Usuario", "FENRAVAN", "FENRAVAN"))
+        Assert.Equal("FrmNotaEntrada", Executa("FenravanNet", "12", "", "FENRAVAN"))
         Assert.Equal("", Executa("FenravanNet", "18", "", "FENRAVAN"))
         Assert.Contains(Avisos, Function(A) A.Contains("código 18 não está neste programa"))
     End Sub
