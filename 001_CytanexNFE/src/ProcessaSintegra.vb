@@ -155,10 +155,10 @@ Public Class ProcessaSintegra
         Try
             'Verifica se o local onde será gravado o Sintegra existe se não cria o diretorio
             If Not System.IO.Directory.Exists(BeltaRex.Variaveis.GlLocalSintegra) Then System.IO.Directory.CreateDirectory(BeltaRex.Variaveis.GlLocalSintegra)
-            ' Adding the trailing backslash rewrites the shared setting itself, so later readers
+            ' Adding the trailing separator rewrites the shared setting itself, so later readers
             ' of GlLocalSintegra also see it.
-            If Microsoft.VisualBasic.Right(BeltaRex.Variaveis.GlLocalSintegra, 1) <> "\" Then
-                BeltaRex.Variaveis.GlLocalSintegra = BeltaRex.Variaveis.GlLocalSintegra & "\"
+            If Microsoft.VisualBasic.Right(BeltaRex.Variaveis.GlLocalSintegra, 1) <> IO.Path.DirectorySeparatorChar Then
+                BeltaRex.Variaveis.GlLocalSintegra = BeltaRex.Variaveis.GlLocalSintegra & IO.Path.DirectorySeparatorChar
             End If
             ' Example: a start date in month 3 gives "Sintegra-Março-" followed by the four-digit
             ' year and ".txt". A month outside 1 to 12 leaves the month part empty.

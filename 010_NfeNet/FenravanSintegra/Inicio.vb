@@ -6,6 +6,8 @@ Module Inicio
     Sub Main()
         BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        ' The database settings of NFe.exe's folder (Nfe_Net.ini), named as NFe.exe names them.
+        AcessoDados.Utilitarios.NomeProjeto = "Nfe_Net"
         Application.Run(New Cytanex.NFE.FrmSintegra With {.Local_Sintegra = "C:\Sintegra"})
     End Sub
 End Module

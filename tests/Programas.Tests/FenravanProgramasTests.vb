@@ -15,6 +15,9 @@ Public Class FenravanProgramasTests
         Return Path.Combine(Raiz, "010_NfeNet", "src", "bin", "Debug")
     End Function
 
+    ''' <summary>What a test does in the window before it is closed.</summary>
+    Private Shared NaJanela As Action(Of Form)
+
     ''' <summary>Runs the program's Main with these arguments; the name of the window it opened, or "".</summary>
     Private Shared Function Executa(Programa As String, ParamArray Argumentos() As String) As String
         IniciaGuarda()
@@ -29,6 +32,7 @@ Public Class FenravanProgramasTests
                                    If Janela Is Nothing Then Return
                                    Fecha.Stop()
                                    Aberta = Janela.GetType().Name
+                                   NaJanela?.Invoke(Janela)
                                    Janela.Close()
                                End Sub
         Fecha.Start()
@@ -47,8 +51,18 @@ Public Class FenravanProgramasTests
         Assert.Contains(Avisos, Function(A) A.Contains("código 18 não está neste programa"))
     End Sub
 
+    ''' <summary>FenravanSintegra's "Gerar Sintegra" reads NFe's database and writes the month's file in its folder.</summary>
     <Fact>
-    Public Sub FenravanSintegraAbreOSintegra()
-        Assert.Equal("FrmSintegra", Executa("FenravanSintegra"))
+    Public Sub FenravanSintegraGeraOArquivoNaPasta()
+        Dim Arquivo = Path.Combine(Path.GetFullPath("C:\SINTEGRA"), "Sintegra-" & StrConv(Today.ToString("MMMM", New Globalization.CultureInfo("pt-BR")), VbStrConv.ProperCase) & "-" & Today.Year & ".txt")
+        File.Delete(Arquivo)
+        NaJanela = Sub(Janela) Controle(Of Button)(Janela, "CmdGerar").PerformClick()
+        Try
+            Assert.Equal("FrmSintegra", Executa("FenravanSintegra"))
+        Finally
+            NaJanela = Nothing
+        End Try
+        Assert.Contains(Avisos, Function(A) A.Contains("Sintegra Processado com Sucesso"))
+        Assert.StartsWith("10", File.ReadAllText(Arquivo))
     End Sub
 End Class
