@@ -25,6 +25,8 @@ Public Class FenravanProgramasTests
         File.Copy(Path.Combine(Pasta(), "Nfe_Net.ini"), Path.Combine(Application.StartupPath, "Nfe_Net.ini"), True)
         File.Copy(Path.Combine(Pasta(), "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        ' A program starts without the shared connection another test's program left (006 on SELVINIX.ini).
+        BeltaRex.Variaveis.ClAcesso = Nothing
         Dim Aberta As String = ""
         Dim Fecha As New Timer With {.Interval = 500}
         AddHandler Fecha.Tick, Sub()
@@ -56,7 +58,12 @@ Public Class FenravanProgramasTests
     Public Sub FenravanSintegraGeraOArquivoNaPasta()
         Dim Arquivo = Path.Combine(Path.GetFullPath("C:\SINTEGRA"), "Sintegra-" & StrConv(Today.ToString("MMMM", New Globalization.CultureInfo("pt-BR")), VbStrConv.ProperCase) & "-" & Today.Year & ".txt")
         File.Delete(Arquivo)
-        NaJanela = Sub(Janela) Controle(Of Button)(Janela, "CmdGerar").PerformClick()
+        ' The edition again through the window's own property: 006's licence check, still running in this
+        ' host, may have set the shared one to SELVINIX since Main set it.
+        NaJanela = Sub(Janela)
+                       DirectCast(Janela, Cytanex.NFE.FrmSintegra).Sistema_Implementado = "FENRAVAN"
+                       Controle(Of Button)(Janela, "CmdGerar").PerformClick()
+                   End Sub
         Try
             Assert.Equal("FrmSintegra", Executa("FenravanSintegra"))
         Finally
