@@ -1333,7 +1333,7 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino2)
         End If
 
-        If Microsoft.VisualBasic.Right(LcDestino, 1) <> "\" Then LcDestino = LcDestino & "\"
+        If Microsoft.VisualBasic.Right(LcDestino, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino = LcDestino & IO.Path.DirectorySeparatorChar
 
         LcDestino = LcDestino & "Autorizados"
 
@@ -1343,7 +1343,7 @@ Public Class ImportaXML
 
         ' Archive folders are grouped by month, with a four-digit year followed by a two-digit
         ' month.
-        LcDestino = LcDestino & "\" & LcMM_ANO
+        LcDestino = LcDestino & IO.Path.DirectorySeparatorChar & LcMM_ANO
 
         If Not Directory.Exists(LcDestino) Then
             Directory.CreateDirectory(LcDestino)
@@ -1354,8 +1354,8 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino2)
         End If
 
-        If Microsoft.VisualBasic.Right(LcDestino, 1) <> "\" Then LcDestino = LcDestino & "\"
-        If Microsoft.VisualBasic.Right(LcDestino2, 1) <> "\" Then LcDestino2 = LcDestino2 & "\"
+        If Microsoft.VisualBasic.Right(LcDestino, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino = LcDestino & IO.Path.DirectorySeparatorChar
+        If Microsoft.VisualBasic.Right(LcDestino2, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino2 = LcDestino2 & IO.Path.DirectorySeparatorChar
 
 
         LcLocalArquivoMesAno = LcDestino2 & "Autorizados"
@@ -1364,13 +1364,13 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcLocalArquivoMesAno)
         End If
 
-        LcLocalArquivoMesAno = LcLocalArquivoMesAno & "\" & LcMM_ANO
+        LcLocalArquivoMesAno = LcLocalArquivoMesAno & IO.Path.DirectorySeparatorChar & LcMM_ANO
 
         If Not Directory.Exists(LcLocalArquivoMesAno) Then
             Directory.CreateDirectory(LcLocalArquivoMesAno)
         End If
 
-        LcLocalArquivoMesAno = LcLocalArquivoMesAno & "\"
+        LcLocalArquivoMesAno = LcLocalArquivoMesAno & IO.Path.DirectorySeparatorChar
 
         LcDestino2 = LcDestino2 & LcNomeArquivoNFE
         LcDestino = LcDestino & LcNomeArquivoRetorno
@@ -1428,7 +1428,7 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino2)
         End If
 
-        If Microsoft.VisualBasic.Right(LcDestino, 1) <> "\" Then LcDestino = LcDestino & "\"
+        If Microsoft.VisualBasic.Right(LcDestino, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino = LcDestino & IO.Path.DirectorySeparatorChar
 
         LcDestino = LcDestino & "Autorizados"
 
@@ -1436,7 +1436,7 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino)
         End If
 
-        LcDestino = LcDestino & "\" & LcMM_ANO
+        LcDestino = LcDestino & IO.Path.DirectorySeparatorChar & LcMM_ANO
 
         If Not Directory.Exists(LcDestino) Then
             Directory.CreateDirectory(LcDestino)
@@ -1447,8 +1447,8 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino2)
         End If
 
-        If Microsoft.VisualBasic.Right(LcDestino, 1) <> "\" Then LcDestino = LcDestino & "\"
-        If Microsoft.VisualBasic.Right(LcDestino2, 1) <> "\" Then LcDestino2 = LcDestino2 & "\"
+        If Microsoft.VisualBasic.Right(LcDestino, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino = LcDestino & IO.Path.DirectorySeparatorChar
+        If Microsoft.VisualBasic.Right(LcDestino2, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino2 = LcDestino2 & IO.Path.DirectorySeparatorChar
 
 
         LcLocalArquivoMesAno = LcDestino2 & "Autorizados"
@@ -1457,13 +1457,13 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcLocalArquivoMesAno)
         End If
 
-        LcLocalArquivoMesAno = LcLocalArquivoMesAno & "\" & LcMM_ANO
+        LcLocalArquivoMesAno = LcLocalArquivoMesAno & IO.Path.DirectorySeparatorChar & LcMM_ANO
 
         If Not Directory.Exists(LcLocalArquivoMesAno) Then
             Directory.CreateDirectory(LcLocalArquivoMesAno)
         End If
 
-        LcLocalArquivoMesAno = LcLocalArquivoMesAno & "\"
+        LcLocalArquivoMesAno = LcLocalArquivoMesAno & IO.Path.DirectorySeparatorChar
 
         LcDestino2 = LcDestino2 & LcNomeArquivoNFE
         LcDestino = LcDestino & LcNomeArquivoRetorno
@@ -1543,7 +1543,7 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino2)
         End If
 
-        If Microsoft.VisualBasic.Right(LcDestino, 1) <> "\" Then LcDestino = LcDestino & "\"
+        If Microsoft.VisualBasic.Right(LcDestino, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino = LcDestino & IO.Path.DirectorySeparatorChar
 
         LcDestino = LcDestino & "Autorizados"
 
@@ -1551,7 +1551,7 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino)
         End If
 
-        LcDestino = LcDestino & "\" & LcMM_ANO
+        LcDestino = LcDestino & IO.Path.DirectorySeparatorChar & LcMM_ANO
 
         If Not Directory.Exists(LcDestino) Then
             Directory.CreateDirectory(LcDestino)
@@ -1562,8 +1562,8 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcDestino2)
         End If
 
-        If Microsoft.VisualBasic.Right(LcDestino, 1) <> "\" Then LcDestino = LcDestino & "\"
-        If Microsoft.VisualBasic.Right(LcDestino2, 1) <> "\" Then LcDestino2 = LcDestino2 & "\"
+        If Microsoft.VisualBasic.Right(LcDestino, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino = LcDestino & IO.Path.DirectorySeparatorChar
+        If Microsoft.VisualBasic.Right(LcDestino2, 1) <> IO.Path.DirectorySeparatorChar Then LcDestino2 = LcDestino2 & IO.Path.DirectorySeparatorChar
 
 
         LcLocalArquivoMesAno = LcDestino2 & "Autorizados"
@@ -1572,13 +1572,13 @@ Public Class ImportaXML
             Directory.CreateDirectory(LcLocalArquivoMesAno)
         End If
 
-        LcLocalArquivoMesAno = LcLocalArquivoMesAno & "\" & LcMM_ANO
+        LcLocalArquivoMesAno = LcLocalArquivoMesAno & IO.Path.DirectorySeparatorChar & LcMM_ANO
 
         If Not Directory.Exists(LcLocalArquivoMesAno) Then
             Directory.CreateDirectory(LcLocalArquivoMesAno)
         End If
 
-        LcLocalArquivoMesAno = LcLocalArquivoMesAno & "\"
+        LcLocalArquivoMesAno = LcLocalArquivoMesAno & IO.Path.DirectorySeparatorChar
 
         LcDestino2 = LcDestino2 & LcNomeArquivoNFE
         LcDestino = LcDestino & LcNomeArquivoRetorno
@@ -1701,15 +1701,13 @@ Public Class ImportaXML
             obj_BloqueioNota.AlteraQuantidadeNota(LcQuantidadeNota)
         End If
 
-        FiltraArquivos()
-
         ProgressBar1.Maximum = TotalArquivos
 
         ' Second pass over the checked files, for events. A file is treated as a cancellation when
         ' ImportaXMLCancelamento returns an access key. Otherwise it is tried as a correction
         ' letter.
         For I = 0 To Me.Arquivo.CheckedItems.Count - 1
-            Arquivo = Me.Arquivo.CheckedItems.Item(I).ToString
+            Arquivo = IO.Path.Combine(Pasta.Text, Me.Arquivo.CheckedItems.Item(I).ToString.Split(" ")(0))
             Dim lsChave As String = ""
             lsChave = ImportacaoXML.ImportaXMLCancelamento(Arquivo)
 
@@ -1758,6 +1756,8 @@ Public Class ImportaXML
                 End If
             End If
         Next
+
+        FiltraArquivos()
 
         MsgBox("Processo Terminado!", MsgBoxStyle.Information, "Aviso")
 

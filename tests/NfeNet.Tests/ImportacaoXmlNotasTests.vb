@@ -51,6 +51,26 @@ Public Class ImportacaoXmlNotasTests
         Return Nfe
     End Function
 
+    ''' <summary>A registered event (procEventoNFe) on a note: cancelamento or carta de correção.</summary>
+    Private Shared Function EventoXml(Chave As String, Tipo As String, Descricao As String, Detalhe As XElement) As XElement
+        Dim Evento = <procEventoNFe versao="1.00">
+                         <evento versao="1.00">
+                             <infEvento Id=<%= "ID" & Tipo & Chave & "01" %>><cOrgao>31</cOrgao><tpAmb>2</tpAmb><CNPJ>99888777000166</CNPJ>
+                                 <chNFe><%= Chave %></chNFe><dhEvento>2024-03-16T09:30:00-03:00</dhEvento><tpEvento><%= Tipo %></tpEvento>
+                                 <nSeqEvento>1</nSeqEvento><verEvento>1.00</verEvento>
+                                 <detEvento versao="1.00"><descEvento><%= Descricao %></descEvento><%= Detalhe %></detEvento></infEvento>
+                         </evento>
+                         <retEvento versao="1.00"><infEvento><tpAmb>2</tpAmb><verAplic>SVRS</verAplic><cOrgao>31</cOrgao><cStat>135</cStat>
+                             <xMotivo>Evento registrado e vinculado a NF-e</xMotivo><chNFe><%= Chave %></chNFe><nSeqEvento>1</nSeqEvento>
+                             <nProt>131240000000003</nProt></infEvento></retEvento>
+                     </procEventoNFe>
+        Dim Ns As XNamespace = "http://www.portalfiscal.inf.br/nfe"
+        For Each E In Evento.DescendantsAndSelf()
+            E.Name = Ns + E.Name.LocalName
+        Next
+        Return Evento
+    End Function
+
     Private Shared Function Valor(Sql As String, Chave As String) As Object
         Using Conexao As New SqlClient.SqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso),
               Comando As New SqlClient.SqlCommand(Sql, Conexao)
@@ -72,6 +92,8 @@ Public Class ImportacaoXmlNotasTests
             NotaXml(Numero, Chave, "22333" & Numero.PadLeft(9, "0"c)).Save(Path.Combine(Pasta, Chave & "-procNFe.xml"))
             Chaves.Add(Chave)
         Next
+        EventoXml(Chaves(0), "110111", "Cancelamento", <xJust>Teste de cancelamento importado</xJust>).Save(Path.Combine(Pasta, Chaves(0) & "_110111_01-procEventoNFe.xml"))
+        EventoXml(Chaves(1), "110110", "Carta de Correcao", <xCorrecao>Correcao importada</xCorrecao>).Save(Path.Combine(Pasta, Chaves(1) & "_110110_01-procEventoNFe.xml"))
 
         Using Janela As New ImportaXML
             Janela.Show()
@@ -82,12 +104,19 @@ Public Class ImportacaoXmlNotasTests
         End Using
 
         Assert.Contains(Avisos, Function(A) A.Contains("Processo Terminado!"))
+        ' Filed in the month folder under the configured "enviados" folder (UniNfeConfig.xml).
+        Dim Mes = Path.Combine(BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviados, "Autorizados", "202403")
         For Each Chave In Chaves
             Dim Numero = CInt(Chave.Substring(25, 9)).ToString()
             Assert.Equal(Numero, CStr(Valor("SELECT CodNota FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave", Chave)))
             Assert.Equal("Produto importado " & Numero, CStr(Valor("SELECT d.NomeProduto FROM dadosNfSaida d INNER JOIN NotaFiscalSaida n ON n.Codigo = d.Codnota WHERE n.ChaveAcesso = @Chave", Chave)))
             Assert.Equal("Cliente Importado " & Numero, CStr(Valor("SELECT c.NomeCliente FROM tblCliente c INNER JOIN NotaFiscalSaida n ON n.CodCliente = c.CodCliente WHERE n.ChaveAcesso = @Chave", Chave)))
+            Assert.True(File.Exists(Path.Combine(Mes, Chave & "-procNFe.xml")), Mes)
         Next
+        ' The second pass: the cancellation and the correction letter of the folder reach their notes.
+        Assert.Equal("CANCELADA", CStr(Valor("SELECT Status FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave", Chaves(0))))
+        Assert.True(File.Exists(Path.Combine(Mes, Chaves(0) & "- Cancelamento-procNFe.xml")))
+        Assert.Equal("Correcao importada", CStr(Valor("SELECT Evento FROM cartacorrecao WHERE ChaveAcesso = @Chave", Chaves(1))))
         Directory.Delete(Pasta, True)
     End Sub
 End Class
