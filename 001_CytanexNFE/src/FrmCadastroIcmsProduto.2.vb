@@ -162,6 +162,19 @@ Partial Public Class FrmCadastroIcmsProduto
 
     End Sub
 
+    ''' <summary>
+    ''' Opened from the menu (Cadastro > Impostos por produto) no caller sets CodigoProduto: the
+    ''' product is chosen by typing its manual code in the Produto box. With none typed, the rule is
+    ''' saved for product 0, the generic rule an invoice falls back on (ResolvedorImposto).
+    ''' </summary>
+    Private Sub Manual_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Manual.Leave
+        Dim Produtos As List(Of Produto) = Dao_Produto.PesquisaProduto_CodigoManual(Manual.Text)
+        If Manual.Text.Length = 0 OrElse Produtos Is Nothing OrElse Produtos.Count = 0 Then Exit Sub
+        TxtCodProduto.Text = Produtos(0).Codigo
+        Nome_do_Produto = Produtos(0).Nome
+        Item.DataSource = Dao_Produto.Lista_IcmsProduto(Produtos(0).Codigo, "", 0, "", "", "")
+    End Sub
+
     Private Sub TxtCFOP_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TxtCFOP.LostFocus
         Dim Desc As String
 
@@ -456,7 +469,7 @@ Partial Public Class FrmCadastroIcmsProduto
         Icms.SituacaoTributariaConfins = CbConfins.Text
         Icms.SituacaoTributariaPIS = CbPIS.Text
         Icms.CFOP = TxtCFOP.Text
-        Icms.CodigoProduto = TxtCodProduto.Text
+        Icms.CodigoProduto = Val(TxtCodProduto.Text)
         Icms.CST = TxtCST.Text
 
 
@@ -535,7 +548,7 @@ Partial Public Class FrmCadastroIcmsProduto
         ' The grid is reloaded and the fields cleared only after a successful save. On failure the
         ' entries stay for correction.
         If retorno = True Then
-            Item.DataSource = Dao_Produto.Lista_IcmsProduto(TxtCodProduto.Text, "", 0, "", "", "")
+            Item.DataSource = Dao_Produto.Lista_IcmsProduto(Val(TxtCodProduto.Text), "", 0, "", "", "")
             Limpa()
         End If
     End Sub

@@ -16,7 +16,7 @@ Partial Public Class FrmCadastroIcmsProduto
         ' The grid is reloaded with only the product code and empty filters, so it shows all of
         ' the product's rules. When deletion returns False, no message is shown here.
         If Dao_Produto.Exclui_ICMS_Produto(TxtCodigo.Text) Then
-            Item.DataSource = Dao_Produto.Lista_IcmsProduto(TxtCodProduto.Text, "", 0, "", "", "")
+            Item.DataSource = Dao_Produto.Lista_IcmsProduto(Val(TxtCodProduto.Text), "", 0, "", "", "")
             MsgBox("Registro Excluido com sucesso!", MsgBoxStyle.Information, "Aviso")
         End If
 
