@@ -157,17 +157,17 @@ Public Class FrmNotaEntrada
             Nfes.Finalizado = LcFinalizar
 
             'totalizadores
-            Nfes.TotalMerc = IIf(Not IsNumeric(VlrProdutos.Text), 0, VlrProdutos.Text.Replace(",", "."))
-            Nfes.BaseCalcIcms = IIf(Not IsNumeric(BaseCalcICMS.Text), 0, BaseCalcICMS.Text.Replace(",", "."))
-            Nfes.Icms = IIf(Not IsNumeric(VlrIcms.Text), 0, VlrIcms.Text.Replace(",", "."))
-            Nfes.ValorIpi = IIf(Not IsNumeric(VlrIPI.Text), 0, VlrIPI.Text.Replace(",", "."))
-            Nfes.BaseCalcSIcms = IIf(Not IsNumeric(BaseCalcICMSSub.Text), 0, BaseCalcICMSSub.Text.Replace(",", "."))
-            Nfes.SubIcms = IIf(Not IsNumeric(ValorIcmsSub.Text), 0, ValorIcmsSub.Text.Replace(",", "."))
-            Nfes.DiferencialCMS = IIf(Not IsNumeric(Diferenca.Text), 0, Diferenca.Text.Replace(",", "."))
+            Nfes.TotalMerc = IIf(Not IsNumeric(VlrProdutos.Text), 0, VlrProdutos.Text)
+            Nfes.BaseCalcIcms = IIf(Not IsNumeric(BaseCalcICMS.Text), 0, BaseCalcICMS.Text)
+            Nfes.Icms = IIf(Not IsNumeric(VlrIcms.Text), 0, VlrIcms.Text)
+            Nfes.ValorIpi = IIf(Not IsNumeric(VlrIPI.Text), 0, VlrIPI.Text)
+            Nfes.BaseCalcSIcms = IIf(Not IsNumeric(BaseCalcICMSSub.Text), 0, BaseCalcICMSSub.Text)
+            Nfes.SubIcms = IIf(Not IsNumeric(ValorIcmsSub.Text), 0, ValorIcmsSub.Text)
+            Nfes.DiferencialCMS = IIf(Not IsNumeric(Diferenca.Text), 0, Diferenca.Text)
             Nfes.Frete = IIf(Not IsNumeric(frete.Text), 0, frete.Text.Replace(",", "."))
             Nfes.OutrasDesp = IIf(Not IsNumeric(OutrasDesp.Text), 0, OutrasDesp.Text.Replace(",", "."))
             Nfes.Seguro = IIf(Not IsNumeric(Seguro.Text), 0, Seguro.Text.Replace(",", "."))
-            Nfes.TotalNFE = IIf(Not IsNumeric(TotalNota.Text), 0, TotalNota.Text.Replace(",", "."))
+            Nfes.TotalNFE = IIf(Not IsNumeric(TotalNota.Text), 0, TotalNota.Text)
 
             Nfes.Sintegra = Sintegra.CheckState
 

@@ -1,0 +1,61 @@
+Imports MySql.Data.MySqlClient
+Imports Nfe_Net
+Imports Xunit
+
+''' <summary>
+''' Cadastro > Nota fiscal entrada (FenravanNet.exe 12): FrmNotaEntrada, as FENRAVAN on the local SQL
+''' Server stand-in, saves a note with two items: Lançar Item includes the header and each item
+''' (tblNFEProduto, each with its own CodCompra), Salvar alters the header with its totals and the
+''' window shows the note and its items back.
+''' </summary>
+Public Class NotaEntradaTests
+
+    <Fact>
+    Public Sub NotaComDoisItensGravadaEMostrada()
+        Ambiente.Prepara()
+        BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"
+        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        Call New Util().IniciaBase()
+        Dim Numero = (Now.Ticks Mod 1000000).ToString
+        Using Cn As New MySqlConnection("server=127.0.0.1;port=3306;user id=nfe;password=nfe;database=nfe"), Janela As New FrmNotaEntrada
+            Cn.Open()
+            Dim Linhas = Function(Sql As String) As List(Of String)
+                             Dim Lista As New List(Of String)
+                             Using Cmd As New MySqlCommand(Sql, Cn)
+                                 Cmd.Parameters.AddWithValue("@Numero", Numero)
+                                 Using Dr = Cmd.ExecuteReader()
+                                     While Dr.Read()
+                                         Lista.Add(Dr.GetString(0))
+                                     End While
+                                 End Using
+                             End Using
+                             Return Lista
+                         End Function
+            Try
+                Janela.Show()
+                Controle(Of TextBox)(Janela, "numeronota").Text = Numero
+                Controle(Of Control)(Janela, "CodFornecedor").Text = "1"
+                For Each Item In {({"13", "2", "10,50"}), ({"14", "3", "4,25"})}
+                    Controle(Of Control)(Janela, "CodProduto").Text = Item(0)
+                    Controle(Of Control)(Janela, "Quantidade").Text = Item(1)
+                    Controle(Of Control)(Janela, "PrCompra").Text = Item(2)
+                    Janela.CalculaValorCompra()
+                    Controle(Of Control)(Janela, "CFOP").Text = "1102"
+                    Controle(Of Button)(Janela, "CmdLancar").PerformClick()
+                Next
+                Controle(Of Button)(Janela, "CmdSalvar").PerformClick()
+                Dim Nota = Assert.Single(Linhas("SELECT CONCAT_WS('|', CodNFE, CodFornec, TotalMerc, TotalNFE) FROM tblnotafiscalentrada WHERE NumNFE = @Numero"))
+                Assert.Equal(Controle(Of Control)(Janela, "CodNFE").Text & "|1|33.75|33.75", Nota)
+                Dim Itens = Linhas("SELECT CONCAT_WS('|', p.Item, p.CodMercadoria, p.Quantidade, p.ValorUnitario, p.ValorTotal, p.CFOP, p.CodCompra > 0) FROM tblnfeproduto p JOIN tblnotafiscalentrada n ON n.CodNFE = p.CodNFE WHERE n.NumNFE = @Numero ORDER BY p.CodCompra")
+                Assert.Equal({"1|13|2|10.5|21|1102|1", "2|14|3|4.25|12.75|1102|1"}, Itens)
+                Assert.Equal(2, Controle(Of DataGridView)(Janela, "gridprodutosnota").RowCount)
+                Assert.Equal("33,75", Controle(Of Control)(Janela, "TotalNota").Text)
+            Finally
+                Using Cmd As New MySqlCommand("DELETE p, n FROM tblnotafiscalentrada n LEFT JOIN tblnfeproduto p ON p.CodNFE = n.CodNFE WHERE n.NumNFE = @Numero", Cn)
+                    Cmd.Parameters.AddWithValue("@Numero", Numero)
+                    Cmd.ExecuteNonQuery()
+                End Using
+            End Try
+        End Using
+    End Sub
+End Class
