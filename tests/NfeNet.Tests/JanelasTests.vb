@@ -7,9 +7,6 @@ Imports Xunit
 ''' </summary>
 Public Class JanelasTests
 
-    ' On MariaDB the save stops in AdoNotaFiscalEntrada (not this window): Incluir writes the dates
-    ' in the culture's order where AcertaSql expects month/day, and the note saved is not read back
-    ' through Geral.ClAcesso in the same run; see the report of the windows' branch.
     <Fact>
     Public Sub NotaEntradaSalvaENumerada()
         Prepara()
