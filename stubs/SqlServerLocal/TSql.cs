@@ -57,6 +57,9 @@ namespace SqlServerLocal
             s = Regex.Replace(s, @"\bISNULL\s*\(", "IFNULL(", I);
             s = Regex.Replace(s, @"\bLEN\s*\(", "CHAR_LENGTH(", I);
             s = Regex.Replace(s, @"\bSUBSTRING\s+\(", "SUBSTRING(", I);
+            // A number glued to the GROUP BY after it, ">0group by" (008 ADO/AdoMDFe.vb:748-749, :787-788): SQL Server
+            // ends the number at the letter, MariaDB reads "0group" as a name; a space is put between them.
+            s = Regex.Replace(s, @"(?<![\w.])(\d+)(?=GROUP\s+BY\b)", "$1 ", I);
             // SELECT TOP n ... -> SELECT ... LIMIT n, at the end of that select (008 NotaFenravan.vb:2090/2374,
             // AdoMDFe.vb:165, ProdutoAutoPecas.vb:920, 010 ImportaXML.vb:275/811/1503/2111).
             for (Match m; (m = Regex.Match(s, @"\bSELECT(\s+DISTINCT)?\s+TOP\s+(\d+)\s+", I | RegexOptions.RightToLeft)).Success;)
