@@ -139,9 +139,9 @@ Public Class FrmEventosMDF
             End If
 
             If ResultadoRemessa = vbYes Then
-                ' Opened from the main menu the window has no manifest: the events go for the saved
-                ' MDF-e of the number typed, with its key and protocol.
-                If Lista_Transmissao.Id = 0 Then
+                ' Opened from the main menu the window has no manifest, and another number may be
+                ' typed: the events go for the saved MDF-e of the number typed, with its key and protocol.
+                If Val(Lista_Transmissao.NumeroNF) <> Val(NumeroMDFe.Text) Then
                     For Each Item As NotaFiscal_MDFe In New AdoMDFe(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado).Pesquisar_MDFe_Completo(0, Val(NumeroMDFe.Text), "", "").FindAll(Function(P As NotaFiscal_MDFe) Val(P.NumeroNF) = Val(NumeroMDFe.Text))
                         Lista_Transmissao = Item
                         ChaveAcesso.Text = Item.ChaveAcesso
