@@ -48,6 +48,25 @@ Public Module Ambiente
         Next
     End Sub
 
+    ''' <summary>
+    ''' The first column of the rows a statement gives on the database itself (MariaDB, not through the
+    ''' program), with its one parameter @Valor; a statement without rows gives none.
+    ''' </summary>
+    Public Function Linhas(Sql As String, Valor As Object) As List(Of String)
+        Dim Lista As New List(Of String)
+        Using Cn As New MySql.Data.MySqlClient.MySqlConnection("server=127.0.0.1;port=3306;user id=nfe;password=nfe;database=nfe"),
+              Cmd As New MySql.Data.MySqlClient.MySqlCommand(Sql, Cn)
+            Cn.Open()
+            Cmd.Parameters.AddWithValue("@Valor", Valor)
+            Using Dr = Cmd.ExecuteReader()
+                While Dr.Read()
+                    Lista.Add(Dr.GetString(0))
+                End While
+            End Using
+        End Using
+        Return Lista
+    End Function
+
     Public Function Controle(Of T As Control)(Janela As Form, Nome As String) As T
         Return DirectCast(Janela.Controls.Find(Nome, True)(0), T)
     End Function

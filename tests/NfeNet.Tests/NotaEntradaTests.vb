@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 Imports Nfe_Net
 Imports Xunit
 
@@ -17,20 +16,7 @@ Public Class NotaEntradaTests
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
         Call New Util().IniciaBase()
         Dim Numero = (Now.Ticks Mod 1000000).ToString
-        Using Cn As New MySqlConnection("server=127.0.0.1;port=3306;user id=nfe;password=nfe;database=nfe"), Janela As New FrmNotaEntrada
-            Cn.Open()
-            Dim Linhas = Function(Sql As String) As List(Of String)
-                             Dim Lista As New List(Of String)
-                             Using Cmd As New MySqlCommand(Sql, Cn)
-                                 Cmd.Parameters.AddWithValue("@Numero", Numero)
-                                 Using Dr = Cmd.ExecuteReader()
-                                     While Dr.Read()
-                                         Lista.Add(Dr.GetString(0))
-                                     End While
-                                 End Using
-                             End Using
-                             Return Lista
-                         End Function
+        Using Janela As New FrmNotaEntrada
             Try
                 Janela.Show()
                 Controle(Of TextBox)(Janela, "numeronota").Text = Numero
@@ -44,17 +30,14 @@ Public Class NotaEntradaTests
                     Controle(Of Button)(Janela, "CmdLancar").PerformClick()
                 Next
                 Controle(Of Button)(Janela, "CmdSalvar").PerformClick()
-                Dim Nota = Assert.Single(Linhas("SELECT CONCAT_WS('|', CodNFE, CodFornec, TotalMerc, TotalNFE) FROM tblnotafiscalentrada WHERE NumNFE = @Numero"))
+                Dim Nota = Assert.Single(Linhas("SELECT CONCAT_WS('|', CodNFE, CodFornec, TotalMerc, TotalNFE) FROM tblnotafiscalentrada WHERE NumNFE = @Valor", Numero))
                 Assert.Equal(Controle(Of Control)(Janela, "CodNFE").Text & "|1|33.75|33.75", Nota)
-                Dim Itens = Linhas("SELECT CONCAT_WS('|', p.Item, p.CodMercadoria, p.Quantidade, p.ValorUnitario, p.ValorTotal, p.CFOP, p.CodCompra > 0) FROM tblnfeproduto p JOIN tblnotafiscalentrada n ON n.CodNFE = p.CodNFE WHERE n.NumNFE = @Numero ORDER BY p.CodCompra")
+                Dim Itens = Linhas("SELECT CONCAT_WS('|', p.Item, p.CodMercadoria, p.Quantidade, p.ValorUnitario, p.ValorTotal, p.CFOP, p.CodCompra > 0) FROM tblnfeproduto p JOIN tblnotafiscalentrada n ON n.CodNFE = p.CodNFE WHERE n.NumNFE = @Valor ORDER BY p.CodCompra", Numero)
                 Assert.Equal({"1|13|2|10.5|21|1102|1", "2|14|3|4.25|12.75|1102|1"}, Itens)
                 Assert.Equal(2, Controle(Of DataGridView)(Janela, "gridprodutosnota").RowCount)
                 Assert.Equal("33,75", Controle(Of Control)(Janela, "TotalNota").Text)
             Finally
-                Using Cmd As New MySqlCommand("DELETE p, n FROM tblnotafiscalentrada n LEFT JOIN tblnfeproduto p ON p.CodNFE = n.CodNFE WHERE n.NumNFE = @Numero", Cn)
-                    Cmd.Parameters.AddWithValue("@Numero", Numero)
-                    Cmd.ExecuteNonQuery()
-                End Using
+                Linhas("DELETE p, n FROM tblnotafiscalentrada n LEFT JOIN tblnfeproduto p ON p.CodNFE = n.CodNFE WHERE n.NumNFE = @Valor", Numero)
             End Try
         End Using
     End Sub

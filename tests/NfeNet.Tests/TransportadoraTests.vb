@@ -1,5 +1,4 @@
 Imports Cytanex.NFE
-Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
@@ -17,20 +16,8 @@ Public Class TransportadoraTests
         BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
         Dim Nome = "TRANSPORTADORA " & Now.Ticks
-        Using Cn As New MySqlConnection("server=127.0.0.1;port=3306;user id=nfe;password=nfe;database=nfe"), Janela As New FrmCadastroTransportadora
-            Cn.Open()
-            Dim Linhas = Function() As List(Of String)
-                             Dim Lista As New List(Of String)
-                             Using Cmd As New MySqlCommand("SELECT CONCAT_WS('|', Codigo, RazaoSocial, cnpj, Endereco, Cidade, Estado, Placa) FROM tbltransportadora WHERE RazaoSocial LIKE @Nome", Cn)
-                                 Cmd.Parameters.AddWithValue("@Nome", Nome & "%")
-                                 Using Dr = Cmd.ExecuteReader()
-                                     While Dr.Read()
-                                         Lista.Add(Dr.GetString(0))
-                                     End While
-                                 End Using
-                             End Using
-                             Return Lista
-                         End Function
+        Dim Linhas = Function() Ambiente.Linhas("SELECT CONCAT_WS('|', Codigo, RazaoSocial, cnpj, Endereco, Cidade, Estado, Placa) FROM tbltransportadora WHERE RazaoSocial LIKE @Valor", Nome & "%")
+        Using Janela As New FrmCadastroTransportadora
             Try
                 Janela.Show()
                 Controle(Of Button)(Janela, "CmdNovo").PerformClick()
@@ -48,10 +35,7 @@ Public Class TransportadoraTests
                 Controle(Of Button)(Janela, "CmdSalvar").PerformClick()
                 Assert.Equal(Codigo & "|" & Nome & " ALTERADA|11222333000181|RUA DAS CARGAS, 10|SAO PAULO|SP|ABC-1234", Assert.Single(Linhas()))
             Finally
-                Using Cmd As New MySqlCommand("DELETE FROM tbltransportadora WHERE RazaoSocial LIKE @Nome", Cn)
-                    Cmd.Parameters.AddWithValue("@Nome", Nome & "%")
-                    Cmd.ExecuteNonQuery()
-                End Using
+                Ambiente.Linhas("DELETE FROM tbltransportadora WHERE RazaoSocial LIKE @Valor", Nome & "%")
             End Try
         End Using
     End Sub
