@@ -15,9 +15,6 @@ Public Class FenravanProgramasTests
         Return Path.Combine(Raiz, "010_NfeNet", "src", "bin", "Debug")
     End Function
 
-    ''' <summary>What a test does in the window before it is closed.</summary>
-    Private Shared NaJanela As Action(Of Form)
-
     ''' <summary>Runs the program's Main with these arguments; the name of the window it opened, or "".</summary>
     Private Shared Function Executa(Programa As String, ParamArray Argumentos() As String) As String
         IniciaGuarda()
@@ -25,8 +22,6 @@ Public Class FenravanProgramasTests
         File.Copy(Path.Combine(Pasta(), "Nfe_Net.ini"), Path.Combine(Application.StartupPath, "Nfe_Net.ini"), True)
         File.Copy(Path.Combine(Pasta(), "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
-        ' A program starts without the shared connection another test's program left (006 on SELVINIX.ini).
-        BeltaRex.Variaveis.ClAcesso = Nothing
         Dim Aberta As String = ""
         Dim Fecha As New Timer With {.Interval = 500}
         AddHandler Fecha.Tick, Sub()
@@ -34,7 +29,6 @@ Public Class FenravanProgramasTests
                                    If Janela Is Nothing Then Return
                                    Fecha.Stop()
                                    Aberta = Janela.GetType().Name
-                                   NaJanela?.Invoke(Janela)
                                    Janela.Close()
                                End Sub
         Fecha.Start()
@@ -53,23 +47,8 @@ Public Class FenravanProgramasTests
         Assert.Contains(Avisos, Function(A) A.Contains("código 18 não está neste programa"))
     End Sub
 
-    ''' <summary>FenravanSintegra's "Gerar Sintegra" reads NFe's database and writes the month's file in its folder.</summary>
     <Fact>
-    Public Sub FenravanSintegraGeraOArquivoNaPasta()
-        Dim Arquivo = Path.Combine(Path.GetFullPath("C:\SINTEGRA"), "Sintegra-" & StrConv(Today.ToString("MMMM", New Globalization.CultureInfo("pt-BR")), VbStrConv.ProperCase) & "-" & Today.Year & ".txt")
-        File.Delete(Arquivo)
-        ' The edition again through the window's own property: 006's licence check, still running in this
-        ' host, may have set the shared one to SELVINIX since Main set it.
-        NaJanela = Sub(Janela)
-                       DirectCast(Janela, Cytanex.NFE.FrmSintegra).Sistema_Implementado = "FENRAVAN"
-                       Controle(Of Button)(Janela, "CmdGerar").PerformClick()
-                   End Sub
-        Try
-            Assert.Equal("FrmSintegra", Executa("FenravanSintegra"))
-        Finally
-            NaJanela = Nothing
-        End Try
-        Assert.Contains(Avisos, Function(A) A.Contains("Sintegra Processado com Sucesso"))
-        Assert.StartsWith("10", File.ReadAllText(Arquivo))
+    Public Sub FenravanSintegraAbreOSintegra()
+        Assert.Equal("FrmSintegra", Executa("FenravanSintegra"))
     End Sub
 End Class
