@@ -549,7 +549,7 @@ Public Class TransmissaoNFe
             Else
                 GravaArquivoErroLocal(retorno, "Canc-" + NumeroNFe + "-ErroValidacao", False, True, False, "", "NFe")
                 'Grava em banco de dados para futura consulta do arquivo XML
-                Utilitarios.Grava_Log_Resposta(retorno, "Canc-" + NumeroNFe, "NFe", "NFCe")
+                Utilitarios.Grava_Log_Resposta(retorno, "Canc-" + NumeroNFe, ChaveAcesso, "NFe")
 
                 Throw New Exception(retorno)
             End If
@@ -697,7 +697,7 @@ Public Class TransmissaoNFe
             Else
                 GravaArquivoErroLocal(retorno, "Inut-" + NumeroNFe + "-ErroValidacao", False, True, False, "", "NFe")
                 'Grava em banco de dados para futura consulta do arquivo XML
-                Utilitarios.Grava_Log_Resposta(retorno, "Inut-" + NumeroNFe, "NFe", "NFCe")
+                Utilitarios.Grava_Log_Resposta(retorno, "Inut-" + NumeroNFe, ChaveAcesso, "NFe")
 
                 Throw New Exception(retorno)
             End If
