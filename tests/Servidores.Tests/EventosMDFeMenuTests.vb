@@ -36,32 +36,15 @@ Public Class EventosMDFeMenuTests
 
     ''' <summary>A road MDF-e of the emitter's own vehicle, saved and transmitted as FrmNotaFiscalMDFe does.</summary>
     Private Function MDFeAutorizado() As Percistencia.NotaFiscal_MDFe
-        Dim Emitente = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
-        Dim Cidade = New DAOCliente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Busca_Cidade(0, Emitente.Estado, Emitente.Cidade)(0)
-        Emitente.IBGE_Municipio = Cidade.IBGECidade
-        Dim Config = New ADO.AdoConfiguracao(ServidorLocal.NomeProjeto, ServidorLocal.Sistema, "").RecuperaConfiguracao_MDFe()(0)
-        Dim Manifesto As New Percistencia.NotaFiscal_MDFe With {
-            .TipoAmbiente = If(Config.Homologacao_MDFe, 2, 1), .Emissao = Date.Today, .Hora = Date.Now.ToString("HH:mm"),
-            .NumeroNF = CStr(New ADO.AdoSerie(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Reserva_Numero_MDFe()),
-            .TipoTransporte = "1-Rodoviário", .Modelo = "58", .Serie = "1", .TipoEmissao = "1",
-            .NomeMunicipio_Carregamento = Cidade.Nome, .CidadeOrigem = Cidade.Nome, .UFOrigem = Cidade.Estado,
-            .CidadeDestino = Cidade.Nome, .UFDestino = Cidade.Estado, .IBGE_Municipio_Carregamento = Cidade.IBGECidade,
-            .Lista_Percursos = New List(Of Percistencia.Cidade) From {Cidade},
-            .RNTRC_Transportadora = Config.RNTRC, .RNTRC_Responsavel = Config.RNTRC, .CIOT = Config.CIOT,
-            .CNPJ_CPF_Responsavel = Emitente.CNPJ, .Tipo_Proprietario_Veiculo = 0,
-            .IE_Propietario_Veiculo = Emitente.InscricaoEstaduas, .CNPJ_CPF_Propietario_Veiculo = Emitente.CNPJ,
-            .Nome_Proprietario_Veiculo = Emitente.Nome, .RNTRC_propietario_Veiculo = Config.RNTRC,
-            .Placa_Veiculo = "ABC1D23", .Renavam = "12345678901", .UF_Veiculo = "MG", .Peso_Veiculo_Vazio = 5000D,
-            .Capacidade_Maxima_Veiculo = 12000D, .Capacidade_Maxima_M3_Veiculo = 40D,
-            .Motorista_Veiculo = "MOTORISTA DO MENU", .CPF_Motorista_Veiculo = "11144477735",
-            .Lista_NFe_Referenciadas = New List(Of Percistencia.NFe) From {New Percistencia.NFe With {
-                .ChaveAcesso = "31250111222333000181550010000005011000005014", .NumeroNF = 501, .Emissao = Date.Today,
-                .NomeCliente = "CLIENTE", .Cidade = Cidade.Nome, .UF = Cidade.Estado, .ValorTotal = 250D,
-                .IBGE_Cidade = Cidade.IBGECidade, .IBGE_Estado = Cidade.IBGEEstado}},
-            .Quant_NFe_Vinculado = 1, .Unid_Medida_Carga = "KG", .Cod_Unid_Medida_Carga = "01", .Peso_Carga = 800D, .ValorTotal = 250D,
-            .Emitente = Emitente, .ChaveAcesso = "", .Protocolo = "", .Status = "", .Retorno_Sefaz = "",
-            .Produto_Predominante = New Percistencia.Produto_Predominate, .Informacao_Lotacao = New Percistencia.Informacao_Lotacao,
-            .Informacao_Pagamento = New Percistencia.Informacao_Pagamento}
+        Dim Manifesto = TransmissaoMDFeTests.ManifestoRodoviario(CStr(New ADO.AdoSerie(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Reserva_Numero_MDFe()))
+        ' What the window's save adds: the hour, the transport type as listed, the driver and the note's own data.
+        Manifesto.Hora = Date.Now.ToString("HH:mm")
+        Manifesto.TipoTransporte = "1-Rodoviário"
+        Manifesto.Motorista_Veiculo = "MOTORISTA DO MENU"
+        Manifesto.CPF_Motorista_Veiculo = "11144477735"
+        With Manifesto.Lista_NFe_Referenciadas(0)
+            .NumeroNF = 501 : .Emissao = Date.Today : .NomeCliente = "CLIENTE" : .ValorTotal = 250D
+        End With
         Dim Ado As New ADO.AdoMDFe(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
         Manifesto.Id = Ado.Salvar_MDFe(Manifesto)
         Dim Transmissao As New TransmissaoMDFe(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)

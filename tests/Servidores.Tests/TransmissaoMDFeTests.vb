@@ -36,18 +36,16 @@ Public Class TransmissaoMDFeTests
     End Sub
 
     ''' <summary>
-    ''' A road MDF-e of the emitter's own vehicle carrying one note, filled as
-    ''' FrmNotaFiscalMDFe.Gera_Lista_MDFe fills it from the window, generated, signed and sent by
-    ''' Transmite_MDFe.
+    ''' A road MDF-e numbered Numero of the emitter's own vehicle carrying one note, filled as
+    ''' FrmNotaFiscalMDFe.Gera_Lista_MDFe fills it from the window.
     ''' </summary>
-    <Fact>
-    Public Sub MDFeAutorizadoComAChaveDoEmitenteENumero()
+    Friend Shared Function ManifestoRodoviario(Numero As String) As Percistencia.NotaFiscal_MDFe
         Dim Emitente = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
         Dim Cidade = New DAOCliente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Busca_Cidade(0, Emitente.Estado, Emitente.Cidade)(0)
         Emitente.IBGE_Municipio = Cidade.IBGECidade
         Dim Configuracao = New ADO.AdoConfiguracao(ServidorLocal.NomeProjeto, ServidorLocal.Sistema, "").RecuperaConfiguracao_MDFe()(0)
-        Dim Manifesto As New Percistencia.NotaFiscal_MDFe With {
-            .TipoAmbiente = If(Configuracao.Homologacao_MDFe, 2, 1), .NumeroNF = "701", .Emissao = Date.Today, .Hora = "",
+        Return New Percistencia.NotaFiscal_MDFe With {
+            .TipoAmbiente = If(Configuracao.Homologacao_MDFe, 2, 1), .NumeroNF = Numero, .Emissao = Date.Today, .Hora = "",
             .TipoTransporte = "1", .Modelo = "58", .Serie = "1", .TipoEmissao = "1",
             .NomeMunicipio_Carregamento = Cidade.Nome, .CidadeOrigem = Cidade.Nome, .UFOrigem = Cidade.Estado,
             .CidadeDestino = Cidade.Nome, .UFDestino = Cidade.Estado, .IBGE_Municipio_Carregamento = Cidade.IBGECidade,
@@ -66,6 +64,14 @@ Public Class TransmissaoMDFeTests
             .Emitente = Emitente, .ChaveAcesso = "", .Protocolo = "", .Status = "", .Retorno_Sefaz = "",
             .Produto_Predominante = New Percistencia.Produto_Predominate, .Informacao_Lotacao = New Percistencia.Informacao_Lotacao,
             .Informacao_Pagamento = New Percistencia.Informacao_Pagamento}
+    End Function
+
+    ''' <summary>
+    ''' The road MDF-e of ManifestoRodoviario generated, signed and sent by Transmite_MDFe.
+    ''' </summary>
+    <Fact>
+    Public Sub MDFeAutorizadoComAChaveDoEmitenteENumero()
+        Dim Manifesto = ManifestoRodoviario("701")
         Dim Transmissao As New TransmissaoMDFe(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
         Dim Codigo As String = "", Protocolo As String = ""
         AddHandler Transmissao.onRespostaSefaz, Sub(C, P, Ch, M, D, Q) Codigo = C & " " & M
@@ -77,8 +83,8 @@ Public Class TransmissaoMDFeTests
         Assert.Matches("^1\d{14}$", Protocolo)
         ' Key: cUF of the emitter's city, AAMM, CNPJ, model 58, series, number, emission type, cMDF, DV.
         Dim Chave = Manifesto.ChaveAcesso
-        Assert.Equal(Cidade.IBGECidade.Substring(0, 2), Chave.Substring(0, 2))
-        Assert.Equal(UtilNFe.AcertaCamposNumero(Emitente.CNPJ), Chave.Substring(6, 14))
+        Assert.Equal(Manifesto.IBGE_Municipio_Carregamento.Substring(0, 2), Chave.Substring(0, 2))
+        Assert.Equal(UtilNFe.AcertaCamposNumero(Manifesto.Emitente.CNPJ), Chave.Substring(6, 14))
         Assert.Equal("58001000000701", Chave.Substring(20, 14))
     End Sub
 
