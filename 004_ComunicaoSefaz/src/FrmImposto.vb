@@ -289,6 +289,13 @@ Public Class FrmImposto
             GridEstados.SelectionMode = DataGridViewSelectionMode.FullRowSelect
             GridCST.SelectionMode = DataGridViewSelectionMode.FullRowSelect
 
+            BuscaCFOP()
+            BuscaCST()
+            BuscaPisConfins()
+            BuscaEstados()
+            BuscaNCM()
+            LcFormLiberado = True
+
         Catch ex As Exception
 
         End Try

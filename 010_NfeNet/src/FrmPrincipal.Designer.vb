@@ -55,6 +55,7 @@ Partial Class FrmPrincipal
         Me.DIFALPadrãoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ImpostosPorProdutoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ImpostosIbsCbsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.TabelasDeImpostosToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.TestarCNPJAlfanuméricoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExportarXMLSaídaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RecuperarXMLToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -145,7 +146,7 @@ Partial Class FrmPrincipal
         '
         'CadastroToolStripMenuItem
         '
-        Me.CadastroToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClientesToolStripMenuItem, Me.FuncionáriosToolStripMenuItem, Me.FornecedorToolStripMenuItem, Me.TransportadoraToolStripMenuItem, Me.CidadesToolStripMenuItem, Me.DadosEmissãoBoletoToolStripMenuItem, Me.ToolStripMenuItem1, Me.GruposToolStripMenuItem, Me.SubGrupoToolStripMenuItem, Me.ProdutoToolStripMenuItem, Me.MarcaFabricanteToolStripMenuItem, Me.CSTToolStripMenuItem, Me.InformaçõesComplementaresToolStripMenuItem, Me.TipoDocumentoCFOPToolStripMenuItem, Me.ToolStripMenuItem2, Me.TipoMonetarioToolStripMenuItem, Me.ToolStripMenuItem5, Me.NaturezaDeOperaçãoParaNotaFiscalDeSaídaToolStripMenuItem, Me.ToolStripMenuItem6, Me.EmpresaToolStripMenuItem, Me.ResponsávelTécnicoToolStripMenuItem, Me.ToolStripMenuItem9, Me.DIFALPadrãoToolStripMenuItem, Me.ImpostosPorProdutoToolStripMenuItem, Me.ImpostosIbsCbsToolStripMenuItem, Me.TestarCNPJAlfanuméricoToolStripMenuItem})
+        Me.CadastroToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ClientesToolStripMenuItem, Me.FuncionáriosToolStripMenuItem, Me.FornecedorToolStripMenuItem, Me.TransportadoraToolStripMenuItem, Me.CidadesToolStripMenuItem, Me.DadosEmissãoBoletoToolStripMenuItem, Me.ToolStripMenuItem1, Me.GruposToolStripMenuItem, Me.SubGrupoToolStripMenuItem, Me.ProdutoToolStripMenuItem, Me.MarcaFabricanteToolStripMenuItem, Me.CSTToolStripMenuItem, Me.InformaçõesComplementaresToolStripMenuItem, Me.TipoDocumentoCFOPToolStripMenuItem, Me.ToolStripMenuItem2, Me.TipoMonetarioToolStripMenuItem, Me.ToolStripMenuItem5, Me.NaturezaDeOperaçãoParaNotaFiscalDeSaídaToolStripMenuItem, Me.ToolStripMenuItem6, Me.EmpresaToolStripMenuItem, Me.ResponsávelTécnicoToolStripMenuItem, Me.ToolStripMenuItem9, Me.DIFALPadrãoToolStripMenuItem, Me.ImpostosPorProdutoToolStripMenuItem, Me.ImpostosIbsCbsToolStripMenuItem, Me.TabelasDeImpostosToolStripMenuItem, Me.TestarCNPJAlfanuméricoToolStripMenuItem})
         Me.CadastroToolStripMenuItem.Name = "CadastroToolStripMenuItem"
         Me.CadastroToolStripMenuItem.Size = New System.Drawing.Size(80, 24)
         Me.CadastroToolStripMenuItem.Text = "&Cadastro"
@@ -295,6 +296,12 @@ Partial Class FrmPrincipal
         Me.ImpostosIbsCbsToolStripMenuItem.Name = "ImpostosIbsCbsToolStripMenuItem"
         Me.ImpostosIbsCbsToolStripMenuItem.Size = New System.Drawing.Size(399, 24)
         Me.ImpostosIbsCbsToolStripMenuItem.Text = "IBS/CBS/IS por Estado"
+        '
+        'TabelasDeImpostosToolStripMenuItem
+        '
+        Me.TabelasDeImpostosToolStripMenuItem.Name = "TabelasDeImpostosToolStripMenuItem"
+        Me.TabelasDeImpostosToolStripMenuItem.Size = New System.Drawing.Size(399, 24)
+        Me.TabelasDeImpostosToolStripMenuItem.Text = "Impostos (CFOP, CST, PIS/COFINS, Estados, NCM)"
         '
         'TestarCNPJAlfanuméricoToolStripMenuItem
         '
@@ -645,6 +652,7 @@ Partial Class FrmPrincipal
     Friend WithEvents DIFALPadrãoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ImpostosPorProdutoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ImpostosIbsCbsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabelasDeImpostosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TestarCNPJAlfanuméricoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExportarXMLSaídaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RecuperarXMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -943,6 +943,12 @@ Public Class FrmPrincipal
         Frm.Show(Me)
     End Sub
 
+    Private Sub TabelasDeImpostosToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabelasDeImpostosToolStripMenuItem.Click
+        Dim Frm As New FrmImposto
+        Frm.ClAcesso = BeltaRex.Variaveis.IniciaBase(Nothing)
+        Frm.Show(Me)
+    End Sub
+
     Private Sub TestarCNPJAlfanuméricoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TestarCNPJAlfanuméricoToolStripMenuItem.Click
         Dim Frm As New FrmTesterCNPJAlfanumerico
         Frm.Show(Me)
