@@ -143,11 +143,19 @@ namespace SefazLocal
                 r = Soap.Falha12(ex.Message);
             }
             var bytes = Encoding.UTF8.GetBytes(r.Corpo);
-            ctx.Response.StatusCode = r.Status;
-            ctx.Response.ContentType = r.Tipo;
-            ctx.Response.ContentLength64 = bytes.Length;
-            ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
-            ctx.Response.Close();
+            try
+            {
+                ctx.Response.StatusCode = r.Status;
+                ctx.Response.ContentType = r.Tipo;
+                ctx.Response.ContentLength64 = bytes.Length;
+                ctx.Response.OutputStream.Write(bytes, 0, bytes.Length);
+                ctx.Response.Close();
+            }
+            catch (Exception ex)
+            {
+                // The client went away before the answer: the others go on being served.
+                Console.Error.WriteLine("SefazLocal: " + ctx.Request.Url + ": " + ex.Message);
+            }
         }
     }
 
