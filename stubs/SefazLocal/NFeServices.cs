@@ -417,25 +417,34 @@ namespace SefazLocal
         // ---------------------------------------------------------------- distribuicao DFe
 
         /// <summary>
-        /// The notes recorded here whose recipient (dest) is the CNPJ asked, as procNFe documents,
-        /// numbered (NSU) in the order they were authorised: after ultNSU (distNSU), one NSU (consNSU)
-        /// or one key (consChNFe). docZip = base64 of the gzipped nfeProc.
+        /// The notes recorded here whose recipient (dest) is the CNPJ asked, as procNFe documents, by
+        /// their NSU: after ultNSU (distNSU), one NSU (consNSU) or one key (consChNFe). docZip = base64
+        /// of the gzipped nfeProc. A note gets its NSU (kept in its record) at the first distribution
+        /// after its authorisation, in the order authorised, following the highest NSU the data folder
+        /// holds, so the numbering carries on after a restart.
         /// </summary>
         private XElement Distribuicao(XElement dist)
         {
+            var todas = _store.Notas().ToList();
+            long proximo = todas.Select(r => (long?)r.Attribute("NSU") ?? 0).DefaultIfEmpty(0).Max();
+            foreach (var r in todas.Where(r => r.Attribute("NSU") == null).OrderBy(r => Sequencia(V(r.Element(N + "protNFe"), "nProt"))))
+            {
+                r.SetAttributeValue("NSU", ++proximo);
+                _store.Grava(V(r.Element(N + "protNFe"), "chNFe"), r);
+            }
             string cnpj = V(dist, "CNPJ"), cpf = V(dist, "CPF");
             string doc = cnpj.Length > 0 ? cnpj : cpf;
-            var notas = _store.Notas()
+            var notas = todas
                 .Where(r => { var dest = r.Element(N + "NFe")?.Element(N + "infNFe")?.Element(N + "dest"); string d = V(dest, "CNPJ"); if (d.Length == 0) d = V(dest, "CPF"); return d.Length > 0 && d == doc; })
-                .OrderBy(r => V(r.Element(N + "protNFe"), "nProt"))
+                .OrderBy(r => (long)r.Attribute("NSU"))
                 .ToList();
-            long max = notas.Count;
+            long max = notas.Count > 0 ? (long)notas.Last().Attribute("NSU") : 0;
             var escolhidos = new System.Collections.Generic.List<Tuple<long, XElement>>();
             string ult = V(dist.Element(N + "distNSU"), "ultNSU"), nsu = V(dist.Element(N + "consNSU"), "NSU"), ch = V(dist.Element(N + "consChNFe"), "chNFe");
             long n;
             for (int i = 0; i < notas.Count; i++)
             {
-                long este = i + 1;
+                long este = (long)notas[i].Attribute("NSU");
                 if (dist.Element(N + "distNSU") != null && long.TryParse(ult, out n) && este > n && escolhidos.Count < 50) escolhidos.Add(Tuple.Create(este, notas[i]));
                 else if (nsu.Length > 0 && long.TryParse(nsu, out n) && este == n) escolhidos.Add(Tuple.Create(este, notas[i]));
                 else if (ch.Length > 0 && V(notas[i].Element(N + "protNFe"), "chNFe") == ch) escolhidos.Add(Tuple.Create(este, notas[i]));
@@ -455,6 +464,12 @@ namespace SefazLocal
                     Gzip64(new XElement(N + "nfeProc", new XAttribute("versao", "4.00"),
                         new XElement(t.Item2.Element(N + "NFe")), new XElement(t.Item2.Element(N + "protNFe"))))))));
             return ret;
+        }
+
+        /// <summary>The sequence of a protocol (its last 10 digits; Store.Protocolo), whatever its state and year.</summary>
+        private static string Sequencia(string nProt)
+        {
+            return nProt.Length > 10 ? nProt.Substring(nProt.Length - 10) : nProt;
         }
 
         private static string Gzip64(XElement xml)
