@@ -1,6 +1,7 @@
 // Stand-in, not the real service: a local replacement of the SEFAZ NF-e web services (status,
 // autorizacao, evento, inutilizacao, consulta, distribuicao, consulta cadastro), of the MDF-e
-// services (MDFeRecepcaoSinc, MDFeRecepcaoEvento), of the IBPT rates API and of the licence service
+// services (MDFeRecepcaoSinc, MDFeRecepcaoEvento), of the national NFS-e calls (NFSeServices.cs), of the
+// IBPT rates API and of the licence service
 // WsNFe.asmx, of the update service WsNFeAtualiza.asmx and of the public CNPJ (ReceitaWS) and CEP (ViaCEP)
 // look-ups, for runs and tests on this machine. It
 // listens on this machine only (the hosts named by the code are pointed at 127.0.0.1 by the run's
@@ -61,7 +62,8 @@ namespace SefazLocal
             var store = new Store(data);
             var servicos = new Servicos(new NFeServices(store, new ConsultaCadastro(Path.Combine(tabelas, "Cadastro.xml"))),
                 new MDFeServices(store), new Ibpt(Path.Combine(tabelas, "Ibpt.csv")), new Atualizacao(versoes, data),
-                new ConsultaPublica(Path.Combine(tabelas, "Cadastro.xml"), Path.Combine(tabelas, "Cep.csv")));
+                new ConsultaPublica(Path.Combine(tabelas, "Cadastro.xml"), Path.Combine(tabelas, "Cep.csv")),
+                new NFSeServices(store, Path.Combine(tabelas, "Cadastro.xml"), Path.Combine(tabelas, "Cep.csv"), Path.Combine(tabelas, "AliquotaIss.csv")));
             int started = 0;
             started += Listen("http://127.0.0.1:" + port + "/ws/", servicos.Handle);
             started += Listen("http://127.0.0.1:" + port + "/api/", servicos.Handle);
@@ -163,7 +165,7 @@ namespace SefazLocal
     /// Picks the service by the path: /api/v1/produtos is IBPT; else the last segment, whatever its
     /// case and with or without ".asmx", so the paths of the URLs the code names reach the same
     /// services as /ws/&lt;Service&gt;; WsNFeAtualiza is the update service; /v1/cnpj/&lt;CNPJ&gt; is the CNPJ
-    /// look-up and /ws/&lt;CEP&gt;/json the CEP look-up.
+    /// look-up and /ws/&lt;CEP&gt;/json the CEP look-up; /parametrizacao/... and /SefinNacional/nfse... the NFS-e.
     /// </summary>
     internal sealed class Servicos
     {
@@ -172,9 +174,11 @@ namespace SefazLocal
         private readonly Ibpt _ibpt;
         private readonly Atualizacao _atualizacao;
         private readonly ConsultaPublica _publica;
+        private readonly NFSeServices _nfse;
 
-        public Servicos(NFeServices nfe, MDFeServices mdfe, Ibpt ibpt, Atualizacao atualizacao, ConsultaPublica publica)
+        public Servicos(NFeServices nfe, MDFeServices mdfe, Ibpt ibpt, Atualizacao atualizacao, ConsultaPublica publica, NFSeServices nfse)
         {
+            _nfse = nfse;
             _publica = publica;
             _nfe = nfe;
             _mdfe = mdfe;
@@ -188,6 +192,8 @@ namespace SefazLocal
             var partes = url.AbsolutePath.Trim('/').Split('/');
             if (partes.Length == 3 && partes[0] == "v1" && partes[1] == "cnpj") return _publica.Cnpj(partes[2]);
             if (partes.Length == 3 && partes[0] == "ws" && partes[2] == "json") return _publica.Cep(partes[1]);
+            if (partes[0] == "parametrizacao") return _nfse.Parametrizacao(partes);
+            if (partes.Length > 1 && partes[0] == "SefinNacional" && partes[1] == "nfse") return _nfse.Sefin(url, partes.Skip(1).ToArray(), body);
             string nome = url.AbsolutePath.TrimEnd('/');
             nome = nome.Substring(nome.LastIndexOf('/') + 1);
             if (nome.EndsWith(".asmx", StringComparison.OrdinalIgnoreCase)) nome = nome.Substring(0, nome.Length - 5);

@@ -1,6 +1,6 @@
-// Stand-in, not the real service: the records of the local SEFAZ replacement (notes and MDF-e it
-// authorised with their protocol and events, inutilised ranges, the protocol counter), one XML file
-// each in the data folder, so they outlive a restart.
+// Stand-in, not the real service: the records of the local SEFAZ replacement (notes, MDF-e and NFS-e it
+// authorised with their protocol and events, inutilised ranges, the protocol and NFS-e counters), one
+// XML file each in the data folder, so they outlive a restart.
 using System;
 using System.Collections.Generic;
 using System.IO;
@@ -15,6 +15,8 @@ namespace SefazLocal
         private readonly string _nfe;
         private readonly string _inut;
         private readonly string _mdfe;
+        private readonly string _nfse;
+        private readonly string _pasta;
         private readonly string _seq;
 
         public Store(string pasta)
@@ -22,10 +24,13 @@ namespace SefazLocal
             _nfe = Path.Combine(pasta, "nfe");
             _inut = Path.Combine(pasta, "inut");
             _mdfe = Path.Combine(pasta, "mdfe");
+            _nfse = Path.Combine(pasta, "nfse");
+            _pasta = pasta;
             _seq = Path.Combine(pasta, "protocolo.txt");
             Directory.CreateDirectory(_nfe);
             Directory.CreateDirectory(_inut);
             Directory.CreateDirectory(_mdfe);
+            Directory.CreateDirectory(_nfse);
         }
 
         public object Trava => _lock;
@@ -72,6 +77,32 @@ namespace SefazLocal
         public void GravaMdfe(string chave, XElement registro)
         {
             registro.Save(Path.Combine(_mdfe, chave + ".xml"));
+        }
+
+        /// <summary>The record of a NFS-e: registro{NFSe, eventos{evento...}}; null when unknown.</summary>
+        public XElement Nfse(string chave)
+        {
+            string arq = Path.Combine(_nfse, chave + ".xml");
+            return File.Exists(arq) ? XElement.Load(arq) : null;
+        }
+
+        public IEnumerable<XElement> Nfses()
+        {
+            return Directory.GetFiles(_nfse, "*.xml").Select(f => XElement.Load(f));
+        }
+
+        public void GravaNfse(string chave, XElement registro)
+        {
+            registro.Save(Path.Combine(_nfse, chave + ".xml"));
+        }
+
+        /// <summary>Next number of the counter kept in the named file of the data folder (1 first).</summary>
+        public long Sequencia(string nome)
+        {
+            string arq = Path.Combine(_pasta, nome);
+            long n = File.Exists(arq) ? long.Parse(File.ReadAllText(arq).Trim()) + 1 : 1;
+            File.WriteAllText(arq, n.ToString());
+            return n;
         }
 
         /// <summary>Next protocol number: 1 + cUF + year (2) + a 10-digit sequence.</summary>
