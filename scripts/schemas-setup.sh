@@ -35,4 +35,11 @@ while [ -n "$todo" ]; do
     done
     todo=$proximos
 done
+# xmldsig-core-schema.xsd (the NFS-e's) names W3C's XMLSchema.dtd as its external DTD, which the NFS-e validation
+# (004 ControlaArquivoXML, DtdProcessing.Parse) would fetch from the network: the copy keeps only its internal subset.
+for pasta in "$@"; do
+    if [ -f "$pasta/xmldsig-core-schema.xsd" ]; then
+        sed -i 's#PUBLIC "-//W3C//DTD XMLSchema 200102//EN" "http://www.w3.org/2001/XMLSchema.dtd"##' "$pasta/xmldsig-core-schema.xsd"
+    fi
+done
 echo "schemas-setup: schemas in $*"

@@ -248,7 +248,7 @@ Public Class CertificadoDigital
 
 
     ''' <summary>
-    ''' Signs an NFS-e cancellation in place with SHA-256. Both infCNC and its chNfse child must
+    ''' Signs an NFS-e cancellation in place with SHA-256. Both infPedReg and its chNFSe child must
     ''' exist in the NFS-e namespace, or an exception reaches the caller.
     ''' </summary>
     Public Function AssinarXML_Cancelamento_NFSe(cert As X509Certificate2, xmlDoc As XmlDocument) As XmlDocument
@@ -259,14 +259,14 @@ Public Class CertificadoDigital
         Dim nsMgr As New XmlNamespaceManager(xmlDoc.NameTable)
         nsMgr.AddNamespace("nfse", "http://www.sped.fazenda.gov.br/nfse")
 
-        ' Localiza o elemento <infCNC> no XML
-        Dim infCNC As XmlElement = CType(xmlDoc.SelectSingleNode("//nfse:infCNC", nsMgr), XmlElement)
+        ' Localiza o elemento <infPedReg> no XML
+        Dim infCNC As XmlElement = CType(xmlDoc.SelectSingleNode("//nfse:infPedReg", nsMgr), XmlElement)
         If infCNC Is Nothing Then
-            Throw New Exception("infCNC não encontrado no XML.")
+            Throw New Exception("infPedReg não encontrado no XML.")
         End If
 
-        ' Exige a presença da chave da NFSe (<chNfse>)
-        Dim chaveUnicaDFe As String = infCNC.SelectSingleNode("nfse:chNfse", nsMgr).InnerText
+        ' Exige a presença da chave da NFSe (<chNFSe>)
+        Dim chaveUnicaDFe As String = infCNC.SelectSingleNode("nfse:chNFSe", nsMgr).InnerText
 
         ' Força a serialização correta do Id no XML
         infCNC.SetAttribute("Id", infCNC.GetAttribute("Id"))
@@ -279,7 +279,7 @@ Public Class CertificadoDigital
         ' Criando a referência que aponta para o Id do elemento assinado
         Dim refer As New Reference("#" & infCNC.GetAttribute("Id"))
         refer.AddTransform(New XmlDsigEnvelopedSignatureTransform())
-        ' As in AssinarXMLNFSe, comments inside infCNC are included in the digest.
+        ' As in AssinarXMLNFSe, comments inside infPedReg are included in the digest.
         refer.AddTransform(New XmlDsigC14NWithCommentsTransform())
         refer.DigestMethod = "http://www.w3.org/2001/04/xmlenc#sha256"
         signedXml.AddReference(refer)

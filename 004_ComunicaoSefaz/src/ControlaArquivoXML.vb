@@ -818,11 +818,11 @@ Public Class ControlaArquivoXML
             settingsReader.XmlResolver = New XmlUrlResolver()
 
             ' Adicionar cada schema ao schemaSet
-            Using schemaEvento As XmlReader = XmlReader.Create(System.IO.Path.Combine(LocalArquivoSchema, "CNC_v1.00.xsd"), settingsReader)
+            Using schemaEvento As XmlReader = XmlReader.Create(System.IO.Path.Combine(LocalArquivoSchema, "evento_v1.01.xsd"), settingsReader)
                 schemaSet.Add("http://www.sped.fazenda.gov.br/nfse", schemaEvento)
             End Using
 
-            Using schemaTipos As XmlReader = XmlReader.Create(System.IO.Path.Combine(LocalArquivoSchema, "tiposCnc_v1.00.xsd"), settingsReader)
+            Using schemaTipos As XmlReader = XmlReader.Create(System.IO.Path.Combine(LocalArquivoSchema, "tiposEventos_v1.01.xsd"), settingsReader)
                 schemaSet.Add("http://www.sped.fazenda.gov.br/nfse", schemaTipos)
             End Using
 

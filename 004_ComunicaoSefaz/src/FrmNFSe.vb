@@ -736,7 +736,7 @@ Partial Public Class FrmNFSe
                 End If
                 ' The municipal rate is looked up per cTribNac in the configured environment and
                 ' then kept on the item for the grid and the note.
-                Produto_NFSe.AliqMun = ClTransmite.Busca_Aliquota_Municipio(Produto_NFSe.cTribNac, Lista_Configuracao.Item(0).Homologacao_NFSe)
+                Produto_NFSe.AliqMun = ClTransmite.Busca_Aliquota_Municipio(Produto_NFSe.cTribNac, IIf(Lista_Configuracao.Item(0).Homologacao_NFSe, 2, 1))
 
                 Lista_Itens.Add(Produto_NFSe)
                 Call Preenche_Grid()
@@ -921,6 +921,7 @@ Partial Public Class FrmNFSe
             Next
 
             Lista.Add(Lista_Transmissao)
+            Call New Relatorio.Gera_Danfe_NFSe().bjo(Lista)
 
         Catch ex As Exception
 
@@ -1038,6 +1039,17 @@ Partial Public Class FrmNFSe
             ClTransmite = New TransmissaoNFSe(GlNomeProjeto, SistemaImplementado, Declaracoes.GlSigla)
             ' The cancellation reason is always this fixed text.
             Call ClTransmite.Cancelar(Lista_Transmissao.Numero, Lista_Transmissao.Numero_NFD, Lista_Transmissao.TipoAmbiente, Lista_Transmissao.ChaveAcesso_Nacional, "ERRO NOS LANCAMENTO DOS DADOS DA NFS-e")
+
+        Catch ex As Exception
+
+        End Try
+    End Sub
+
+    Private Sub ClTransmite_Protocolo(Protocolo As String) Handles ClTransmite.onProtocolo_TransmissaoNFSe
+        Try
+            ' The cancellation registered: the stored note is marked cancelled with the event's protocol.
+            Call New ADO.AdoNFSe(GlNomeProjeto, SistemaImplementado).Atualiza_Cancelamento_NFSe(Lista_Transmissao.Id, Protocolo, Format(Now, "dd/MM/yyyy HH:mm:ss"))
+            MsgBox("NFS-e Cancelada com sucesso!", vbInformation, "Aviso")
 
         Catch ex As Exception
 

@@ -596,6 +596,11 @@ Public Class TransmissaoNFSe
                     Motivo = reader.ReadToEnd()
                     Console.WriteLine(Motivo)
                 End Using
+                ' The event registered comes back as eventoXmlGZipB64; its Id is the cancellation's protocol.
+                Dim docEvento As New XmlDocument
+                docEvento.LoadXml(DescompactarNfseXml(JObject.Parse(Motivo)("eventoXmlGZipB64").ToString()))
+                Cancelar = True
+                RaiseEvent onProtocolo_TransmissaoNFSe(docEvento.DocumentElement("infEvento").Attributes("Id").Value)
 
             Catch ex As WebException
                 If ex.Response IsNot Nothing Then

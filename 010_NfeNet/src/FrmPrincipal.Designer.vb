@@ -72,6 +72,7 @@ Partial Class FrmPrincipal
         Me.MDFeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GerarMDFeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.GerarEventoMDFeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.NFSeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripSeparator()
         Me.SintegraToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.RelátoriosToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -304,7 +305,7 @@ Partial Class FrmPrincipal
         '
         'FiscalToolStripMenuItem
         '
-        Me.FiscalToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NotaFiscalEntradaToolStripMenuItem, Me.ToolStripMenuItem3, Me.NotaFiscalEletronicaToolStripMenuItem, Me.CancelarNotaFiscalToolStripMenuItem, Me.InutilizarNúmeroNFeToolStripMenuItem, Me.ImportaçãoViaXMLToolStripMenuItem, Me.ExportarXMLSaídaToolStripMenuItem, Me.RecuperarXMLToolStripMenuItem, Me.BaixarNFeSefazToolStripMenuItem, Me.DownloadXMLEntradaToolStripMenuItem, Me.ManifestoDestinatárioToolStripMenuItem, Me.MDFeToolStripMenuItem, Me.ToolStripMenuItem8, Me.SintegraToolStripMenuItem})
+        Me.FiscalToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NotaFiscalEntradaToolStripMenuItem, Me.ToolStripMenuItem3, Me.NotaFiscalEletronicaToolStripMenuItem, Me.CancelarNotaFiscalToolStripMenuItem, Me.InutilizarNúmeroNFeToolStripMenuItem, Me.ImportaçãoViaXMLToolStripMenuItem, Me.ExportarXMLSaídaToolStripMenuItem, Me.RecuperarXMLToolStripMenuItem, Me.BaixarNFeSefazToolStripMenuItem, Me.DownloadXMLEntradaToolStripMenuItem, Me.ManifestoDestinatárioToolStripMenuItem, Me.MDFeToolStripMenuItem, Me.NFSeToolStripMenuItem, Me.ToolStripMenuItem8, Me.SintegraToolStripMenuItem})
         Me.FiscalToolStripMenuItem.Name = "FiscalToolStripMenuItem"
         Me.FiscalToolStripMenuItem.Size = New System.Drawing.Size(57, 24)
         Me.FiscalToolStripMenuItem.Text = "&Fiscal"
@@ -394,6 +395,12 @@ Partial Class FrmPrincipal
         Me.GerarEventoMDFeToolStripMenuItem.Name = "GerarEventoMDFeToolStripMenuItem"
         Me.GerarEventoMDFeToolStripMenuItem.Size = New System.Drawing.Size(206, 24)
         Me.GerarEventoMDFeToolStripMenuItem.Text = "Gerar Evento MDFe"
+        '
+        'NFSeToolStripMenuItem
+        '
+        Me.NFSeToolStripMenuItem.Name = "NFSeToolStripMenuItem"
+        Me.NFSeToolStripMenuItem.Size = New System.Drawing.Size(229, 24)
+        Me.NFSeToolStripMenuItem.Text = "NFS-e"
         '
         'ToolStripMenuItem8
         '
@@ -641,6 +648,7 @@ Partial Class FrmPrincipal
     Friend WithEvents MDFeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GerarMDFeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GerarEventoMDFeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NFSeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents DIFALPadrãoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ImpostosPorProdutoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

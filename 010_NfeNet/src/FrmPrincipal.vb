@@ -899,6 +899,13 @@ Public Class FrmPrincipal
         Frm.ShowDialog()
     End Sub
 
+    Private Sub NFSeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NFSeToolStripMenuItem.Click
+        Dim Frm As New FrmNFSe
+        Frm.NomeProjeto = Geral.GlSistemaImplementado
+        Frm.Sistema_Implementado = Geral.GlSistemaImplementado
+        Frm.ShowDialog()
+    End Sub
+
     Private Sub DIFALPadrãoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DIFALPadrãoToolStripMenuItem.Click
         Dim Frm As New FrmDifalPadrao
         Frm.NomeProjeto = Geral.GlSistemaImplementado
