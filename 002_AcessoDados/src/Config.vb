@@ -106,22 +106,7 @@ Public Class Config
         Dim eDescriptog As Boolean = ClIni.Leini(varNomeArquivo, "ConfigBanco", "DESCRIPTOGRAFADO", True) = "S"
         OptDescrip.Checked = eDescriptog
 
-        Servidor.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Servidor", eDescriptog)
-        Porta.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Porta", eDescriptog)
         TipoBanco = ClIni.Leini(varNomeArquivo, "ConfigBanco", "TipoBanco", eDescriptog)
-        Usuario.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Usuario", eDescriptog)
-        Senha.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Senha", eDescriptog)
-        BancoDados.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "BancoDados", eDescriptog)
-
-        ' An empty type is treated as SQL Server. Checking OptSqlServer here runs its
-        ' CheckedChanged handler, which replaces the values just read into the fields with its
-        ' defaults.
-        If TipoBanco.Length = 0 Then
-
-            TipoBanco = "SQLSERVER"
-            OptSqlServer.Checked = True
-
-        End If
 
         ' The match ignores case, and an unrecognised type leaves the current choice, which is
         ' MySql by default from the designer.
@@ -140,6 +125,23 @@ Public Class Config
 
 
         End Select
+
+        ' The fields are read after the choice above, whose CheckedChanged handlers would otherwise
+        ' write over them (OptSqlServer's with its defaults).
+        Servidor.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Servidor", eDescriptog)
+        Porta.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Porta", eDescriptog)
+        Usuario.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Usuario", eDescriptog)
+        Senha.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "Senha", eDescriptog)
+        BancoDados.Text = ClIni.Leini(varNomeArquivo, "ConfigBanco", "BancoDados", eDescriptog)
+
+        ' An empty type is treated as SQL Server. Checking OptSqlServer here runs its
+        ' CheckedChanged handler, which fills the fields with its defaults.
+        If TipoBanco.Length = 0 Then
+
+            TipoBanco = "SQLSERVER"
+            OptSqlServer.Checked = True
+
+        End If
 
     End Sub
 
