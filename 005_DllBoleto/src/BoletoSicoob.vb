@@ -247,11 +247,13 @@ Public Class BoletoSicoob
                 End If
             Next
 
-            ' Remainders 0 and 1 are kept as the digit itself; otherwise 11 - remainder. Example:
-            ' sum mod 11 = 3 gives 8. The result is always a single digit.
+            ' Remainders 0 and 1 give 1, as the barcode's general digit is never 0; otherwise 11 -
+            ' remainder. Example: sum mod 11 = 3 gives 8. The result is always a single digit.
             LcTot = (LcTot Mod 11)     'Resto da Divisão
             If LcTot > 1 Then      'Calcula resto
                 LcTot = 11 - LcTot
+            Else
+                LcTot = 1
             End If
 
             ' Inserts the check digit as the 5th character, giving 44 digits.

@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' A Sicoob slip due after 22/02/2025: its barcode keeps 44 digits, with the due-date factor
-''' counted again from 1000 at that date.
+''' counted again from 1000 at that date; its general check digit is never 0.
 ''' </summary>
 Public Class SicoobCodigoBarrasTests
 
@@ -27,6 +27,28 @@ Public Class SicoobCodigoBarrasTests
         Dim fator = (New Date(2026, 12, 15) - New Date(2025, 2, 22)).Days + 1000
         Assert.Equal(44, barra.Length)
         Assert.Equal("7569" & fator & Dados.Valor(150.25D, 10), barra.Remove(4, 1).Substring(0, 18))
+    End Sub
+
+    ''' <summary>
+    ''' The weighted sum of this barcode leaves remainder 0, whose digit is 1 (as Itau's), in the
+    ''' barcode's fifth position and in the linha digitável's field 4 that repeats it.
+    ''' </summary>
+    <Fact>
+    Public Sub DigitoGeralDeRestoZeroE1()
+        UsaCulturaBrasileira()
+        Dim cedente = Dados.Cedente(PastaTemporaria())
+        cedente.Agencia = "0057"
+        Dim boleto = Dados.Boleto(cedente, Pagador("98.765.432/0001-10"), "123", 150.25D, "0-Isento", 0D)
+        boleto.Vencimento = CStr(New Date(2027, 1, 15))
+        Dim gerador As New BoletoSicoob
+
+        Using New FechaJanelas()
+            gerador.GeraBoleto(New List(Of PBoleto) From {boleto})
+        End Using
+
+        Dim gerado = Assert.Single(gerador.Lista_de_Boleto)
+        Assert.Equal("75691169200000150251005701123456700001234001", gerado.Barra)
+        Assert.Equal("1", gerado.LinhaDigitavel.Split(" "c)(3))
     End Sub
 
 End Class
