@@ -248,7 +248,9 @@ Public Class ImportacaoXML
         Nome_Arquivo = NomeArquivo
         ' New working objects are made for each file, so values from a previously imported file
         ' cannot leak into this one. The lists handed out earlier through the properties are also
-        ' not changed by this import.
+        ' not changed by this import, and NFE is cleared: a file that is not a note (an event)
+        ' leaves no note for the caller.
+        NFE = Nothing
         _Nota_Fiscal = New Nfe_Net.NotaFiscal
         ListaNotaDados = New List(Of NotaFiscalDados)
         ListaFatura = New List(Of NotaFiscalFatura)

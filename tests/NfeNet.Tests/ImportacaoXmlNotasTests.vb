@@ -5,8 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' Importação via XML by use of the ImportaXML window (FENRAVAN, on the SQL Server stand-in that
 ''' Nfe_Net.ini names): a folder with two authorised NF-e (nfeProc) is listed, both files are ticked
-''' and imported; the notes, their items and their customers are written and the window ends with
-''' "Processo Terminado!".
+''' and imported; the notes, their items and their customers are written, each note's XML stored once
+''' (the event files of the folder are no notes), and the window ends with "Processo Terminado!".
 ''' </summary>
 Public Class ImportacaoXmlNotasTests
 
@@ -112,6 +112,8 @@ Public Class ImportacaoXmlNotasTests
             Assert.Equal("Produto importado " & Numero, CStr(Valor("SELECT d.NomeProduto FROM dadosNfSaida d INNER JOIN NotaFiscalSaida n ON n.Codigo = d.Codnota WHERE n.ChaveAcesso = @Chave", Chave)))
             Assert.Equal("Cliente Importado " & Numero, CStr(Valor("SELECT c.NomeCliente FROM tblCliente c INNER JOIN NotaFiscalSaida n ON n.CodCliente = c.CodCliente WHERE n.ChaveAcesso = @Chave", Chave)))
             Assert.True(File.Exists(Path.Combine(Mes, Chave & "-procNFe.xml")), Mes)
+            ' One note XML each: the event files that follow the notes are not saved as a note.
+            Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ArquivoXML WHERE Tipo = 0 AND NF = (SELECT CodNota FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave)", Chave)))
         Next
         ' The second pass: the cancellation and the correction letter of the folder reach their notes.
         Assert.Equal("CANCELADA", CStr(Valor("SELECT Status FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave", Chaves(0))))
