@@ -5,9 +5,9 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
-''' 006 (FrmGeraBoleto, SELVINIX): the receivables of an NF-e number range listed from the database,
-''' and the boletos e-mailed to a local SMTP peer (Debian's Python smtpd, which prints what it
-''' receives).
+''' 006 (FrmGeraBoleto, SELVINIX, on the SELVINIX.ini its build ships): the window opened as the
+''' program starts, the receivables of an NF-e number range listed from the database, and the
+''' boletos e-mailed to a local SMTP peer (Debian's Python smtpd, which prints what it receives).
 ''' </summary>
 Public Class BoletoAutomaticoTests
     Private Const Conexao As String = "server=127.0.0.1;user id=nfe;password=nfe;database=nfe;Port=3306"
@@ -15,11 +15,20 @@ Public Class BoletoAutomaticoTests
     Private Shared Sub Prepara()
         IniciaGuarda()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        ' As a new process: 002's and 008's names are set once per process, and the FENRAVAN tests of
+        ' this host may have set them and left their connection.
+        For Each Tipo In {GetType(AcessoDados.Utilitarios), GetType(BeltaRex.UtilNFe)}
+            For Each Campo In {"varNomeProjeto", "varSistemaImplementado"}
+                Tipo.GetField(Campo, BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, Nothing)
+            Next
+        Next
+        BeltaRex.Variaveis.ClAcesso = Nothing
         ' As the program's start does.
         BeltaRex.UtilNFe.Gl_NomeProjeto = "SELVINIX"
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "SELVINIX"
         AcessoDados.Utilitarios.NomeProjeto = "SELVINIX"
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Nfe_Net.ini"), Path.Combine(Application.StartupPath, "SELVINIX.ini"), True)
+        ' The settings 006's build ships beside its exe (its own engine, MYSQL).
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SELVINIX.ini"), Path.Combine(Application.StartupPath, "SELVINIX.ini"), True)
     End Sub
 
     Private Shared Sub Executa(Sql As String, ParamArray Valores() As Object)
@@ -50,6 +59,21 @@ Public Class BoletoAutomaticoTests
             Assert.Equal({100.0F, 200.0F}, Contas.Select(Function(C) C.Valor).ToArray())
         End Using
         Executa("delete from alid015 where nf like @p0", Nota & "%")
+    End Sub
+
+    ''' <summary>
+    ''' 006 started as its My.MyApplication does (OnCreateMainForm, then the main form shown), with its
+    ''' SELVINIX.ini: the Load builds the SELVINIX note classes on that engine and the window is up.
+    ''' </summary>
+    <Fact>
+    Public Sub JanelaAbreComAsConfiguracoesDoPrograma()
+        Prepara()
+        Dim Aplicacao = Activator.CreateInstance(GetType(FrmGeraBoleto).Assembly.GetType("GerarBoletoAutomatico.My.MyApplication"), True)
+        Aplicacao.GetType().GetMethod("OnCreateMainForm", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Aplicacao, Nothing)
+        Using Janela = DirectCast(Aplicacao.GetType().GetProperty("MainForm", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Aplicacao), FrmGeraBoleto)
+            Janela.Show()
+            Assert.True(Janela.Visible)
+        End Using
     End Sub
 
     <Fact>
