@@ -79,39 +79,45 @@ Public Class BoletoAutomaticoTests
     <Fact>
     Public Sub BoletosEnviadosPorEmailComOsPdfsDoDocumento()
         Prepara()
+        ' The program's settings rows are kept aside and put back as they were.
+        Executa("create table configuracoes_guardadas as select * from configuracoes")
         Executa("delete from configuracoes")
         Executa("insert into configuracoes (EmailEnvio, UsuarioEmail, senha, ServidorSMPT, PortaSMTP, `SSL`) values (@p0, @p0, 'x', '127.0.0.1', '587', 0)", "boletos@empresa.example")
-        Dim Pasta = Path.Combine(Path.GetTempPath(), "boletos_" & Now.Ticks)
-        Directory.CreateDirectory(Pasta)
-        For Each Nome In {"4321-1-01042025.pdf", "4321-2-01052025.pdf", "9999-1-01042025.pdf"}
-            File.WriteAllText(Path.Combine(Pasta, Nome), Nome)
-        Next
-        Dim Peer = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:587") With {
-                                 .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-        Dim Saida = Peer.StandardOutput.ReadToEndAsync()
-        Dim Ouvindo = False
-        While Not Ouvindo
-            Try
-                Using Teste As New Net.Sockets.TcpClient("127.0.0.1", 587)
-                End Using
-                Ouvindo = True
-            Catch
-                Threading.Thread.Sleep(100)
-            End Try
-        End While
-        Using Janela As New FrmGeraBoleto
-            Controle(Of TextBox)(Janela, "Assunto").Text = "Boleto"
-            Controle(Of TextBox)(Janela, "Corpo").Text = "Segue o boleto."
-            Assert.True(Janela.EnviaEmailBoleto("cliente@teste.example", "financeiro@cliente.example", Path.Combine(Pasta, "4321-1-01042025.pdf")), String.Join(" | ", Avisos))
-        End Using
-        Threading.Thread.Sleep(500)
-        Peer.Kill()
-        Dim Recebido = Saida.Result
-        Assert.Contains("To: cliente@teste.example, financeiro@cliente.example, financeiro@empresa.example", Recebido)
-        ' Every PDF of the folder whose name holds the document's number goes along.
-        Assert.Contains("filename=4321-1-01042025.pdf", Recebido)
-        Assert.Contains("filename=4321-2-01052025.pdf", Recebido)
-        Assert.DoesNotContain("9999", Recebido)
-        Directory.Delete(Pasta, True)
+        Try
+            Dim Pasta = Path.Combine(Path.GetTempPath(), "boletos_" & Now.Ticks)
+            Directory.CreateDirectory(Pasta)
+            For Each Nome In {"4321-1-01042025.pdf", "4321-2-01052025.pdf", "9999-1-01042025.pdf"}
+                File.WriteAllText(Path.Combine(Pasta, Nome), Nome)
+            Next
+            Dim Peer = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:587") With {
+                                     .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Dim Saida = Peer.StandardOutput.ReadToEndAsync()
+            Dim Ouvindo = False
+            While Not Ouvindo
+                Try
+                    Using Teste As New Net.Sockets.TcpClient("127.0.0.1", 587)
+                    End Using
+                    Ouvindo = True
+                Catch
+                    Threading.Thread.Sleep(100)
+                End Try
+            End While
+            Using Janela As New FrmGeraBoleto
+                Controle(Of TextBox)(Janela, "Assunto").Text = "Boleto"
+                Controle(Of TextBox)(Janela, "Corpo").Text = "Segue o boleto."
+                Assert.True(Janela.EnviaEmailBoleto("cliente@teste.example", "financeiro@cliente.example", Path.Combine(Pasta, "4321-1-01042025.pdf")), String.Join(" | ", Avisos))
+            End Using
+            Threading.Thread.Sleep(500)
+            Peer.Kill()
+            Dim Recebido = Saida.Result
+            Assert.Contains("To: cliente@teste.example, financeiro@cliente.example, financeiro@empresa.example", Recebido)
+            ' Every PDF of the folder whose name holds the document's number goes along.
+            Assert.Contains("filename=4321-1-01042025.pdf", Recebido)
+            Assert.Contains("filename=4321-2-01052025.pdf", Recebido)
+            Assert.DoesNotContain("9999", Recebido)
+            Directory.Delete(Pasta, True)
+        Finally
+            Executa("delete from configuracoes; insert into configuracoes select * from configuracoes_guardadas; drop table configuracoes_guardadas")
+        End Try
     End Sub
 End Class
