@@ -299,7 +299,7 @@ Public Class Gera_Arquivo_NFe_XML
             CStr(nota.Emissao),
             nota.Modelo,
             Variaveis.ConfigSoma.SerieNfe,
-            _contexto.Dados.Emitente.CNPJ,
+            FormatadorXML.FormatarDocumento(_contexto.Dados.Emitente.CNPJ),
             _contexto.Dados.CodigoNumericoChave,
             _contexto.Dados.DigitoVerificador)
 
