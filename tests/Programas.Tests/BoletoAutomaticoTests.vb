@@ -5,9 +5,9 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
-''' 006 (FrmGeraBoleto, SELVINIX): the receivables of an NF-e number range listed from the database,
-''' and the boletos e-mailed to a local SMTP peer (Debian's Python smtpd, which prints what it
-''' receives).
+''' 006 (FrmGeraBoleto, SELVINIX, on the SELVINIX.ini its build ships): the window opened as the
+''' program starts, the receivables of an NF-e number range listed from the database, and the
+''' boletos e-mailed to a local SMTP peer (Debian's Python smtpd, which prints what it receives).
 ''' </summary>
 Public Class BoletoAutomaticoTests
     Private Const Conexao As String = "server=127.0.0.1;user id=nfe;password=nfe;database=nfe;Port=3306"
@@ -15,11 +15,20 @@ Public Class BoletoAutomaticoTests
     Private Shared Sub Prepara()
         IniciaGuarda()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        ' As a new process: 002's and 008's names are set once per process, and the FENRAVAN tests of
+        ' this host may have set them and left their connection.
+        For Each Tipo In {GetType(AcessoDados.Utilitarios), GetType(BeltaRex.UtilNFe)}
+            For Each Campo In {"varNomeProjeto", "varSistemaImplementado"}
+                Tipo.GetField(Campo, BindingFlags.Static Or BindingFlags.NonPublic).SetValue(Nothing, Nothing)
+            Next
+        Next
+        BeltaRex.Variaveis.ClAcesso = Nothing
         ' As the program's start does.
         BeltaRex.UtilNFe.Gl_NomeProjeto = "SELVINIX"
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "SELVINIX"
         AcessoDados.Utilitarios.NomeProjeto = "SELVINIX"
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Nfe_Net.ini"), Path.Combine(Application.StartupPath, "SELVINIX.ini"), True)
+        ' The settings 006's build ships beside its exe (its own engine, MYSQL).
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SELVINIX.ini"), Path.Combine(Application.StartupPath, "SELVINIX.ini"), True)
     End Sub
 
     Private Shared Sub Executa(Sql As String, ParamArray Valores() As Object)
@@ -52,42 +61,63 @@ Public Class BoletoAutomaticoTests
         Executa("delete from alid015 where nf like @p0", Nota & "%")
     End Sub
 
+    ''' <summary>
+    ''' 006 started as its My.MyApplication does (OnCreateMainForm, then the main form shown), with its
+    ''' SELVINIX.ini: the Load builds the SELVINIX note classes on that engine and the window is up.
+    ''' </summary>
+    <Fact>
+    Public Sub JanelaAbreComAsConfiguracoesDoPrograma()
+        Prepara()
+        Dim Aplicacao = Activator.CreateInstance(GetType(FrmGeraBoleto).Assembly.GetType("GerarBoletoAutomatico.My.MyApplication"), True)
+        Aplicacao.GetType().GetMethod("OnCreateMainForm", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Aplicacao, Nothing)
+        Using Janela = DirectCast(Aplicacao.GetType().GetProperty("MainForm", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Aplicacao), FrmGeraBoleto)
+            Janela.Show()
+            Assert.True(Janela.Visible)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BoletosEnviadosPorEmailComOsPdfsDoDocumento()
         Prepara()
+        ' The program's settings rows are kept aside and put back as they were.
+        Executa("create table configuracoes_guardadas as select * from configuracoes")
         Executa("delete from configuracoes")
         Executa("insert into configuracoes (EmailEnvio, UsuarioEmail, senha, ServidorSMPT, PortaSMTP, `SSL`) values (@p0, @p0, 'x', '127.0.0.1', '587', 0)", "boletos@empresa.example")
-        Dim Pasta = Path.Combine(Path.GetTempPath(), "boletos_" & Now.Ticks)
-        Directory.CreateDirectory(Pasta)
-        For Each Nome In {"4321-1-01042025.pdf", "4321-2-01052025.pdf", "9999-1-01042025.pdf"}
-            File.WriteAllText(Path.Combine(Pasta, Nome), Nome)
-        Next
-        Dim Peer = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:587") With {
-                                 .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
-        Dim Saida = Peer.StandardOutput.ReadToEndAsync()
-        Dim Ouvindo = False
-        While Not Ouvindo
-            Try
-                Using Teste As New Net.Sockets.TcpClient("127.0.0.1", 587)
-                End Using
-                Ouvindo = True
-            Catch
-                Threading.Thread.Sleep(100)
-            End Try
-        End While
-        Using Janela As New FrmGeraBoleto
-            Controle(Of TextBox)(Janela, "Assunto").Text = "Boleto"
-            Controle(Of TextBox)(Janela, "Corpo").Text = "Segue o boleto."
-            Assert.True(Janela.EnviaEmailBoleto("cliente@teste.example", "financeiro@cliente.example", Path.Combine(Pasta, "4321-1-01042025.pdf")), String.Join(" | ", Avisos))
-        End Using
-        Threading.Thread.Sleep(500)
-        Peer.Kill()
-        Dim Recebido = Saida.Result
-        Assert.Contains("To: cliente@teste.example, financeiro@cliente.example, financeiro@empresa.example", Recebido)
-        ' Every PDF of the folder whose name holds the document's number goes along.
-        Assert.Contains("filename=4321-1-01042025.pdf", Recebido)
-        Assert.Contains("filename=4321-2-01052025.pdf", Recebido)
-        Assert.DoesNotContain("9999", Recebido)
-        Directory.Delete(Pasta, True)
+        Try
+            Dim Pasta = Path.Combine(Path.GetTempPath(), "boletos_" & Now.Ticks)
+            Directory.CreateDirectory(Pasta)
+            For Each Nome In {"4321-1-01042025.pdf", "4321-2-01052025.pdf", "9999-1-01042025.pdf"}
+                File.WriteAllText(Path.Combine(Pasta, Nome), Nome)
+            Next
+            Dim Peer = Process.Start(New ProcessStartInfo("/usr/bin/python3", "-u -m smtpd -n -c DebuggingServer 127.0.0.1:587") With {
+                                     .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Dim Saida = Peer.StandardOutput.ReadToEndAsync()
+            Dim Ouvindo = False
+            While Not Ouvindo
+                Try
+                    Using Teste As New Net.Sockets.TcpClient("127.0.0.1", 587)
+                    End Using
+                    Ouvindo = True
+                Catch
+                    Threading.Thread.Sleep(100)
+                End Try
+            End While
+            Using Janela As New FrmGeraBoleto
+                Controle(Of TextBox)(Janela, "Assunto").Text = "Boleto"
+                Controle(Of TextBox)(Janela, "Corpo").Text = "Segue o boleto."
+                Assert.True(Janela.EnviaEmailBoleto("cliente@teste.example", "financeiro@cliente.example", Path.Combine(Pasta, "4321-1-01042025.pdf")), String.Join(" | ", Avisos))
+            End Using
+            Threading.Thread.Sleep(500)
+            Peer.Kill()
+            Dim Recebido = Saida.Result
+            Assert.Contains("To: cliente@teste.example, financeiro@cliente.example, financeiro@empresa.example", Recebido)
+            ' Every PDF of the folder whose name holds the document's number goes along.
+            Assert.Contains("filename=4321-1-01042025.pdf", Recebido)
+            Assert.Contains("filename=4321-2-01052025.pdf", Recebido)
+            Assert.DoesNotContain("9999", Recebido)
+            Directory.Delete(Pasta, True)
+        Finally
+            Executa("delete from configuracoes; insert into configuracoes select * from configuracoes_guardadas; drop table configuracoes_guardadas")
+        End Try
     End Sub
 End Class
