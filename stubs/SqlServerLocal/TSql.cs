@@ -51,6 +51,9 @@ namespace SqlServerLocal
             // SCOPE_IDENTITY(), @@IDENTITY (002 AcessoDadosST.vb:493/566/573, AcessoAdoNet.vb:587,
             // 008 FornecedorNfeFenravanDapper.vb:105, cClassFenravanDapper.vb:84, NFSeDapper.vb:104).
             s = Regex.Replace(s, @"\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "LAST_INSERT_ID()", I);
+            // IDENTITY(seed,step) column -> AUTO_INCREMENT, which counts from 1 by 1 as the program's
+            // IDENTITY(1,1) does (008 ADOImpostoGeralRepository.vb:74).
+            s = Regex.Replace(s, @"\bIDENTITY\s*\(\s*1\s*,\s*1\s*\)", "AUTO_INCREMENT", I);
             // ISNULL(a,b) -> IFNULL (008 NFeFenravanIBD.vb:62, ProdutoAutoPecas.vb:920, 001 DAOMDFDapper.vb:112);
             // LEN -> CHAR_LENGTH (008 ADO/AdoMDFe.vb:748/787, MDFeDapper.vb:736/771);
             // SUBSTRING (x,...) with a space (008 NotaFenravan.vb:2093).
