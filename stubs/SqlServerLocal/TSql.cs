@@ -55,9 +55,11 @@ namespace SqlServerLocal
             // IDENTITY(1,1) does (008 ADOImpostoGeralRepository.vb:74).
             s = Regex.Replace(s, @"\bIDENTITY\s*\(\s*1\s*,\s*1\s*\)", "AUTO_INCREMENT", I);
             // ISNULL(a,b) -> IFNULL (008 NFeFenravanIBD.vb:62, ProdutoAutoPecas.vb:920, 001 DAOMDFDapper.vb:112);
-            // LEN -> CHAR_LENGTH (008 ADO/AdoMDFe.vb:748/787, MDFeDapper.vb:736/771);
+            // LEN -> CHAR_LENGTH (008 ADO/AdoMDFe.vb:748/787, MDFeDapper.vb:736/771, 001 FenravanSintegra.vb:109/345);
+            // IIF(c,a,b) -> IF (001 FenravanSintegra.vb:109/345);
             // SUBSTRING (x,...) with a space (008 NotaFenravan.vb:2093).
             s = Regex.Replace(s, @"\bISNULL\s*\(", "IFNULL(", I);
+            s = Regex.Replace(s, @"\bIIF\s*\(", "IF(", I);
             s = Regex.Replace(s, @"\bLEN\s*\(", "CHAR_LENGTH(", I);
             s = Regex.Replace(s, @"\bSUBSTRING\s+\(", "SUBSTRING(", I);
             // A number glued to the GROUP BY after it, ">0group by" (008 ADO/AdoMDFe.vb:748-749, :787-788): SQL Server
