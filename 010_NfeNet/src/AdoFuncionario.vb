@@ -162,12 +162,12 @@ Public Class AdoFuncionario
             StrSql &= "'" & TrataAspas(Lc.NumCT) & "',"
             StrSql &= "'" & TrataAspas(Lc.Funcao) & "',"
             If IsDate(Lc.DataAdmissao) Then
-                StrSql &= "'" & Lc.DataAdmissao & "',"
+                StrSql &= "'" & Format(CDate(Lc.DataAdmissao), "MM/dd/yy") & "',"
             Else
                 StrSql &= "Null,"
             End If
             If IsDate(Lc.DataDemissao) Then
-                StrSql &= "'" & Lc.DataDemissao & "',"
+                StrSql &= "'" & Format(CDate(Lc.DataDemissao), "MM/dd/yy") & "',"
             Else
                 StrSql &= "Null,"
             End If
@@ -215,12 +215,12 @@ Public Class AdoFuncionario
                 StrSql &= "NumCT='" & TrataAspas(Lc.NumCT) & "',"
                 StrSql &= "Funcao='" & TrataAspas(Lc.Funcao) & "',"
                 If IsDate(Lc.DataAdmissao) Then
-                    StrSql &= "DataAdmissao='" & Lc.DataAdmissao & "',"
+                    StrSql &= "DataAdmissao='" & Format(CDate(Lc.DataAdmissao), "MM/dd/yy") & "',"
                 Else
                     StrSql &= "DataAdmissao=Null,"
                 End If
                 If IsDate(Lc.DataDemissao) Then
-                    StrSql &= "DataDemissao='" & Lc.DataDemissao & "',"
+                    StrSql &= "DataDemissao='" & Format(CDate(Lc.DataDemissao), "MM/dd/yy") & "',"
                 Else
                     StrSql &= "DataDemissao=Null,"
                 End If

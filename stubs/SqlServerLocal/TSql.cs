@@ -4,7 +4,6 @@
 // of the forms below passes unchanged. Each rule names the code that sends the form (file:line).
 using System;
 using System.Collections.Generic;
-using System.Linq;
 using System.Text.RegularExpressions;
 
 namespace SqlServerLocal
@@ -20,9 +19,12 @@ namespace SqlServerLocal
             // escapes, so its backslashes are doubled for MariaDB (paths such as C:\Schemas in
             // ConfiguracaoTransmissao, written by 001 FRMConfiguracaoNFE).
             var lits = new List<string>();
+            // Date text ('12/10/26', 'MM/dd/yyyy HH:mm:ss') is read month first, as SQL Server reads it for a login
+            // with its default language, and handed on as 'yyyy-MM-dd' (MariaDB would read it year first), whatever
+            // table it goes to (010 ImportaXML.vb:1804, AdoFuncionario.vb:165/170/218/223, 008 NotaAutoPecas.vb:125).
             string s = Regex.Replace(sql, @"'(?:[^']|'')*'", m =>
             {
-                lits.Add(m.Value.Replace("\\", "\\\\"));
+                lits.Add(Regex.Replace(m.Value.Replace("\\", "\\\\"), @"^'(\d{1,2})/(\d{1,2})/(\d{2}|\d{4})(\s+\d{1,2}:\d{2}(?::\d{2})?)?'$", Data));
                 return "\u0001" + (lits.Count - 1) + "\u0002";
             });
 
@@ -114,30 +116,17 @@ namespace SqlServerLocal
             s = Regex.Replace(s, @"\bFROM\s+sys\.tables\s+WHERE\s+name\s*=",
                 "FROM information_schema.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME =", I);
 
-            // 'dd/MM/yy' text given to tblfuncionario's DataAdmissao and DataDemissao (010 AdoFuncionario.vb:165, :170,
-            // :218, :223): read day first, as SQL Server with a Portuguese login (DATEFORMAT dmy) reads it, and handed on
-            // as 'yyyy-MM-dd' (MariaDB would read it year first).
-            Match f = Regex.Match(s, @"^\s*(?:INSERT\s+INTO\s+tblfuncionario\s*\(([^)]*)\)\s*VALUES\s*\(([^)]*)\)|UPDATE\s+tblfuncionario\s+SET\s)", I);
-            if (f.Success)
-            {
-                var pares = f.Groups[1].Success
-                    ? f.Groups[1].Value.Split(',').Zip(f.Groups[2].Value.Split(','), (c, v) => c.Trim() + "=" + v.Trim())
-                    : Regex.Matches(s, @"\w+\s*=\s*\u0001\d+\u0002").Cast<Match>().Select(a => a.Value);
-                foreach (string par in pares)
-                {
-                    Match d = Regex.Match(par, @"^(?:DataAdmissao|DataDemissao)\s*=\s*\u0001(\d+)\u0002$", RegexOptions.IgnoreCase);
-                    if (!d.Success) continue;
-                    int n = int.Parse(d.Groups[1].Value);
-                    lits[n] = Regex.Replace(lits[n], @"^'(\d{1,2})/(\d{1,2})/(\d{2}|\d{4})'$", m =>
-                    {
-                        int ano = int.Parse(m.Groups[3].Value);
-                        if (ano < 100) ano += ano < 50 ? 2000 : 1900;
-                        return string.Format("'{0:D4}-{1:D2}-{2:D2}'", ano, int.Parse(m.Groups[2].Value), int.Parse(m.Groups[1].Value));
-                    });
-                }
-            }
-
             return Regex.Replace(s, "\u0001(\\d+)\u0002", m => lits[int.Parse(m.Groups[1].Value)]);
+        }
+
+        // 'MM/dd/yy[yy][ time]' as 'yyyy-MM-dd[ time]'; a two-digit year below 50 is 20yy, as on SQL Server. Text that
+        // is no date month first stays as it is.
+        static string Data(Match m)
+        {
+            int mes = int.Parse(m.Groups[1].Value), dia = int.Parse(m.Groups[2].Value), ano = int.Parse(m.Groups[3].Value);
+            if (ano < 100) ano += ano < 50 ? 2000 : 1900;
+            if (mes < 1 || mes > 12 || dia < 1 || dia > DateTime.DaysInMonth(ano, mes)) return m.Value;
+            return string.Format("'{0:D4}-{1:D2}-{2:D2}{3}'", ano, mes, dia, m.Groups[4].Value);
         }
 
         // Where the statement or parenthesised select that holds position i ends: at the ")" that closes its
