@@ -1,5 +1,7 @@
 // Stand-in for Crystal Reports (namespace CrystalDecisions.Windows.Forms): not the vendor's viewer.
-// A UserControl showing the report it is handed as plain text (parameters, then each table's records).
+// A UserControl showing the report it is handed as plain text (parameters, then each table's records), one line
+// per list item: a month of notes shows at once, where a TextBox measured each long line first.
+using System;
 using System.Drawing;
 using System.Windows.Forms;
 using CrystalDecisions.CrystalReports.Engine;
@@ -14,18 +16,16 @@ namespace CrystalDecisions.Windows.Forms
 
     public class CrystalReportViewer : UserControl
     {
-        private readonly TextBox text = new TextBox();
+        private readonly ListBox lines = new ListBox();
         private object reportSource;
 
         public CrystalReportViewer()
         {
-            text.Multiline = true;
-            text.ReadOnly = true;
-            text.ScrollBars = ScrollBars.Both;
-            text.WordWrap = false;
-            text.Dock = DockStyle.Fill;
-            text.Font = new Font(FontFamily.GenericMonospace, 9f);
-            Controls.Add(text);
+            lines.HorizontalScrollbar = true;
+            lines.IntegralHeight = false;
+            lines.Dock = DockStyle.Fill;
+            lines.Font = new Font(FontFamily.GenericMonospace, 9f);
+            Controls.Add(lines);
         }
 
         public int ActiveViewIndex { get; set; }
@@ -61,7 +61,8 @@ namespace CrystalDecisions.Windows.Forms
             ReportDocument doc = reportSource as ReportDocument;
             IReportSource source = reportSource as IReportSource;
             if (doc == null && source != null) doc = source.CreateReport();
-            text.Text = doc == null ? string.Empty : doc.PlainText();
+            lines.Items.Clear();
+            if (doc != null) lines.Items.AddRange(doc.PlainText().TrimEnd().Split(new[] { Environment.NewLine }, StringSplitOptions.None));
         }
     }
 }
