@@ -11,7 +11,9 @@
 #      <version>.zip files; stubs/SefazLocal/ftp-setup.sh),
 #   3. the local SQL Server stand-in (stubs/SqlServerLocal) on 127.0.0.1:1433, handing on to MariaDB:
 #      Nfe_Net.ini names TipoBanco=SQLSERVER (the FENRAVAN edition's SqlClient classes),
-#   4. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
+#   4. the DANFE printer's stand-in (stubs/UniDanfe, unidanfe.exe) where the program looks for it,
+#      C:\Unimake, which on Linux is the folder C:/Unimake beside the exe (001 ImpressaoDANFE),
+#   5. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
 #      UniNfeConfig.xml are read beside the exe).
 # Usage: scripts/start-nfe.sh            (NFE_EXE=... to run another build)
 set -e
@@ -20,6 +22,7 @@ HERE=$(cd "$(dirname "$0")/.." && pwd)
 EXE=${NFE_EXE:-$HERE/010_NfeNet/src/bin/Debug/NFe.exe}
 SQLSRV=${SQLSERVER_EXE:-$HERE/stubs/SqlServerLocal/bin/Debug/SqlServerLocal.exe}
 STUB=${SEFAZ_EXE:-$HERE/stubs/SefazLocal/bin/Debug/SefazLocal.exe}
+DANFE=${UNIDANFE_EXE:-$HERE/stubs/UniDanfe/bin/Debug/unidanfe.exe}
 DATA=$HERE/010_NfeNet/src
 
 sh "$HERE/scripts/db-setup.sh"
@@ -36,6 +39,12 @@ sh "$HERE/scripts/schemas-setup.sh" "$DIR/C:/Schemas" || echo "start-nfe: no SEF
 for f in Nfe_Net.ini ConfiguracaoSoma.txt UniNfeConfig.xml; do
     [ -f "$DIR/$f" ] || cp "$DATA/$f" "$DIR/$f"
 done
+
+if [ -f "$DANFE" ]; then
+    mkdir -p "$DIR/C:/Unimake" && cp "$DANFE" "$DIR/C:/Unimake/unidanfe.exe"
+else
+    echo "start-nfe: $DANFE not built; no DANFE is written" >&2
+fi
 
 STUB_PID=
 SQLSRV_PID=

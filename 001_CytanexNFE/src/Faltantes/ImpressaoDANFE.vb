@@ -16,6 +16,9 @@ Public Class ImpressaoDANFE
     Public Shared Sub GeraPeloUnidanfe(ByVal Arquivo As String, Optional ByVal Nota As Percistencia.NotaFiscal = Nothing)
         Dim Programa As String = LocalizaUnidanfe()
         If Programa.Length = 0 Then Exit Sub
+        ' Where "\" is no separator (Linux) it is a character of the XML's name, and Mono splits the
+        ' arguments as a shell does, reading "\" as an escape: it is doubled to arrive as it is.
+        If IO.Path.DirectorySeparatorChar <> "\"c Then Arquivo = Arquivo.Replace("\", "\\")
         Process.Start(New ProcessStartInfo(Programa, Arquivo))
     End Sub
 
@@ -27,8 +30,11 @@ Public Class ImpressaoDANFE
     End Sub
 
     Private Shared Function LocalizaUnidanfe() As String
-        If Not IO.Directory.Exists(PastaUnimake) Then Return ""
-        For Each Arquivo As String In IO.Directory.GetFiles(PastaUnimake, "unidanfe*", IO.SearchOption.AllDirectories)
+        ' A full path: where "\" is no separator (Linux), C:\Unimake is the folder C:/Unimake under the working
+        ' folder, as Mono starts no program whose path holds a "\"; on Windows the path is kept as it is.
+        Dim Pasta As String = IO.Path.GetFullPath(PastaUnimake.Replace("\"c, IO.Path.DirectorySeparatorChar))
+        If Not IO.Directory.Exists(Pasta) Then Return ""
+        For Each Arquivo As String In IO.Directory.GetFiles(Pasta, "unidanfe*", IO.SearchOption.AllDirectories)
             If IO.Path.GetFileName(Arquivo).ToUpper = "UNIDANFE.EXE" Then Return Arquivo
         Next
         Return ""
