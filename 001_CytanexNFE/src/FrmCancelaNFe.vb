@@ -613,17 +613,11 @@ Public Class FrmCancelaNFe
                 If Microsoft.VisualBasic.Right(LcNomeDoArquivoXml, 1) <> "\" Then
                     LcNomeDoArquivoXml = LcNomeDoArquivoXml & "\"
                 End If
-                LcNomeDoArquivoXml = LcNomeDoArquivoXml & "Autorizados\" & Format(List_Nota(0).Emissao, "yyyyMM") & "\"
-                LcNomeDoArquivoXml = LcNomeDoArquivoXml & List_Nota(0).ChaveAcesso & "-procNFe.xml"
+                LcNomeDoArquivoXml = IO.Path.Combine(LcNomeDoArquivoXml, "Autorizados", Format(List_Nota(0).Emissao, "yyyyMM"), List_Nota(0).ChaveAcesso & "-procNFe.xml")
 
             End If
             If Not IO.File.Exists(LcNomeDoArquivoXml) Then
-                LcNomeDoArquivoXml = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
-                If Microsoft.VisualBasic.Right(LcNomeDoArquivoXml, 1) <> "\" Then
-                    LcNomeDoArquivoXml = LcNomeDoArquivoXml & "\"
-                End If
-                LcNomeDoArquivoXml = LcNomeDoArquivoXml & "Autorizados\" & Format(List_Nota(0).Emissao, "yyyyMM") & "\"
-                LcNomeDoArquivoXml = LcNomeDoArquivoXml & "Canc-" & List_Nota(0).NumeroNota & "-procNFe.xml"
+                LcNomeDoArquivoXml = IO.Path.Combine(BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento, "Autorizados", Format(List_Nota(0).Emissao, "yyyyMM"), "Canc-" & List_Nota(0).NumeroNota & "-procNFe.xml")
             End If
             ImpressaoDANFE.GeraPeloUnidanfe(LcNomeDoArquivoXml, List_Nota(0))
 

@@ -758,14 +758,16 @@ Public Class UtilNFe
                 '  1) Caminho principal
                 If System.IO.File.Exists(Cam.CaminhoAutorizado) Then
                     CaminhoArquivo = Cam.CaminhoAutorizado
-                    XML.Load(Cam.CaminhoAutorizado)
+                    ' Loaded from its bytes: given the path, XmlDocument reads "C:\..." as a URI, which Mono
+                    ' turns into another path where "\" is no separator (Linux).
+                    XML.Load(New MemoryStream(File.ReadAllBytes(Cam.CaminhoAutorizado)))
                     ArquivoOK = True
                 Else
                     '  2) Fallback legado na pasta principal
                     Dim legado = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Cam.CaminhoAutorizado), ChavesAcesso & "-procNFe.xml")
                     If System.IO.File.Exists(legado) Then
                         CaminhoArquivo = legado
-                        XML.Load(CaminhoArquivo)
+                        XML.Load(New MemoryStream(File.ReadAllBytes(CaminhoArquivo)))
                         ArquivoOK = True
                     End If
                 End If
@@ -773,7 +775,7 @@ Public Class UtilNFe
                 ' --- 3️) Fallback: pasta de histórico ---
                 If Not ArquivoOK AndAlso System.IO.File.Exists(Cam.CaminhoAutorizadosHistorico) Then
                     CaminhoArquivo = Cam.CaminhoAutorizadosHistorico
-                    XML.Load(CaminhoArquivo)
+                    XML.Load(New MemoryStream(File.ReadAllBytes(CaminhoArquivo)))
                     ArquivoOK = True
                 End If
 
@@ -788,7 +790,7 @@ Public Class UtilNFe
 
                 If System.IO.File.Exists(Cam.CaminhoAutorizadosHistorico) Then
                     CaminhoArquivo = Cam.CaminhoAutorizadosHistorico
-                    XML.Load(Cam.CaminhoAutorizadosHistorico)
+                    XML.Load(New MemoryStream(File.ReadAllBytes(Cam.CaminhoAutorizadosHistorico)))
                     ArquivoOK = True
                 End If
             End If

@@ -125,6 +125,27 @@ Public Class EventosNotaTests
         Assert.Matches("^1\d{14}$", Gravada.ProtocoloCancelamento)
         Dim Historico = New DAONotaFiscal(Conexao, Nothing).PesquisaHistorico(Nota.NumeroNota, "", "", "", "")
         Assert.Contains(Historico, Function(H) H.Retorno.StartsWith("Gerando Cancelamento da NFe Resposta Sefaz:135"))
+        ' Then ImprimeCancelamento (direct transmission) hands the note's authorised XML to UniDANFE
+        ' (C:\Unimake\unidanfe.exe, put there by scripts/test.sh), which writes the DANFE beside it.
+        Dim Xml = UtilNFe.Get_Caminho_NFe_Completo(0, Nota.ChaveAcesso, CStr(Nota.Emissao), Nota.NumeroNota).CaminhoAutorizado
+        Dim Danfe = Path.Combine(Path.GetDirectoryName(Xml), Nota.ChaveAcesso & "-danfe.txt")
+        Dim Limite = Date.Now.AddSeconds(20)
+        While Not File.Exists(Danfe) AndAlso Date.Now < Limite
+            Threading.Thread.Sleep(200)
+        End While
+        Assert.True(File.Exists(Danfe), Danfe & Servidor.Log)
+    End Sub
+
+    ''' <summary>
+    ''' "Visualizar DANFE" of an authorised note (FrmNotaFiscalSaida.CmdDanfe, direct transmission) prints
+    ''' when UtilNFe.Recupera_XML_Base_NF_E_Salva gives the note's XML: here from the file the
+    ''' authorisation filed, as on every reprint after the first.
+    ''' </summary>
+    <Fact>
+    Public Sub ReimpressaoDoDanfeLeOXmlGuardado()
+        Dim Nota = NotaAutorizada()
+        Dim Xml = UtilNFe.Recupera_XML_Base_NF_E_Salva(Nota.ChaveAcesso, CStr(Nota.Emissao), Nota.NumeroNota, 0, Nota.NomeCliente)
+        Assert.Contains("NFe" & Nota.ChaveAcesso, Xml.InnerXml)
     End Sub
 
     <Fact>
