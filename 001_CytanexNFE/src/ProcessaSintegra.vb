@@ -737,6 +737,7 @@ Public Class ProcessaSintegra
             Registro.AliquotaIcms = AcertaNumeroSIntegra(DadosNota.Icms, 2, 4)
             ' Cancelled notes are flagged "S"; entry notes are always written with "N".
             Registro.SituacaoNota = IIf(Dados.Cancelada, "S", "N")
+            Registro.ValorNFTotal = CStr(Dados.Total)
             Me.Lista50.Add(Registro)
             Retorno = True
         Catch ex As Exception
@@ -1494,8 +1495,8 @@ Public Class ProcessaSintegra
             ' on a note's records being consecutive, as they are appended note by note.
             For c As Integer = 0 To ListaRegistro50.Count - 1
                 If NumeroNota <> ListaRegistro50(c).Numero Then
-                    ' ValorNFTotal is the plain-text invoice total filled in GeraEtradaRegistro50;
-                    ' it is not part of the written file.
+                    ' ValorNFTotal is the plain-text invoice total filled in GeraEtradaRegistro50 and
+                    ' GeraSaidaRegistro50; it is not part of the written file.
                     ListaRegistro50(c).ValorTotal = ListaRegistro50(c).ValorNFTotal
                     NumeroNota = ListaRegistro50(c).Numero
                 Else

@@ -76,7 +76,8 @@ Public Class FenravanProgramasTests
     ''' <summary>
     ''' "Gerar Sintegra" for January 2005, a month holding one transmitted note of its own (two items of
     ''' CFOP 5102 at 18%, 25.00 in all): the file has that note's record 50 (the customer's CNPJ, IE,
-    ''' date, UF, model 55, series 1, number, CFOP, total, base, ICMS, rate) and its records 54.
+    ''' date, UF, model 55, series 1, number, CFOP, total, base, ICMS, rate) and its records 54; the
+    ''' window's grid shows the note's total as the exit CFOP's Valor Contábil.
     ''' </summary>
     <Fact>
     Public Sub FenravanSintegraGeraOArquivoDoMesComAsNotas()
@@ -87,10 +88,12 @@ Public Class FenravanProgramasTests
         ' The record 50 shows the note's CodNota; its items name it by its Codigo.
         Dim Codigo = Banco("insert into NotaFiscalSaida (CodNota, CodCliente, Emissao, Transmitida, Status, Serie, TipoNota, ValorTotalProduto) values (@p0, @p1, '2005-01-10', 1, 'Autorizado o uso da NF-e', '1', 'Nfe', 25)", Numero, Cliente)
         Banco("insert into dadosNfSaida (CodNota, Item, CodProduto, Quantidade, ValorUnitario, ValorTotal, Icms, Cst, CFOP) values (@p0, 1, 1, 2, 5, 10, 18, '00', '5102'), (@p0, 2, 2, 1, 15, 15, 18, '00', '5102')", Codigo)
+        Dim Contabil As Object = Nothing
         NaJanela = Sub(Janela)
                        Controle(Of DateTimePicker)(Janela, "DataI").Value = #1/1/2005#
                        Controle(Of DateTimePicker)(Janela, "DataF").Value = #1/31/2005#
                        Controle(Of Button)(Janela, "CmdGerar").PerformClick()
+                       Contabil = CType(Controle(Of DataGridView)(Janela, "DataGridView1").DataSource, DataTable).Select("CFOP = '5102'").Single()("Valor")
                    End Sub
         Try
             Assert.Equal("FrmSintegra", Executa("FenravanSintegra"))
@@ -105,6 +108,7 @@ Public Class FenravanProgramasTests
         Assert.Contains("50" & "22333444000155" & "0621234567890 " & "20050110" & "MG" & "55" & "001" & CStr(Numero) & "5102" & "P" &
                         "0000000002500" & "0000000002500" & "0000000000450" & "0000000000000" & "0000000000000" & "1800" & "N", Linhas)
         Assert.Equal(2, Linhas.Count(Function(L) L.StartsWith("54" & "22333444000155" & "55" & "001" & CStr(Numero) & "5102")))
+        Assert.Equal(25D, CDec(Contabil))
         File.Delete(Arquivo)
     End Sub
 End Class
