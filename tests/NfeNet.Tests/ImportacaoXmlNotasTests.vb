@@ -119,6 +119,8 @@ Public Class ImportacaoXmlNotasTests
         Assert.Equal("CANCELADA", CStr(Valor("SELECT Status FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave", Chaves(0))))
         Assert.True(File.Exists(Path.Combine(Mes, Chaves(0) & "- Cancelamento-procNFe.xml")))
         Assert.Equal("Correcao importada", CStr(Valor("SELECT Evento FROM cartacorrecao WHERE ChaveAcesso = @Chave", Chaves(1))))
+        ' The letter's date, written as 'MM/dd/yy' text (GravaCarta), read month first as SQL Server reads it.
+        Assert.Equal(#3/15/2024#, CDate(Valor("SELECT Data FROM cartacorrecao WHERE ChaveAcesso = @Chave", Chaves(1))))
         Directory.Delete(Pasta, True)
     End Sub
 End Class

@@ -90,4 +90,36 @@ Public Class ServidorSqlTests
 
         Assert.Equal(#3/31/2030 11:59:59 PM#, New ADO.AdoCertificado("FENRAVAN", "FENRAVAN").Lista(Cnpj).Single().Vencimento)
     End Sub
+
+    ''' <summary>
+    ''' Fiscal > Imposto geral (001 FrmImpostoGeral.AbreDao) on a database without its table: the SQL Server
+    ''' repository creates it (Id INT IDENTITY(1,1)), then a rule is saved, listed under the Id the insert
+    ''' gave it, and edited. A table already there is set aside meanwhile and put back.
+    ''' </summary>
+    <Fact>
+    Public Sub ImpostoGeralCriaATabelaEGuardaEEditaUmaRegra()
+        Inicia()
+        Dim Banco = Sub(Sql As String)
+                        Using Cn As New MySqlConnection("server=127.0.0.1;port=3306;user id=nfe;password=nfe;database=nfe"), Cmd As New MySqlCommand(Sql, Cn)
+                            Cn.Open()
+                            Cmd.ExecuteNonQuery()
+                        End Using
+                    End Sub
+        Dim Existia = Linhas("SHOW TABLES LIKE 'impostogeral'", Nothing).Count > 0
+        If Existia Then Banco("RENAME TABLE ImpostoGeral TO ImpostoGeralGuardado")
+        Try
+            Using Repositorio As New ADOImpostoGeralRepository
+                Repositorio.CriarTabelaSeNaoExistir()
+                Dim Regra As New ImpostoGeral With {.CFOP = "5102", .CST = "00", .AliquotaIcms = 18D, .CstPisCofins = "01"}
+                Dim Id = Repositorio.Salvar(Regra)
+                Assert.Equal(Id, Repositorio.ListarTodos().Single(Function(R) R.CFOP = "5102").Id)
+                Regra.AliquotaIcms = 12D
+                Assert.Equal(Id, Repositorio.Salvar(Regra))
+                Assert.Equal(12D, Repositorio.ObterPorId(Id).AliquotaIcms)
+            End Using
+        Finally
+            Banco("DROP TABLE IF EXISTS ImpostoGeral")
+            If Existia Then Banco("RENAME TABLE ImpostoGeralGuardado TO ImpostoGeral")
+        End Try
+    End Sub
 End Class
