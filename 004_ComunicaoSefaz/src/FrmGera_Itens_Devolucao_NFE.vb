@@ -309,9 +309,11 @@ Public Class FrmGera_Itens_Devolucao_NFE
             For Each I In Lista_Itens_Devolucao
                 For K = 0 To GridD.Rows.Count - 1
                     If GridD.Rows(K).Cells(0).Value = I.NumeroItem Then
-                        ' This reads column 11's display text, so CFOP gets the code shown, not
-                        ' the combo Id. Rows are matched by NumeroItem in column 0.
-                        I.CFOP = GridD.Rows(K).Cells(11).FormattedValue.ToString
+                        ' CFOP gets the code column 11 shows, not the combo Id. Mono's combo cell
+                        ' formats the Id itself, so the Id is looked up in the combo's list. Rows
+                        ' are matched by NumeroItem in column 0.
+                        Dim Escolhido = Lista_CFOP.Find(Function(p) CStr(p.Id) = CStr(GridD.Rows(K).Cells(11).Value))
+                        I.CFOP = If(Escolhido IsNot Nothing, Escolhido.CFOP, GridD.Rows(K).Cells(11).FormattedValue.ToString)
 
                         Exit For
                     End If
@@ -351,6 +353,7 @@ Public Class FrmGera_Itens_Devolucao_NFE
             If Lista(0).IdFornecedor = 0 Then
                 Dim NFornecedor As New Cliente
                 NFornecedor.Nome = Razao.Text.Trim
+                NFornecedor.Fantasia = Fantasia.Text
                 NFornecedor.CNPJ = CNPJ.Text
                 NFornecedor.InscricaoEstadual = IE.Text
                 NFornecedor.Endereco = Rua.Text

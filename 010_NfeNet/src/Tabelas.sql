@@ -1374,7 +1374,8 @@ CREATE TABLE IF NOT EXISTS Produto (
 );
 CREATE TABLE IF NOT EXISTS produtofornecedor (
   CodFornecedor BIGINT DEFAULT 0,
-  CodProduto BIGINT DEFAULT 0
+  CodProduto BIGINT DEFAULT 0,
+  CodProdutoFornecedor VARCHAR(60)
 );
 CREATE TABLE IF NOT EXISTS produtoimposto (
   AliquotaConfins DOUBLE DEFAULT 0,
@@ -1738,7 +1739,7 @@ CREATE TABLE IF NOT EXISTS tblFornecedor (
   Rua VARCHAR(150),
   UF VARCHAR(150),
   CPF VARCHAR(150),
-  codcidade BIGINT DEFAULT 0,
+  codcidade BIGINT NULL,
   PRIMARY KEY (CodFornecedor)
 );
 CREATE TABLE IF NOT EXISTS tblFuncionario (
@@ -2379,6 +2380,12 @@ ALTER TABLE ncm ADD COLUMN IF NOT EXISTS ex VARCHAR(60);
 # them without a null check, and 008 produtoFenravan.IncluirProduto (a product the invoice window adds) leaves them out.
 ALTER TABLE tblmercadoria MODIFY COLUMN IF EXISTS maximo DOUBLE DEFAULT 0, MODIFY COLUMN IF EXISTS minimo DOUBLE DEFAULT 0;
 UPDATE tblmercadoria SET Balanca=COALESCE(Balanca,0), maximo=COALESCE(maximo,0), minimo=COALESCE(minimo,0) WHERE Balanca IS NULL OR maximo IS NULL OR minimo IS NULL;
+# The supplier's product code that links a supplier's item to the company's product (008 ProdutoBaseFenravan.Lista_Vinculo).
+ALTER TABLE produtofornecedor ADD COLUMN IF NOT EXISTS CodProdutoFornecedor VARCHAR(60);
+# A supplier's city code only when one is known: FornecedorFenravan reads codcidade before the city's name, and the
+# supplier the devolução by XML registers (FornecedorNfeFenravan.Incluir_Fornecedor_NFe) has the name only.
+ALTER TABLE tblFornecedor MODIFY COLUMN IF EXISTS codcidade BIGINT NULL DEFAULT NULL;
+UPDATE tblFornecedor SET codcidade=NULL WHERE codcidade=0;
 # The FENRAVAN note's instalments, contingency, devolução and receiver columns (NotaFenravan Grava_Nota, CriaLista),
 # and ArquivoXml.Arquivo as bytes, as ArquivoFenravan writes and reads it (CabecalhoNFe.Arquivo too: ADOCabecalhoNFe).
 ALTER TABLE NotaFiscalSaida ADD COLUMN IF NOT EXISTS Vencimento1 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento2 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento3 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento4 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento5 DATETIME NULL, ADD COLUMN IF NOT EXISTS ValorDuplicata DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata1 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata2 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata3 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata4 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS DataContigencia DATETIME NULL, ADD COLUMN IF NOT EXISTS horaContigencia VARCHAR(10) NULL, ADD COLUMN IF NOT EXISTS justificativa VARCHAR(255) NULL, ADD COLUMN IF NOT EXISTS ValorTotalIPI_Devolucao DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorIcmsDesoneracao DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS Recebedor VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_CNPJ VARCHAR(20) NULL, ADD COLUMN IF NOT EXISTS Recebedor_IE VARCHAR(20) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Endereco VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Numero VARCHAR(10) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Complemento VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Bairro VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Municipio VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_CodMunicipio VARCHAR(7) NULL, ADD COLUMN IF NOT EXISTS Recebedor_UF VARCHAR(2) NULL, ADD COLUMN IF NOT EXISTS Recebedor_CEP VARCHAR(9) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Tel VARCHAR(20) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Email VARCHAR(100) NULL, ADD COLUMN IF NOT EXISTS formapgto VARCHAR(50) NULL;

@@ -2,6 +2,8 @@ Imports System.IO
 Imports System.Net
 Imports BeltaRex
 Imports ComunicaoSefaz
+Imports Cytanex.NFE
+Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
@@ -9,7 +11,9 @@ Imports Xunit
 ''' FrmGera_Itens_Devolucao_NFE, "Buscar XML" -> DevolucaoNFe) on the SQL Server stand-in (the fixture's ini names
 ''' it) and the local SEFAZ replacement: a supplier's note issued to the company,
 ''' recorded at the SEFAZ replacement first and kept nowhere here, is found by its key: the ciência
-''' da operação is sent, the XML downloaded and recorded, and its data come back for the return.
+''' da operação is sent, the XML downloaded and recorded, and its data come back for the return. "Todos" and
+''' "CONFIRMAR ITENS" hand the items, linked to the company's product by the supplier's code (produtofornecedor)
+''' and taxed by the product's return rule, to the invoice window, which launches them.
 ''' </summary>
 <Collection("Servidores")>
 Public Class DevolucaoXmlTests
@@ -22,7 +26,7 @@ Public Class DevolucaoXmlTests
     End Sub
 
     ''' <summary>The supplier's note (emitter 11444777000161) to CnpjEmpresa, signed, sent to the SEFAZ replacement.</summary>
-    Private Function NotaDoFornecedor(CnpjEmpresa As String, Numero As String) As String
+    Private Function NotaDoFornecedor(CnpjEmpresa As String, Numero As String, CodigoItem As String) As String
         Dim Chave = "31" & Date.Today.ToString("yyMM") & "11444777000161" & "55" & "001" & Numero.PadLeft(9, "0"c) & "1" & "20240315"
         Dim Soma = 0
         For I = 0 To 42
@@ -40,7 +44,7 @@ Public Class DevolucaoXmlTests
                                   <xMun>BELO HORIZONTE</xMun><UF>MG</UF><CEP>30110000</CEP><cPais>1058</cPais><xPais>BRASIL</xPais></enderEmit><CRT>3</CRT></emit>
                           <dest><CNPJ><%= CnpjEmpresa %></CNPJ><xNome>EMPRESA</xNome><indIEDest>9</indIEDest></dest>
                           <det nItem="1">
-                              <prod><cProd>F100</cProd><cEAN>SEM GTIN</cEAN><xProd>PECA DO FORNECEDOR</xProd><NCM>84713012</NCM><CFOP>5102</CFOP>
+                              <prod><cProd><%= CodigoItem %></cProd><cEAN>SEM GTIN</cEAN><xProd>PECA DO FORNECEDOR</xProd><NCM>84713012</NCM><CFOP>5102</CFOP>
                                   <uCom>UN</uCom><qCom>4.0000</qCom><vUnCom>25.0000</vUnCom><vProd>100.00</vProd><cEANTrib>SEM GTIN</cEANTrib>
                                   <uTrib>UN</uTrib><qTrib>4.0000</qTrib><vUnTrib>25.0000</vUnTrib><indTot>1</indTot></prod>
                               <imposto><ICMS><ICMS00><orig>0</orig><CST>00</CST><modBC>3</modBC><vBC>100.00</vBC><pICMS>18.00</pICMS><vICMS>18.00</vICMS></ICMS00></ICMS></imposto>
@@ -68,27 +72,166 @@ Public Class DevolucaoXmlTests
         Return Chave
     End Function
 
-    <Fact>
-    Public Sub NotaDoFornecedorBaixadaComCienciaParaADevolucao()
-        Dim Empresa = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
-        Dim Chave = NotaDoFornecedor(UtilNFe.AcertaCamposNumero(Empresa.CNPJ), CStr(Now.Ticks Mod 100000000))
-
-        ' The window FrmNotaFiscalSaida's "Devolução por XML" opens: the key typed, "Buscar XML" clicked.
-        Using Janela As New FrmGera_Itens_Devolucao_NFE(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
-            Janela.Show()
-            Janela.Controls.Find("ChaveAcesso", True)(0).Text = Chave
-            CType(Janela.Controls.Find("CmdBuscaXML", True)(0), Button).PerformClick()
-
-            Assert.True(Janela.Controls.Find("Razao", True)(0).Text = "FORNECEDOR DE TESTE LTDA", "sem dados " & Servidor.Log)
-            Assert.Equal("11444777000161", UtilNFe.AcertaCamposNumero(Janela.Controls.Find("CNPJ", True)(0).Text))
-            Dim Itens = CType(Janela.Controls.Find("GridN", True)(0), DataGridView)
-            Assert.Equal(1, Itens.Rows.Count)
-            Assert.Equal("PECA DO FORNECEDOR", CStr(Itens.Rows(0).Cells("GDescricao").Value))
-            Assert.Equal(4D, CDec(Itens.Rows(0).Cells("GQuantidade").Value))
+    Private Shared Function Executa(Sql As String, Optional Valor As Object = Nothing) As Object
+        Using Banco = ServidorLocal.Banco(), Comando As New MySqlCommand(Sql, Banco)
+            Comando.Parameters.AddWithValue("@Valor", Valor)
+            Return Comando.ExecuteScalar()
         End Using
+    End Function
+
+    <Fact>
+    Public Sub NotaDoFornecedorBaixadaEDevolvidaComOsItensDoProduto()
+        Dim Empresa = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
+        Dim Numero = CStr(Now.Ticks Mod 100000000)
+        Dim Chave = NotaDoFornecedor(UtilNFe.AcertaCamposNumero(Empresa.CNPJ), Numero, "F" & Numero)
+        ' The company's registers for that supplier: the supplier (as the devolução registers one), the product bought
+        ' from it, linked by the supplier's code, with its return rule inside the state, and the NCM in the NCM table.
+        Dim Fornecedores As New ADO.DAOFornecedorNFE(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
+        Dim Fornecedor = Fornecedores.Pesquisa_Fornecedor_CNPJ("11.444.777/0001-61")
+        Dim FornecedorNovo = Fornecedor = 0
+        If FornecedorNovo Then
+            Fornecedor = Fornecedores.Incluir_Fornecedor_NFe(New Percistencia.Cliente With {
+                .Nome = "FORNECEDOR DE TESTE LTDA", .CNPJ = "11.444.777/0001-61", .InscricaoEstadual = "0620000000001", .Endereco = "RUA DO FORNECEDOR",
+                .Numero = "10", .Complemento = "", .Bairro = "CENTRO", .Cidade = "BELO HORIZONTE", .Estado = "MG", .CEP = "30110000", .Fone1 = "",
+                .Fantasia = "", .CodCidade = "3106200"})
+        End If
+        Dim Produto = CLng(Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, Unidade, PrecoVenda, ClassificacaoFiscal, Ativo) VALUES (@Valor, 10, 'UN', 40, '84713012', 1); SELECT LAST_INSERT_ID()", "PECA COMPRADA " & Numero))
+        Executa("INSERT INTO produtofornecedor (CodFornecedor, CodProduto, CodProdutoFornecedor) VALUES (" & Fornecedor & ", " & Produto & ", @Valor)", "F" & Numero)
+        Dim Regra = CLng(Executa("INSERT INTO produtoimposto (CodigoProduto, Origem, TipoTributacao, AliquotaIcms, Estado, CFOP, SituacaoTributariaPIS, SituacaoTributariaConfins, origemProduto) VALUES (@Valor, 'Saida', 'ICMS 00 - Tributada integralmente', 18, 'MG', '5202', '49 - Outras operações de saida', '49 - Outras operações de saida', '0 - Nacional'); SELECT LAST_INSERT_ID()", Produto))
+        Dim NcmNovo = CLng(Executa("SELECT COUNT(*) FROM ncm WHERE Ncm = '84713012'")) = 0
+        If NcmNovo Then Executa("INSERT INTO ncm (Ncm, descricao, ex, vigenciainicio, vigenciafim) VALUES ('84713012', 'Maquinas portateis', '', @Valor, @Valor + INTERVAL 1 YEAR)", Date.Today)
+        ' A return nature (as the catalogue gives it) and the salesman the note is saved under.
+        Dim Natureza = CLng(Executa("INSERT INTO naturezaoperacao (nome, NomeNfe, origem, CfopDentro, CfopFora, CfopExterior, CFOPPadrao) VALUES (@Valor, @Valor, 'Saida', '5202', '6202', '7202', '5202'); SELECT LAST_INSERT_ID()", "DEVOLUCAO DE COMPRA " & Numero))
+        Dim Vendedor = CLng(Executa("INSERT INTO tblFuncionario (Nome, Ativo) VALUES (@Valor, 1); SELECT LAST_INSERT_ID()", "VENDEDOR " & Numero))
+        Dim Devolvida As Percistencia.PDevolucaoNFe = Nothing
+        Dim Mostrado As New List(Of String)
+        ' "Devolução por XML" as the user goes through it: the key typed, "Buscar XML", "Todos", "CONFIRMAR ITENS".
+        ' A fiscal check the launch of an item shows is noted and closed.
+        Dim Usuario As New Timer With {.Interval = 200}
+        AddHandler Usuario.Tick,
+            Sub()
+                For Each Janela In Application.OpenForms.OfType(Of FrmGera_Itens_Devolucao_NFE)().Where(Function(J) J.Visible AndAlso Mostrado.Count = 0).ToList()
+                    Janela.Controls.Find("ChaveAcesso", True)(0).Text = Chave
+                    CType(Janela.Controls.Find("CmdBuscaXML", True)(0), Button).PerformClick()
+                    Mostrado.Add(Janela.Controls.Find("Razao", True)(0).Text)
+                    Mostrado.Add(CStr(CType(Janela.Controls.Find("GridN", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow)().FirstOrDefault()?.Cells("GDescricao").Value))
+                    CType(Janela.Controls.Find("OptTodos", True)(0), CheckBox).Checked = True
+                    AddHandler Janela.Event_Lista_Itens_Devolucao, Sub(Lista) Devolvida = Lista
+                    CType(Janela.Controls.Find("CmdConfirmar", True)(0), Button).PerformClick()
+                    If Not Janela.IsDisposed Then Janela.Close()
+                Next
+            End Sub
+        Dim Conferencia As New Timer With {.Interval = 200}
+        AddHandler Conferencia.Tick,
+            Sub()
+                For Each Janela In Application.OpenForms.OfType(Of FrmValidacaoFiscal)().ToList()
+                    Mostrado.Add("conferência fiscal")
+                    Janela.Close()
+                Next
+            End Sub
+        Try
+            Using Nota As New FrmNotaFiscalSaida("")
+                Nota.Show()
+                Usuario.Start()
+                Conferencia.Start()
+                CType(Nota.Controls.Find("CmdDevolucaoXML", True)(0), Button).PerformClick()
+                Assert.Equal({"FORNECEDOR DE TESTE LTDA", "PECA DO FORNECEDOR"}, Mostrado)
+                Assert.True(Devolvida IsNot Nothing, Servidor.Log)
+                Assert.Equal(Fornecedor, Devolvida.IdFornecedor)
+                Dim Item = Devolvida.Itens.Single()
+                Assert.Equal({CStr(Produto), "5202", "00", "49"}, {CStr(Item.CodMercadoria), Item.CFOP, UtilNFe.AcertaCamposNumero(Item.CST_ICMS), UtilNFe.AcertaCamposNumero(Item.CST_PisCofins)})
+                Assert.Equal(Regra, CLng(Item.IdImposto))
+                Assert.Equal("5202", CStr(Executa("SELECT CFOP FROM produtoimposto WHERE Codigo = @Valor", Regra)))
+                ' The invoice window: the return to the supplier, with the product launched under its rule.
+                Assert.Equal("4- Devolução/Retorno", Nota.Controls.Find("FinalidadeEmissao", True)(0).Text)
+                Assert.Equal(CStr(Fornecedor), Nota.Controls.Find("CodCliente", True)(0).Text)
+                Dim Lancados = CType(Nota.Controls.Find("Itens", True)(0), DataGridView).Rows.Cast(Of DataGridViewRow)().Select(Function(L) CType(L.DataBoundItem, NotaFiscalDados)).ToList()
+                Assert.Equal({CStr(Produto) & "|5202|00|49|49|4"}, Lancados.Select(Function(L) String.Join("|", L.CodProduto, L.CFOP, L.CST, L.CstPis, L.CstCofins, CInt(L.Quantidade))).ToArray())
+                ' "Dados p/ finalizar" (disabled by the licence refusal; the test begins behind it, with the button's
+                ' handler) passes the fiscal check and opens FRMDadosTransp, where the note is saved ("Só gravar").
+                Nota.Controls.Find("CodVendedor", True)(0).Text = CStr(Vendedor)
+                GetType(FrmNotaFiscalSaida).GetMethod("CmdConfirmaNota_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Nota, {Nota, EventArgs.Empty})
+                Assert.Empty(Mostrado.Skip(2))
+                Assert.True(Application.OpenForms.OfType(Of FRMDadosTransp)().Any(), Servidor.Log)
+                Using Dados = Application.OpenForms.OfType(Of FRMDadosTransp)().Single()
+                    Dados.Controls.Find("CondPag", True)(0).Text = "0 - A Vista"
+                    GravaNotaTests.Gravar(Dados, False)
+                End Using
+            End Using
+            Dim Salva = CLng(Executa("SELECT CodNota FROM NotaReferencia WHERE ChaveAcesso = @Valor", Chave))
+            Assert.Equal("4|" & Fornecedor & "|1", CStr(Executa("SELECT CONCAT_WS('|', finalidadeEmissao, codcliente, EFORNECEDOR + 0) FROM NotaFiscalSaida WHERE codigo = @Valor", Salva)))
+            Assert.Equal(CStr(Produto) & "|5202|00|49|49", CStr(Executa("SELECT GROUP_CONCAT(CONCAT_WS('|', codproduto, CFOP, cst, cstpis, cstcofins)) FROM dadosNfSaida WHERE Codnota = @Valor", Salva)))
+        Finally
+            Usuario.Dispose()
+            Conferencia.Dispose()
+            For Each Tabela In {"dadosNfSaida WHERE Codnota", "NotaFiscalSaida WHERE codigo"}
+                Executa("DELETE FROM " & Tabela & " IN (SELECT CodNota FROM NotaReferencia WHERE ChaveAcesso = @Valor)", Chave)
+            Next
+            Executa("DELETE FROM NotaReferencia WHERE ChaveAcesso = @Valor", Chave)
+            Executa("DELETE FROM naturezaoperacao WHERE codigo = @Valor", Natureza)
+            Executa("DELETE FROM tblFuncionario WHERE CodFuncionario = @Valor", Vendedor)
+            Executa("DELETE FROM produtoimposto WHERE Codigo = @Valor", Regra)
+            Executa("DELETE FROM produtofornecedor WHERE CodProduto = @Valor", Produto)
+            Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
+            If NcmNovo Then Executa("DELETE FROM ncm WHERE Ncm = '84713012'")
+            If FornecedorNovo Then Executa("DELETE FROM tblfornecedor WHERE CodFornecedor = @Valor", Fornecedor)
+        End Try
         ' The downloaded XML is recorded as an incoming note's file.
         Dim Gravado = New ADO.AdoArquivoXML(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Recuperar("", "", "", Percistencia.TipoServico.DownloadXMLEntrada, Chave, "")
         Assert.True(Gravado.Count = 1, "sem xml gravado")
         Assert.Contains(Chave, Gravado(0).Arquivo)
+    End Sub
+    ''' <summary>Types Texto into a cell of the grid and leaves it, as the user does.</summary>
+    Private Shared Sub Digita(Grade As DataGridView, Linha As Integer, Coluna As String, Texto As String)
+        Grade.CurrentCell = Grade.Rows(Linha).Cells(Coluna)
+        Grade.BeginEdit(False)
+        Grade.EditingControl.Text = Texto
+        Grade.EndEdit()
+    End Sub
+
+    ''' <summary>
+    ''' A supplier the company has no register of: its items come unlinked, the user types the product's code, the
+    ''' CFOP, the CSTs; "CONFIRMAR ITENS" registers the supplier (FornecedorNfeFenravan) and hands the items on.
+    ''' </summary>
+    <Fact>
+    Public Sub FornecedorNovoCadastradoNaDevolucao()
+        Dim Empresa = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
+        Dim Numero = CStr(Now.Ticks Mod 100000000)
+        Dim Chave = NotaDoFornecedor(UtilNFe.AcertaCamposNumero(Empresa.CNPJ), Numero, "F" & Numero)
+        Dim Fornecedores As New ADO.DAOFornecedorNFE(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
+        ' A register of that supplier already there is set aside for the test.
+        Dim Existente = Fornecedores.Pesquisa_Fornecedor_CNPJ("11.444.777/0001-61")
+        Executa("UPDATE tblfornecedor SET CGC = 'teste' WHERE CodFornecedor = @Valor", Existente)
+        Dim Produto = CLng(Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, Unidade, PrecoVenda, ClassificacaoFiscal, Ativo) VALUES (@Valor, 10, 'UN', 40, '84713012', 1); SELECT LAST_INSERT_ID()", "PECA COMPRADA " & Numero))
+        Dim Devolvida As Percistencia.PDevolucaoNFe = Nothing
+        Dim Cadastrado = 0
+        Try
+            Using Janela As New FrmGera_Itens_Devolucao_NFE(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
+                Janela.Show()
+                Janela.Controls.Find("ChaveAcesso", True)(0).Text = Chave
+                CType(Janela.Controls.Find("CmdBuscaXML", True)(0), Button).PerformClick()
+                CType(Janela.Controls.Find("OptTodos", True)(0), CheckBox).Checked = True
+                Dim Itens = CType(Janela.Controls.Find("GridD", True)(0), DataGridView)
+                Assert.Equal(0, CInt(Itens.Rows(0).Cells("GCodMercadoria").Value))
+                Digita(Itens, 0, "GCodMercadoria", CStr(Produto))
+                ' The CFOP picked from the return CFOPs the window lists.
+                Dim Cfops = CType(CType(Itens.Columns("IdImposto"), DataGridViewComboBoxColumn).DataSource, List(Of Percistencia.PProduto_Imposto))
+                Itens.Rows(0).Cells("IdImposto").Value = Cfops.Single(Function(C) C.CFOP = "5202").Id
+                Digita(Itens, 0, "DataGridViewTextBoxColumn11", "00")
+                Digita(Itens, 0, "GDCSTPisCofins", "49")
+                AddHandler Janela.Event_Lista_Itens_Devolucao, Sub(Lista) Devolvida = Lista
+                CType(Janela.Controls.Find("CmdConfirmar", True)(0), Button).PerformClick()
+            End Using
+            Cadastrado = Fornecedores.Pesquisa_Fornecedor_CNPJ("11.444.777/0001-61")
+            Assert.True(Devolvida IsNot Nothing, Servidor.Log)
+            Assert.True(Cadastrado > 0 AndAlso Devolvida.IdFornecedor = Cadastrado, Servidor.Log)
+            Dim Item = Devolvida.Itens.Single()
+            Assert.Equal({CStr(Produto), "5202", "00", "49"}, {CStr(Item.CodMercadoria), Item.CFOP, UtilNFe.AcertaCamposNumero(Item.CST_ICMS), UtilNFe.AcertaCamposNumero(Item.CST_PisCofins)})
+        Finally
+            Executa("DELETE FROM produtoimposto WHERE CodigoProduto = @Valor", Produto)
+            Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
+            Executa("DELETE FROM tblfornecedor WHERE CodFornecedor = @Valor", Cadastrado)
+            Executa("UPDATE tblfornecedor SET CGC = '11.444.777/0001-61' WHERE CodFornecedor = @Valor", Existente)
+        End Try
     End Sub
 End Class
