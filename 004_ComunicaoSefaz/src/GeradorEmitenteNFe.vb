@@ -71,8 +71,8 @@ Public Class GeradorEmitenteNFe
             End If
         End If
 
-        ' CRT is always "1", whatever the issuer data holds.
-        construtor.AdicionarElemento("CRT", "1")
+        ' The issuer's regime, as the company's data hold it (Empresa.CRT).
+        construtor.AdicionarElemento("CRT", CStr(emitente.CRT))
         construtor.FecharTag("emit")
     End Sub
 End Class

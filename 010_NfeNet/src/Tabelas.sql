@@ -2406,9 +2406,11 @@ ALTER TABLE tblNFEProduto MODIFY CodCompra BIGINT NOT NULL AUTO_INCREMENT, ADD P
 # Rows a first start needs. Each insert leaves rows already there alone (fixed key with
 # INSERT IGNORE, or only when the table is still empty), so the file can run again.
 #
-# The emitting company (Cadastro > Empresa). The licence check and the NF-e jobs read CGC.
+# The emitting company (Cadastro > Empresa). The licence check and the NF-e jobs read CGC. Its regime (CRT 3,
+# regime normal) is the one of the shipped ConfiguracaoSoma.txt; a company row loaded with CRT 1 gets it too.
 INSERT IGNORE INTO Empresa (Codigo,Razao,Fantazia,Endereco,Numero,Complemento,Bairro,Cidade,Estado,CEP,Fone,Fax,CGC,InscricaoEstadual,InscricaoMunicipal,Email,Matriz,Responsavel,cnac,CRT,UsarReformaTributaria,ConvenioMunicipal)
-VALUES (1,'EMPRESA DE TESTE LTDA','EMPRESA TESTE','RUA DA BAHIA','1000','SALA 1','CENTRO','BELO HORIZONTE','MG','30160011','3132220000','','11222333000181','0623079040081','','nfe@localhost',1,'RESPONSAVEL TESTE','4751201','1',0,0);
+VALUES (1,'EMPRESA DE TESTE LTDA','EMPRESA TESTE','RUA DA BAHIA','1000','SALA 1','CENTRO','BELO HORIZONTE','MG','30160011','3132220000','','11222333000181','0623079040081','','nfe@localhost',1,'RESPONSAVEL TESTE','4751201','3',0,0);
+UPDATE Empresa SET CRT='3' WHERE Codigo=1 AND CGC='11222333000181' AND CRT='1';
 # The company's city, in the city table and in the municipality list.
 INSERT INTO Alid005 (Cod,Nome,Estado,CodigoIBGEMunicipio,CodigoIBGEEstado)
 SELECT 1,'BELO HORIZONTE','MG','3106200','31' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Alid005 WHERE CodigoIBGEMunicipio='3106200');

@@ -56,7 +56,8 @@ Public Class ImpostoProdutoTests
                     Assert.Equal("PARAFUSO DO TESTE", Janela.Nome_do_Produto)
                     Janela.Controls.Find("TxtEstado", True)(0).Text = "MG"
                     Janela.Controls.Find("TxtCFOP", True)(0).Text = "5102"
-                    Janela.Controls.Find("TxtCST", True)(0).Text = "ICMS 102 - Tributada SEM permissao de credito"
+                    Janela.Controls.Find("TxtCST", True)(0).Text = "ICMS 00 - Tributada integralmente"
+                    Janela.Controls.Find("TxtAliquotaICMS", True)(0).Text = "18"
                     Janela.Controls.Find("CbPIS", True)(0).Text = "07 - Operação isenta de contribuição"
                     DirectCast(Janela.Controls.Find("CmdLancar", True)(0), Button).PerformClick()
                 End Using

@@ -88,10 +88,11 @@ Public Class JanelasFiscaisTests
         Using Janela As New FrmCadastroIcmsProduto
             Janela.CodigoProduto = Produto
             Janela.Show()
-            ' A sale inside the emitter's state (MG) by a Simples Nacional company, PIS/COFINS exempt.
+            ' A sale inside the emitter's state (MG) by a company of the regime normal, PIS/COFINS exempt.
             Controle(Of Control)(Janela, "TxtEstado").Text = "MG"
             Controle(Of Control)(Janela, "TxtCFOP").Text = "5102"
-            Controle(Of Control)(Janela, "TxtCST").Text = "ICMS 102 - Tributada SEM permissao de credito"
+            Controle(Of Control)(Janela, "TxtCST").Text = "ICMS 00 - Tributada integralmente"
+            Controle(Of Control)(Janela, "TxtAliquotaICMS").Text = "18"
             Controle(Of Control)(Janela, "CbPIS").Text = "07 - Operação Isenta da Contribuição"
             Controle(Of Control)(Janela, "CbConfins").Text = "07 - Operação Isenta da Contribuição"
             Controle(Of Button)(Janela, "CmdLancar").PerformClick()

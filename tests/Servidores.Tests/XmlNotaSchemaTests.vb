@@ -82,6 +82,8 @@ Public Class XmlNotaSchemaTests
         Ns.AddNamespace("n", "http://www.portalfiscal.inf.br/nfe")
         Assert.Equal(2, Assinado.SelectNodes("//n:cobr/n:dup", Ns).Count)
         Assert.Equal("2", Assinado.SelectSingleNode("//n:ide/n:tpAmb", Ns).InnerText)
+        ' The regime of the shipped company (CRT 3, regime normal), whose items carry the CST groups.
+        Assert.Equal("3", Assinado.SelectSingleNode("//n:emit/n:CRT", Ns).InnerText)
     End Sub
 
     ''' <summary>Runs Acao with the schema folder of the settings (ConfiguracaoTransmissao) at Pasta.</summary>
