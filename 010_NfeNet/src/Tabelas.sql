@@ -1374,7 +1374,8 @@ CREATE TABLE IF NOT EXISTS Produto (
 );
 CREATE TABLE IF NOT EXISTS produtofornecedor (
   CodFornecedor BIGINT DEFAULT 0,
-  CodProduto BIGINT DEFAULT 0
+  CodProduto BIGINT DEFAULT 0,
+  CodProdutoFornecedor VARCHAR(60)
 );
 CREATE TABLE IF NOT EXISTS produtoimposto (
   AliquotaConfins DOUBLE DEFAULT 0,
@@ -1738,7 +1739,7 @@ CREATE TABLE IF NOT EXISTS tblFornecedor (
   Rua VARCHAR(150),
   UF VARCHAR(150),
   CPF VARCHAR(150),
-  codcidade BIGINT DEFAULT 0,
+  codcidade BIGINT NULL,
   PRIMARY KEY (CodFornecedor)
 );
 CREATE TABLE IF NOT EXISTS tblFuncionario (
@@ -2379,6 +2380,12 @@ ALTER TABLE ncm ADD COLUMN IF NOT EXISTS ex VARCHAR(60);
 # them without a null check, and 008 produtoFenravan.IncluirProduto (a product the invoice window adds) leaves them out.
 ALTER TABLE tblmercadoria MODIFY COLUMN IF EXISTS maximo DOUBLE DEFAULT 0, MODIFY COLUMN IF EXISTS minimo DOUBLE DEFAULT 0;
 UPDATE tblmercadoria SET Balanca=COALESCE(Balanca,0), maximo=COALESCE(maximo,0), minimo=COALESCE(minimo,0) WHERE Balanca IS NULL OR maximo IS NULL OR minimo IS NULL;
+# The supplier's product code that links a supplier's item to the company's product (008 ProdutoBaseFenravan.Lista_Vinculo).
+ALTER TABLE produtofornecedor ADD COLUMN IF NOT EXISTS CodProdutoFornecedor VARCHAR(60);
+# A supplier's city code only when one is known: FornecedorFenravan reads codcidade before the city's name, and the
+# supplier the devolução by XML registers (FornecedorNfeFenravan.Incluir_Fornecedor_NFe) has the name only.
+ALTER TABLE tblFornecedor MODIFY COLUMN IF EXISTS codcidade BIGINT NULL DEFAULT NULL;
+UPDATE tblFornecedor SET codcidade=NULL WHERE codcidade=0;
 # The FENRAVAN note's instalments, contingency, devolução and receiver columns (NotaFenravan Grava_Nota, CriaLista),
 # and ArquivoXml.Arquivo as bytes, as ArquivoFenravan writes and reads it (CabecalhoNFe.Arquivo too: ADOCabecalhoNFe).
 ALTER TABLE NotaFiscalSaida ADD COLUMN IF NOT EXISTS Vencimento1 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento2 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento3 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento4 DATETIME NULL, ADD COLUMN IF NOT EXISTS Vencimento5 DATETIME NULL, ADD COLUMN IF NOT EXISTS ValorDuplicata DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata1 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata2 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata3 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorDuplicata4 DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS DataContigencia DATETIME NULL, ADD COLUMN IF NOT EXISTS horaContigencia VARCHAR(10) NULL, ADD COLUMN IF NOT EXISTS justificativa VARCHAR(255) NULL, ADD COLUMN IF NOT EXISTS ValorTotalIPI_Devolucao DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS ValorIcmsDesoneracao DOUBLE DEFAULT 0, ADD COLUMN IF NOT EXISTS Recebedor VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_CNPJ VARCHAR(20) NULL, ADD COLUMN IF NOT EXISTS Recebedor_IE VARCHAR(20) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Endereco VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Numero VARCHAR(10) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Complemento VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Bairro VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Municipio VARCHAR(60) NULL, ADD COLUMN IF NOT EXISTS Recebedor_CodMunicipio VARCHAR(7) NULL, ADD COLUMN IF NOT EXISTS Recebedor_UF VARCHAR(2) NULL, ADD COLUMN IF NOT EXISTS Recebedor_CEP VARCHAR(9) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Tel VARCHAR(20) NULL, ADD COLUMN IF NOT EXISTS Recebedor_Email VARCHAR(100) NULL, ADD COLUMN IF NOT EXISTS formapgto VARCHAR(50) NULL;
@@ -2399,9 +2406,11 @@ ALTER TABLE tblNFEProduto MODIFY CodCompra BIGINT NOT NULL AUTO_INCREMENT, ADD P
 # Rows a first start needs. Each insert leaves rows already there alone (fixed key with
 # INSERT IGNORE, or only when the table is still empty), so the file can run again.
 #
-# The emitting company (Cadastro > Empresa). The licence check and the NF-e jobs read CGC.
+# The emitting company (Cadastro > Empresa). The licence check and the NF-e jobs read CGC. Its regime (CRT 3,
+# regime normal) is the one of the shipped ConfiguracaoSoma.txt; a company row loaded with CRT 1 gets it too.
 INSERT IGNORE INTO Empresa (Codigo,Razao,Fantazia,Endereco,Numero,Complemento,Bairro,Cidade,Estado,CEP,Fone,Fax,CGC,InscricaoEstadual,InscricaoMunicipal,Email,Matriz,Responsavel,cnac,CRT,UsarReformaTributaria,ConvenioMunicipal)
-VALUES (1,'EMPRESA DE TESTE LTDA','EMPRESA TESTE','RUA DA BAHIA','1000','SALA 1','CENTRO','BELO HORIZONTE','MG','30160011','3132220000','','11222333000181','0623079040081','','nfe@localhost',1,'RESPONSAVEL TESTE','4751201','1',0,0);
+VALUES (1,'EMPRESA DE TESTE LTDA','EMPRESA TESTE','RUA DA BAHIA','1000','SALA 1','CENTRO','BELO HORIZONTE','MG','30160011','3132220000','','11222333000181','0623079040081','','nfe@localhost',1,'RESPONSAVEL TESTE','4751201','3',0,0);
+UPDATE Empresa SET CRT='3' WHERE Codigo=1 AND CGC='11222333000181' AND CRT='1';
 # The company's city, in the city table and in the municipality list.
 INSERT INTO Alid005 (Cod,Nome,Estado,CodigoIBGEMunicipio,CodigoIBGEEstado)
 SELECT 1,'BELO HORIZONTE','MG','3106200','31' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Alid005 WHERE CodigoIBGEMunicipio='3106200');
