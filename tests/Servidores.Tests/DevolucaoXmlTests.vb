@@ -72,13 +72,6 @@ Public Class DevolucaoXmlTests
         Return Chave
     End Function
 
-    Private Shared Function Executa(Sql As String, Optional Valor As Object = Nothing) As Object
-        Using Banco = ServidorLocal.Banco(), Comando As New MySqlCommand(Sql, Banco)
-            Comando.Parameters.AddWithValue("@Valor", Valor)
-            Return Comando.ExecuteScalar()
-        End Using
-    End Function
-
     <Fact>
     Public Sub NotaDoFornecedorBaixadaEDevolvidaComOsItensDoProduto()
         Dim Empresa = New ADO.DAOEmitente(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).RecuperaDadosEmitente("", "")(0)
@@ -95,14 +88,14 @@ Public Class DevolucaoXmlTests
                 .Numero = "10", .Complemento = "", .Bairro = "CENTRO", .Cidade = "BELO HORIZONTE", .Estado = "MG", .CEP = "30110000", .Fone1 = "",
                 .Fantasia = "", .CodCidade = "3106200"})
         End If
-        Dim Produto = CLng(Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, Unidade, PrecoVenda, ClassificacaoFiscal, Ativo) VALUES (@Valor, 10, 'UN', 40, '84713012', 1); SELECT LAST_INSERT_ID()", "PECA COMPRADA " & Numero))
-        Executa("INSERT INTO produtofornecedor (CodFornecedor, CodProduto, CodProdutoFornecedor) VALUES (" & Fornecedor & ", " & Produto & ", @Valor)", "F" & Numero)
-        Dim Regra = CLng(Executa("INSERT INTO produtoimposto (CodigoProduto, Origem, TipoTributacao, AliquotaIcms, Estado, CFOP, SituacaoTributariaPIS, SituacaoTributariaConfins, origemProduto) VALUES (@Valor, 'Saida', 'ICMS 00 - Tributada integralmente', 18, 'MG', '5202', '49 - Outras operações de saida', '49 - Outras operações de saida', '0 - Nacional'); SELECT LAST_INSERT_ID()", Produto))
-        Dim NcmNovo = CLng(Executa("SELECT COUNT(*) FROM ncm WHERE Ncm = '84713012'")) = 0
-        If NcmNovo Then Executa("INSERT INTO ncm (Ncm, descricao, ex, vigenciainicio, vigenciafim) VALUES ('84713012', 'Maquinas portateis', '', @Valor, @Valor + INTERVAL 1 YEAR)", Date.Today)
+        Dim Produto = CLng(ServidorLocal.Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, Unidade, PrecoVenda, ClassificacaoFiscal, Ativo) VALUES (@Valor, 10, 'UN', 40, '84713012', 1); SELECT LAST_INSERT_ID()", "PECA COMPRADA " & Numero))
+        ServidorLocal.Executa("INSERT INTO produtofornecedor (CodFornecedor, CodProduto, CodProdutoFornecedor) VALUES (" & Fornecedor & ", " & Produto & ", @Valor)", "F" & Numero)
+        Dim Regra = CLng(ServidorLocal.Executa("INSERT INTO produtoimposto (CodigoProduto, Origem, TipoTributacao, AliquotaIcms, Estado, CFOP, SituacaoTributariaPIS, SituacaoTributariaConfins, origemProduto) VALUES (@Valor, 'Saida', 'ICMS 00 - Tributada integralmente', 18, 'MG', '5202', '49 - Outras operações de saida', '49 - Outras operações de saida', '0 - Nacional'); SELECT LAST_INSERT_ID()", Produto))
+        Dim NcmNovo = CLng(ServidorLocal.Executa("SELECT COUNT(*) FROM ncm WHERE Ncm = '84713012'")) = 0
+        If NcmNovo Then ServidorLocal.Executa("INSERT INTO ncm (Ncm, descricao, ex, vigenciainicio, vigenciafim) VALUES ('84713012', 'Maquinas portateis', '', @Valor, @Valor + INTERVAL 1 YEAR)", Date.Today)
         ' A return nature (as the catalogue gives it) and the salesman the note is saved under.
-        Dim Natureza = CLng(Executa("INSERT INTO naturezaoperacao (nome, NomeNfe, origem, CfopDentro, CfopFora, CfopExterior, CFOPPadrao) VALUES (@Valor, @Valor, 'Saida', '5202', '6202', '7202', '5202'); SELECT LAST_INSERT_ID()", "DEVOLUCAO DE COMPRA " & Numero))
-        Dim Vendedor = CLng(Executa("INSERT INTO tblFuncionario (Nome, Ativo) VALUES (@Valor, 1); SELECT LAST_INSERT_ID()", "VENDEDOR " & Numero))
+        Dim Natureza = CLng(ServidorLocal.Executa("INSERT INTO naturezaoperacao (nome, NomeNfe, origem, CfopDentro, CfopFora, CfopExterior, CFOPPadrao) VALUES (@Valor, @Valor, 'Saida', '5202', '6202', '7202', '5202'); SELECT LAST_INSERT_ID()", "DEVOLUCAO DE COMPRA " & Numero))
+        Dim Vendedor = CLng(ServidorLocal.Executa("INSERT INTO tblFuncionario (Nome, Ativo) VALUES (@Valor, 1); SELECT LAST_INSERT_ID()", "VENDEDOR " & Numero))
         Dim Devolvida As Percistencia.PDevolucaoNFe = Nothing
         Dim Mostrado As New List(Of String)
         ' "Devolução por XML" as the user goes through it: the key typed, "Buscar XML", "Todos", "CONFIRMAR ITENS".
@@ -141,7 +134,7 @@ Public Class DevolucaoXmlTests
                 Dim Item = Devolvida.Itens.Single()
                 Assert.Equal({CStr(Produto), "5202", "00", "49"}, {CStr(Item.CodMercadoria), Item.CFOP, UtilNFe.AcertaCamposNumero(Item.CST_ICMS), UtilNFe.AcertaCamposNumero(Item.CST_PisCofins)})
                 Assert.Equal(Regra, CLng(Item.IdImposto))
-                Assert.Equal("5202", CStr(Executa("SELECT CFOP FROM produtoimposto WHERE Codigo = @Valor", Regra)))
+                Assert.Equal("5202", CStr(ServidorLocal.Executa("SELECT CFOP FROM produtoimposto WHERE Codigo = @Valor", Regra)))
                 ' The invoice window: the return to the supplier, with the product launched under its rule.
                 Assert.Equal("4- Devolução/Retorno", Nota.Controls.Find("FinalidadeEmissao", True)(0).Text)
                 Assert.Equal(CStr(Fornecedor), Nota.Controls.Find("CodCliente", True)(0).Text)
@@ -158,23 +151,23 @@ Public Class DevolucaoXmlTests
                     GravaNotaTests.Gravar(Dados, False)
                 End Using
             End Using
-            Dim Salva = CLng(Executa("SELECT CodNota FROM NotaReferencia WHERE ChaveAcesso = @Valor", Chave))
-            Assert.Equal("4|" & Fornecedor & "|1", CStr(Executa("SELECT CONCAT_WS('|', finalidadeEmissao, codcliente, EFORNECEDOR + 0) FROM NotaFiscalSaida WHERE codigo = @Valor", Salva)))
-            Assert.Equal(CStr(Produto) & "|5202|00|49|49", CStr(Executa("SELECT GROUP_CONCAT(CONCAT_WS('|', codproduto, CFOP, cst, cstpis, cstcofins)) FROM dadosNfSaida WHERE Codnota = @Valor", Salva)))
+            Dim Salva = CLng(ServidorLocal.Executa("SELECT CodNota FROM NotaReferencia WHERE ChaveAcesso = @Valor", Chave))
+            Assert.Equal("4|" & Fornecedor & "|1", CStr(ServidorLocal.Executa("SELECT CONCAT_WS('|', finalidadeEmissao, codcliente, EFORNECEDOR + 0) FROM NotaFiscalSaida WHERE codigo = @Valor", Salva)))
+            Assert.Equal(CStr(Produto) & "|5202|00|49|49", CStr(ServidorLocal.Executa("SELECT GROUP_CONCAT(CONCAT_WS('|', codproduto, CFOP, cst, cstpis, cstcofins)) FROM dadosNfSaida WHERE Codnota = @Valor", Salva)))
         Finally
             Usuario.Dispose()
             Conferencia.Dispose()
             For Each Tabela In {"dadosNfSaida WHERE Codnota", "NotaFiscalSaida WHERE codigo"}
-                Executa("DELETE FROM " & Tabela & " IN (SELECT CodNota FROM NotaReferencia WHERE ChaveAcesso = @Valor)", Chave)
+                ServidorLocal.Executa("DELETE FROM " & Tabela & " IN (SELECT CodNota FROM NotaReferencia WHERE ChaveAcesso = @Valor)", Chave)
             Next
-            Executa("DELETE FROM NotaReferencia WHERE ChaveAcesso = @Valor", Chave)
-            Executa("DELETE FROM naturezaoperacao WHERE codigo = @Valor", Natureza)
-            Executa("DELETE FROM tblFuncionario WHERE CodFuncionario = @Valor", Vendedor)
-            Executa("DELETE FROM produtoimposto WHERE Codigo = @Valor", Regra)
-            Executa("DELETE FROM produtofornecedor WHERE CodProduto = @Valor", Produto)
-            Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
-            If NcmNovo Then Executa("DELETE FROM ncm WHERE Ncm = '84713012'")
-            If FornecedorNovo Then Executa("DELETE FROM tblfornecedor WHERE CodFornecedor = @Valor", Fornecedor)
+            ServidorLocal.Executa("DELETE FROM NotaReferencia WHERE ChaveAcesso = @Valor", Chave)
+            ServidorLocal.Executa("DELETE FROM naturezaoperacao WHERE codigo = @Valor", Natureza)
+            ServidorLocal.Executa("DELETE FROM tblFuncionario WHERE CodFuncionario = @Valor", Vendedor)
+            ServidorLocal.Executa("DELETE FROM produtoimposto WHERE Codigo = @Valor", Regra)
+            ServidorLocal.Executa("DELETE FROM produtofornecedor WHERE CodProduto = @Valor", Produto)
+            ServidorLocal.Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
+            If NcmNovo Then ServidorLocal.Executa("DELETE FROM ncm WHERE Ncm = '84713012'")
+            If FornecedorNovo Then ServidorLocal.Executa("DELETE FROM tblfornecedor WHERE CodFornecedor = @Valor", Fornecedor)
         End Try
         ' The downloaded XML is recorded as an incoming note's file.
         Dim Gravado = New ADO.AdoArquivoXML(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Recuperar("", "", "", Percistencia.TipoServico.DownloadXMLEntrada, Chave, "")
@@ -201,8 +194,8 @@ Public Class DevolucaoXmlTests
         Dim Fornecedores As New ADO.DAOFornecedorNFE(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
         ' A register of that supplier already there is set aside for the test.
         Dim Existente = Fornecedores.Pesquisa_Fornecedor_CNPJ("11.444.777/0001-61")
-        Executa("UPDATE tblfornecedor SET CGC = 'teste' WHERE CodFornecedor = @Valor", Existente)
-        Dim Produto = CLng(Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, Unidade, PrecoVenda, ClassificacaoFiscal, Ativo) VALUES (@Valor, 10, 'UN', 40, '84713012', 1); SELECT LAST_INSERT_ID()", "PECA COMPRADA " & Numero))
+        ServidorLocal.Executa("UPDATE tblfornecedor SET CGC = 'teste' WHERE CodFornecedor = @Valor", Existente)
+        Dim Produto = CLng(ServidorLocal.Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, Unidade, PrecoVenda, ClassificacaoFiscal, Ativo) VALUES (@Valor, 10, 'UN', 40, '84713012', 1); SELECT LAST_INSERT_ID()", "PECA COMPRADA " & Numero))
         Dim Devolvida As Percistencia.PDevolucaoNFe = Nothing
         Dim Cadastrado = 0
         Try
@@ -228,10 +221,10 @@ Public Class DevolucaoXmlTests
             Dim Item = Devolvida.Itens.Single()
             Assert.Equal({CStr(Produto), "5202", "00", "49"}, {CStr(Item.CodMercadoria), Item.CFOP, UtilNFe.AcertaCamposNumero(Item.CST_ICMS), UtilNFe.AcertaCamposNumero(Item.CST_PisCofins)})
         Finally
-            Executa("DELETE FROM produtoimposto WHERE CodigoProduto = @Valor", Produto)
-            Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
-            Executa("DELETE FROM tblfornecedor WHERE CodFornecedor = @Valor", Cadastrado)
-            Executa("UPDATE tblfornecedor SET CGC = '11.444.777/0001-61' WHERE CodFornecedor = @Valor", Existente)
+            ServidorLocal.Executa("DELETE FROM produtoimposto WHERE CodigoProduto = @Valor", Produto)
+            ServidorLocal.Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
+            ServidorLocal.Executa("DELETE FROM tblfornecedor WHERE CodFornecedor = @Valor", Cadastrado)
+            ServidorLocal.Executa("UPDATE tblfornecedor SET CGC = '11.444.777/0001-61' WHERE CodFornecedor = @Valor", Existente)
         End Try
     End Sub
 End Class

@@ -23,16 +23,9 @@ Public Class EventosMDFeMenuTests
         While Not IO.Directory.Exists(IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
             Acima = Acima.Parent
         End While
-        EsquemaOriginal = CStr(Executa("SELECT LocalArquivoSchema_MFDe FROM ConfiguracaoTransmissao"))
-        Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_MFDe = @Valor", IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
+        EsquemaOriginal = CStr(ServidorLocal.Executa("SELECT LocalArquivoSchema_MFDe FROM ConfiguracaoTransmissao"))
+        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_MFDe = @Valor", IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
     End Sub
-
-    Private Shared Function Executa(Sql As String, Optional Valor As Object = Nothing) As Object
-        Using Banco = ServidorLocal.Banco(), Comando As New MySqlCommand(Sql, Banco)
-            Comando.Parameters.AddWithValue("@Valor", Valor)
-            Return Comando.ExecuteScalar()
-        End Using
-    End Function
 
     ''' <summary>A road MDF-e of the emitter's own vehicle, saved and transmitted as FrmNotaFiscalMDFe does.</summary>
     Private Function MDFeAutorizado() As Percistencia.NotaFiscal_MDFe
@@ -73,7 +66,7 @@ Public Class EventosMDFeMenuTests
             Guarda.Start()
         End Using
 
-        Dim Linha = CStr(Executa("SELECT CONCAT(Status, '|', CAST(Encerrado AS UNSIGNED)) FROM tblMDFe WHERE Id = @Valor", Manifesto.Id))
+        Dim Linha = CStr(ServidorLocal.Executa("SELECT CONCAT(Status, '|', CAST(Encerrado AS UNSIGNED)) FROM tblMDFe WHERE Id = @Valor", Manifesto.Id))
         Assert.True(Linha = "Autorizado o uso do MDF-e - Encerrado|1", Linha & " " & Servidor.Log)
     End Sub
 
@@ -84,6 +77,6 @@ Public Class EventosMDFeMenuTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_MFDe = @Valor", EsquemaOriginal)
+        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_MFDe = @Valor", EsquemaOriginal)
     End Sub
 End Class

@@ -41,18 +41,11 @@ Public Class GravaNotaTests
         End Try
     End Sub
 
-    Private Shared Function Executa(Sql As String, Optional Valor As Object = Nothing) As Object
-        Using Banco = ServidorLocal.Banco(), Comando As New MySqlCommand(Sql, Banco)
-            Comando.Parameters.AddWithValue("@Valor", Valor)
-            Return Comando.ExecuteScalar()
-        End Using
-    End Function
-
     <Fact>
     Public Sub GravarEFinalizarMarcaTransmitidaEBaixaOEstoque()
-        Dim Produto = CLng(Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, QuantFiscal, Unidade, PrecoVenda) VALUES (@Valor, 10, 10, 'UN', 50); SELECT LAST_INSERT_ID()", "TECLADO DE GRAVAR E FINALIZAR"))
-        Dim Baixa = Executa("SELECT CAST(Baixa_Estoque_Aplicacao AS UNSIGNED) FROM Configuracaogeral")
-        Executa("UPDATE Configuracaogeral SET Baixa_Estoque_Aplicacao = 1")
+        Dim Produto = CLng(ServidorLocal.Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, QuantFiscal, Unidade, PrecoVenda) VALUES (@Valor, 10, 10, 'UN', 50); SELECT LAST_INSERT_ID()", "TECLADO DE GRAVAR E FINALIZAR"))
+        Dim Baixa = ServidorLocal.Executa("SELECT CAST(Baixa_Estoque_Aplicacao AS UNSIGNED) FROM Configuracaogeral")
+        ServidorLocal.Executa("UPDATE Configuracaogeral SET Baixa_Estoque_Aplicacao = 1")
         Try
             Dim Itens As New List(Of NotaFiscalDados) From {New NotaFiscalDados With {
                 .CodProduto = Produto, .NomeProduto = "TECLADO DE GRAVAR E FINALIZAR", .ClassificacaoFiscal = "84713012", .CFOP = "5102",
@@ -82,12 +75,12 @@ Public Class GravaNotaTests
             Dim Salvos = New DAONotaFiscal(Nothing, Nothing).Busca_Dados_Nota(Nota.Codigo)
             Assert.Equal({"TECLADO DE GRAVAR E FINALIZAR"}, Salvos.Select(Function(I) I.NomeProduto).ToArray())
             ' The sale posted: stock down by the quantity sold, with its line in the stock card.
-            Assert.Equal(7D, CDec(Executa("SELECT Quantidade FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)))
-            Assert.Equal(1L, CLng(Executa("SELECT COUNT(*) FROM tblFichaEstoque WHERE CodMercadoria = @Valor AND Tipo LIKE 'Venda - NF-eletronica %'", Produto)))
+            Assert.Equal(7D, CDec(ServidorLocal.Executa("SELECT Quantidade FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)))
+            Assert.Equal(1L, CLng(ServidorLocal.Executa("SELECT COUNT(*) FROM tblFichaEstoque WHERE CodMercadoria = @Valor AND Tipo LIKE 'Venda - NF-eletronica %'", Produto)))
         Finally
-            Executa("UPDATE Configuracaogeral SET Baixa_Estoque_Aplicacao = @Valor", Baixa)
-            Executa("DELETE FROM tblFichaEstoque WHERE CodMercadoria = @Valor", Produto)
-            Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
+            ServidorLocal.Executa("UPDATE Configuracaogeral SET Baixa_Estoque_Aplicacao = @Valor", Baixa)
+            ServidorLocal.Executa("DELETE FROM tblFichaEstoque WHERE CodMercadoria = @Valor", Produto)
+            ServidorLocal.Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
         End Try
     End Sub
 End Class

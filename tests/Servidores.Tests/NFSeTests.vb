@@ -25,19 +25,12 @@ Public Class NFSeTests
         End While
         For Each Consulta In {"SELECT LocalArquivoSchema_NFSe FROM ConfiguracaoTransmissao", "SELECT CAST(ConvenioMunicipal AS UNSIGNED) FROM Empresa",
                               "SELECT NumeroNF FROM SerieNF WHERE Tipo = 'NFS-e'"}
-            Originais(Consulta) = Executa(Consulta)
+            Originais(Consulta) = ServidorLocal.Executa(Consulta)
         Next
-        Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_NFSe = @Valor", IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
+        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_NFSe = @Valor", IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
         ' A service the company sells (national code 01.07.01).
-        Servico = CLng(Executa("INSERT INTO tblmercadoria (Descricao, CodigoServico, cNBS, PrecoVenda, ativo, servico) VALUES ('SUPORTE TECNICO DO TESTE', '010701', '115022000', 350, 1, 1); SELECT LAST_INSERT_ID()"))
+        Servico = CLng(ServidorLocal.Executa("INSERT INTO tblmercadoria (Descricao, CodigoServico, cNBS, PrecoVenda, ativo, servico) VALUES ('SUPORTE TECNICO DO TESTE', '010701', '115022000', 350, 1, 1); SELECT LAST_INSERT_ID()"))
     End Sub
-
-    Private Shared Function Executa(Sql As String, Optional Valor As Object = Nothing) As Object
-        Using Banco = ServidorLocal.Banco(), Comando As New MySqlCommand(Sql, Banco)
-            Comando.Parameters.AddWithValue("@Valor", Valor)
-            Return Comando.ExecuteScalar()
-        End Using
-    End Function
 
     Private Shared Function Controle(Of T As Control)(Janela As Form, Nome As String) As T
         Return DirectCast(Janela.Controls.Find(Nome, True)(0), T)
@@ -81,31 +74,31 @@ Public Class NFSeTests
                 NumeroDps = Controle(Of TextBox)(Janela, "NumeroNF").Text
                 Dim Chave = Controle(Of TextBox)(Janela, "ChaveAcesso").Text
                 Assert.True(Chave.Length = 50, Controle(Of TextBox)(Janela, "ErroRetorno").Text & " " & Servidor.Log)
-                Dim Linha = CStr(Executa("SELECT CONCAT(NFSe, '|', ChaveAcessoNFDs, '|', CAST(Transmitida AS UNSIGNED), '|', ValorServicos) FROM tblNFSe WHERE NumeroDPS = @Valor", NumeroDps))
+                Dim Linha = CStr(ServidorLocal.Executa("SELECT CONCAT(NFSe, '|', ChaveAcessoNFDs, '|', CAST(Transmitida AS UNSIGNED), '|', ValorServicos) FROM tblNFSe WHERE NumeroDPS = @Valor", NumeroDps))
                 Assert.Equal(Controle(Of TextBox)(Janela, "NumeroNFSe").Text & "|" & Chave & "|1|350", Linha)
                 Assert.True(Danfse.Count = 1, Servidor.Log)
 
                 Controle(Of Button)(Janela, "CmdPesuisarNFSe").PerformClick()
                 Assert.Equal(Chave, Controle(Of TextBox)(Janela, "ChaveAcesso").Text)
                 CType(Controle(Of MenuStrip)(Janela, "MenuStrip1").Items(0), ToolStripMenuItem).DropDownItems("CancelarNFSeToolStripMenuItem").PerformClick()
-                Linha = CStr(Executa("SELECT CONCAT(CAST(Cancelado AS UNSIGNED), '|', IFNULL(Protocolo_Cancelamento, '')) FROM tblNFSe WHERE NumeroDPS = @Valor", NumeroDps))
+                Linha = CStr(ServidorLocal.Executa("SELECT CONCAT(CAST(Cancelado AS UNSIGNED), '|', IFNULL(Protocolo_Cancelamento, '')) FROM tblNFSe WHERE NumeroDPS = @Valor", NumeroDps))
                 Assert.True(Linha = "1|EVT" & Chave & "101101001", Linha & " " & Controle(Of TextBox)(Janela, "ErroRetorno").Text & " " & Servidor.Log)
             End Using
         Finally
             Sim.Dispose()
             Guarda.Start()
-            Executa("DELETE FROM tblNFSe WHERE NumeroDPS = @Valor", If(NumeroDps = "", 0, CInt(NumeroDps)))
+            ServidorLocal.Executa("DELETE FROM tblNFSe WHERE NumeroDPS = @Valor", If(NumeroDps = "", 0, CInt(NumeroDps)))
         End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Executa("DELETE FROM tblmercadoria WHERE CodMercadoria = @Valor", Servico)
-        Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_NFSe = @Valor", Originais("SELECT LocalArquivoSchema_NFSe FROM ConfiguracaoTransmissao"))
-        Executa("UPDATE Empresa SET ConvenioMunicipal = @Valor", Originais("SELECT CAST(ConvenioMunicipal AS UNSIGNED) FROM Empresa"))
+        ServidorLocal.Executa("DELETE FROM tblmercadoria WHERE CodMercadoria = @Valor", Servico)
+        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_NFSe = @Valor", Originais("SELECT LocalArquivoSchema_NFSe FROM ConfiguracaoTransmissao"))
+        ServidorLocal.Executa("UPDATE Empresa SET ConvenioMunicipal = @Valor", Originais("SELECT CAST(ConvenioMunicipal AS UNSIGNED) FROM Empresa"))
         If Originais("SELECT NumeroNF FROM SerieNF WHERE Tipo = 'NFS-e'") Is Nothing Then
-            Executa("DELETE FROM SerieNF WHERE Tipo = 'NFS-e'")
+            ServidorLocal.Executa("DELETE FROM SerieNF WHERE Tipo = 'NFS-e'")
         Else
-            Executa("UPDATE SerieNF SET NumeroNF = @Valor WHERE Tipo = 'NFS-e'", Originais("SELECT NumeroNF FROM SerieNF WHERE Tipo = 'NFS-e'"))
+            ServidorLocal.Executa("UPDATE SerieNF SET NumeroNF = @Valor WHERE Tipo = 'NFS-e'", Originais("SELECT NumeroNF FROM SerieNF WHERE Tipo = 'NFS-e'"))
         End If
     End Sub
 End Class

@@ -110,6 +110,14 @@ Public Class ServidorLocal
         Return Conexao
     End Function
 
+    ''' <summary>One statement on that database (with @Valor), its first value.</summary>
+    Friend Shared Function Executa(Sql As String, Optional Valor As Object = Nothing) As Object
+        Using Conexao = Banco(), Comando As New MySqlCommand(Sql, Conexao)
+            Comando.Parameters.AddWithValue("@Valor", Valor)
+            Return Comando.ExecuteScalar()
+        End Using
+    End Function
+
     ''' <summary>Sets a setting for the run (Sql with @Valor and @Chave) and keeps how to put it back.</summary>
     Private Sub Ajusta(Conexao As MySqlConnection, Sql As String, Chave As Object, Original As String, Valor As String)
         Executa(Conexao, Sql, If(Chave, Original), Valor)
