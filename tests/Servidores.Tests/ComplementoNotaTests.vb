@@ -9,7 +9,8 @@ Imports Xunit
 ''' The text typed as the note's complementary information and, with "Informar o Responsável
 ''' Técnico" on (ConfigSoma.ResponsavelTecnico), the registered responsible party reach the NF-e
 ''' XML of Gera_Arquivo_NFe_XML.GerarNFe (infAdic/infCpl, infRespTec), which still passes the SEFAZ
-''' schemas once signed (as XmlNotaSchemaTests checks it).
+''' schemas once signed (as XmlNotaSchemaTests checks it). Cadastro > Empresa stores the CNPJ as typed,
+''' mask included (FrmEmpresa): the access key takes its digits, as emit/CNPJ does.
 ''' </summary>
 <Collection("Servidores")>
 Public Class ComplementoNotaTests
@@ -37,6 +38,7 @@ Public Class ComplementoNotaTests
 
         Dim Inserido As Object = Nothing
         Dim Cnpj As String
+        Dim CnpjEmpresa As String
         Using Banco = ServidorLocal.Banco()
             If CLng(New MySqlCommand("SELECT COUNT(*) FROM ResponsavelTecnico", Banco).ExecuteScalar()) = 0 Then
                 Call New MySqlCommand("INSERT INTO ResponsavelTecnico (Empresa,Cnpj,Telefone,Responsavel,Email,CSRT,hash_CSRT) " &
@@ -44,7 +46,10 @@ Public Class ComplementoNotaTests
                 Inserido = New MySqlCommand("SELECT LAST_INSERT_ID()", Banco).ExecuteScalar()
             End If
             Cnpj = CStr(New MySqlCommand("SELECT Cnpj FROM ResponsavelTecnico ORDER BY codigo LIMIT 1", Banco).ExecuteScalar())
+            CnpjEmpresa = CStr(New MySqlCommand("SELECT CGC FROM Empresa ORDER BY codigo LIMIT 1", Banco).ExecuteScalar())
         End Using
+        Dim Mascarado = CLng(CnpjEmpresa).ToString("00\.000\.000\/0000\-00")
+        TrocaCnpjEmpresa(CnpjEmpresa, Mascarado)
         Dim Gerador As Gera_Arquivo_NFe_XML
         Dim Gerou As Boolean
         Try
@@ -56,6 +61,7 @@ Public Class ComplementoNotaTests
             Conexoes.Item2.Rollback()
             Conexoes.Item1.Close()
         Finally
+            TrocaCnpjEmpresa(Mascarado, CnpjEmpresa)
             Variaveis.ConfigSoma.ResponsavelTecnico = False
             If Inserido IsNot Nothing Then
                 Using Banco = ServidorLocal.Banco()
@@ -93,6 +99,17 @@ Public Class ComplementoNotaTests
         Ns.AddNamespace("n", "http://www.portalfiscal.inf.br/nfe")
         Assert.Equal("PEDIDO 4471 - ENTREGAR NO DEPOSITO", Assinado.SelectSingleNode("//n:infAdic/n:infCpl", Ns)?.InnerText)
         Assert.Equal(New String(Cnpj.Where(AddressOf Char.IsDigit).ToArray()), Assinado.SelectSingleNode("//n:infRespTec/n:CNPJ", Ns)?.InnerText)
+        ' NFe + cUF(2) + AAMM(4) + CNPJ(14) + ...
+        Assert.Equal(CnpjEmpresa, Assinado.SelectSingleNode("//n:infNFe/@Id", Ns).Value.Substring(9, 14))
+        Assert.Equal(CnpjEmpresa, Assinado.SelectSingleNode("//n:infNFe/n:emit/n:CNPJ", Ns).InnerText)
+    End Sub
+
+    Private Shared Sub TrocaCnpjEmpresa(Atual As String, Novo As String)
+        Using Banco = ServidorLocal.Banco(), Comando As New MySqlCommand("UPDATE Empresa SET CGC = @Novo WHERE CGC = @Atual", Banco)
+            Comando.Parameters.AddWithValue("@Novo", Novo)
+            Comando.Parameters.AddWithValue("@Atual", Atual)
+            Comando.ExecuteNonQuery()
+        End Using
     End Sub
 
 End Class
