@@ -26,7 +26,9 @@ sh stubs/SefazLocal/tls-setup.sh
 export LD_LIBRARY_PATH="$PWD/stubs/Kernel32/bin${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 log=$(mktemp)
 status=0
-xvfb-run -a dotnet test Backend.sln --no-build -nologo -m:1 2>&1 | tee "$log" || status=$?
+# Each test project runs from its bin folder: xunit's shadow copies (Mono's copies under /tmp, beside the bin
+# ones in the same host) are off for the run; with them, BeltaRex.Tests at times met "Method has zero rva".
+xvfb-run -a dotnet test Backend.sln --no-build -nologo -m:1 -- xUnit.ShadowCopy=false 2>&1 | tee "$log" || status=$?
 # One closing line for all the test projects.
 awk '/^(Passed|Failed)!/ { for (i = 1; i <= NF; i++) { if ($i == "Failed:") f += $(i+1); if ($i == "Passed:") p += $(i+1) } }
      END { printf "%d passed, %d failed\n", p, f }' "$log"

@@ -18,8 +18,10 @@
 // SOAP 1.2; NF-e payload in nfeDadosMsg, answer in nfeResultMsg; MDF-e payload in mdfeDadosMsg.
 // IBPT: http://127.0.0.1:<port>/api/v1/produtos?token=&cnpj=&codigo=&uf=&ex= (JSON).
 // The same services on https://<host>:<https-port>/<the path the code names> for each host of the
-// hosts file (hosts.txt beside the exe) that resolves to this machine, when the certificate Mono's
-// HttpListener reads (~/.config/.mono/httplistener/<https-port>.cer/.pvk, made by tls-setup.sh) exists.
+// hosts file (hosts.txt beside the exe) that resolves to this machine, when the server certificate
+// ~/.config/.mono/httplistener/<https-port>.pfx (PKCS#12 with its key, made by tls-setup.sh) exists; the
+// listeners are given it whole (Mono's MonoTlsProviderFactory.CreateHttpListener), as Mono's own pairing of
+// <https-port>.cer and .pvk gave on some machines a certificate without its key, which reset every handshake.
 // Licence: <prefix>WsNFe.asmx, SOAP 1.1 (namespace http://tempuri.org/).
 // Update: the path ending in WsNFeAtualiza.asmx on the same listeners as the SEFAZ services (the code
 // names https://www.updates.example/webservice/WsNFeAtualiza.asmx), SOAP 1.1.
@@ -28,6 +30,7 @@ using System.Collections.Generic;
 using System.IO;
 using System.Linq;
 using System.Net;
+using System.Security.Cryptography.X509Certificates;
 using System.Text;
 using System.Threading;
 using System.Xml.Linq;
@@ -81,12 +84,13 @@ namespace SefazLocal
         private static int ListenHttps(string hosts, int port, Func<Uri, string, Resposta> handler)
         {
             if (!File.Exists(hosts)) return 0;
-            string cer = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ".mono", "httplistener", port + ".cer");
-            if (!File.Exists(cer))
+            string pfx = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ".mono", "httplistener", port + ".pfx");
+            if (!File.Exists(pfx))
             {
-                Console.Error.WriteLine("SefazLocal: https not started: no certificate " + cer + " (run tls-setup.sh)");
+                Console.Error.WriteLine("SefazLocal: https not started: no certificate " + pfx + " (run tls-setup.sh)");
                 return 0;
             }
+            var certificado = new X509Certificate2(pfx, "");
             int started = 0;
             foreach (var linha in File.ReadAllLines(hosts))
             {
@@ -100,14 +104,16 @@ namespace SefazLocal
                     Console.Error.WriteLine("SefazLocal: " + host + " does not resolve to this machine (hosts file); not served");
                     continue;
                 }
-                started += Listen("https://" + host + ":" + port + "/", handler);
+                started += Listen("https://" + host + ":" + port + "/", handler, certificado);
             }
             return started;
         }
 
-        private static int Listen(string prefix, Func<Uri, string, Resposta> handler)
+        private static int Listen(string prefix, Func<Uri, string, Resposta> handler, X509Certificate2 certificado = null)
         {
-            var listener = new HttpListener();
+            var listener = certificado == null ? new HttpListener()
+                : (HttpListener)Type.GetType("Mono.Security.Interface.MonoTlsProviderFactory, Mono.Security")
+                    .GetMethod("CreateHttpListener").Invoke(null, new object[] { certificado, null, null });
             listener.Prefixes.Add(prefix);
             try
             {

@@ -3,9 +3,9 @@
 # stand-in answer on https for the hosts the code names (hosts.txt), for runs and tests on this
 # machine only. Makes once a local certificate authority (ca.pem, kept per user outside the checkout, so that
 # every checkout of the machine shares the one authority Mono trusts) and a server certificate for
-# every host of hosts.txt signed by it (made again when the list changes), puts the server
-# certificate where Mono's HttpListener reads it for the https port
-# (~/.config/.mono/httplistener/<port>.cer and .pvk), and adds the authority to the current user's
+# every host of hosts.txt signed by it (made again when the list changes), writes the server
+# certificate with its key as PKCS#12 (~/.config/.mono/httplistener/<port>.pfx, no password, in the
+# SHA1/3DES form Mono reads), which SefazLocal's https listeners are given, and adds the authority to the current user's
 # Mono trust store (cert-sync --user), so the program's HttpWebRequest accepts the server
 # certificate with no policy error.
 # Usage: stubs/SefazLocal/tls-setup.sh      (SEFAZ_HTTPS_PORT=... for another port than 443)
@@ -32,7 +32,7 @@ if [ ! -f "$DIR/server.pem" ] || [ "$(cat "$DIR/server.san" 2>/dev/null)" != "$S
         -extfile "$DIR/server.ext" -out "$DIR/server.pem" 2>/dev/null
     echo "$SAN" > "$DIR/server.san"
 fi
-openssl x509 -in "$DIR/server.pem" -outform DER -out "$MONO/$PORT.cer"
-openssl rsa -in "$DIR/server.key" -outform PVK -pvk-none -out "$MONO/$PORT.pvk" 2>/dev/null
+openssl pkcs12 -export -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1 -passout pass: \
+    -in "$DIR/server.pem" -inkey "$DIR/server.key" -out "$MONO/$PORT.pfx"
 cert-sync --quiet --user "$DIR/ca.pem" >/dev/null
 echo "tls-setup: https certificate for the hosts of $HERE/hosts.txt on port $PORT (authority $DIR/ca.pem)"
