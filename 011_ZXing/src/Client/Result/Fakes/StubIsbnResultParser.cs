@@ -43,6 +43,23 @@ namespace ZXing.Client.Result.Fakes {
         private void InitializeStub() {
         }
         
+        /// <summary>Sets the stub of ResultParser.parse(Result theResult)</summary>
+        public override ParsedResult parse(ZXing.Result theResult) {
+            IStubObserver observer = this.InstanceObserver;
+            if (observer != null) {
+                FakesDelegates.Func<ZXing.Result, ParsedResult> currentMethod = this.parse;
+                observer.Enter(typeof(ResultParser), currentMethod, theResult);
+            }
+            FakesDelegates.Func<ZXing.Result, ParsedResult> fake = this.ParseResult;
+            if (fake != null) {
+                return fake(theResult);
+            }
+            if (this.___callBase) {
+                return base.parse(theResult);
+            }
+            return this.InstanceBehavior.Result<StubISBNResultParser, ParsedResult>(this, "parse");
+        }
+        
         /// <summary>Gets or sets the instance behavior.</summary>
         public IStubBehavior InstanceBehavior {
             get {

@@ -6,8 +6,8 @@ namespace ZXing.Client.Result.Fakes
     
     
     /// <summary>
-    /// Stub of SMSTOMMSTOResultParser. It overrides no members, so parse and every inherited member
-    /// run their real implementation. The observer and the behavior never see those calls.
+    /// Stub of SMSTOMMSTOResultParser. It overrides parse, which reports to the observer and then runs
+    /// ParseResult, the base implementation or the behavior. Every other member runs its real implementation.
     /// </summary>
     [Microsoft.QualityTools.Testing.Fakes.Stubs.StubClassAttribute(typeof(ZXing.Client.Result.SMSTOMMSTOResultParser))]
     [DebuggerNonUserCodeAttribute()]
@@ -97,6 +97,27 @@ namespace ZXing.Client.Result.Fakes
         #endregion
         
         #region Methods
+        /// <summary>Sets the stub of ResultParser.parse(Result theResult)</summary>
+        public override ZXing.Client.Result.ParsedResult parse(ZXing.Result theResult)
+        {
+            IStubObserver observer = this.InstanceObserver;
+            if (observer != null)
+            {
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Result, ZXing.Client.Result.ParsedResult> currentMethod = this.parse;
+                observer.Enter(typeof(ZXing.Client.Result.ResultParser), currentMethod, theResult);
+            }
+            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Result, ZXing.Client.Result.ParsedResult> fake = this.ParseResult;
+            if (fake != null)
+            {
+                return fake(theResult);
+            }
+            if (this.___callBase)
+            {
+                return base.parse(theResult);
+            }
+            return this.InstanceBehavior.Result<StubSMSTOMMSTOResultParser, ZXing.Client.Result.ParsedResult>(this, "parse");
+        }
+        
         private void InitializeStub()
         {
         }
