@@ -2,6 +2,9 @@ using System.Reflection;
 using Microsoft.QualityTools.Testing.Fakes;
 using Microsoft.QualityTools.Testing.Fakes.Shims;
 using Microsoft.QualityTools.Testing.Fakes.Stubs;
+using ZXing;
+using ZXing.Client.Result;
+using ZXing.Client.Result.Fakes;
 using ZXing.Common;
 using ZXing.Common.Fakes;
 using ZXing.Fakes;
@@ -29,5 +32,20 @@ public class ZXingFakesTests
         Assert.Null(stub.getRow(0, new byte[640]));
         stub.InstanceBehavior = StubBehaviors.NotImplemented;
         Assert.Throws<StubNotImplementedException>(() => stub.getRow(0, new byte[640]));
+    }
+
+    [Fact]
+    public void ResultParserStubAnswersThroughParseResultThenTheBaseOrItsBehaviour()
+    {
+        var vin = new Result("1M8GDM9AXKP042788", null, null, BarcodeFormat.CODE_39);
+        var answer = new TextParsedResult("from the stub", null);
+        var stub = new StubVINResultParser { ParseResult = result => answer };
+        Assert.Same(answer, stub.parse(vin));
+        stub.ParseResult = null;
+        stub.CallBase = true;
+        Assert.Equal("1M8GDM9AXKP042788", Assert.IsType<VINParsedResult>(stub.parse(vin)).VIN);
+
+        var wifi = new StubWifiResultParser { InstanceBehavior = StubBehaviors.NotImplemented };
+        Assert.Throws<StubNotImplementedException>(() => wifi.parse(new Result("WIFI:S:loja;T:WPA;P:senha;;", null, null, BarcodeFormat.QR_CODE)));
     }
 }
