@@ -1,6 +1,6 @@
 #!/bin/sh
 # Makes a test signing certificate for the company of Tabelas.sql (CNPJ 11222333000181) with
-# openssl and stores it the way the program reads it (008 AdoCertificado / 004 CertificadoDigital:
+# openssl and stores it the way the program reads it (BeltaRex AdoCertificado / ComunicaoSefaz CertificadoDigital:
 # table Certificado, Base64 of a PFX and its password in Senha), so the XML the jobs send is really
 # signed. Self-signed, for the local SEFAZ stand-in only. Does nothing when a valid one is stored.
 set -e

@@ -1,6 +1,6 @@
 #!/bin/sh
 # Starts the local MariaDB when it is not running, creates database nfe and user nfe/nfe
-# (127.0.0.1 and localhost, all rights on nfe) and loads 010_NfeNet/src/Tabelas.sql into it.
+# (127.0.0.1 and localhost, all rights on nfe) and loads Nfe_Net/Tabelas.sql into it.
 # Run as root (a fresh CI container included). Safe to run again: nothing is dropped.
 #
 # Server settings the program's SQL needs, kept in their own config file:
@@ -10,7 +10,7 @@
 set -e
 
 HERE=$(cd "$(dirname "$0")/.." && pwd)
-SQL=${NFE_SQL:-$HERE/010_NfeNet/src/Tabelas.sql}
+SQL=${NFE_SQL:-$HERE/Nfe_Net/Tabelas.sql}
 CNF=/etc/mysql/mariadb.conf.d/90-nfe.cnf
 DATADIR=/var/lib/mysql
 

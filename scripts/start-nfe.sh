@@ -1,5 +1,5 @@
 #!/bin/sh
-# Starts the main program (010 NFe.exe, edition FENRAVAN) on this machine:
+# Starts the main program (NFe.exe, edition FENRAVAN) on this machine:
 #   1. MariaDB with database nfe (scripts/db-setup.sh) and a test signing certificate stored in it
 #      (scripts/cert-setup.sh),
 #   2. the local stand-ins for the SEFAZ services, the IBPT API, the licence service and the update
@@ -12,24 +12,24 @@
 #   3. the local SQL Server stand-in (stubs/SqlServerLocal) on 127.0.0.1:1433, handing on to MariaDB:
 #      Nfe_Net.ini names TipoBanco=SQLSERVER (the FENRAVAN edition's SqlClient classes),
 #   4. the DANFE printer's stand-in (stubs/UniDanfe, unidanfe.exe) where the program looks for it,
-#      C:\Unimake, which on Linux is the folder C:/Unimake beside the exe (001 ImpressaoDANFE),
+#      C:\Unimake, which on Linux is the folder C:/Unimake beside the exe (Cytanex.NFE ImpressaoDANFE),
 #   5. NFe.exe under Xvfb with Mono, from its own folder (the ini, ConfiguracaoSoma.txt and
 #      UniNfeConfig.xml are read beside the exe).
 # Usage: scripts/start-nfe.sh            (NFE_EXE=... to run another build)
 set -e
 
 HERE=$(cd "$(dirname "$0")/.." && pwd)
-EXE=${NFE_EXE:-$HERE/010_NfeNet/src/bin/Debug/NFe.exe}
+EXE=${NFE_EXE:-$HERE/Nfe_Net/bin/Debug/NFe.exe}
 SQLSRV=${SQLSERVER_EXE:-$HERE/stubs/SqlServerLocal/bin/Debug/SqlServerLocal.exe}
 STUB=${SEFAZ_EXE:-$HERE/stubs/SefazLocal/bin/Debug/SefazLocal.exe}
 DANFE=${UNIDANFE_EXE:-$HERE/stubs/UniDanfe/bin/Debug/unidanfe.exe}
-DATA=$HERE/010_NfeNet/src
+DATA=$HERE/Nfe_Net
 
 sh "$HERE/scripts/db-setup.sh"
 sh "$HERE/scripts/cert-setup.sh"
 
 if [ ! -f "$EXE" ]; then
-    echo "start-nfe: $EXE not built (dotnet build 010_NfeNet/src/NfeNet.vbproj)" >&2
+    echo "start-nfe: $EXE not built (dotnet build Nfe_Net/NfeNet.vbproj)" >&2
     exit 1
 fi
 DIR=$(dirname "$EXE")
@@ -59,8 +59,8 @@ else
 fi
 
 if [ -f "$STUB" ]; then
-    # Fixed in the code: the licence service host (001 ControleBloqueioNFe), the hosts pinged
-    # before a transmission (004 Utilitarios.InternetConectada) and the https hosts of hosts.txt.
+    # Fixed in the code: the licence service host (Cytanex.NFE ControleBloqueioNFe), the hosts pinged
+    # before a transmission (ComunicaoSefaz Utilitarios.InternetConectada) and the https hosts of hosts.txt.
     for h in www.servicobloqueio.example www.google.com www.globo.com \
              $(sed 's/#.*//' "$HERE/stubs/SefazLocal/hosts.txt"); do
         grep -q "[[:space:]]$h\$" /etc/hosts 2>/dev/null || echo "127.0.0.1 $h" >> /etc/hosts || true

@@ -5,9 +5,9 @@ cd "$(dirname "$0")/.."
 if [ -x scripts/db-setup.sh ]; then bash scripts/db-setup.sh; fi
 dotnet build Backend.sln -nologo -v q
 # The SEFAZ schemas (npm), in the schema folder of NFe.exe and of the tests that validate with them.
-sh scripts/schemas-setup.sh "$PWD/010_NfeNet/src/bin/Debug/C:/Schemas" "$PWD/tests/ComunicaoSefaz.Tests/bin/Debug/C:/Schemas"
+sh scripts/schemas-setup.sh "$PWD/Nfe_Net/bin/Debug/C:/Schemas" "$PWD/tests/ComunicaoSefaz.Tests/bin/Debug/C:/Schemas"
 # The DANFE printer's stand-in (stubs/UniDanfe) where the servers' tests look for it: C:\Unimake, the folder
-# C:/Unimake under the test's working folder (001 ImpressaoDANFE).
+# C:/Unimake under the test's working folder (Cytanex.NFE ImpressaoDANFE).
 mkdir -p "tests/Servidores.Tests/bin/Debug/C:/Unimake" && cp stubs/UniDanfe/bin/Debug/unidanfe.exe "tests/Servidores.Tests/bin/Debug/C:/Unimake/"
 # The local SQL Server stand-in (stubs/SqlServerLocal) that Nfe_Net.ini names, ended by its PID on exit.
 sqlsrv=stubs/SqlServerLocal/bin/Debug/SqlServerLocal.exe

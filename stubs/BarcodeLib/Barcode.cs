@@ -1,4 +1,4 @@
-// Replacement for BarcodeLib (not served by NuGet), written from its one caller (005 Util.GeraImagem_Boleto):
+// Replacement for BarcodeLib (not served by NuGet), written from its one caller (DllBoleto Util.GeraImagem_Boleto):
 // Barcode.DoEncode draws the bars that ZXing.Net's encoder gives for the symbology, in the colours and size asked.
 using System;
 using System.Drawing;

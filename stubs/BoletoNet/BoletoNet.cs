@@ -1,5 +1,5 @@
 // Stand-in for the Boleto.Net library (namespace BoletoNet), which is not served here.
-// Written from the calls in 001_CytanexNFE/src/BoletosBancario.vb (GeraBoletoCaixa, RecuperaContaBncaria,
+// Written from the calls in Cytanex.NFE/BoletosBancario.vb (GeraBoletoCaixa, RecuperaContaBncaria,
 // RecuperaSacado, RecuperaEnderecoCLiente, RecuperaInstrucao, GeraLayoutBoletoCaixa); it holds only those
 // members. It does the real work for the Caixa (104, SIGCB) slip: barcode number, digitable line and the
 // barcode image (drawn by ZXing.Net as Interleaved 2 of 5).

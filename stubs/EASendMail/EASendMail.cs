@@ -1,5 +1,5 @@
 // Stand-in for the EASendMail library (namespace EASendMail), which is not served here.
-// Written from the calls in 001_CytanexNFE/src/FRMEnviarEmail.vb (Enviar_Email_Gmail); it holds only those
+// Written from the calls in Cytanex.NFE/FRMEnviarEmail.vb (Enviar_Email_Gmail); it holds only those
 // members and hands the message on to System.Net.Mail.
 using System;
 using System.Collections.Generic;

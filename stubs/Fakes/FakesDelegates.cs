@@ -1,5 +1,5 @@
 // Stand-in for Microsoft.QualityTools.Testing.Fakes (see Shims.cs): the delegate types the generated
-// shims and stubs of 007/011 name. In each Out* delegate the last parameter is an out parameter.
+// shims and stubs of MySql.Data.Fakes and zxing.Fakes name. In each Out* delegate the last parameter is an out parameter.
 namespace Microsoft.QualityTools.Testing.Fakes
 {
     public static class FakesDelegates

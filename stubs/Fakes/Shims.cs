@@ -1,5 +1,5 @@
 // STAND-IN for Microsoft.QualityTools.Testing.Fakes (Visual Studio Fakes), which no registry serves.
-// Written from the generated shims and stubs of 007_MySqlDataMySqlClientFakes and 011_ZXing, with only the
+// Written from the generated shims and stubs of MySql.Data.Fakes and zxing.Fakes, with only the
 // members they use. It does NOT detour the real library: a shim setter only keeps the delegate it is given,
 // inside the open ShimsContext, under its member key (type, instance, name, return type, parameter types,
 // static or instance, public or not); calls to MySql.Data or ZXing.Net still run the real code.

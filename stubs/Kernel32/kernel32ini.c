@@ -1,5 +1,5 @@
 /*
- * Stand-in for the two ini-file calls of Windows' Kernel32 that 002_AcessoDados declares
+ * Stand-in for the two ini-file calls of Windows' Kernel32 that AcessoDados declares
  * (ProcessaArquivosIni: GetPrivateProfileString / WritePrivateProfileString), so that the
  * program's own ini settings ([ConfigBanco] ...) can be read and written under Mono on Linux.
  * Not the real Kernel32: only these two calls, on UTF-8 strings (Mono's marshalling of

@@ -1,5 +1,5 @@
 // Replacement for MessagingToolkit.QRCode's encoder (the library is not served here), written from
-// 008's callers: new QRCodeEncoder().Encode(text) gives a Bitmap of the QR code of the text.
+// BeltaRex's callers: new QRCodeEncoder().Encode(text) gives a Bitmap of the QR code of the text.
 // The code is made by ZXing.Net's QR encoder; each module is drawn as a square of ModuleSize pixels.
 using System.Collections.Generic;
 using System.Drawing;

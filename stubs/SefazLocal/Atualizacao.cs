@@ -1,5 +1,5 @@
 // Stand-in, not the real service: the update service WsNFeAtualiza.asmx (SOAP 1.1, namespace
-// http://tempuri.org/) read by 001 ModAtualizacaoAutomatica, answering from a local folder of versions
+// http://tempuri.org/) read by Cytanex.NFE ModAtualizacaoAutomatica, answering from a local folder of versions
 // (<version>.zip, the files the FTP side serves under /Atualizacao, see ftp-setup.sh):
 //  Retorna_Dados_WService_Atualizacao(CNPJ)    -> PAtualizacao: the CNPJ asked, Versao = the newest
 //        version in the folder (numeric parts compared), Atualizar = the folder holds one, DataServer =

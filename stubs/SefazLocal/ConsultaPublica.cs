@@ -1,9 +1,9 @@
 // Stand-in, not the real services: the two public look-ups the program makes over https, answered
-// on this machine. ReceitaWS (GET /v1/cnpj/<14 digits>, 004 ConsultarCNPJ) answers the company of
+// on this machine. ReceitaWS (GET /v1/cnpj/<14 digits>, ComunicaoSefaz ConsultarCNPJ) answers the company of
 // the register (Tabelas/Cadastro.xml, its first active registration of that CNPJ) in ReceitaWS's JSON:
 // status OK with nome, fantasia, logradouro, numero, complemento, bairro, municipio, uf, cep,
 // telefone, email; status ERROR with a message when the CNPJ is not in it. ViaCEP (GET
-// /ws/<8 digits>/json/, 004 ConsultarCEP) answers the address of the CEP table (Tabelas/Cep.csv) in
+// /ws/<8 digits>/json/, ComunicaoSefaz ConsultarCEP) answers the address of the CEP table (Tabelas/Cep.csv) in
 // ViaCEP's JSON: cep, logradouro, bairro, localidade, uf, ibge; {"erro": true} when the CEP is not
 // in it; 400 when it is not 8 digits.
 using System.IO;

@@ -1,4 +1,4 @@
-// Stand-in, not the real service: the national NFS-e calls of 004 TransmissaoNFSe (ADN parametrizacao and
+// Stand-in, not the real service: the national NFS-e calls of ComunicaoSefaz TransmissaoNFSe (ADN parametrizacao and
 // Sefin Nacional), answered on this machine from what is sent and from the NFS-e this replacement recorded
 // (data folder, nfse/<key>.xml). The environment is the host's: *.producaorestrita.* is restricted
 // production (tpAmb 2), the others production (tpAmb 1).

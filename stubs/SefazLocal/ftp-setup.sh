@@ -1,6 +1,6 @@
 #!/bin/sh
 # Stand-in set-up, not part of the program: the FTP side of the local update service replacement,
-# for runs and tests on this machine only. 001 FrmFTPDownload.vb:28,50,59,70 downloads
+# for runs and tests on this machine only. Cytanex.NFE FrmFTPDownload.vb:28,50,59,70 downloads
 # ftp://ftp.atualizacao.example:21/Atualizacao/<version>.zip (SIZE, then RETR) with the fixed
 # credentials below. This script serves the versions folder (the one SefazLocal --versions reads)
 # as /Atualizacao with Debian's vsftpd on 127.0.0.1:21, read only, to that one user, a virtual user

@@ -1,5 +1,5 @@
 // Stand-in for the Shell32 COM library (namespace Shell32), which only Windows has.
-// Written from the calls in 001_CytanexNFE/src/ModAtualizacaoAutomatica.vb (DecompressToDirectory):
+// Written from the calls in Cytanex.NFE/ModAtualizacaoAutomatica.vb (DecompressToDirectory):
 // a Folder opened on a .zip file lists its entries, and CopyHere on a Folder opened on a directory
 // extracts one of them there (overwriting), through System.IO.Compression.
 using System.Collections.Generic;

@@ -74,7 +74,7 @@ namespace SqlServerLocal
             long linhas = -1;
             bool resultados = false;
             string texto = TSql.ParaMariaDB(sql);
-            // A batch of session settings only (SET LOCK_TIMEOUT, 001 ExecutorAtualizacoes.vb:107) is empty for MariaDB:
+            // A batch of session settings only (SET LOCK_TIMEOUT, Cytanex.NFE ExecutorAtualizacoes.vb:107) is empty for MariaDB:
             // it does nothing, as on SQL Server.
             if (texto.Trim().Length == 0) { if (done == Saida.DONE) o.Done(Saida.DONE, 0, 0, 0); return true; }
             // A MariaDB connection closed by the server (wait_timeout) is opened again; any transaction it had is gone.

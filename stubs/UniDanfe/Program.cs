@@ -1,5 +1,5 @@
 // Stand-in, not the real program: a plain replacement for UniDANFE, the outside program the NF-e DANFE and the
-// correction letter are printed with (001 ImpressaoDANFE.GeraPeloUnidanfe starts unidanfe.exe from the C:\Unimake
+// correction letter are printed with (Cytanex.NFE ImpressaoDANFE.GeraPeloUnidanfe starts unidanfe.exe from the C:\Unimake
 // folder with the XML's path, then options such as "cancelada=1"). It reads that XML and writes, beside it, a text
 // file named after the key: <key>-danfe.txt for a note (nfeProc or NFe: key, protocol, emitter, recipient, items,
 // totals; marked cancelled with cancelada=1) and <key>-cce.txt for a correction letter (procEventoNFe 110110).

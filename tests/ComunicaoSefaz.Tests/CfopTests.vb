@@ -2,7 +2,7 @@ Imports ComunicaoSefaz
 Imports Xunit
 
 ''' <summary>
-''' The national CFOP table shipped as 004's resource Cfop.txt, read by TabelaCfop: the checks the
+''' The national CFOP table shipped as ComunicaoSefaz's resource Cfop.txt, read by TabelaCfop: the checks the
 ''' natureza window (FrmNaturezaOperacao) runs before saving, and the devolução flag.
 ''' </summary>
 Public Class CfopTests

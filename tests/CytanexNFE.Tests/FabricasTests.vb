@@ -3,7 +3,7 @@ Imports BeltaRex
 Imports Cytanex.NFE
 
 ''' <summary>
-''' The running edition (UtilNFe.Gl_SistemaImplementado, FENRAVAN as 010 sets it) picks the
+''' The running edition (UtilNFe.Gl_SistemaImplementado, FENRAVAN as Nfe_Net sets it) picks the
 ''' Fenravan classes in every factory of the invoice jobs.
 ''' </summary>
 Public Class FabricasTests

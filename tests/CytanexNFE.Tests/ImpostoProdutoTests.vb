@@ -19,10 +19,10 @@ Public Class ImpostoProdutoTests
             "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
             "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
         Dim Acima = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not File.Exists(Path.Combine(Acima.FullName, "010_NfeNet", "src", "ConfiguracaoSoma.txt"))
+        While Not File.Exists(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"))
             Acima = Acima.Parent
         End While
-        File.Copy(Path.Combine(Acima.FullName, "010_NfeNet", "src", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
+        File.Copy(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         ' The fiscal check's findings are launched anyway; a message box is answered.
         Dim Guarda As New Timer With {.Interval = 200}

@@ -4,7 +4,7 @@ Imports Xunit
 Imports Cytanex.NFE
 
 ''' <summary>
-''' The 001 windows NFe's menu (or FenravanSintegra.exe) now opens, each doing its job for the
+''' The Cytanex.NFE windows NFe's menu (or FenravanSintegra.exe) now opens, each doing its job for the
 ''' FENRAVAN edition against the MariaDB base named in the ini beside the test host.
 ''' </summary>
 <Collection("Janelas")>
@@ -23,12 +23,12 @@ Public Class JanelasFiscaisTests
         File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
             "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
             "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
-        ' The program's ConfiguracaoSoma.txt, read beside the exe (010_NfeNet/src, above the test's bin).
+        ' The program's ConfiguracaoSoma.txt, read beside the exe (Nfe_Net, above the test's bin).
         Dim Acima = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not File.Exists(Path.Combine(Acima.FullName, "010_NfeNet", "src", "ConfiguracaoSoma.txt"))
+        While Not File.Exists(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"))
             Acima = Acima.Parent
         End While
-        File.Copy(Path.Combine(Acima.FullName, "010_NfeNet", "src", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
+        File.Copy(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         While Avisos.TryDequeue(Nothing)
         End While

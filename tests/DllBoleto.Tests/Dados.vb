@@ -3,7 +3,7 @@ Imports System.IO
 Imports DllBoleto
 
 ''' <summary>
-''' Slips filled the way 001 fills them (BoletosBancario.Gera_Remessa_Boleto_*), in the Brazilian
+''' Slips filled the way Cytanex.NFE fills them (BoletosBancario.Gera_Remessa_Boleto_*), in the Brazilian
 ''' culture the program runs in, and the field helpers the layouts are checked with.
 ''' </summary>
 Friend Module Dados

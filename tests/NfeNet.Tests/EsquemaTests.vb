@@ -35,7 +35,7 @@ Public Class EsquemaTests
     <Fact>
     Public Sub AtualizacaoIbptGravaExDosNcms()
         Ambiente.Prepara()
-        ' As the start (FrmPrincipal_Load) leaves them for 008's classes: the ini read through 010's
+        ' As the start (FrmPrincipal_Load) leaves them for BeltaRex's classes: the ini read through Nfe_Net's
         ' connection, and the edition.
         Call New Util().IniciaBase()
         BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"

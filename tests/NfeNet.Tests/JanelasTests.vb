@@ -2,7 +2,7 @@ Imports Nfe_Net
 Imports Xunit
 
 ''' <summary>
-''' 010's incoming-note window, which FenravanNet.exe opens for code 12 (NFe's menu Fiscal > Nota
+''' Nfe_Net's incoming-note window, which FenravanNet.exe opens for code 12 (NFe's menu Fiscal > Nota
 ''' Fiscal Entrada): a note typed in is saved through AdoNotaFiscalEntrada and comes back with its key.
 ''' </summary>
 Public Class JanelasTests

@@ -2,7 +2,7 @@ Imports Cytanex.NFE
 Imports Xunit
 
 ''' <summary>
-''' Natureza de operação, "Escolher da tabela oficial" (001 FrmNaturezaOperacao.CmdCatalogo -> FrmEscolheNaturezaOficial):
+''' Natureza de operação, "Escolher da tabela oficial" (Cytanex.NFE FrmNaturezaOperacao.CmdCatalogo -> FrmEscolheNaturezaOficial):
 ''' the official natures are update 101 (NaturezaDados), which the start's database check (AtualizacaoBanco.GarantirAtualizado,
 ''' as FrmPrincipal_Load calls it) applies on the SQL Server engine; the nature chosen fills a new one's name and CFOP family.
 ''' </summary>

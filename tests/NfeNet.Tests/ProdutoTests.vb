@@ -2,8 +2,8 @@ Imports Nfe_Net
 Imports Xunit
 
 ''' <summary>
-''' Cadastro > Produto (FrmProdutoNfe, 010 AdoProduto) lists a product that the invoice window added
-''' (001 FrmNotaFiscalSaida.salvaProdutos -> 008 produtoFenravan.IncluirProduto, which leaves Balanca,
+''' Cadastro > Produto (FrmProdutoNfe, Nfe_Net AdoProduto) lists a product that the invoice window added
+''' (Cytanex.NFE FrmNotaFiscalSaida.salvaProdutos -> BeltaRex produtoFenravan.IncluirProduto, which leaves Balanca,
 ''' maximo and minimo to the database), with the products after it.
 ''' </summary>
 Public Class ProdutoTests

@@ -11,7 +11,7 @@ Public Class ServidorSqlTests
 
     Private Shared Sub Inicia()
         Ambiente.Prepara()
-        ' As FrmPrincipal_Load leaves them: 010's connection has read the ini, the edition is set and
+        ' As FrmPrincipal_Load leaves them: Nfe_Net's connection has read the ini, the edition is set and
         ' ConfiguracaoSoma.txt (the NF-e series) is read.
         Call New Nfe_Net.Util().IniciaBase()
         UtilNFe.Gl_NomeProjeto = "FENRAVAN"
@@ -92,7 +92,7 @@ Public Class ServidorSqlTests
     End Sub
 
     ''' <summary>
-    ''' Fiscal > Imposto geral (001 FrmImpostoGeral.AbreDao) on a database without its table: the SQL Server
+    ''' Fiscal > Imposto geral (Cytanex.NFE FrmImpostoGeral.AbreDao) on a database without its table: the SQL Server
     ''' repository creates it (Id INT IDENTITY(1,1)), then a rule is saved, listed under the Id the insert
     ''' gave it, and edited. A table already there is set aside meanwhile and put back.
     ''' </summary>

@@ -2,7 +2,7 @@ Imports Cytanex.NFE
 Imports Xunit
 
 ''' <summary>
-''' Cadastro > Transportadora (FenravanNet.exe 34): 001's FrmCadastroTransportadora, as FENRAVAN on
+''' Cadastro > Transportadora (FenravanNet.exe 34): Cytanex.NFE's FrmCadastroTransportadora, as FENRAVAN on
 ''' the local SQL Server stand-in, saves a carrier typed into it as a new tbltransportadora row, and
 ''' Salvar on the carrier shown alters that row.
 ''' </summary>

@@ -5,7 +5,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
-''' 006 (FrmGeraBoleto, SELVINIX, on the SELVINIX.ini its build ships): the window opened as the
+''' GerarBoletoAutomatico (FrmGeraBoleto, SELVINIX, on the SELVINIX.ini its build ships): the window opened as the
 ''' program starts, the receivables of an NF-e number range listed from the database, and the
 ''' boletos e-mailed to a local SMTP peer (Debian's Python smtpd, which prints what it receives).
 ''' </summary>
@@ -15,7 +15,7 @@ Public Class BoletoAutomaticoTests
     Private Shared Sub Prepara()
         IniciaGuarda()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
-        ' As a new process: 002's and 008's names are set once per process, and the FENRAVAN tests of
+        ' As a new process: AcessoDados's and BeltaRex's names are set once per process, and the FENRAVAN tests of
         ' this host may have set them and left their connection.
         For Each Tipo In {GetType(AcessoDados.Utilitarios), GetType(BeltaRex.UtilNFe)}
             For Each Campo In {"varNomeProjeto", "varSistemaImplementado"}
@@ -27,7 +27,7 @@ Public Class BoletoAutomaticoTests
         BeltaRex.UtilNFe.Gl_NomeProjeto = "SELVINIX"
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "SELVINIX"
         AcessoDados.Utilitarios.NomeProjeto = "SELVINIX"
-        ' The settings 006's build ships beside its exe (its own engine, MYSQL).
+        ' The settings GerarBoletoAutomatico's build ships beside its exe (its own engine, MYSQL).
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SELVINIX.ini"), Path.Combine(Application.StartupPath, "SELVINIX.ini"), True)
     End Sub
 
@@ -62,7 +62,7 @@ Public Class BoletoAutomaticoTests
     End Sub
 
     ''' <summary>
-    ''' 006 started as its My.MyApplication does (OnCreateMainForm, then the main form shown), with its
+    ''' GerarBoletoAutomatico started as its My.MyApplication does (OnCreateMainForm, then the main form shown), with its
     ''' SELVINIX.ini: the Load builds the SELVINIX note classes on that engine and the window is up.
     ''' </summary>
     <Fact>

@@ -6,7 +6,7 @@ Imports Xunit
 ''' <summary>
 ''' The two programs NFe's menu starts, built beside NFe.exe: FenravanNet.exe opens the window of
 ''' the job its code names (12 Nota fiscal entrada, 34 Transportadora) or says it has none (18
-''' Posição contábil); FenravanSintegra.exe opens 001's FrmSintegra and writes the month's file.
+''' Posição contábil); FenravanSintegra.exe opens Cytanex.NFE's FrmSintegra and writes the month's file.
 ''' Each is run through its Main, loaded from NFe.exe's folder, and the window it opens is closed once
 ''' it shows.
 ''' </summary>
@@ -14,7 +14,7 @@ Public Class FenravanProgramasTests
 
     Private Shared Function Pasta() As String
         Dim Raiz = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
-        Return Path.Combine(Raiz, "010_NfeNet", "src", "bin", "Debug")
+        Return Path.Combine(Raiz, "Nfe_Net", "bin", "Debug")
     End Function
 
     ''' <summary>What a test does in the window before it is closed.</summary>
@@ -27,7 +27,7 @@ Public Class FenravanProgramasTests
         File.Copy(Path.Combine(Pasta(), "Nfe_Net.ini"), Path.Combine(Application.StartupPath, "Nfe_Net.ini"), True)
         File.Copy(Path.Combine(Pasta(), "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
-        ' A program starts in a process of its own: 006's tests in this host may have set the write-once
+        ' A program starts in a process of its own: GerarBoletoAutomatico's tests in this host may have set the write-once
         ' project and edition names (SELVINIX) and the shared connection, so they are cleared for Main.
         For Each Tipo In {GetType(BeltaRex.UtilNFe), GetType(AcessoDados.Utilitarios)}
             For Each Nome In {"varNomeProjeto", "varSistemaImplementado"}

@@ -2,7 +2,7 @@ Imports System.IO
 Imports Xunit
 
 ''' <summary>
-''' The small programs: 003's check digit of a "nosso número", 006's boletos e-mailed, and 009's
+''' The small programs: CaculoDigitoBoleto's check digit of a "nosso número", GerarBoletoAutomatico's boletos e-mailed, and TesteEncoding's
 ''' console check run beside NFe.exe.
 ''' </summary>
 Public Class ProgramasTests
@@ -47,7 +47,7 @@ Public Class ProgramasTests
     <Fact>
     Public Sub TesteEncodingPassaAoLadoDoNFe()
         Dim Raiz = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
-        Dim Exe = Path.Combine(Raiz, "010_NfeNet", "src", "bin", "Debug", "TesteEncoding.exe")
+        Dim Exe = Path.Combine(Raiz, "Nfe_Net", "bin", "Debug", "TesteEncoding.exe")
         Dim Info As New ProcessStartInfo("mono", """" & Exe & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using P = Process.Start(Info)
             Dim Saida = P.StandardOutput.ReadToEnd()

@@ -24,7 +24,7 @@ Public Class ComplementoNotaTests
 
     <Fact>
     Public Sub InformacaoComplementarEResponsavelTecnicoVaoAoXmlValido()
-        Dim Schemas = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../010_NfeNet/src/bin/Debug/C:/Schemas"))
+        Dim Schemas = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../Nfe_Net/bin/Debug/C:/Schemas"))
         Assert.True(File.Exists(Path.Combine(Schemas, "nfe_v4.00.xsd")), "sh scripts/schemas-setup.sh: " & Schemas)
         Dim Nota As New Percistencia.NotaFiscal With {
             .NumeroNota = "9018", .Modelo = "55", .Natureza = "VENDA NO ESTADO", .Emissao = Date.Now, .Cliente = Servidor.CodigoCliente(),

@@ -20,11 +20,11 @@ Public Class EventosMDFeMenuTests
         Servidor.Prepara()
         ' The event schemas: the schema folder of NFe.exe (scripts/schemas-setup.sh), named by the MDF-e schema setting.
         Dim Acima = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.Directory.Exists(IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
+        While Not IO.Directory.Exists(IO.Path.Combine(Acima.FullName, "Nfe_Net", "bin", "Debug", "C:", "Schemas"))
             Acima = Acima.Parent
         End While
         EsquemaOriginal = CStr(ServidorLocal.Executa("SELECT LocalArquivoSchema_MFDe FROM ConfiguracaoTransmissao"))
-        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_MFDe = @Valor", IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
+        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_MFDe = @Valor", IO.Path.Combine(Acima.FullName, "Nfe_Net", "bin", "Debug", "C:", "Schemas"))
     End Sub
 
     ''' <summary>A road MDF-e of the emitter's own vehicle, saved and transmitted as FrmNotaFiscalMDFe does.</summary>

@@ -26,7 +26,7 @@ Public Class MDFeEventosTests
         ' The MDF-e and event schemas: the schema folder of NFe.exe (scripts/schemas-setup.sh), named by
         ' the MDF-e schema setting for the test.
         EsquemaOriginal = Configuracao().LocalArquivoSchema_MFDe
-        GravaEsquema(Pasta("010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
+        GravaEsquema(Pasta("Nfe_Net", "bin", "Debug", "C:", "Schemas"))
     End Sub
 
     Private Shared Function Configuracao() As Configuracao

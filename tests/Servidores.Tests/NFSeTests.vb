@@ -3,7 +3,7 @@ Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
-''' Fiscal > NFS-e (004 FrmNFSe, opened as FrmPrincipal's menu item opens it), against the national NFS-e of the
+''' Fiscal > NFS-e (ComunicaoSefaz FrmNFSe, opened as FrmPrincipal's menu item opens it), against the national NFS-e of the
 ''' local stand-in (restricted production, the environment of the settings): a service note for the test customer,
 ''' transmitted (saved first) with its DANFSe shown, found again through FrmPequisaNFSe and cancelled.
 ''' </summary>
@@ -20,14 +20,14 @@ Public Class NFSeTests
         Servidor.Prepara()
         ' The DPS schemas: the schema folder of NFe.exe (scripts/schemas-setup.sh), named by the NFS-e schema setting.
         Dim Acima = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not IO.Directory.Exists(IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
+        While Not IO.Directory.Exists(IO.Path.Combine(Acima.FullName, "Nfe_Net", "bin", "Debug", "C:", "Schemas"))
             Acima = Acima.Parent
         End While
         For Each Consulta In {"SELECT LocalArquivoSchema_NFSe FROM ConfiguracaoTransmissao", "SELECT CAST(ConvenioMunicipal AS UNSIGNED) FROM Empresa",
                               "SELECT NumeroNF FROM SerieNF WHERE Tipo = 'NFS-e'"}
             Originais(Consulta) = ServidorLocal.Executa(Consulta)
         Next
-        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_NFSe = @Valor", IO.Path.Combine(Acima.FullName, "010_NfeNet", "src", "bin", "Debug", "C:", "Schemas"))
+        ServidorLocal.Executa("UPDATE ConfiguracaoTransmissao SET LocalArquivoSchema_NFSe = @Valor", IO.Path.Combine(Acima.FullName, "Nfe_Net", "bin", "Debug", "C:", "Schemas"))
         ' A service the company sells (national code 01.07.01).
         Servico = CLng(ServidorLocal.Executa("INSERT INTO tblmercadoria (Descricao, CodigoServico, cNBS, PrecoVenda, ativo, servico) VALUES ('SUPORTE TECNICO DO TESTE', '010701', '115022000', 350, 1, 1); SELECT LAST_INSERT_ID()"))
     End Sub
