@@ -1,4 +1,4 @@
-// TSql: part of stubs/SqlServerLocal, the local stand-in for SQL Server (issue 14). It rewrites the T-SQL
+// TSql: part of stubs/SqlServerLocal, the local stand-in for SQL Server. It rewrites the T-SQL
 // (and the few Access forms) that this program's own SQL uses into MariaDB's dialect, before the server runs a
 // batch or an sp_executesql text on MariaDB. Text in, text out: it detours nothing, and any text that holds none
 // of the forms below passes unchanged. Each rule names the code that sends the form (file:line).

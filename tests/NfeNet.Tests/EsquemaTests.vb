@@ -3,7 +3,7 @@ Imports Nfe_Net
 Imports Xunit
 
 ''' <summary>
-''' The schema of Tabelas.sql holds what the program's DAOs write and read back (issue 15): the
+''' The schema of Tabelas.sql holds what the program's DAOs write and read back: the
 ''' employee's salary, the subgroup's key, the NCM's ex.
 ''' </summary>
 Public Class EsquemaTests

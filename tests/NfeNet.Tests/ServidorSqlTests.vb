@@ -5,7 +5,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The FENRAVAN edition's SQL Server classes on the local SQL Server stand-in (stubs/SqlServerLocal,
-''' [ConfigBanco] TipoBanco=SQLSERVER in Nfe_Net.ini), as NFe.exe joins them (issue 14).
+''' [ConfigBanco] TipoBanco=SQLSERVER in Nfe_Net.ini), as NFe.exe joins them.
 ''' </summary>
 Public Class ServidorSqlTests
 
