@@ -84,13 +84,13 @@ Public Class Config
         ' OptDescrip.Checked.
         ClIni.GravaIni("ConfigBanco", "DESCRIPTOGRAFADO", CStr(IIf((OptDescrip.Checked = True), "S", "N")), varNomeArquivo, True)
 
-        ClIni.GravaIni("ConfigBanco", "Servidor", CStr(Servidor.Text), varNomeArquivo, OptDescrip.Checked)
+        ClIni.GravaIni("ConfigBanco", "Servidor", Servidor.Text, varNomeArquivo, OptDescrip.Checked)
 
-        ClIni.GravaIni("ConfigBanco", "TipoBanco", CStr(TipoBanco), varNomeArquivo, OptDescrip.Checked)
-        ClIni.GravaIni("ConfigBanco", "Usuario", CStr(Usuario.Text), varNomeArquivo, OptDescrip.Checked)
-        ClIni.GravaIni("ConfigBanco", "Senha", CStr(Senha.Text), varNomeArquivo, OptDescrip.Checked)
-        ClIni.GravaIni("ConfigBanco", "BancoDados", CStr(BancoDados.Text), varNomeArquivo, OptDescrip.Checked)
-        ClIni.GravaIni("ConfigBanco", "Porta", CStr(Porta.Text), varNomeArquivo, OptDescrip.Checked)
+        ClIni.GravaIni("ConfigBanco", "TipoBanco", TipoBanco, varNomeArquivo, OptDescrip.Checked)
+        ClIni.GravaIni("ConfigBanco", "Usuario", Usuario.Text, varNomeArquivo, OptDescrip.Checked)
+        ClIni.GravaIni("ConfigBanco", "Senha", Senha.Text, varNomeArquivo, OptDescrip.Checked)
+        ClIni.GravaIni("ConfigBanco", "BancoDados", BancoDados.Text, varNomeArquivo, OptDescrip.Checked)
+        ClIni.GravaIni("ConfigBanco", "Porta", Porta.Text, varNomeArquivo, OptDescrip.Checked)
 
     End Sub
 

@@ -504,7 +504,7 @@ Public Class ClienteFenravan
                                   NovoCod & "','" & _
                                   DsCid.Tables(0).Rows(i)("Municipio").ToString.Replace("'", "''") & "')"
                             Cidade.Cod = NovoCod
-                            Cidade.Nome = DsCid.Tables(0).Rows(i)("Municipio").ToString.ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
+                            Cidade.Nome = DsCid.Tables(0).Rows(i)("Municipio").ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
                             Cidade.Nome = Cidade.Nome.ToString.Replace("É", "E").Replace("Ê", "E")
                             Cidade.Nome = Cidade.Nome.ToString.Replace("Í", "I").Replace("Î", "I")
                             Cidade.Nome = Cidade.Nome.ToString.Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O")

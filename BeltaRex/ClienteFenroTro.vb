@@ -415,7 +415,7 @@ Public Class ClienteFenroTro
                             ' continues from its code, and later municipalities with the same name
                             ' are treated as found.
                             objItem.Cod = Codigo
-                            objItem.Nome = ds.Tables(0).Rows(i).Item("Municipio").ToString.ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
+                            objItem.Nome = ds.Tables(0).Rows(i).Item("Municipio").ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
                             objItem.Nome = objItem.Nome.ToString.Replace("É", "E").Replace("Ê", "E")
                             objItem.Nome = objItem.Nome.ToString.Replace("Í", "I").Replace("Î", "I")
                             objItem.Nome = objItem.Nome.ToString.Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O")

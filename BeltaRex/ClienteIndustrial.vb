@@ -151,7 +151,7 @@ Partial Public Class ClienteIndustrial
                             "'" & DrMunicipio.Tables(0).Rows(ix)("Municipio").ToString.Replace("'", "''") & "')"
                     'Atualiza a lista com os dados da cidade inserida
                     StCidade.Cod = StNovoCod
-                    StCidade.Nome = DrMunicipio.Tables(0).Rows(ix)("Municipio").ToString.ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
+                    StCidade.Nome = DrMunicipio.Tables(0).Rows(ix)("Municipio").ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
                     StCidade.Nome = StCidade.Nome.ToString.Replace("É", "E").Replace("Ê", "E")
                     StCidade.Nome = StCidade.Nome.ToString.Replace("Í", "I").Replace("Î", "I")
                     StCidade.Nome = StCidade.Nome.ToString.Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O")

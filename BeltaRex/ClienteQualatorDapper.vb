@@ -10,8 +10,8 @@ Partial Public Class ClienteQualatorDapper
 
     Public Sub New(ByVal conn As SqlConnection, ByVal trans As SqlTransaction)
         MyBase.New(conn, trans)
-        _conn = CType(conn, SqlClient.SqlConnection)
-        _trans = CType(trans, SqlClient.SqlTransaction)
+        _conn = conn
+        _trans = trans
     End Sub
 
 

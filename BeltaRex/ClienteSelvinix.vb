@@ -129,7 +129,7 @@ Partial Public Class ClienteSelvinix
 
                             Dim dt As New DadosCidade
                             dt.Cod = NovoCodigo
-                            dt.Nome = DrMunicipios.Tables(0).Rows(I)("Municipio").ToString().ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
+                            dt.Nome = DrMunicipios.Tables(0).Rows(I)("Municipio").ToString().Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
                             dt.Nome = dt.Nome.ToString.Replace("É", "E").Replace("Ê", "E")
                             dt.Nome = dt.Nome.ToString.Replace("Í", "I").Replace("Î", "I")
                             dt.Nome = dt.Nome.ToString.Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O")

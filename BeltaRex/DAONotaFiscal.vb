@@ -245,7 +245,7 @@ Public Class DAONotaFiscal
         On Error Resume Next
         Dim Retorno As Integer = FabricaNota.CriaNotaFiscal(_conn, _trans).GravaHistorico(Codigo, Nota, Chave, Status, confirmado, Cliente)
         Erro = FabricaNota.CriaNotaFiscal(_conn, _trans).Erro
-        Return CInt(Retorno)
+        Return Retorno
     End Function
 
     Public Function PesquisaHistorico(ByVal Nf As String, ByVal Chave As String, ByVal dataI As String, ByVal DataF As String, ByVal cliente As String) As List(Of HistoricoNota)

@@ -1322,10 +1322,10 @@ Public Class NotaAutoPecas
             Dim sql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie"
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos
             Using ds As New DataSet
-                Using da As New SqlClient.SqlDataAdapter(sql, CType(conn, SqlConnection))
+                Using da As New SqlClient.SqlDataAdapter(sql, conn)
                     da.SelectCommand.Parameters.AddWithValue("@NumeroNota", If(NumeroNota, ""))
                     da.SelectCommand.Parameters.AddWithValue("@Serie", If(Serie, ""))
-                    If trans IsNot Nothing Then da.SelectCommand.Transaction = CType(trans, SqlTransaction)
+                    If trans IsNot Nothing Then da.SelectCommand.Transaction = trans
                     da.Fill(ds)
                 End Using
                 Lista = CriaLista(ds)
@@ -1575,7 +1575,7 @@ Public Class NotaAutoPecas
         End Try
     End Sub
     Public Sub GeraArquivo(NumeroNFE As String, Pasta As String, tipo As String, Optional Evento As String = "", Optional AgrupaMes As Boolean = False)
-        Using conexao As SqlConnection = CType(conn, SqlConnection)
+        Using conexao As SqlConnection = conn
             Using dsnota As New DataSet
                 Using nota As New SqlDataAdapter("Select * from NotaFiscalSaida where codnota=@NumeroNFE", conexao)
                     nota.SelectCommand.Parameters.AddWithValue("@NumeroNFE", If(NumeroNFE, ""))

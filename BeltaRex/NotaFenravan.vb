@@ -2468,7 +2468,7 @@ Public Class NotaFenravan
     ''' </summary>
     Public Function ExcluiItensNfe(CodigoNfe As String) As Boolean Implements INotaFiscal.ExcluiItensNfe
         Dim salvou As Boolean = False
-        If Not IsNumeric(CodigoNfe) Then CodigoNfe = CInt(0)
+        If Not IsNumeric(CodigoNfe) Then CodigoNfe = 0
         If CInt(CodigoNfe) > 0 Then
             Dim StrSql As String = "Delete from dadosNfSaida where codnota=" & CodigoNfe
             Using comm As SqlClient.SqlCommand = _conexao.CreateCommand()

@@ -264,7 +264,7 @@ Public Class NotaSelvinix
 
                 Dim Lslibera As String = cr("LiberadaSefaz").ToString
                 If Lslibera.Length = 0 Then
-                    Lslibera = CInt(0)
+                    Lslibera = 0
                 End If
                 aItem.LiberadaSefaz = CBool(Lslibera)
                 aItem.NumeroLote = cr("NumeroLote").ToString

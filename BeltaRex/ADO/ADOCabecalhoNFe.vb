@@ -314,7 +314,7 @@ Public Class ADOCabecalhoNFe
 
         Try
             Dim Enc As Text.Encoding = Text.Encoding.UTF8
-            Dim ByteDados As Byte() = Enc.GetBytes(CStr(Cabecalho.Arquivo))
+            Dim ByteDados As Byte() = Enc.GetBytes(Cabecalho.Arquivo)
             Dim obj As New AdoArquivoXML(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
 
 
@@ -384,7 +384,7 @@ Public Class ADOCabecalhoNFe
 
         Try
             Dim Enc As Text.Encoding = Text.Encoding.UTF8
-            Dim ByteDados As Byte() = Enc.GetBytes(CStr(Arquivo))
+            Dim ByteDados As Byte() = Enc.GetBytes(Arquivo)
             Dim obj As New AdoArquivoXML(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
 
 
