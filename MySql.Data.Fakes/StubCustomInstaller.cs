@@ -140,17 +140,17 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     // A property has no method group to pass, so a delegate is bound to the getter
                     // by name; the true argument picks the getter.
-                    FakesDelegates.Func<bool> handler = (FakesDelegates.Func<bool>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<bool>), this, typeof(Component), "CanRaiseEvents", true, typeof(bool));
-                    observer.Enter(typeof(Component), handler);
+                    FakesDelegates.Func<bool> currentMethod = (FakesDelegates.Func<bool>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<bool>), this, typeof(Component), "CanRaiseEvents", true, typeof(bool));
+                    observer.Enter(typeof(Component), currentMethod);
                 }
                 // The field is copied to a local before the null test so that the same delegate is
                 // tested and called.
-                var handler2 = this.CanRaiseEventsGet;
-                if ((object)handler2 != null)
+                var handler = this.CanRaiseEventsGet;
+                if ((object)handler != null)
                 {
                     // A set delegate wins over CallBase; CallBase only counts when no delegate is
                     // set.
-                    return handler2();
+                    return handler();
                 }
                 else if ((bool)this.CallBase)
                 {
@@ -175,15 +175,15 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 // This override is the delegate target, so the observer gets the stub's own method
                 // together with savedState.
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.Commit;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.Commit;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.CommitIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.CommitIDictionary;
+            if ((object)handler != null)
             {
                 // savedState goes to the test delegate as passed, null included; the stub makes no
                 // check of it.
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -204,13 +204,13 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 // The observer receives disposing exactly as passed, so a test can tell explicit
                 // disposal from finalization.
-                FakesDelegates.Action<bool> handler = this.Dispose;
-                observer.Enter(typeof(Component), handler, disposing);
+                FakesDelegates.Action<bool> currentMethod = this.Dispose;
+                observer.Enter(typeof(Component), currentMethod, disposing);
             }
-            var handler2 = this.DisposeBoolean;
-            if ((object)handler2 != null)
+            var handler = this.DisposeBoolean;
+            if ((object)handler != null)
             {
-                handler2(disposing);
+                handler(disposing);
             }
             else if ((bool)this.CallBase)
             {
@@ -230,14 +230,14 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Func<System.Type, object> handler = this.GetService;
-                observer.Enter(typeof(Component), handler, service);
+                FakesDelegates.Func<System.Type, object> currentMethod = this.GetService;
+                observer.Enter(typeof(Component), currentMethod, service);
             }
-            var handler2 = this.GetServiceType;
-            if ((object)handler2 != null)
+            var handler = this.GetServiceType;
+            if ((object)handler != null)
             {
                 // The service type reaches the delegate unchecked, null included.
-                return handler2(service);
+                return handler(service);
             }
             else if ((bool)this.CallBase)
             {
@@ -261,13 +261,13 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     // The binding names Installer as the declaring type, since HelpText is
                     // declared there.
-                    FakesDelegates.Func<string> handler = (FakesDelegates.Func<string>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<string>), this, typeof(Installer), "HelpText", true, typeof(string));
-                    observer.Enter(typeof(Installer), handler);
+                    FakesDelegates.Func<string> currentMethod = (FakesDelegates.Func<string>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<string>), this, typeof(Installer), "HelpText", true, typeof(string));
+                    observer.Enter(typeof(Installer), currentMethod);
                 }
-                var handler2 = this.HelpTextGet;
-                if ((object)handler2 != null)
+                var handler = this.HelpTextGet;
+                if ((object)handler != null)
                 {
-                    return handler2();
+                    return handler();
                 }
                 else if ((bool)this.CallBase)
                 {
@@ -287,15 +287,15 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.Install;
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.Install;
                 // Install and Uninstall report CustomInstaller as the declaring type, while the
                 // other hooks report Installer or Component.
-                observer.Enter(typeof(CustomInstaller), handler, stateSaver);
+                observer.Enter(typeof(CustomInstaller), currentMethod, stateSaver);
             }
-            var handler2 = this.InstallIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.InstallIDictionary;
+            if ((object)handler != null)
             {
-                handler2(stateSaver);
+                handler(stateSaver);
             }
             else if ((bool)this.CallBase)
             {
@@ -354,15 +354,15 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnAfterInstall;
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnAfterInstall;
                 // The lifecycle hooks below all follow this order: observer, then delegate, then
                 // CallBase, then the behavior.
-                observer.Enter(typeof(Installer), handler, savedState);
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnAfterInstallIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnAfterInstallIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -382,13 +382,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnAfterRollback;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnAfterRollback;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnAfterRollbackIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnAfterRollbackIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -406,13 +406,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnAfterUninstall;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnAfterUninstall;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnAfterUninstallIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnAfterUninstallIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -430,13 +430,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnBeforeInstall;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnBeforeInstall;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnBeforeInstallIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnBeforeInstallIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -454,13 +454,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnBeforeRollback;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnBeforeRollback;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnBeforeRollbackIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnBeforeRollbackIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -478,13 +478,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnBeforeUninstall;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnBeforeUninstall;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnBeforeUninstallIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnBeforeUninstallIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -502,13 +502,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnCommitted;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnCommitted;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnCommittedIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnCommittedIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -526,13 +526,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.OnCommitting;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.OnCommitting;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.OnCommittingIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.OnCommittingIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -550,13 +550,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.Rollback;
-                observer.Enter(typeof(Installer), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.Rollback;
+                observer.Enter(typeof(Installer), currentMethod, savedState);
             }
-            var handler2 = this.RollbackIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.RollbackIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {
@@ -580,13 +580,13 @@ namespace MySql.Data.MySqlClient.Fakes
                 if ((object)observer != null)
                 {
                     // The true argument binds to the getter.
-                    FakesDelegates.Func<System.ComponentModel.ISite> handler = (FakesDelegates.Func<System.ComponentModel.ISite>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.ComponentModel.ISite>), this, typeof(Component), "Site", true, typeof(System.ComponentModel.ISite));
-                    observer.Enter(typeof(Component), handler);
+                    FakesDelegates.Func<System.ComponentModel.ISite> currentMethod = (FakesDelegates.Func<System.ComponentModel.ISite>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.ComponentModel.ISite>), this, typeof(Component), "Site", true, typeof(System.ComponentModel.ISite));
+                    observer.Enter(typeof(Component), currentMethod);
                 }
-                var handler2 = this.SiteGet;
-                if ((object)handler2 != null)
+                var handler = this.SiteGet;
+                if ((object)handler != null)
                 {
-                    return handler2();
+                    return handler();
                 }
                 else if ((bool)this.CallBase)
                 {
@@ -609,13 +609,13 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     // The false argument binds to the setter, and the value being set is passed to
                     // the observer.
-                    FakesDelegates.Action<System.ComponentModel.ISite> handler = (FakesDelegates.Action<System.ComponentModel.ISite>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Action<System.ComponentModel.ISite>), this, typeof(Component), "Site", false, typeof(System.ComponentModel.ISite));
-                    observer.Enter(typeof(Component), handler, value);
+                    FakesDelegates.Action<System.ComponentModel.ISite> currentMethod = (FakesDelegates.Action<System.ComponentModel.ISite>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Action<System.ComponentModel.ISite>), this, typeof(Component), "Site", false, typeof(System.ComponentModel.ISite));
+                    observer.Enter(typeof(Component), currentMethod, value);
                 }
-                var handler2 = this.SiteSetISite;
-                if ((object)handler2 != null)
+                var handler = this.SiteSetISite;
+                if ((object)handler != null)
                 {
-                    handler2(value);
+                    handler(value);
                 }
                 else if ((bool)this.CallBase)
                 {
@@ -636,13 +636,13 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 // The observer is given the stub's own ToString, even though the delegate field is
                 // named ToString01.
-                FakesDelegates.Func<string> handler = this.ToString;
-                observer.Enter(typeof(Component), handler);
+                FakesDelegates.Func<string> currentMethod = this.ToString;
+                observer.Enter(typeof(Component), currentMethod);
             }
-            var handler2 = this.ToString01;
-            if ((object)handler2 != null)
+            var handler = this.ToString01;
+            if ((object)handler != null)
             {
-                return handler2();
+                return handler();
             }
             else if ((bool)this.CallBase)
             {
@@ -662,13 +662,13 @@ namespace MySql.Data.MySqlClient.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if ((object)observer != null)
             {
-                FakesDelegates.Action<System.Collections.IDictionary> handler = this.Uninstall;
-                observer.Enter(typeof(CustomInstaller), handler, savedState);
+                FakesDelegates.Action<System.Collections.IDictionary> currentMethod = this.Uninstall;
+                observer.Enter(typeof(CustomInstaller), currentMethod, savedState);
             }
-            var handler2 = this.UninstallIDictionary;
-            if ((object)handler2 != null)
+            var handler = this.UninstallIDictionary;
+            if ((object)handler != null)
             {
-                handler2(savedState);
+                handler(savedState);
             }
             else if ((bool)this.CallBase)
             {

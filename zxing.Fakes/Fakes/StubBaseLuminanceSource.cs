@@ -128,8 +128,8 @@ namespace ZXing.Fakes
                 {
                     // BindProperty gives a delegate for the CropSupported accessor, where true
                     // marks the getter, so the observer can record which property was read.
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "CropSupported", true, typeof(bool));
-                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "CropSupported", true, typeof(bool));
+                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
                 }
                 // Precedence is fixed: delegate first, then base when CallBase is on, then
                 // InstanceBehavior. Reordering would let CallBase override a test's handler.
@@ -160,8 +160,8 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Height", true, typeof(int));
-                    observer.Enter(typeof(global::ZXing.LuminanceSource), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Height", true, typeof(int));
+                    observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod);
                 }
                 if (this.HeightGet != null)
                     return this.HeightGet();
@@ -178,9 +178,9 @@ namespace ZXing.Fakes
                 if (observer != null)
                 {
                     // false marks the setter accessor, the counterpart of true in the getter.
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Height", false, typeof(int));
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Height", false, typeof(int));
                     // The observer also receives the value being set.
-                    observer.Enter(typeof(global::ZXing.LuminanceSource), print, value);
+                    observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod, value);
                 }
                 // Each branch returns, so exactly one of delegate, base or behavior takes the
                 // value.
@@ -228,8 +228,8 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "InversionSupported", true, typeof(bool));
-                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "InversionSupported", true, typeof(bool));
+                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
                 }
                 // Same precedence as CropSupported: delegate, then base under CallBase, then
                 // behavior.
@@ -251,8 +251,8 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>), this, typeof(global::ZXing.BaseLuminanceSource), "Matrix", true, typeof(byte[]));
-                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>), this, typeof(global::ZXing.BaseLuminanceSource), "Matrix", true, typeof(byte[]));
+                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
                 }
                 // The array from MatrixGet is returned as is; nothing here copies it, so a caller
                 // that writes to it changes what the handler holds.
@@ -283,8 +283,8 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "RotateSupported", true, typeof(bool));
-                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "RotateSupported", true, typeof(bool));
+                    observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
                 }
                 // Same precedence as CropSupported.
                 if (this.RotateSupportedGet != null)
@@ -335,8 +335,8 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Width", true, typeof(int));
-                    observer.Enter(typeof(global::ZXing.LuminanceSource), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Width", true, typeof(int));
+                    observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod);
                 }
                 if (this.WidthGet != null)
                     return this.WidthGet();
@@ -352,9 +352,9 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Width", false, typeof(int));
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Width", false, typeof(int));
                     // The observer receives the new width.
-                    observer.Enter(typeof(global::ZXing.LuminanceSource), print, value);
+                    observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod, value);
                 }
                 // One branch takes the value and returns, in the same order as the Height setter.
                 if (this.WidthSetInt32 != null)

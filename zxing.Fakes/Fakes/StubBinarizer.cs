@@ -39,8 +39,8 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix>), this, typeof(global::ZXing.Binarizer), "BlackMatrix", true, typeof(global::ZXing.Common.BitMatrix));
-                    observer.Enter(typeof(global::ZXing.Binarizer), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix>), this, typeof(global::ZXing.Binarizer), "BlackMatrix", true, typeof(global::ZXing.Common.BitMatrix));
+                    observer.Enter(typeof(global::ZXing.Binarizer), currentMethod);
                 }
                 if (this.BlackMatrixGet != null)
                     return this.BlackMatrixGet();
@@ -130,8 +130,8 @@ namespace ZXing.Fakes
                 global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObserver observer = ((global::Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
                 if (observer != null)
                 {
-                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.LuminanceSource> print = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.LuminanceSource>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.LuminanceSource>), this, typeof(global::ZXing.Binarizer), "LuminanceSource", true, typeof(global::ZXing.LuminanceSource));
-                    observer.Enter(typeof(global::ZXing.Binarizer), print);
+                    global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.LuminanceSource> currentMethod = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.LuminanceSource>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.LuminanceSource>), this, typeof(global::ZXing.Binarizer), "LuminanceSource", true, typeof(global::ZXing.LuminanceSource));
+                    observer.Enter(typeof(global::ZXing.Binarizer), currentMethod);
                 }
                 // Delegate first, then base under CallBase, then behavior; this is the only member
                 // of this stub with a base branch.

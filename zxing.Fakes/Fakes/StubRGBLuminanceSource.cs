@@ -124,8 +124,8 @@ namespace ZXing.Fakes
 				{
 					// The delegate is bound to the CropSupported getter declared on
 					// BaseLuminanceSource, which is the member the observer records.
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "CropSupported", true, typeof(bool));
-					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), emptyDelegate);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "CropSupported", true, typeof(bool));
+					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
 				}
 				// The hook is copied to a local so the delegate tested for null is the one
 				// invoked, even if the field is cleared in between.
@@ -152,8 +152,8 @@ namespace ZXing.Fakes
 				var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 				if (observer != null)
 				{
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Height", true, typeof(int));
-					observer.Enter(typeof(global::ZXing.LuminanceSource), emptyDelegate);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Height", true, typeof(int));
+					observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod);
 				}
 				var hook = HeightGet;
 				if (hook != null)
@@ -173,8 +173,8 @@ namespace ZXing.Fakes
 				var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 				if (observer != null)
 				{
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Height", false, typeof(int));
-					observer.Enter(typeof(global::ZXing.LuminanceSource), emptyDelegate, value);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Height", false, typeof(int));
+					observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod, value);
 				}
 				var hook = HeightSetInt32;
 				if (hook != null)
@@ -241,8 +241,8 @@ namespace ZXing.Fakes
 				var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 				if (observer != null)
 				{
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "InversionSupported", true, typeof(bool));
-					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), emptyDelegate);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "InversionSupported", true, typeof(bool));
+					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
 				}
 				var hook = InversionSupportedGet;
 				if (hook != null)
@@ -261,8 +261,8 @@ namespace ZXing.Fakes
 				var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 				if (observer != null)
 				{
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>), this, typeof(global::ZXing.BaseLuminanceSource), "Matrix", true, typeof(byte[]));
-					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), emptyDelegate);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<byte[]>), this, typeof(global::ZXing.BaseLuminanceSource), "Matrix", true, typeof(byte[]));
+					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
 				}
 				var hook = MatrixGet;
 				if (hook != null)
@@ -281,8 +281,8 @@ namespace ZXing.Fakes
 				var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 				if (observer != null)
 				{
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "RotateSupported", true, typeof(bool));
-					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), emptyDelegate);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<bool>), this, typeof(global::ZXing.BaseLuminanceSource), "RotateSupported", true, typeof(bool));
+					observer.Enter(typeof(global::ZXing.BaseLuminanceSource), currentMethod);
 				}
 				var hook = RotateSupportedGet;
 				if (hook != null)
@@ -301,8 +301,8 @@ namespace ZXing.Fakes
 			{
 				// Unlike the property accessors, the observer receives this override itself, not a
 				// delegate bound to the base member.
-				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> emptyDelegate = this.ToString;
-				observer.Enter(typeof(global::ZXing.LuminanceSource), emptyDelegate);
+				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> currentMethod = this.ToString;
+				observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod);
 			}
 			var hook = ToString01;
 			if (hook != null)
@@ -321,8 +321,8 @@ namespace ZXing.Fakes
 				var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 				if (observer != null)
 				{
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Width", true, typeof(int));
-					observer.Enter(typeof(global::ZXing.LuminanceSource), emptyDelegate);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int>), this, typeof(global::ZXing.LuminanceSource), "Width", true, typeof(int));
+					observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod);
 				}
 				var hook = WidthGet;
 				if (hook != null)
@@ -339,8 +339,8 @@ namespace ZXing.Fakes
 				var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 				if (observer != null)
 				{
-					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> emptyDelegate = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Width", false, typeof(int));
-					observer.Enter(typeof(global::ZXing.LuminanceSource), emptyDelegate, value);
+					Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<int>), this, typeof(global::ZXing.LuminanceSource), "Width", false, typeof(int));
+					observer.Enter(typeof(global::ZXing.LuminanceSource), currentMethod, value);
 				}
 				var hook = WidthSetInt32;
 				if (hook != null)

@@ -36,8 +36,8 @@ namespace ZXing.Fakes
 			{
 				// The cast is needed because the explicit member is not visible on the class, and
 				// the delegate type selects the one-argument overload.
-				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.BinaryBitmap, global::ZXing.Result> emptyDelegate = ((Reader)this).decode;
-				observer.Enter(typeof(global::ZXing.Reader), emptyDelegate, image);
+				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.BinaryBitmap, global::ZXing.Result> currentMethod = ((Reader)this).decode;
+				observer.Enter(typeof(global::ZXing.Reader), currentMethod, image);
 			}
 			var hook = DecodeBinaryBitmap;
 			if (hook != null)
@@ -55,8 +55,8 @@ namespace ZXing.Fakes
 			var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 			if (observer != null)
 			{
-				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.BinaryBitmap, global::System.Collections.Generic.IDictionary<global::ZXing.DecodeHintType, object>, global::ZXing.Result> emptyDelegate = ((Reader)this).decode;
-				observer.Enter(typeof(global::ZXing.Reader), emptyDelegate, image, hints);
+				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.BinaryBitmap, global::System.Collections.Generic.IDictionary<global::ZXing.DecodeHintType, object>, global::ZXing.Result> currentMethod = ((Reader)this).decode;
+				observer.Enter(typeof(global::ZXing.Reader), currentMethod, image, hints);
 			}
 			var hook = DecodeBinaryBitmapIDictionaryOfDecodeHintTypeObject;
 			if (hook != null)
@@ -72,8 +72,8 @@ namespace ZXing.Fakes
 			var observer = ((Microsoft.QualityTools.Testing.Fakes.Stubs.IStubObservable)this).InstanceObserver;
 			if (observer != null)
 			{
-				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action emptyDelegate = ((Reader)this).reset;
-				observer.Enter(typeof(global::ZXing.Reader), emptyDelegate);
+				Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action currentMethod = ((Reader)this).reset;
+				observer.Enter(typeof(global::ZXing.Reader), currentMethod);
 			}
 			var hook = Reset;
 			if (hook != null)

@@ -41,8 +41,8 @@ namespace ZXing.Rendering.Fakes
                 // The explicit interface method is passed as a delegate so the observer can tell
                 // which Render overload was entered, because both overloads report the same
                 // interface type.
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix, global::ZXing.BarcodeFormat, string, TOutput> curryThisIMeanItSDelegateMan = ((global::ZXing.Rendering.IBarcodeRenderer<TOutput>)(this)).Render;
-                observer.Enter(typeof(global::ZXing.Rendering.IBarcodeRenderer<TOutput>), curryThisIMeanItSDelegateMan, matrix, format, content);
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix, global::ZXing.BarcodeFormat, string, TOutput> currentMethod = ((global::ZXing.Rendering.IBarcodeRenderer<TOutput>)(this)).Render;
+                observer.Enter(typeof(global::ZXing.Rendering.IBarcodeRenderer<TOutput>), currentMethod, matrix, format, content);
             }
             // A hook assigned by the test takes priority over the instance behavior. Copying the
             // field into a local first keeps the null check and the call on the same delegate.
@@ -70,8 +70,8 @@ namespace ZXing.Rendering.Fakes
             {
                 // This mirrors the three-argument overload, and options is forwarded to the
                 // observer as a fourth argument.
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix, global::ZXing.BarcodeFormat, string, global::ZXing.Common.EncodingOptions, TOutput> curryThisIMeanItSDelegateMan = ((global::ZXing.Rendering.IBarcodeRenderer<TOutput>)(this)).Render;
-                observer.Enter(typeof(global::ZXing.Rendering.IBarcodeRenderer<TOutput>), curryThisIMeanItSDelegateMan, matrix, format, content, options);
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix, global::ZXing.BarcodeFormat, string, global::ZXing.Common.EncodingOptions, TOutput> currentMethod = ((global::ZXing.Rendering.IBarcodeRenderer<TOutput>)(this)).Render;
+                observer.Enter(typeof(global::ZXing.Rendering.IBarcodeRenderer<TOutput>), currentMethod, matrix, format, content, options);
             }
             Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::ZXing.Common.BitMatrix, global::ZXing.BarcodeFormat, string, global::ZXing.Common.EncodingOptions, TOutput> hook = this.RenderBitMatrixBarcodeFormatStringEncodingOptions;
             if ((hook != null))

@@ -159,8 +159,8 @@ namespace ZXing.Aztec.Internal.Fakes
             {
                 // A method-group delegate pointing at this very method, so the observer can tell
                 // which member was entered.
-                global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<global::ZXing.Common.BitArray,System.Byte[]> instFaultingForStubObserver = this.appendTo;
-                observer.Enter(typeof(global::ZXing.Aztec.Internal.Token), instFaultingForStubObserver, bitArray, text);
+                global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<global::ZXing.Common.BitArray,System.Byte[]> currentMethod = this.appendTo;
+                observer.Enter(typeof(global::ZXing.Aztec.Internal.Token), currentMethod, bitArray, text);
             }
             // The field is copied to a local once, so the null check and the call use the same
             // delegate even if the field is reassigned in between.

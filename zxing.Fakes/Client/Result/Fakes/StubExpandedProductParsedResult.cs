@@ -72,8 +72,8 @@ namespace ZXing.Client.Result.Fakes {
                 if ((observer != null)) {
                     // A property getter cannot be taken as a method group, so StubRuntime binds it
                     // by name to give the observer a callable delegate.
-                    FakesDelegates.Func<System.String> got = ((FakesDelegates.Func<System.String>)(StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.String>), this, typeof(ExpandedProductParsedResult), "DisplayResult", true, typeof(System.String))));
-                    observer.Enter(typeof(ExpandedProductParsedResult), got);
+                    FakesDelegates.Func<System.String> currentMethod = ((FakesDelegates.Func<System.String>)(StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.String>), this, typeof(ExpandedProductParsedResult), "DisplayResult", true, typeof(System.String))));
+                    observer.Enter(typeof(ExpandedProductParsedResult), currentMethod);
                 }
                 // Precedence is a DisplayResultGet delegate first, then CallBase, and only then
                 // the instance behaviour. With both a delegate and CallBase set, the base getter
@@ -99,8 +99,8 @@ namespace ZXing.Client.Result.Fakes {
             if ((observer != null)) {
                 // The observer gets a delegate bound to this stub's own Equals together with o, so
                 // invoking that delegate goes through this override again.
-                FakesDelegates.Func<System.Object, System.Boolean> got = new FakesDelegates.Func<System.Object, System.Boolean>(this.Equals);
-                observer.Enter(typeof(ExpandedProductParsedResult), got, o);
+                FakesDelegates.Func<System.Object, System.Boolean> currentMethod = new FakesDelegates.Func<System.Object, System.Boolean>(this.Equals);
+                observer.Enter(typeof(ExpandedProductParsedResult), currentMethod, o);
             }
             FakesDelegates.Func<System.Object, System.Boolean> handler = this.EqualsObject;
             if ((handler != null)) {
@@ -121,8 +121,8 @@ namespace ZXing.Client.Result.Fakes {
         public override System.Int32 GetHashCode() {
             IStubObserver observer = this.InstanceObserver;
             if ((observer != null)) {
-                FakesDelegates.Func<System.Int32> got = new FakesDelegates.Func<System.Int32>(this.GetHashCode);
-                observer.Enter(typeof(ExpandedProductParsedResult), got);
+                FakesDelegates.Func<System.Int32> currentMethod = new FakesDelegates.Func<System.Int32>(this.GetHashCode);
+                observer.Enter(typeof(ExpandedProductParsedResult), currentMethod);
             }
             FakesDelegates.Func<System.Int32> handler = this.GetHashCode01;
             if ((handler != null)) {
@@ -168,11 +168,11 @@ namespace ZXing.Client.Result.Fakes {
         public override System.String ToString() {
             IStubObserver observer = this.InstanceObserver;
             if ((observer != null)) {
-                FakesDelegates.Func<System.String> got = new FakesDelegates.Func<System.String>(this.ToString);
+                FakesDelegates.Func<System.String> currentMethod = new FakesDelegates.Func<System.String>(this.ToString);
                 // The observer is told the call belongs to ParsedResult rather than
                 // ExpandedProductParsedResult, because ToString is stubbed as ParsedResult's
                 // member.
-                observer.Enter(typeof(ParsedResult), got);
+                observer.Enter(typeof(ParsedResult), currentMethod);
             }
             FakesDelegates.Func<System.String> handler = this.ToString01;
             if ((handler != null)) {

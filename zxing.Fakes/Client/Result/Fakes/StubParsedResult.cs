@@ -59,8 +59,8 @@ namespace ZXing.Client.Result.Fakes {
                 if ((observer != null)) {
                     // Getters cannot be bound as method groups, so StubRuntime builds the delegate
                     // by property name for the observer.
-                    FakesDelegates.Func<System.String> got = ((FakesDelegates.Func<System.String>)(StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.String>), this, typeof(ParsedResult), "DisplayResult", true, typeof(System.String))));
-                    observer.Enter(typeof(ParsedResult), got);
+                    FakesDelegates.Func<System.String> currentMethod = ((FakesDelegates.Func<System.String>)(StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.String>), this, typeof(ParsedResult), "DisplayResult", true, typeof(System.String))));
+                    observer.Enter(typeof(ParsedResult), currentMethod);
                 }
                 // A delegate wins over CallBase, and CallBase wins over the instance behaviour.
                 // The behaviour is reached only when neither of the first two applies.
@@ -85,10 +85,10 @@ namespace ZXing.Client.Result.Fakes {
         public override System.Boolean Equals(System.Object obj) {
             IStubObserver observer = this.InstanceObserver;
             if ((observer != null)) {
-                FakesDelegates.Func<System.Object, System.Boolean> got = new FakesDelegates.Func<System.Object, System.Boolean>(this.Equals);
+                FakesDelegates.Func<System.Object, System.Boolean> currentMethod = new FakesDelegates.Func<System.Object, System.Boolean>(this.Equals);
                 // obj is passed to the observer along with a delegate bound to this override, so
                 // the observer can see what was compared.
-                observer.Enter(typeof(ParsedResult), got, obj);
+                observer.Enter(typeof(ParsedResult), currentMethod, obj);
             }
             FakesDelegates.Func<System.Object, System.Boolean> handler = this.EqualsObject;
             if ((handler != null)) {
@@ -109,8 +109,8 @@ namespace ZXing.Client.Result.Fakes {
         public override System.Int32 GetHashCode() {
             IStubObserver observer = this.InstanceObserver;
             if ((observer != null)) {
-                FakesDelegates.Func<System.Int32> got = new FakesDelegates.Func<System.Int32>(this.GetHashCode);
-                observer.Enter(typeof(ParsedResult), got);
+                FakesDelegates.Func<System.Int32> currentMethod = new FakesDelegates.Func<System.Int32>(this.GetHashCode);
+                observer.Enter(typeof(ParsedResult), currentMethod);
             }
             FakesDelegates.Func<System.Int32> handler = this.GetHashCode01;
             if ((handler != null)) {
@@ -156,8 +156,8 @@ namespace ZXing.Client.Result.Fakes {
         public override System.String ToString() {
             IStubObserver observer = this.InstanceObserver;
             if ((observer != null)) {
-                FakesDelegates.Func<System.String> got = new FakesDelegates.Func<System.String>(this.ToString);
-                observer.Enter(typeof(ParsedResult), got);
+                FakesDelegates.Func<System.String> currentMethod = new FakesDelegates.Func<System.String>(this.ToString);
+                observer.Enter(typeof(ParsedResult), currentMethod);
             }
             FakesDelegates.Func<System.String> handler = this.ToString01;
             if ((handler != null)) {

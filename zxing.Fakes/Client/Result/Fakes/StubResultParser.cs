@@ -115,8 +115,8 @@ namespace ZXing.Client.Result.Fakes
             {
                 // This delegate is bound to this stub's own parse and tells the observer which
                 // member was called. Invoking it would re-enter this method.
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Result, ZXing.Client.Result.ParsedResult> poo = this.parse;
-                observer.Enter(typeof(ZXing.Client.Result.ResultParser), poo, theResult);
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Result, ZXing.Client.Result.ParsedResult> currentMethod = this.parse;
+                observer.Enter(typeof(ZXing.Client.Result.ResultParser), currentMethod, theResult);
             }
             // The delegate is copied to a local so that clearing ParseResult between the check and
             // the call cannot produce a null invocation.

@@ -87,8 +87,8 @@ namespace ZXing.Client.Result.Fakes
                     // BindProperty builds a getter delegate for the observer that names
                     // VINParsedResult as the declaring type. The observer receives that type, not
                     // the stub's type.
-                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> pooGetInvoker = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(ZXing.Client.Result.VINParsedResult), "DisplayResult", true, typeof(string));;
-                    observer.Enter(typeof(ZXing.Client.Result.VINParsedResult), pooGetInvoker);
+                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(ZXing.Client.Result.VINParsedResult), "DisplayResult", true, typeof(string));;
+                    observer.Enter(typeof(ZXing.Client.Result.VINParsedResult), currentMethod);
                 }
                 // The delegate is copied to a local so that clearing it between the check and the
                 // call cannot produce a null invocation.
@@ -159,10 +159,10 @@ namespace ZXing.Client.Result.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if (observer != null)
             {
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<object, bool> poo = this.Equals;
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<object, bool> currentMethod = this.Equals;
                 // Reported against ParsedResult, so an observer filtering by type sees
                 // ParsedResult for this call.
-                observer.Enter(typeof(ZXing.Client.Result.ParsedResult), poo, obj);
+                observer.Enter(typeof(ZXing.Client.Result.ParsedResult), currentMethod, obj);
             }
             // Set EqualsObject and GetHashCode01 together. Equal objects must share a hash code,
             // and setting only one breaks lookups in dictionaries and hash sets.
@@ -192,10 +192,10 @@ namespace ZXing.Client.Result.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if (observer != null)
             {
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> poo = this.GetHashCode;
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<int> currentMethod = this.GetHashCode;
                 // Reported against ParsedResult like Equals. The delegate is bound to this stub,
                 // so invoking it re-enters this method.
-                observer.Enter(typeof(ZXing.Client.Result.ParsedResult), poo);
+                observer.Enter(typeof(ZXing.Client.Result.ParsedResult), currentMethod);
             }
             var fake = this.GetHashCode01;
             if ((object)fake != null)
@@ -222,10 +222,10 @@ namespace ZXing.Client.Result.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if (observer != null)
             {
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> poo = this.ToString;
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> currentMethod = this.ToString;
                 // Reported against ParsedResult. Any code that calls ToString on this object,
                 // string concatenation included, routes through here.
-                observer.Enter(typeof(ZXing.Client.Result.ParsedResult), poo);
+                observer.Enter(typeof(ZXing.Client.Result.ParsedResult), currentMethod);
             }
             var fake = this.ToString01;
             if ((object)fake != null)

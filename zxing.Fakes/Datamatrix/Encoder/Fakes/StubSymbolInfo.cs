@@ -80,8 +80,8 @@ namespace ZXing.Datamatrix.Encoder.Fakes
             {
                 // This method group binds to this override, so the observer records the stub's own
                 // method.
-                FakesDelegates.Func<String> pm = this.ToString;
-                observer.Enter(typeof(SymbolInfo), pm);
+                FakesDelegates.Func<String> currentMethod = this.ToString;
+                observer.Enter(typeof(SymbolInfo), currentMethod);
             }
             // Copied to a local so that the null check and the call use the same delegate even if
             // the field is reassigned in between.
@@ -107,10 +107,10 @@ namespace ZXing.Datamatrix.Encoder.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if (observer != null)
             {
-                FakesDelegates.Func<Int32, Int32> pm = this.getDataLengthForInterleavedBlock;
+                FakesDelegates.Func<Int32, Int32> currentMethod = this.getDataLengthForInterleavedBlock;
                 // The index is boxed to Object so the observer receives the argument that was
                 // passed.
-                observer.Enter(typeof(SymbolInfo), pm, (Object)index);
+                observer.Enter(typeof(SymbolInfo), currentMethod, (Object)index);
             }
             var func = GetDataLengthForInterleavedBlockInt32;
             if (func != null)
@@ -132,8 +132,8 @@ namespace ZXing.Datamatrix.Encoder.Fakes
             IStubObserver observer = ((IStubObservable)this).InstanceObserver;
             if (observer != null)
             {
-                FakesDelegates.Func<Int32> pm = this.getInterleavedBlockCount;
-                observer.Enter(typeof(SymbolInfo), pm);
+                FakesDelegates.Func<Int32> currentMethod = this.getInterleavedBlockCount;
+                observer.Enter(typeof(SymbolInfo), currentMethod);
             }
             var func = GetInterleavedBlockCount;
             if (func != null)

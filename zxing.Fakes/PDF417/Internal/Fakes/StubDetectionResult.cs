@@ -100,15 +100,15 @@ namespace ZXing.PDF417.Internal.Fakes
             if ((observer != null))
             {
                 // The observer receives a delegate bound to this override, not to the base method.
-                FakesDelegates.Func<String> d1 = this.ToString;
-                observer.Enter(typeof(DetectionResult), d1);
+                FakesDelegates.Func<String> currentMethod = this.ToString;
+                observer.Enter(typeof(DetectionResult), currentMethod);
             }
             // A set ToString01 takes precedence over CallBase. Clear it to reach the base method
             // or the fallback behavior.
-            FakesDelegates.Func<String> d = (FakesDelegates.Func<String>)ToString01;
-            if ((d != null))
+            FakesDelegates.Func<String> handler = (FakesDelegates.Func<String>)ToString01;
+            if ((handler != null))
             {
-                return d();
+                return handler();
             }
             if (this.___callBase)
             {

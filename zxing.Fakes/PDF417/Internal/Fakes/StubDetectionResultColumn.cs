@@ -99,15 +99,15 @@ namespace ZXing.PDF417.Internal.Fakes
             {
                 // The delegate handed to the observer is bound to this override, not to the base
                 // ToString.
-                FakesDelegates.Func<String> d1 = this.ToString;
-                observer.Enter(typeof(DetectionResultColumn), d1);
+                FakesDelegates.Func<String> currentMethod = this.ToString;
+                observer.Enter(typeof(DetectionResultColumn), currentMethod);
             }
             // A set ToString01 takes precedence over CallBase. It must be null for the base method
             // or the behavior to run.
-            FakesDelegates.Func<String> d = (FakesDelegates.Func<String>)ToString01;
-            if ((d != null))
+            FakesDelegates.Func<String> handler = (FakesDelegates.Func<String>)ToString01;
+            if ((handler != null))
             {
-                return d();
+                return handler();
             }
             if (this.___callBase)
             {

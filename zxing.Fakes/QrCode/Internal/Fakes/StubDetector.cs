@@ -83,15 +83,15 @@ namespace ZXing.QrCode.Internal.Fakes
             {
                 // The delegate binds to this override, so it only identifies the entered member
                 // for the observer. Invoking it would re-enter the stub and the observer.
-                global::System.Func<ZXing.ResultPoint, ZXing.ResultPoint, ZXing.ResultPoint, float> sh = this.calculateModuleSize;
-                callObserver.Enter(typeof(Detector), sh, topLeft, topRight, bottomLeft);
+                global::System.Func<ZXing.ResultPoint, ZXing.ResultPoint, ZXing.ResultPoint, float> currentMethod = this.calculateModuleSize;
+                callObserver.Enter(typeof(Detector), currentMethod, topLeft, topRight, bottomLeft);
             }
 
             // The field is read once into a local so that the null test and the call use the same
             // delegate, even if the field is cleared on another thread in between.
-            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPoint, ZXing.ResultPoint, ZXing.ResultPoint, float> fh = this.CalculateModuleSizeResultPointResultPointResultPoint;
+            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPoint, ZXing.ResultPoint, ZXing.ResultPoint, float> handler = this.CalculateModuleSizeResultPointResultPointResultPoint;
 
-            if (fh != null) return fh(topLeft, topRight, bottomLeft);
+            if (handler != null) return handler(topLeft, topRight, bottomLeft);
 
             if (this.___callBase) return base.calculateModuleSize(topLeft, topRight, bottomLeft);
 
@@ -109,13 +109,13 @@ namespace ZXing.QrCode.Internal.Fakes
 
             if (callObserver != null)
             {
-                global::System.Func<DetectorResult> sh = this.detect;
-                callObserver.Enter(typeof(Detector), sh);
+                global::System.Func<DetectorResult> currentMethod = this.detect;
+                callObserver.Enter(typeof(Detector), currentMethod);
             }
 
-            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<DetectorResult> fh = this.Detect;
+            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<DetectorResult> handler = this.Detect;
 
-            if (fh != null) return fh();
+            if (handler != null) return handler();
 
             if (this.___callBase) return base.detect();
 
@@ -132,13 +132,13 @@ namespace ZXing.QrCode.Internal.Fakes
             if (callObserver != null)
             {
                 // Method group conversion picks the one-argument detect from the delegate type.
-                global::System.Func<global::System.Collections.Generic.IDictionary<DecodeHintType, object>, ZXing.Common.DetectorResult> sh = this.detect;
-                callObserver.Enter(typeof(Detector), sh, hints);
+                global::System.Func<global::System.Collections.Generic.IDictionary<DecodeHintType, object>, ZXing.Common.DetectorResult> currentMethod = this.detect;
+                callObserver.Enter(typeof(Detector), currentMethod, hints);
             }
 
-            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.IDictionary<DecodeHintType, object>, ZXing.Common.DetectorResult> fh = this.DetectIDictionaryOfDecodeHintTypeObject;
+            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.IDictionary<DecodeHintType, object>, ZXing.Common.DetectorResult> handler = this.DetectIDictionaryOfDecodeHintTypeObject;
 
-            if (fh != null) return fh(hints);
+            if (handler != null) return handler(hints);
 
             // hints is passed through unchanged, null included.
             if (this.___callBase) return base.detect(hints);
@@ -157,13 +157,13 @@ namespace ZXing.QrCode.Internal.Fakes
                 {
                     // A property getter cannot be converted to a delegate directly, so the runtime
                     // binds one over Detector's Image getter for the observer.
-                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> sh = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>), this, typeof(Detector), "Image", true, typeof(ZXing.Common.BitMatrix));
-                    callObserver.Enter(typeof(Detector), sh);
+                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>), this, typeof(Detector), "Image", true, typeof(ZXing.Common.BitMatrix));
+                    callObserver.Enter(typeof(Detector), currentMethod);
                 }
 
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> fh = this.ImageGet;
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> handler = this.ImageGet;
 
-                if (fh != null) return fh();
+                if (handler != null) return handler();
 
                 if (this.___callBase) return base.Image;
 
@@ -181,13 +181,13 @@ namespace ZXing.QrCode.Internal.Fakes
 
                 if (callObserver != null)
                 {
-                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback> sh = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback>), this, typeof(Detector), "ResultPointCallback", true, typeof(ZXing.ResultPointCallback));
-                    callObserver.Enter(typeof(Detector), sh);
+                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback>), this, typeof(Detector), "ResultPointCallback", true, typeof(ZXing.ResultPointCallback));
+                    callObserver.Enter(typeof(Detector), currentMethod);
                 }
 
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback> fh = this.ResultPointCallbackGet;
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.ResultPointCallback> handler = this.ResultPointCallbackGet;
 
-                if (fh != null) return fh();
+                if (handler != null) return handler();
 
                 if (this.___callBase) return base.ResultPointCallback;
 
@@ -202,13 +202,13 @@ namespace ZXing.QrCode.Internal.Fakes
 
             if (callObserver != null)
             {
-                global::System.Func<FinderPatternInfo, ZXing.Common.DetectorResult> sh = this.processFinderPatternInfo;
-                callObserver.Enter(typeof(Detector), sh, info);
+                global::System.Func<FinderPatternInfo, ZXing.Common.DetectorResult> currentMethod = this.processFinderPatternInfo;
+                callObserver.Enter(typeof(Detector), currentMethod, info);
             }
 
-            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<FinderPatternInfo, ZXing.Common.DetectorResult> fh = this.ProcessFinderPatternInfoFinderPatternInfo;
+            Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<FinderPatternInfo, ZXing.Common.DetectorResult> handler = this.ProcessFinderPatternInfoFinderPatternInfo;
 
-            if (fh != null) return fh(info);
+            if (handler != null) return handler(info);
 
             if (this.___callBase) return base.processFinderPatternInfo(info);
 

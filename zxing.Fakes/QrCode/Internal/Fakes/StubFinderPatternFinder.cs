@@ -77,14 +77,14 @@ namespace ZXing.QrCode.Internal.Fakes
                 {
                     // Getters cannot form delegates by method group, so the runtime binds one over
                     // FinderPatternFinder's Image getter for the observer.
-                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> sh = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>), this, typeof(FinderPatternFinder), "Image", true, typeof(ZXing.Common.BitMatrix));
-                    callObserver.Enter(typeof(FinderPatternFinder), sh);
+                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix>), this, typeof(FinderPatternFinder), "Image", true, typeof(ZXing.Common.BitMatrix));
+                    callObserver.Enter(typeof(FinderPatternFinder), currentMethod);
                 }
 
                 // The local copy keeps the null test and the call on the same delegate.
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> fh = this.ImageGet;
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<ZXing.Common.BitMatrix> handler = this.ImageGet;
 
-                if (fh != null) return fh();
+                if (handler != null) return handler();
 
                 if (this.___callBase) return base.Image;
 
@@ -103,15 +103,15 @@ namespace ZXing.QrCode.Internal.Fakes
 
                 if (callObserver != null)
                 {
-                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>> sh = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>>), this, typeof(FinderPatternFinder), "PossibleCenters", true, typeof(global::System.Collections.Generic.List<FinderPattern>));
-                    callObserver.Enter(typeof(FinderPatternFinder), sh);
+                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>>)Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>>), this, typeof(FinderPatternFinder), "PossibleCenters", true, typeof(global::System.Collections.Generic.List<FinderPattern>));
+                    callObserver.Enter(typeof(FinderPatternFinder), currentMethod);
                 }
 
                 // The list the delegate returns is handed back as is; the stub neither copies it
                 // nor checks it for null or emptiness.
-                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>> fh = this.PossibleCentersGet;
+                Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.Generic.List<FinderPattern>> handler = this.PossibleCentersGet;
 
-                if (fh != null) return fh();
+                if (handler != null) return handler();
 
                 if (this.___callBase) return base.PossibleCenters;
 

@@ -306,10 +306,10 @@ namespace MySql.Data.Types.Fakes
                     var hook = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.IDictionary>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Collections.IDictionary>), this, typeof(global::System.Exception), "Data", true, typeof(global::System.Collections.IDictionary));
                     observer.Enter(typeof(global::System.Exception), hook);
                 }
-                var hook2 = this.DataGet;
-                if (hook2 != null)
+                var handler = this.DataGet;
+                if (handler != null)
                 {
-                    return hook2();
+                    return handler();
                 }
                 // CallBase is false unless a test sets it. Setting it to true routes unhooked
                 // reads to the real Exception.Data.
@@ -341,10 +341,10 @@ namespace MySql.Data.Types.Fakes
                 var hook = new global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<global::System.Exception>(this.GetBaseException);
                 observer.Enter(typeof(global::System.Exception), hook);
             }
-            var hook2 = this.GetBaseException01;
-            if (hook2 != null)
+            var handler = this.GetBaseException01;
+            if (handler != null)
             {
-                return hook2();
+                return handler();
             }
             if (this.CallBase)
             {
@@ -371,12 +371,12 @@ namespace MySql.Data.Types.Fakes
                 // info and context.
                 observer.Enter(typeof(global::System.Exception), hook, info, context);
             }
-            var hook2 = this.GetObjectDataSerializationInfoStreamingContext;
-            if (hook2 != null)
+            var handler = this.GetObjectDataSerializationInfoStreamingContext;
+            if (handler != null)
             {
                 // Returning here keeps a set delegate from also running the base serialization or
                 // the behavior.
-                hook2(info, context);
+                handler(info, context);
                 return;
             }
             if (this.CallBase)
@@ -407,10 +407,10 @@ namespace MySql.Data.Types.Fakes
                     var hook = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(global::System.Exception), "HelpLink", true, typeof(string));
                     observer.Enter(typeof(global::System.Exception), hook);
                 }
-                var hook2 = this.HelpLinkGet;
-                if (hook2 != null)
+                var handler = this.HelpLinkGet;
+                if (handler != null)
                 {
-                    return hook2();
+                    return handler();
                 }
                 if (this.CallBase)
                 {
@@ -435,12 +435,12 @@ namespace MySql.Data.Types.Fakes
                     var hook = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<string>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<string>), this, typeof(global::System.Exception), "HelpLink", false, typeof(string));
                     observer.Enter(typeof(global::System.Exception), hook, value);
                 }
-                var hook2 = this.HelpLinkSetString;
-                if (hook2 != null)
+                var handler = this.HelpLinkSetString;
+                if (handler != null)
                 {
                     // Returning after the delegate means neither base.HelpLink nor the behavior
                     // sees this write.
-                    hook2(value);
+                    handler(value);
                     return;
                 }
                 if (this.CallBase)
@@ -510,10 +510,10 @@ namespace MySql.Data.Types.Fakes
                     var hook = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(global::System.Exception), "Message", true, typeof(string));
                     observer.Enter(typeof(global::System.Exception), hook);
                 }
-                var hook2 = this.MessageGet;
-                if (hook2 != null)
+                var handler = this.MessageGet;
+                if (handler != null)
                 {
-                    return hook2();
+                    return handler();
                 }
                 if (this.CallBase)
                 {
@@ -544,10 +544,10 @@ namespace MySql.Data.Types.Fakes
                     var hook = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(global::System.Exception), "Source", true, typeof(string));
                     observer.Enter(typeof(global::System.Exception), hook);
                 }
-                var hook2 = this.SourceGet;
-                if (hook2 != null)
+                var handler = this.SourceGet;
+                if (handler != null)
                 {
-                    return hook2();
+                    return handler();
                 }
                 if (this.CallBase)
                 {
@@ -570,10 +570,10 @@ namespace MySql.Data.Types.Fakes
                     var hook = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<string>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Action<string>), this, typeof(global::System.Exception), "Source", false, typeof(string));
                     observer.Enter(typeof(global::System.Exception), hook, value);
                 }
-                var hook2 = this.SourceSetString;
-                if (hook2 != null)
+                var handler = this.SourceSetString;
+                if (handler != null)
                 {
-                    hook2(value);
+                    handler(value);
                     return;
                 }
                 if (this.CallBase)
@@ -602,10 +602,10 @@ namespace MySql.Data.Types.Fakes
                     var hook = (global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)global::Microsoft.QualityTools.Testing.Fakes.Stubs.StubRuntime.BindProperty(typeof(global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(global::System.Exception), "StackTrace", true, typeof(string));
                     observer.Enter(typeof(global::System.Exception), hook);
                 }
-                var hook2 = this.StackTraceGet;
-                if (hook2 != null)
+                var handler = this.StackTraceGet;
+                if (handler != null)
                 {
-                    return hook2();
+                    return handler();
                 }
                 if (this.CallBase)
                 {
@@ -631,10 +631,10 @@ namespace MySql.Data.Types.Fakes
                 var hook = new global::Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>(this.ToString);
                 observer.Enter(typeof(global::System.Exception), hook);
             }
-            var hook2 = this.ToString01;
-            if (hook2 != null)
+            var handler = this.ToString01;
+            if (handler != null)
             {
-                return hook2();
+                return handler();
             }
             if (this.CallBase)
             {
