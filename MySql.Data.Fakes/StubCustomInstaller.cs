@@ -140,7 +140,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     // A property has no method group to pass, so a delegate is bound to the getter
                     // by name; the true argument picks the getter.
-                    FakesDelegates.Func<bool> currentMethod = (FakesDelegates.Func<bool>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<bool>), this, typeof(Component), "CanRaiseEvents", true, typeof(bool));
+                    FakesDelegates.Func<bool> currentMethod = (FakesDelegates.Func<bool>)StubRuntime.BindProperty(typeof(FakesDelegates.Func<bool>), this, typeof(Component), "CanRaiseEvents", true, typeof(bool));
                     observer.Enter(typeof(Component), currentMethod);
                 }
                 // The field is copied to a local before the null test so that the same delegate is
@@ -152,7 +152,7 @@ namespace MySql.Data.MySqlClient.Fakes
                     // set.
                     return handler();
                 }
-                else if ((bool)this.CallBase)
+                else if (this.CallBase)
                 {
                     return base.CanRaiseEvents;
                 }
@@ -185,7 +185,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 // check of it.
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 // Used only when no delegate is set and CallBase is true.
                 base.Commit(savedState);
@@ -212,7 +212,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(disposing);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 // The base Dispose runs only on the CallBase path; with a delegate or the default
                 // behavior, the base component is not disposed by this call.
@@ -239,7 +239,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 // The service type reaches the delegate unchecked, null included.
                 return handler(service);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 return base.GetService(service);
             }
@@ -261,7 +261,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     // The binding names Installer as the declaring type, since HelpText is
                     // declared there.
-                    FakesDelegates.Func<string> currentMethod = (FakesDelegates.Func<string>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<string>), this, typeof(Installer), "HelpText", true, typeof(string));
+                    FakesDelegates.Func<string> currentMethod = (FakesDelegates.Func<string>)StubRuntime.BindProperty(typeof(FakesDelegates.Func<string>), this, typeof(Installer), "HelpText", true, typeof(string));
                     observer.Enter(typeof(Installer), currentMethod);
                 }
                 var handler = this.HelpTextGet;
@@ -269,7 +269,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     return handler();
                 }
-                else if ((bool)this.CallBase)
+                else if (this.CallBase)
                 {
                     return base.HelpText;
                 }
@@ -297,7 +297,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(stateSaver);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 // On the CallBase path the real installation logic runs.
                 base.Install(stateSaver);
@@ -364,7 +364,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 // With CallBase true and no delegate, the base hook runs, and so do any handlers
                 // it raises.
@@ -390,7 +390,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.OnAfterRollback(savedState);
             }
@@ -414,7 +414,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.OnAfterUninstall(savedState);
             }
@@ -438,7 +438,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.OnBeforeInstall(savedState);
             }
@@ -462,7 +462,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.OnBeforeRollback(savedState);
             }
@@ -486,7 +486,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.OnBeforeUninstall(savedState);
             }
@@ -510,7 +510,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.OnCommitted(savedState);
             }
@@ -534,7 +534,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.OnCommitting(savedState);
             }
@@ -558,7 +558,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 base.Rollback(savedState);
             }
@@ -580,7 +580,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 if ((object)observer != null)
                 {
                     // The true argument binds to the getter.
-                    FakesDelegates.Func<System.ComponentModel.ISite> currentMethod = (FakesDelegates.Func<System.ComponentModel.ISite>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.ComponentModel.ISite>), this, typeof(Component), "Site", true, typeof(System.ComponentModel.ISite));
+                    FakesDelegates.Func<System.ComponentModel.ISite> currentMethod = (FakesDelegates.Func<System.ComponentModel.ISite>)StubRuntime.BindProperty(typeof(FakesDelegates.Func<System.ComponentModel.ISite>), this, typeof(Component), "Site", true, typeof(System.ComponentModel.ISite));
                     observer.Enter(typeof(Component), currentMethod);
                 }
                 var handler = this.SiteGet;
@@ -588,7 +588,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     return handler();
                 }
-                else if ((bool)this.CallBase)
+                else if (this.CallBase)
                 {
                     return base.Site;
                 }
@@ -609,7 +609,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     // The false argument binds to the setter, and the value being set is passed to
                     // the observer.
-                    FakesDelegates.Action<System.ComponentModel.ISite> currentMethod = (FakesDelegates.Action<System.ComponentModel.ISite>)(object)StubRuntime.BindProperty(typeof(FakesDelegates.Action<System.ComponentModel.ISite>), this, typeof(Component), "Site", false, typeof(System.ComponentModel.ISite));
+                    FakesDelegates.Action<System.ComponentModel.ISite> currentMethod = (FakesDelegates.Action<System.ComponentModel.ISite>)StubRuntime.BindProperty(typeof(FakesDelegates.Action<System.ComponentModel.ISite>), this, typeof(Component), "Site", false, typeof(System.ComponentModel.ISite));
                     observer.Enter(typeof(Component), currentMethod, value);
                 }
                 var handler = this.SiteSetISite;
@@ -617,7 +617,7 @@ namespace MySql.Data.MySqlClient.Fakes
                 {
                     handler(value);
                 }
-                else if ((bool)this.CallBase)
+                else if (this.CallBase)
                 {
                     base.Site = value;
                 }
@@ -644,7 +644,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 return handler();
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 return base.ToString();
             }
@@ -670,7 +670,7 @@ namespace MySql.Data.MySqlClient.Fakes
             {
                 handler(savedState);
             }
-            else if ((bool)this.CallBase)
+            else if (this.CallBase)
             {
                 // Runs only when no delegate is set and CallBase is true.
                 base.Uninstall(savedState);

@@ -105,7 +105,7 @@ namespace ZXing.PDF417.Internal.Fakes
             }
             // A set ToString01 takes precedence over CallBase. Clear it to reach the base method
             // or the fallback behavior.
-            FakesDelegates.Func<String> handler = (FakesDelegates.Func<String>)ToString01;
+            FakesDelegates.Func<String> handler = ToString01;
             if ((handler != null))
             {
                 return handler();

@@ -104,7 +104,7 @@ namespace ZXing.PDF417.Internal.Fakes
             }
             // A set ToString01 takes precedence over CallBase. It must be null for the base method
             // or the behavior to run.
-            FakesDelegates.Func<String> handler = (FakesDelegates.Func<String>)ToString01;
+            FakesDelegates.Func<String> handler = ToString01;
             if ((handler != null))
             {
                 return handler();
