@@ -87,7 +87,7 @@ namespace ZXing.Client.Result.Fakes
                     // BindProperty builds a getter delegate for the observer that names
                     // VINParsedResult as the declaring type. The observer receives that type, not
                     // the stub's type.
-                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(ZXing.Client.Result.VINParsedResult), "DisplayResult", true, typeof(string));;
+                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(ZXing.Client.Result.VINParsedResult), "DisplayResult", true, typeof(string));
                     observer.Enter(typeof(ZXing.Client.Result.VINParsedResult), currentMethod);
                 }
                 // The delegate is copied to a local so that clearing it between the check and the

@@ -93,7 +93,7 @@ namespace ZXing.Client.Result.Fakes
                 {
                     // BindProperty names ParsedResult as the declaring type here, so the observer
                     // receives ParsedResult for this getter.
-                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(ZXing.Client.Result.ParsedResult), "DisplayResult", true, typeof(string));;
+                    Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string> currentMethod = (Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>)StubRuntime.BindProperty(typeof(Microsoft.QualityTools.Testing.Fakes.FakesDelegates.Func<string>), this, typeof(ZXing.Client.Result.ParsedResult), "DisplayResult", true, typeof(string));
                     observer.Enter(typeof(ZXing.Client.Result.ParsedResult), currentMethod);
                 }
                 // The delegate is copied to a local so that clearing it between the check and the
