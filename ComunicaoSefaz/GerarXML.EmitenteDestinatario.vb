@@ -278,20 +278,20 @@ Partial Friend Class GerarXML
         Try
             With Dados_Nfe.Produtos.Item(i).ICMS
                 Texto &= "<ICMSUFDest>"
-                Dim ST_difal_aliq_c As Decimal
+                Dim BaseCalculo As Decimal
 
-                Dim st_PercentualReducao_c As Decimal = System.Decimal.Divide(System.Decimal.Subtract(100, .AliquotaInternaDestino), 100)
+                Dim PercentualBase As Decimal = System.Decimal.Divide(System.Decimal.Subtract(100, .AliquotaInternaDestino), 100)
                 ' The base is rounded to 2 places before it is added to the totals. With a base of
                 ' 100.004 and a destination rate of 18, 100.00 is added to the base total and
                 ' 18.00 to the ICMS total.
-                ST_difal_aliq_c = System.Math.Round(.BaseCalculo, 2)
-                Total_Base_Calculo_Consumidor_Final += ST_difal_aliq_c
+                BaseCalculo = System.Math.Round(.BaseCalculo, 2)
+                Total_Base_Calculo_Consumidor_Final += BaseCalculo
                 Total_Icms_Consumidor_Final +=
-                Utilitarios.AcertarNumero((ST_difal_aliq_c * (.AliquotaInternaDestino / 100)), 2)
+                Utilitarios.AcertarNumero((BaseCalculo * (.AliquotaInternaDestino / 100)), 2)
 
                 ' The comma is replaced because a pt-BR culture formats decimals with a comma, and
                 ' the XML needs a dot.
-                Dim cbc As String = Utilitarios.AcertarNumero(ST_difal_aliq_c, 2).ToString.Replace(",", ".")
+                Dim BCUFDest As String = Utilitarios.AcertarNumero(BaseCalculo, 2).ToString.Replace(",", ".")
 
                 'pFCPUFDest	Percentual do ICMS relativo ao Fundo de Combate à Pobreza (FCP) 
                 'da UF de destino
@@ -303,9 +303,9 @@ Partial Friend Class GerarXML
                 Dim vFCPUFDest As String = Utilitarios.AcertarNumero(.ValorFCP, 2).ToString.Replace(",", ".")
                 Dim vICMSUFDest As String = Utilitarios.AcertarNumero(.ValorIcmsUFDestino, 2).ToString.Replace(",", ".")
                 Dim vICMSUFRemet As String = Utilitarios.AcertarNumero(.ValorIcmsUFRemetente, 2).ToString.Replace(",", ".")
-                Texto &= "<vBCUFDest>" & cbc & "</vBCUFDest>"
+                Texto &= "<vBCUFDest>" & BCUFDest & "</vBCUFDest>"
                 ' The FCP base reuses the ICMS base.
-                Texto &= "<vBCFCPUFDest>" & cbc & "</vBCFCPUFDest>"
+                Texto &= "<vBCFCPUFDest>" & BCUFDest & "</vBCFCPUFDest>"
                 Texto &= "<pFCPUFDest>" & pFCPUFDest & "</pFCPUFDest>"
                 Texto &= "<pICMSUFDest>" & pICMSUFDest & "</pICMSUFDest>"
                 Texto &= "<pICMSInter>" & pICMSInter & "</pICMSInter>"

@@ -160,21 +160,21 @@ Partial Friend Class GerarXML
         RaiseEvent Acao("Inicio Imposto ICMS")
         Try
 
-            Dim X As String = ""
+            Dim Texto_ICMS As String = ""
             ' Service items get ISSQN plus their own PIS/COFINS groups and never the ICMS group.
             ' indISS and indIncentivo are fixed at 1 and 2.
             If Dados_Nfe.Produtos(a).Servico Then
-                X = "<ISSQN>"
-                X += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(a).ISS.BaseCalculo, 2) & "</vBC>"
-                X += "<vAliq>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(a).ISS.AliquotaISS, 4) & "</vAliq>"
-                X += "<vISSQN>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(a).ISS.ValorISS, 2) & "</vISSQN>"
-                X += "<cMunFG>" & Dados_Nfe.Emitente.CodigoMunicipio & "</cMunFG>"
-                X += "<cListServ>" & Dados_Nfe.Produtos(a).ItemServico & "</cListServ>"
-                X += "<" & "indISS" & ">1</" & "indISS" & ">"
-                X += "<" & "indIncentivo" & ">2</" & "indIncentivo" & ">"
-                X += "</ISSQN>"
+                Texto_ICMS = "<ISSQN>"
+                Texto_ICMS += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(a).ISS.BaseCalculo, 2) & "</vBC>"
+                Texto_ICMS += "<vAliq>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(a).ISS.AliquotaISS, 4) & "</vAliq>"
+                Texto_ICMS += "<vISSQN>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(a).ISS.ValorISS, 2) & "</vISSQN>"
+                Texto_ICMS += "<cMunFG>" & Dados_Nfe.Emitente.CodigoMunicipio & "</cMunFG>"
+                Texto_ICMS += "<cListServ>" & Dados_Nfe.Produtos(a).ItemServico & "</cListServ>"
+                Texto_ICMS += "<" & "indISS" & ">1</" & "indISS" & ">"
+                Texto_ICMS += "<" & "indIncentivo" & ">2</" & "indIncentivo" & ">"
+                Texto_ICMS += "</ISSQN>"
 
-                Texto += X
+                Texto += Texto_ICMS
 
                 Gera_Q_ISS(a)
                 Gera_S_ISS(a)

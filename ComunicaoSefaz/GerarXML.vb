@@ -326,8 +326,8 @@ Partial Friend Class GerarXML
             Dim total As Integer = 0
             Dim i As Integer
             Dim resultado As Integer
-            Dim multimood As Integer
-            Dim substring As Integer
+            Dim digitoPonderado As Integer
+            Dim digitoVerificador As Integer
             Dim Chave As String
             Dim digito As String
 
@@ -357,8 +357,8 @@ Partial Friend Class GerarXML
             ' otherwise 11 minus the remainder. For example, a weighted total of 101 gives
             ' remainder 2 and digit 9.
             For i = Len(Chave) To 1 Step -1
-                multimood = (Multiplicador * CInt((Mid(Chave, i, 1))))
-                total = total + multimood
+                digitoPonderado = (Multiplicador * CInt((Mid(Chave, i, 1))))
+                total = total + digitoPonderado
                 If Multiplicador = 9 Then
                     Multiplicador = 2
                 Else
@@ -369,14 +369,14 @@ Partial Friend Class GerarXML
             resultado = total Mod 11
 
             If resultado = 0 Or resultado = 1 Then
-                substring = 0
+                digitoVerificador = 0
             Else
-                substring = 11 - resultado
+                digitoVerificador = 11 - resultado
             End If
-            Dados_Nfe.DigitoVerificador = substring
+            Dados_Nfe.DigitoVerificador = digitoVerificador
 
 
-            digito = substring
+            digito = digitoVerificador
             Chave = Chave + digito
             LcChaveNFCe = Chave
             RaiseEvent Acao("Chave de acesso Gerada:" & LcChaveNFCe)

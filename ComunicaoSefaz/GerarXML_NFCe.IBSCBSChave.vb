@@ -130,20 +130,20 @@ Partial Friend Class GerarXML_NFCe
             Dim y = UtilNFe.Gerar_Grupo_Reducao_Aliquota_IbsCBS(Dados_Nfe.Produtos(Item).cCLASS_TRIB)
             ' The municipal rate is 0, so the effective rate and vIBSMun come out as 0 whether or
             ' not a reduction applies.
-            Dim b As Decimal = 0
-            Texto &= $"<gIBSMun><pIBSMun>{Utilitarios.AcertarNumero(b, 4).ToString.Replace(",", ".")}</pIBSMun>"
+            Dim AliquotaMunicipal As Decimal = 0
+            Texto &= $"<gIBSMun><pIBSMun>{Utilitarios.AcertarNumero(AliquotaMunicipal, 4).ToString.Replace(",", ".")}</pIBSMun>"
 
 
             Lc_ValorTotal_Diferimento_Mun += Grupo_Novo_Diferimento()
 
             Lc_ValorTotal_Devolucao_Mun += Grupo_Nova_Devolucao_Tributo()
 
-            Dim Novo_Valor_ibs = Grupo_Nova_Reducao_Aliquota_Ibs(b, Dados_Nfe.Produtos(Item).cCLASS_TRIB, b, Dados_Nfe.Produtos(Item).ValorTotal, Valor)
+            Dim Novo_Valor_ibs = Grupo_Nova_Reducao_Aliquota_Ibs(AliquotaMunicipal, Dados_Nfe.Produtos(Item).cCLASS_TRIB, AliquotaMunicipal, Dados_Nfe.Produtos(Item).ValorTotal, Valor)
             Texto &= $"<vIBSMun>{Utilitarios.AcertarNumero(CDec(Valor.ToString), 2).Replace(",", ".")}</vIBSMun></gIBSMun>"
 
-            Dim Grana = Utilitarios.AcertarNumero(CDec(Valor.ToString), 2).Replace(",", ".")
+            Dim ValorFormatado = Utilitarios.AcertarNumero(CDec(Valor.ToString), 2).Replace(",", ".")
 
-            Lc_ValorTotal_IBS_Mun += CDec(Grana.Replace(".", ","))
+            Lc_ValorTotal_IBS_Mun += CDec(ValorFormatado.Replace(".", ","))
 
         Catch ex As Exception
             Dim c As New DecisaoControleErros.ControleErro
@@ -175,8 +175,8 @@ Partial Friend Class GerarXML_NFCe
             Texto &= $"<vCBS>{Utilitarios.AcertarNumero(CDec(ValorCBS.ToString), 2).Replace(",", ".")}</vCBS></gCBS>"
 
 
-            Dim Grana = Utilitarios.AcertarNumero(CDec(ValorCBS.ToString), 2).Replace(",", ".")
-            Lc_ValorTotal_CBS += CDec(Grana.Replace(".", ","))
+            Dim ValorFormatado = Utilitarios.AcertarNumero(CDec(ValorCBS.ToString), 2).Replace(",", ".")
+            Lc_ValorTotal_CBS += CDec(ValorFormatado.Replace(".", ","))
         Catch ex As Exception
             Dim c As New DecisaoControleErros.ControleErro
             c.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_Grupo_CBS")
