@@ -1322,9 +1322,7 @@ Public Class Class_SITEF
         GerarLogProcessoExecucao("-------------------------------------------------------------------------------------")
 
         ' Seven arguments select the overload without Produtos.
-        Dim _retorno_sitef As Integer = IniciaFuncaoSiTefInterativo(_funcao, ValorStr, _documento, DtAtualStr, HrAtualStr, _operador, _parametrosAdicionais)
-
-        Return _retorno_sitef
+        Return IniciaFuncaoSiTefInterativo(_funcao, ValorStr, _documento, DtAtualStr, HrAtualStr, _operador, _parametrosAdicionais)
     End Function
 
     ''' <summary>

@@ -157,9 +157,8 @@ Partial Friend Class GerarXML_NFCe
     Private Sub Gera_Grupo_CBS(ByVal AliquotasCBS As Decimal, ByVal cClassTrib As String, ByVal NovaAliquotaCBS As Decimal, ByVal BaseCBS As Decimal, ByRef ValorCBS As Decimal)
         Try
 
-            Dim ACBS As Decimal = AliquotasCBS
             Texto &= $"<gCBS>
-                    <pCBS>{Utilitarios.AcertarNumero(ACBS, 2).ToString.Replace(",", ".")}</pCBS>"
+                    <pCBS>{Utilitarios.AcertarNumero(AliquotasCBS, 2).ToString.Replace(",", ".")}</pCBS>"
 
 
             ' The results are discarded, so the CBS group adds nothing to the deferral or refund

@@ -19,10 +19,7 @@ Class GerarXML_NFe
     Public Function Gera_XML_Transmissao(nota As NotaFiscal, Optional TransmirNota As Boolean = True, Optional RecriandoXML As Boolean = False) As String
 
 
-        Dim Cabec As String = New GerarXML().GeraArquivoXMLNFCe(nota, TransmirNota, RecriandoXML)
-
-
-        Return Cabec
+        Return New GerarXML().GeraArquivoXMLNFCe(nota, TransmirNota, RecriandoXML)
 
     End Function
 

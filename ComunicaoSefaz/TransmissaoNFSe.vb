@@ -637,9 +637,7 @@ Public Class TransmissaoNFSe
         Dim gzipBytes As Byte() = gzipStream.ToArray()
 
         ' Converte o array de bytes GZip para string Base64
-        Dim xmlCompactadoBase64 As String = Convert.ToBase64String(gzipBytes)
-
-        Return xmlCompactadoBase64
+        Return Convert.ToBase64String(gzipBytes)
     End Function
 
     Private Function DescompactarNfseXml(ByVal nfseXmlGZipB64 As String) As String

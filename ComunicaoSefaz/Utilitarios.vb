@@ -246,8 +246,7 @@ Friend Class Utilitarios
     End Sub
 
     Public Shared Function SetaTempoWebService() As Integer
-        Dim Retorno As Integer = 100000
-        Return Retorno
+        Return 100000
     End Function
 
     Public Shared Sub AtivaCertificado(ClCert As Object)
@@ -255,8 +254,7 @@ Friend Class Utilitarios
     End Sub
 
     Public Shared Function Retorno_Validacao(ByVal sender As Object, certificate As X509Certificate, chain As X509Chain, sslPolicyErrors As SslPolicyErrors) As Boolean
-        Dim Retorno As Boolean = (sslPolicyErrors = SslPolicyErrors.None)
-        Return Retorno
+        Return (sslPolicyErrors = SslPolicyErrors.None)
     End Function
 
     Public Shared Function Grava_XML_Base_Dados(ByVal ArquivoXML As XmlDocument, ByVal NumeroNFCe As String, ByVal ChaveAcesso As String, ByVal operacao As Percistencia.TipoServico, Optional ByVal NumeroEvento As Integer = 0, Optional ByVal OperacaoAnterior As Percistencia.TipoServico = Percistencia.TipoServico.TransmitirNFe) As Boolean
