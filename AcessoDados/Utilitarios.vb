@@ -149,7 +149,7 @@ Public Class Utilitarios
             Dim StrDia As String
             Dim StrAno As String
             Dim DataTrabalho As String
-            Dim Splr() As String = Nothing
+            Dim PartesData() As String = Nothing
 
             ' A value containing a time is only wrapped in quotes, without reordering.
             If InStr(StrData, ":") > 0 Then
@@ -167,15 +167,15 @@ Public Class Utilitarios
 
             ' Acerta o Separador 
             If InStr(DataTrabalho, "/") > 0 Then
-                Splr = DataTrabalho.Split("/"c)
+                PartesData = DataTrabalho.Split("/"c)
             End If
 
             If InStr(DataTrabalho, "-") > 0 Then
-                Splr = DataTrabalho.Split("-"c)
+                PartesData = DataTrabalho.Split("-"c)
             End If
 
             ' Aqui esta a montagem da nova Data
-            Dim FinalData As String = StrAno & "-" & Splr(1) & "-" & Splr(0)
+            Dim FinalData As String = StrAno & "-" & PartesData(1) & "-" & PartesData(0)
             FinalData = "'" & FinalData & "'"
             Return FinalData
 

@@ -229,10 +229,10 @@ Public Class ADOProdutoFiscalRepository
     End Function
 
     Public Shared Function NormalizaUnidade(unidade As String) As String
-        Dim una As String = (If(unidade, "")).Trim()
+        Dim normalizada As String = (If(unidade, "")).Trim()
         ' Input is cut to six characters after trimming: "UNIDADE" becomes "UNIDAD".
-        If una.Length > 6 Then una = una.Substring(0, 6)
-        Return una
+        If normalizada.Length > 6 Then normalizada = normalizada.Substring(0, 6)
+        Return normalizada
     End Function
 
     Public Shared Function MesmaUnidade(uma As String, outra As String) As Boolean
@@ -300,8 +300,8 @@ Public Class ADOProdutoFiscalRepository
     End Function
 
     Private Function CodigoDaUnidade(simbolo As String) As String
-        Dim una As String = NormalizaUnidade(simbolo)
-        If una.Length = 0 Then Return ""
+        Dim normalizada As String = NormalizaUnidade(simbolo)
+        If normalizada.Length = 0 Then Return ""
 
         Try
             ' The whole table is read and compared with MesmaUnidade, so case and six-character
@@ -309,7 +309,7 @@ Public Class ADOProdutoFiscalRepository
             Dim tabela As System.Data.DataTable = Consulta(
                     "SELECT cod, Simbolo FROM Alid004", Nothing)
             For Each l As System.Data.DataRow In tabela.Rows
-                If MesmaUnidade(Texto(l, SimboloUnidadeSelvinix), una) Then
+                If MesmaUnidade(Texto(l, SimboloUnidadeSelvinix), normalizada) Then
                     Return Texto(l, ChaveUnidadeSelvinix)
                 End If
             Next
@@ -401,20 +401,20 @@ Public Class ADOProdutoFiscalRepository
     End Sub
 
     Private Sub AcrescentaUnidade(campos As List(Of String), valores As Dictionary(Of String, Object), unidade As String)
-        Dim una As String = NormalizaUnidade(unidade)
-        If una.Length = 0 Then Return
+        Dim normalizada As String = NormalizaUnidade(unidade)
+        If normalizada.Length = 0 Then Return
         If Not ColunaExiste(_colunaUnidade) Then
             Ignoradas.Add(_colunaUnidade)
             Return
         End If
 
-        Dim valor As String = una
+        Dim valor As String = normalizada
         ' The symbol must exist in Alid004. If it does not, a warning is recorded and the stored
         ' unit is left unchanged.
         If _unidadePorCodigo Then
-            valor = CodigoDaUnidade(una)
+            valor = CodigoDaUnidade(normalizada)
             If valor.Length = 0 Then
-                Avisos.Add("A unidade " & una & " não está no cadastro de unidades: a do produto ficou como estava.")
+                Avisos.Add("A unidade " & normalizada & " não está no cadastro de unidades: a do produto ficou como estava.")
                 Return
             End If
         End If

@@ -42,13 +42,13 @@ Public Class AdoTEF_ClisitefDapper
             ' Only active rows. (nolock) reads without shared locks, so uncommitted rows can
             ' appear.
             Dim sql As String = "Select * from tblTefClisitef(nolock) where excluido=0 and terminal=@Terminal"
-            Dim Oracle As IEnumerable(Of Object)
+            Dim Registros As IEnumerable(Of Object)
             ' Dapper returns untyped rows as DapperRow, which is cast to IDictionary to read
             ' columns by name.
-            Oracle = Me.Query(Of Object)(sql, New With {.Terminal = Terminal})
+            Registros = Me.Query(Of Object)(sql, New With {.Terminal = Terminal})
             ' A missing column or a failed conversion jumps to the Catch, which returns the rows
             ' built so far.
-            For Each r In Oracle
+            For Each r In Registros
                 Dim ObjTef As New PTef_Config
                 Dim Linha As IDictionary(Of String, Object) = CType(r, IDictionary(Of String, Object))
                 With ObjTef

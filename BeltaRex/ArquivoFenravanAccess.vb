@@ -121,8 +121,8 @@ Public Class ArquivoFenravanAccess
             ' Operacao filter.
             If InOperacao.Length > 0 Then
                 Dim ListaInteger As New List(Of Integer)
-                Dim Tempos() As String = InOperacao.Split(","c)
-                For Each it1 As String In Tempos
+                Dim Codigos() As String = InOperacao.Split(","c)
+                For Each it1 As String In Codigos
                     Dim texto As String = it1.Trim
                     If texto.Length > 0 AndAlso IsNumeric(texto) Then
                         ListaInteger.Add(CInt(texto))

@@ -61,37 +61,37 @@ Public Class ArquivoFenravanDapper
         Dim reader As IEnumerable(Of IDictionary(Of String, Object))
         Try
             Dim strsql = "Select * From ArquivoXML" & _Sigla
-            Dim condicax As New List(Of String)
+            Dim condicoes As New List(Of String)
             Dim Param = New DynamicParameters
             ' And evaluates both sides, so Nothing in either date throws and yields an empty
             ' list.
             If DataI.Length > 0 And DataF.Length > 0 Then
-                condicax.Add("(Data between @DataI and @DataF)")
+                condicoes.Add("(Data between @DataI and @DataF)")
                 Param.Add("@DataI", CDate(DataI))
                 Param.Add("@DataF", CDate(DataF))
             End If
             ' Exact match, applied only when NF is numeric; other text adds no NF filter.
             If IsNumeric(NumeroNF) Then
-                condicax.Add("NF=@NF")
+                condicoes.Add("NF=@NF")
                 Param.Add("@NF", NumeroNF)
             End If
             If Operacao <> TipoServico.NaoSelecionado Then
-                condicax.Add("Tipo=@Tipo")
+                condicoes.Add("Tipo=@Tipo")
                 Param.Add("@Tipo", CInt(Operacao))
             End If
             If Chave.Length > 0 Then
-                condicax.Add("ChaveAcesso=@Chave")
+                condicoes.Add("ChaveAcesso=@Chave")
                 Param.Add("@Chave", Chave)
             End If
             If InOperacao.Length > 0 Then
                 Dim InOp = InOperacao.Split(",").Where(Function(s) IsNumeric(s.Trim)).Select(Function(s) CInt(s.Trim)).ToList
                 ' Values are written into the SQL text, not passed as parameters. Only
                 ' integers from CInt reach it: "1, 5,a" becomes "Tipo in (1,5)".
-                If InOp.Count > 0 Then condicax.Add("Tipo in (" & String.Join(Of Integer)(",", InOp) & ")")
+                If InOp.Count > 0 Then condicoes.Add("Tipo in (" & String.Join(Of Integer)(",", InOp) & ")")
             End If
 
-            If condicax.Count > 0 Then
-                strsql &= " Where " & String.Join(" and ", condicax)
+            If condicoes.Count > 0 Then
+                strsql &= " Where " & String.Join(" and ", condicoes)
             End If
             reader = Query(Of IDictionary(Of String, Object))(strsql, Param)
             If Not reader Is Nothing Then

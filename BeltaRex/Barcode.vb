@@ -4,15 +4,15 @@ Imports MessagingToolkit.QRCode.Codec
 
 Module Barcode
     Public Sub Print(lcCodigo As String, Valor As Single)
-        Dim pcinves As New PrintDocument
+        Dim documento As New PrintDocument
         Dim printPreview As New PrintPreviewDialog
         Dim codigo As New Codabar()
-        AddHandler pcinves.PrintPage, AddressOf codigo.PrintCode
-        AddHandler pcinves.BeginPrint, AddressOf codigo.BeginPrint
+        AddHandler documento.PrintPage, AddressOf codigo.PrintCode
+        AddHandler documento.BeginPrint, AddressOf codigo.BeginPrint
         codigo.Codigo = lcCodigo
         codigo.Valor = Valor
 
-        printPreview.Document = pcinves
+        printPreview.Document = documento
         printPreview.ShowDialog()
     End Sub
 

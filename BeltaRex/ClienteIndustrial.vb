@@ -18,22 +18,22 @@ Partial Public Class ClienteIndustrial
             End If
         Catch ex As Exception
 
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
 
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
 
-            ot.Metodo = "ClienteFabrica.InciciaAcessoBase" & vbCr
+            Tratamento.Metodo = "ClienteFabrica.InciciaAcessoBase" & vbCr
 
             ' The text after the first "LINE" in the upper-cased exception text is converted to
             ' the line number. If the trace has no line information, element 1 does not exist and
             ' this throws inside the handler.
-            ot.LinhaErro = CType(privDescricaoErro(1), Integer)
+            Tratamento.LinhaErro = CType(privDescricaoErro(1), Integer)
 
-            ot.ProcessaErro()
+            Tratamento.ProcessaErro()
 
         End Try
     End Sub
@@ -174,15 +174,15 @@ Partial Public Class ClienteIndustrial
             MsgBox("Operação Terminada.", MsgBoxStyle.Information, "Aviso")
         Catch ex As Exception
             Cursor.Current = Cursors.Default
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFabrica.AlteraCreditoCliente" & vbCr
-            ot.LinhaErro = CType(privDescricaoErro(1), Integer)
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFabrica.AlteraCreditoCliente" & vbCr
+            Tratamento.LinhaErro = CType(privDescricaoErro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Acertando as Cidades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -205,19 +205,19 @@ Partial Public Class ClienteIndustrial
             ClAcesso.ExecutaSql(StSql)
         Catch ex As Exception
 
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
 
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , 1)
 
-            ot.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
 
-            ot.Metodo = "ClientefABRICA.AlteraCreditoCliente" & vbCrLf
+            Tratamento.Metodo = "ClientefABRICA.AlteraCreditoCliente" & vbCrLf
 
-            ot.LinhaErro = CType(privDescricaoErro(1), Integer)
+            Tratamento.LinhaErro = CType(privDescricaoErro(1), Integer)
 
-            ot.ProcessaErro()
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -387,14 +387,14 @@ Partial Public Class ClienteIndustrial
 
             MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente:" & vbCr & " no campo " & stCampo & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
             CriaLista = Nothing
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFABRICA.PCrialista" & vbCr
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFABRICA.PCrialista" & vbCr
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente: no campo " & stCampo & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -425,14 +425,14 @@ Partial Public Class ClienteIndustrial
             PesquisaCliente_CNPJ = CriaLista(DrRetorno)
         Catch ex As Exception
             PesquisaCliente_CNPJ = Nothing
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFabrica.PesquisaCliente_CNPJ" & vbCr
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFabrica.PesquisaCliente_CNPJ" & vbCr
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -453,14 +453,14 @@ Partial Public Class ClienteIndustrial
             PesquisaCliente_Codigo = CriaLista(DrRetorno)
         Catch ex As Exception
             PesquisaCliente_Codigo = Nothing
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFabrica.PesquisaCliente_Codigo" & vbCr
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFabrica.PesquisaCliente_Codigo" & vbCr
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -490,14 +490,14 @@ Partial Public Class ClienteIndustrial
             PesquisaCliente_CPF = CriaLista(DrRetorno)
         Catch ex As Exception
             PesquisaCliente_CPF = Nothing
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFabrica.PesquisaCliente_CPF" & vbCr
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFabrica.PesquisaCliente_CPF" & vbCr
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -520,14 +520,14 @@ Partial Public Class ClienteIndustrial
             PesquisaCliente_Nome = CriaLista(DrRetorno)
         Catch ex As Exception
             PesquisaCliente_Nome = Nothing
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFabrica.PesquisaCliente_Nome" & vbCr
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFabrica.PesquisaCliente_Nome" & vbCr
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -549,14 +549,14 @@ Partial Public Class ClienteIndustrial
             PesquisaCliente_Todos = CriaLista(DrRetorno)
         Catch ex As Exception
             PesquisaCliente_Todos = Nothing
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFabrica.PesquisaCliente_Todos" & vbCr
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFabrica.PesquisaCliente_Todos" & vbCr
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
         End Try
@@ -601,14 +601,14 @@ Partial Public Class ClienteIndustrial
 
             Busca_Cidade = Nothing
 
-            Dim ot As TratamentoErro = TratamentoErro.IniciaControleErro
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim privDescricaoErro As String()
 
             privDescricaoErro = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
 
-            ot.DescricaoErro = ex.ToString & vbCr & vbCr
-            ot.Metodo = "ClienteFabrica.PesquisaCliente_Todos" & vbCr
-            ot.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFabrica.PesquisaCliente_Todos" & vbCr
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro buscando as cidades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Buscando cidades")
         End Try
     End Function

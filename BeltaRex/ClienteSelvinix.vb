@@ -34,11 +34,11 @@ Partial Public Class ClienteSelvinix
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
             ' Upper-casing first lets the split find "line" in any case; the text after the first
             ' match becomes LinhaErro.
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.InciciaAcessoBase" + vbCr
-            cls.LinhaErro = Interrogacao(1)
+            cls.LinhaErro = PartesErro(1)
             cls.ProcessaErro()
         End Try
     End Function
@@ -155,11 +155,11 @@ Partial Public Class ClienteSelvinix
             Windows.Forms.Cursor.Current = Cursors.Default
 
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.AlteraCreditoCliente" + vbCr
-            cls.LinhaErro = Interrogacao(1)
+            cls.LinhaErro = PartesErro(1)
             cls.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Acertando as Cidades:" + vbCr + excp.Message, vbOKOnly + vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -191,11 +191,11 @@ Partial Public Class ClienteSelvinix
         Catch excp As Exception
 
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.AlteraCreditoCliente" + vbCr
-            cls.LinhaErro = Interrogacao(1)
+            cls.LinhaErro = PartesErro(1)
             cls.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" + vbCr + excp.Message, vbOKOnly + vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -325,7 +325,7 @@ Partial Public Class ClienteSelvinix
             ' On any error the caller gets Nothing, never a partial list.
             MinhaLista = Nothing
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.PCrialista" + vbCr
@@ -360,7 +360,7 @@ Partial Public Class ClienteSelvinix
         Catch excp As Exception
             MinhaLIsta = Nothing
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.PesquisaCliente_CNPJ" + vbCr
@@ -391,7 +391,7 @@ Partial Public Class ClienteSelvinix
         Catch excp As Exception
             MinhaLista = Nothing
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.PesquisaCliente_Codigo" + vbCr
@@ -426,7 +426,7 @@ Partial Public Class ClienteSelvinix
         Catch excp As Exception
             MinhaLIsta = Nothing
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.PesquisaCliente_CPF" + vbCr
@@ -459,7 +459,7 @@ Partial Public Class ClienteSelvinix
         Catch excp As Exception
             MinhaLista = Nothing
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.PesquisaCliente_Nome" + vbCr
@@ -492,7 +492,7 @@ Partial Public Class ClienteSelvinix
         Catch excp As Exception
             MinhaLista = Nothing
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.PesquisaCliente_Todos" + vbCr
@@ -546,7 +546,7 @@ Partial Public Class ClienteSelvinix
             ' Unlike the searches, no message box is shown; callers see only Nothing.
             ListaCidade = Nothing
             Dim cls As TratamentoErro = TratamentoErro.IniciaControleErro() 'Inicia a chamada do tratamento de erro
-            Dim Interrogacao = Split(excp.ToString.ToUpper(), "LINE")
+            Dim PartesErro = Split(excp.ToString.ToUpper(), "LINE")
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.PesquisaCliente_Todos" + vbCr

@@ -38,7 +38,7 @@ Public Class EmitenteFenravanDapper
 
   Private Function CriaLista(dados As IEnumerable(Of IDictionary(Of String, Object))) As List(Of Percistencia.Emitente)
 
-		Dim Listando As New List(Of Percistencia.Emitente)
+		Dim Lista As New List(Of Percistencia.Emitente)
 
 		Try
 
@@ -98,7 +98,7 @@ Public Class EmitenteFenravanDapper
 					 End If
 					 Empresa.CRT = RetornoPadrao
 
-					 Listando.Add(Empresa)
+					 Lista.Add(Empresa)
 				Next
 
 		Catch ex As Exception
@@ -107,7 +107,7 @@ Public Class EmitenteFenravanDapper
 			 RaiseEvent ErroOcorrido("Ocorreu o seguinte erro Criando a lista de Emitente:" & ex.Message)
 		End Try
 
-		Return Listando
+		Return Lista
 
   End Function
 

@@ -25,7 +25,7 @@ Inherits AdoBase
     ''' </summary>
     Private Function CriaLista(dados As IEnumerable(Of Object)) As List(Of Percistencia.Emitente)
 
-        Dim Listando As New List(Of Percistencia.Emitente)
+        Dim Lista As New List(Of Percistencia.Emitente)
 
         Try
             For Each Linha As Object In dados
@@ -66,16 +66,16 @@ Inherits AdoBase
                 Else
                     Empresa.CRT = 0
                 End If
-                Listando.Add(Empresa)
+                Lista.Add(Empresa)
             Next
         Catch ex As Exception
-            Listando = Nothing
+            Lista = Nothing
             Dim Control As New DecisaoControleErros.ControleErro
             Call Control.ErroOcorrido("BeltaRex", "EmitenteIndustrialDapper", ex.Message, "", "CriaLista")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro Criando a lista de Emitente:" & ex.Message)
         End Try
 
-        Return Listando
+        Return Lista
 
     End Function
 

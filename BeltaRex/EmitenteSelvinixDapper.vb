@@ -30,7 +30,7 @@ Public Class EmitenteSelvinixDapper
   ''' </summary>
   Private Function CriaLista(dados As IEnumerable(Of Object)) As List(Of Percistencia.Emitente)
 
-		Dim Listando As New List(Of Percistencia.Emitente)
+		Dim Lista As New List(Of Percistencia.Emitente)
 
 		Try
 			 For Each Linha As Object In dados
@@ -68,16 +68,16 @@ Public Class EmitenteSelvinixDapper
 					 ' and "A" give 0.
 					 Dim ValorString As String = GetValorString(Linha, "CRT")
 					 Empresa.CRT = If(IsNumeric(ValorString), CInt(ValorString), 0)
-					 Listando.Add(Empresa)
+					 Lista.Add(Empresa)
 			Next
 		Catch ex As Exception
-			 Listando = Nothing
+			 Lista = Nothing
 			 Dim Control As New DecisaoControleErros.ControleErro
 			 Call Control.ErroOcorrido("BeltaRex", "EmitenteSelvinixDapper", ex.Message, "", "CriaLista")
 			 RaiseEvent ErroOcorrido("Ocorreu o seguinte erro Criando a lista de Emitente:" & ex.Message)
 		End Try
 
-		Return Listando
+		Return Lista
 
   End Function
 

@@ -3,25 +3,25 @@ Imports BeltaRex.Percistencia
 Public MustInherit Class FabricaConfiguracoes
 
     Public Shared Function CriaConfiguracoes() As IConfiguracoes
-        Dim Algo As IConfiguracoes
+        Dim Retorno As IConfiguracoes
         ' FENROTRO shares the AutoPecas component. DRALEVEL and any unlisted edition return
         ' Nothing.
         Select Case Gl_SistemaImplementado.ToUpper
             Case "SELVINIX"
-                Algo = New configuracoesSelvinix
+                Retorno = New configuracoesSelvinix
             Case "FENRAVAN"
-                Algo = New configuracoesFenravan
+                Retorno = New configuracoesFenravan
             Case "FABRICA"
-                Algo = New ConfiguracoesIndustrial
+                Retorno = New ConfiguracoesIndustrial
             Case "DRALEVEL"
-                Algo = Nothing
+                Retorno = Nothing
             Case "AUTOPECAS"
-                Algo = New ConfiguracoesAutoPecas
+                Retorno = New ConfiguracoesAutoPecas
             Case "FENROTRO"
-                Algo = New ConfiguracoesAutoPecas
+                Retorno = New ConfiguracoesAutoPecas
             Case Else
-                Algo = Nothing
+                Retorno = Nothing
         End Select
-        Return Algo
+        Return Retorno
     End Function
 End Class

@@ -3,19 +3,19 @@ Imports BeltaRex.Percistencia
 Public MustInherit Class FabricaConfiguracoesDapper
 
     Public Shared Function CriaConfiguracoes(Optional conn As IDbConnection = Nothing, Optional transaction As IDbTransaction = Nothing) As IConfiguracoes
-        Dim Algo As IConfiguracoes = Nothing
+        Dim Retorno As IConfiguracoes = Nothing
         ' The edition name is upper-cased, so the match ignores case. FENRAVAN, AUTOPECAS, FENROTRO
         ' and any other value return Nothing, so callers must check for it.
         Select Case Gl_SistemaImplementado.ToUpper
             Case "SELVINIX"
-                Algo = New configuracoesSelvinixDapper(conn, transaction)
+                Retorno = New configuracoesSelvinixDapper(conn, transaction)
             Case "FENRAVAN"
             Case "FABRICA"
-                Algo = New ConfiguracoesIndustrialDapper(conn, transaction)
+                Retorno = New ConfiguracoesIndustrialDapper(conn, transaction)
             Case "AUTOPECAS"
             Case "FENROTRO"
 
         End Select
-        Return Algo
+        Return Retorno
     End Function
 End Class

@@ -9,13 +9,13 @@ Public MustInherit Class FabricaNota
         Dim StringAcesso As String = ""
         Dim NotaFiscal As INotaFiscal = Nothing
         Dim Sistema As String
-        Dim iOS As AcessoDadosST = Nothing
+        Dim Acesso As AcessoDadosST = Nothing
 
         ' Without a usable connection, the base supplies both connection and access string.
         If conn Is Nothing OrElse String.IsNullOrEmpty(conn.ConnectionString) Then
-            iOS = IniciaBase(Nothing)
-            conn = iOS.ConexaoBase
-            StringAcesso = iOS.StringAcesso
+            Acesso = IniciaBase(Nothing)
+            conn = Acesso.ConexaoBase
+            StringAcesso = Acesso.StringAcesso
         ElseIf Not String.IsNullOrEmpty(conn.ConnectionString) Then
             StringAcesso = conn.ConnectionString
         End If
@@ -40,13 +40,13 @@ Public MustInherit Class FabricaNota
         If NotaFiscal IsNot Nothing Then
             ' CriarCampos needs the base object even when the caller passed a connection, so
             ' the base is started here too.
-            If iOS Is Nothing Then iOS = IniciaBase(Nothing)
-            NotaFiscal.CriarCampos(iOS)
+            If Acesso Is Nothing Then Acesso = IniciaBase(Nothing)
+            NotaFiscal.CriarCampos(Acesso)
         End If
 
         ' Opens the base connection, not the caller's. An unknown edition with a caller
-        ' connection leaves iOS unset, so nothing is opened and Nothing is returned.
-        If iOS IsNot Nothing AndAlso iOS.ConexaoBase IsNot Nothing AndAlso iOS.ConexaoBase.State <> ConnectionState.Open Then iOS.ConexaoBase.Open()
+        ' connection leaves Acesso unset, so nothing is opened and Nothing is returned.
+        If Acesso IsNot Nothing AndAlso Acesso.ConexaoBase IsNot Nothing AndAlso Acesso.ConexaoBase.State <> ConnectionState.Open Then Acesso.ConexaoBase.Open()
         Return NotaFiscal
     End Function
 

@@ -12,12 +12,12 @@ Public Class FornecedorAutoPecas
             Call Variaveis.IniciaBase(Nothing)
         Catch ex As Exception
             Dim tr = TratamentoErro.IniciaControleErro
-            ' Side(1) is the text after the first "LINE" in the upper-cased trace, and it is
+            ' PartesErro(1) is the text after the first "LINE" in the upper-cased trace, and it is
             ' reported as the error line.
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
         End Try
     End Sub
@@ -53,10 +53,10 @@ Public Class FornecedorAutoPecas
             ' callers must check for Nothing.
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "FornecedorFenravan.crialista" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de fornecedores:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
 
@@ -80,10 +80,10 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_CNPJ" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CNPJ:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -112,10 +112,10 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_Codigo" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Codigo:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -141,10 +141,10 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_CPF" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CPF:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -172,10 +172,10 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -203,10 +203,10 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -298,7 +298,7 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             ' This handler sets no LinhaErro, unlike the others in the class.
             tr.Metodo = "ClienteFenravan.PCrialista" & vbCr
@@ -339,10 +339,10 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor para emissao de NFe:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         End Try
@@ -370,10 +370,10 @@ Public Class FornecedorAutoPecas
         Catch ex As Exception
             Lista = Nothing
             Dim tr = TratamentoErro.IniciaControleErro
-            Dim Side As String() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_Transportadora" & vbCr
-            tr.LinhaErro = Side(1)
+            tr.LinhaErro = PartesErro(1)
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally

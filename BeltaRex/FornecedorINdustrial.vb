@@ -78,13 +78,13 @@ Public Class FornecedorINdustrial
         Dim Lista As List(Of fornecedor) = New List(Of fornecedor)
         Try
             InciciaAcessoBase()
-            Dim DYes As DataSet
+            Dim Ds As DataSet
             ' Single quotes are doubled so a quote in the value stays inside the SQL literal, e.g.
             ' O'B becomes O''B.
             Dim cmd As String = "Select * from Fornecedor where cgc='" & Replace(CNPJ, "'", "''") & "'"
-            DYes = ClAcessoAccess.ObtemDataset(cmd, "")
-            Lista = CriaLista(DYes)
-            DYes.Dispose()
+            Ds = ClAcessoAccess.ObtemDataset(cmd, "")
+            Lista = CriaLista(Ds)
+            Ds.Dispose()
 
         Catch EX As Exception
             Lista = Nothing
@@ -103,15 +103,15 @@ Public Class FornecedorINdustrial
     End Function
 
     Public Function PesquisaFornecedor_Codigo(Codigo As Long) As List(Of fornecedor) Implements IFornecedor.PesquisaFornecedor_Codigo
-        Dim DYes As DataSet
+        Dim Ds As DataSet
         Dim Lista As List(Of fornecedor) = New List(Of fornecedor)
         Try
             InciciaAcessoBase()
             ' Codigo is a Long, so only digits and a sign can reach the SQL text.
             Dim cmd As String = "Select * from Fornecedor where Codigo=" & Codigo
-            DYes = ClAcessoAccess.ObtemDataset(cmd, "")
-            Lista = CriaLista(DYes)
-            DYes.Dispose()
+            Ds = ClAcessoAccess.ObtemDataset(cmd, "")
+            Lista = CriaLista(Ds)
+            Ds.Dispose()
 
         Catch EX As Exception
             Lista = Nothing
@@ -125,7 +125,7 @@ Public Class FornecedorINdustrial
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
             Try
-                DYes.Dispose()
+                Ds.Dispose()
             Catch EX As Exception
 
             End Try
@@ -135,14 +135,14 @@ Public Class FornecedorINdustrial
     End Function
 
     Public Function PesquisaFornecedor_CPF(CPF As String) As List(Of fornecedor) Implements IFornecedor.PesquisaFornecedor_CPF
-        Dim DYes As DataSet
+        Dim Ds As DataSet
         Dim Lista As List(Of fornecedor) = New List(Of fornecedor)
         Try
             InciciaAcessoBase()
             Dim cmd As String = "Select * from Fornecedor where cpf='" & Replace(CPF, "'", "''") & "'"
-            DYes = ClAcessoAccess.ObtemDataset(cmd, "")
-            Lista = CriaLista(DYes)
-            DYes.Dispose()
+            Ds = ClAcessoAccess.ObtemDataset(cmd, "")
+            Lista = CriaLista(Ds)
+            Ds.Dispose()
 
         Catch EX As Exception
             Lista = Nothing
@@ -156,7 +156,7 @@ Public Class FornecedorINdustrial
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
             Try
-                DYes.Dispose()
+                Ds.Dispose()
             Catch EX As Exception
 
             End Try
@@ -166,16 +166,16 @@ Public Class FornecedorINdustrial
     End Function
 
     Public Function PesquisaFornecedor_Nome(Nome As String) As List(Of fornecedor) Implements IFornecedor.PesquisaFornecedor_Nome
-        Dim DYes As DataSet
+        Dim Ds As DataSet
         Dim Lista As List(Of fornecedor) = New List(Of fornecedor)
         Try
             InciciaAcessoBase()
             ' The name is upper-cased and followed by %, so this is a prefix match: "ACO" finds
             ' "ACO FORTE LTDA" but not "NOVO ACO".
             Dim cmd As String = "Select * from Fornecedor where RAZAOSOC like '" & Nome.ToUpper.Replace("'", "''") & "%'"
-            DYes = ClAcessoAccess.ObtemDataset(cmd, "")
-            Lista = CriaLista(DYes)
-            DYes.Dispose()
+            Ds = ClAcessoAccess.ObtemDataset(cmd, "")
+            Lista = CriaLista(Ds)
+            Ds.Dispose()
 
         Catch EX As Exception
             Lista = Nothing
@@ -189,7 +189,7 @@ Public Class FornecedorINdustrial
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
             Try
-                DYes.Dispose()
+                Ds.Dispose()
             Catch EX As Exception
 
             End Try
@@ -199,14 +199,14 @@ Public Class FornecedorINdustrial
     End Function
 
     Public Function PesquisaFornecedor_Todos() As List(Of fornecedor) Implements IFornecedor.PesquisaFornecedor_Todos
-        Dim DYes As DataSet
+        Dim Ds As DataSet
         Dim Lista As List(Of fornecedor) = New List(Of fornecedor)
         Try
             InciciaAcessoBase()
             Dim cmd As String = "Select * from Fornecedor order by RAZAOSOC"
-            DYes = ClAcessoAccess.ObtemDataset(cmd, "")
-            Lista = CriaLista(DYes)
-            DYes.Dispose()
+            Ds = ClAcessoAccess.ObtemDataset(cmd, "")
+            Lista = CriaLista(Ds)
+            Ds.Dispose()
 
         Catch EX As Exception
             Lista = Nothing
@@ -220,7 +220,7 @@ Public Class FornecedorINdustrial
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
             Try
-                DYes.Dispose()
+                Ds.Dispose()
             Catch EX As Exception
 
             End Try
@@ -321,7 +321,7 @@ Public Class FornecedorINdustrial
     Public Function PesquisaFornecedor_Para_Emissao_Nota(Optional Codigo As Integer = 0, Optional Nome As String = "") As List(Of Cliente) Implements IFornecedor.PesquisaFornecedor_Para_Emissao_Nota
         Dim Lista As List(Of Cliente) = New List(Of Cliente)
         Try
-            Dim DYes As DataSet
+            Dim Ds As DataSet
             Dim _Where As String = ""
 
 
@@ -347,8 +347,8 @@ Public Class FornecedorINdustrial
 
             ' This lookup reads through ClAcesso, while the other lookups read through
             ' ClAcessoAccess.
-            DYes = ClAcesso.ObtemDataset(cmd, "")
-            Lista = CriaListaCliente(DYes)
+            Ds = ClAcesso.ObtemDataset(cmd, "")
+            Lista = CriaListaCliente(Ds)
 
         Catch EX As Exception
             Lista = Nothing

@@ -32,28 +32,28 @@ Partial Public Class NotaFenravanDapper
     End Property
 
     ''' <summary>
-    ''' Base access is started only when bjn or its connection is missing. TipoBase is read
+    ''' Base access is started only when _acesso or its connection is missing. TipoBase is read
     ''' afterwards, so every AcertaSql call in this class uses the database type of that connection.
     ''' </summary>
     Sub New(conn As IDbConnection, trans As IDbTransaction)
 
         MyBase.New(conn, trans)
-        bjm = conn
-        bjl = trans
+        _conn = conn
+        _trans = trans
 
         Dao_CLiente = New DAOCliente(Gl_NomeProjeto, Gl_SistemaImplementado)
         Dao_Vendedor = New DAOVendedor()
         List_Vendedor = New List(Of Vendedor)
 
-        If bjn Is Nothing OrElse bjn.ConexaoBase Is Nothing Then
-            bjn = IniciaBase(Nothing)
+        If _acesso Is Nothing OrElse _acesso.ConexaoBase Is Nothing Then
+            _acesso = IniciaBase(Nothing)
         End If
 
-        TipoBase = bjn.TipoBanco
+        TipoBase = _acesso.TipoBanco
     End Sub
-    Private bjn As AcessoDadosST
-    Private bjm As IDbConnection
-    Private bjl As IDbTransaction
+    Private _acesso As AcessoDadosST
+    Private _conn As IDbConnection
+    Private _trans As IDbTransaction
 
     ''' <summary>
     ''' Lists correction letters of a note, newest id first. Protocolo is always empty. Any failure
@@ -66,7 +66,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from cartacorrecao where notafiscal=@NotaFiscal order by id desc"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim retorno = Dapper.SqlMapper.Query(bjm, Sql, New With {.notafiscal = NumeroNota}, transaction:=bjl, buffered:=True)
+            Dim retorno = Dapper.SqlMapper.Query(_conn, Sql, New With {.notafiscal = NumeroNota}, transaction:=_trans, buffered:=True)
 
             For Each lin As IDictionary(Of String, Object) In retorno
                 Dim carta As New CartaCorrecao
@@ -158,7 +158,7 @@ Partial Public Class NotaFenravanDapper
         ' The date is sent as yyyy-MM-dd text.
         Dim p = New With {.NotaFiscal = NotaFiscal, .ChaveAcesso = Chave, .CodigoRecibo = CodRecibo, .DescricaoRecibo = DescricaoRecibo, .Sequencia = Sequencia, .Data = Format(data, "yyyy-MM-dd"), .Hora = hora, .Evento = Motivo}
 
-        Dim linhas As Integer = bjm.Execute(Sql, p, transaction:=bjl)
+        Dim linhas As Integer = _conn.Execute(Sql, p, transaction:=_trans)
 
         Return linhas > 0
     End Function
@@ -172,7 +172,7 @@ Partial Public Class NotaFenravanDapper
 
         Dim Sql As String = "Select * from cartacorrecao where notafiscal=@NotaFiscal order by sequencia desc"
 
-        Dim lista = bjm.Query(Sql, New With {.notafiscal = NotaFiscal}, transaction:=bjl, buffered:=True).ToList
+        Dim lista = _conn.Query(Sql, New With {.notafiscal = NotaFiscal}, transaction:=_trans, buffered:=True).ToList
 
         If lista.Count > 0 Then
             resp = CInt(lista.Count) + 1
@@ -206,9 +206,9 @@ Partial Public Class NotaFenravanDapper
     End Sub
 
     ''' <summary>
-    ''' Writes status, protocol, receipt and key in one update. It uses bjl while that transaction
+    ''' Writes status, protocol, receipt and key in one update. It uses _trans while that transaction
     ''' still has a connection. After a commit or rollback ADO.NET clears Transaction.Connection, so
-    ''' a finished bjl makes this method run and commit its own transaction instead. Errors go to
+    ''' a finished _trans makes this method run and commit its own transaction instead. Errors go to
     ''' Erro and return False.
     ''' </summary>
     Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
@@ -221,15 +221,15 @@ Partial Public Class NotaFenravanDapper
             Sql = "Update NotaFiscalSaida set status=@Status,protocolonfe=@Protocolo,NumeroRecibo=@NumeroRecibo,ChaveAcesso=@ChaveAcesso where codigo=@Codigo"
             Sql = AcertaSql(Sql, TipoBase)
 
-            Dim conTemp As IDbConnection = bjm
+            Dim conTemp As IDbConnection = _conn
 
             If conTemp.State <> ConnectionState.Open Then
                 conTemp.Open()
             End If
 
             Dim txt As IDbTransaction
-            If Me.bjl IsNot Nothing AndAlso Me.bjl.Connection IsNot Nothing Then
-                txt = Me.bjl
+            If Me._trans IsNot Nothing AndAlso Me._trans.Connection IsNot Nothing Then
+                txt = Me._trans
             Else
                 transacao = conTemp.BeginTransaction()
                 txt = transacao
@@ -237,7 +237,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Linhas As Integer = conTemp.Execute(Sql, New With {.Status = Status, .Protocolo = Protocolo, .NumeroRecibo = NumeroRecibo, .ChaveAcesso = ChaveDeAcesso, .Codigo = Codigo}, txt)
             resp = (Linhas > 0)
-            ' Commits only the transaction opened here, never bjl.
+            ' Commits only the transaction opened here, never _trans.
             If transacao IsNot Nothing Then
                 transacao.Commit()
             End If
@@ -794,7 +794,7 @@ Partial Public Class NotaFenravanDapper
 
     ''' <summary>
     ''' Loads the items of one note. Codigo_Nota is the NotaFiscalSaida.Codigo stored in
-    ''' dadosNfSaida.codnota. If bjm is missing or has no connection string, a new connection is
+    ''' dadosNfSaida.codnota. If _conn is missing or has no connection string, a new connection is
     ''' opened first. On failure the result is Nothing.
     ''' </summary>
     Public Function Busca_Dados_Nota(Codigo_Nota As Long, Optional NumeroNF As String = "") As List(Of NotaFiscalDados) Implements INotaFiscal.Busca_Dados_Nota
@@ -815,13 +815,13 @@ Partial Public Class NotaFenravanDapper
 
             Sql = AcertaSql(Sql, TipoBase)
 
-            If bjm Is Nothing OrElse String.IsNullOrEmpty(bjm.ConnectionString) Then
-                bjn = AcessoDadosST.GetClasseConexao(False)
-                bjn.AbreConexao(False, True)
-                bjm = bjn.ConexaoBase
+            If _conn Is Nothing OrElse String.IsNullOrEmpty(_conn.ConnectionString) Then
+                _acesso = AcessoDadosST.GetClasseConexao(False)
+                _acesso.AbreConexao(False, True)
+                _conn = _acesso.ConexaoBase
             End If
 
-            Dim Linhas = bjm.Query(Sql, New With {.CodigoNota = Codigo_Nota}, transaction:=bjl, buffered:=True, commandTimeout:=120)
+            Dim Linhas = _conn.Query(Sql, New With {.CodigoNota = Codigo_Nota}, transaction:=_trans, buffered:=True, commandTimeout:=120)
 
             L = CriaListaDados(Linhas)
 
@@ -842,7 +842,7 @@ Partial Public Class NotaFenravanDapper
 
 
     ''' <summary>
-    ''' Saves the note header, then its items, all inside bjl. Nothing is committed here; the caller
+    ''' Saves the note header, then its items, all inside _trans. Nothing is committed here; the caller
     ''' decides through commit or rollback. Returns False on any failure and leaves the message in
     ''' Erro.
     ''' </summary>
@@ -1134,13 +1134,13 @@ Partial Public Class NotaFenravanDapper
             ' Sets Nota.Codigo from the inserted row before the items are written, because
             ' Grava_Dados_Nota uses it as the items' codnota.
             If Nota.Codigo = 0 Then
-                Dim novoCodigo = bjm.ExecuteScalar(P, p1, transaction:=bjl, commandTimeout:=120)
+                Dim novoCodigo = _conn.ExecuteScalar(P, p1, transaction:=_trans, commandTimeout:=120)
                 If novoCodigo IsNot Nothing AndAlso IsNumeric(novoCodigo) Then
                     Nota.Codigo = CInt(novoCodigo)
                     resp = True
                 End If
             Else
-                Dim linhas As Integer = bjm.Execute(P, p1, transaction:=bjl, commandTimeout:=120)
+                Dim linhas As Integer = _conn.Execute(P, p1, transaction:=_trans, commandTimeout:=120)
 
                 ' An update that matches no row is treated as a failure, so a Codigo that no
                 ' longer exists does not report success.
@@ -1160,7 +1160,7 @@ Partial Public Class NotaFenravanDapper
         Catch ex As Exception
             ' Resets Codigo only for a note this call tried to insert, so a retry inserts again
             ' instead of updating a missing row. A number taken by GeraNumeroNota stays in
-            ' NumeroNota, and the counter update in bjl is undone only if the caller rolls back.
+            ' NumeroNota, and the counter update in _trans is undone only if the caller rolls back.
             If incluido Then
                 Nota.Codigo = Nothing
             End If
@@ -1179,17 +1179,17 @@ Partial Public Class NotaFenravanDapper
     ''' <summary>
     ''' Reads the first numeronota row, adds one to the normal or contingency counter, writes it
     ''' back and returns it. For example, a stored "41" gives 42. With no row, or an empty value,
-    ''' the result is 1. The write is made in bjl like the note itself. On any failure it shows the
+    ''' the result is 1. The write is made in _trans like the note itself. On any failure it shows the
     ''' error and returns 0.
     ''' </summary>
     Private Function GeraNumeroNota(contigencia As Boolean) As String
         Dim NewNota As Long
-        Dim pai As String = ""
+        Dim UltimoNumero As String = ""
 
         Try
             Dim sql As String = "Select * from numeronota"
             sql = AcertaSql(sql, TipoBase)
-            Dim dic As IDictionary(Of String, Object) = bjm.QueryFirstOrDefault(Of Object)(sql, Nothing, transaction:=bjl)
+            Dim dic As IDictionary(Of String, Object) = _conn.QueryFirstOrDefault(Of Object)(sql, Nothing, transaction:=_trans)
 
             If dic IsNot Nothing Then
                 Dim NovoNumero As String = ""
@@ -1202,9 +1202,9 @@ Partial Public Class NotaFenravanDapper
                 ' An empty counter becomes "0", so the sum below starts numbering at 1.
                 If NovoNumero.Length = 0 Then NovoNumero = 0
 
-                pai = NovoNumero
-                If pai.Length > 0 Then
-                    NewNota = CInt(pai) + 1
+                UltimoNumero = NovoNumero
+                If UltimoNumero.Length > 0 Then
+                    NewNota = CInt(UltimoNumero) + 1
                 Else
                     NewNota = 1
                 End If
@@ -1212,15 +1212,15 @@ Partial Public Class NotaFenravanDapper
                 NewNota = 1
             End If
 
-            Dim parao As String = ""
+            Dim sqlUpdate As String = ""
             If Not contigencia Then
                 ' This UPDATE has no WHERE, so every numeronota row gets the new value.
-                parao = "Update numeronota set NumeroNFE=@Numero"
+                sqlUpdate = "Update numeronota set NumeroNFE=@Numero"
             Else
-                parao = "Update numeronota set NumeroNFEScan=@Numero"
+                sqlUpdate = "Update numeronota set NumeroNFEScan=@Numero"
             End If
-            parao = AcertaSql(parao, TipoBase)
-            bjm.Execute(parao, New With {.numero = NewNota.ToString}, transaction:=bjl)
+            sqlUpdate = AcertaSql(sqlUpdate, TipoBase)
+            _conn.Execute(sqlUpdate, New With {.numero = NewNota.ToString}, transaction:=_trans)
 
         Catch ex As Exception
             Dim mensagem As String = ex.Message
@@ -1251,7 +1251,7 @@ Partial Public Class NotaFenravanDapper
             If Nota.Codigo > 0 Then
                 Sql = "Delete from dadosNfSaida where codnota=@CodigoNota"
                 Sql = AcertaSql(Sql, TipoBase)
-                resp = bjm.Execute(Sql, New With {.CodigoNota = Nota.Codigo}, transaction:=bjl) <> 0
+                resp = _conn.Execute(Sql, New With {.CodigoNota = Nota.Codigo}, transaction:=_trans) <> 0
             End If
 
             For i As Integer = 0 To DadosNota.Count - 1
@@ -1285,12 +1285,12 @@ Partial Public Class NotaFenravanDapper
                 .AliquotaInternaOrigem = DadosNota(i).AliquotaInternaOrigem, .IPI_Devolucao = DadosNota(i).IPI_Devolucao,
                       .vBCSTRet = DadosNota(i).vBCSTRet, .pST = DadosNota(i).pST, .vICMSSubstituto = DadosNota(i).vICMSSubstituto, .vICMSSTRet = DadosNota(i).vICMSSTRet, .ValorIcmsDesoneracao = DadosNota(i).ValorIcmsDesoneracao, .MotivoDesoneracao = DadosNota(i).MotivoDesoneracao,
                     .CodANP = DadosNota(i).CodANP, .DescricaoANP = DadosNota(i).DescricaoANP, .UFANP = DadosNota(i).UFANP, .BaseIbsCbs = DadosNota(i).BaseIbsCbs, .ModoCalculo = CInt(DadosNota(i).ModoCalculo)}
-                resp = bjm.Execute(Sql, par1, transaction:=bjl) > 0
+                resp = _conn.Execute(Sql, par1, transaction:=_trans) > 0
 
                 ' Each item must insert exactly one row. Otherwise the loop stops and the items
-                ' already inserted stay in bjl for the caller to commit or roll back.
+                ' already inserted stay in _trans for the caller to commit or roll back.
                 If Not resp Then
-                    Throw New Exception(bjn.ErroOcorrido)
+                    Throw New Exception(_acesso.ErroOcorrido)
                 End If
 
             Next
@@ -1320,7 +1320,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from NotaFiscalSaida where ChaveAcesso=@Chave"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.chave = Chave}, transaction:=bjl, buffered:=True, commandTimeout:=120)
+            Dim Linhas = _conn.Query(Sql, New With {.chave = Chave}, transaction:=_trans, buffered:=True, commandTimeout:=120)
 
             L = CriaLista(Linhas)
 
@@ -1348,7 +1348,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from NotaFiscalSaida where codcliente=@CodigoCliente"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.CodigoCliente = Codigo_Cliente}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.CodigoCliente = Codigo_Cliente}, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 
@@ -1376,7 +1376,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from NotaFiscalSaida where Codigo=@Codigo"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.Codigo = Codigo}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.Codigo = Codigo}, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 
@@ -1400,7 +1400,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from NotaFiscalSaida where codnota between @NFeInicio and @NFeFinal order by codnota"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.NFeInicio = NFe_Inicio, .NFeFinal = NFe_Final}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.NFeInicio = NFe_Inicio, .NFeFinal = NFe_Final}, transaction:=_trans, buffered:=True)
 
             Return CriaLista(Linhas)
         Catch ex As Exception
@@ -1420,7 +1420,7 @@ Partial Public Class NotaFenravanDapper
             ' Between includes both end dates.
             Dim Sql As String = "Select * from NotaFiscalSaida WHERE (emissao Between @DataI And @DataF)"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.datai = Format(DataI, "yyyy-MM-dd"), .dataf = Format(DataF, "yyyy-MM-dd")}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.datai = Format(DataI, "yyyy-MM-dd"), .dataf = Format(DataF, "yyyy-MM-dd")}, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 
@@ -1481,7 +1481,7 @@ Partial Public Class NotaFenravanDapper
 
             Sql = AcertaSql(Sql, TipoBase)
 
-            Dim Linhas = bjm.Query(Sql, p1, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, p1, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 
@@ -1593,7 +1593,7 @@ Partial Public Class NotaFenravanDapper
 
             Sql = AcertaSql(Sql, TipoBase)
 
-            Dim Linhas = bjm.Query(Sql, parametrod, transaction:=bjl, buffered:=True, commandTimeout:=120)
+            Dim Linhas = _conn.Query(Sql, parametrod, transaction:=_trans, buffered:=True, commandTimeout:=120)
 
             L = CriaLista(Linhas)
 
@@ -1625,7 +1625,7 @@ Partial Public Class NotaFenravanDapper
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
 
             Sql = AcertaSql(Sql, TipoBase)
-            Dim L = bjm.Query(Sql, New With {.DataEmissao = dataEmissao}, transaction:=bjl, buffered:=True)
+            Dim L = _conn.Query(Sql, New With {.DataEmissao = dataEmissao}, transaction:=_trans, buffered:=True)
 
             Dim lista = CriaLista(L)
 
@@ -1654,7 +1654,7 @@ Partial Public Class NotaFenravanDapper
         Dim lista
 
         Sql = AcertaSql(Sql, TipoBase)
-        lista = bjm.Query(Sql, Nothing, transaction:=bjl, buffered:=True).ToList
+        lista = _conn.Query(Sql, Nothing, transaction:=_trans, buffered:=True).ToList
 
         If lista.Count > 0 Then
             achei = True
@@ -1679,7 +1679,7 @@ Partial Public Class NotaFenravanDapper
         End If
 
         par = AcertaSql(par, TipoBase)
-        bjm.Execute(par, New With {.numero = Numero}, transaction:=bjl)
+        _conn.Execute(par, New With {.numero = Numero}, transaction:=_trans)
 
         Return True
 
@@ -1697,7 +1697,7 @@ Partial Public Class NotaFenravanDapper
         Sql = "UPDATE NotaFiscalSaida set status='CANCELADA', valorproduto=0, valornota=0,MotivoCancelamento=@Motivo,ProtocoloCancelamento=@Protocolo,DataCancelamento=@DataCancelamento where codigo=@Codigo"
         Sql = AcertaSql(Sql, TipoBase)
 
-        Dim Linhas = bjm.Execute(Sql, New With {.Motivo = LcMotivo, .Protocolo = LcPRotocolo, .DataCancelamento = Format(Date.Now, "yyyy-MM-dd"), .Codigo = Codigo}, transaction:=bjl)
+        Dim Linhas = _conn.Execute(Sql, New With {.Motivo = LcMotivo, .Protocolo = LcPRotocolo, .DataCancelamento = Format(Date.Now, "yyyy-MM-dd"), .Codigo = Codigo}, transaction:=_trans)
 
         Return Linhas > 0
 
@@ -1715,7 +1715,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.NumeroNota = NumeroNota, .Serie = Serie}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.NumeroNota = NumeroNota, .Serie = Serie}, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 
@@ -1755,22 +1755,22 @@ Partial Public Class NotaFenravanDapper
 
             Sql = AcertaSql(Sql, TipoBase)
 
-            ' Reopens a connection through AcessoDadosST when bjm is missing or closed.
-            If bjm Is Nothing OrElse bjm.State = ConnectionState.Closed Then
-                bjn = AcessoDadosST.GetClasseConexao(False)
-                bjn.AbreConexao(False, True)
-                bjm = bjn.ConexaoBase
+            ' Reopens a connection through AcessoDadosST when _conn is missing or closed.
+            If _conn Is Nothing OrElse _conn.State = ConnectionState.Closed Then
+                _acesso = AcessoDadosST.GetClasseConexao(False)
+                _acesso.AbreConexao(False, True)
+                _conn = _acesso.ConexaoBase
             End If
 
             Dim p = New With {.Data = Format(Date.Now, "yyyy-MM-dd"), .Nf = Nota, .Chave = Chave, .Status = Status, .Confirmado = confirmado, .Maquina = GlMaquina, .Cliente = cliente, .Codigo = Codigo}
 
             If Codigo = 0 Then
-                Dim emExecucao = bjm.ExecuteScalar(Sql, p, transaction:=bjl)
+                Dim emExecucao = _conn.ExecuteScalar(Sql, p, transaction:=_trans)
                 If emExecucao IsNot Nothing AndAlso IsNumeric(emExecucao) Then
                     NovoCodigo = CInt(emExecucao)
                 End If
             Else
-                Dim linhas As Integer = bjm.Execute(Sql, p, transaction:=bjl)
+                Dim linhas As Integer = _conn.Execute(Sql, p, transaction:=_trans)
                 NovoCodigo = Codigo
                 If linhas = 0 Then
                     Throw New Exception("Nenhum registro atualizado.")
@@ -1862,7 +1862,7 @@ Partial Public Class NotaFenravanDapper
             End If
             Sql = Sql & " Order by codigo"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, p, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, p, transaction:=_trans, buffered:=True)
             L = CriaListaHistorico(Linhas)
 
         Catch ex As Exception
@@ -1898,7 +1898,7 @@ Partial Public Class NotaFenravanDapper
             Sql = Sql & " order by codigo desc"
 
             Sql = AcertaSql(Sql, TipoBase)
-            Dim dic = bjm.QueryFirstOrDefault(Of String)(Sql, New With {.modelo = modelo, .serie = Serie}, transaction:=bjl)
+            Dim dic = _conn.QueryFirstOrDefault(Of String)(Sql, New With {.modelo = modelo, .serie = Serie}, transaction:=_trans)
 
             If dic IsNot Nothing Then resp = dic
 
@@ -1922,7 +1922,7 @@ Partial Public Class NotaFenravanDapper
 
         Dim Sql As String = "Select * from numeronota"
         Sql = AcertaSql(Sql, TipoBase)
-        Dim dic As IDictionary(Of String, Object) = bjm.QueryFirstOrDefault(Of Object)(Sql, Nothing, transaction:=bjl)
+        Dim dic As IDictionary(Of String, Object) = _conn.QueryFirstOrDefault(Of Object)(Sql, Nothing, transaction:=_trans)
 
         If dic IsNot Nothing Then
             If Not Contigencia Then
@@ -1944,7 +1944,7 @@ Partial Public Class NotaFenravanDapper
 
         Sql = "UPDATE NotaFiscalSaida set ChaveAcesso=@Chave where codigo=@Codigo"
         Sql = AcertaSql(Sql, TipoBase)
-        Dim Linhas = bjm.Execute(Sql, New With {.chave = chave, .codigo = Codigo}, transaction:=bjl)
+        Dim Linhas = _conn.Execute(Sql, New With {.chave = chave, .codigo = Codigo}, transaction:=_trans)
 
         Return Linhas > 0
 
@@ -1967,10 +1967,10 @@ Partial Public Class NotaFenravanDapper
 
         Sql = AcertaSql(Sql, TipoBase)
 
-        If bjm IsNot Nothing AndAlso bjm.State <> ConnectionState.Open Then
-            bjm.Open()
+        If _conn IsNot Nothing AndAlso _conn.State <> ConnectionState.Open Then
+            _conn.Open()
         End If
-        Dim linhas = bjm.Execute(Sql, New With {.status = Status, .codigo = Codigo, .chave = chave}, transaction:=bjl)
+        Dim linhas = _conn.Execute(Sql, New With {.status = Status, .codigo = Codigo, .chave = chave}, transaction:=_trans)
         Return linhas > 0
 
     End Function
@@ -1981,7 +1981,7 @@ Partial Public Class NotaFenravanDapper
 
         Sql = "UPDATE NotaFiscalSaida set transmitida=1 where codigo=@Codigo"
         Sql = AcertaSql(Sql, TipoBase)
-        Dim Linhas = bjm.Execute(Sql, New With {.Codigo = Codigo}, transaction:=bjl)
+        Dim Linhas = _conn.Execute(Sql, New With {.Codigo = Codigo}, transaction:=_trans)
         Return Linhas > 0
 
     End Function
@@ -1996,7 +1996,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and tiponota='Nfe' and finalidadeEmissao=@Finalidade and Modelo=@Modelo"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.NumeroNota = NumeroNota.ToString, .Finalidade = finalidade, .Modelo = Modelo}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.NumeroNota = NumeroNota.ToString, .Finalidade = finalidade, .Modelo = Modelo}, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 
@@ -2030,7 +2030,7 @@ Partial Public Class NotaFenravanDapper
 
         Sql = AcertaSql(Sql, TipoBase)
 
-        Dim linhas = bjm.Execute(Sql, New With {.protocolo = Protocolo, .codigo = Codigo, .chave = Chave}, transaction:=bjl)
+        Dim linhas = _conn.Execute(Sql, New With {.protocolo = Protocolo, .codigo = Codigo, .chave = Chave}, transaction:=_trans)
         Return linhas > 0
 
     End Function
@@ -2050,7 +2050,7 @@ Partial Public Class NotaFenravanDapper
         End If
 
         Sql = AcertaSql(Sql, TipoBase)
-        Dim Linhas = bjm.Execute(Sql, New With {.numeroevento = NumeroEvento, .codigo = Codigo, .chave = chave}, transaction:=bjl)
+        Dim Linhas = _conn.Execute(Sql, New With {.numeroevento = NumeroEvento, .codigo = Codigo, .chave = chave}, transaction:=_trans)
         Return Linhas > 0
 
     End Function
@@ -2063,7 +2063,7 @@ Partial Public Class NotaFenravanDapper
 
         Dim Sql As String = "SELECT Count(NotaFiscalSaida.codigo) AS ContarDecodigo FROM NotaFiscalSaida;"
         Sql = AcertaSql(Sql, TipoBase)
-        resp = bjm.ExecuteScalar(Of Integer)(Sql, Nothing, transaction:=bjl)
+        resp = _conn.ExecuteScalar(Of Integer)(Sql, Nothing, transaction:=_trans)
 
         Return resp
     End Function
@@ -2073,15 +2073,15 @@ Partial Public Class NotaFenravanDapper
     ''' stops silently at the first file that fails.
     ''' </summary>
     Public Sub RecuperaArquivo(NumeroNFE As String, Pasta As String, AgrupaMes As Boolean) Implements INotaFiscal.RecuperaArquivo
-        Dim parao As String
+        Dim sql As String
         Dim Arquivos
         Try
 
 
-            parao = "Select * from ArquivoXml where nf=@Nf order by codigo"
+            sql = "Select * from ArquivoXml where nf=@Nf order by codigo"
 
-            parao = AcertaSql(parao, TipoBase)
-            Arquivos = bjm.Query(parao, New With {.nf = NumeroNFE}, transaction:=bjl, buffered:=True)
+            sql = AcertaSql(sql, TipoBase)
+            Arquivos = _conn.Query(sql, New With {.nf = NumeroNFE}, transaction:=_trans, buffered:=True)
             For Each lin As IDictionary(Of String, Object) In Arquivos
                 GeraArquivo(NumeroNFE, Pasta, lin("tipo").ToString, AgrupaMes)
             Next
@@ -2096,17 +2096,17 @@ Partial Public Class NotaFenravanDapper
     ''' plus Evento. Several rows of the same tipo all write the same file name.
     ''' </summary>
     Public Sub GeraArquivo(NumeroNFE As String, Pasta As String, tipo As String, AgrupaMes As Boolean, Optional Evento As String = "")
-        Dim parao As String
+        Dim sqlNota As String
         Dim xml As Byte()
 
-        parao = "Select * from NotaFiscalSaida where codnota=@NumeroNFE"
-        parao = AcertaSql(parao, TipoBase)
-        Dim notas As IDictionary(Of String, Object) = bjm.QueryFirstOrDefault(Of Object)(parao, New With {.numeronfe = NumeroNFE}, transaction:=bjl)
+        sqlNota = "Select * from NotaFiscalSaida where codnota=@NumeroNFE"
+        sqlNota = AcertaSql(sqlNota, TipoBase)
+        Dim notas As IDictionary(Of String, Object) = _conn.QueryFirstOrDefault(Of Object)(sqlNota, New With {.numeronfe = NumeroNFE}, transaction:=_trans)
 
         Dim sql As String = "Select Top 1 Arquivo From ArquivoXml where nf=@Nf and tipo=@Tipo"
         sql = AcertaSql(sql, TipoBase)
 
-        Using con As IDbConnection = bjn.ConexaoBase
+        Using con As IDbConnection = _acesso.ConexaoBase
             xml = con.ExecuteScalar(Of Byte())(sql, New With {.nf = NumeroNFE, .tipo = tipo})
         End Using
 
@@ -2161,7 +2161,7 @@ Partial Public Class NotaFenravanDapper
 
             Dim Sql As String = "Select * from NotaFiscalSaida where Codigo in @Codigos"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = bjm.Query(Sql, New With {.Codigos = listaCodigos}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.Codigos = listaCodigos}, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 
@@ -2189,7 +2189,7 @@ Partial Public Class NotaFenravanDapper
             Dim Sql As String
             Sql = "Delete from dadosNfSaida where codnota=@CodigoNfe"
             Sql = AcertaSql(Sql, TipoBase)
-            resp = bjm.Execute(Sql, New With {.CodigoNfe = CInt(CodigoNfe)}, transaction:=bjl) <> 0
+            resp = _conn.Execute(Sql, New With {.CodigoNfe = CInt(CodigoNfe)}, transaction:=_trans) <> 0
         End If
 
         Return resp
@@ -2208,7 +2208,7 @@ Partial Public Class NotaFenravanDapper
             Dim Sql As String = "Select enderecoschema from configuracaotransmissao"
 
             Sql = AcertaSql(Sql, TipoBase)
-            Dim lista = bjm.Query(Sql, Nothing, transaction:=bjl, buffered:=True)
+            Dim lista = _conn.Query(Sql, Nothing, transaction:=_trans, buffered:=True)
 
             Dim achei As Boolean
 
@@ -2226,7 +2226,7 @@ Partial Public Class NotaFenravanDapper
             End If
 
             par = AcertaSql(par, TipoBase)
-            resp = bjm.Execute(par, New With {.local = Local}, transaction:=bjl) <> 0
+            resp = _conn.Execute(par, New With {.local = Local}, transaction:=_trans) <> 0
 
             resp = True
         Catch ex As Exception
@@ -2247,7 +2247,7 @@ Partial Public Class NotaFenravanDapper
             Dim Sql As String = "Select enderecoschema from configuracaotransmissao"
 
             Sql = AcertaSql(Sql, TipoBase)
-            Dim dic = bjm.QueryFirstOrDefault(Of String)(Sql, Nothing, transaction:=bjl)
+            Dim dic = _conn.QueryFirstOrDefault(Of String)(Sql, Nothing, transaction:=_trans)
             If dic IsNot Nothing Then
                 resp = dic
             End If
@@ -2271,7 +2271,7 @@ Partial Public Class NotaFenravanDapper
             Sql = AcertaSql(Sql, TipoBase)
             ' The number is sent as text, in the same form Grava_Nota writes codnota from
             ' NumeroNota.
-            Dim Linhas = bjm.Query(Sql, New With {.NumeroNota = NumeroNota.ToString, .Serie = Serie, .Modelo = Modelo}, transaction:=bjl, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.NumeroNota = NumeroNota.ToString, .Serie = Serie, .Modelo = Modelo}, transaction:=_trans, buffered:=True)
 
             resp = Linhas.ToList.Count > 0
 
@@ -2289,7 +2289,7 @@ Partial Public Class NotaFenravanDapper
     End Function
 
     ''' <summary>
-    ''' Writes in this class run in bjl and are not committed by the methods themselves, except the
+    ''' Writes in this class run in _trans and are not committed by the methods themselves, except the
     ''' transaction that RegistraProtocolo_Status_Recibo opens; the caller commits through here.
     ''' </summary>
     Private Sub INotaFiscal_commit() Implements INotaFiscal.commit

@@ -42,10 +42,10 @@ Public Class NotaIndustrial
             Variaveis.IniciaBase(Nothing)
         Catch Exception As Exception
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() + vbCrLf & vbCr
             lErro.Metodo = "Fornecedor.iniciabase" & vbCr
-            lErro.LinhaErro = tk(1)
+            lErro.LinhaErro = PartesErro(1)
             lErro.ProcessaErro()
         End Try
     End Sub
@@ -231,7 +231,7 @@ Public Class NotaIndustrial
             End Using
         Catch Exception As Exception
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Pesquisa_Codigo" & vbCr
             lErro.ProcessaErro()
@@ -281,7 +281,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Pesquisa_Codigo" & vbCr
             lErro.ProcessaErro()
@@ -576,7 +576,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.crialista" & vbCr
             lErro.ProcessaErro()
@@ -779,12 +779,12 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Dados = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            ' tk(1) is the text after the first "LINE" in the uppercased exception text. The split
+            ' PartesErro(1) is the text after the first "LINE" in the uppercased exception text. The split
             ' needs at least one occurrence.
-            lErro.LinhaErro = tk(1)
+            lErro.LinhaErro = PartesErro(1)
             lErro.ProcessaErro()
         End Try
 
@@ -813,7 +813,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             Lista = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Busca_Dados_Nota" & vbCr
             lErro.ProcessaErro()
@@ -1130,7 +1130,7 @@ Public Class NotaIndustrial
             ' Errors are logged through TratamentoErro and not rethrown. A caller cannot rely on
             ' an exception to learn that the header or the items failed.
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Grava_Nota" & vbCr
             lErro.ProcessaErro()
@@ -1298,7 +1298,7 @@ Public Class NotaIndustrial
             Next
         Catch Exception As Exception
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Grava_Nota" & vbCr
             lErro.ProcessaErro()
@@ -1327,7 +1327,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Busca_Dados_Nota" & vbCr
             lErro.ProcessaErro()
@@ -1352,7 +1352,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Pesquisa_Cliente" & vbCr
             lErro.ProcessaErro()
@@ -1378,7 +1378,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Pesquisa_Codigo" & vbCr
             lErro.ProcessaErro()
@@ -1406,7 +1406,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Pesquisa_Codigo" & vbCr
             lErro.ProcessaErro()
@@ -1457,7 +1457,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "Notascae.Pesquisa_Para_Recuperar_XML" & vbCr
             lErro.ProcessaErro()
@@ -1524,7 +1524,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "Notascae.Pesquisa_Nota_Geral" & vbCr
             lErro.ProcessaErro()
@@ -1554,7 +1554,7 @@ Public Class NotaIndustrial
         Catch ex As Exception
             Retorno = False
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(ex.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(ex.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = ex.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaSelvinix.Pesquisa_Codigo" & vbCr
             lErro.ProcessaErro()
@@ -1601,7 +1601,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaSelvinix.Pesquisa_Codigo" & vbCr
             lErro.ProcessaErro()
@@ -1688,10 +1688,10 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             lista = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            lErro.LinhaErro = tk(1)
+            lErro.LinhaErro = PartesErro(1)
             lErro.ProcessaErro()
         End Try
 
@@ -1926,7 +1926,7 @@ Public Class NotaIndustrial
         Catch Exception As Exception
             List_Nota = Nothing
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.Pesquisa_Codigo" & vbCr
             lErro.ProcessaErro()
@@ -2057,7 +2057,7 @@ Public Class NotaIndustrial
             Retorno = 0
 
             Dim lErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim tk As String() = Split(Exception.ToString().ToUpper(), "LINE")
+            Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.ObtemUltimoNumeroNfeLancado" & vbCr
             lErro.ProcessaErro()

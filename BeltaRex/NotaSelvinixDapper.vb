@@ -194,16 +194,16 @@ Public Class NotaSelvinixDapper
     Public Sub InciciaAcessoBase()
         Try
 
-            ' Passos(1) below requires the uppercased trace to contain "LINE"; without it, the
+            ' PartesErro(1) below requires the uppercased trace to contain "LINE"; without it, the
             ' catch itself raises an index error.
             Variaveis.IniciaBase(Nothing)
 
         Catch ex As Exception
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "Fornecedor.InciciaAcessoBase" + vbCr
-            Cl.LinhaErro = Passos(1)
+            Cl.LinhaErro = PartesErro(1)
             Cl.ProcessaErro()
         End Try
     End Sub
@@ -423,9 +423,9 @@ Public Class NotaSelvinixDapper
             ListaNotaFiscal = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            ' Passos(1) would be the text after the first "LINE" in the trace; this method does
+            ' PartesErro(1) would be the text after the first "LINE" in the trace; this method does
             ' not record it.
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.crialista" + vbCr
             Cl.ProcessaErro()
@@ -461,7 +461,7 @@ Public Class NotaSelvinixDapper
             Rertorno = (Lista.Count > 0)
         Catch ex As Exception
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -705,12 +705,12 @@ Public Class NotaSelvinixDapper
         Catch ex As Exception
             ListaDados = Nothing
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.CriaListaDados" + vbCr
-            ' Passos(1) is the text after the first "LINE" in the uppercased trace, so the trace
+            ' PartesErro(1) is the text after the first "LINE" in the uppercased trace, so the trace
             ' has to carry line information for this index to exist.
-            Cl.LinhaErro = Passos(1)
+            Cl.LinhaErro = PartesErro(1)
             Cl.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de dados Nota Fiscal:" + vbCr + ex.Message, vbCritical, "Erro Criando Lista")
         End Try
@@ -749,7 +749,7 @@ Public Class NotaSelvinixDapper
             retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Busca_Dados_Nota" + vbCr
             Cl.ProcessaErro()
@@ -1207,7 +1207,7 @@ Public Class NotaSelvinixDapper
             Erro = ex.Message
             Mensagem = Erro
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Grava_Nota" + vbCr
             Cl.ProcessaErro()
@@ -1348,7 +1348,7 @@ Public Class NotaSelvinixDapper
         Catch ex As Exception
             Dim Erro = ex.Message
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Grava_Nota" + vbCr
             Cl.ProcessaErro()
@@ -1377,7 +1377,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Busca_Dados_Nota" + vbCr
             Cl.ProcessaErro()
@@ -1405,7 +1405,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Cliente" + vbCr
             Cl.ProcessaErro()
@@ -1430,7 +1430,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -1457,7 +1457,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -1514,7 +1514,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "Notascae.Pesquisa_Para_Recuperar_XML" + vbCr
             Cl.ProcessaErro()
@@ -1592,7 +1592,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Nota_Geral" + vbCr
             Cl.ProcessaErro()
@@ -1615,7 +1615,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -1643,7 +1643,7 @@ Public Class NotaSelvinixDapper
             Retorno = False
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -1723,10 +1723,10 @@ Public Class NotaSelvinixDapper
         Catch ex As Exception
             Lista = Nothing
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.CriaListaDados" + vbCr
-            Cl.LinhaErro = Passos(1)
+            Cl.LinhaErro = PartesErro(1)
             Cl.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de dados Nota Fiscal:" + vbCr + ex.Message, vbCritical, "Erro Criando Lista")
         End Try
@@ -1903,7 +1903,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaFenravan.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -2021,7 +2021,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -2107,7 +2107,7 @@ Public Class NotaSelvinixDapper
             Retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaFenravan.Pesquisa_Codigo" + vbCr
             Cl.ProcessaErro()
@@ -2152,7 +2152,7 @@ Public Class NotaSelvinixDapper
             Retorno = 0
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim Passos() = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaFenravan.ObtemUltimoNumeroNfeLancado" + vbCr
             Cl.ProcessaErro()

@@ -25,13 +25,13 @@ Public Class Pis_CofinsDapper
             ' The CST parameter is passed even when the SQL has no WHERE clause.
             res = _conn.Query(Sql, New With {.CST = CST}, Me._trans)
             For Each r In res
-                Dim ito As New Pis_Cofins
-                ito.id = r.ID
-                ito.CST = r.CST.ToString
-                ito.Descricao = r.Descricao.ToString
-                ito.AliquotaPis = r.AliquotaPis
-                ito.AliquotaCofins = r.AliquotaCofins
-                reslist.Add(ito)
+                Dim PisCofins As New Pis_Cofins
+                PisCofins.id = r.ID
+                PisCofins.CST = r.CST.ToString
+                PisCofins.Descricao = r.Descricao.ToString
+                PisCofins.AliquotaPis = r.AliquotaPis
+                PisCofins.AliquotaCofins = r.AliquotaCofins
+                reslist.Add(PisCofins)
             Next
         Catch ex As Exception
             Dim objControl As New LordeRio.ControleErro

@@ -794,10 +794,10 @@ Public Class ProdutoAutoPecas : Implements IProduto
             Call IniciaBase(Nothing)
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            TrataErro.LinhaErro = VetorName(1)
+            TrataErro.LinhaErro = PartesErro(1)
             TrataErro.ProcessaErro()
         End Try
     End Sub
@@ -900,10 +900,10 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             Resposta = Nothing
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.crialista" & vbCr
-            TrataErro.LinhaErro = VetorName(1)
+            TrataErro.LinhaErro = PartesErro(1)
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -926,7 +926,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
             MsgBox(ex.ToString)
             Resposta = Nothing
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.PesquisaProduto_Codigo" & vbCr
             TrataErro.ProcessaErro()
@@ -956,10 +956,10 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             Resposta = Nothing
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.PesquisaProduto_CodigoManual" & vbCr
-            TrataErro.LinhaErro = VetorName(1)
+            TrataErro.LinhaErro = PartesErro(1)
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por codigo manual:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por codigo manual")
         Finally
@@ -989,10 +989,10 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             Resposta = Nothing
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCr
-            TrataErro.LinhaErro = VetorName(1)
+            TrataErro.LinhaErro = PartesErro(1)
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por Nome")
         Finally
@@ -1019,10 +1019,10 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             Resposta = Nothing
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCr
-            TrataErro.LinhaErro = VetorName(1)
+            TrataErro.LinhaErro = PartesErro(1)
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro uscando todos os produtos:")
         Finally
@@ -1131,7 +1131,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             Resposta = Nothing
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoSelvinix.IcmsProduto" & vbCr
             TrataErro.LinhaErro = 0
@@ -1240,7 +1240,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             Resposta = False
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoSelvinix.Grava_Icms_Produto" & vbCr
             TrataErro.ProcessaErro()
@@ -1266,10 +1266,10 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             Resposta = False
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoSelvinix.Exclui_Icms_PRoduto" & vbCr
-            TrataErro.LinhaErro = VetorName(1)
+            TrataErro.LinhaErro = PartesErro(1)
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Excluindo item do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Excluindo item do ICMS")
         End Try
@@ -1333,7 +1333,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Catch ex As Exception
             resposta = False
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
-            Dim VetorName() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.Replica_Icms" & vbCr
             TrataErro.ProcessaErro()

@@ -824,7 +824,7 @@ Public Class ProdutoSelvinixDapper
     ''' took from each location. It then logs a "CS" row.
     ''' </summary>
     Public Function Estorna_Item(Codigo_Produto As Long, Nf As String, Data As Date, Optional QuantidadeEstornar As Single = 0, Optional Cliente As String = "", Optional Unitario As Decimal = 0, Optional item As Integer = 0) As Boolean Implements IProduto.Estorna_Item
-        Dim selet2 As Single = 0
+        Dim Santa1 As Single = 0
         Dim Santa2 As String = 0
         Dim cali As Single = 0
         Dim saida As Single
@@ -842,7 +842,7 @@ Public Class ProdutoSelvinixDapper
 
             If dadosProduto IsNot Nothing Then
                 ianterior = If(IsNumeric(dadosProduto.QuantEstoque.ToString()), dadosProduto.QuantEstoque, 0)
-                selet2 = If(IsNumeric(dadosProduto.Santa1.ToString()), dadosProduto.Santa1, 0)
+                Santa1 = If(IsNumeric(dadosProduto.Santa1.ToString()), dadosProduto.Santa1, 0)
                 Santa2 = If(IsNumeric(dadosProduto.santa2.ToString()), dadosProduto.santa2.ToString(), "0")
                 cali = If(IsNumeric(dadosProduto.California.ToString()), dadosProduto.California, 0)
                 Nome = dadosProduto.NOME
@@ -868,19 +868,19 @@ Public Class ProdutoSelvinixDapper
                 saida = QuantidadeEstornar
             End If
 
-            selet2 += saida
+            Santa1 += saida
             ' Santa2 holds text. Because the other operand is numeric, VB converts the text
             ' and adds numerically, so "4" plus 3 is stored as "7".
             Santa2 += saida2
             cali += saidaCali
             ' The new balance counts all three locations. Example: santa1 0, santa2 -1 + 3,
             ' california 0 + 5 gives 7.
-            Dim icali As Single = CSng(cali + selet2 + Santa2)
+            Dim Saldo As Single = CSng(cali + Santa1 + Santa2)
 
             Dim sqlupdate As String = "UPDATE Produtos SET santa1 = @santa1, santa2 = @santa2, california = @california, QuantEstoque = @saldo WHERE codigo = @codigo"
             ' If the product was not found, the update matches no row and the method returns
             ' False without writing history. The result of the history insert is not checked.
-            If _conn.Execute(sqlupdate, New With {.santa1 = selet2, .santa2 = Santa2, .california = cali, .saldo = icali, .codigo = Codigo_Produto}, _trans) <> 0 Then
+            If _conn.Execute(sqlupdate, New With {.santa1 = Santa1, .santa2 = Santa2, .california = cali, .saldo = Saldo, .codigo = Codigo_Produto}, _trans) <> 0 Then
                 Dim sql3 As String = "INSERT INTO HistoricoProduto (produto, descricao, santa, santa2, california, nf, data, tipo, unidade, codunid, ClienteForn, Anterior, Saldo) " &
                                      "VALUES (@produto, @descricao, @santa, @santa2, @california, @nf, @data, @tipo, @unidade, @codunid, @cliente, @anterior, @saldo)"
                 _conn.Execute(sql3, New With {
@@ -896,7 +896,7 @@ Public Class ProdutoSelvinixDapper
                     .codunid = "0",
                     .cliente = ClienteFornecedor,
                     .anterior = ianterior,
-                    .saldo = icali
+                    .saldo = Saldo
                 }, _trans)
                 Return True
             End If
@@ -957,7 +957,7 @@ Public Class ProdutoSelvinixDapper
     ''' </summary>
     Public Function Estorna_Item_Devolucao(Codigo_Produto As Long, Nf As String, Data As Date, Optional QuantidadeEstornar As Single = 0, Optional Cliente As String = "", Optional Unitario As Decimal = 0, Optional item As Integer = 0) As Boolean Implements IProduto.Estorna_Item_Devolucao
         Dim retrono As Boolean = False
-        Dim selet2 As Single = 0
+        Dim Santa1 As Single = 0
         Dim Santa2 As String = 0
         Dim cali As Single = 0
         Dim saida As Single
@@ -973,27 +973,27 @@ Public Class ProdutoSelvinixDapper
             If dadosProduto IsNot Nothing Then
                 ' Farei a baixa
                 ianterior = If(IsNumeric(dadosProduto.QuantEstoque.ToString()), dadosProduto.QuantEstoque, 0)
-                selet2 = If(IsNumeric(dadosProduto.Santa1.ToString()), dadosProduto.Santa1, 0)
+                Santa1 = If(IsNumeric(dadosProduto.Santa1.ToString()), dadosProduto.Santa1, 0)
                 Santa2 = If(IsNumeric(dadosProduto.Santa2.ToString()), dadosProduto.Santa2.ToString(), "0")
                 cali = If(IsNumeric(dadosProduto.California.ToString()), dadosProduto.California, 0)
                 Nome = dadosProduto.nome
             End If
 
-            selet2 -= saida
+            Santa1 -= saida
             Santa2 -= saida
             cali -= saidaCali
             Dim sqlupdate As String = "UPDATE Produtos SET santa1 = @santa1, santa2 = @santa2, california = @california, QuantEstoque = @saldo WHERE codigo = @codigo"
-            Dim icali As Single = CSng(cali + selet2 + Santa2)
+            Dim Saldo As Single = CSng(cali + Santa1 + Santa2)
 
             ' History is written only when the update changed a row. The insert result is not
             ' checked.
-            If _conn.Execute(sqlupdate, New With {.santa1 = selet2, .santa2 = Santa2, .california = cali, .saldo = icali, .codigo = Codigo_Produto}, _trans) <> 0 Then
+            If _conn.Execute(sqlupdate, New With {.santa1 = Santa1, .santa2 = Santa2, .california = cali, .saldo = Saldo, .codigo = Codigo_Produto}, _trans) <> 0 Then
                 ' Lança ficha
                 Dim sql3 As String = "INSERT INTO HistoricoProduto (produto, descricao, santa, santa2, california, nf, data, tipo, unidade, codunid, ClienteForn, Anterior, Saldo) " &
                     "VALUES (@produto, @descricao, @santa, @santa2, @california, @nf, @data, @tipo, @unidade, @codunid, @cliente, @anterior, @saldo)"
                 ' Lançar inventário de saida
                 _conn.Execute(sql3, New With {.produto = Codigo_Produto, .descricao = Nome, .santa = saida, .santa2 = saida2, .california = saidaCali, .nf = Nf, .data = Format(DateTime.Now, "MM/dd/yy"),
-                .tipo = "DS", .unidade = Unid, .codunid = "0", .cliente = ClienteFornecedor, .anterior = ianterior, .saldo = icali}, _trans)
+                .tipo = "DS", .unidade = Unid, .codunid = "0", .cliente = ClienteFornecedor, .anterior = ianterior, .saldo = Saldo}, _trans)
                 retrono = True
             End If
         Catch ex As Exception

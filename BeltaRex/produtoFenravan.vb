@@ -244,12 +244,12 @@ Public Class produtoFenravan
         Try
             Variaveis.IniciaBase(Nothing)
         Catch ex As Exception
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "Fornecedor.InciciaAcessoBase" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "Fornecedor.InciciaAcessoBase" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
         End Try
     End Sub
 #End Region
@@ -395,11 +395,11 @@ Public Class produtoFenravan
             Next
         Catch ex As Exception
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.crialista" & vbCrLf
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.crialista" & vbCrLf
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
         Return Lista
@@ -432,11 +432,11 @@ Public Class produtoFenravan
         Catch ex As Exception
             MsgBox(ex.ToString)
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.PesquisaProduto_Codigo" & vbCrLf
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_Codigo" & vbCrLf
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por codigo:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por codigo")
         Finally
 
@@ -461,12 +461,12 @@ Public Class produtoFenravan
 
         Catch ex As Exception
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.PesquisaProduto_CodigoManual" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_CodigoManual" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por codigo manual:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por codigo manual")
         Finally
             Try
@@ -494,12 +494,12 @@ Public Class produtoFenravan
 
         Catch ex As Exception
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por Nome")
 
         Finally
@@ -524,12 +524,12 @@ Public Class produtoFenravan
 
         Catch ex As Exception
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro uscando todos os produtos:")
 
         Finally
@@ -688,12 +688,12 @@ Public Class produtoFenravan
             Next
         Catch ex As Exception
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoSelvinix.IcmsProduto" & vbCrLf
-            Fluxo.LinhaErro = 0
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoSelvinix.IcmsProduto" & vbCrLf
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando a Lista de ICMS:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro buscando Buscando a Lista de ICMS:")
         End Try
         Return Lista
@@ -837,12 +837,12 @@ Public Class produtoFenravan
             End If
         Catch ex As Exception
             Retorno = False
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoSelvinix.Grava_Icms_Produto" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoSelvinix.Grava_Icms_Produto" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Gravando os dados do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro ravando os dados do ICMS:")
         End Try
         Return Retorno
@@ -869,12 +869,12 @@ Public Class produtoFenravan
             End If
         Catch ex As Exception
             Retorno = False
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoSelvinix.Exclui_Icms_PRoduto" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoSelvinix.Exclui_Icms_PRoduto" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Excluindo item do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Excluindo item do ICMS")
 
         End Try
@@ -951,11 +951,11 @@ Public Class produtoFenravan
             Return True
         Catch ex As Exception
             Retorno = False
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.Replica_Icms" & vbCrLf
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.Replica_Icms" & vbCrLf
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Replicando o ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "ErroReplicando o ICMS:")
         End Try
         Return Retorno
@@ -1392,12 +1392,12 @@ Public Class produtoFenravan
 
         Catch ex As Exception
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por Nome")
 
         Finally
@@ -1544,12 +1544,12 @@ Public Class produtoFenravan
             Ds.Dispose()
         Catch ex As Exception
             Lista = Nothing
-            Dim Fluxo As TratamentoErro = TratamentoErro.IniciaControleErro()
+            Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Fluxo.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
-            Fluxo.Metodo = "ProdutoFenravan.Lista_Produto_Contabil" & vbCrLf
-            Fluxo.LinhaErro = CType(Erro(1), Integer)
-            Fluxo.ProcessaErro()
+            Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
+            Tratamento.Metodo = "ProdutoFenravan.Lista_Produto_Contabil" & vbCrLf
+            Tratamento.LinhaErro = CType(Erro(1), Integer)
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro uscando todos os produtos:")
 
         Finally

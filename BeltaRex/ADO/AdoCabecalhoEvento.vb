@@ -224,7 +224,7 @@ Public Class AdoCabecalhoEvento
     End Function
     Public Function GravaArquivo(ByVal Arquivo As String, ByVal ID As Integer) As Boolean
         GravaArquivo = False
-        Dim ameixa() As Byte = Text.Encoding.UTF8.GetBytes(Arquivo)
+        Dim BytesArquivo() As Byte = Text.Encoding.UTF8.GetBytes(Arquivo)
         ClAcesso = AcessoDadosST.GetClasseConexao(False)
         ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto)
         ClAcesso.SistemaImplementado = IIf(UtilNFe.Gl_SistemaImplementado IsNot Nothing, UtilNFe.Gl_SistemaImplementado, Utilitarios.SistemaImplementado)

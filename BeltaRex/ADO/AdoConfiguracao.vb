@@ -95,8 +95,8 @@ Public Class AdoConfiguracao
             Catch exc As Exception
                 ' Only errors raised while disposing are logged. Errors from the query stop at the
                 ' Catch above.
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoConfiguracao",
                                       exc.Message,
                                       sSql,
@@ -146,8 +146,8 @@ Public Class AdoConfiguracao
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoConfiguracao",
                                       exc.Message,
                                       sSql,
@@ -193,8 +193,8 @@ Public Class AdoConfiguracao
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoConfiguracao",
                                       exc.Message,
                                       sSql,
@@ -262,8 +262,8 @@ Public Class AdoConfiguracao
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoConfiguracao",
                                       exc.Message,
                                       sSql,
@@ -328,8 +328,8 @@ Public Class AdoConfiguracao
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoConfiguracao",
                                       exc.Message,
                                       sSql,
@@ -385,8 +385,8 @@ Public Class AdoConfiguracao
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoConfiguracao",
                                       exc.Message,
                                       sSql,
@@ -428,8 +428,8 @@ Public Class AdoConfiguracao
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoCertificado",
                                       exc.Message,
                                       sSql,

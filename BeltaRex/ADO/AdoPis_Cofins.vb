@@ -73,8 +73,8 @@ Public Class AdoPis_Cofins
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoPis_Cofins",
                                       exc.Message,
                                       sSql,
@@ -131,8 +131,8 @@ Public Class AdoPis_Cofins
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                Dim xEx As New LordeRio.ControleErro
-                Call xEx.ErroOcorrido("BeltaRex",
+                Dim objErro As New LordeRio.ControleErro
+                Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoPis_Cofins",
                                       exc.Message,
                                       sSql,
