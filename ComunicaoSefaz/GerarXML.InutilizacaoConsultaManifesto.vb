@@ -76,10 +76,9 @@ Partial Class GerarXML
         Dim P_Homologacao_Producao As String
 
         P_Homologacao_Producao = ChaveAcesso.Substring(34, 1)
-        Dim Hs As String = Chr(34)
 
-        Cabec = "<?xml version=" + Hs + "1.0" + Hs + " encoding=" + Hs + "UTF-8" + Hs + "?>"
-        Cabec += "<distDFeInt xmlns=" + Hs + "http://www.portalfiscal.inf.br/nfe" + Hs + " versao=" + Hs + "1.01" + Hs + ">"
+        Cabec = "<?xml version=" + Aspas + "1.0" + Aspas + " encoding=" + Aspas + "UTF-8" + Aspas + "?>"
+        Cabec += "<distDFeInt xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "1.01" + Aspas + ">"
         Cabec += "<tpAmb>" & Ambiente & "</tpAmb>"
         Cabec += "<cUFAutor>35</cUFAutor>"
         Cabec += "<CNPJ>" + CNPJ_Emitente + "</CNPJ>"
@@ -100,9 +99,8 @@ Partial Class GerarXML
         Try
 
             P_Homologacao_Producao = ChaveAcesso.Substring(34, 1)
-            Dim Hs As String = Chr(34)
 
-            Cabec = "<distDFeInt xmlns=" + Hs + "http://www.portalfiscal.inf.br/nfe" + Hs + " versao=" + Hs + "1.01" + Hs + ">"
+            Cabec = "<distDFeInt xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "1.01" + Aspas + ">"
             Cabec += "<tpAmb>" & Ambiente & "</tpAmb>"
             Cabec += "<cUFAutor>35</cUFAutor>"
             Cabec += "<CNPJ>" + CNPJ_Emitente + "</CNPJ>"
@@ -124,15 +122,14 @@ Partial Class GerarXML
 
 
         Try
-            Dim Hs As String = Chr(34)
 
-            Cabec = "<envEvento xmlns=" + Hs + "http://www.portalfiscal.inf.br/nfe" + Hs + " versao=" + Hs + "1.00" + Hs + ">"
+            Cabec = "<envEvento xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "1.00" + Aspas + ">"
             ' Fixed batch id; each request carries a single event.
             Cabec += "<idLote>000000000000001</idLote>"
-            Cabec += "<evento xmlns=" + Hs + "http://www.portalfiscal.inf.br/nfe" + Hs + " versao=" + Hs + "1.00" + Hs + ">"
+            Cabec += "<evento xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "1.00" + Aspas + ">"
             ' The Id is "ID", the event code, the key and "01", and the "01" must match nSeqEvento
             ' 1. A 6-digit code and a 44-digit key give 2+6+44+2 = 54 characters.
-            Cabec += "<infEvento Id=" + Hs + "ID" + CodigoManifesto + ChaveAcesso + "01" + Hs + ">"
+            Cabec += "<infEvento Id=" + Aspas + "ID" + CodigoManifesto + ChaveAcesso + "01" + Aspas + ">"
             Cabec += "<cOrgao>91</cOrgao>"
             Cabec = Cabec + "<tpAmb>" & Ambiente & "</tpAmb>"
             Cabec = Cabec + "<CNPJ>" + CNPJ_Emitente + "</CNPJ>"
@@ -142,7 +139,7 @@ Partial Class GerarXML
             Cabec = Cabec + "<tpEvento>" + CodigoManifesto + "</tpEvento>"
             Cabec += "<nSeqEvento>1</nSeqEvento>"
             Cabec += "<verEvento>1.00</verEvento>"
-            Cabec = Cabec + "<detEvento versao=" + Hs + "1.00" + Hs + ">"
+            Cabec = Cabec + "<detEvento versao=" + Aspas + "1.00" + Aspas + ">"
             Cabec = Cabec + "<descEvento>" + DescricaoManifesto + "</descEvento>"
 
             Cabec += "</detEvento>"
@@ -163,13 +160,12 @@ Partial Class GerarXML
 
 
         Try
-            Dim Hs As String = Chr(34)
-            Cabec = "<envEvento xmlns=" + Hs + "http://www.portalfiscal.inf.br/cte" + Hs + " versao=" + Hs + "3.00" + Hs + ">"
+            Cabec = "<envEvento xmlns=" + Aspas + "http://www.portalfiscal.inf.br/cte" + Aspas + " versao=" + Aspas + "3.00" + Aspas + ">"
             Cabec += "<idLote>000000000000001</idLote>"
-            Cabec += "<evento xmlns=" + Hs + "http://www.portalfiscal.inf.br/cte" + Hs + " versao=" + Hs + "3.00" + Hs + ">"
+            Cabec += "<evento xmlns=" + Aspas + "http://www.portalfiscal.inf.br/cte" + Aspas + " versao=" + Aspas + "3.00" + Aspas + ">"
             ' The event code 210210 appears here and in tpEvento. Both must change together or the
             ' Id no longer matches the event type.
-            Cabec = Cabec + "<infEvento Id=" + Hs + "ID" + "210210" + ChaveAcesso + "01" + Hs + ">"
+            Cabec = Cabec + "<infEvento Id=" + Aspas + "ID" + "210210" + ChaveAcesso + "01" + Aspas + ">"
 
 
             Cabec += "<cOrgao>91</cOrgao>"
@@ -181,7 +177,7 @@ Partial Class GerarXML
             Cabec = Cabec + "<tpEvento>" + "210210" + "</tpEvento>"
             Cabec += "<nSeqEvento>1</nSeqEvento>"
             Cabec += "<verEvento>3.00</verEvento>"
-            Cabec = Cabec + "<detEvento versao=" + Hs + "3.00" + Hs + ">"
+            Cabec = Cabec + "<detEvento versao=" + Aspas + "3.00" + Aspas + ">"
             Cabec = Cabec + "<descEvento>" + "Ciencia da Operacao" + "</descEvento>"
 
             Cabec += "</detEvento>"

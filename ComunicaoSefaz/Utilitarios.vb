@@ -327,7 +327,7 @@ Friend Class Utilitarios
             ArquivoPercistencia.Data = Format(Date.Now, "dd/MM/yyyy")
             ArquivoPercistencia.ID = 0
             ArquivoPercistencia.NumeroNF = NumeroNFCe
-            ArquivoPercistencia.Operacao = 0
+            ArquivoPercistencia.Operacao = Percistencia.TipoServico.TransmitirNFe
             ArquivoPercistencia.NumeroEvento = 0
             ArquivoPercistencia.ChaveAcesso = ChaveAcesso
             ArquivoPercistencia.TipoNota = TipoNota
