@@ -648,7 +648,7 @@ Public Class CertificadoDigital
                                              ByVal Form As System.Windows.Forms.Form,
                                              ByRef Senha_Certificado As String) As X509Certificate2
 
-        Dim stmore As X509Store = New X509Store(StoreName.My, StoreLocation.CurrentUser)
+        Dim store As X509Store = New X509Store(StoreName.My, StoreLocation.CurrentUser)
 
         Dim operacao As String = ""
 
@@ -656,10 +656,10 @@ Public Class CertificadoDigital
             Senha_Certificado = ""
 
             ' OpenExistingOnly fails instead of creating a missing store.
-            stmore.Open(OpenFlags.OpenExistingOnly)
+            store.Open(OpenFlags.OpenExistingOnly)
 
             Dim allCert As X509Certificate2Collection =
-                New X509Certificate2Collection(stmore.Certificates)
+                New X509Certificate2Collection(store.Certificates)
 
             Dim validos As X509Certificate2Collection =
                 allCert.Find(X509FindType.FindByTimeValid, DateTime.Now, False)
@@ -784,7 +784,7 @@ Public Class CertificadoDigital
             Return Nothing
         Finally
             Try
-                stmore.Close()
+                store.Close()
             Catch
             End Try
         End Try

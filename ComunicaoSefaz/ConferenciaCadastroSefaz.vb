@@ -101,13 +101,13 @@ Public Class ConferenciaCadastroSefaz
         Dim uf As String = (If(ufReferencia, "")).Trim().ToUpperInvariant()
         If Not todasAsUFs AndAlso uf.Length > 0 Then
             ' The match is made against the trimmed, upper-cased reference UF.
-            Dim una = ConsultaCadastroSefaz.UFs.FirstOrDefault(Function(u) u.Sigla = uf)
-            If una IsNot Nothing AndAlso una.TemServico Then
-                Dim rUna = consulta.ConsultarUF(una, cnpj)
+            Dim ufEscolhida = ConsultaCadastroSefaz.UFs.FirstOrDefault(Function(u) u.Sigla = uf)
+            If ufEscolhida IsNot Nothing AndAlso ufEscolhida.TemServico Then
+                Dim resultadoUF = consulta.ConsultarUF(ufEscolhida, cnpj)
                 ' Only an Encontrado status stops here. An unknown UF, a UF without a service or any other
                 ' status falls through to querying every UF. The single result is wrapped in a
                 ' list so that Avaliar always receives the same shape.
-                If rUna.Status = StatusConsultaUF.Encontrado Then Return New List(Of ResultadoConsultaUF) From {rUna}
+                If resultadoUF.Status = StatusConsultaUF.Encontrado Then Return New List(Of ResultadoConsultaUF) From {resultadoUF}
             End If
         End If
         ' A blank reference UF also ends up here.

@@ -632,8 +632,8 @@ Public Class ControlaArquivoXML
                 ' XmlValidatingReader has no ValidationEventHandler here, so the first schema
                 ' error is thrown as an exception. Validacao therefore holds only that first
                 ' message, not a full list.
-                Dim xrX As XmlReader = New XmlTextReader(New IO.StreamReader(xmlStream))
-                Dim ValidaArquvioXMLSchema As XmlValidatingReader = New XmlValidatingReader(xrX)
+                Dim leitorXml As XmlReader = New XmlTextReader(New IO.StreamReader(xmlStream))
+                Dim ValidaArquvioXMLSchema As XmlValidatingReader = New XmlValidatingReader(leitorXml)
 
                 Dim cacheSchema As XmlSchemaCollection = New XmlSchemaCollection()
 
@@ -1650,8 +1650,8 @@ Public Class ControlaArquivoXML
 
             If Not (ArquivoXML Is Nothing) AndAlso File.Exists(nfeSchemaPath) Then
 
-                Dim xrX As XmlReader = New XmlTextReader(New IO.StreamReader(xmlStream))
-                Dim ValidaArquvioXMLSchema As XmlValidatingReader = New XmlValidatingReader(xrX)
+                Dim leitorXml As XmlReader = New XmlTextReader(New IO.StreamReader(xmlStream))
+                Dim ValidaArquvioXMLSchema As XmlValidatingReader = New XmlValidatingReader(leitorXml)
 
                 Dim cacheSchema As XmlSchemaCollection = New XmlSchemaCollection()
 

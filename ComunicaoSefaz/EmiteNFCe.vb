@@ -1187,7 +1187,7 @@ Public Class EmiteNFCe
                 BaseCofins += Dados_NFCe.Produtos(I).Cofins.BaseCalculo
                 TotalPis += Dados_NFCe.Produtos(I).PIS.BaseCalculo
             Next
-            Dim Lg0 As Integer
+            Dim linhasAfetadas As Integer
             ' A blank status on a note not yet transmitted is stored as 'Em Lançamento'.
             If Descricao.Length = 0 And Transmitida = 0 Then Descricao = "Em Lançamento"
             ' Decimal.ToString uses no group separator, so replacing the culture's comma with a
@@ -1216,7 +1216,7 @@ Public Class EmiteNFCe
             ' Falls back to AcessoDados.Utilitarios when the shared UtilNFe names are Nothing.
             ClAcesso.NomeProjeto = IIf(BeltaRex.UtilNFe.Gl_NomeProjeto IsNot Nothing, BeltaRex.UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(BeltaRex.UtilNFe.Gl_SistemaImplementado IsNot Nothing, BeltaRex.UtilNFe.Gl_SistemaImplementado, AcessoDados.Utilitarios.SistemaImplementado)
-            Lg0 = ClAcesso.ExecutaSql(SqlUpDate, False, 0, False)
+            linhasAfetadas = ClAcesso.ExecutaSql(SqlUpDate, False, 0, False)
 
             For I As Integer = 0 To Dados_NFCe.Produtos.Count - 1
                 SqlUpDate = "Update dadosNfSaida set "
@@ -1258,12 +1258,12 @@ Public Class EmiteNFCe
                 SqlUpDate = SqlUpDate & "cstcofins='" & Dados_NFCe.Produtos(I).Cofins.CST.Replace("'", "''") & "',"
                 SqlUpDate = SqlUpDate & "cest='" & Dados_NFCe.Produtos(I).CEST.Replace("'", "''") & "'"
                 SqlUpDate = SqlUpDate & " where codigo=" & Dados_NFCe.Produtos(I).CodigoSequencial
-                Lg0 = ClAcesso.ExecutaSql(SqlUpDate, False, 0, False)
+                linhasAfetadas = ClAcesso.ExecutaSql(SqlUpDate, False, 0, False)
             Next
             ' The connection is disposed only when no transaction is active; inside a transaction
             ' it is left open.
             If ClAcesso.TransacaoEstaAtiva = False Then ClAcesso.Dispose()
-            If Lg0 Then GravaDadosNFe = True
+            If linhasAfetadas Then GravaDadosNFe = True
         Catch ex As Exception
             Util.GeraLog("GravaDadosNFe", Err.Number & "-" & ex.ToString, Dados_NFCe.NumeroNota)
 

@@ -62,15 +62,15 @@ Public Class FrmConfiguracao_Terminal
         Try
             ' Both configuration files are deleted before anything is validated or saved.
             ' CONFITLS.INI is not written again here.
-            Dim YArquivo As String = AppDomain.CurrentDomain.BaseDirectory & "CONFITLS.INI"
-            If File.Exists(YArquivo) Then
-                File.Delete(YArquivo)
+            Dim CaminhoArquivo As String = AppDomain.CurrentDomain.BaseDirectory & "CONFITLS.INI"
+            If File.Exists(CaminhoArquivo) Then
+                File.Delete(CaminhoArquivo)
             End If
-            YArquivo = AppDomain.CurrentDomain.BaseDirectory & "CliSiTef.ini"
-            If File.Exists(YArquivo) Then
-                File.Delete(YArquivo)
+            CaminhoArquivo = AppDomain.CurrentDomain.BaseDirectory & "CliSiTef.ini"
+            If File.Exists(CaminhoArquivo) Then
+                File.Delete(CaminhoArquivo)
             End If
-            If Not File.Exists(YArquivo) Then
+            If Not File.Exists(CaminhoArquivo) Then
                 ' The same defaults as in Busca_Config_Terminal. They are written back into the
                 ' controls so the screen shows what gets saved, so keep both lists in sync.
                 If CboTipoPinpad.Text.Length = 0 Then CboTipoPinpad.Text = "Compartilhado"

@@ -117,28 +117,28 @@ Public Class FrmGera_Itens_Devolucao_NFE
     Private Sub Verifica_Lancamento_De_Item(Linha As Integer, Lancar As Boolean)
         Try
             If Lancar Then
-                Dim IgLista As New DevolucaoItemNFe
-                IgLista = Lista(0).Itens(Linha)
-                IgLista = Completa_Lista_Com_Vinculacao_E_Impostos(IgLista)
+                Dim ItemDevolucao As New DevolucaoItemNFe
+                ItemDevolucao = Lista(0).Itens(Linha)
+                ItemDevolucao = Completa_Lista_Com_Vinculacao_E_Impostos(ItemDevolucao)
 
 
-                If IgLista.Lista_CFOP.Count > 0 Then
+                If ItemDevolucao.Lista_CFOP.Count > 0 Then
                     ' If tax entries exist but none is marked default, CST_ICMS stays empty.
-                    IgLista.CST_ICMS = ""
-                    For Each Esp As PProduto_Imposto In IgLista.Lista_CFOP.FindAll(Function(p) p.Padrao)
-                        IgLista.CST_ICMS = Esp.CST
-                        IgLista.CST_PisCofins = Esp.CSTPisCofins
-                        IgLista.Pis = Esp.AliquotaPis
-                        IgLista.Cofins = Esp.AliquotaConfins
+                    ItemDevolucao.CST_ICMS = ""
+                    For Each Esp As PProduto_Imposto In ItemDevolucao.Lista_CFOP.FindAll(Function(p) p.Padrao)
+                        ItemDevolucao.CST_ICMS = Esp.CST
+                        ItemDevolucao.CST_PisCofins = Esp.CSTPisCofins
+                        ItemDevolucao.Pis = Esp.AliquotaPis
+                        ItemDevolucao.Cofins = Esp.AliquotaConfins
                         ' IdImposto_Cadastrado keeps the product's own tax record id, while
                         ' IdImposto keeps the combo id.
-                        IgLista.IdImposto_Cadastrado = Esp.Id
+                        ItemDevolucao.IdImposto_Cadastrado = Esp.Id
                         ' Combo ids come from the generic list, not the product's list, so the
                         ' default entry is matched by its CFOP text. If several entries are
                         ' default, the last one wins.
                         For Each It In Lista_CFOP
                             If It.CFOP = Esp.CFOP Then
-                                IgLista.IdImposto = It.Id
+                                ItemDevolucao.IdImposto = It.Id
                                 Exit For
                             End If
 
@@ -147,7 +147,7 @@ Public Class FrmGera_Itens_Devolucao_NFE
                     Next
                 End If
 
-                Lista_Itens_Devolucao.Add(IgLista)
+                Lista_Itens_Devolucao.Add(ItemDevolucao)
                 Lista_Itens_Devolucao.Sort(Function(p1, p2) p1.NumeroItem.CompareTo(p2.NumeroItem))
             Else
                 ' An item is identified by NumeroItem together with CodigoProduto.
@@ -477,7 +477,7 @@ Public Class FrmGera_Itens_Devolucao_NFE
         End Try
     End Sub
     Private Sub OptTodos_CheckedChanged(sender As Object, e As EventArgs) Handles OptTodos.CheckedChanged
-        Dim NcLeg As String = OptTodos.Text
+        Dim TextoOriginal As String = OptTodos.Text
         Try
             OptTodos.Text = "Aguarde..."
             ' Refresh repaints the caption before the loop, which blocks the UI thread.
@@ -492,7 +492,7 @@ Public Class FrmGera_Itens_Devolucao_NFE
         Catch ex As Exception
 
         Finally
-            OptTodos.Text = NcLeg
+            OptTodos.Text = TextoOriginal
         End Try
     End Sub
 

@@ -887,8 +887,8 @@ Class GerarXML_MDFe
             Using Gerador As New System.Security.Cryptography.RNGCryptoServiceProvider
                 Gerador.GetBytes(Bytes)
             End Using
-            Dim psd As String = CStr(BitConverter.ToUInt32(Bytes, 0) Mod 100000000UI)
-            Resultado = Right("00000000" & psd, 8)
+            Dim numeroSorteado As String = CStr(BitConverter.ToUInt32(Bytes, 0) Mod 100000000UI)
+            Resultado = Right("00000000" & numeroSorteado, 8)
         Catch ex As Exception
             Dim erro As New ControleErro
             erro.ErroOcorrido("ComunicacaoSefaz", "GerarXML_MDFe", ex.Message, "", "Gera_Numero_Aleatorio")

@@ -192,7 +192,7 @@ NovaTentativa:
         XMLDocTemp.LoadXml(ArquivoStr)
         Dim ItemElemento = XMLDocTemp.GetElementsByTagName("infEvento")
 
-        Dim Passo As String = ""
+        Dim cStat As String = ""
         Dim Motivo As String = ""
         ' When there is no infEvento, cStat and xMotivo are read from the wrapper root's
         ' direct children instead.
@@ -201,17 +201,17 @@ NovaTentativa:
         End If
         ' If several elements carry cStat or xMotivo, the last one read wins.
         For Each Item As XmlNode In ItemElemento
-            If Not Item("cStat") Is Nothing Then Passo = Item("cStat").InnerText
+            If Not Item("cStat") Is Nothing Then cStat = Item("cStat").InnerText
             If Not Item("xMotivo") Is Nothing Then Motivo = Item("xMotivo").InnerText
         Next
         ' Only cStat 573 or 135 counts as success. Any other value reports xMotivo with an
         ' empty access key.
-        If Passo = 573 Or Passo = 135 Then
+        If cStat = 573 Or cStat = 135 Then
             Ret = True
-            RaiseEvent onResposta_Recepcao_NF_Entrada_Chave(Passo, "", ChaveAcesso, "Manifesto Confirmado", "", "")
+            RaiseEvent onResposta_Recepcao_NF_Entrada_Chave(cStat, "", ChaveAcesso, "Manifesto Confirmado", "", "")
         Else
             Ret = False
-            RaiseEvent onResposta_Recepcao_NF_Entrada_Chave(Passo, "", "", Motivo, "", "")
+            RaiseEvent onResposta_Recepcao_NF_Entrada_Chave(cStat, "", "", Motivo, "", "")
         End If
         Return Ret
     End Function

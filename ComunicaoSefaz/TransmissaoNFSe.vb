@@ -375,14 +375,14 @@ Public Class TransmissaoNFSe
 
             Dim response As HttpWebResponse = request.GetResponse()
 
-            Dim veio As String = ""
+            Dim corpoResposta As String = ""
             Using reader As StreamReader = New StreamReader(response.GetResponseStream())
-                veio = reader.ReadToEnd()
+                corpoResposta = reader.ReadToEnd()
             End Using
 
-            If veio.Length > 0 Then
+            If corpoResposta.Length > 0 Then
 
-                Dim result As JObject = JObject.Parse(veio)
+                Dim result As JObject = JObject.Parse(corpoResposta)
                 ' Takes the first rate listed under the formatted code. A missing key makes the
                 ' indexer chain throw, which is caught and leaves 0.
                 Busca_Aliquota_Municipio = result("aliquotas")(Codigo_Servico)(0)("Aliq").ToObject(Of Decimal)()

@@ -150,9 +150,9 @@ Public NotInheritable Class ValidacaoFiscalNota
         If cadastro Is Nothing Then
             ' Up to eight existing entries are listed, followed by " e outros." when there are
             ' more.
-            Dim deste As List(Of String) = impostos.CadastradosDoProduto(item.CodProduto)
-            Dim dica As String = If(deste IsNot Nothing AndAlso deste.Count > 0,
-                "Este produto tem imposto cadastrado para: " & String.Join(", ", deste.Take(8)) & If(deste.Count > 8, " e outros.", "."),
+            Dim cadastrados As List(Of String) = impostos.CadastradosDoProduto(item.CodProduto)
+            Dim dica As String = If(cadastrados IsNot Nothing AndAlso cadastrados.Count > 0,
+                "Este produto tem imposto cadastrado para: " & String.Join(", ", cadastrados.Take(8)) & If(cadastrados.Count > 8, " e outros.", "."),
                 "Este produto não tem nenhum imposto cadastrado.")
             Acrescenta(achados, GravidadeFiscal.Erro, numero, item.NomeProduto, "Cadastro de imposto",
                 "Não há imposto " & descricao & ". A busca segue esta ordem: 1) cadastro do produto (CFOP de dentro ou de fora do estado); 2) imposto geral (UF do cliente, depois dentro ou fora do estado); 3) natureza de operação. " & dica &
