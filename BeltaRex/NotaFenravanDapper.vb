@@ -1165,7 +1165,7 @@ Partial Public Class NotaFenravanDapper
                 Nota.Codigo = Nothing
             End If
             Erro = ex.Message
-            Dim te As String = Erro
+            Dim MensagemErro As String = Erro
             Dim Controle As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim PartesLinha() As String = Split(ex.ToString.ToUpper, "LINE")
             Controle.DescricaoErro = ex.ToString & vbCr & vbCr

@@ -1071,8 +1071,8 @@ Public Class ProdutoAutoPecas : Implements IProduto
                 Prod.CST = Dr.Tables(0).Rows(I).Item("TipoTributacao").ToString
                 Dim Ipi As String = Dr.Tables(0).Rows(I).Item("AliquotaIPI").ToString
                 If Ipi.Length = 0 Then Ipi = 0
-                Dim Upa As String = Dr.Tables(0).Rows(I).Item("ValorPorUnidade").ToString
-                If Upa.Length = 0 Then Upa = 0
+                Dim ValorPorUnidade As String = Dr.Tables(0).Rows(I).Item("ValorPorUnidade").ToString
+                If ValorPorUnidade.Length = 0 Then ValorPorUnidade = 0
                 Prod.Origem = Dr.Tables(0).Rows(I).Item("origem").ToString
                 Prod.PercentualMargemvalorAgregadoIcmsSubstituicao = Dr.Tables(0).Rows(I).Item("PercentualMargemvalorAgregadoIcmsSubstituicao")
                 Prod.PercentualReducaoBaseCalculo = Dr.Tables(0).Rows(I).Item("PercentualReducaoBaseCalculo")
@@ -1095,7 +1095,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
                 Prod.QuantidadeSeloControle = Dr.Tables(0).Rows(I).Item("QuantidadeSeloControle").ToString
                 Prod.TipoCalculoIPI = Dr.Tables(0).Rows(I).Item("TipoCalculoIPI").ToString
                 Prod.AliquotaIPI = Ipi
-                Prod.ValorPorUnidade = Upa
+                Prod.ValorPorUnidade = ValorPorUnidade
                 Prod.ModalidadeBcST = Dr.Tables(0).Rows(I).Item("ModalidadeBcST").ToString
                 Prod.ModalidadeST = Dr.Tables(0).Rows(I).Item("ModalidadeST").ToString
                 If Dr.Tables(0).Columns.Contains("Padrao") Then

@@ -1633,9 +1633,9 @@ Public Class ProdutoAutoPecasDapper
             }, _trans)
 
             ' This also sets Gl_SistemaImplementado as a side effect of the lookup.
-            Dim Relogado As List(Of Produto) = PesquisaProduto_CodigoManual(Produto.CodigoManual)
-            If Relogado.Count > 0 Then
-                Return CInt(Relogado(0).Codigo)
+            Dim Encontrados As List(Of Produto) = PesquisaProduto_CodigoManual(Produto.CodigoManual)
+            If Encontrados.Count > 0 Then
+                Return CInt(Encontrados(0).Codigo)
             Else
                 Return 0
             End If

@@ -1055,7 +1055,7 @@ Public Class ProdutoSelvinixDapper
         Dim saida2 As Decimal = 0
         Dim saida As Decimal = 0
         Dim saidaCali As Decimal = 0
-        Dim selec As Decimal = 0
+        Dim Santa1 As Decimal = 0
         Dim Santa2 As String = 0
         Dim cali As Decimal = 0
         Dim ianterior As Decimal = 0
@@ -1080,17 +1080,17 @@ Public Class ProdutoSelvinixDapper
                 Nome = dadosProduto.nome
             End If
 
-            selec = selec + saida
+            Santa1 = Santa1 + saida
             ' Santa2 is text. Adding the numeric quantity converts it, so "4" plus 3 is stored
             ' as "7".
             Santa2 += (QuantidadeEstornar * Lc_Com2)
             Dim sqlupdate As String = "UPDATE Produtos SET santa1 = @santa1, santa2 = @santa2, california = @california, QuantEstoque = @saldo WHERE codigo = @codigo"
-            Dim icali As Decimal = cali + selec + Santa2
-            If _conn.Execute(sqlupdate, New With {.santa1 = selec, .santa2 = Santa2, .california = cali, .saldo = icali, .codigo = Codigo_Produto}, _trans) <> 0 Then
+            Dim Saldo As Decimal = cali + Santa1 + Santa2
+            If _conn.Execute(sqlupdate, New With {.santa1 = Santa1, .santa2 = Santa2, .california = cali, .saldo = Saldo, .codigo = Codigo_Produto}, _trans) <> 0 Then
                 ' The history row puts the quantity under the first location whose new value
                 ' is nonzero, in the order santa1, santa2, california. If all are zero it goes
                 ' under santa2.
-                If selec <> 0 Then
+                If Santa1 <> 0 Then
                     saida = (QuantidadeEstornar * Lc_Com2)
                 ElseIf Santa2 <> 0 Then
                     saida2 = (QuantidadeEstornar * Lc_Com2)
@@ -1117,7 +1117,7 @@ Public Class ProdutoSelvinixDapper
                    .codunid = "0",
                    .cliente = ClienteFornecedor,
                    .anterior = ianterior,
-                   .saldo = icali
+                   .saldo = Saldo
                 }, _trans)
                 Return True
             End If

@@ -278,14 +278,14 @@ Public Class TEFConfigDapper
                 If File.Exists(Arquivo) Then
                     Dim Arq As Integer = FreeFile()
                     FileOpen(Arq, Arquivo, OpenMode.Input)
-                    Dim Actual() As String
+                    Dim Campos() As String
                     ' Each line is read as "terminal|serie", and every line overwrites the
-                    ' previous one, so the last line wins. A line without "|" fails on Actual(1),
+                    ' previous one, so the last line wins. A line without "|" fails on Campos(1),
                     ' and the catch returns the list without the defaults below.
                     While Not EOF(Arq)
-                        Actual = LineInput(Arq).Split("|"c)
-                        Lista(0).Terminal = Actual(0).Trim
-                        Lista(0).SerieTerminal = Actual(1).Trim
+                        Campos = LineInput(Arq).Split("|"c)
+                        Lista(0).Terminal = Campos(0).Trim
+                        Lista(0).SerieTerminal = Campos(1).Trim
                     End While
                     FileClose(Arq)
                 End If

@@ -274,9 +274,9 @@ Public Class produtoFenravan
                 Dim Registro As System.Data.DataRow = Dr.Tables(0).Rows(Linha)
                 Dim Produto As New Produto
 
-                Dim Cant As String = Registro("CodMercadoria").ToString
-                If Cant.Length > 0 Then
-                    Produto.Codigo = CType(Cant, Long)
+                Dim ValorTexto As String = Registro("CodMercadoria").ToString
+                If ValorTexto.Length > 0 Then
+                    Produto.Codigo = CType(ValorTexto, Long)
                     ' With this setting the name becomes "CodFabricante - Descricao", e.g. "A12 -
                     ' Parafuso".
                     If ConfigSoma.AcrescetaCodigoFabricante Then
@@ -287,13 +287,13 @@ Public Class produtoFenravan
 
                     Produto.CodigoManual = (Registro("CodFabricante").ToString)
 
-                    Cant = Registro("Quantidade").ToString
-                    If Cant.Length = 0 Then
+                    ValorTexto = Registro("Quantidade").ToString
+                    If ValorTexto.Length = 0 Then
                         ' Assigning 0 to the String stores "0", so the CType below parses an empty
                         ' column as zero.
-                        Cant = 0
+                        ValorTexto = 0
                     End If
-                    Produto.Estoque = CType(Cant, Single)
+                    Produto.Estoque = CType(ValorTexto, Single)
                     Produto.EstoqueExibicao = Produto.Estoque
                     If IsNumeric(Registro("QuantFiscal").ToString) Then
                         Produto.QuantFiscal = CType(Registro("QuantFiscal").ToString, Single)
@@ -302,30 +302,30 @@ Public Class produtoFenravan
                     End If
 
 
-                    Cant = Registro("PrecoCusto").ToString
-                    If Cant.Length = 0 Then
-                        Cant = 0
+                    ValorTexto = Registro("PrecoCusto").ToString
+                    If ValorTexto.Length = 0 Then
+                        ValorTexto = 0
                     End If
-                    Produto.PrecoCusto = CType(Cant, Single)
+                    Produto.PrecoCusto = CType(ValorTexto, Single)
 
                     If EstoqueFiscal Then
                         Produto.Estoque = Produto.QuantFiscal
                         Produto.EstoqueExibicao = Produto.QuantFiscal
                     End If
-                    Cant = Registro("PrecoFiscal").ToString
-                    If Cant.Length = 0 Then
-                        Cant = 0
+                    ValorTexto = Registro("PrecoFiscal").ToString
+                    If ValorTexto.Length = 0 Then
+                        ValorTexto = 0
                     End If
                     ' PrecoFiscal wins. PrecoVenda is used only when PrecoFiscal is empty or zero,
                     ' e.g. PrecoFiscal 0 and PrecoVenda 9.90 give 9.90.
-                    If CType(Cant, Decimal) = 0 Then
-                        Cant = Registro("PrecoVenda").ToString
-                        If Cant.Length = 0 Then
-                            Cant = 0
+                    If CType(ValorTexto, Decimal) = 0 Then
+                        ValorTexto = Registro("PrecoVenda").ToString
+                        If ValorTexto.Length = 0 Then
+                            ValorTexto = 0
                         End If
                     End If
 
-                    Produto.PrecoVenda = CType(Cant, Single)
+                    Produto.PrecoVenda = CType(ValorTexto, Single)
                     Produto.Unidade = Registro("Unidade").ToString
                     If Produto.Unidade.Length = 0 Then
                         Produto.Unidade = "UN"

@@ -348,7 +348,7 @@ Public Class produtoFenravanDapper
     ''' OrigemProduto and DescricaoCFOP must not be Nothing.
     ''' </summary>
     Public Function Grava_Icms_Produto(ListIcmsProduto As IcmsProduto) As Boolean Implements IProduto.Grava_Icms_Produto
-        Dim yes As Boolean = False
+        Dim Sucesso As Boolean = False
         Try
             ' Only the text before the first comma is stored as origemProduto: "0,1" stores
             ' "0".
@@ -400,7 +400,7 @@ Public Class produtoFenravanDapper
                     .motdeson = ListIcmsProduto.MotivoDesoneracao.Replace("'", "''")}
                 Dim linhas As Integer = _conn.Execute(Sql, params, _trans)
                 ' True when at least one row was written.
-                yes = linhas <> 0
+                Sucesso = linhas <> 0
             Else 'update
                 ' The update rewrites every column, including CodigoProduto, so a rule can be
                 ' moved to another product.
@@ -445,28 +445,28 @@ Public Class produtoFenravanDapper
                     .modsst = ListIcmsProduto.ModalidadeST,
                     .cfop = ListIcmsProduto.CFOP}
                 Dim linhas As Integer = _conn.Execute(Sql, params, _trans)
-                yes = linhas <> 0
+                Sucesso = linhas <> 0
             End If
         Catch ex As Exception
             Erro = ex.Message
-            yes = False
+            Sucesso = False
         End Try
-        Return yes
+        Return Sucesso
     End Function
     Public Function Exclui_Icms_PRoduto(Codigo As Long) As Boolean Implements IProduto.Exclui_Icms_PRoduto
-        Dim yes As Boolean = False
+        Dim Sucesso As Boolean = False
         Try
             ' Key 0 is rejected without touching the database.
             If Codigo = 0 Then Return False
             Dim Sql As String = "DELETE FROM produtoimposto WHERE codigo = @codigo"
             Dim params = New With {.codigo = Codigo}
             Dim linhas As Integer = _conn.Execute(Sql, params, _trans)
-            yes = linhas <> 0
+            Sucesso = linhas <> 0
         Catch ex As Exception
             Erro = ex.Message
-            yes = False
+            Sucesso = False
         End Try
-        Return yes
+        Return Sucesso
     End Function
     ''' <summary>
     ''' Copies the tax rules of Codigo_Produto to every other product. When CodigoTributo is
@@ -786,9 +786,9 @@ Public Class produtoFenravanDapper
             Dim Sql As String = "INSERT INTO TblMercadoria (Descricao, quantidade, precovenda, precooferta, codfabricante, SubGrupo, Grupo, Unidade, ClassificacaoFiscal, ativo, barra, CBS, IBS, I_S, cCLASStRIB, CSTIbsCbs) VALUES (@nome, @estoque, @precovenda, @precooferta, @codfab, @subgrupo, @grupo, @unidade, @classifiscal, True, @barra, @cbs, @ibs, @i_s, @cclasstrib, @cstibscbs)"
             Dim Novo As Integer = _conn.Execute(Sql, New With {.nome = Left(Produto.Nome.Replace("'", "''"), 250), .estoque = Produto.Estoque, .precovenda = Produto.PrecoVenda, .precooferta = Produto.PrecoVenda, .codfab = Produto.CodigoManual, .subgrupo = Produto.SubGrupo, .grupo = Produto.Grupo, .unidade = Produto.Unidade, .classifiscal = Produto.ClassificacaoFiscal, .barra = Produto.Barra, .cbs = Produto.CBS, .ibs = Produto.IBS, .i_s = Produto.I_S, .cclasstrib = Produto.cCLASStRIB, .cstibscbs = Produto.CSTIbsCbs}, _trans)
             If Novo Then
-                Dim csdprod As List(Of Produto) = PesquisaProduto_CodigoManual(Produto.CodigoManual)
-                If csdprod.Count > 0 Then
-                    Return csdprod(0).Codigo
+                Dim Encontrados As List(Of Produto) = PesquisaProduto_CodigoManual(Produto.CodigoManual)
+                If Encontrados.Count > 0 Then
+                    Return Encontrados(0).Codigo
                 End If
             End If
         Catch ex As Exception

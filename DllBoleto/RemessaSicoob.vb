@@ -481,32 +481,32 @@ Public Class RemessaSicoob
             Dim lcConvenio As String = L.Lista_Emitente.CodConvenio
             'reformata seq para 7 carateres
             Dim lcSequencia As String = LcSeq
-            Dim mynew As Text.StringBuilder = New Text.StringBuilder
+            Dim NumeroCalculo As Text.StringBuilder = New Text.StringBuilder
             'completo o numero com zeros antes da agencia ate 4 posições
             For i = 0 To 4 - LcAgencia.Length - 1
-                mynew.Append("0")
+                NumeroCalculo.Append("0")
             Next
             'adiciono o numero da agencia ao digito
-            mynew.Append(LcAgencia)
+            NumeroCalculo.Append(LcAgencia)
             'completo o numero com zeros antes do convenio ate 10 posições
             For i = 0 To 10 - lcConvenio.Length - 1
-                mynew.Append("0")
+                NumeroCalculo.Append("0")
             Next
             'adiciono o numero do convenio ao digito
-            mynew.Append(lcConvenio)
+            NumeroCalculo.Append(lcConvenio)
 
             ' CInt drops leading zeros, so "0012" becomes "12" and is padded back to "0000012";
             ' non-numeric text throws, and an empty string is returned.
             lcSequencia = CInt(lcSequencia)
             'completo o numero com zeros antes da sequencia ate 7 posições
             For i = 0 To 7 - lcSequencia.Length - 1
-                mynew.Append("0")
+                NumeroCalculo.Append("0")
             Next
             'adiciono a sequencia ao digito
-            mynew.Append(lcSequencia)
+            NumeroCalculo.Append(lcSequencia)
             'Para cada posição no numero, multiplico pela mesma posição do multiplicador
             For y = 1 To 21
-                total = total + (Int(Mid(mynew.ToString, y, 1)) * Int(Mid(LcMultiplicador.ToString, y, 1)))
+                total = total + (Int(Mid(NumeroCalculo.ToString, y, 1)) * Int(Mid(LcMultiplicador.ToString, y, 1)))
             Next
 
             Resto = total Mod 11
