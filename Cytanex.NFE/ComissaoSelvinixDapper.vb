@@ -135,14 +135,14 @@ Public Class ComissaoSelvinixDapper
 
                 ' The rate is a percentage: total 200 at 1.5 gives 3.00, held as Single.
                 ValorComissao = DadosItemNota(i).ValorTotal * (PercentualComissao / 100)
-                Dim percismo2 As Integer
+                Dim LinhasInseridas As Integer
                 Dim sqlNovo = "INSERT INTO alid201 (VENDEDOR, nf, produto, quantidade, com, VALORUNIT, VALORTOTAL, ITEMBAIXO, COMISSAO, DATAVENDA, CLIENTE, percentual, valorpago, NomeCliente, NomeVendedor, DescontUnitario, valorMinimo, NumeroNFE, LimiteVenda)" &
                     " VALUES (@vendedor, @nf, @produto, @quantidade, @com, @valorunit, @valortotal, @itembaixo, @comissao, @datavenda, @cliente, @percentual, @valorpago, @nomecliente, @nomevendedor, @desconunitario, @valorminimo, @numeronfe, @limitevenda)"
 
                 ' Left-pads the seller code to five characters, so "42" becomes "00042". A longer
                 ' code keeps only its last five characters.
                 Dim CodVendedor As String = Right("00000" & dadosNota.Vendedor, 5)
-                percismo2 = _conn.Execute(sqlNovo, New With {.vendedor = CodVendedor, .nf = dadosNota.NumeroNota,
+                LinhasInseridas = _conn.Execute(sqlNovo, New With {.vendedor = CodVendedor, .nf = dadosNota.NumeroNota,
                                                         .produto = DadosItemNota(i).CodProduto,
                                                         .quantidade = DadosItemNota(i).Quantidade, .com = DadosItemNota(i).Com,
                                                         .valorunit = DadosItemNota(i).ValorUnitario, .valortotal = DadosItemNota(i).ValorTotal,
@@ -153,7 +153,7 @@ Public Class ComissaoSelvinixDapper
                                                         .numeronfe = dadosNota.NumeroNota, .limitevenda = LimiteVenda}, _trans)
                 ' Execute returns the affected row count. Any nonzero count converts to True, and
                 ' zero throws.
-                If percismo2 Then
+                If LinhasInseridas Then
                     resultadoOk = True
                 Else
                     Throw New Exception("Erro ao inserir comissão")
@@ -195,12 +195,12 @@ Public Class ComissaoSelvinixDapper
 
                 ValorComissao = DadosItemNota(i).ValorTotal * (PercentualComissao / 100)
 
-                Dim percismo2 As Integer
+                Dim LinhasInseridas As Integer
                 Dim sqlNovo = "INSERT INTO alid201 (VENDEDOR, nf, produto, quantidade, com, VALORUNIT, VALORTOTAL, ITEMBAIXO, COMISSAO, DATAVENDA, CLIENTE, percentual, valorpago, NomeCliente, NomeVendedor, DescontUnitario, valorMinimo, NumeroNFE, LimiteVenda)" &
                     " VALUES (@vendedor, @nf, @produto, @quantidade, @com, @valorunit, @valortotal, @itembaixo, @comissao, @datavenda, @cliente, @percentual, @valorpago, @nomecliente, @nomevendedor, @desconunitario, @valorminimo, @numeronfe, @limitevenda)"
 
                 Dim CodVendedor As String = Right("00000" & DadosNota.Vendedor, 5)
-                percismo2 = _conn.Execute(sqlNovo, New With {.vendedor = CodVendedor, .nf = DadosNota.NumeroNota,
+                LinhasInseridas = _conn.Execute(sqlNovo, New With {.vendedor = CodVendedor, .nf = DadosNota.NumeroNota,
                                                         .produto = DadosItemNota(i).CodProduto,
                                                         .quantidade = DadosItemNota(i).Quantidade, .com = DadosItemNota(i).Com,
                                                         .valorunit = DadosItemNota(i).ValorUnitario, .valortotal = DadosItemNota(i).ValorTotal,
@@ -209,7 +209,7 @@ Public Class ComissaoSelvinixDapper
                                                         .nomevendedor = DadosNota.NomeVendedor, .desconunitario = DescontoUnitario * DadosItemNota(i).ValorUnitario,
                                                         .valorminimo = ValorMinimo,
                                                         .numeronfe = DadosNota.NumeroNota, .limitevenda = LimiteVenda}, _trans)
-                If percismo2 Then
+                If LinhasInseridas Then
                     resultadoOk = True
                 Else
 

@@ -188,14 +188,14 @@ Public Class ConsultaCnpjCadastro
     ''' </summary>
     Public Function Divergencias(cnpj As String, destino As IDestinoCadastro,
                                  ufReferencia As String) As List(Of String)
-        Dim deta As New List(Of String)
+        Dim rotulos As New List(Of String)
         Dim digitos = ConsultaCadastroSefaz.LimparCnpj(cnpj)
         ' Uses its own _ultimoInformado, so it neither blocks nor is blocked by ExecutarAsync.
         ' Unlike PodeConsultar, it always requires a certificate.
-        If Not Consultavel(digitos) OrElse digitos = _ultimoInformado Then Return deta
+        If Not Consultavel(digitos) OrElse digitos = _ultimoInformado Then Return rotulos
 
         Dim cnpjEmpresa = _cnpjEmpresa()
-        If Not _conferencia.TemCertificado(cnpjEmpresa) Then Return deta
+        If Not _conferencia.TemCertificado(cnpjEmpresa) Then Return rotulos
 
         Dim dados As DadosCadastro
         Try
@@ -204,12 +204,12 @@ Public Class ConsultaCnpjCadastro
             ' the comparison then fails.
             _ultimoInformado = digitos
             For Each div In AplicadorCadastroSefaz.Comparar(destino, dados).Campos
-                deta.Add(div.Rotulo)
+                rotulos.Add(div.Rotulo)
             Next
         Catch
             ' Falha na consulta: devolve a lista como está.
         End Try
-        Return deta
+        Return rotulos
     End Function
 
 #Region "Comportamentos da consulta"

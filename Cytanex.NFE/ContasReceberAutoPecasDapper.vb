@@ -240,9 +240,9 @@ Public Class ContasReceberAutoPecasDapper
 
         Try
             Dim sql As String = "SELECT Codigo FROM ALID008 WHERE XTPMONET = @nome"
-            Dim Lowcoisa As String = _conn.QueryFirstOrDefault(Of String)(sql, New With {.nome = Nome}, transaction:=_trans, commandType:=Nothing)
-            If Lowcoisa IsNot Nothing Then
-                LcResposta = Lowcoisa
+            Dim CodigoEncontrado As String = _conn.QueryFirstOrDefault(Of String)(sql, New With {.nome = Nome}, transaction:=_trans, commandType:=Nothing)
+            If CodigoEncontrado IsNot Nothing Then
+                LcResposta = CodigoEncontrado
             End If
 
         Catch ex As Exception

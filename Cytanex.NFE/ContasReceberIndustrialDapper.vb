@@ -115,9 +115,9 @@ Public Class ContasReceberIndustrialDapper
             Dim TipoMoneta As String = "25"
             Dim sql As String = "SELECT Codigo FROM tipoMonetario WHERE Codigo = @codigo OR nome = @nome"
             ' A non-numeric CodFormaPag is sent as 0 for the code comparison.
-            Dim Lowcoisa As String = _conn.QueryFirstOrDefault(Of String)(sql, New With {.codigo = If(IsNumeric(DadosNota.CodFormaPag), DadosNota.CodFormaPag, 0), .nome = DadosNota.FormaPagamanto}, transaction:=_trans, commandType:=Nothing)
-            If Lowcoisa IsNot Nothing Then
-                TipoMoneta = Lowcoisa
+            Dim CodigoEncontrado As String = _conn.QueryFirstOrDefault(Of String)(sql, New With {.codigo = If(IsNumeric(DadosNota.CodFormaPag), DadosNota.CodFormaPag, 0), .nome = DadosNota.FormaPagamanto}, transaction:=_trans, commandType:=Nothing)
+            If CodigoEncontrado IsNot Nothing Then
+                TipoMoneta = CodigoEncontrado
             End If
 
             'Exclui contas a receber já lançadas tipo ord = NFE

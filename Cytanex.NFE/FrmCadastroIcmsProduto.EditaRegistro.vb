@@ -107,14 +107,14 @@ Partial Public Class FrmCadastroIcmsProduto
             ' example, "IPI 50 - text" becomes "IPI 50 ", then "50", then 50.
             Dim resultSplit As String() = SituacaoTributariaIPI.Text.Split("-")
             If resultSplit.Length > 0 Then
-                Dim Sitencia As String = resultSplit(0)
-                Sitencia = Sitencia.Replace("IPI", "").Replace(" ", "")
+                Dim CodigoSituacao As String = resultSplit(0)
+                CodigoSituacao = CodigoSituacao.Replace("IPI", "").Replace(" ", "")
 
                 ' Only these four codes let the calculation type be chosen. Enabling it leaves the
                 ' rate and per-unit fields as they are, because the calculation-type handlers set
                 ' those.
-                If CLng(Sitencia) = 0 Or CLng(Sitencia) = 99 Or ' Se Entrada  tributada  Or situacao com debito
-                                       CLng(Sitencia) = 49 Or CLng(Sitencia) = 50 Then
+                If CLng(CodigoSituacao) = 0 Or CLng(CodigoSituacao) = 99 Or ' Se Entrada  tributada  Or situacao com debito
+                                       CLng(CodigoSituacao) = 49 Or CLng(CodigoSituacao) = 50 Then
                     CboTipoCalculo.Enabled = True
                 Else
                     CboTipoCalculo.Enabled = False

@@ -27,11 +27,11 @@ Partial Public Class FrmNotaFiscalSaida
             PesquisarFornecedor.Text = "SIM"
             Dim Uf As String
             Uf = Lista.UF.Trim.ToUpper
-            Dim FUracao As String
-            FUracao = List_Emitente(0).Estado.Trim.ToUpper
+            Dim UfEmitente As String
+            UfEmitente = List_Emitente(0).Estado.Trim.ToUpper
             ' The supplier's state is compared with the first emitter's state, both trimmed and
             ' upper-cased. List_Emitente must hold at least one entry.
-            If Uf <> FUracao Then
+            If Uf <> UfEmitente Then
                 DestinoOperacao.Text = "2 - Operação Interestadual"
             Else
                 DestinoOperacao.Text = "1 - Operação Interna"
@@ -77,13 +77,13 @@ Partial Public Class FrmNotaFiscalSaida
 
             Next
             ' The reference to the supplier's invoice is added once, after all items.
-            Dim NOte As New BeltaRex.NotaReferencia
-            NOte.UF = Uf
-            NOte.ChaveAcesso = Lista.ChaveAcesso
-            NOte.Numero = Lista.NumeroNota
-            NOte.Modelo = "01"
-            NOte.Tipo = "NFe"
-            List_NotaRef.Add(NOte)
+            Dim NotaRef As New BeltaRex.NotaReferencia
+            NotaRef.UF = Uf
+            NotaRef.ChaveAcesso = Lista.ChaveAcesso
+            NotaRef.Numero = Lista.NumeroNota
+            NotaRef.Modelo = "01"
+            NotaRef.Tipo = "NFe"
+            List_NotaRef.Add(NotaRef)
             PesquisarFornecedor.Text = "SIM"
         Catch ex As Exception
 

@@ -199,19 +199,19 @@ Partial Public Class FrmNotaFiscalSaida
             logx = ""
             Cst = ""
             cfop = ""
-            Dim RP As New DaoVales
-            Dim lRPi As List(Of Vales)
-            lRPi = RP.Lista(Numero_Vales, "")
+            Dim DaoVale As New DaoVales
+            Dim ListaVale As List(Of Vales)
+            ListaVale = DaoVale.Lista(Numero_Vales, "")
             ' List_Cliente is reloaded here because the header fields and the tax lookup below
             ' both read List_Cliente(0).
             List_Cliente = Dao_Cliente.PesquisaCliente_Codigo(Cod_Cliente)
 
 
-            If lRPi.Count > 0 Then
+            If ListaVale.Count > 0 Then
 
                 Emissao.Text = Format(DateTime.Now, "dd/MM/yy")
                 SaidaData.Text = Format(DateTime.Now, "dd/MM/yy")
-                CodVendedor.Text = lRPi(0).Codvendedor
+                CodVendedor.Text = ListaVale(0).Codvendedor
                 Dao_Vendedor.MostraNomePeloCodigo(NomeVendedor, CodVendedor)
                 BeltaRex.UtilNFe.LeConfiguracaoSomaNFE()
 

@@ -154,15 +154,15 @@ Partial Public Class FrmNotaFiscalSaida
 
         If IsNumeric(Frete.Text) And IsNumeric(TxtTotalProdutos.Text) Then
             If CDec(Frete.Text) > 0 Then
-                Dim Router As Decimal = CDec(Frete.Text) - FreteAcumulado
-                If Router > 0 Then
+                Dim Resto As Decimal = CDec(Frete.Text) - FreteAcumulado
+                If Resto > 0 Then
                     ' Shares are rounded to 2 decimals from a factor rounded to 6, so they rarely
                     ' sum to the freight. Only a positive shortfall is added to the first item,
                     ' and an overshoot stays. Example: freight 10.00 over three items of 100.00
                     ' with a total of 300.00 gives factor 0.033333 and shares of 3.33. They sum to
                     ' 9.99, so the first item ends at 3.34. With positive freight the list must
                     ' hold at least one item.
-                    List_NotaDados(0).Frete += Router
+                    List_NotaDados(0).Frete += Resto
                 End If
             End If
         End If
@@ -185,11 +185,11 @@ Partial Public Class FrmNotaFiscalSaida
         Next
         If IsNumeric(OutrasDespesas.Text) And IsNumeric(TxtTotalProdutos.Text) Then
             If CDec(OutrasDespesas.Text) > 0 Then
-                Dim Router As Decimal = CDec(OutrasDespesas.Text) - DespesasAcumulado
+                Dim Resto As Decimal = CDec(OutrasDespesas.Text) - DespesasAcumulado
                 ' Unlike freight and insurance, the remainder here is applied in either direction,
                 ' so the first item can also be reduced.
-                If Router <> 0 Then
-                    List_NotaDados(0).Outras += Router
+                If Resto <> 0 Then
+                    List_NotaDados(0).Outras += Resto
                 End If
             End If
         End If
@@ -210,10 +210,10 @@ Partial Public Class FrmNotaFiscalSaida
         Next
         If IsNumeric(Seguro.Text) And IsNumeric(TxtTotalProdutos.Text) Then
             If CDec(Seguro.Text) > 0 Then
-                Dim Router As Decimal = CDec(Seguro.Text) - SeguroAcumulado
+                Dim Resto As Decimal = CDec(Seguro.Text) - SeguroAcumulado
                 ' As with freight, only a positive remainder goes to the first item.
-                If Router > 0 Then
-                    List_NotaDados(0).Seguro += Router
+                If Resto > 0 Then
+                    List_NotaDados(0).Seguro += Resto
                 End If
             End If
         End If
@@ -252,13 +252,13 @@ Partial Public Class FrmNotaFiscalSaida
         End If
         If IsNumeric(TxtDescontos.Text) And IsNumeric(TxtTotalProdutos.Text) Then
             If CDec(TxtDescontos.Text) > 0 Then
-                Dim Router As Decimal = CDec(TxtDescontos.Text) - DescontoAcumulado
+                Dim Resto As Decimal = CDec(TxtDescontos.Text) - DescontoAcumulado
                 ' A remainder of either sign goes to the first item. Unlike the other spreads,
                 ' this step checks that the list exists and is not empty.
-                If Router <> 0 Then
+                If Resto <> 0 Then
                     If List_NotaDados IsNot Nothing Then
                         If List_NotaDados.Count > 0 Then
-                            List_NotaDados(0).Desconto += Router
+                            List_NotaDados(0).Desconto += Resto
                         End If
                     End If
                 End If

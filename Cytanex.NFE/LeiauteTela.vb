@@ -453,14 +453,14 @@ Public NotInheritable Class LeiauteTela
                     ' elastic block. Example: larguraUtil 600, blocks of 200 and 150, gap 8 give
                     ' 242 spare; weights 1 and 2 give porPeso 80 and remainder 2.
                     Dim porPeso = sobra \ somaPesos
-                    Dim aQueimaRoupa = sobra - porPeso * somaPesos
+                    Dim restoDaSobra = sobra - porPeso * somaPesos
                     Dim ultimoEl As BlocoTela = Nothing
                     For Each b In visibles
                         If b.PesoElastico > 0 Then ultimoEl = b
                     Next
                     For Each b In visibles
                         If b.PesoElastico = 0 Then Continue For
-                        b.Estica(porPeso, If(b Is ultimoEl, aQueimaRoupa, 0))
+                        b.Estica(porPeso, If(b Is ultimoEl, restoDaSobra, 0))
                         b.Medir(Esc, HRotulo, larguraUtil)
                     Next
                 End If

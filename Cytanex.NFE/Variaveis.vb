@@ -189,15 +189,15 @@ Public Module Variaveis
 
         If Not Encontrado Then
 
-            Dim Cminhox As String = System.Windows.Forms.Application.ExecutablePath
-            Dim PosBarra As Integer = Cminhox.LastIndexOf("\")
+            Dim CaminhoPrograma As String = System.Windows.Forms.Application.ExecutablePath
+            Dim PosBarra As Integer = CaminhoPrograma.LastIndexOf("\")
 
-            Cminhox = Cminhox.Substring(0, PosBarra)
-            If Microsoft.VisualBasic.Right(Cminhox, 1) <> "\"c Then Cminhox &= "\"
-            Cminhox &= "iuninfe.exe"
+            CaminhoPrograma = CaminhoPrograma.Substring(0, PosBarra)
+            If Microsoft.VisualBasic.Right(CaminhoPrograma, 1) <> "\"c Then CaminhoPrograma &= "\"
+            CaminhoPrograma &= "iuninfe.exe"
 
             Dim Proc1 As New Process()
-            Proc1.StartInfo.FileName = Cminhox
+            Proc1.StartInfo.FileName = CaminhoPrograma
             Proc1.StartInfo.Arguments = ""
 
             ' The installer sits beside this executable. WaitForExit blocks until it closes, so
@@ -236,11 +236,11 @@ Public Module Variaveis
 
     Public Sub CopiaConfig(CaminhoUnife)
 
-        Dim Cminhox As String = System.Windows.Forms.Application.ExecutablePath
-        Dim PosBarra As Integer = Cminhox.LastIndexOf("\")
+        Dim CaminhoPrograma As String = System.Windows.Forms.Application.ExecutablePath
+        Dim PosBarra As Integer = CaminhoPrograma.LastIndexOf("\")
 
-        Cminhox = Cminhox.Substring(0, PosBarra)
-        If Microsoft.VisualBasic.Right(Cminhox, 1) <> "\"c Then Cminhox &= "\"
+        CaminhoPrograma = CaminhoPrograma.Substring(0, PosBarra)
+        If Microsoft.VisualBasic.Right(CaminhoPrograma, 1) <> "\"c Then CaminhoPrograma &= "\"
 
         Dim DAEmpresa As New DAOEmitente()
 
@@ -286,7 +286,7 @@ Public Module Variaveis
                     ' source is absent beside the executable.
                     System.IO.Directory.CreateDirectory(CaminhoUnife & CNPJ)
                     ' copia config
-                    System.IO.File.Copy(Cminhox & "UniNfeConfig.dll", CaminhoUnife & CNPJ & "\UniNfeConfig.dll")
+                    System.IO.File.Copy(CaminhoPrograma & "UniNfeConfig.dll", CaminhoUnife & CNPJ & "\UniNfeConfig.dll")
 
                 End If
             End If
@@ -316,15 +316,15 @@ Public Module Variaveis
 
         If Not Encontrado Then
 
-            Dim Cminhox As String = System.Windows.Forms.Application.ExecutablePath
-            Dim PosBarra As Integer = Cminhox.LastIndexOf("\")
+            Dim CaminhoPrograma As String = System.Windows.Forms.Application.ExecutablePath
+            Dim PosBarra As Integer = CaminhoPrograma.LastIndexOf("\")
 
-            Cminhox = Cminhox.Substring(0, PosBarra)
-            If Microsoft.VisualBasic.Right(Cminhox, 1) <> "\"c Then Cminhox &= "\"
-            Cminhox &= "iunidanfe.exe"
+            CaminhoPrograma = CaminhoPrograma.Substring(0, PosBarra)
+            If Microsoft.VisualBasic.Right(CaminhoPrograma, 1) <> "\"c Then CaminhoPrograma &= "\"
+            CaminhoPrograma &= "iunidanfe.exe"
 
             Dim Proc1 As New Process()
-            Proc1.StartInfo.FileName = Cminhox
+            Proc1.StartInfo.FileName = CaminhoPrograma
             Proc1.StartInfo.Arguments = ""
             Proc1.Start()
             Proc1.WaitForExit()
@@ -337,19 +337,19 @@ Public Module Variaveis
         If Microsoft.VisualBasic.Right(Caminho, 1) <> "\"c Then Caminho &= "\"
         On Error Resume Next
 
-        Dim Cminhox As String = System.Windows.Forms.Application.ExecutablePath
-        Dim PosBarra As Integer = Cminhox.LastIndexOf("\")
+        Dim CaminhoPrograma As String = System.Windows.Forms.Application.ExecutablePath
+        Dim PosBarra As Integer = CaminhoPrograma.LastIndexOf("\")
 
-        Cminhox = Cminhox.Substring(0, PosBarra)
-        If Microsoft.VisualBasic.Right(Cminhox, 1) <> "\"c Then Cminhox &= "\"
+        CaminhoPrograma = CaminhoPrograma.Substring(0, PosBarra)
+        If Microsoft.VisualBasic.Right(CaminhoPrograma, 1) <> "\"c Then CaminhoPrograma &= "\"
 
         ' Existing copies are never overwritten. Writing to the system directory usually needs
         ' elevation, and On Error Resume Next skips any failure silently.
         If Not File.Exists(Caminho & "DllInscE32.dll") Then
-            File.Copy(Cminhox & "DllInscE32.dll", Caminho & "DllInscE32.dll")
+            File.Copy(CaminhoPrograma & "DllInscE32.dll", Caminho & "DllInscE32.dll")
         End If
         If Not File.Exists(Caminho & "EXTENS32.dll") Then
-            File.Copy(Cminhox & "EXTENS32.dll", Caminho & "EXTENS32.dll")
+            File.Copy(CaminhoPrograma & "EXTENS32.dll", Caminho & "EXTENS32.dll")
         End If
 
     End Sub
@@ -378,15 +378,15 @@ Public Module Variaveis
 
         If Not Encontrado Then
 
-            Dim Cminhox As String = System.Windows.Forms.Application.ExecutablePath
-            Dim PosBarra As Integer = Cminhox.LastIndexOf("\")
+            Dim CaminhoPrograma As String = System.Windows.Forms.Application.ExecutablePath
+            Dim PosBarra As Integer = CaminhoPrograma.LastIndexOf("\")
 
-            Cminhox = Cminhox.Substring(0, PosBarra)
-            If Microsoft.VisualBasic.Right(Cminhox, 1) <> "\"c Then Cminhox &= "\"
-            Cminhox &= "idanfeview.exe"
+            CaminhoPrograma = CaminhoPrograma.Substring(0, PosBarra)
+            If Microsoft.VisualBasic.Right(CaminhoPrograma, 1) <> "\"c Then CaminhoPrograma &= "\"
+            CaminhoPrograma &= "idanfeview.exe"
 
             Dim Proc1 As New Process()
-            Proc1.StartInfo.FileName = Cminhox
+            Proc1.StartInfo.FileName = CaminhoPrograma
             Proc1.StartInfo.Arguments = ""
             Proc1.Start()
             Proc1.WaitForExit()
