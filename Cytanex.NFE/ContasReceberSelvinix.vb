@@ -469,26 +469,26 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
     Public Function ListaReceita(NFe1 As Integer, NFe2 As Integer, Nao_Incluir_Pago As Boolean, SoBoleto As Boolean) As List(Of ContasReceber) Implements IContasReceber.ListaReceita
         ListaReceita = New List(Of ContasReceber)
         Variaveis.StrSql = "Select * From alid015"
-        Dim WXx = ""
+        Dim XWhere = ""
         If NFe1 > 0 Then
             If NFe2 > 0 Then
                 ' A range of notes becomes one LIKE per number. For example, 10 to 12 gives "NF
                 ' like '10/%' or NF like '11/%' or NF like '12/%'".
-                WXx = "(" & GeraLike_NFe(NFe1, NFe2) & ")"
+                XWhere = "(" & GeraLike_NFe(NFe1, NFe2) & ")"
             Else
-                WXx = "NF like '" & NFe1 & "%'"
+                XWhere = "NF like '" & NFe1 & "%'"
             End If
         End If
         If Nao_Incluir_Pago Then
-            If WXx.Length > 0 Then WXx &= " and "
-            WXx &= "(VALPAGO=0)"
+            If XWhere.Length > 0 Then XWhere &= " and "
+            XWhere &= "(VALPAGO=0)"
         End If
         If SoBoleto Then
-            If WXx.Length > 0 Then WXx &= " and "
-            WXx &= "(TPMONET='03')"
+            If XWhere.Length > 0 Then XWhere &= " and "
+            XWhere &= "(TPMONET='03')"
         End If
-        If WXx.Length > 0 Then
-            Variaveis.StrSql &= " Where " & WXx
+        If XWhere.Length > 0 Then
+            Variaveis.StrSql &= " Where " & XWhere
         End If
         Variaveis.StrSql &= " Order by NF"
         Using db As AcessoDadosST = InciciaAcessoBase()
