@@ -23,7 +23,7 @@ Public Class AdoCidadeSelvinixDapper
     ''' prefix. Nothing or empty means no filter. Failure returns an empty list.
     ''' </summary>
     Public Function Lista(Optional Codigo As String = "", Optional Nome As String = "", Optional Estado As String = "", Optional MostraBranco As Boolean = False) As List(Of ALID005)
-        Dim LcALID00s As New List(Of ALID005)
+        Dim LcCidades As New List(Of ALID005)
         Try
             Dim Listacmp As New List(Of String)
             Dim LcParameters As New Dapper.DynamicParameters
@@ -48,11 +48,11 @@ Public Class AdoCidadeSelvinixDapper
             End If
             Sql += " order by NOME"
             Dim res = _conn.Query(Of ALID005)(Sql, LcParameters, _trans).ToList()
-            LcALID00s = CriaLista(res)
+            LcCidades = CriaLista(res)
         Catch ex As Exception
             Erro = (ex.Message)
         End Try
-        Return LcALID00s
+        Return LcCidades
     End Function
 
     ''' <summary>

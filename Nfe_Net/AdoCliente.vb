@@ -34,7 +34,7 @@ Public Class AdoCliente
     Public Function Lista(Optional Codigo As Integer = 0, Optional Nome As String = "", Optional Bairro As String = "",
                           Optional Cidade As String = "", Optional Fisico As Boolean = False, Optional Juridico As Boolean = False,
                           Optional Cnpj As String = "", Optional CPF As String = "") As List(Of cliente)
-        Dim c As New List(Of cliente)
+        Dim Clientes As New List(Of cliente)
         Try
             ' StrWhere and StrSql are not local to this method, so they are cleared before each
             ' build. Leftover text from another call would otherwise join the new filter.
@@ -130,7 +130,7 @@ Public Class AdoCliente
 
             ClUtil.IniciaBase()
             Dr = ClAcesso.ObtemDataRead(StrSql)
-            c = CriaLista(Dr)
+            Clientes = CriaLista(Dr)
             Dr.Close()
         Catch ex As Exception
             _Erro = ex.Message
@@ -143,7 +143,7 @@ Public Class AdoCliente
 
             End Try
         End Try
-        Return c
+        Return Clientes
     End Function
 
     ''' <summary>
@@ -154,7 +154,7 @@ Public Class AdoCliente
                                       Optional Bairro As String = "", Optional Cidade As String = "", Optional Codigo As String = "",
                                       Optional Contrato As Boolean = False, Optional Avulso As Boolean = False) As List(Of cliente)
         Dim Dr As IDataReader
-        Dim c As New List(Of cliente)
+        Dim Clientes As New List(Of cliente)
         Try
             StrWhere = ""
             StrSql = "Select * from tblCliente"
@@ -227,10 +227,10 @@ Public Class AdoCliente
             End If
             ClUtil.IniciaBase()
             Dr = ClAcesso.ObtemDataRead(StrSql)
-            c = CriaLista(Dr)
+            Clientes = CriaLista(Dr)
             Dr.Close()
         Catch ex As Exception
-            c = Nothing
+            Clientes = Nothing
             _Erro = ex.Message
         Finally
             Try
@@ -239,7 +239,7 @@ Public Class AdoCliente
 
             End Try
         End Try
-        Return c
+        Return Clientes
     End Function
     ''' <summary>
     ''' The caller owns the reader and closes it. An error while reading stops the loop, records the

@@ -68,14 +68,14 @@ Public Class AdoCst
         Try
 
             For i As Integer = 0 To Dr.Tables(0).Rows.Count - 1
-                Dim Lista As New Cst
+                Dim Registro As New Cst
 
-                Lista.Codigo = CInt(Dr.Tables(0).Rows(i)("Codigo"))
-                Lista.Nome = Dr.Tables(0).Rows(i)("Nome").ToString
-                Lista.CST = Dr.Tables(0).Rows(i)("CST").ToString
-                Lista.Descricao = Dr.Tables(0).Rows(i)("Descricao").ToString
+                Registro.Codigo = CInt(Dr.Tables(0).Rows(i)("Codigo"))
+                Registro.Nome = Dr.Tables(0).Rows(i)("Nome").ToString
+                Registro.CST = Dr.Tables(0).Rows(i)("CST").ToString
+                Registro.Descricao = Dr.Tables(0).Rows(i)("Descricao").ToString
 
-                ListaRetorno.Add(Lista)
+                ListaRetorno.Add(Registro)
             Next
 
         Catch ex As Exception

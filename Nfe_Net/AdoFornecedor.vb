@@ -20,7 +20,7 @@ Public Class AdoFornecedor
     End Sub
 
     Public Function Lista(Optional Codigo As Long = 0, Optional Nome As String = "", Optional Classificar As Classificacao = Classificacao.Nome, Optional Decrescente As Boolean = False, Optional Atividade As String = "") As List(Of Fornecedor)
-        Dim L As New List(Of Fornecedor)
+        Dim Fornecedores As New List(Of Fornecedor)
         Try
             StrWhere = ""
             StrSql = "Select * from tblFornecedor"
@@ -60,7 +60,7 @@ Public Class AdoFornecedor
             StrSql = StrSql & StrClassificacao
             ClUtil.IniciaBase()
             Dr = ClAcesso.ObtemDataRead(StrSql)
-            L = CriaLista(Dr)
+            Fornecedores = CriaLista(Dr)
             Dr.Close()
         Catch ex As Exception
             Me.Erro = ex.Message
@@ -72,7 +72,7 @@ Public Class AdoFornecedor
             End Try
 
         End Try
-        Return L
+        Return Fornecedores
     End Function
     Private Function CriaLista(Dr As System.Data.IDataReader) As List(Of Fornecedor)
         Dim Lista As New List(Of Fornecedor)

@@ -13,7 +13,7 @@ Public Class AdoFuncionario
         Return Replace(Valor, "'", "''")
     End Function
 
-    Public Function Lista(Optional CodFuncionario As Long = 0, Optional Nome As String = "", Optional Classificar As Classificacao = Classificacao.NomeFunc, Optional Descente As Boolean = False, Optional MostraBranco As Boolean = False) As List(Of Funcionario)
+    Public Function Lista(Optional CodFuncionario As Long = 0, Optional Nome As String = "", Optional Classificar As Classificacao = Classificacao.NomeFunc, Optional Decrescente As Boolean = False, Optional MostraBranco As Boolean = False) As List(Of Funcionario)
         Dim _lista As New List(Of Funcionario)
 
         Try
@@ -45,7 +45,7 @@ Public Class AdoFuncionario
                 Case Classificacao.ValorDaComicao
                     StrClassificacao = " order by ValorDaComicao "
             End Select
-            If Descente Then
+            If Decrescente Then
                 StrClassificacao += "desc"
             End If
 

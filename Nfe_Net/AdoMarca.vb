@@ -60,12 +60,12 @@ Public Class AdoMarca
         Try
 
             For i As Integer = 0 To Dr.Tables(0).Rows.Count - 1
-                Dim Lista As New Marca
+                Dim Registro As New Marca
 
-                Lista.CodMarcaFab = CInt(Dr.Tables(0).Rows(i)("CodMarcaFab"))
-                Lista.DscMarcaFab = Dr.Tables(0).Rows(i)("DscMarcaFab").ToString
+                Registro.CodMarcaFab = CInt(Dr.Tables(0).Rows(i)("CodMarcaFab"))
+                Registro.DscMarcaFab = Dr.Tables(0).Rows(i)("DscMarcaFab").ToString
 
-                ListaRetorno.Add(Lista)
+                ListaRetorno.Add(Registro)
             Next
 
         Catch ex As Exception

@@ -302,9 +302,9 @@ Public Class AdoNotaFiscalEntrada
             ' table would be overwritten.
             StrSql &= " where CodNFE=" & LcNotaFiscalEntrada.CodNFE
             ClUtil.IniciaBase()
-            Dim rts As Short = ClAcesso.ExecutaSql(StrSql)
+            Dim Linhas As Short = ClAcesso.ExecutaSql(StrSql)
             MsgBox(ClAcesso.ErroOcorrido)
-            If rts > 0 Then
+            If Linhas > 0 Then
                 Executou = True
             End If
 

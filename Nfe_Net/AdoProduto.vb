@@ -111,7 +111,7 @@ Public Class AdoProduto
     ''' Nome is a prefix match. Ativo False applies no filter at all; it does not restrict the list
     ''' to inactive products.
     ''' </summary>
-    Public Function Lista(Optional CodMercadoria As Long = Nothing, Optional Nome As String = "", Optional ByVal Classificar As Classificacao = Classificacao.Nome, Optional Descente As Boolean = False, Optional Ativo As Boolean = False, Optional ByVal Grupo As Long = 0, Optional CodFabricante As String = "") As List(Of Produto)
+    Public Function Lista(Optional CodMercadoria As Long = Nothing, Optional Nome As String = "", Optional ByVal Classificar As Classificacao = Classificacao.Nome, Optional Decrescente As Boolean = False, Optional Ativo As Boolean = False, Optional ByVal Grupo As Long = 0, Optional CodFabricante As String = "") As List(Of Produto)
         Dim listaProdutos As New List(Of Produto)
 
         Try
@@ -150,7 +150,7 @@ Public Class AdoProduto
             End Select
 
             ' Both order clauses end with a space, so "desc" attaches after the column name.
-            If Descente Then
+            If Decrescente Then
                 StrClassificacao &= "desc"
             End If
 
@@ -646,16 +646,16 @@ Public Class AdoProduto
         ' CFOP and CST are always written once both column names are known. The two rates are
         ' added only when CstPisCofins is not blank, so a product without a CST sends no rate
         ' values.
-        Dim esq = ",CfopDentro,CfopFora,CstPisCofins"
-        Dim valDir = ",'" & Escapa(Lc.CfopDentro) & "','" & Escapa(Lc.CfopFora) & "','" & Escapa(Lc.CstPisCofins) & "'"
+        Dim colunas = ",CfopDentro,CfopFora,CstPisCofins"
+        Dim valores = ",'" & Escapa(Lc.CfopDentro) & "','" & Escapa(Lc.CfopFora) & "','" & Escapa(Lc.CstPisCofins) & "'"
         If Not String.IsNullOrWhiteSpace(Lc.CstPisCofins) Then
-            esq &= "," & colPis & "," & colCofins
+            colunas &= "," & colPis & "," & colCofins
             ' For example, CstPisCofins "01", AliquotaPis 1.65 and AliquotaCofins 7.6 add the two
             ' column names and ",1.65,7.6". InvariantCulture keeps the dot even where the regional
             ' decimal separator is a comma.
-            valDir &= "," & Numero(Lc.AliquotaPis) & "," & Numero(Lc.AliquotaCofins)
+            valores &= "," & Numero(Lc.AliquotaPis) & "," & Numero(Lc.AliquotaCofins)
         End If
-        Return {esq, valDir}
+        Return {colunas, valores}
     End Function
 
     ''' <summary>Devolve o fragmento SQL a concatenar no UPDATE de

@@ -67,13 +67,13 @@ Public Class AdoSubGrupo
         Try
 
             For i As Integer = 0 To Dr.Tables(0).Rows.Count - 1
-                Dim Lista As New SubGrupo
+                Dim Registro As New SubGrupo
 
-                Lista.Contagem = CInt(Dr.Tables(0).Rows(i)("Contagem"))
-                Lista.Descricao = Dr.Tables(0).Rows(i)("Descricao").ToString
-                Lista.Grupo = CLng(Dr.Tables(0).Rows(i)("Grupo"))
+                Registro.Contagem = CInt(Dr.Tables(0).Rows(i)("Contagem"))
+                Registro.Descricao = Dr.Tables(0).Rows(i)("Descricao").ToString
+                Registro.Grupo = CLng(Dr.Tables(0).Rows(i)("Grupo"))
 
-                ListaRetorno.Add(Lista)
+                ListaRetorno.Add(Registro)
             Next
 
         Catch ex As Exception

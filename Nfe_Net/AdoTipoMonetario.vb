@@ -61,20 +61,20 @@ Public Class AdoTipoMonetario
 
             For i As Integer = 0 To Dr.Tables(0).Rows.Count - 1
 
-                Dim Lista As New TipoMonetario
+                Dim Registro As New TipoMonetario
 
-                Lista.Codigo = CLng(Dr.Tables(0).Rows(i)("Codigo"))
-                Lista.Nome = Dr.Tables(0).Rows(i)("Nome").ToString()
-                Lista.Valor = CSng(Dr.Tables(0).Rows(i)("Valor"))
-                Lista.Quitado = CBool(Dr.Tables(0).Rows(i)("Quitado"))
+                Registro.Codigo = CLng(Dr.Tables(0).Rows(i)("Codigo"))
+                Registro.Nome = Dr.Tables(0).Rows(i)("Nome").ToString()
+                Registro.Valor = CSng(Dr.Tables(0).Rows(i)("Valor"))
+                Registro.Quitado = CBool(Dr.Tables(0).Rows(i)("Quitado"))
 
-                Lista.AVista = CBool(Dr.Tables(0).Rows(i)("AVista"))
-                Lista.Cheque = CBool(Dr.Tables(0).Rows(i)("Cheque"))
-                Lista.Cartao = CBool(Dr.Tables(0).Rows(i)("Cartao"))
+                Registro.AVista = CBool(Dr.Tables(0).Rows(i)("AVista"))
+                Registro.Cheque = CBool(Dr.Tables(0).Rows(i)("Cheque"))
+                Registro.Cartao = CBool(Dr.Tables(0).Rows(i)("Cartao"))
 
-                Lista.DescricaoNFE = Dr.Tables(0).Rows(i)("DescricaoNFE").ToString()
+                Registro.DescricaoNFE = Dr.Tables(0).Rows(i)("DescricaoNFE").ToString()
 
-                ListaRetorno.Add(Lista)
+                ListaRetorno.Add(Registro)
 
             Next
 
@@ -86,7 +86,7 @@ Public Class AdoTipoMonetario
 
     End Function
 
-    Public Function Incluir(LcLista As TipoMonetario) As Boolean
+    Public Function Incluir(Lc As TipoMonetario) As Boolean
 
         Dim Retorno As Boolean = False
 
@@ -95,11 +95,11 @@ Public Class AdoTipoMonetario
             StrSql = "Insert into TblFormaPag (Nome,Valor,DescricaoNFE) values("
 
 
-            StrSql &= "'" & LcLista.Nome.Replace("'", "''") & "',"
+            StrSql &= "'" & Lc.Nome.Replace("'", "''") & "',"
 
-            StrSql &= LcLista.Valor.ToString.Replace(",", ".") & ","
+            StrSql &= Lc.Valor.ToString.Replace(",", ".") & ","
 
-            StrSql &= "'" & LcLista.DescricaoNFE.Replace("'", "''") & "'"
+            StrSql &= "'" & Lc.DescricaoNFE.Replace("'", "''") & "'"
 
             StrSql &= ")"
 
@@ -117,23 +117,23 @@ Public Class AdoTipoMonetario
 
     End Function
 
-    Public Function Alterar(LcLista As TipoMonetario) As Boolean
+    Public Function Alterar(Lc As TipoMonetario) As Boolean
 
         Dim Retorno As Boolean = False
 
-        If Not LcLista.Codigo = 0 Then
+        If Not Lc.Codigo = 0 Then
 
             Try
 
                 StrSql = "Update TblFormaPag set "
 
-                StrSql &= "Nome='" & LcLista.Nome.Replace("'", "''") & "',"
+                StrSql &= "Nome='" & Lc.Nome.Replace("'", "''") & "',"
 
-                StrSql &= "Valor=" & LcLista.Valor.ToString.Replace(",", ".") & ","
+                StrSql &= "Valor=" & Lc.Valor.ToString.Replace(",", ".") & ","
 
-                StrSql &= "DescricaoNFE='" & LcLista.DescricaoNFE.Replace("'", "''") & "'"
+                StrSql &= "DescricaoNFE='" & Lc.DescricaoNFE.Replace("'", "''") & "'"
 
-                StrSql &= " Where Codigo=" & LcLista.Codigo
+                StrSql &= " Where Codigo=" & Lc.Codigo
 
                 ClUtil.IniciaBase()
 

@@ -75,14 +75,14 @@ Public Class AdoUsuario
         Try
 
             For i As Integer = 0 To Dr.Tables(0).Rows.Count - 1
-                Dim Lista As New Usuario
+                Dim Registro As New Usuario
 
-                Lista.codigo = CInt(Dr.Tables(0).Rows(i)("codigo"))
-                Lista.Nome = Dr.Tables(0).Rows(i)("Nome").ToString
-                Lista.Grupo = Dr.Tables(0).Rows(i)("Grupo").ToString
-                Lista.Senha = Dr.Tables(0).Rows(i)("Senha").ToString
+                Registro.codigo = CInt(Dr.Tables(0).Rows(i)("codigo"))
+                Registro.Nome = Dr.Tables(0).Rows(i)("Nome").ToString
+                Registro.Grupo = Dr.Tables(0).Rows(i)("Grupo").ToString
+                Registro.Senha = Dr.Tables(0).Rows(i)("Senha").ToString
 
-                ListaRetorno.Add(Lista)
+                ListaRetorno.Add(Registro)
             Next
 
         Catch ex As Exception

@@ -20,10 +20,10 @@ Public Class CedenteFenravan
     ''' exception is swallowed and the rows read so far are returned.
     ''' </summary>
     Public Function Lista(ID As Long, Banco As String) As List(Of PCedente) Implements ICedente.Lista
-        Dim plista As List(Of DllBoleto.PCedente) = New List(Of DllBoleto.PCedente)
+        Dim LcLista As List(Of DllBoleto.PCedente) = New List(Of DllBoleto.PCedente)
         Dim dr As IDataReader
         Dim StrWhere As String = ""
-        Dim Placedente As PCedente
+        Dim LcCedente As PCedente
         Try
 
             StrSql = "Select * from contabancaria"
@@ -46,64 +46,64 @@ Public Class CedenteFenravan
             Geral.ClUtil.IniciaBase()
             dr = ClAcesso.ObtemDataRead(StrSql)
             While dr.Read
-                Placedente = New DllBoleto.PCedente
-                Placedente.Codigo = dr("Codigo")
+                LcCedente = New DllBoleto.PCedente
+                LcCedente.Codigo = dr("Codigo")
                 If IsDBNull(dr("CodConvenio")) = False Then
-                    Placedente.CodConvenio = dr("CodConvenio")
+                    LcCedente.CodConvenio = dr("CodConvenio")
                 Else
-                    Placedente.CodConvenio = 0
+                    LcCedente.CodConvenio = 0
                 End If
-                Placedente.Agencia = dr("Agencia").ToString
+                LcCedente.Agencia = dr("Agencia").ToString
                 If IsDBNull(dr("DVAgencia")) = False Then
-                    Placedente.DVAgencia = dr("DVAgencia")
+                    LcCedente.DVAgencia = dr("DVAgencia")
                 End If
-                Placedente.CodigoBanco = dr("CodigoBanco").ToString
-                Placedente.Banco = dr("Banco").ToString
-                Placedente.Carteira = dr("Carteira").ToString
-                Placedente.EspecieDoc = dr("EspecieDoc").ToString
+                LcCedente.CodigoBanco = dr("CodigoBanco").ToString
+                LcCedente.Banco = dr("Banco").ToString
+                LcCedente.Carteira = dr("Carteira").ToString
+                LcCedente.EspecieDoc = dr("EspecieDoc").ToString
 
-                Placedente.Instrucao1 = dr("Instrucao1").ToString
-                Placedente.CodInstrucao1 = dr("CodInstrucao1").ToString
+                LcCedente.Instrucao1 = dr("Instrucao1").ToString
+                LcCedente.CodInstrucao1 = dr("CodInstrucao1").ToString
                 ' A Mora value that is not numeric, or is NULL, is read as 0.
                 If IsNumeric(dr("Mora").ToString) Then
-                    Placedente.ValorInstrucao1 = dr("Mora").ToString
+                    LcCedente.ValorInstrucao1 = dr("Mora").ToString
                 Else
-                    Placedente.ValorInstrucao1 = 0
+                    LcCedente.ValorInstrucao1 = 0
                 End If
 
-                Placedente.instrucao2 = dr("Instrucao2").ToString
+                LcCedente.instrucao2 = dr("Instrucao2").ToString
                 If IsDBNull(dr("Dias")) = False Then
-                    Placedente.DiasInstrucao2 = dr("Dias").ToString
+                    LcCedente.DiasInstrucao2 = dr("Dias").ToString
                 End If
 
-                Placedente.Instrucao3 = dr("Instrucao3").ToString
-                Placedente.Instrucao4 = dr("Instrucao4").ToString
-                Placedente.Instrucao5 = dr("Instrucao5").ToString
+                LcCedente.Instrucao3 = dr("Instrucao3").ToString
+                LcCedente.Instrucao4 = dr("Instrucao4").ToString
+                LcCedente.Instrucao5 = dr("Instrucao5").ToString
 
-                Placedente.NossoNumero = dr("NossoNumero").ToString
+                LcCedente.NossoNumero = dr("NossoNumero").ToString
                 If IsDBNull(dr("NumRemessa")) = False Then
-                    Placedente.NumRemessa = dr("NumRemessa")
+                    LcCedente.NumRemessa = dr("NumRemessa")
                 End If
-                Placedente.PadraoBoleto = dr("PadraoBoleto")
-                Placedente.Nome_Emitente = dr("NOME").ToString
-                Placedente.Conta = dr("Conta").ToString
-                Placedente.DigitoConta = dr("DigitoConta").ToString
+                LcCedente.PadraoBoleto = dr("PadraoBoleto")
+                LcCedente.Nome_Emitente = dr("NOME").ToString
+                LcCedente.Conta = dr("Conta").ToString
+                LcCedente.DigitoConta = dr("DigitoConta").ToString
                 ' CodigoCarteira always mirrors Carteira. It is not stored in a column of its own.
-                Placedente.CodigoCarteira = Placedente.Carteira
-                Placedente.CPF_CNPJ = ""
+                LcCedente.CodigoCarteira = LcCedente.Carteira
+                LcCedente.CPF_CNPJ = ""
 
                 ' Paths are stored with "|" in place of "\", so "C:\Rem\a.txt" is saved as
                 ' "C:|Rem|a.txt". The path is turned back here.
-                Placedente.ArquivoRemessa = (dr("ArquivoRemessa").ToString & "").Replace("|", "\")
-                plista.Add(Placedente)
+                LcCedente.ArquivoRemessa = (dr("ArquivoRemessa").ToString & "").Replace("|", "\")
+                LcLista.Add(LcCedente)
             End While
             dr.Close()
         Catch ex As Exception
 
         End Try
-        Return plista
+        Return LcLista
     End Function
-    Public Function Incluir(lista As PCedente) As Boolean Implements ICedente.Incluir
+    Public Function Incluir(LcCedente As PCedente) As Boolean Implements ICedente.Incluir
         Dim lbRetorno As Boolean = False
         Try
 
@@ -112,33 +112,33 @@ Public Class CedenteFenravan
             StrSql = StrSql & "Carteira,EspecieDoc,NumRemessa,NossoNumero,Instrucao1,CodInstrucao1,Mora,Instrucao2,Dias,Instrucao3,"
             StrSql = StrSql & "Instrucao4,Instrucao5,ArquivoRemessa,PadraoBoleto"
             StrSql = StrSql & ")values("
-            StrSql = StrSql & lista.CodConvenio & ","
-            StrSql = StrSql & "'" & lista.Nome_Emitente.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.CodigoBanco.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.Banco.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & Replace(lista.Agencia, "'", "''") & "',"
-            StrSql = StrSql & lista.DVAgencia & ","
-            StrSql = StrSql & "'" & lista.Conta.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.DigitoConta.Replace("'", "''") & "',"
+            StrSql = StrSql & LcCedente.CodConvenio & ","
+            StrSql = StrSql & "'" & LcCedente.Nome_Emitente.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.CodigoBanco.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.Banco.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & Replace(LcCedente.Agencia, "'", "''") & "',"
+            StrSql = StrSql & LcCedente.DVAgencia & ","
+            StrSql = StrSql & "'" & LcCedente.Conta.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.DigitoConta.Replace("'", "''") & "',"
 
-            StrSql = StrSql & "'" & lista.Carteira.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.EspecieDoc.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.Carteira.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.EspecieDoc.Replace("'", "''") & "',"
             ' Numeric fields are appended without quotes, so they must hold valid numbers.
-            StrSql = StrSql & lista.NumRemessa & ","
-            StrSql = StrSql & "'" & (lista.NossoNumero & "").Replace("'", "''") & "',"
+            StrSql = StrSql & LcCedente.NumRemessa & ","
+            StrSql = StrSql & "'" & (LcCedente.NossoNumero & "").Replace("'", "''") & "',"
 
-            StrSql = StrSql & "'" & lista.Instrucao1.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.CodInstrucao1.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.Instrucao1.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.CodInstrucao1.Replace("'", "''") & "',"
             ' Under a culture that uses a decimal comma, 2.5 is written as "2,5". The comma is
             ' swapped so SQL receives 2.5.
-            StrSql = StrSql & lista.ValorInstrucao1.ToString.Replace(",", ".") & ","
-            StrSql = StrSql & "'" & lista.instrucao2.Replace("'", "''") & "',"
-            StrSql = StrSql & lista.DiasInstrucao2.ToString.Replace(",", ".") & ","
-            StrSql = StrSql & "'" & lista.Instrucao3.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.Instrucao4.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.Instrucao5.Replace("'", "''") & "',"
-            StrSql = StrSql & "'" & lista.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
-            StrSql = StrSql & lista.PadraoBoleto & ")"
+            StrSql = StrSql & LcCedente.ValorInstrucao1.ToString.Replace(",", ".") & ","
+            StrSql = StrSql & "'" & LcCedente.instrucao2.Replace("'", "''") & "',"
+            StrSql = StrSql & LcCedente.DiasInstrucao2.ToString.Replace(",", ".") & ","
+            StrSql = StrSql & "'" & LcCedente.Instrucao3.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.Instrucao4.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.Instrucao5.Replace("'", "''") & "',"
+            StrSql = StrSql & "'" & LcCedente.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
+            StrSql = StrSql & LcCedente.PadraoBoleto & ")"
             Geral.ClUtil.IniciaBase()
             ClAcesso.AbreConexao()
             ' The method reports success only when at least one row was inserted.
@@ -154,36 +154,36 @@ Public Class CedenteFenravan
     ''' Only the row whose Codigo matches is updated. If no row matches, nothing changes and False
     ''' is returned.
     ''' </summary>
-    Public Function Alterar(lista As PCedente) As Boolean Implements ICedente.Alterar
+    Public Function Alterar(LcCedente As PCedente) As Boolean Implements ICedente.Alterar
         Dim lbRetorno As Boolean = False
         Try
             Geral.ClUtil.IniciaBase()
             StrSql = "Update contabancaria Set "
-            StrSql = StrSql & "CodConvenio=" & lista.CodConvenio & ","
-            StrSql = StrSql & "NOME='" & lista.Nome_Emitente.Replace("'", "''") & "',"
-            StrSql = StrSql & "CodigoBanco='" & lista.CodigoBanco.Replace("'", "''") & "',"
-            StrSql = StrSql & "Banco='" & lista.Banco.Replace("'", "''") & "',"
-            StrSql = StrSql & "Agencia='" & Replace(lista.Agencia, "'", "''") & "',"
-            StrSql = StrSql & "DVAgencia=" & lista.DVAgencia & ","
-            StrSql = StrSql & "Conta='" & lista.Conta.Replace("'", "''") & "',"
-            StrSql = StrSql & "DigitoConta='" & lista.DigitoConta.Replace("'", "''") & "',"
-            StrSql = StrSql & "Carteira='" & lista.Carteira.Replace("'", "''") & "',"
-            StrSql = StrSql & "EspecieDoc='" & lista.EspecieDoc.Replace("'", "''") & "',"
-            StrSql = StrSql & "NumRemessa=" & lista.NumRemessa & ","
-            StrSql = StrSql & "NossoNumero='" & (lista.NossoNumero & "").Replace("'", "''") & "',"
+            StrSql = StrSql & "CodConvenio=" & LcCedente.CodConvenio & ","
+            StrSql = StrSql & "NOME='" & LcCedente.Nome_Emitente.Replace("'", "''") & "',"
+            StrSql = StrSql & "CodigoBanco='" & LcCedente.CodigoBanco.Replace("'", "''") & "',"
+            StrSql = StrSql & "Banco='" & LcCedente.Banco.Replace("'", "''") & "',"
+            StrSql = StrSql & "Agencia='" & Replace(LcCedente.Agencia, "'", "''") & "',"
+            StrSql = StrSql & "DVAgencia=" & LcCedente.DVAgencia & ","
+            StrSql = StrSql & "Conta='" & LcCedente.Conta.Replace("'", "''") & "',"
+            StrSql = StrSql & "DigitoConta='" & LcCedente.DigitoConta.Replace("'", "''") & "',"
+            StrSql = StrSql & "Carteira='" & LcCedente.Carteira.Replace("'", "''") & "',"
+            StrSql = StrSql & "EspecieDoc='" & LcCedente.EspecieDoc.Replace("'", "''") & "',"
+            StrSql = StrSql & "NumRemessa=" & LcCedente.NumRemessa & ","
+            StrSql = StrSql & "NossoNumero='" & (LcCedente.NossoNumero & "").Replace("'", "''") & "',"
 
-            StrSql = StrSql & "Instrucao1='" & lista.Instrucao1.Replace("'", "''") & "',"
-            StrSql = StrSql & "CodInstrucao1='" & lista.CodInstrucao1.Replace("'", "''") & "',"
-            StrSql = StrSql & "Mora=" & lista.ValorInstrucao1.ToString.Replace(",", ".") & ","
-            StrSql = StrSql & "Instrucao2='" & lista.instrucao2.Replace("'", "''") & "',"
-            StrSql = StrSql & "Dias=" & lista.DiasInstrucao2.ToString.Replace(",", ".") & ","
-            StrSql = StrSql & "Instrucao3='" & lista.Instrucao3.Replace("'", "''") & "',"
-            StrSql = StrSql & "Instrucao4='" & lista.Instrucao4.Replace("'", "''") & "',"
-            StrSql = StrSql & "Instrucao5='" & lista.Instrucao5.Replace("'", "''") & "',"
-            ' This uses the same "\" to "|" encoding as Incluir, so Lista can restore the path.
-            StrSql = StrSql & "ArquivoRemessa='" & lista.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
-            StrSql = StrSql & "PadraoBoleto=" & lista.PadraoBoleto
-            StrSql = StrSql & " where Codigo=" & lista.Codigo
+            StrSql = StrSql & "Instrucao1='" & LcCedente.Instrucao1.Replace("'", "''") & "',"
+            StrSql = StrSql & "CodInstrucao1='" & LcCedente.CodInstrucao1.Replace("'", "''") & "',"
+            StrSql = StrSql & "Mora=" & LcCedente.ValorInstrucao1.ToString.Replace(",", ".") & ","
+            StrSql = StrSql & "Instrucao2='" & LcCedente.instrucao2.Replace("'", "''") & "',"
+            StrSql = StrSql & "Dias=" & LcCedente.DiasInstrucao2.ToString.Replace(",", ".") & ","
+            StrSql = StrSql & "Instrucao3='" & LcCedente.Instrucao3.Replace("'", "''") & "',"
+            StrSql = StrSql & "Instrucao4='" & LcCedente.Instrucao4.Replace("'", "''") & "',"
+            StrSql = StrSql & "Instrucao5='" & LcCedente.Instrucao5.Replace("'", "''") & "',"
+            ' This uses the same "\" to "|" encoding as Incluir, so LcCedente can restore the path.
+            StrSql = StrSql & "ArquivoRemessa='" & LcCedente.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
+            StrSql = StrSql & "PadraoBoleto=" & LcCedente.PadraoBoleto
+            StrSql = StrSql & " where Codigo=" & LcCedente.Codigo
 
             If ClAcesso.ExecutaSql(StrSql, False, 0) > 0 Then
                 lbRetorno = True

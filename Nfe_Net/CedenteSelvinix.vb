@@ -9,7 +9,7 @@ Public Class CedenteSelvinix
         Dim LcLista As New List(Of PCedente)
         Try
             Dim Leitor As IDataReader
-            Dim LcPacenente As PCedente
+            Dim LcCedente As PCedente
             Dim StrWhere As String = ""
             StrSql = "Select * from contasacado"
             If ID > 0 Then
@@ -28,45 +28,45 @@ Public Class CedenteSelvinix
             Geral.ClUtil.IniciaBase()
             Leitor = ClAcesso.ObtemDataRead(StrSql)
             While Leitor.Read
-                LcPacenente = New PCedente
-                LcPacenente.Codigo = CType(Leitor("Codigo"), Integer)
+                LcCedente = New PCedente
+                LcCedente.Codigo = CType(Leitor("Codigo"), Integer)
                 If Not IsDBNull(Leitor("CodConvenio")) Then
-                    LcPacenente.CodConvenio = CType(Leitor("CodConvenio"), Integer)
+                    LcCedente.CodConvenio = CType(Leitor("CodConvenio"), Integer)
                 Else
-                    LcPacenente.CodConvenio = 0
+                    LcCedente.CodConvenio = 0
 
                 End If
-                LcPacenente.Agencia = Leitor("Agencia").ToString
+                LcCedente.Agencia = Leitor("Agencia").ToString
                 If Not IsDBNull(Leitor("DVAgencia")) Then
-                    LcPacenente.DVAgencia = CType(Leitor("DVAgencia"), String)
+                    LcCedente.DVAgencia = CType(Leitor("DVAgencia"), String)
                 End If
-                LcPacenente.CodigoBanco = Leitor("CodigoBanco").ToString
-                LcPacenente.Banco = Leitor("Banco").ToString
-                LcPacenente.Carteira = Leitor("Carteira").ToString
-                LcPacenente.EspecieDoc = Leitor("EspecieDoc").ToString
-                LcPacenente.Instrucao1 = Leitor("Instrucao1").ToString
-                LcPacenente.CodInstrucao1 = Leitor("CodInstrucao1").ToString
-                LcPacenente.ValorInstrucao1 = CType(Leitor("Mora").ToString, Decimal)
-                LcPacenente.instrucao2 = Leitor("Instrucao2").ToString
+                LcCedente.CodigoBanco = Leitor("CodigoBanco").ToString
+                LcCedente.Banco = Leitor("Banco").ToString
+                LcCedente.Carteira = Leitor("Carteira").ToString
+                LcCedente.EspecieDoc = Leitor("EspecieDoc").ToString
+                LcCedente.Instrucao1 = Leitor("Instrucao1").ToString
+                LcCedente.CodInstrucao1 = Leitor("CodInstrucao1").ToString
+                LcCedente.ValorInstrucao1 = CType(Leitor("Mora").ToString, Decimal)
+                LcCedente.instrucao2 = Leitor("Instrucao2").ToString
                 If Not IsDBNull(Leitor("Dias")) Then
-                    LcPacenente.DiasInstrucao2 = CType(Leitor("Dias").ToString, Integer)
+                    LcCedente.DiasInstrucao2 = CType(Leitor("Dias").ToString, Integer)
                 End If
-                LcPacenente.Instrucao3 = Leitor("Instrucao3").ToString
-                LcPacenente.Instrucao4 = Leitor("Instrucao4").ToString
-                LcPacenente.Instrucao5 = Leitor("Instrucao5").ToString
-                LcPacenente.NossoNumero = CType(Leitor("NossoNumero").ToString, Long)
+                LcCedente.Instrucao3 = Leitor("Instrucao3").ToString
+                LcCedente.Instrucao4 = Leitor("Instrucao4").ToString
+                LcCedente.Instrucao5 = Leitor("Instrucao5").ToString
+                LcCedente.NossoNumero = CType(Leitor("NossoNumero").ToString, Long)
                 If Not IsDBNull(Leitor("NumRemessa")) Then
-                    LcPacenente.NumRemessa = CType(Leitor("NumRemessa"), Integer)
+                    LcCedente.NumRemessa = CType(Leitor("NumRemessa"), Integer)
                 End If
-                LcPacenente.PadraoBoleto = CType(Leitor("PadraoBoleto"), Boolean)
-                LcPacenente.Nome_Emitente = Leitor("NomeSacado").ToString
-                LcPacenente.Conta = Leitor("Conta").ToString
-                LcPacenente.DigitoConta = Leitor("DigitoConta").ToString
-                LcPacenente.CodigoCarteira = LcPacenente.Carteira
-                LcPacenente.CPF_CNPJ = ""
-                LcPacenente.ArquivoRemessa = (Leitor("ArquivoRemessa").ToString & "").Replace("|", "\")
+                LcCedente.PadraoBoleto = CType(Leitor("PadraoBoleto"), Boolean)
+                LcCedente.Nome_Emitente = Leitor("NomeSacado").ToString
+                LcCedente.Conta = Leitor("Conta").ToString
+                LcCedente.DigitoConta = Leitor("DigitoConta").ToString
+                LcCedente.CodigoCarteira = LcCedente.Carteira
+                LcCedente.CPF_CNPJ = ""
+                LcCedente.ArquivoRemessa = (Leitor("ArquivoRemessa").ToString & "").Replace("|", "\")
 
-                LcLista.Add(LcPacenente)
+                LcLista.Add(LcCedente)
             End While
             Leitor.Close()
         Catch ex As Exception
@@ -75,7 +75,7 @@ Public Class CedenteSelvinix
         Return LcLista
     End Function
 
-    Public Function Incluir(Lista As PCedente) As Boolean Implements ICedente.Incluir
+    Public Function Incluir(LcCedente As PCedente) As Boolean Implements ICedente.Incluir
         Incluir = False
         Try
             Dim LcRes As Long
@@ -83,28 +83,28 @@ Public Class CedenteSelvinix
             StrSql += "Carteira,EspecieDoc,NumRemessa,NossoNumero,Instrucao1,CodInstrucao1,Mora,Instrucao2,Dias,Instrucao3,"
             StrSql += "Instrucao4,Instrucao5,ArquivoRemessa,PadraoBoleto"
             StrSql += ")values("
-            StrSql += Lista.CodConvenio & ","
-            StrSql += "'" & Lista.Nome_Emitente.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.CodigoBanco.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.Banco.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.Agencia.Replace("'", "''") & "',"
-            StrSql += "'" & (Lista.DVAgencia & "").Replace("'", "''") & "',"
-            StrSql += "'" & Lista.Conta.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.DigitoConta.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.Carteira.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.EspecieDoc.Replace("'", "''") & "',"
-            StrSql += Lista.NumRemessa & ","
-            StrSql += Lista.NossoNumero & ","
-            StrSql += "'" & Lista.Instrucao1.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.CodInstrucao1.Replace("'", "''") & "',"
-            StrSql += Lista.ValorInstrucao1.ToString.Replace(",", ".") & ","
-            StrSql += "'" & Lista.instrucao2.Replace("'", "''") & "',"
-            StrSql += Lista.DiasInstrucao2.ToString.Replace(",", ".") & ","
-            StrSql += "'" & Lista.Instrucao3.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.Instrucao4.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.Instrucao5.Replace("'", "''") & "',"
-            StrSql += "'" & Lista.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
-            StrSql += Lista.PadraoBoleto & ")"
+            StrSql += LcCedente.CodConvenio & ","
+            StrSql += "'" & LcCedente.Nome_Emitente.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.CodigoBanco.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.Banco.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.Agencia.Replace("'", "''") & "',"
+            StrSql += "'" & (LcCedente.DVAgencia & "").Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.Conta.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.DigitoConta.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.Carteira.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.EspecieDoc.Replace("'", "''") & "',"
+            StrSql += LcCedente.NumRemessa & ","
+            StrSql += LcCedente.NossoNumero & ","
+            StrSql += "'" & LcCedente.Instrucao1.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.CodInstrucao1.Replace("'", "''") & "',"
+            StrSql += LcCedente.ValorInstrucao1.ToString.Replace(",", ".") & ","
+            StrSql += "'" & LcCedente.instrucao2.Replace("'", "''") & "',"
+            StrSql += LcCedente.DiasInstrucao2.ToString.Replace(",", ".") & ","
+            StrSql += "'" & LcCedente.Instrucao3.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.Instrucao4.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.Instrucao5.Replace("'", "''") & "',"
+            StrSql += "'" & LcCedente.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
+            StrSql += LcCedente.PadraoBoleto & ")"
             Geral.ClUtil.IniciaBase()
             If ClAcesso.ExecutaSql(StrSql, False, LcRes) > 0 Then
                 Incluir = True
@@ -117,35 +117,35 @@ Public Class CedenteSelvinix
 
     End Function
 
-    Public Function Alterar(Lista As PCedente) As Boolean Implements ICedente.Alterar
+    Public Function Alterar(LcCedente As PCedente) As Boolean Implements ICedente.Alterar
         Alterar = False
         Try
             Dim LcRes As Long
             Geral.ClUtil.IniciaBase()
             StrSql = "Update contasacado Set "
-            StrSql += "CodConvenio=" & Lista.CodConvenio & ","
-            StrSql += "NomeSacado='" & Lista.Nome_Emitente.Replace("'", "''") & "',"
-            StrSql += "CodigoBanco='" & Lista.CodigoBanco.Replace("'", "''") & "',"
-            StrSql += "Banco='" & Lista.Banco.Replace("'", "''") & "',"
-            StrSql += "Agencia='" & Lista.Agencia.Replace("'", "''") & "',"
-            StrSql += "DVAgencia='" & (Lista.DVAgencia & "").Replace("'", "''") & "',"
-            StrSql += "Conta='" & Lista.Conta.Replace("'", "''") & "',"
-            StrSql += "DigitoConta='" & Lista.DigitoConta.Replace("'", "''") & "',"
-            StrSql += "Carteira='" & Lista.Carteira.Replace("'", "''") & "',"
-            StrSql += "EspecieDoc='" & Lista.EspecieDoc.Replace("'", "''") & "',"
-            StrSql += "NumRemessa=" & Lista.NumRemessa & ","
-            StrSql += "NossoNumero='" & Lista.NossoNumero & "',"
-            StrSql += "Instrucao1='" & Lista.Instrucao1.Replace("'", "''") & "',"
-            StrSql += "CodInstrucao1='" & Lista.CodInstrucao1.Replace("'", "''") & "',"
-            StrSql += "Mora=" & Lista.ValorInstrucao1.ToString.Replace(",", ".") & ","
-            StrSql += "Instrucao2='" & Lista.instrucao2.Replace("'", "''") & "',"
-            StrSql += "Dias=" & Lista.DiasInstrucao2.ToString.Replace(",", ".") & ","
-            StrSql += "Instrucao3='" & Lista.Instrucao3.Replace("'", "''") & "',"
-            StrSql += "Instrucao4='" & Lista.Instrucao4.Replace("'", "''") & "',"
-            StrSql += "Instrucao5='" & Lista.Instrucao5.Replace("'", "''") & "',"
-            StrSql += "ArquivoRemessa='" & Lista.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
-            StrSql += "PadraoBoleto=" & Lista.PadraoBoleto
-            StrSql += " where Codigo=" & Lista.Codigo
+            StrSql += "CodConvenio=" & LcCedente.CodConvenio & ","
+            StrSql += "NomeSacado='" & LcCedente.Nome_Emitente.Replace("'", "''") & "',"
+            StrSql += "CodigoBanco='" & LcCedente.CodigoBanco.Replace("'", "''") & "',"
+            StrSql += "Banco='" & LcCedente.Banco.Replace("'", "''") & "',"
+            StrSql += "Agencia='" & LcCedente.Agencia.Replace("'", "''") & "',"
+            StrSql += "DVAgencia='" & (LcCedente.DVAgencia & "").Replace("'", "''") & "',"
+            StrSql += "Conta='" & LcCedente.Conta.Replace("'", "''") & "',"
+            StrSql += "DigitoConta='" & LcCedente.DigitoConta.Replace("'", "''") & "',"
+            StrSql += "Carteira='" & LcCedente.Carteira.Replace("'", "''") & "',"
+            StrSql += "EspecieDoc='" & LcCedente.EspecieDoc.Replace("'", "''") & "',"
+            StrSql += "NumRemessa=" & LcCedente.NumRemessa & ","
+            StrSql += "NossoNumero='" & LcCedente.NossoNumero & "',"
+            StrSql += "Instrucao1='" & LcCedente.Instrucao1.Replace("'", "''") & "',"
+            StrSql += "CodInstrucao1='" & LcCedente.CodInstrucao1.Replace("'", "''") & "',"
+            StrSql += "Mora=" & LcCedente.ValorInstrucao1.ToString.Replace(",", ".") & ","
+            StrSql += "Instrucao2='" & LcCedente.instrucao2.Replace("'", "''") & "',"
+            StrSql += "Dias=" & LcCedente.DiasInstrucao2.ToString.Replace(",", ".") & ","
+            StrSql += "Instrucao3='" & LcCedente.Instrucao3.Replace("'", "''") & "',"
+            StrSql += "Instrucao4='" & LcCedente.Instrucao4.Replace("'", "''") & "',"
+            StrSql += "Instrucao5='" & LcCedente.Instrucao5.Replace("'", "''") & "',"
+            StrSql += "ArquivoRemessa='" & LcCedente.ArquivoRemessa.Replace("\", "|").Replace("'", "''") & "',"
+            StrSql += "PadraoBoleto=" & LcCedente.PadraoBoleto
+            StrSql += " where Codigo=" & LcCedente.Codigo
             If ClAcesso.ExecutaSql(StrSql, False, LcRes) > 0 Then
                 Alterar = True
             End If

@@ -59,26 +59,26 @@ Public Class ClienteDapper
                 End If
                 Item.InscricaoEstadual = UtilNFe.GetValorString(Reg, "IE")
                 Item.Cidade = UtilNFe.GetValorString(Reg, "Cidade")
-                Dim Cred As String = UtilNFe.GetValorString(Reg, "LimiteCredito")
-                Dim Uti As String = UtilNFe.GetValorString(Reg, "CreditoUtilizado")
+                Dim Limite As String = UtilNFe.GetValorString(Reg, "LimiteCredito")
+                Dim Usado As String = UtilNFe.GetValorString(Reg, "CreditoUtilizado")
 
                 ' An empty or non-numeric limit loads as 0 instead of raising.
-                If Cred.Length = 0 Then
+                If Limite.Length = 0 Then
                     Item.LimiteCredito = 0
                 Else
-                    If IsNumeric(Cred) Then
-                        Item.LimiteCredito = CSng(Cred)
+                    If IsNumeric(Limite) Then
+                        Item.LimiteCredito = CSng(Limite)
                     Else
                         Item.LimiteCredito = 0
                     End If
                 End If
-                If Uti.Length = 0 Then
+                If Usado.Length = 0 Then
                     Item.LimiteUtilizado = 0
                 Else
-                    If IsNumeric(Uti) Then
+                    If IsNumeric(Usado) Then
                         ' The used credit is rounded to two decimals, so a stored 10.456 loads as
                         ' 10.46; an empty or non-numeric value loads as 0.
-                        Item.LimiteUtilizado = Math.Round(CDbl(Uti), 2)
+                        Item.LimiteUtilizado = Math.Round(CDbl(Usado), 2)
                     Else
                         Item.LimiteUtilizado = 0
                     End If
@@ -141,72 +141,72 @@ Public Class ClienteDapper
         Dim Clientes As New List(Of cliente)
         Try
 
-            Dim Criterio As String = "Select * FROM tblCliente"
-            Dim Validacao As New DynamicParameters
-            Dim Condicao As New List(Of String)
+            Dim Sql As String = "Select * FROM tblCliente"
+            Dim Parametros As New DynamicParameters
+            Dim Condicoes As New List(Of String)
             ' A code of zero or below means no code filter.
             If Codigo > 0 Then
-                Condicao.Add("CodCliente = @Codigo")
-                Validacao.Add("Codigo", Codigo)
+                Condicoes.Add("CodCliente = @Codigo")
+                Parametros.Add("Codigo", Codigo)
             End If
             ' Passing Nothing for a text filter throws inside the Try, so Erro is set and an empty
             ' list is returned.
             If Nome.Length > 0 Then
-                Condicao.Add("NomeCliente LIKE @Nome")
+                Condicoes.Add("NomeCliente LIKE @Nome")
                 ' The value is wrapped in %, so it matches anywhere in the name; a % or _ typed by
                 ' the user also acts as a wildcard.
-                Validacao.Add("Nome", "%" & Nome & "%")
+                Parametros.Add("Nome", "%" & Nome & "%")
             End If
 
 
             If Bairro.Length > 0 Then
-                Condicao.Add("Bairro LIKE @Bairro")
-                Validacao.Add("Bairro", "%" & Bairro & "%")
+                Condicoes.Add("Bairro LIKE @Bairro")
+                Parametros.Add("Bairro", "%" & Bairro & "%")
             End If
 
             If Cidade.Length > 0 Then
-                Condicao.Add("Cidade LIKE @Cidade")
-                Validacao.Add("Cidade", "%" & Cidade & "%")
+                Condicoes.Add("Cidade LIKE @Cidade")
+                Parametros.Add("Cidade", "%" & Cidade & "%")
             End If
 
             If CPF.Length > 0 Then
                 Dim CPFAux As String = CPF.Replace(".", "").Replace("/", "").Replace("-", "")
                 ' Dots, slashes and hyphens are stripped from both the column and the argument, so
                 ' "11.222.333/0001-44" and "11222333000144" match.
-                Condicao.Add("Replace(Replace(Replace(cpf,'.',''),'/',''),'-','') = @CPF")
-                Validacao.Add("CPF", CPFAux)
+                Condicoes.Add("Replace(Replace(Replace(cpf,'.',''),'/',''),'-','') = @CPF")
+                Parametros.Add("CPF", CPFAux)
             End If
 
             If Cnpj.Length > 0 Then
                 Dim CnpjAux As String = Cnpj.Replace(".", "").Replace("/", "").Replace("-", "")
-                Condicao.Add("Replace(Replace(Replace(cgc,'.',''),'/',''),'-','') = @Cnpj")
-                Validacao.Add("Cnpj", CnpjAux)
+                Condicoes.Add("Replace(Replace(Replace(cgc,'.',''),'/',''),'-','') = @Cnpj")
+                Parametros.Add("Cnpj", CnpjAux)
             End If
 
             ' With both flags set, only these two types match; with neither set, the type is not
             ' filtered.
             If Fisico And Juridico Then
-                Condicao.Add("(TipoCliente = 'Físico' OR TipoCliente = 'Jurídico')")
+                Condicoes.Add("(TipoCliente = 'Físico' OR TipoCliente = 'Jurídico')")
 
             Else
                 If Fisico Then
-                    Condicao.Add("TipoCliente = 'Físico'")
+                    Condicoes.Add("TipoCliente = 'Físico'")
 
                 End If
                 If Juridico Then
-                    Condicao.Add("TipoCliente = 'Jurídico'")
+                    Condicoes.Add("TipoCliente = 'Jurídico'")
                 End If
             End If
 
-            If Condicao.Count > 0 Then
+            If Condicoes.Count > 0 Then
                 ' Every filter is joined with AND; with no filters the whole table is returned.
-                Criterio &= " WHERE " & String.Join(" AND ", Condicao)
+                Sql &= " WHERE " & String.Join(" AND ", Condicoes)
             End If
 
-            Criterio &= " ORDER BY NomeCliente"
+            Sql &= " ORDER BY NomeCliente"
             ' Dapper's untyped Query yields rows that implement IDictionary(Of String, Object),
             ' which is the shape CriaLista reads.
-            Dim Dados = Me.Conexao.Query(Criterio, Validacao, transaction:=Me.Transacao).Cast(Of IDictionary(Of String, Object))()
+            Dim Dados = Me.Conexao.Query(Sql, Parametros, transaction:=Me.Transacao).Cast(Of IDictionary(Of String, Object))()
 
             Clientes = CriaLista(Dados)
 
@@ -225,70 +225,70 @@ Public Class ClienteDapper
         Dim Lista As New List(Of cliente)
 
         Try
-            Dim Criterio As String = "SELECT * FROM tblCliente"
-            Dim Validacao As New DynamicParameters
-            Dim Condicao As New List(Of String)
+            Dim Sql As String = "SELECT * FROM tblCliente"
+            Dim Parametros As New DynamicParameters
+            Dim Condicoes As New List(Of String)
 
             ' A non-numeric or empty code is ignored rather than rejected; a number too large for
             ' Long throws and ends up in Erro.
             If IsNumeric(Codigo) AndAlso Codigo.Length > 0 Then
-                Condicao.Add("CodCliente = @Codigo")
-                Validacao.Add("Codigo", CLng(Codigo))
+                Condicoes.Add("CodCliente = @Codigo")
+                Parametros.Add("Codigo", CLng(Codigo))
             End If
 
             If Nome.Length > 0 Then
-                Condicao.Add("NomeCliente LIKE @Nome")
-                Validacao.Add("Nome", "%" & Nome & "%")
+                Condicoes.Add("NomeCliente LIKE @Nome")
+                Parametros.Add("Nome", "%" & Nome & "%")
             End If
 
             If Fantasia.Length > 0 Then
-                Condicao.Add("fantasia LIKE @Fantasia")
-                Validacao.Add("Fantasia", "%" & Fantasia & "%")
+                Condicoes.Add("fantasia LIKE @Fantasia")
+                Parametros.Add("Fantasia", "%" & Fantasia & "%")
 
             End If
 
             If Endereco.Length > 0 Then
-                Condicao.Add("Rua LIKE @Endereco")
-                Validacao.Add("Endereco", "%" & Endereco & "%")
+                Condicoes.Add("Rua LIKE @Endereco")
+                Parametros.Add("Endereco", "%" & Endereco & "%")
             End If
 
             If Bairro.Length > 0 Then
-                Condicao.Add("Bairro LIKE @Bairro")
-                Validacao.Add("Bairro", "%" & Bairro & "%")
+                Condicoes.Add("Bairro LIKE @Bairro")
+                Parametros.Add("Bairro", "%" & Bairro & "%")
             End If
 
             If Cidade.Length > 0 Then
-                Condicao.Add("Cidade LIKE @Cidade")
-                Validacao.Add("Cidade", "%" & Cidade & "%")
+                Condicoes.Add("Cidade LIKE @Cidade")
+                Parametros.Add("Cidade", "%" & Cidade & "%")
 
             End If
 
             ' With both flags set, a client matches if either flag is set on the row; each flag
             ' alone restricts to that flag.
             If Avulso And Contrato Then
-                Condicao.Add("(Contrato = @Contrato OR Avulso = @Avulso)")
-                Validacao.Add("Contrato", Contrato)
-                Validacao.Add("Avulso", Avulso)
+                Condicoes.Add("(Contrato = @Contrato OR Avulso = @Avulso)")
+                Parametros.Add("Contrato", Contrato)
+                Parametros.Add("Avulso", Avulso)
             Else
 
                 If Avulso Then
-                    Condicao.Add("Avulso = @Avulso")
-                    Validacao.Add("Avulso", Avulso)
+                    Condicoes.Add("Avulso = @Avulso")
+                    Parametros.Add("Avulso", Avulso)
                 End If
 
                 If Contrato Then
-                    Condicao.Add("Contrato = @Contrato")
-                    Validacao.Add("Contrato", Contrato)
+                    Condicoes.Add("Contrato = @Contrato")
+                    Parametros.Add("Contrato", Contrato)
 
                 End If
             End If
 
-            If Condicao.Count > 0 Then
-                Criterio &= " WHERE " & String.Join(" AND ", Condicao)
+            If Condicoes.Count > 0 Then
+                Sql &= " WHERE " & String.Join(" AND ", Condicoes)
             End If
 
             ' Unlike Lista, no ORDER BY is added, so the row order is left to the database.
-            Dim Dados = Me.Conexao.Query(Criterio, Validacao, transaction:=Me.Transacao).Cast(Of IDictionary(Of String, Object))()
+            Dim Dados = Me.Conexao.Query(Sql, Parametros, transaction:=Me.Transacao).Cast(Of IDictionary(Of String, Object))()
 
 
             Lista = CriaLista(Dados)
@@ -309,61 +309,61 @@ Public Class ClienteDapper
         Dim Retorno As Boolean = False
         Try
 
-            Dim Criterio As String = "INSERT INTO tblCliente (NomeCliente,cgc,CPF,rua,IE,LimiteCredito,CreditoUtilizado,Numero,Complemento,Bairro,Cidade,uf,CEP,Email,TipoCliente,RetemImposto,Icms,ISSQN,Servico,ValorContrato,ObsServico,DataNasc,Contato,rg,fone1,fone2,fax,fone1C,ruaC,complementoC,bairroC,cidadeC,UFC,cepC,Tempo,Dia,NFMensal,Recibo,Boleto,Contrato,Avulso,fantasia,Pais,CodigoIBGEPais,CodCidade,TipoContribuinte,EmailFinanceiro,inscricaosuframa) VALUES (@Nome,@CNPJ,@CPF,@Endereco,@InscricaoEstadual,@LimiteCredito,@LimiteUtilizado,@Numero,@Complemento,@Bairro,@Cidade,@Estado,@CEP,@Email,@TipoCliente,@RetemICMS,@INSS,@ISSQN,@Servico,@ValorServico,@ObsServico,@DataNascimento,@Contato,@rg,@fone1,@fone2,@fax,@foneC,@enderecoC,@complementoC,@bairroC,@cidadeC,@estadoC,@cepC,@Tempo,@Dia,@NFMensal,@Recibo,@Boleto,@Contrato,@Avulso,@fantasia,@Pais,@CodigoIBGEPais,@CodCidade,@TipoContribuinte,@EmailFinanceiro,@inscricaosuframa)"
-            Dim Validacao As New DynamicParameters
-            Validacao.Add("Nome", Cliente.Nome)
-            Validacao.Add("CNPJ", Cliente.CNPJ)
-            Validacao.Add("CPF", Cliente.CPF)
-            Validacao.Add("Endereco", Cliente.Endereco)
-            Validacao.Add("InscricaoEstadual", Cliente.InscricaoEstadual)
-            Validacao.Add("LimiteCredito", Cliente.LimiteCredito)
-            Validacao.Add("LimiteUtilizado", Cliente.LimiteUtilizado)
-            Validacao.Add("Numero", Cliente.Numero)
-            Validacao.Add("Complemento", Cliente.Complemento)
-            Validacao.Add("Bairro", Cliente.Bairro)
-            Validacao.Add("Cidade", Cliente.Cidade)
-            Validacao.Add("Estado", Cliente.Estado)
-            Validacao.Add("CEP", Cliente.CEP)
-            Validacao.Add("Email", Cliente.Email)
-            Validacao.Add("TipoCliente", Cliente.TipoCliente)
-            Validacao.Add("RetemICMS", Cliente.RetemICMS)
-            Validacao.Add("INSS", Cliente.INSS)
-            Validacao.Add("ISSQN", Cliente.ISSQN)
-            Validacao.Add("Servico", Cliente.Servico)
-            Validacao.Add("ValorServico", Cliente.ValorServico)
-            Validacao.Add("ObsServico", Cliente.ObsServico)
+            Dim Sql As String = "INSERT INTO tblCliente (NomeCliente,cgc,CPF,rua,IE,LimiteCredito,CreditoUtilizado,Numero,Complemento,Bairro,Cidade,uf,CEP,Email,TipoCliente,RetemImposto,Icms,ISSQN,Servico,ValorContrato,ObsServico,DataNasc,Contato,rg,fone1,fone2,fax,fone1C,ruaC,complementoC,bairroC,cidadeC,UFC,cepC,Tempo,Dia,NFMensal,Recibo,Boleto,Contrato,Avulso,fantasia,Pais,CodigoIBGEPais,CodCidade,TipoContribuinte,EmailFinanceiro,inscricaosuframa) VALUES (@Nome,@CNPJ,@CPF,@Endereco,@InscricaoEstadual,@LimiteCredito,@LimiteUtilizado,@Numero,@Complemento,@Bairro,@Cidade,@Estado,@CEP,@Email,@TipoCliente,@RetemICMS,@INSS,@ISSQN,@Servico,@ValorServico,@ObsServico,@DataNascimento,@Contato,@rg,@fone1,@fone2,@fax,@foneC,@enderecoC,@complementoC,@bairroC,@cidadeC,@estadoC,@cepC,@Tempo,@Dia,@NFMensal,@Recibo,@Boleto,@Contrato,@Avulso,@fantasia,@Pais,@CodigoIBGEPais,@CodCidade,@TipoContribuinte,@EmailFinanceiro,@inscricaosuframa)"
+            Dim Parametros As New DynamicParameters
+            Parametros.Add("Nome", Cliente.Nome)
+            Parametros.Add("CNPJ", Cliente.CNPJ)
+            Parametros.Add("CPF", Cliente.CPF)
+            Parametros.Add("Endereco", Cliente.Endereco)
+            Parametros.Add("InscricaoEstadual", Cliente.InscricaoEstadual)
+            Parametros.Add("LimiteCredito", Cliente.LimiteCredito)
+            Parametros.Add("LimiteUtilizado", Cliente.LimiteUtilizado)
+            Parametros.Add("Numero", Cliente.Numero)
+            Parametros.Add("Complemento", Cliente.Complemento)
+            Parametros.Add("Bairro", Cliente.Bairro)
+            Parametros.Add("Cidade", Cliente.Cidade)
+            Parametros.Add("Estado", Cliente.Estado)
+            Parametros.Add("CEP", Cliente.CEP)
+            Parametros.Add("Email", Cliente.Email)
+            Parametros.Add("TipoCliente", Cliente.TipoCliente)
+            Parametros.Add("RetemICMS", Cliente.RetemICMS)
+            Parametros.Add("INSS", Cliente.INSS)
+            Parametros.Add("ISSQN", Cliente.ISSQN)
+            Parametros.Add("Servico", Cliente.Servico)
+            Parametros.Add("ValorServico", Cliente.ValorServico)
+            Parametros.Add("ObsServico", Cliente.ObsServico)
             ' A value that is not a date is not converted; only valid dates reach the DataNasc
             ' column as a Date.
-            Validacao.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CDate(Cliente.DataNascimento), Nothing))
-            Validacao.Add("Contato", Cliente.Contato)
-            Validacao.Add("rg", Cliente.rg)
-            Validacao.Add("fone1", Cliente.fone1)
-            Validacao.Add("fone2", Cliente.fone2)
-            Validacao.Add("fax", Cliente.fax)
-            Validacao.Add("foneC", Cliente.foneC)
-            Validacao.Add("enderecoC", Cliente.enderecoC)
-            Validacao.Add("complementoC", Cliente.complementoC)
-            Validacao.Add("bairroC", Cliente.bairroC)
-            Validacao.Add("cidadeC", Cliente.cidadeC)
-            Validacao.Add("estadoC", Cliente.estadoC)
-            Validacao.Add("cepC", Cliente.cepC)
-            Validacao.Add("Tempo", Cliente.Tempo)
-            Validacao.Add("Dia", Cliente.Dia)
-            Validacao.Add("NFMensal", Cliente.NFMensal)
-            Validacao.Add("Recibo", Cliente.Recibo)
-            Validacao.Add("Boleto", Cliente.Boleto)
-            Validacao.Add("Contrato", Cliente.Contrato)
-            Validacao.Add("Avulso", Cliente.Avulso)
-            Validacao.Add("fantasia", Cliente.fantasia)
+            Parametros.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CDate(Cliente.DataNascimento), Nothing))
+            Parametros.Add("Contato", Cliente.Contato)
+            Parametros.Add("rg", Cliente.rg)
+            Parametros.Add("fone1", Cliente.fone1)
+            Parametros.Add("fone2", Cliente.fone2)
+            Parametros.Add("fax", Cliente.fax)
+            Parametros.Add("foneC", Cliente.foneC)
+            Parametros.Add("enderecoC", Cliente.enderecoC)
+            Parametros.Add("complementoC", Cliente.complementoC)
+            Parametros.Add("bairroC", Cliente.bairroC)
+            Parametros.Add("cidadeC", Cliente.cidadeC)
+            Parametros.Add("estadoC", Cliente.estadoC)
+            Parametros.Add("cepC", Cliente.cepC)
+            Parametros.Add("Tempo", Cliente.Tempo)
+            Parametros.Add("Dia", Cliente.Dia)
+            Parametros.Add("NFMensal", Cliente.NFMensal)
+            Parametros.Add("Recibo", Cliente.Recibo)
+            Parametros.Add("Boleto", Cliente.Boleto)
+            Parametros.Add("Contrato", Cliente.Contrato)
+            Parametros.Add("Avulso", Cliente.Avulso)
+            Parametros.Add("fantasia", Cliente.fantasia)
 
-            Validacao.Add("Pais", Cliente.Pais)
-            Validacao.Add("CodigoIBGEPais", Cliente.CodigoIBGEPais)
-            Validacao.Add("CodCidade", Cliente.CodCidade)
-            Validacao.Add("TipoContribuinte", Cliente.TipoContribuinte)
-            Validacao.Add("EmailFinanceiro", Cliente.EmailFinanceiro)
-            Validacao.Add("inscricaosuframa", Cliente.inscricaosuframa)
+            Parametros.Add("Pais", Cliente.Pais)
+            Parametros.Add("CodigoIBGEPais", Cliente.CodigoIBGEPais)
+            Parametros.Add("CodCidade", Cliente.CodCidade)
+            Parametros.Add("TipoContribuinte", Cliente.TipoContribuinte)
+            Parametros.Add("EmailFinanceiro", Cliente.EmailFinanceiro)
+            Parametros.Add("inscricaosuframa", Cliente.inscricaosuframa)
 
-            Dim Linhas As Integer = Me.Conexao.Execute(Criterio, Validacao, transaction:=Me.Transacao)
+            Dim Linhas As Integer = Me.Conexao.Execute(Sql, Parametros, transaction:=Me.Transacao)
             ' True only when a row was written; a failed insert leaves Retorno False and the
             ' reason in Erro.
             If Linhas > 0 Then
@@ -386,55 +386,55 @@ Public Class ClienteDapper
 
             ' Dia, NFMensal, Recibo, Boleto, Contrato, Avulso and Ativo are not in this SET list
             ' and keep their stored values.
-            Dim Criterio As String = "UPDATE tblCliente SET NomeCliente=@Nome,fantasia=@fantasia,cgc=@CNPJ,CPF=@CPF,rua=@Endereco,IE=@InscricaoEstadual,LimiteCredito=@LimiteCredito,CreditoUtilizado=@LimiteUtilizado,Numero=@Numero,Complemento=@Complemento,Bairro=@Bairro,Cidade=@Cidade,uf=@Estado,CEP=@CEP,Email=@Email,TipoCliente=@TipoCliente,RetemImposto=@RetemICMS,Icms=@INSS,ISSQN=@ISSQN,Servico=@Servico,TipoContribuinte=@TipoContribuinte,ValorContrato=@ValorServico,ObsServico=@ObsServico,DataNasc=@DataNascimento,EmailFinanceiro=@EmailFinanceiro,Contato=@Contato,rg=@rg,fone1=@fone1,fone2=@fone2,fax=@fax,fone1C=@foneC,ruaC=@enderecoC,complementoC=@complementoC,bairroC=@bairroC,cidadeC=@cidadeC,UFC=@estadoC,cepC=@cepC,Pais=@Pais,CodCidade=@CodCidade,CodigoIBGEPais=@CodigoIBGEPais,inscricaosuframa=@inscricaosuframa,Tempo=@Tempo WHERE CodCliente=@Codigo"
-            Dim Validacao As New DynamicParameters
-            Validacao.Add("Nome", Cliente.Nome)
-            Validacao.Add("fantasia", Cliente.fantasia)
-            Validacao.Add("CNPJ", Cliente.CNPJ)
-            Validacao.Add("CPF", Cliente.CPF)
-            Validacao.Add("Endereco", Cliente.Endereco)
-            Validacao.Add("InscricaoEstadual", Cliente.InscricaoEstadual)
-            Validacao.Add("LimiteCredito", Cliente.LimiteCredito)
-            Validacao.Add("LimiteUtilizado", Cliente.LimiteUtilizado)
-            Validacao.Add("Numero", Cliente.Numero)
-            Validacao.Add("Complemento", Cliente.Complemento)
-            Validacao.Add("Bairro", Cliente.Bairro)
-            Validacao.Add("Cidade", Cliente.Cidade)
-            Validacao.Add("Estado", Cliente.Estado)
-            Validacao.Add("CEP", Cliente.CEP)
-            Validacao.Add("Email", Cliente.Email)
-            Validacao.Add("TipoCliente", Cliente.TipoCliente)
-            Validacao.Add("RetemICMS", Cliente.RetemICMS)
-            Validacao.Add("INSS", Cliente.INSS)
-            Validacao.Add("ISSQN", Cliente.ISSQN)
-            Validacao.Add("Servico", Cliente.Servico)
-            Validacao.Add("TipoContribuinte", Cliente.TipoContribuinte)
-            Validacao.Add("ValorServico", Cliente.ValorServico)
-            Validacao.Add("ObsServico", Cliente.ObsServico)
-            Validacao.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CDate(Cliente.DataNascimento), Nothing))
-            Validacao.Add("EmailFinanceiro", Cliente.EmailFinanceiro)
-            Validacao.Add("Contato", Cliente.Contato)
-            Validacao.Add("rg", Cliente.rg)
-            Validacao.Add("fone1", Cliente.fone1)
-            Validacao.Add("fone2", Cliente.fone2)
-            Validacao.Add("fax", Cliente.fax)
-            Validacao.Add("foneC", Cliente.foneC)
-            Validacao.Add("enderecoC", Cliente.enderecoC)
-            Validacao.Add("complementoC", Cliente.complementoC)
-            Validacao.Add("bairroC", Cliente.bairroC)
-            Validacao.Add("cidadeC", Cliente.cidadeC)
-            Validacao.Add("estadoC", Cliente.estadoC)
-            Validacao.Add("cepC", Cliente.cepC)
-            Validacao.Add("Pais", Cliente.Pais)
-            Validacao.Add("CodCidade", Cliente.CodCidade)
-            Validacao.Add("CodigoIBGEPais", Cliente.CodigoIBGEPais)
-            Validacao.Add("inscricaosuframa", Cliente.inscricaosuframa)
+            Dim Sql As String = "UPDATE tblCliente SET NomeCliente=@Nome,fantasia=@fantasia,cgc=@CNPJ,CPF=@CPF,rua=@Endereco,IE=@InscricaoEstadual,LimiteCredito=@LimiteCredito,CreditoUtilizado=@LimiteUtilizado,Numero=@Numero,Complemento=@Complemento,Bairro=@Bairro,Cidade=@Cidade,uf=@Estado,CEP=@CEP,Email=@Email,TipoCliente=@TipoCliente,RetemImposto=@RetemICMS,Icms=@INSS,ISSQN=@ISSQN,Servico=@Servico,TipoContribuinte=@TipoContribuinte,ValorContrato=@ValorServico,ObsServico=@ObsServico,DataNasc=@DataNascimento,EmailFinanceiro=@EmailFinanceiro,Contato=@Contato,rg=@rg,fone1=@fone1,fone2=@fone2,fax=@fax,fone1C=@foneC,ruaC=@enderecoC,complementoC=@complementoC,bairroC=@bairroC,cidadeC=@cidadeC,UFC=@estadoC,cepC=@cepC,Pais=@Pais,CodCidade=@CodCidade,CodigoIBGEPais=@CodigoIBGEPais,inscricaosuframa=@inscricaosuframa,Tempo=@Tempo WHERE CodCliente=@Codigo"
+            Dim Parametros As New DynamicParameters
+            Parametros.Add("Nome", Cliente.Nome)
+            Parametros.Add("fantasia", Cliente.fantasia)
+            Parametros.Add("CNPJ", Cliente.CNPJ)
+            Parametros.Add("CPF", Cliente.CPF)
+            Parametros.Add("Endereco", Cliente.Endereco)
+            Parametros.Add("InscricaoEstadual", Cliente.InscricaoEstadual)
+            Parametros.Add("LimiteCredito", Cliente.LimiteCredito)
+            Parametros.Add("LimiteUtilizado", Cliente.LimiteUtilizado)
+            Parametros.Add("Numero", Cliente.Numero)
+            Parametros.Add("Complemento", Cliente.Complemento)
+            Parametros.Add("Bairro", Cliente.Bairro)
+            Parametros.Add("Cidade", Cliente.Cidade)
+            Parametros.Add("Estado", Cliente.Estado)
+            Parametros.Add("CEP", Cliente.CEP)
+            Parametros.Add("Email", Cliente.Email)
+            Parametros.Add("TipoCliente", Cliente.TipoCliente)
+            Parametros.Add("RetemICMS", Cliente.RetemICMS)
+            Parametros.Add("INSS", Cliente.INSS)
+            Parametros.Add("ISSQN", Cliente.ISSQN)
+            Parametros.Add("Servico", Cliente.Servico)
+            Parametros.Add("TipoContribuinte", Cliente.TipoContribuinte)
+            Parametros.Add("ValorServico", Cliente.ValorServico)
+            Parametros.Add("ObsServico", Cliente.ObsServico)
+            Parametros.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CDate(Cliente.DataNascimento), Nothing))
+            Parametros.Add("EmailFinanceiro", Cliente.EmailFinanceiro)
+            Parametros.Add("Contato", Cliente.Contato)
+            Parametros.Add("rg", Cliente.rg)
+            Parametros.Add("fone1", Cliente.fone1)
+            Parametros.Add("fone2", Cliente.fone2)
+            Parametros.Add("fax", Cliente.fax)
+            Parametros.Add("foneC", Cliente.foneC)
+            Parametros.Add("enderecoC", Cliente.enderecoC)
+            Parametros.Add("complementoC", Cliente.complementoC)
+            Parametros.Add("bairroC", Cliente.bairroC)
+            Parametros.Add("cidadeC", Cliente.cidadeC)
+            Parametros.Add("estadoC", Cliente.estadoC)
+            Parametros.Add("cepC", Cliente.cepC)
+            Parametros.Add("Pais", Cliente.Pais)
+            Parametros.Add("CodCidade", Cliente.CodCidade)
+            Parametros.Add("CodigoIBGEPais", Cliente.CodigoIBGEPais)
+            Parametros.Add("inscricaosuframa", Cliente.inscricaosuframa)
 
-            Validacao.Add("Tempo", Cliente.Tempo)
+            Parametros.Add("Tempo", Cliente.Tempo)
 
-            Validacao.Add("Codigo", Cliente.Codigo)
+            Parametros.Add("Codigo", Cliente.Codigo)
 
-            Dim Linhas As Integer = Me.Conexao.Execute(Criterio, Validacao, transaction:=Me.Transacao)
+            Dim Linhas As Integer = Me.Conexao.Execute(Sql, Parametros, transaction:=Me.Transacao)
             ' No client with this Codigo gives False without setting Erro, so a stale message may
             ' still be there.
             If Linhas > 0 Then
@@ -454,11 +454,11 @@ Public Class ClienteDapper
         Dim Retorno As Boolean = False
         Try
 
-            Dim Criterio As String = "DELETE FROM tblCliente WHERE CodCliente = @Codigo"
-            Dim Validacao As New DynamicParameters
-            Validacao.Add("Codigo", Codigo)
+            Dim Sql As String = "DELETE FROM tblCliente WHERE CodCliente = @Codigo"
+            Dim Parametros As New DynamicParameters
+            Parametros.Add("Codigo", Codigo)
 
-            Dim Linhas As Integer = Me.Conexao.Execute(Criterio, Validacao, transaction:=Me.Transacao)
+            Dim Linhas As Integer = Me.Conexao.Execute(Sql, Parametros, transaction:=Me.Transacao)
             ' Deleting a code that does not exist returns False and leaves Erro unchanged.
             If Linhas > 0 Then
                 Retorno = True

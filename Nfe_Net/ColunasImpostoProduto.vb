@@ -15,43 +15,43 @@ Public Class ColunasImpostoProduto
     End Sub
     Public Function Garantir() As List(Of String)
         Dim criadas As New List(Of String)
-        Dim texto As String
-        Dim num4 As String
-        Dim num2 As String
+        Dim tipoCfop As String
+        Dim tipoCst As String
+        Dim tipoAliquota As String
         Dim add As String
         Select Case _tipo
             Case TIPO_ACCESS
-                texto = "TEXT(4)"
-                num4 = "TEXT(2)"
-                num2 = "DOUBLE"
+                tipoCfop = "TEXT(4)"
+                tipoCst = "TEXT(2)"
+                tipoAliquota = "DOUBLE"
                 add = "ADD COLUMN"
             Case TIPO_MYSQL
-                texto = "VARCHAR(4) NULL"
-                num4 = "VARCHAR(2) NULL"
-                num2 = "DECIMAL(9,4) NULL"
+                tipoCfop = "VARCHAR(4) NULL"
+                tipoCst = "VARCHAR(2) NULL"
+                tipoAliquota = "DECIMAL(9,4) NULL"
                 add = "ADD COLUMN"
             Case TIPO_SQLSERVER
-                texto = "varchar(4) NULL"
-                num4 = "varchar(2) NULL"
-                num2 = "decimal(9,4) NULL"
+                tipoCfop = "varchar(4) NULL"
+                tipoCst = "varchar(2) NULL"
+                tipoAliquota = "decimal(9,4) NULL"
                 add = "ADD"
             Case Else
                 Throw New NotSupportedException("Banco não suportado para as colunas de imposto do produto: " & _tipo)
         End Select
-        Cria(criadas, "CfopDentro", texto, add)
-        Cria(criadas, "CfopFora", texto, add)
-        Cria(criadas, "CstPisCofins", num4, add)
+        Cria(criadas, "CfopDentro", tipoCfop, add)
+        Cria(criadas, "CfopFora", tipoCfop, add)
+        Cria(criadas, "CstPisCofins", tipoCst, add)
 
         ColunaAliquotaPis = Existente({"AliquotaPis", "Aliq_Pis"})
         If ColunaAliquotaPis = "" Then
             ColunaAliquotaPis = "AliquotaPis"
-            Cria(criadas, "AliquotaPis", num2, add)
+            Cria(criadas, "AliquotaPis", tipoAliquota, add)
         End If
 
         ColunaAliquotaCofins = Existente({"AliquotaCofins", "aliq_cofins"})
         If ColunaAliquotaCofins = "" Then
             ColunaAliquotaCofins = "AliquotaCofins"
-            Cria(criadas, "AliquotaCofins", num2, add)
+            Cria(criadas, "AliquotaCofins", tipoAliquota, add)
         End If
         Return criadas
     End Function

@@ -113,7 +113,7 @@ Public Class DAOEmpresa
     ''' written. True only when at least one row is affected.
     ''' </summary>
     Function Incluir(ByVal Empresa As Empresa) As Boolean
-        Dim R As Boolean = False
+        Dim Retorno As Boolean = False
         Try
             Dim StrSql As String = ""
             StrSql = "Insert into Empresa (Razao, Endereco, Bairro, Cidade, Numero, Estado, CEP, Fone, Fax, CGC,"
@@ -137,19 +137,19 @@ Public Class DAOEmpresa
             "'" & TextoSql(Empresa.InscricaoEstadual) & "')"
             ClUtil.IniciaBase()
             If ClAcesso.ExecutaSql(StrSql, False, 0) > 0 Then
-                R = True
+                Retorno = True
             End If
         Catch ex As Exception
             Erro = ex.Message
         End Try
-        Return R
+        Return Retorno
     End Function
     ''' <summary>
     ''' A Codigo of 0 returns False without a query. InscricaoMunicipal is written here but not by
     ''' Incluir. False when no row has this code.
     ''' </summary>
     Function Alterar(ByVal Empresa As Empresa) As Boolean
-        Dim R As Boolean = False
+        Dim Retorno As Boolean = False
         If Empresa.Codigo <> 0 Then
             Try
                 Dim StrSql As String = ""
@@ -174,19 +174,19 @@ Public Class DAOEmpresa
                 " Where codigo=" & Empresa.Codigo
                 ClUtil.IniciaBase()
                 If ClAcesso.ExecutaSql(StrSql, False, 0) > 0 Then
-                    R = True
+                    Retorno = True
                 End If
             Catch ex As Exception
                 Erro = ex.Message
             End Try
         End If
-        Return R
+        Return Retorno
     End Function
     ''' <summary>
     ''' A Codigo of 0 returns False without a query. False also when no row has this code.
     ''' </summary>
     Function Excluir(ByVal Codigo As Long) As Boolean
-        Dim R As Boolean = False
+        Dim Retorno As Boolean = False
         If Codigo <> 0 Then
             Try
                 Dim StrSql As String = ""
@@ -195,12 +195,12 @@ Public Class DAOEmpresa
                 " Where codigo=" & Codigo
                 ClUtil.IniciaBase()
                 If ClAcesso.ExecutaSql(StrSql, False, 0) > 0 Then
-                    R = True
+                    Retorno = True
                 End If
             Catch ex As Exception
                 Erro = ex.Message
             End Try
         End If
-        Return R
+        Return Retorno
     End Function
 End Class

@@ -33,13 +33,13 @@ Public Class DaoCedente
 
     End Function
 
-    Public Function Incluir(Lista As PCedente) As Boolean Implements ICedente.Incluir
+    Public Function Incluir(LcCedente As PCedente) As Boolean Implements ICedente.Incluir
 
-        Return FabricaCedente.CriaContasReceber().Incluir(Lista)
+        Return FabricaCedente.CriaContasReceber().Incluir(LcCedente)
 
     End Function
-    Public Function Alterar(Lista As PCedente) As Boolean Implements ICedente.Alterar
-        Return FabricaCedente.CriaContasReceber().Alterar(Lista)
+    Public Function Alterar(LcCedente As PCedente) As Boolean Implements ICedente.Alterar
+        Return FabricaCedente.CriaContasReceber().Alterar(LcCedente)
     End Function
     Public Function AtualizaNumeroRemessa(LcCodigo As Integer) As Boolean Implements ICedente.AtualizaNumeroRemessa
         Return FabricaCedente.CriaContasReceber().AtualizaNumeroRemessa(LcCodigo)

@@ -19,7 +19,7 @@ Public Class FornecedorDapper
     ''' returned, so a non-empty list can come with an error.
     ''' </summary>
     Private Function CriaLista(dados As IEnumerable(Of IDictionary(Of String, Object))) As List(Of Fornecedor)
-        Dim c As New List(Of Fornecedor)
+        Dim Fornecedores As New List(Of Fornecedor)
 
         Try
             For Each linha As IDictionary(Of String, Object) In dados
@@ -41,13 +41,13 @@ Public Class FornecedorDapper
                 LC.Fax = UtilNFe.GetValorString(linha, "Fax")
                 LC.Email = UtilNFe.GetValorString(linha, "Email")
                 LC.Obs = UtilNFe.GetValorString(linha, "Obs")
-                c.Add(LC)
+                Fornecedores.Add(LC)
             Next
         Catch ex As Exception
             Erro = ex.Message
         End Try
 
-        Return c
+        Return Fornecedores
     End Function
 
     ''' <summary>
@@ -59,7 +59,7 @@ Public Class FornecedorDapper
                           Optional Classificar As Classificacao = Classificacao.Nome,
                           Optional Decrescente As Boolean = False,
                           Optional Atividade As String = "") As List(Of Fornecedor)
-        Dim c As New List(Of Fornecedor)
+        Dim Fornecedores As New List(Of Fornecedor)
         Try
             Dim sql = "SELECT * FROM tblFornecedor"
             Dim parametros = New DynamicParameters
@@ -87,7 +87,7 @@ Public Class FornecedorDapper
                 sql = sql & " WHERE " & String.Join(" AND ", condicoes)
             End If
 
-            Dim _Lista As IEnumerable(Of IDictionary(Of String, Object))
+            Dim Dados As IEnumerable(Of IDictionary(Of String, Object))
 
             ' A Classificar value outside the enum adds no ORDER BY, so rows come back in whatever
             ' order the database gives.
@@ -108,13 +108,13 @@ Public Class FornecedorDapper
 
             ' Buffered, so every row is read before the reader closes. Dapper's dynamic rows
             ' implement IDictionary(Of String, Object), which is what makes the Cast work.
-            _Lista = Me.Conexao.Query(sql, parametros, Me.Transacao, True).Cast(Of IDictionary(Of String, Object))()
+            Dados = Me.Conexao.Query(sql, parametros, Me.Transacao, True).Cast(Of IDictionary(Of String, Object))()
 
-            c = CriaLista(_Lista)
+            Fornecedores = CriaLista(Dados)
         Catch ex As Exception
             Erro = ex.Message
         End Try
-        Return c
+        Return Fornecedores
     End Function
 
     ''' <summary>

@@ -34,17 +34,17 @@ Public Module Geral
     ''' called.
     ''' </summary>
     Public Sub IniciaClasseLog()
-        Dim Co As New DAOEmpresa
-        Dim ColempresaLog As New List(Of Empresa)
-        ColempresaLog = Co.Lista(0, "", False)
+        Dim Dao As New DAOEmpresa
+        Dim Empresas As New List(Of Empresa)
+        Empresas = Dao.Lista(0, "", False)
 
         ClLog = Aplicacao.Inicia()
         ClLog.CaminhogravarArquivo = GlCaminhoLog
         ClLog.IDArquivoImagem = 0
         ClLog.NomeAplicacao = GlNomeProjeto
         ' Only the first company returned is used. With no company, NomeEmpresa is left unset.
-        If ColempresaLog.Count > 0 Then
-            ClLog.NomeEmpresa = ColempresaLog.Item(0).Razao
+        If Empresas.Count > 0 Then
+            ClLog.NomeEmpresa = Empresas.Item(0).Razao
         End If
         ClLog.NomeUsuario = GlUsuario
     End Sub
@@ -53,17 +53,17 @@ Public Module Geral
         ' Any failing statement is skipped and the next one runs. If Lista fails, the list created
         ' above stays empty, and the log object is still set up without a company name.
         On Error Resume Next
-        Dim Co As New DAOEmpresa
-        Dim ColempresaLog As New List(Of Empresa)
-        ColempresaLog = Co.Lista(0, "", False)
+        Dim Dao As New DAOEmpresa
+        Dim Empresas As New List(Of Empresa)
+        Empresas = Dao.Lista(0, "", False)
 
         ClLogErro = GravaErro.Inicia()
         ClLogErro.CaminhoGravarArquivo = GlCaminhoLog
         ClLogErro.IDArquivoImagem = 0
         ClLogErro.NomeAplicacao = GlNomeProjeto
         ' Assigns ClLog.NomeEmpresa, so it depends on IniciaClasseLog having set ClLog first.
-        If ColempresaLog.Count > 0 Then
-            ClLog.NomeEmpresa = ColempresaLog.Item(0).Razao
+        If Empresas.Count > 0 Then
+            ClLog.NomeEmpresa = Empresas.Item(0).Razao
         End If
         ClLogErro.NomeUsuario = GlUsuario
     End Sub

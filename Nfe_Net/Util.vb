@@ -70,10 +70,10 @@ Public Class Util
     'Ajusta o numero de decimais e separa decimais e parte inteira
     Public Function AcertaNumero(ByVal LcNumero As String, ByVal LcTamaDecimal As Long) As String
         Dim LcResul As String
-        Dim LcPatemInteira As String = "", LcPartSeparada As String = ""
+        Dim LcParteInteira As String = "", LcPartSeparada As String = ""
         Dim LcParteDecimal As String = ""
         Dim LcCont As Long
-        Dim LcFalg As Integer = 0
+        Dim LcFlag As Integer = 0
         Dim LcZeros As String = ""
         Dim LcConta As Long
 
@@ -87,25 +87,25 @@ Public Class Util
         For LcCont = 1 To Len(LcNumero)
             LcPartSeparada = Mid(LcNumero, LcCont, 1)
             If (LcPartSeparada = ",") Or (LcPartSeparada = ".") Then
-                LcFalg = -1
+                LcFlag = -1
             End If
-            If LcFalg = 0 Then
-                LcPatemInteira = LcPatemInteira + LcPartSeparada
+            If LcFlag = 0 Then
+                LcParteInteira = LcParteInteira + LcPartSeparada
             Else
                 If (LcPartSeparada <> ",") And (LcPartSeparada <> ".") Then
                     LcParteDecimal = LcParteDecimal + LcPartSeparada
                 End If
             End If
         Next
-        If Len(LcPatemInteira) = 0 Then
-            LcPatemInteira = "0"
+        If Len(LcParteInteira) = 0 Then
+            LcParteInteira = "0"
         End If
         For LcConta = 1 To LcTamaDecimal
             LcZeros = LcZeros + "0"
         Next
         LcParteDecimal = (Microsoft.VisualBasic.Left(LcParteDecimal + LcZeros, LcTamaDecimal))
 
-        LcResul = LcPatemInteira + "," + LcParteDecimal
+        LcResul = LcParteInteira + "," + LcParteDecimal
         Return (LcResul)
     End Function
 
@@ -123,21 +123,21 @@ Public Class Util
 
     End Sub
     'Function que gera extenso 
-    Public Function GeraExtenso(ByVal LcExtenso As Double) As String
-        Dim LcContrCo As Integer
+    Public Function GeraExtenso(ByVal Valor As Double) As String
+        Dim LcContador As Integer
         Dim LcLetra As String
         Dim LcTamaString As Integer
-        Dim LcExtento As String
+        Dim LcExtenso As String
         Dim LcTextoExtenso As String
         Dim LcTeste As String = ""
 
         On Error GoTo LcErro
-        LcExtento = Space(512)
-        Call Extenso(LcExtenso, LcExtento)
-        LcTextoExtenso = Trim(LcExtento)
+        LcExtenso = Space(512)
+        Call Extenso(Valor, LcExtenso)
+        LcTextoExtenso = Trim(LcExtenso)
         LcTamaString = 1
-        For LcContrCo = 1 To Len(LcTextoExtenso)
-            LcLetra = Mid(LcTextoExtenso, LcContrCo, 1)
+        For LcContador = 1 To Len(LcTextoExtenso)
+            LcLetra = Mid(LcTextoExtenso, LcContador, 1)
             If LcTamaString <> 0 Then
                 LcTamaString = 0
             End If
