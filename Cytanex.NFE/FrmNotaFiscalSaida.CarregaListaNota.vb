@@ -27,7 +27,7 @@ Partial Public Class FrmNotaFiscalSaida
         Try
 
             ' List_Cliente must already hold the customer at index 0.
-            Dim difalPadrao = DirectCast(New ADODifalPadraoRepository().ObterPorEstado(List_Cliente(0).Estado), DifalPadrao)
+            Dim difalPadrao = New ADODifalPadraoRepository().ObterPorEstado(List_Cliente(0).Estado)
 
             ' Takes the CFOP code before the first "-", e.g. "5102 - Venda" gives "5102".
             Dim finalidade As String = TxtCfop.Text.Split("-").FirstOrDefault().Trim()

@@ -505,7 +505,7 @@ Partial Public Class FrmNotaFiscalSaida
         ' configuration allows it. The value must be a positive number, and it is applied to the
         ' first item only. For example, a base of 1000.00 at 18% gives 180.00. Math.Round uses
         ' banker's rounding by default.
-        If (FinalidadeEmissao.Text = CStr("2- NF-e complementar") Or FinalidadeEmissao.Text = CStr("3- NF-e de ajuste") Or Variaveis.ConfigSoma.PermiteCalculoICMSSimples) AndAlso IsNumeric(TxtBaseCalculoIcms.Text) AndAlso CDec(TxtBaseCalculoIcms.Text) > 0 Then
+        If (FinalidadeEmissao.Text = "2- NF-e complementar" Or FinalidadeEmissao.Text = "3- NF-e de ajuste" Or Variaveis.ConfigSoma.PermiteCalculoICMSSimples) AndAlso IsNumeric(TxtBaseCalculoIcms.Text) AndAlso CDec(TxtBaseCalculoIcms.Text) > 0 Then
 
             If List_NotaDados.Count > 0 Then
 
@@ -533,7 +533,7 @@ Partial Public Class FrmNotaFiscalSaida
 
     Private Sub TxtValorIcms_LostFocus(sender As Object, e As EventArgs) Handles TxtValorIcms.LostFocus
 
-        If (FinalidadeEmissao.Text = CStr("2- NF-e complementar") Or FinalidadeEmissao.Text = CStr("3- NF-e de ajuste") Or Variaveis.ConfigSoma.PermiteCalculoICMSSimples) AndAlso IsNumeric(TxtValorIcms.Text) AndAlso CDec(TxtValorIcms.Text) > 0 Then
+        If (FinalidadeEmissao.Text = "2- NF-e complementar" Or FinalidadeEmissao.Text = "3- NF-e de ajuste" Or Variaveis.ConfigSoma.PermiteCalculoICMSSimples) AndAlso IsNumeric(TxtValorIcms.Text) AndAlso CDec(TxtValorIcms.Text) > 0 Then
 
             If List_NotaDados.Count > 0 Then
 
@@ -564,7 +564,7 @@ Partial Public Class FrmNotaFiscalSaida
 
         ' A service type starting with "5" needs XML version "4.00" exactly. Focus goes back to
         ' the field when it does not match.
-        If Microsoft.VisualBasic.Left(TipoAtendimento.Text, 1) = "5" And versao <> CStr("4.00") Then
+        If Microsoft.VisualBasic.Left(TipoAtendimento.Text, 1) = "5" And versao <> "4.00" Then
 
             MsgBox("Tipo de atendimento disponivel somente na verão 4.00", MsgBoxStyle.Information, "Aviso")
             TipoAtendimento.Focus()
