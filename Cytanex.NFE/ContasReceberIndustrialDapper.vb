@@ -224,9 +224,7 @@ Public Class ContasReceberIndustrialDapper
 
     Public Function TemContasAtrasadas(CodigoCliente As Long) As Single Implements IContasReceber.TemContasAtrasadas
 
-        Dim Resp As Single = 0
-
-        Return Resp
+        Return 0
 
     End Function
 

@@ -23,19 +23,16 @@ Public Class DAOSintegraDapper
         ''' SistemaDBF is forwarded unchanged and defaults to False.
         ''' </summary>
         Public Function BuscaNota(ByVal dataI As Date, ByVal DataF As Date, Optional ByVal SistemaDBF As Boolean = False) As List(Of notaFiscalParaSintegra)
-            Dim NumeroNotas = FabricaEntradaSintegra.CriaSintegra.BuscaNota(dataI, DataF, SistemaDBF)
-            Return NumeroNotas
+            Return FabricaEntradaSintegra.CriaSintegra.BuscaNota(dataI, DataF, SistemaDBF)
         End Function
         Public Function BuscaDadosNota(ByVal CodigoNota As Long, Optional ByVal SistemaDBF As Boolean = False) As List(Of NotaFiscalDadosParaSintegra)
-            Dim DadosNota = FabricaEntradaSintegra.CriaSintegra.BuscaDadosNota(CodigoNota, SistemaDBF)
-            Return DadosNota
+            Return FabricaEntradaSintegra.CriaSintegra.BuscaDadosNota(CodigoNota, SistemaDBF)
         End Function
         ''' <summary>
         ''' Same source note as BuscaDadosNota, with its items grouped by CFOP.
         ''' </summary>
         Public Function BuscaDadosNotaAgrupadoCFOP(ByVal CodigoNota As Long, Optional ByVal SistemaDBF As Boolean = False) As List(Of NotaFiscalDadosParaSintegraCFOP)
-            Dim DadosNota = FabricaEntradaSintegra.CriaSintegra.BuscaDadosNotaAgrupadoCFOP(CodigoNota, SistemaDBF)
-            Return DadosNota
+            Return FabricaEntradaSintegra.CriaSintegra.BuscaDadosNotaAgrupadoCFOP(CodigoNota, SistemaDBF)
         End Function
     End Class
 
@@ -48,16 +45,13 @@ Public Class DAOSintegraDapper
             MyBase.New(conn, transaction)
         End Sub
         Public Function BuscaNota(ByVal dataI As Date, ByVal DataF As Date) As List(Of notaFiscalParaSintegra)
-            Dim NumeroNotas = FabricaSaidaintegra.CriaSintegra.BuscaNota(dataI, DataF, False)
-            Return NumeroNotas
+            Return FabricaSaidaintegra.CriaSintegra.BuscaNota(dataI, DataF, False)
         End Function
         Public Function BuscaDadosNota(ByVal CodigoNota As Long) As List(Of NotaFiscalDadosParaSintegra)
-            Dim DadosNota = FabricaSaidaintegra.CriaSintegra.BuscaDadosNota(CodigoNota, False)
-            Return DadosNota
+            Return FabricaSaidaintegra.CriaSintegra.BuscaDadosNota(CodigoNota, False)
         End Function
         Public Function BuscaDadosNotaAgrupadoCFOP(ByVal CodigoNota As Long) As List(Of NotaFiscalDadosParaSintegraCFOP)
-            Dim DadosNota = FabricaSaidaintegra.CriaSintegra.BuscaDadosNotaAgrupadoCFOP(CodigoNota, False)
-            Return DadosNota
+            Return FabricaSaidaintegra.CriaSintegra.BuscaDadosNotaAgrupadoCFOP(CodigoNota, False)
         End Function
     End Class
 

@@ -3,10 +3,9 @@
 ''' </summary>
 Public Class FabricaTipoMonetario
     Public Shared Function CriaTipoMonetario() As ITipoMonetario
-        Dim TipoSombreltaBase As String = BeltaRex.UtilNFe.Gl_SistemaImplementado.ToUpper
         ' Comparison ignores case because of ToUpper. An unknown variant returns Nothing, so
         ' callers must check.
-        Select Case TipoSombreltaBase
+        Select Case BeltaRex.UtilNFe.Gl_SistemaImplementado.ToUpper
             Case "SELVINIX"
                 Return New TipoMonetarioSelvinix
             Case "FENRAVAN"

@@ -159,9 +159,7 @@ Public Class FrmConsultaNFE
         soapDoc.PreserveWhitespace = True
         soapDoc.LoadXml(soapXml)
 
-        Dim node As XmlNode = soapDoc.SelectSingleNode("//*[local-name()='procEventoNFe' and namespace-uri()='http://www.portalfiscal.inf.br/nfe']")
-
-        Return node
+        Return soapDoc.SelectSingleNode("//*[local-name()='procEventoNFe' and namespace-uri()='http://www.portalfiscal.inf.br/nfe']")
     End Function
     Public Function RecuperaXmlCancelamento(ChaveAcesso As String, NumeroNota As String, RetornoSoap As String) As Boolean
         Try
@@ -1282,9 +1280,7 @@ Public Class FrmConsultaNFE
         Caminho = BeltaRex.Variaveis.ConfiguracaoNFE.Caminhoenviados
 
         ' 110111 is the NF-e cancellation event type, and 01 its sequence number.
-        Dim Saida As String = Variaveis.LocalizaArquivo(Caminho, Chave & "_110111_01-procEventoNFe.xml")
-
-        Return Saida
+        Return Variaveis.LocalizaArquivo(Caminho, Chave & "_110111_01-procEventoNFe.xml")
     End Function
 
     Public Sub SalvaArquivoCancelamento(Nfe As String, LcChave As String)

@@ -92,8 +92,7 @@ Public Class emitenteFenravan
     Public Function InciciaAcessoBase() As AcessoDadosST Implements IEmitente.InciciaAcessoBase
 
         Try
-            Dim sBase = Variaveis.IniciaBase(Nothing, False)
-            Return sBase
+            Return Variaveis.IniciaBase(Nothing, False)
         Catch ex As Exception
             Dim tE As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim PosIni As String() = Split(ex.ToString.ToUpper, "LINE")

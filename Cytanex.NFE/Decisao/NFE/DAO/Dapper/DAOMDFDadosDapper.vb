@@ -29,8 +29,7 @@ Public Class DAOMDFDadosDapper
     ''' </summary>
     Public Function BuscaPorChaveAcessoECodigoMDF(ByVal chaveAcesso As String, ByVal codigoMDF As Integer) As MDFDados
         Dim parametros = New With {.ChaveAcesso = chaveAcesso, .CodigoMDF = codigoMDF}
-        Dim dadosNota = Me.QuerySingleOrDefault(Of MDFDados)("SELECT Codigo, CodigoMDF, NumeroNfe, ChaveAcesso, Cliente, Valor FROM MDFDados (NOLOCK) WHERE ChaveAcesso = @ChaveAcesso AND CodigoMDF = @CodigoMDF", parametros)
-        Return dadosNota
+        Return Me.QuerySingleOrDefault(Of MDFDados)("SELECT Codigo, CodigoMDF, NumeroNfe, ChaveAcesso, Cliente, Valor FROM MDFDados (NOLOCK) WHERE ChaveAcesso = @ChaveAcesso AND CodigoMDF = @CodigoMDF", parametros)
     End Function
 
     ''' <summary>
@@ -39,8 +38,7 @@ Public Class DAOMDFDadosDapper
     ''' </summary>
     Public Function ListaPorCodigoMDF(ByVal codigoMDF As Integer) As List(Of MDFDados)
         Dim parametros = New With {.CodigoMDF = codigoMDF}
-        Dim dadosNota = Me.Query(Of MDFDados)("SELECT Codigo, CodigoMDF, NumeroNfe, ChaveAcesso, Cliente, Valor FROM MDFDados (NOLOCK) WHERE CodigoMDF = @CodigoMDF ORDER BY Codigo", parametros).ToList
-        Return dadosNota
+        Return Me.Query(Of MDFDados)("SELECT Codigo, CodigoMDF, NumeroNfe, ChaveAcesso, Cliente, Valor FROM MDFDados (NOLOCK) WHERE CodigoMDF = @CodigoMDF ORDER BY Codigo", parametros).ToList
     End Function
 
     Public Function Insere(ByVal codigoMDF As Integer, ByVal numeroNfe As String, ByVal chaveAcesso As String, ByVal cliente As String, ByVal valor As Decimal) As Boolean
@@ -66,13 +64,11 @@ Public Class DAOMDFDadosDapper
     ''' </summary>
     Public Function ContaPorCodigoMDF(ByVal codigoMDF As Integer) As Integer
         Dim parametros = New With {.CodigoMDF = codigoMDF}
-        Dim result = Me.ExecuteScalar(Of Integer)("SELECT COUNT(*) FROM MDFDados WHERE CodigoMDF = @CodigoMDF", parametros)
-        Return result
+        Return Me.ExecuteScalar(Of Integer)("SELECT COUNT(*) FROM MDFDados WHERE CodigoMDF = @CodigoMDF", parametros)
     End Function
     Public Function BuscaPorCodigo(ByVal codigo As Long) As MDFDados
         Dim parametros = New With {.Codigo = codigo}
-        Dim dadosNota = Me.QuerySingleOrDefault(Of MDFDados)("SELECT Codigo, CodigoMDF, NumeroNfe, ChaveAcesso, Cliente, Valor FROM MDFDados WHERE Codigo = @Codigo", parametros)
-        Return dadosNota
+        Return Me.QuerySingleOrDefault(Of MDFDados)("SELECT Codigo, CodigoMDF, NumeroNfe, ChaveAcesso, Cliente, Valor FROM MDFDados WHERE Codigo = @Codigo", parametros)
     End Function
     ''' <summary>
     ''' Also returns False when the manifest already had no rows, so False does not mean the delete

@@ -15,9 +15,7 @@ Public Class DAOMDFDapper
         MyBase.New(nomeProjeto, sistemaImplementado)
     End Sub
     Public Function Insere(ByVal mdf As MDF) As Integer
-        Dim parameters = mdf
-        Dim mdfId = Me.ExecuteScalar(Of Integer)("INSERT INTO MDF (NumeroMDF,ChaveAcesso,Protocolo,Emissao,HoraEmissao,DataViagem,HoraViagrem,FormaEmissao,TipoEmitente,TipoTransportador,Modalidade,UFCarregamento,CodCidadeCarregamento,NomeCidadeCarregamento,UFDesCarregamento,CodCidadeDesCarregamento,NomeCidadeDesCarregamento,RNTRC,Placa,UFVeiculo,Tara,TipoRodado,TipoCarroceria,Motorista,CPF_CNPJ_Motorista,Status,Modelo,Serie,IBGECidadeCarregamento,IBGECidadeDesCarregamento) VALUES (@NumeroMDF,@ChaveAcesso,@Protocolo,@Emissao,@HoraEmissao,@DataViagem,@HoraViagrem,@FormaEmissao,@TipoEmitente,@TipoTransportador,@Modalidade,@UFCarregamento,@CodCidadeCarregamento,@NomeCidadeCarregamento,@UFDesCarregamento,@CodCidadeDesCarregamento,@NomeCidadeDesCarregamento,@RNTRC,@Placa,@UFVeiculo,@Tara,@TipoRodado,@TipoCarroceria,@Motorista,@CPF_CNPJ_Motorista,@Status,@Modelo,@Serie,@IBGECidadeCarregamento,@IBGECidadeDesCarregamento);SELECT CAST(SCOPE_IDENTITY() as int)", parameters)
-        Return mdfId
+        Return Me.ExecuteScalar(Of Integer)("INSERT INTO MDF (NumeroMDF,ChaveAcesso,Protocolo,Emissao,HoraEmissao,DataViagem,HoraViagrem,FormaEmissao,TipoEmitente,TipoTransportador,Modalidade,UFCarregamento,CodCidadeCarregamento,NomeCidadeCarregamento,UFDesCarregamento,CodCidadeDesCarregamento,NomeCidadeDesCarregamento,RNTRC,Placa,UFVeiculo,Tara,TipoRodado,TipoCarroceria,Motorista,CPF_CNPJ_Motorista,Status,Modelo,Serie,IBGECidadeCarregamento,IBGECidadeDesCarregamento) VALUES (@NumeroMDF,@ChaveAcesso,@Protocolo,@Emissao,@HoraEmissao,@DataViagem,@HoraViagrem,@FormaEmissao,@TipoEmitente,@TipoTransportador,@Modalidade,@UFCarregamento,@CodCidadeCarregamento,@NomeCidadeCarregamento,@UFDesCarregamento,@CodCidadeDesCarregamento,@NomeCidadeDesCarregamento,@RNTRC,@Placa,@UFVeiculo,@Tara,@TipoRodado,@TipoCarroceria,@Motorista,@CPF_CNPJ_Motorista,@Status,@Modelo,@Serie,@IBGECidadeCarregamento,@IBGECidadeDesCarregamento);SELECT CAST(SCOPE_IDENTITY() as int)", mdf)
     End Function
 
     ''' <summary>
@@ -25,8 +23,7 @@ Public Class DAOMDFDapper
     ''' Codigo.
     ''' </summary>
     Public Function Atualiza(ByVal mdf As MDF) As Boolean
-        Dim parameters = mdf
-        Dim result = Me.Execute("UPDATE MDF SET NumeroMDF=@NumeroMDF,ChaveAcesso=@ChaveAcesso,Protocolo=@Protocolo,Emissao=@Emissao,HoraEmissao=@HoraEmissao,DataViagem=@DataViagem,HoraViagrem=@HoraViagrem,FormaEmissao=@FormaEmissao,TipoEmitente=@TipoEmitente,TipoTransportador=@TipoTransportador,Modalidade=@Modalidade,UFCarregamento=@UFCarregamento,CodCidadeCarregamento=@CodCidadeCarregamento,NomeCidadeCarregamento=@NomeCidadeCarregamento,UFDesCarregamento=@UFDesCarregamento,CodCidadeDesCarregamento=@CodCidadeDesCarregamento,NomeCidadeDesCarregamento=@NomeCidadeDesCarregamento,RNTRC=@RNTRC,Placa=@Placa,UFVeiculo=@UFVeiculo,Tara=@Tara,TipoRodado=@TipoRodado,TipoCarroceria=@TipoCarroceria,Motorista=@Motorista,CPF_CNPJ_Motorista=@CPF_CNPJ_Motorista,Status=@Status,Modelo=@Modelo,Serie=@Serie,IBGECidadeCarregamento=@IBGECidadeCarregamento,IBGECidadeDesCarregamento=@IBGECidadeDesCarregamento WHERE Codigo=@Codigo", parameters)
+        Dim result = Me.Execute("UPDATE MDF SET NumeroMDF=@NumeroMDF,ChaveAcesso=@ChaveAcesso,Protocolo=@Protocolo,Emissao=@Emissao,HoraEmissao=@HoraEmissao,DataViagem=@DataViagem,HoraViagrem=@HoraViagrem,FormaEmissao=@FormaEmissao,TipoEmitente=@TipoEmitente,TipoTransportador=@TipoTransportador,Modalidade=@Modalidade,UFCarregamento=@UFCarregamento,CodCidadeCarregamento=@CodCidadeCarregamento,NomeCidadeCarregamento=@NomeCidadeCarregamento,UFDesCarregamento=@UFDesCarregamento,CodCidadeDesCarregamento=@CodCidadeDesCarregamento,NomeCidadeDesCarregamento=@NomeCidadeDesCarregamento,RNTRC=@RNTRC,Placa=@Placa,UFVeiculo=@UFVeiculo,Tara=@Tara,TipoRodado=@TipoRodado,TipoCarroceria=@TipoCarroceria,Motorista=@Motorista,CPF_CNPJ_Motorista=@CPF_CNPJ_Motorista,Status=@Status,Modelo=@Modelo,Serie=@Serie,IBGECidadeCarregamento=@IBGECidadeCarregamento,IBGECidadeDesCarregamento=@IBGECidadeDesCarregamento WHERE Codigo=@Codigo", mdf)
         Return result > 0
     End Function
     ''' <summary>
@@ -34,13 +31,11 @@ Public Class DAOMDFDapper
     ''' </summary>
     Public Function BuscaPorChaveAcesso(ByVal chaveAcesso As String) As MDF
         Dim parametros = New With {.ChaveAcesso = chaveAcesso}
-        Dim item = Me.QuerySingleOrDefault(Of MDF)("SELECT * FROM MDF WHERE ChaveAcesso = @ChaveAcesso", parametros)
-        Return item
+        Return Me.QuerySingleOrDefault(Of MDF)("SELECT * FROM MDF WHERE ChaveAcesso = @ChaveAcesso", parametros)
     End Function
     Public Function BuscaPorCodigo(ByVal codigo As Long) As MDF
         Dim parametros = New With {.Codigo = codigo}
-        Dim item = Me.QuerySingleOrDefault(Of MDF)("SELECT * FROM MDF WHERE Codigo = @Codigo", parametros)
-        Return item
+        Return Me.QuerySingleOrDefault(Of MDF)("SELECT * FROM MDF WHERE Codigo = @Codigo", parametros)
     End Function
     ''' <summary>
     ''' chave, cliente and emissaoI must not be Nothing, because .Length is read on them. With every
@@ -81,8 +76,7 @@ Public Class DAOMDFDapper
             End If
         End If
         query += " ORDER BY Codigo"
-        Dim notas = Me.Query(Of MDF)(query, parametros).ToList
-        Return notas
+        Return Me.Query(Of MDF)(query, parametros).ToList
     End Function
 
     ''' <summary>
@@ -109,8 +103,7 @@ Public Class DAOMDFDapper
     ''' reserve the number; it stays the same until GravaNumeroMDF stores it.
     ''' </summary>
     Public Function BuscaNumeroMDF() As Integer
-        Dim result = Me.ExecuteScalar(Of Integer)("SELECT ISNULL(MAX(numeroMDF), 0) + 1 FROM numeronota", Nothing)
-        Return result
+        Return Me.ExecuteScalar(Of Integer)("SELECT ISNULL(MAX(numeroMDF), 0) + 1 FROM numeronota", Nothing)
     End Function
     ''' <summary>
     ''' There is no WHERE clause, so every row of numeronota is set. With no rows, nothing is
