@@ -72,7 +72,7 @@ Public Class EmitenteAutoPecas : Implements IEmitente
             Erro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Erro.Metodo = "ClienteSelvinix.PCrialista" & Chr(13)
             Erro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente:" & Chr(13) & ex.Message, 16, "Erro alterando o Credito do Cliente")
+            MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         End Try
         Return Lista
     End Function
@@ -104,7 +104,7 @@ Public Class EmitenteAutoPecas : Implements IEmitente
             Erro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Erro.Metodo = "EmitenteSelvinix.RecuperaDadosEmitente" & Chr(13)
             Erro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & Chr(13) & ex.Message, 16, "Erro buscando os dados do Emitente")
+            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro buscando os dados do Emitente")
         End Try
         Return Lista
     End Function

@@ -37,7 +37,7 @@ Public Class FabricaEmitente
             Erro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Erro.Metodo = "FabricaEmitente.CriaEmitente" & Chr(13)
             Erro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro criando a Fabrica do Emitente:" & Chr(13) & ex.Message, 16, "Erro Criando Fabrica Emitente")
+            MsgBox("Ocorreu o seguinte erro criando a Fabrica do Emitente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro Criando Fabrica Emitente")
         End Try
         Return Emitente
     End Function
