@@ -18,7 +18,7 @@ Public Class UnidadeSelvinix
     Public Function InciciaAcessoBase() As AcessoDadosST
         Try
             Dim LocalBase As String = Variaveis.RecuperaLocalBaseAccess
-            Dim conn = AcessoDadosST.CriaInstancia("Access", AcessoDadosST.TipodoBanco.ACCESS, "", LocalBase, "", "", "")
+            Dim conn = AcessoDadosST.CriaInstancia(NomeInstancia, AcessoDadosST.TipodoBanco.ACCESS, "", LocalBase, "", "", "")
 
 
             Utilitarios.tipoBanco = conn.TipoBanco

@@ -45,7 +45,7 @@ Public Module Variaveis
             ClAcessoAccess = Nothing
             ClAcessoAccess = AcessoDadosST.GetClasseConexao
             ClAcessoAccess.BancoDados = strlocal
-            ClAcessoAccess.TipoBanco = 0
+            ClAcessoAccess.TipoBanco = AcessoDadosST.TipodoBanco.Access
             ClAcessoAccess.AbreConexao()
 
         Else
