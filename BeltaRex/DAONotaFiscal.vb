@@ -94,9 +94,9 @@ Public Class DAONotaFiscal
     ''' The factory's Erro is cleared first, so an error left by an earlier call is not copied
     ''' back as if this call had failed.
     ''' </summary>
-    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNotnga As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean
+    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNota As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean
         FabricaNota.CriaNotaFiscal(_conn, _trans).Erro = ""
-        Dim Retorno As Boolean = FabricaNota.CriaNotaFiscal(_conn, _trans).RegistraProtocolo_Status_Recibo(Codigo, Status, NumeroNotnga, Protocolo, NumeroRecibo, ChaveDeAcesso)
+        Dim Retorno As Boolean = FabricaNota.CriaNotaFiscal(_conn, _trans).RegistraProtocolo_Status_Recibo(Codigo, Status, NumeroNota, Protocolo, NumeroRecibo, ChaveDeAcesso)
         Erro = FabricaNota.CriaNotaFiscal(_conn, _trans).Erro
         Return Retorno
     End Function

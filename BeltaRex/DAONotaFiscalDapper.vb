@@ -86,12 +86,12 @@ Public Class DAONotaFiscalDapper
 
     End Function
 
-    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNotnga As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean
+    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNota As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean
 
         ' Reset before the call so a failure reported afterwards belongs to this call. It depends
         ' on the later CriaNotaFiscal calls reaching the same inner object.
         FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Erro = ""
-        Dim result As Boolean = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, Me._trans).RegistraProtocolo_Status_Recibo(Codigo, Status, NumeroNotnga, Protocolo, NumeroRecibo, ChaveDeAcesso)
+        Dim result As Boolean = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, Me._trans).RegistraProtocolo_Status_Recibo(Codigo, Status, NumeroNota, Protocolo, NumeroRecibo, ChaveDeAcesso)
         Me.Erro = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, Me._trans).Erro
 
         Return result

@@ -60,7 +60,7 @@ Public Interface INotaFiscal
 
     Function PesquisaHistorico(ByVal Nf As String, ByVal Chave As String, ByVal dataI As String, ByVal DataF As String, ByVal Cliente As String) As List(Of HistoricoNota)
 
-    Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNotnga As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean
+    Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNota As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean
 
     ''' <summary>
     ''' Sequencia is an Integer here, but BuscaSequencia returns a String, so callers convert

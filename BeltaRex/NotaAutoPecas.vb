@@ -157,7 +157,7 @@ Public Class NotaAutoPecas
         End Using
         Return retorno
     End Function
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNota As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim Retorno As Boolean = False
         Try
             Dim SqlCommand As String = "Update NotaFiscalSaida set status='" & Status.Replace("'", "''") & "',protocolonfe='" & Protocolo.Replace("'", "''") & "',NumeroRecibo='" & NumeroRecibo & "',ChaveAcesso='" & ChaveDeAcesso & "'"

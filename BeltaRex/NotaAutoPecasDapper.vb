@@ -235,7 +235,7 @@ Public Class NotaAutoPecasDapper
     ''' Updates status, protocol, receipt number and key of one note by codigo. True when a row
     ''' changed.
     ''' </summary>
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNota As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Try
 
             Dim sql As String

@@ -243,7 +243,7 @@ Public Class NotaFenravan
     ''' its Connection once committed or rolled back. Otherwise a local transaction is opened
     ''' and committed here.
     ''' </summary>
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNota As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim Ok As Boolean = False
 
         Dim Tran As SqlClient.SqlTransaction = Nothing

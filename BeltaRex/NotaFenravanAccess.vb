@@ -285,7 +285,7 @@ Public Class NotaFenravanAccess
 
     End Function
 
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNota As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim LcRetorno As Boolean = False
 
         ' Errors are not rethrown: the message goes to Erro and the result is False. A Status or

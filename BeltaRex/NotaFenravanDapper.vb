@@ -211,7 +211,7 @@ Partial Public Class NotaFenravanDapper
     ''' a finished _trans makes this method run and commit its own transaction instead. Errors go to
     ''' Erro and return False.
     ''' </summary>
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNota As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim resp As Boolean = False
         Dim Sql As String
         Dim transacao As SqlClient.SqlTransaction = Nothing

@@ -1818,7 +1818,7 @@ Public Class NotaIndustrial
     ''' instance's transaction. It commits on success and rolls back on failure, so it has to be the
     ''' last write of the unit of work. Errors go to Erro instead of being thrown.
     ''' </summary>
-    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNotnga As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, ByVal Status As String, ByVal NumeroNota As String, ByVal Protocolo As String, ByVal NumeroRecibo As String, ByVal ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim Retorno As Boolean = False
         Dim StInsert As String
         Try

@@ -869,7 +869,7 @@ Partial Public Class NotaIndustrialDapper
 
     End Function
 
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNota As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Try
 
             Dim sql As String = "UPDATE NotaFiscalSaida SET status = @status, protocoloNfe = @protocolo, NumeroRecibo = @numerorecibo, " &

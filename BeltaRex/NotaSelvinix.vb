@@ -1535,7 +1535,7 @@ Public Class NotaSelvinix
 
     End Function
 
-    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String,
+    Public Function RegistraProtocolo_Status_Recibo(ByVal Codigo As Long, Status As String, NumeroNota As String, Protocolo As String,
                                                     NumeroRecibo As String, ChaveDeAcesso As String) As Boolean _
         Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim ret As Boolean = False

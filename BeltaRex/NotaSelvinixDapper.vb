@@ -1848,7 +1848,7 @@ Public Class NotaSelvinixDapper
     ''' Null arguments are stored as empty strings. Any error returns False, with the message kept
     ''' in Erro.
     ''' </summary>
-    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNotnga As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
+    Public Function RegistraProtocolo_Status_Recibo(Codigo As Long, Status As String, NumeroNota As String, Protocolo As String, NumeroRecibo As String, ChaveDeAcesso As String) As Boolean Implements INotaFiscal.RegistraProtocolo_Status_Recibo
         Dim Retorno As Boolean = False
 
         Try
