@@ -187,8 +187,7 @@ Public Class Utilitarios
     End Function
 
     Friend Shared Function DirWinSystem() As String
-        Dim pasta As String = Application.StartupPath
-        Return pasta
+        Return Application.StartupPath
     End Function
     ''' <summary>
     ''' Encontra o nome completo do arquivo .ini de configuração do sistema

@@ -21,11 +21,9 @@ Public Class DAOCodigosCFOP
     Public Shadows Function Buscar(lcNumeroCFOP As String) As IEnumerable(Of CodigosCFOP)
         Dim lcSQL As String
         Dim lcParametro As DBParameter
-        Dim carula As IEnumerable(Of CodigosCFOP)
         lcSQL = "Select * From cfop where codigocfop = ?_codigoCFOP  and idempresa = ?_empresa"
         lcParametro = New DBParameter("?_codigoCFOP", System.Data.DbType.String, lcNumeroCFOP)
-        carula = SQLConn.Consulta(Of CodigosCFOP)(lcSQL, lcParametro)
-        Return carula
+        Return SQLConn.Consulta(Of CodigosCFOP)(lcSQL, lcParametro)
     End Function
 
 End Class

@@ -164,8 +164,7 @@ Public Class DAONotaFiscal
     ''' </summary>
     Public Function Pesquisa_Periodo_Emissao(ByVal DataI As Date, ByVal DataF As Date) As List(Of NotaFiscal)
 
-        Dim Rs As List(Of NotaFiscal) = FabricaNota.CriaNotaFiscal(_conn, _trans).Pesquisa_Periodo_Emissao(DataI, DataF)
-        Return Rs
+        Return FabricaNota.CriaNotaFiscal(_conn, _trans).Pesquisa_Periodo_Emissao(DataI, DataF)
     End Function
 
     Public Function Busca_Dados_Nota(ByVal Codigo_Nota As Long, Optional ByVal NumeroNF As String = "") As List(Of NotaFiscalDados)
@@ -222,8 +221,7 @@ Public Class DAONotaFiscal
     ''' </summary>
     Public Function Pesquisa_Para_Recuperar_XML(Optional ByVal NumeroNota As String = "", Optional ByVal CLiente As String = "", Optional ByVal DataI As String = "", Optional ByVal dataF As String = "") As List(Of NotaFiscal)
 
-        Dim Rs As List(Of NotaFiscal) = FabricaNota.CriaNotaFiscal(_conn, _trans).Pesquisa_Para_Recuperar_XML(NumeroNota, CLiente, DataI, dataF)
-        Return Rs
+        Return FabricaNota.CriaNotaFiscal(_conn, _trans).Pesquisa_Para_Recuperar_XML(NumeroNota, CLiente, DataI, dataF)
     End Function
 
     Public Function Pesquisa_Nota_Geral(Optional ByVal NumeroNota As String = "", Optional ByVal CLiente As String = "", Optional ByVal DataI As String = "", Optional ByVal dataF As String = "", Optional ByVal SoNF As Boolean = False, Optional ByVal Chave As String = "", Optional ByVal SoNaoCancelada As Boolean = False, Optional ByVal FalhaComunicacao As Boolean = False, Optional ByVal Rejeitadas As Boolean = False, Optional ByVal SomenteAutorizadas As Boolean = False, Optional ByVal SomenteInutilizadas As Boolean = False, Optional ByVal SomenteCanceladas As Boolean = False) As List(Of NotaFiscal)

@@ -206,8 +206,7 @@ Public Class DAONotaFiscalDapper
 
     Public Function Pesquisa_Para_Recuperar_XML(Optional ByVal NumeroNota As String = "", Optional ByVal CLiente As String = "", Optional ByVal DataI As String = "", Optional ByVal dataF As String = "") As List(Of Percistencia.NotaFiscal)
 
-        Dim lista As List(Of Percistencia.NotaFiscal) = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Pesquisa_Para_Recuperar_XML(NumeroNota, CLiente, DataI, dataF)
-        Return lista
+        Return FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Pesquisa_Para_Recuperar_XML(NumeroNota, CLiente, DataI, dataF)
 
     End Function
 
@@ -224,8 +223,7 @@ Public Class DAONotaFiscalDapper
 
     Public Function Pesquisa_Periodo_Numero_NFe(ByVal NFe_Inicio As Integer, ByVal NFe_Final As Integer) As List(Of Percistencia.NotaFiscal)
 
-        Dim lista As List(Of Percistencia.NotaFiscal) = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Pesquisa_Periodo_Numero_NFe(NFe_Inicio, NFe_Final)
-        Return lista
+        Return FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Pesquisa_Periodo_Numero_NFe(NFe_Inicio, NFe_Final)
 
     End Function
     Public Function GravaHistorico(ByVal Codigo As Long, ByVal Nota As String, ByVal Chave As String,

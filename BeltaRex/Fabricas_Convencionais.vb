@@ -4,8 +4,7 @@ Public Class FabricaNovoCST
     Public Shared Function CriaNovoCST() As IADOCSTNovoRegimeRepository
         ' Same as FabricaNovoCSTDapper: every call builds a repository that opens its own
         ' connection and transaction.
-        Dim NovoCst As IADOCSTNovoRegimeRepository = New ADOCSTNovoRegimeRepository()
-        Return NovoCst
+        Return New ADOCSTNovoRegimeRepository()
 
     End Function
 

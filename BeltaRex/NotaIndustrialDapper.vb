@@ -238,8 +238,7 @@ Partial Public Class NotaIndustrialDapper
     Public Function TotalNotaEmitida() As Integer Implements INotaFiscal.TotalNotaEmitida
         Try
             Dim sql As String = "SELECT COUNT(codigo) as total FROM NotaFiscalSaida"
-            Dim qtd = Dbc.QueryFirstOrDefault(Of Integer)(sql, Nothing, Dbt)
-            Return qtd
+            Return Dbc.QueryFirstOrDefault(Of Integer)(sql, Nothing, Dbt)
         Catch ex As Exception
             Erro = ex.Message
             Return 0
@@ -273,8 +272,7 @@ Partial Public Class NotaIndustrialDapper
             chave = ValidadorChaveAcesso.Normalizar(chave)
 
             Dim sql As String = "UPDATE NotaFiscalSaida SET ChaveAcesso = @chave WHERE codigo = @codigo"
-            Dim qtd = Dbc.Execute(sql, New With {.chave = chave, .codigo = Codigo}, Dbt) > 0
-            Return qtd
+            Return Dbc.Execute(sql, New With {.chave = chave, .codigo = Codigo}, Dbt) > 0
         Catch ex As Exception
             Erro = ex.Message
             Return False
@@ -318,8 +316,7 @@ Partial Public Class NotaIndustrialDapper
     Public Function GravaTransmitida(Codigo As Long) As Boolean Implements INotaFiscal.GravaTransmitida
         Try
             Dim sql As String = "UPDATE NotaFiscalSaida SET transmitida = true WHERE codigo = @codigo"
-            Dim qtd = Dbc.Execute(sql, New With {.Codigo = Codigo}, Dbt) > 0
-            Return qtd
+            Return Dbc.Execute(sql, New With {.Codigo = Codigo}, Dbt) > 0
         Catch ex As Exception
             Erro = ex.Message
             Return False
@@ -965,8 +962,7 @@ Partial Public Class NotaIndustrialDapper
                 Return False
             End If
             Dim sql As String = "DELETE FROM dadosNfSaida WHERE codnota = @codnota"
-            Dim qtd = Dbc.Execute(sql, New With {.codnota = CodigoNfe}, Dbt) > 0
-            Return qtd
+            Return Dbc.Execute(sql, New With {.codnota = CodigoNfe}, Dbt) > 0
         Catch ex As Exception
             Erro = ex.Message
             Return False

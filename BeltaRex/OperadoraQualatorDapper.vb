@@ -45,8 +45,7 @@ Public Class OperadoraQualatorDapper
         Try
             ' With Codigo of zero or less, no parameters are sent and every operator is returned.
             Dim parameters = If(Codigo > 0, New With {.Codigo = Codigo}, Nothing)
-            Dim resultado = _conn.Query(Of POperadora)(sql, parameters, _trans).ToList()
-            Return resultado
+            Return _conn.Query(Of POperadora)(sql, parameters, _trans).ToList()
         Catch ex As Exception
             Erro = ex.Message
             Return New List(Of POperadora)

@@ -1568,8 +1568,7 @@ Public Class ProdutoAutoPecasDapper
     Public Function BuscaGrupo(NomeGrupo As String) As Integer Implements IProduto.BuscaGrupo
         Try
             Dim sqlSelect As String = "SELECT Codigo FROM Grupo WHERE Nome = @nome"
-            Dim codigo As Integer = _conn.QueryFirstOrDefault(Of Integer)(sqlSelect, New With {.nome = NomeGrupo}, _trans)
-            Return codigo
+            Return _conn.QueryFirstOrDefault(Of Integer)(sqlSelect, New With {.nome = NomeGrupo}, _trans)
         Catch ex As Exception
             Erro = ex.Message
             Return 0
@@ -1580,8 +1579,7 @@ Public Class ProdutoAutoPecasDapper
             ' Matches by name alone. If several subgroups share a name, the first row returned
             ' wins.
             Dim sqlSelect As String = "SELECT Codigo FROM SubGrupo WHERE Nome = @nome"
-            Dim codigo As Integer = _conn.QueryFirstOrDefault(Of Integer)(sqlSelect, New With {.nome = NomeSubGrupo}, _trans)
-            Return codigo
+            Return _conn.QueryFirstOrDefault(Of Integer)(sqlSelect, New With {.nome = NomeSubGrupo}, _trans)
         Catch ex As Exception
             Erro = ex.Message
             Return 0

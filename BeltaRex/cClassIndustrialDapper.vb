@@ -61,8 +61,7 @@ Public Class cClassIndustrialDapper
         Try
             ' CSTIBSCBS is not a key here. When several rows share a CST the first one is
             ' returned, and with no ORDER BY which one is not fixed.
-            Dim _result As cClass = _conn.QueryFirstOrDefault(Of cClass)("SELECT Identificacao, CSTIBSCBS, DescricaoCSTIBSCBS, [cClassTrib], NomecClassTrib, DescricaocClassTrib, LcRedacao, LC21425, TipodeAliquota, [pRedIBS], [pRedCBS], [ind_RedutorBC], [ind_gTribRegular], [ind_CredPres], [indMono], [indMonoReten], [indMonoRet], [indMonoDif], Creditopara, [dIniVig], [dFimVig], DataAtualizacao FROM cClass WHERE [CSTIBSCBS] = @CST", New With {.CST = CST}, transaction:=_trans)
-            Return _result
+            Return _conn.QueryFirstOrDefault(Of cClass)("SELECT Identificacao, CSTIBSCBS, DescricaoCSTIBSCBS, [cClassTrib], NomecClassTrib, DescricaocClassTrib, LcRedacao, LC21425, TipodeAliquota, [pRedIBS], [pRedCBS], [ind_RedutorBC], [ind_gTribRegular], [ind_CredPres], [indMono], [indMonoReten], [indMonoRet], [indMonoDif], Creditopara, [dIniVig], [dFimVig], DataAtualizacao FROM cClass WHERE [CSTIBSCBS] = @CST", New With {.CST = CST}, transaction:=_trans)
         Catch ex As Exception
             RaiseEvent ErroOcorrido("Erro ao obter por CST: " & ex.Message)
             'Repassa o erro

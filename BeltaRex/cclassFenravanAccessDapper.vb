@@ -55,8 +55,7 @@ Public Class cClassFenravanAccessDapper
     Public Function ObterPorCST(CST As String) As cClass Implements IAdocClassRepository.ObterPorCST
         Try
             ' When several rows share the CST, one of them is returned, with no defined order.
-            Dim _result As cClass = _conn.QueryFirstOrDefault(Of cClass)("SELECT Identificacao, CSTIBSCBS, DescricaoCSTIBSCBS, cClassTrib, NomecClassTrib, DescricaocClassTrib, LcRedacao, LC21425, TipodeAliquota, pRedIBS, pRedCBS, ind_RedutorBC, ind_gTribRegular, ind_CredPres, indMono, indMonoReten, indMonoRet, indMonoDif, Creditopara, dIniVig, dFimVig, DataAtualizacao FROM cClass WHERE CSTIBSCBS = @CST", New With {.CST = CST}, transaction:=_trans)
-            Return _result
+            Return _conn.QueryFirstOrDefault(Of cClass)("SELECT Identificacao, CSTIBSCBS, DescricaoCSTIBSCBS, cClassTrib, NomecClassTrib, DescricaocClassTrib, LcRedacao, LC21425, TipodeAliquota, pRedIBS, pRedCBS, ind_RedutorBC, ind_gTribRegular, ind_CredPres, indMono, indMonoReten, indMonoRet, indMonoDif, Creditopara, dIniVig, dFimVig, DataAtualizacao FROM cClass WHERE CSTIBSCBS = @CST", New With {.CST = CST}, transaction:=_trans)
         Catch ex As Exception
             RaiseEvent ErroOcorrido("Erro ao obter por CST: " & ex.Message)
             'Repassa o erro
