@@ -275,8 +275,8 @@ Public Class FrmEmpresa
         ' Spaces are stripped too, e.g. "A. B-C Ltda" becomes "ABCLtda".
         Dim Nome As String = Razao.Text.Replace(".", "").Replace("-", "").Replace("/", "").Replace("\", "").Replace(" ", "")
         Dim CodigoUF As String = ""
-        Dim Banco As New AdoCidade
-        Dim ListaCidade As List(Of ALID005) = Banco.Lista("", "", Estado.Text, False)
+        Dim DaoCidades As New AdoCidade
+        Dim ListaCidade As List(Of ALID005) = DaoCidades.Lista("", "", Estado.Text, False)
         ' UF code comes from the first city listed for Estado.Text. When no city matches, the
         ' template gets an empty UnidadeFederativaCodigo.
         If ListaCidade.Count > 0 Then

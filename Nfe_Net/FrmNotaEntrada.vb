@@ -17,14 +17,14 @@ Public Class FrmNotaEntrada
     Public Sub LimpaCampos(ByVal controlPai As Form)
         ' Container controls are cleared recursively, but only when they are none of the types
         ' above.
-        For Each texto As Control In controlPai.Controls
+        For Each Controle As Control In controlPai.Controls
             Select Case True
-                Case TypeOf texto Is TextBox : CType(texto, TextBox).Text = String.Empty
-                Case TypeOf texto Is MaskedTextBox : CType(texto, MaskedTextBox).Text = String.Empty
-                Case TypeOf texto Is CheckBox : CType(texto, CheckBox).Checked = False
-                Case TypeOf texto Is ComboBox : CType(texto, ComboBox).SelectedValue = ""
-                Case TypeOf texto Is DataGridView : CType(texto, DataGridView).DataSource = Nothing : CType(texto, DataGridView).Rows.Clear()
-                Case texto.Controls.Count > 0 : LimpaCampos(texto)
+                Case TypeOf Controle Is TextBox : CType(Controle, TextBox).Text = String.Empty
+                Case TypeOf Controle Is MaskedTextBox : CType(Controle, MaskedTextBox).Text = String.Empty
+                Case TypeOf Controle Is CheckBox : CType(Controle, CheckBox).Checked = False
+                Case TypeOf Controle Is ComboBox : CType(Controle, ComboBox).SelectedValue = ""
+                Case TypeOf Controle Is DataGridView : CType(Controle, DataGridView).DataSource = Nothing : CType(Controle, DataGridView).Rows.Clear()
+                Case Controle.Controls.Count > 0 : LimpaCampos(Controle)
             End Select
         Next
 
@@ -74,12 +74,12 @@ Public Class FrmNotaEntrada
         CboEspecie.Refresh()
     End Sub
 
-    Private Sub CarregaDadosProduto(Optional Lc As Integer = 0)
+    Private Sub CarregaDadosProduto(Optional TipoBusca As Integer = 0)
         Try
-            ' Lc 1 matches on the product code and Lc 2 on the manufacturer code. When nothing
+            ' TipoBusca 1 matches on the product code and TipoBusca 2 on the manufacturer code. When nothing
             ' matches, the loop ends and all product fields are cleared.
             For I = 0 To ListaProd.Count - 1
-                Select Case Lc
+                Select Case TipoBusca
                     Case 1
                         ' A non-numeric product code leaves the fields as they are instead of
                         ' clearing them.
@@ -142,41 +142,41 @@ Public Class FrmNotaEntrada
 
     Public Function SalvarNota(ByVal LcFinalizar As Boolean) As Boolean
         Try
-            Dim Nfes As New NotaFiscalEntrada
+            Dim Nota As New NotaFiscalEntrada
 
-            Nfes.CodNFE = IIf(IsNumeric(CodNFE.Text) = False, 0, CodNFE.Text)
-            Nfes.NumNFE = numeronota.Text
-            Nfes.Emissao = DtEmissao.Text
-            Nfes.Entrada = DtEntrada.Text
-            Nfes.Especie = CboEspecie.Text
-            Nfes.ChaveAcesso = ChaveAcesso.Text
-            Nfes.ProtocoloAutorizacao = ProtocoloAutorizacao.Text
-            Nfes.Serie = Serie.Text
-            Nfes.MODELO = Modelo.Text
-            Nfes.CodFornec = CodFornecedor.Text
-            Nfes.Finalizado = LcFinalizar
+            Nota.CodNFE = IIf(IsNumeric(CodNFE.Text) = False, 0, CodNFE.Text)
+            Nota.NumNFE = numeronota.Text
+            Nota.Emissao = DtEmissao.Text
+            Nota.Entrada = DtEntrada.Text
+            Nota.Especie = CboEspecie.Text
+            Nota.ChaveAcesso = ChaveAcesso.Text
+            Nota.ProtocoloAutorizacao = ProtocoloAutorizacao.Text
+            Nota.Serie = Serie.Text
+            Nota.MODELO = Modelo.Text
+            Nota.CodFornec = CodFornecedor.Text
+            Nota.Finalizado = LcFinalizar
 
             'totalizadores
-            Nfes.TotalMerc = IIf(Not IsNumeric(VlrProdutos.Text), 0, VlrProdutos.Text)
-            Nfes.BaseCalcIcms = IIf(Not IsNumeric(BaseCalcICMS.Text), 0, BaseCalcICMS.Text)
-            Nfes.Icms = IIf(Not IsNumeric(VlrIcms.Text), 0, VlrIcms.Text)
-            Nfes.ValorIpi = IIf(Not IsNumeric(VlrIPI.Text), 0, VlrIPI.Text)
-            Nfes.BaseCalcSIcms = IIf(Not IsNumeric(BaseCalcICMSSub.Text), 0, BaseCalcICMSSub.Text)
-            Nfes.SubIcms = IIf(Not IsNumeric(ValorIcmsSub.Text), 0, ValorIcmsSub.Text)
-            Nfes.DiferencialCMS = IIf(Not IsNumeric(Diferenca.Text), 0, Diferenca.Text)
-            Nfes.Frete = IIf(Not IsNumeric(frete.Text), 0, frete.Text.Replace(",", "."))
-            Nfes.OutrasDesp = IIf(Not IsNumeric(OutrasDesp.Text), 0, OutrasDesp.Text.Replace(",", "."))
-            Nfes.Seguro = IIf(Not IsNumeric(Seguro.Text), 0, Seguro.Text.Replace(",", "."))
-            Nfes.TotalNFE = IIf(Not IsNumeric(TotalNota.Text), 0, TotalNota.Text)
+            Nota.TotalMerc = IIf(Not IsNumeric(VlrProdutos.Text), 0, VlrProdutos.Text)
+            Nota.BaseCalcIcms = IIf(Not IsNumeric(BaseCalcICMS.Text), 0, BaseCalcICMS.Text)
+            Nota.Icms = IIf(Not IsNumeric(VlrIcms.Text), 0, VlrIcms.Text)
+            Nota.ValorIpi = IIf(Not IsNumeric(VlrIPI.Text), 0, VlrIPI.Text)
+            Nota.BaseCalcSIcms = IIf(Not IsNumeric(BaseCalcICMSSub.Text), 0, BaseCalcICMSSub.Text)
+            Nota.SubIcms = IIf(Not IsNumeric(ValorIcmsSub.Text), 0, ValorIcmsSub.Text)
+            Nota.DiferencialCMS = IIf(Not IsNumeric(Diferenca.Text), 0, Diferenca.Text)
+            Nota.Frete = IIf(Not IsNumeric(frete.Text), 0, frete.Text.Replace(",", "."))
+            Nota.OutrasDesp = IIf(Not IsNumeric(OutrasDesp.Text), 0, OutrasDesp.Text.Replace(",", "."))
+            Nota.Seguro = IIf(Not IsNumeric(Seguro.Text), 0, Seguro.Text.Replace(",", "."))
+            Nota.TotalNFE = IIf(Not IsNumeric(TotalNota.Text), 0, TotalNota.Text)
 
-            Nfes.Sintegra = Sintegra.CheckState
+            Nota.Sintegra = Sintegra.CheckState
 
             ' A CodNFE of 0 means the note has no stored key yet, so it is inserted. Any other
             ' value updates the existing note.
-            If Nfes.CodNFE = 0 Then
-                SalvarNota = DaoNFE.Incluir(Nfes)
+            If Nota.CodNFE = 0 Then
+                SalvarNota = DaoNFE.Incluir(Nota)
             Else
-                SalvarNota = DaoNFE.Alterar(Nfes)
+                SalvarNota = DaoNFE.Alterar(Nota)
             End If
 
             ' The first entry of the reloaded list is shown as the saved note. If the list comes
@@ -184,35 +184,35 @@ Public Class FrmNotaEntrada
             ' Alterar already ran.
             ListaNFE = DaoNFE.Lista(0, "", "", "", 0, True)
 
-            Nfes = ListaNFE(0)
-            CarregaNota(Nfes)
+            Nota = ListaNFE(0)
+            CarregaNota(Nota)
 
         Catch ex As Exception
             SalvarNota = False
         End Try
     End Function
 
-    Public Sub CarregaNota(ByVal ListaNota As NotaFiscalEntrada)
+    Public Sub CarregaNota(ByVal Nota As NotaFiscalEntrada)
         ' Any failing assignment is skipped and the rest still run. A missing supplier code or a
         ' bad date only leaves that field unchanged.
         On Error Resume Next
-        CodNFE.Text = ListaNota.CodNFE
-        numeronota.Text = ListaNota.NumNFE
-        DtEmissao.Text = Format(ListaNota.Emissao, "dd/MM/yy")
-        DtEntrada.Text = Format(ListaNota.Entrada, "dd/MM/yy")
-        CboEspecie.Text = ListaNota.Especie
-        ChaveAcesso.Text = ListaNota.ChaveAcesso
-        ProtocoloAutorizacao.Text = ListaNota.ProtocoloAutorizacao
-        Serie.Text = ListaNota.Serie
-        Modelo.Text = ListaNota.MODELO
-        CodFornecedor.Text = ListaNota.CodFornec
-        LbFinalizado.Visible = ListaNota.Finalizado
+        CodNFE.Text = Nota.CodNFE
+        numeronota.Text = Nota.NumNFE
+        DtEmissao.Text = Format(Nota.Emissao, "dd/MM/yy")
+        DtEntrada.Text = Format(Nota.Entrada, "dd/MM/yy")
+        CboEspecie.Text = Nota.Especie
+        ChaveAcesso.Text = Nota.ChaveAcesso
+        ProtocoloAutorizacao.Text = Nota.ProtocoloAutorizacao
+        Serie.Text = Nota.Serie
+        Modelo.Text = Nota.MODELO
+        CodFornecedor.Text = Nota.CodFornec
+        LbFinalizado.Visible = Nota.Finalizado
         ' A True Boolean converts to -1, so True + 1 is 0 (disabled) and False + 1 is 1 (enabled).
         ' A finalized note locks saving, finalizing and item entry and deletion.
-        CmdSalvar.Enabled = ListaNota.Finalizado + 1
-        CmdFinalizar.Enabled = ListaNota.Finalizado + 1
-        CmdLancar.Enabled = ListaNota.Finalizado + 1
-        CmdExcluiItem.Enabled = ListaNota.Finalizado + 1
+        CmdSalvar.Enabled = Nota.Finalizado + 1
+        CmdFinalizar.Enabled = Nota.Finalizado + 1
+        CmdLancar.Enabled = Nota.Finalizado + 1
+        CmdExcluiItem.Enabled = Nota.Finalizado + 1
 
         For I = 0 To ListaForn.Count - 1
             ' The comparison is numeric, so "007" matches supplier 7.
@@ -223,18 +223,18 @@ Public Class FrmNotaEntrada
         Next
 
         'carrega totalizadores
-        VlrProdutos.Text = ListaNota.TotalMerc
-        BaseCalcICMS.Text = ListaNota.BaseCalcIcms
-        VlrIcms.Text = ListaNota.Icms
-        VlrIPI.Text = ListaNota.ValorIpi
-        BaseCalcICMSSub.Text = ListaNota.BaseCalcSIcms
-        ValorIcmsSub.Text = ListaNota.SubIcms
-        Diferenca.Text = ListaNota.DiferencialCMS
-        frete.Text = ListaNota.Frete
-        OutrasDesp.Text = ListaNota.OutrasDesp
-        Seguro.Text = ListaNota.Seguro
-        TotalNota.Text = ListaNota.TotalNFE
-        Sintegra.Checked = ListaNota.Sintegra
+        VlrProdutos.Text = Nota.TotalMerc
+        BaseCalcICMS.Text = Nota.BaseCalcIcms
+        VlrIcms.Text = Nota.Icms
+        VlrIPI.Text = Nota.ValorIpi
+        BaseCalcICMSSub.Text = Nota.BaseCalcSIcms
+        ValorIcmsSub.Text = Nota.SubIcms
+        Diferenca.Text = Nota.DiferencialCMS
+        frete.Text = Nota.Frete
+        OutrasDesp.Text = Nota.OutrasDesp
+        Seguro.Text = Nota.Seguro
+        TotalNota.Text = Nota.TotalNFE
+        Sintegra.Checked = Nota.Sintegra
     End Sub
 
     'carrega produtos da nota
@@ -280,24 +280,24 @@ Public Class FrmNotaEntrada
     Public Sub SalvarGrid()
         Try
             For I = 0 To gridprodutosnota.RowCount - 1
-                Dim itens_venda As New NFEProduto
-                itens_venda.Item = gridprodutosnota.Rows(I).Cells("Item").Value
-                itens_venda.CodMercadoria = gridprodutosnota.Rows(I).Cells("Codigo").Value
-                itens_venda.Quantidade = gridprodutosnota.Rows(I).Cells("Quant_grid").Value
-                itens_venda.ValorUnitario = gridprodutosnota.Rows(I).Cells("Compra").Value
-                itens_venda.ValorTotal = gridprodutosnota.Rows(I).Cells("CompraTotal").Value
-                itens_venda.Icms = gridprodutosnota.Rows(I).Cells("Icms_grid").Value
-                itens_venda.Ipi = gridprodutosnota.Rows(I).Cells("Ipi_grid").Value
-                itens_venda.CFOP = gridprodutosnota.Rows(I).Cells("CFOP_grid").Value
-                itens_venda.Cst = gridprodutosnota.Rows(I).Cells("Cst_grid").Value
-                itens_venda.NCM = gridprodutosnota.Rows(I).Cells("NCM_grid").Value
-                itens_venda.PrecoParaVenda = gridprodutosnota.Rows(I).Cells("PrecoVenda").Value
-                itens_venda.CodCompra = gridprodutosnota.Rows(I).Cells("CodCompra").Value
+                Dim ItemNota As New NFEProduto
+                ItemNota.Item = gridprodutosnota.Rows(I).Cells("Item").Value
+                ItemNota.CodMercadoria = gridprodutosnota.Rows(I).Cells("Codigo").Value
+                ItemNota.Quantidade = gridprodutosnota.Rows(I).Cells("Quant_grid").Value
+                ItemNota.ValorUnitario = gridprodutosnota.Rows(I).Cells("Compra").Value
+                ItemNota.ValorTotal = gridprodutosnota.Rows(I).Cells("CompraTotal").Value
+                ItemNota.Icms = gridprodutosnota.Rows(I).Cells("Icms_grid").Value
+                ItemNota.Ipi = gridprodutosnota.Rows(I).Cells("Ipi_grid").Value
+                ItemNota.CFOP = gridprodutosnota.Rows(I).Cells("CFOP_grid").Value
+                ItemNota.Cst = gridprodutosnota.Rows(I).Cells("Cst_grid").Value
+                ItemNota.NCM = gridprodutosnota.Rows(I).Cells("NCM_grid").Value
+                ItemNota.PrecoParaVenda = gridprodutosnota.Rows(I).Cells("PrecoVenda").Value
+                ItemNota.CodCompra = gridprodutosnota.Rows(I).Cells("CodCompra").Value
                 ' Every row is written back with Alterar, so rows that were never inserted are not
                 ' created here.
-                itens_venda.CodNFE = CodNFE.Text
+                ItemNota.CodNFE = CodNFE.Text
 
-                DaoProdutoNFE.Alterar(itens_venda)
+                DaoProdutoNFE.Alterar(ItemNota)
 
             Next
 
@@ -446,22 +446,22 @@ Public Class FrmNotaEntrada
             'salva nota antes de lancar o item
             If Not IsNumeric(CodNFE.Text) Then SalvarNota(False)
 
-            Dim ItensNota As New NFEProduto
+            Dim ItemNota As New NFEProduto
             ' New items are numbered after the current grid rows. Only deletion renumbers, so
             ' numbering stays gap-free only while every delete goes through CmdExcluiItem_Click.
-            ItensNota.Item = gridprodutosnota.RowCount + 1
-            ItensNota.CodMercadoria = CodProduto.Text
-            ItensNota.Quantidade = Quantidade.Text
-            ItensNota.ValorUnitario = PrCompra.Text
-            ItensNota.ValorTotal = PrCompTotal.Text
-            ItensNota.Icms = IIf(ICMS.TextLength = 0, 0, ICMS.Text)
-            ItensNota.Ipi = IIf(IPI.TextLength = 0, 0, IPI.Text)
-            ItensNota.CFOP = CFOP.Text
-            ItensNota.Cst = CboCST.Text
-            ItensNota.NCM = NCM.Text
-            ItensNota.PrecoParaVenda = IIf(Not IsNumeric(PrVenda.Text), 0, PrVenda.Text)
-            ItensNota.CodNFE = CodNFE.Text
-            DaoProdutoNFE.Incluir(ItensNota)
+            ItemNota.Item = gridprodutosnota.RowCount + 1
+            ItemNota.CodMercadoria = CodProduto.Text
+            ItemNota.Quantidade = Quantidade.Text
+            ItemNota.ValorUnitario = PrCompra.Text
+            ItemNota.ValorTotal = PrCompTotal.Text
+            ItemNota.Icms = IIf(ICMS.TextLength = 0, 0, ICMS.Text)
+            ItemNota.Ipi = IIf(IPI.TextLength = 0, 0, IPI.Text)
+            ItemNota.CFOP = CFOP.Text
+            ItemNota.Cst = CboCST.Text
+            ItemNota.NCM = NCM.Text
+            ItemNota.PrecoParaVenda = IIf(Not IsNumeric(PrVenda.Text), 0, PrVenda.Text)
+            ItemNota.CodNFE = CodNFE.Text
+            DaoProdutoNFE.Incluir(ItemNota)
 
             CarregaProdutos(CodNFE.Text)
 
@@ -478,8 +478,8 @@ Public Class FrmNotaEntrada
         ' The note is looked up by Geral.LcNumNota after the dialog closes. There is no Try here,
         ' so an empty result throws.
         ListaNFE = DaoNFE.Lista(Geral.LcNumNota, "", "", "", 0, False)
-        Dim Nfes As NotaFiscalEntrada = ListaNFE(0)
-        CarregaNota(Nfes)
+        Dim Nota As NotaFiscalEntrada = ListaNFE(0)
+        CarregaNota(Nota)
         CarregaProdutos(CodNFE.Text)
     End Sub
 

@@ -191,14 +191,14 @@ Public Class FrmPrincipal
     Function VerificaUNIFEInstalado() As String
         Dim di As New DirectoryInfo("C:\Unimake")
         Dim mask = "uninfe*".ToUpper
-        Dim masknull As String = "uninfe.exe".ToUpper
+        Dim NomeArquivo As String = "uninfe.exe".ToUpper
         Dim VersaoOK As Boolean = False
         Dim Caminho As String = ""
         On Error Resume Next
         If Directory.Exists("C:\Unimake") Then
-            Dim Fils As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
-            For Each File In Fils
-                If File.Name.ToUpper = masknull Then
+            Dim Arquivos As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
+            For Each File In Arquivos
+                If File.Name.ToUpper = NomeArquivo Then
                     Caminho = File.FullName
                     VersaoOK = True
                     Exit For
@@ -219,9 +219,9 @@ Public Class FrmPrincipal
             prc.Start()
             prc.WaitForExit()
             If Directory.Exists("C:\Unimake") Then
-                Dim Fils As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
-                For Each File In Fils
-                    If File.Name.ToUpper = masknull Then
+                Dim Arquivos As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
+                For Each File In Arquivos
+                    If File.Name.ToUpper = NomeArquivo Then
                         Caminho = File.FullName
                         VersaoOK = True
                         Exit For
@@ -237,13 +237,13 @@ Public Class FrmPrincipal
     Sub VerificaUNIDANFEInstalado()
         Dim di As New DirectoryInfo("C:\Unimake")
         Dim mask = "unidanfe*".ToUpper
-        Dim masknull As String = "unidanfe.exe".ToUpper
+        Dim NomeArquivo As String = "unidanfe.exe".ToUpper
         Dim VersaoOK As Boolean = False
         On Error Resume Next
         If Directory.Exists("C:\Unimake") Then
-            Dim Fils As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
-            For Each File In Fils
-                If File.Name.ToUpper = masknull Then
+            Dim Arquivos As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
+            For Each File In Arquivos
+                If File.Name.ToUpper = NomeArquivo Then
                     VersaoOK = True
                     Exit For
                 End If
@@ -275,13 +275,13 @@ Public Class FrmPrincipal
 
         Dim di As New DirectoryInfo(Caminho)
         Dim mask = "CRRuntime_32bit_13_0_16*".ToUpper
-        Dim masknull As String = "CRRuntime_32bit_13_0_16.msi".ToUpper
+        Dim NomeArquivo As String = "CRRuntime_32bit_13_0_16.msi".ToUpper
         Dim VersaoOK As Boolean = False
         On Error Resume Next
         If Directory.Exists(Caminho) Then
-            Dim Fils As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
-            For Each File In Fils
-                If File.Name.ToUpper = masknull Then
+            Dim Arquivos As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
+            For Each File In Arquivos
+                If File.Name.ToUpper = NomeArquivo Then
                     VersaoOK = True
                     Exit For
                 End If
@@ -304,25 +304,25 @@ Public Class FrmPrincipal
 
             File.Delete(Str)
         End If
-        Dim St1 As String = Application.ExecutablePath
-        Dim idx As Integer = St1.LastIndexOf("\")
-        St1 = St1.Substring(0, idx)
-        If Strings.Right(St1, 1) <> "\" Then St1 = St1 & "\"
-        St1 = St1 & "CRRuntime_32bit_13_0_16.msi"
+        Dim Instalador As String = Application.ExecutablePath
+        Dim idx As Integer = Instalador.LastIndexOf("\")
+        Instalador = Instalador.Substring(0, idx)
+        If Strings.Right(Instalador, 1) <> "\" Then Instalador = Instalador & "\"
+        Instalador = Instalador & "CRRuntime_32bit_13_0_16.msi"
 
-        File.Delete(St1)
+        File.Delete(Instalador)
     End Sub
 
     Sub VerificaDanferViewInstalado()
         Dim di As New DirectoryInfo("C:\DANFEView")
         Dim mask = "danfev*".ToUpper
-        Dim masknull As String = "danfev.exe".ToUpper
+        Dim NomeArquivo As String = "danfev.exe".ToUpper
         Dim VersaoOK As Boolean = False
         On Error Resume Next
         If Directory.Exists("C:\DANFEView") Then
-            Dim Fils As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
-            For Each File In Fils
-                If File.Name.ToUpper = masknull Then
+            Dim Arquivos As FileInfo() = di.GetFiles(mask, SearchOption.AllDirectories)
+            For Each File In Arquivos
+                If File.Name.ToUpper = NomeArquivo Then
                     VersaoOK = True
                     Exit For
                 End If
@@ -346,11 +346,11 @@ Public Class FrmPrincipal
     End Sub
 
     Sub VerificaSeTemBase()
-        Dim St1 As String = Application.ExecutablePath
-        Dim i As Integer = St1.LastIndexOf(IO.Path.DirectorySeparatorChar)
-        St1 = St1.Substring(0, i)
-        If Strings.Right(St1, 1) <> IO.Path.DirectorySeparatorChar Then St1 = St1 & IO.Path.DirectorySeparatorChar
-        St1 = St1 & "nfe.mdb"
+        Dim BaseOrigem As String = Application.ExecutablePath
+        Dim i As Integer = BaseOrigem.LastIndexOf(IO.Path.DirectorySeparatorChar)
+        BaseOrigem = BaseOrigem.Substring(0, i)
+        If Strings.Right(BaseOrigem, 1) <> IO.Path.DirectorySeparatorChar Then BaseOrigem = BaseOrigem & IO.Path.DirectorySeparatorChar
+        BaseOrigem = BaseOrigem & "nfe.mdb"
 
         Dim CopiaBase As Boolean = False
         If Not Directory.Exists("C:\BaseDados") Then
@@ -366,7 +366,7 @@ Public Class FrmPrincipal
         If CopiaBase Then
             Try
                 'Realiza a copia
-                File.Copy(St1, "c:\basedados\nfe.mdb")
+                File.Copy(BaseOrigem, "c:\basedados\nfe.mdb")
             Catch ex As Exception
 
             End Try
@@ -375,10 +375,10 @@ Public Class FrmPrincipal
 
     Sub AcertaConfig()
 
-        Dim St1 As String = Application.ExecutablePath
-        Dim i As Integer = St1.LastIndexOf(IO.Path.DirectorySeparatorChar)
-        St1 = St1.Substring(0, i)
-        If Strings.Right(St1, 1) <> IO.Path.DirectorySeparatorChar Then St1 = St1 & IO.Path.DirectorySeparatorChar
+        Dim PastaExe As String = Application.ExecutablePath
+        Dim i As Integer = PastaExe.LastIndexOf(IO.Path.DirectorySeparatorChar)
+        PastaExe = PastaExe.Substring(0, i)
+        If Strings.Right(PastaExe, 1) <> IO.Path.DirectorySeparatorChar Then PastaExe = PastaExe & IO.Path.DirectorySeparatorChar
 
         Dim CopiaArquivo As Boolean = False
         If Not Directory.Exists("c:\config") Then
@@ -393,11 +393,11 @@ Public Class FrmPrincipal
 
         If CopiaArquivo Then
             'Realiza a copia
-            If File.Exists(St1 & "NFT_NET.ini") Then
-                File.Copy(St1 & "NFT_NET.ini", "c:\config\NFT_NET.ini")
+            If File.Exists(PastaExe & "NFT_NET.ini") Then
+                File.Copy(PastaExe & "NFT_NET.ini", "c:\config\NFT_NET.ini")
             End If
-            If File.Exists(St1 & "NFE.ini") Then
-                File.Copy(St1 & "NFE.ini", "c:\config\NFE.ini")
+            If File.Exists(PastaExe & "NFE.ini") Then
+                File.Copy(PastaExe & "NFE.ini", "c:\config\NFE.ini")
             End If
         End If
     End Sub
@@ -407,10 +407,10 @@ Public Class FrmPrincipal
 
         VersaoOK = If(Process.GetProcessesByName("UNINFE").Length > 0, True, False)
         If Not VersaoOK Then
-            Dim Prcess1 As New Process
-            Prcess1.StartInfo.FileName = Caminho
-            Prcess1.StartInfo.Arguments = ""
-            Prcess1.Start()
+            Dim Processo As New Process
+            Processo.StartInfo.FileName = Caminho
+            Processo.StartInfo.Arguments = ""
+            Processo.Start()
         End If
     End Sub
 
@@ -419,8 +419,8 @@ Public Class FrmPrincipal
 
         VersaoOK = If(Process.GetProcessesByName("UNINFE").Length > 0, True, False)
         If VersaoOK Then
-            For Each Prcess1 As Process In Process.GetProcessesByName("UNINFE")
-                Prcess1.Kill()
+            For Each Processo As Process In Process.GetProcessesByName("UNINFE")
+                Processo.Kill()
             Next
 
         End If
@@ -450,9 +450,9 @@ Public Class FrmPrincipal
     Sub CopiaBase()
         Try
             If ClAcesso.TipoBanco = AcessoDados.AcessoAdoNet.TipodoBanco.Access Then
-                Dim P As String
+                Dim ArquivoBackup As String
                 Dim ArquivoPassado As String
-                P = Format$(DateTime.Now, "dd-MM-yy") & ".MDB"
+                ArquivoBackup = Format$(DateTime.Now, "dd-MM-yy") & ".MDB"
                 ArquivoPassado = Format(DateTime.Now.AddDays(-30), "dd-MM-yy") & ".MDB"
 
                 Dim Caminho As String
@@ -463,20 +463,20 @@ Public Class FrmPrincipal
                 If Not Directory.Exists(di.FullName) Then
                     Directory.CreateDirectory(di.FullName)
                 End If
-                Dim Fils As FileInfo() = di.GetFiles(ArquivoPassado, SearchOption.AllDirectories)
-                For Each Arquivo In Fils
+                Dim Arquivos As FileInfo() = di.GetFiles(ArquivoPassado, SearchOption.AllDirectories)
+                For Each Arquivo In Arquivos
                     If Arquivo.Name.LastIndexOf(ArquivoPassado) > -1 Then
                         File.Delete(Arquivo.FullName)
                     End If
                 Next
-                File.Copy(ClAcesso.BancoDados, di.FullName & "\" & P, True)
+                File.Copy(ClAcesso.BancoDados, di.FullName & "\" & ArquivoBackup, True)
             End If
         Catch ex As Exception
 
         End Try
     End Sub
     Sub VerificaSeCopiouPastas()
-        Dim t As String = Me.Text
+        Dim TituloOriginal As String = Me.Text
         Try
             Me.Text = "Verifcando a estrutura de pastas..."
             Application.DoEvents()
@@ -491,7 +491,7 @@ Public Class FrmPrincipal
 
         End Try
         Try
-            Me.Text = t
+            Me.Text = TituloOriginal
             Application.DoEvents()
         Catch ex As Exception
 
@@ -512,20 +512,20 @@ Public Class FrmPrincipal
             End If
 
         Next
-        Dim s1 As String = "Xcopy " & Caminho & "\*.* " & PastaDestino & " /a/s/y"
+        Dim Comando As String = "Xcopy " & Caminho & "\*.* " & PastaDestino & " /a/s/y"
 
         Directory.CreateDirectory(PastaDestino)
-        Shell(s1, AppWinStyle.Hide, True, 90000)
+        Shell(Comando, AppWinStyle.Hide, True, 90000)
     End Sub
 
     Private Function ExisteTabelas() As Boolean
-        Dim St1 As String = Application.ExecutablePath
-        Dim i As Integer = St1.LastIndexOf(IO.Path.DirectorySeparatorChar)
-        St1 = St1.Substring(0, i)
-        If Strings.Right(St1, 1) <> IO.Path.DirectorySeparatorChar Then St1 = St1 & IO.Path.DirectorySeparatorChar
-        St1 = St1 & "Tabelas.sql"
+        Dim ArquivoTabelas As String = Application.ExecutablePath
+        Dim i As Integer = ArquivoTabelas.LastIndexOf(IO.Path.DirectorySeparatorChar)
+        ArquivoTabelas = ArquivoTabelas.Substring(0, i)
+        If Strings.Right(ArquivoTabelas, 1) <> IO.Path.DirectorySeparatorChar Then ArquivoTabelas = ArquivoTabelas & IO.Path.DirectorySeparatorChar
+        ArquivoTabelas = ArquivoTabelas & "Tabelas.sql"
 
-        Return (File.Exists(St1))
+        Return (File.Exists(ArquivoTabelas))
     End Function
 
     Sub AcertaLocalSchema()
@@ -568,7 +568,7 @@ Public Class FrmPrincipal
         GlNomeMaquina = Cl.NomeMaquina
         RodapeMaquina.Text = GlNomeMaquina
         RodapeUsuario.Text = GlUsuario
-        Dim s1 As String = Me.Text
+        Dim TituloOriginal As String = Me.Text
         Me.Text = "Verificando estrutura do banco de dados..."
         Label1.Text = "Verificando estrutura do banco de dados..."
         Application.DoEvents()
@@ -601,7 +601,7 @@ Public Class FrmPrincipal
             Application.Exit()
             Exit Sub
         Else
-            Me.Text = s1
+            Me.Text = TituloOriginal
             If Not E_So_Para_Importar() Then
 
                 Label1.Text = ""
@@ -611,8 +611,8 @@ Public Class FrmPrincipal
 
 
             Else
-                Dim i As New ImportaXML
-                i.ShowDialog()
+                Dim Frm As New ImportaXML
+                Frm.ShowDialog()
             End If
 
         End If

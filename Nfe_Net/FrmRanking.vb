@@ -30,7 +30,7 @@ Public Class FrmRanking
             Dim Empresa As String = ""
             Dim Titulo As String = " Notas Fiscais Emitidas "
             Dim lista As New List(Of RelNFSaidaProdutos)
-            Dim lista2 As New List(Of RelNFSaidaProdutos)
+            Dim Ranking As New List(Of RelNFSaidaProdutos)
 
             Dim frmRel As New ExibeRel
             Dim Rel As New CrysRelRankingProduto
@@ -42,7 +42,7 @@ Public Class FrmRanking
             End If
             Dim Dao As New AdoRelNFSaida
             Dim IDcliente As Integer = 0
-            Dim CodigoNota As Integer = 0
+            Dim Posicao As Integer = 0
             If CboCliente.SelectedValue IsNot Nothing Then
                 IDcliente = CInt(CboCliente.SelectedValue)
             End If
@@ -53,12 +53,12 @@ Public Class FrmRanking
                 lista.Sort(Function(p1, p2) p1.valortotal.CompareTo(p2.valortotal))
             End If
             For index As Integer = lista.Count - 1 To 0 Step -1
-                CodigoNota = CodigoNota + 1
-                lista(index).CodigoNota = CodigoNota
-                lista2.Add(lista(index))
+                Posicao = Posicao + 1
+                lista(index).CodigoNota = Posicao
+                Ranking.Add(lista(index))
             Next
             frmRel.ReportViewer1.ReportSource = Rel
-            Rel.SetDataSource(lista2)
+            Rel.SetDataSource(Ranking)
             Rel.ParameterFields("Titulo").CurrentValues.AddValue(Empresa)
             Rel.ParameterFields("Filtro").CurrentValues.AddValue(Titulo)
             frmRel.Text = "Ranking Produtos Vendidos"

@@ -16,7 +16,7 @@ Public Class FrmRelCliente
             Dim incluiFisico As Boolean = False
             Dim incluiJuridico As Boolean = False
             Dim Lista As List(Of cliente) = New List(Of cliente)
-            Dim AdoC As AdoCliente = New AdoCliente
+            Dim DaoCliente As AdoCliente = New AdoCliente
             Dim Rpt As CrysRelCliente = New CrysRelCliente
             Dim Rel As ExibeRel = New ExibeRel
 
@@ -45,7 +45,7 @@ Public Class FrmRelCliente
                 cidadeFiltro = TextBox1.Text
             End If
 
-            Lista = AdoC.Lista(0, nomeFiltro, bairroFiltro, cidadeFiltro, incluiFisico, incluiJuridico, "", "")
+            Lista = DaoCliente.Lista(0, nomeFiltro, bairroFiltro, cidadeFiltro, incluiFisico, incluiJuridico, "", "")
 
             Titulo = Geral.ClUtil.NomeEmpresa()
 

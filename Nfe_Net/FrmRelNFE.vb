@@ -35,7 +35,7 @@ Public Class FrmRelNFE
             Dim NomeEmpresa As String = ""
             Dim ListaRel As New List(Of RelNFE)
             Dim DaoRel As AdoRelNFE = New AdoRelNFE
-            Dim Vis As ExibeRel = New ExibeRel
+            Dim Tela As ExibeRel = New ExibeRel
             Dim Rel As CrysRelNFE = New CrysRelNFE
             Dim Rel2 As CrysRelNfeResumoProduto = New CrysRelNfeResumoProduto
             If Detalhe.Checked = True Then
@@ -76,16 +76,16 @@ Public Class FrmRelNFE
             ' parameter.
             If Detalhe.Checked = True Then
 
-                Vis.ReportViewer1.ReportSource = Rel
+                Tela.ReportViewer1.ReportSource = Rel
                 Rel.SetDataSource(ListaRel)
                 Rel.ParameterFields("Titulo").CurrentValues.AddValue(NomeEmpresa)
             Else
-                Vis.ReportViewer1.ReportSource = Rel2
+                Tela.ReportViewer1.ReportSource = Rel2
                 Rel2.SetDataSource(ListaRel)
                 Rel2.ParameterFields("Titulo").CurrentValues.AddValue(NomeEmpresa)
             End If
-            Vis.Text = "Relatório de Notas Fiscais de Entrada"
-            Vis.Show(Me)
+            Tela.Text = "Relatório de Notas Fiscais de Entrada"
+            Tela.Show(Me)
         Catch ex As Exception
 
         End Try

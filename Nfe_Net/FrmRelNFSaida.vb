@@ -113,7 +113,7 @@ Public Class FrmRelNFSaida
         CmdVisualisar.Enabled = True
     End Sub
 
-    Private Sub FrmRelNFE_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmRelNFSaida_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             '   Combos
             ListaCliente = DaoCliente.Lista(0, "", "", "", False, False, "", "")

@@ -21,10 +21,10 @@ Public Class FrmRelProduto
             ' NomeGrupo is filled by matching Produto.Grupo to Grupo.Contagem. The first match
             ' wins, and a product with no match keeps its NomeGrupo. Cost is products × groups,
             ' e.g. 500 × 20 = 10,000 comparisons.
-            For tP = 0 To vListaProduto.Count - 1
-                For tg = 0 To ListaGrupo.Count - 1
-                    If vListaProduto(tP).Grupo = ListaGrupo.Item(tg).Contagem Then
-                        vListaProduto(tP).NomeGrupo = ListaGrupo.Item(tg).RazaoSocial
+            For IndiceProduto = 0 To vListaProduto.Count - 1
+                For IndiceGrupo = 0 To ListaGrupo.Count - 1
+                    If vListaProduto(IndiceProduto).Grupo = ListaGrupo.Item(IndiceGrupo).Contagem Then
+                        vListaProduto(IndiceProduto).NomeGrupo = ListaGrupo.Item(IndiceGrupo).RazaoSocial
                         Exit For
                     End If
                 Next
@@ -50,7 +50,7 @@ Public Class FrmRelProduto
         Me.Close()
     End Sub
 
-    Private Sub FrmRelCliente_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmRelProduto_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' ListaGrupo is loaded once here and serves both the combo and the name lookup in
         ' GeralRel.
         ListaGrupo = DaoGrupo.Lista(0, "", False)

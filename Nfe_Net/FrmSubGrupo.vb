@@ -56,8 +56,8 @@ Public Class FrmSubGrupo
                 If CboGrupo.SelectedValue <= 0 Then
                     Exit Sub
                 End If
-                Dim Lgrupo As Long = CboGrupo.SelectedValue
-                Lista = Dao.Lista(0, "", Lgrupo, False)
+                Dim CodigoGrupo As Long = CboGrupo.SelectedValue
+                Lista = Dao.Lista(0, "", CodigoGrupo, False)
                 If Lista.Count > 0 Then
                     GridSubGrupo.AutoGenerateColumns = False
                     GridSubGrupo.DataSource = Lista
@@ -94,8 +94,8 @@ Public Class FrmSubGrupo
 
     End Sub
     Sub CarregaGrid()
-        Dim Lgrupo As Long = CboGrupo.SelectedValue
-        Lista = Dao.Lista(0, "", Lgrupo, False)
+        Dim CodigoGrupo As Long = CboGrupo.SelectedValue
+        Lista = Dao.Lista(0, "", CodigoGrupo, False)
         GridSubGrupo.AutoGenerateColumns = False
         GridSubGrupo.DataSource = Lista
         GridSubGrupo.Refresh()

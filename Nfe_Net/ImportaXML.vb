@@ -367,8 +367,8 @@ Public Class ImportaXML
 
     End Function
 
-    Private Function VeriricaSeJatemFicha(ByVal CodigoProduto As Long, ByVal NumeroVenda As String, ByVal Tipo As String, ByVal Item As Integer) As Boolean
-        Dim LcSatus As Boolean = False
+    Private Function VerificaSeJaTemFicha(ByVal CodigoProduto As Long, ByVal NumeroVenda As String, ByVal Tipo As String, ByVal Item As Integer) As Boolean
+        Dim LcStatus As Boolean = False
         Try
             ClUtil.IniciaBase()
             If Item > 0 Then
@@ -380,11 +380,11 @@ Public Class ImportaXML
             End If
             Dim obj_dataset As DataSet = ClAcesso.ObtemDataset(StrSql, "")
             If obj_dataset.Tables(0).Rows.Count > 0 Then
-                LcSatus = True
+                LcStatus = True
             End If
         Catch ex As Exception
         End Try
-        Return LcSatus
+        Return LcStatus
     End Function
 
     Private Function Alterar_Preco_Produto(ByVal dados As NotaFiscalDados) As Integer
@@ -573,14 +573,14 @@ Public Class ImportaXML
     ''' read back after saving because the new rule's code is only known after the insert.
     ''' Exceptions are not caught here.
     ''' </summary>
-    Function SalvaImposto(ByVal dados As NotaFiscalDados, ByVal Estado As String, ByVal LcodigoProduto As Integer, ByVal Origem As String) As Integer
+    Function SalvaImposto(ByVal dados As NotaFiscalDados, ByVal Estado As String, ByVal LcCodigoProduto As Integer, ByVal Origem As String) As Integer
         Dim DaoProduto As New DAOProduto
         ' Always uses the FENRAVAN setting, whatever system is configured.
         DaoProduto.Sistema_Implementado = "FENRAVAN"
 
-        Dim CodighoImposto As Integer = 0
+        Dim CodigoImposto As Integer = 0
         Dim ListaIcms As List(Of IcmsProduto)
-        ListaIcms = DaoProduto.Lista_IcmsProduto(LcodigoProduto, Estado, 0, "", dados.CFOP, "")
+        ListaIcms = DaoProduto.Lista_IcmsProduto(LcCodigoProduto, Estado, 0, "", dados.CFOP, "")
         'Sp que traz o produto relação pelo codigo e estado
         If ListaIcms.Count = 0 Then
             Dim Icms As New IcmsProduto
@@ -600,7 +600,7 @@ Public Class ImportaXML
             Icms.CNPJProdutorIPI = ""
             Icms.Codigo = 0
             Icms.CodigoEnquadramentoIPI = ""
-            Icms.CodigoProduto = LcodigoProduto
+            Icms.CodigoProduto = LcCodigoProduto
             Icms.CodigoSeloControloIPI = ""
             Icms.CST = dados.CST
             Icms.DescricaoCFOP = ""
@@ -669,18 +669,18 @@ Public Class ImportaXML
             Icms.ValorPorUnidade = 0
             Icms.AliquotaICMS = dados.AliquotaICMS.ToString
             DaoProduto.Grava_Icms_Produto(Icms)
-            ListaIcms = DaoProduto.Lista_IcmsProduto(LcodigoProduto, Estado, 0, "", dados.CFOP, "")
+            ListaIcms = DaoProduto.Lista_IcmsProduto(LcCodigoProduto, Estado, 0, "", dados.CFOP, "")
             If ListaIcms.Count > 0 Then
-                CodighoImposto = ListaIcms(0).Codigo
+                CodigoImposto = ListaIcms(0).Codigo
             End If
 
         Else
 
-            CodighoImposto = ListaIcms.Item(0).Codigo
+            CodigoImposto = ListaIcms.Item(0).Codigo
 
         End If
 
-        Return CodighoImposto
+        Return CodigoImposto
 
 
     End Function
@@ -778,7 +778,7 @@ Public Class ImportaXML
                             ' Skips the stock movement when a ficha row already exists for this
                             ' note, product, type and item. Importing the same file again
                             ' therefore does not move stock twice.
-                            If Not VeriricaSeJatemFicha(CodigoProduto, Nota.NumeroNota, LcTipo, DadosNota(I).Item) Then
+                            If Not VerificaSeJaTemFicha(CodigoProduto, Nota.NumeroNota, LcTipo, DadosNota(I).Item) Then
                                 BaixaEstoque(Nota, DadosNota(I).Quantidade, CodigoProduto, DadosNota(I).ValorUnitario, DadosNota(I).Unidade, "", DadosNota(I).Item)
                             End If
                         End If
@@ -863,7 +863,7 @@ Public Class ImportaXML
 
         Return LcStatus
     End Function
-    Public Sub EscreveLogGeral(ByVal CodigoUsuario As String, ByVal Tipo As String)
+    Public Sub EscreveLogGeral(ByVal CodigoUsuario As String, ByVal Mensagem As String)
         ' A file per code in c:\LogEstoque. New files are created and existing ones appended to.
         Dim NomeArq As String = "c:\LogEstoque"
         Dim Incluir As Boolean = False
@@ -878,7 +878,7 @@ Public Class ImportaXML
                 Incluir = True
             End If
             Using objWriter As System.IO.StreamWriter = New System.IO.StreamWriter(NomeArq, Incluir)
-                objWriter.WriteLine(Tipo)
+                objWriter.WriteLine(Mensagem)
                 objWriter.Close()
             End Using
         Catch ex As Exception
@@ -894,9 +894,9 @@ Public Class ImportaXML
         Dim LcStatus As Boolean = False
         Try
             ClUtil.IniciaBase()
-            Dim LcSaldoAnteriroFicha As Decimal = 0
+            Dim LcSaldoAnteriorFicha As Decimal = 0
             Dim LcSaldoAtual As Decimal = 0
-            Dim LcDecricao As String = ""
+            Dim LcDescricao As String = ""
             Dim LcCodigoPesquisa As String = ""
             Dim Lcds As DataSet
             Dim LcDataMov As Date
@@ -907,21 +907,21 @@ Public Class ImportaXML
                 StrSql = "Select * from Alid009 where Codigo=" & CodProduto
                 Lcds = ClAcesso.ObtemDataset(StrSql, "")
                 If Lcds.Tables(0).Rows.Count > 0 Then
-                    LcDecricao = Lcds.Tables(0).Rows(0).Item("NOME").ToString
+                    LcDescricao = Lcds.Tables(0).Rows(0).Item("NOME").ToString
                     LcCodigoPesquisa = Lcds.Tables(0).Rows(0).Item("codigopesquisa").ToString
                     Dim LcAchou As Boolean = False
-                    LcSaldoAnteriroFicha = BuscaSaldoAnteriorFicha(CodProduto, LcDataMov, LcAchou)
+                    LcSaldoAnteriorFicha = BuscaSaldoAnteriorFicha(CodProduto, LcDataMov, LcAchou)
                     If Not LcAchou Then
                         If IsNumeric(Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString) Then
-                            LcSaldoAnteriroFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
+                            LcSaldoAnteriorFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
                         Else
-                            LcSaldoAnteriroFicha = 0
+                            LcSaldoAnteriorFicha = 0
                         End If
                     End If
 
                     ' A cancellation always returns the quantity to stock. For example, a previous
                     ' balance of 7 plus 3 gives 10.
-                    LcSaldoAtual = LcSaldoAnteriroFicha + Quantidade
+                    LcSaldoAtual = LcSaldoAnteriorFicha + Quantidade
 
                     ' Thousands separators are dropped before the decimal comma becomes a point.
                     ' For example, 1.234,5 becomes 1234.5. The same expression must be used in the
@@ -934,7 +934,7 @@ Public Class ImportaXML
 
                     ' Cancellation rows are entries (E) with nature "Canc NFe", using the number
                     ' and customer name from the stored header.
-                    LcStatus = LancaFichaEstoque(CodProduto, LcDecricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDecricao, LcCodigoPesquisa, CDec(ValorUnitario), "E", "", "Canc NFe", LcSaldoAnteriroFicha, item)
+                    LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
 
                     System.Threading.Thread.Sleep(500)
                     Dim ok2 As Boolean = False
@@ -962,7 +962,7 @@ Public Class ImportaXML
                     Do
                         ok2 = ConfereFichaEstoque(CodProduto, CStr(Dadosnota.Tables(0).Rows(0).Item("codnota")), "E", item)
                         If ok2 Then Exit Do
-                        LancaFichaEstoque(CodProduto, LcDecricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDecricao, LcCodigoPesquisa, CDec(ValorUnitario), "E", "", "Canc NFe", LcSaldoAnteriroFicha, item)
+                        LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
                         System.Threading.Thread.Sleep(500)
                         TenteDnv = TenteDnv + 1
                         If TenteDnv > 5 Then Exit Do
@@ -973,7 +973,7 @@ Public Class ImportaXML
                         EscreveLogGeral(LcCodigoPesquisa, "Falha na conferencia da ficha de Estoque")
                         EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                     End If
-                    EscreveLogBaixa(LcCodigoPesquisa, Quantidade, LcSaldoAnteriroFicha, LcSaldoAtual, Dadosnota.Tables(0).Rows(0).Item("codnota"), "S - NFe")
+                    EscreveLogBaixa(LcCodigoPesquisa, Quantidade, LcSaldoAnteriorFicha, LcSaldoAtual, Dadosnota.Tables(0).Rows(0).Item("codnota"), "S - NFe")
                 Else
                     EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                     EscreveLogGeral(LcCodigoPesquisa, "Falha Buscando o Produto")
@@ -995,25 +995,25 @@ Public Class ImportaXML
         Dim LcStatus As Boolean = True
         Try
             ClUtil.IniciaBase()
-            Dim LcSaldoAnteriroFicha As Decimal = 0
+            Dim LcSaldoAnteriorFicha As Decimal = 0
             Dim LcSaldoAtual As Decimal = 0
-            Dim LcDecricao As String = ""
+            Dim LcDescricao As String = ""
             Dim LcCodigoPesquisa As String = ""
 
 
             StrSql = "Select * from Alid009 where Codigo=" & CodProduto
             Dim Lcds As DataSet = ClAcesso.ObtemDataset(StrSql, "")
             If Lcds.Tables(0).Rows.Count > 0 Then
-                LcDecricao = Lcds.Tables(0).Rows(0).Item("NOME").ToString
+                LcDescricao = Lcds.Tables(0).Rows(0).Item("NOME").ToString
                 LcCodigoPesquisa = Lcds.Tables(0).Rows(0).Item("codigopesquisa").ToString
                 Dim LcAchou As Boolean = False
                 Dim LcDataMov As Date
-                LcSaldoAnteriroFicha = BuscaSaldoAnteriorFicha(CodProduto, LcDataMov, LcAchou)
+                LcSaldoAnteriorFicha = BuscaSaldoAnteriorFicha(CodProduto, LcDataMov, LcAchou)
                 If Not LcAchou Then
                     If IsNumeric(Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString) Then
-                        LcSaldoAnteriroFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
+                        LcSaldoAnteriorFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
                     Else
-                        LcSaldoAnteriroFicha = 0
+                        LcSaldoAnteriorFicha = 0
                     End If
                 Else
 
@@ -1026,12 +1026,12 @@ Public Class ImportaXML
                             StrSql = "Select * from ESTOQUE where COD_PRODUTO='" & Lcds.Tables(0).Rows(0).Item("codExpress").ToString.Replace("'", "''") & "'"
                             Dim Ds As DataSet = ClAcesso.ObtemDataset(StrSql, "")
                             If Ds.Tables(0).Rows.Count > 0 Then
-                                LcSaldoAnteriroFicha = Ds.Tables(0).Rows(0).Item("QTD_PRODUTO").ToString
+                                LcSaldoAnteriorFicha = Ds.Tables(0).Rows(0).Item("QTD_PRODUTO").ToString
                             Else
-                                LcSaldoAnteriroFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
+                                LcSaldoAnteriorFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
                             End If
                         Else
-                            LcSaldoAnteriroFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
+                            LcSaldoAnteriorFicha = Lcds.Tables(0).Rows(0).Item("QuantEstoque").ToString
                         End If
 
                     End If
@@ -1042,10 +1042,10 @@ Public Class ImportaXML
                 ' Entries add and exits subtract. For example, a previous balance of 10 with an
                 ' exit of 3 stores 7 both in Alid009 and in the Saldo of the new ficha row.
                 If Microsoft.VisualBasic.Left(Nota_Fiscal.Tipo_Operacao, 1) = "0" Then
-                    LcSaldoAtual = LcSaldoAnteriroFicha + Quantidade
+                    LcSaldoAtual = LcSaldoAnteriorFicha + Quantidade
                     LcTipo = "E"
                 Else
-                    LcSaldoAtual = LcSaldoAnteriroFicha - Quantidade
+                    LcSaldoAtual = LcSaldoAnteriorFicha - Quantidade
                     LcTipo = "S"
                 End If
 
@@ -1053,7 +1053,7 @@ Public Class ImportaXML
                 StrSql = "Update Alid009 set QuantEstoque=" & LcSaldoAtual.ToString.Replace(".", "").Replace(",", ".") & " where codigo=" & CodProduto
                 ClAcesso.ExecutaSql(StrSql)
                 System.Threading.Thread.Sleep(50)
-                LcStatus = LancaFichaEstoque(CodProduto, LcDecricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDecricao, LcCodigoPesquisa, CDec(ValorUnitario), LcTipo, "", "NFe", LcSaldoAnteriroFicha, Item)
+                LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), LcTipo, "", "NFe", LcSaldoAnteriorFicha, Item)
                 System.Threading.Thread.Sleep(50)
 
                 ' Grava_Dados_Nota passes an empty order number, so this orcamento update only
@@ -1096,7 +1096,7 @@ Public Class ImportaXML
                 Do
                     ok2 = ConfereFichaEstoque(CodProduto, Dadosnota.NumeroNota, LcTipo, Item)
                     If ok2 Then Exit Do
-                    LcStatus = LancaFichaEstoque(CodProduto, LcDecricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDecricao, LcCodigoPesquisa, CDec(ValorUnitario), LcTipo, "", "NFe", LcSaldoAnteriroFicha, Item)
+                    LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), LcTipo, "", "NFe", LcSaldoAnteriorFicha, Item)
                     System.Threading.Thread.Sleep(50)
                     Tente = Tente + 1
                     If Tente > 5 Then Exit Do
@@ -1107,7 +1107,7 @@ Public Class ImportaXML
                     EscreveLogGeral(LcCodigoPesquisa, "Falha na conferencia da ficha de Estoque Deveria ter:QuantidadeLancar")
                     EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                 End If
-                EscreveLogBaixa(LcCodigoPesquisa, Quantidade, LcSaldoAnteriroFicha, LcSaldoAtual, Dadosnota.NumeroNota, LcTipo & " - NFe")
+                EscreveLogBaixa(LcCodigoPesquisa, Quantidade, LcSaldoAnteriorFicha, LcSaldoAtual, Dadosnota.NumeroNota, LcTipo & " - NFe")
             Else
                 EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                 EscreveLogGeral(LcCodigoPesquisa, "Falha Buscando o Produto")
@@ -1148,7 +1148,7 @@ Public Class ImportaXML
 
     End Sub
     Private Function ConfereFichaEstoque(ByVal CodigoProduto As Long, ByVal NumeroVenda As String, ByVal Tipo As String, ByVal item As Integer) As Boolean
-        Dim LcSatus As Boolean = False
+        Dim LcStatus As Boolean = False
         Try
             ClUtil.IniciaBase()
             If item > 0 Then
@@ -1161,11 +1161,11 @@ Public Class ImportaXML
             End If
             Dim obj_dataset As DataSet = ClAcesso.ObtemDataset(StrSql, "")
             If obj_dataset.Tables(0).Rows.Count > 0 Then
-                LcSatus = True
+                LcStatus = True
             End If
         Catch ex As Exception
         End Try
-        Return LcSatus
+        Return LcStatus
     End Function
     Private Function ConfereEstoque(ByVal CodigoProduto As Long, ByVal QuantidadeQueDeveEstar As Decimal) As Boolean
         Dim LcStatus As Boolean = False

@@ -121,7 +121,7 @@ Public Class ImportacaoXML
     ''' </summary>
     Function ImportaXMLCartaCorrecao(ByVal NomeArquivo As String, ByRef Data As String, ByRef Hora As String, ByRef Cstart As String, ByRef Motivo As String, ByRef DescricaoCarta As String, ByRef Sequencia As String) As String
 
-        Dim Chave_Cancelamento As String = ""
+        Dim Chave_Carta As String = ""
         Dim Arq As String = ""
 
 
@@ -149,7 +149,7 @@ Public Class ImportacaoXML
                     inicio = inicio + 6
                     Fim = InStr(Arq, "</chNFe>")
 
-                    Chave_Cancelamento = Arq.Substring(inicio, Fim - inicio - 1)
+                    Chave_Carta = Arq.Substring(inicio, Fim - inicio - 1)
 
 
                 End If
@@ -227,7 +227,7 @@ Public Class ImportacaoXML
 
         End Try
 
-        Return Chave_Cancelamento
+        Return Chave_Carta
 
 
     End Function
@@ -441,7 +441,7 @@ Public Class ImportacaoXML
     ''' </summary>
     Private Sub ImportaDadosCobranca(ByVal Ds As DataSet)
         Dim i As Integer
-        Dim tratativa As DataTable
+        Dim Duplicatas As DataTable
 
         On Error Resume Next
 
@@ -451,7 +451,7 @@ Public Class ImportacaoXML
             Dim fatura As NotaFiscalFatura
             Dim Data As String
 
-            tratativa = Ds.Tables("dup")
+            Duplicatas = Ds.Tables("dup")
             For i = 0 To Ds.Tables("dup").Rows.Count - 1
 
 
@@ -464,25 +464,25 @@ Public Class ImportacaoXML
                 ' Every installment carries the invoice number that ImportaDadosNota set earlier
                 ' in ImportaXML.
                 fatura.Nota_Fiscal = Me._Nota_Fiscal.NumeroNota
-                fatura.Numero_Fatura = tratativa.Rows(i).Item("nDup").ToString.Replace("#", "")
+                fatura.Numero_Fatura = Duplicatas.Rows(i).Item("nDup").ToString.Replace("#", "")
 
-                Data = Format(CDate(tratativa.Rows(i).Item("dVenc").ToString), "dd/MM/yy")
+                Data = Format(CDate(Duplicatas.Rows(i).Item("dVenc").ToString), "dd/MM/yy")
 
                 If Data.Length = 0 Then
 
                     fatura.Vencimento = ""
 
                 Else
-                    fatura.Vencimento = Format(CDate(tratativa.Rows(i).Item("dVenc").ToString), "dd/MM/yy")
+                    fatura.Vencimento = Format(CDate(Duplicatas.Rows(i).Item("dVenc").ToString), "dd/MM/yy")
                 End If
 
 
                 ' XML decimals use "." as the decimal mark. It is swapped for "," because CDec
                 ' parses using the current culture, which means this code assumes a culture that
                 ' uses a decimal comma. For example, "1234.56" becomes "1234,56".
-                fatura.Valor = CDec(tratativa.Rows(i).Item("vDup").ToString.Replace(".", ","))
+                fatura.Valor = CDec(Duplicatas.Rows(i).Item("vDup").ToString.Replace(".", ","))
 
-                fatura.Valor_Liquido = CDec(tratativa.Rows(i).Item("vDup").ToString.Replace(".", ","))
+                fatura.Valor_Liquido = CDec(Duplicatas.Rows(i).Item("vDup").ToString.Replace(".", ","))
                 fatura.Valor_Desconto = 0
 
                 ' Only installments with a positive value are kept, so zero or negative entries in
@@ -493,7 +493,7 @@ Public Class ImportacaoXML
 
             Next
 
-            tratativa = Nothing
+            Duplicatas = Nothing
 
 
         End If
@@ -974,14 +974,14 @@ Public Class ImportacaoXML
         On Error Resume Next
 
         If Ds.Tables.Contains("dest") Then
-            Dim DesEmitente As DataRow
-            DesEmitente = Ds.Tables("dest").Rows(0)
+            Dim Destinatario As DataRow
+            Destinatario = Ds.Tables("dest").Rows(0)
             Err.Number = 0
             If Ds.Tables("dest").Columns.Contains("CPF") Then
-                Cpf = DesEmitente("CPF").ToString()
+                Cpf = Destinatario("CPF").ToString()
             End If
             If Ds.Tables("dest").Columns.Contains("CNPJ") Then
-                Cnpj = DesEmitente("CNPJ").ToString()
+                Cnpj = Destinatario("CNPJ").ToString()
             End If
             If Cnpj.Length > 0 Then
                 ' This uses the same 2-3-3-4-2 CNPJ layout as for the issuer, and shorter values
@@ -995,61 +995,61 @@ Public Class ImportacaoXML
 
             _Nota_Fiscal.CPF_Destinatario = Cpf
             _Nota_Fiscal.CNPJ_Destinatario = Cnpj
-            _Nota_Fiscal.Nome_Destinatario = DesEmitente("xNome").ToString.Replace("#", "")
+            _Nota_Fiscal.Nome_Destinatario = Destinatario("xNome").ToString.Replace("#", "")
             ' IE is read without a column check. If it is missing, Resume Next skips only this
             ' assignment.
-            _Nota_Fiscal.IE_Destinatario = DesEmitente("IE").ToString()
+            _Nota_Fiscal.IE_Destinatario = Destinatario("IE").ToString()
 
             If Ds.Tables("dest").Columns.Contains("ISUF") Then
 
-                _Nota_Fiscal.SUFRAMA = DesEmitente("ISUF").ToString()
+                _Nota_Fiscal.SUFRAMA = Destinatario("ISUF").ToString()
             Else
                 _Nota_Fiscal.SUFRAMA = ""
 
             End If
 
             If Ds.Tables("dest").Columns.Contains("email") Then
-                _Nota_Fiscal.Email_Destinatario = DesEmitente("email").ToString()
+                _Nota_Fiscal.Email_Destinatario = Destinatario("email").ToString()
             Else
                 _Nota_Fiscal.Email_Destinatario = ""
 
             End If
 
-            DesEmitente = Nothing
+            Destinatario = Nothing
         End If
 
         ' Verifica se existe a TAG enderDest
         If Ds.Tables.Contains("enderDest") Then
-            Dim DesEmitente As DataRow
-            DesEmitente = Ds.Tables("enderDest").Rows(0)
-            _Nota_Fiscal.Logradouro_Destinatario = DesEmitente("xLgr").ToString.Replace("#", "")
+            Dim Destinatario As DataRow
+            Destinatario = Ds.Tables("enderDest").Rows(0)
+            _Nota_Fiscal.Logradouro_Destinatario = Destinatario("xLgr").ToString.Replace("#", "")
 
-            _Nota_Fiscal.Numero_Destinatario = DesEmitente("nro").ToString()
+            _Nota_Fiscal.Numero_Destinatario = Destinatario("nro").ToString()
             If Ds.Tables("enderDest").Columns.Contains("xCpl") Then
 
-                _Nota_Fiscal.Complemento_Destinatario = DesEmitente("xCpl").ToString.Replace("#", "")
+                _Nota_Fiscal.Complemento_Destinatario = Destinatario("xCpl").ToString.Replace("#", "")
             Else
                 _Nota_Fiscal.Complemento_Destinatario = ""
             End If
 
-            _Nota_Fiscal.Bairro_Destinatario = DesEmitente("xBairro").ToString.Replace("#", "")
-            _Nota_Fiscal.Cod_municipio_Destinatario = DesEmitente("cMun").ToString
-            _Nota_Fiscal.Nome_Municipio_Destinatario = DesEmitente("xMun").ToString.Replace("#", "")
-            _Nota_Fiscal.UF_Destinatario = DesEmitente("UF").ToString()
-            _Nota_Fiscal.CEP_Destinatario = DesEmitente("CEP").ToString()
-            _Nota_Fiscal.Cod_Pais_Destinatario = DesEmitente("cPais").ToString()
-            _Nota_Fiscal.Pais_Destinatario = DesEmitente("xPais").ToString().Replace("#", "")
+            _Nota_Fiscal.Bairro_Destinatario = Destinatario("xBairro").ToString.Replace("#", "")
+            _Nota_Fiscal.Cod_municipio_Destinatario = Destinatario("cMun").ToString
+            _Nota_Fiscal.Nome_Municipio_Destinatario = Destinatario("xMun").ToString.Replace("#", "")
+            _Nota_Fiscal.UF_Destinatario = Destinatario("UF").ToString()
+            _Nota_Fiscal.CEP_Destinatario = Destinatario("CEP").ToString()
+            _Nota_Fiscal.Cod_Pais_Destinatario = Destinatario("cPais").ToString()
+            _Nota_Fiscal.Pais_Destinatario = Destinatario("xPais").ToString().Replace("#", "")
 
             If Ds.Tables("enderDest").Columns.Contains("fone") Then
 
-                _Nota_Fiscal.fone_Destinatario = DesEmitente("fone").ToString().Replace("#", "")
+                _Nota_Fiscal.fone_Destinatario = Destinatario("fone").ToString().Replace("#", "")
             Else
                 _Nota_Fiscal.fone_Destinatario = ""
 
             End If
 
 
-            DesEmitente = Nothing
+            Destinatario = Nothing
         End If
 
 
@@ -2501,27 +2501,27 @@ Public Class ImportacaoXML
         If Ds.Tables.Contains("prod") Then
 
 
-            Dim tratativa As DataTable
-            tratativa = Ds.Tables("prod")
+            Dim Produtos As DataTable
+            Produtos = Ds.Tables("prod")
 
             For i = 0 To Ds.Tables("prod").Rows.Count - 1
                 Dim NotaDados As New NotaFiscalDados
 
-                NotaDados.CodProduto = tratativa.Rows(i).Item("cProd").ToString.ToString
-                NotaDados.NomeProduto = tratativa.Rows(i).Item("xProd").ToString
-                NotaDados.CFOP = tratativa.Rows(i).Item("CFOP").ToString
-                NotaDados.NCM = tratativa.Rows(i).Item("NCM").ToString
-                NotaDados.Unidade = tratativa.Rows(i).Item("uCom").ToString.Replace(".", ",")
-                NotaDados.Quantidade = CDec(tratativa.Rows(i).Item("qCom").ToString.ToString.Replace(".", ","))
-                NotaDados.ValorUnitario = CDec(tratativa.Rows(i).Item("vUnCom").ToString.Replace(".", ","))
-                NotaDados.ValorTotal = CDec(tratativa.Rows(i).Item("vProd").ToString.ToString.Replace(".", ","))
+                NotaDados.CodProduto = Produtos.Rows(i).Item("cProd").ToString.ToString
+                NotaDados.NomeProduto = Produtos.Rows(i).Item("xProd").ToString
+                NotaDados.CFOP = Produtos.Rows(i).Item("CFOP").ToString
+                NotaDados.NCM = Produtos.Rows(i).Item("NCM").ToString
+                NotaDados.Unidade = Produtos.Rows(i).Item("uCom").ToString.Replace(".", ",")
+                NotaDados.Quantidade = CDec(Produtos.Rows(i).Item("qCom").ToString.ToString.Replace(".", ","))
+                NotaDados.ValorUnitario = CDec(Produtos.Rows(i).Item("vUnCom").ToString.Replace(".", ","))
+                NotaDados.ValorTotal = CDec(Produtos.Rows(i).Item("vProd").ToString.ToString.Replace(".", ","))
                 NotaDados.Item = i + 1
                 ListaNotaDados.Add(NotaDados)
                 ImportaProdutoNota = True
 
             Next
 
-            tratativa = Nothing
+            Produtos = Nothing
 
 
         End If
