@@ -189,8 +189,7 @@ Public Class ControleErro
             If System.IO.Directory.Exists(Application.StartupPath & "\Erros") Then
                 Dim allfiles As String() = Directory.GetFiles(Application.StartupPath & "\Erros", "*.EDI")
                 For Each row In allfiles
-                    Dim Arquivo As String = row
-                    Retorno.Add(Arquivo)
+                    Retorno.Add(row)
                 Next
             End If
         Catch ex As Exception

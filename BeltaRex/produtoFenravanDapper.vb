@@ -109,8 +109,7 @@ Public Class produtoFenravanDapper
                 .tipo = tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, ""),
                 .quantidade = Quantidade, .saldo = Saldo,
                 .cliente = Cliente_.Replace("'", "''")}
-            Dim altura As Integer = _conn.Execute(Sql, params, _trans)
-            Processado = altura
+            Processado = _conn.Execute(Sql, params, _trans)
         Catch ex As Exception
             Processado = False
             Erro = ex.Message
@@ -136,8 +135,7 @@ Public Class produtoFenravanDapper
                 .tipo = Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, ""),
                 .quantidade = Quantidade, .saldo = Saldo,
                 .cliente = Cliente_.Replace("'", "''")}
-            Dim altura As Integer = _conn.Execute(Sql, params, _trans)
-            Processado = altura
+            Processado = _conn.Execute(Sql, params, _trans)
         Catch ex As Exception
             Processado = False
         End Try
@@ -618,8 +616,7 @@ Public Class produtoFenravanDapper
                 .tipo = tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, ""),
                 .quantidade = Quantidade, .saldo = Saldo,
                 .cliente = Cliente_.Replace("'", "''")}
-            Dim altura As Integer = _conn.Execute(Sql, params, _trans)
-            Processado = altura
+            Processado = _conn.Execute(Sql, params, _trans)
         Catch ex As Exception
             Processado = False
             Erro = ex.Message
@@ -640,8 +637,7 @@ Public Class produtoFenravanDapper
                 .tipo = Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, ""),
                 .quantidade = Quantidade, .saldo = Saldo,
                 .cliente = Cliente}
-            Dim altura As Integer = _conn.Execute(Sql, params, _trans)
-            Processado = altura
+            Processado = _conn.Execute(Sql, params, _trans)
         Catch ex As Exception
             Processado = False
         End Try
