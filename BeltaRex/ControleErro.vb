@@ -98,16 +98,16 @@ Public Class ControleErro
                 ArquivoExiste = True
                 Exit For
             Next
-            Dim sign As String
+            Dim TextoErro As String
             ' Each line ends with a carriage return only, not CR LF.
-            sign = "DATA-HORA = " & Format(Date.Now, "dd-MM-yyyy HH:mm:ss") & Chr(13)
-            sign &= "MAQUINA = " & _Maquina & Chr(13)
-            sign &= "USUARIO WINDOWS = " & _UsuarioWindows & Chr(13)
-            sign &= "MODULO = " & _Modulo & Chr(13)
-            sign &= "OPERACAO = " & _Operacao & Chr(13)
-            sign &= "SQL = " & _Sql & Chr(13)
-            sign &= "DESCRICAO = " & _DescricaoErro & Chr(13)
-            sign &= StrDup(150, "=") & Chr(13)
+            TextoErro = "DATA-HORA = " & Format(Date.Now, "dd-MM-yyyy HH:mm:ss") & Chr(13)
+            TextoErro &= "MAQUINA = " & _Maquina & Chr(13)
+            TextoErro &= "USUARIO WINDOWS = " & _UsuarioWindows & Chr(13)
+            TextoErro &= "MODULO = " & _Modulo & Chr(13)
+            TextoErro &= "OPERACAO = " & _Operacao & Chr(13)
+            TextoErro &= "SQL = " & _Sql & Chr(13)
+            TextoErro &= "DESCRICAO = " & _DescricaoErro & Chr(13)
+            TextoErro &= StrDup(150, "=") & Chr(13)
             Dim Arquivo As String = Application.StartupPath & "\Erros\" & NomeArquivo
             Dim ConteudoArquivo As String = ""
             ' The existing log is read in full first, because the StreamWriter below overwrites
@@ -120,7 +120,7 @@ Public Class ControleErro
                     End Using
                 End Using
             End If
-            ConteudoArquivo = ConteudoArquivo + sign
+            ConteudoArquivo = ConteudoArquivo + TextoErro
             Using writer As New StreamWriter(Arquivo)
                 writer.Write(ConteudoArquivo)
                 writer.Flush()

@@ -1240,7 +1240,7 @@ Public Class ProdutoAutoPecasDapper
         ' not in this list and receive no copies.
         ProdutosLista = Pesquisaprodutos_Todos(True)
         Dim ItemCopia As New IcmsProduto
-        Dim envio As Boolean = False
+        Dim Sucesso As Boolean = False
         Try
             For Cont As Integer = 0 To ProdutosLista.Count - 1
                 If Not ProdutosLista(Cont).Codigo = Codigo_Produto Then
@@ -1290,12 +1290,12 @@ Public Class ProdutoAutoPecasDapper
                 End If
 
             Next
-            envio = True
+            Sucesso = True
         Catch ex As Exception
             Erro = ex.Message
-            envio = False
+            Sucesso = False
         End Try
-        Return envio
+        Return Sucesso
     End Function
     ''' <summary>
     ''' Regular-stock counterpart of AlteraEstoqueProdutoFiscal. It uses the same Tipo table, and

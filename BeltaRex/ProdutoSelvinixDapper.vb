@@ -367,8 +367,8 @@ Public Class ProdutoSelvinixDapper
                 End If
                 Dim info As String = linha.AliquotaIPI.ToString()
                 If info.Length = 0 Then info = 0
-                Dim info3 As String = linha.ValorPorUnidade.ToString()
-                If info3.Length = 0 Then info3 = 0
+                Dim ValorPorUnidade As String = linha.ValorPorUnidade.ToString()
+                If ValorPorUnidade.Length = 0 Then ValorPorUnidade = 0
                 dr.Origem = linha.Origem.ToString()
                 dr.PercentualMargemvalorAgregadoIcmsSubstituicao = linha.PercentualMargemvalorAgregadoIcmsSubstituicao
                 dr.PercentualReducaoBaseCalculo = linha.PercentualReducaoBaseCalculo
@@ -417,7 +417,7 @@ Public Class ProdutoSelvinixDapper
                 dr.pICMSInter = linha.pICMSInter.ToString()
                 dr.DescricaoCFOP = linha.DescricaoCFOP.ToString()
                 dr.AliquotaIPI = info
-                dr.ValorPorUnidade = info3
+                dr.ValorPorUnidade = ValorPorUnidade
                 If IsNumeric(linha.ValorIcmsDesoneracao.ToString()) Then
                     dr.ValorIcmsDesoneracao = linha.ValorIcmsDesoneracao.ToString()
                 Else

@@ -86,21 +86,21 @@ Public Class ValidadorChaveAcesso
         Dim padrao As New Regex("[^0-9A-Z]")
         ' The pattern runs before ToUpper, so lowercase letters are dropped, not upcased. Digits
         ' or capitals before the key in a URL stay in front of it.
-        Dim extrato = padrao.Replace(chave, "").ToUpper()
+        Dim ChaveLimpa = padrao.Replace(chave, "").ToUpper()
 
         ' Retorna os primeiros 44 caracteres
-        If extrato.Length > 44 Then
-            extrato = extrato.Substring(0, 44)
+        If ChaveLimpa.Length > 44 Then
+            ChaveLimpa = ChaveLimpa.Substring(0, 44)
         End If
 
         ' Garante 44 caracteres (pad com zeros se necessário)
-        If extrato.Length < 44 Then
+        If ChaveLimpa.Length < 44 Then
             ' The output is always 44 characters of 0-9/A-Z, so it always passes Validar. That
             ' does not show the input held a key.
-            extrato = extrato.PadRight(44, "0"c)
+            ChaveLimpa = ChaveLimpa.PadRight(44, "0"c)
         End If
 
-        Return extrato
+        Return ChaveLimpa
     End Function
 
     ''' <summary>

@@ -54,7 +54,7 @@ Public Module Variaveis
         Return ClAcessoAccess
     End Function
     Public Function acertaNumero(ByVal Numero As String, ByVal CasasDecimais As Integer) As String
-        Dim DaoCalendrio As New AcessoAdoNet
+        Dim AcessoAdo As New AcessoAdoNet
         Return Utilitarios.AcertaNumero(Numero, CasasDecimais)
     End Function
 
