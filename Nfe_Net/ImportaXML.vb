@@ -1733,7 +1733,7 @@ Public Class ImportaXML
 
                 Dim LcDt_Emissao As String = ""
                 Dim LcHr_emissao As String = ""
-                Dim LcCStart As String = ""
+                Dim LcCStat As String = ""
                 Dim LcMotivo As String = ""
                 Dim LcDescricaocarta As String = ""
                 Dim LcSequencia As String = ""
@@ -1741,7 +1741,7 @@ Public Class ImportaXML
                 Dim NotaFiscal As String = ""
                 Dim Data As String = ""
                 Dim ID As Integer = 0
-                lsChave = ImportacaoXML.ImportaXMLCartaCorrecao(Arquivo, LcDt_Emissao, LcHr_emissao, LcCStart, LcMotivo, LcDescricaocarta, LcSequencia)
+                lsChave = ImportacaoXML.ImportaXMLCartaCorrecao(Arquivo, LcDt_Emissao, LcHr_emissao, LcCStat, LcMotivo, LcDescricaocarta, LcSequencia)
 
                 If lsChave.Length > 0 Then
                     BuscaDadosNota(lsChave, NotaFiscal, NomeCliente, Data, ID)
@@ -1749,7 +1749,7 @@ Public Class ImportaXML
                     If NotaFiscal.Length > 0 Then
                         ' The letter is saved against the stored note code, and its file is
                         ' archived under the event date.
-                        GravaCarta(ID, lsChave, Data, LcHr_emissao, LcCStart, LcMotivo, LcDescricaocarta, LcSequencia)
+                        GravaCarta(ID, lsChave, Data, LcHr_emissao, LcCStat, LcMotivo, LcDescricaocarta, LcSequencia)
                         CopiaCarta(Arquivo, lsChave, NotaFiscal, NomeCliente, LcDt_Emissao)
 
                     End If
@@ -1789,14 +1789,14 @@ Public Class ImportaXML
         Return LcStatus
     End Function
 
-    Public Sub GravaCarta(ByVal IDNota As Integer, ByVal Chave As String, ByVal DT_Emissao As String, ByVal HR_Emissao As String, ByVal CStart As String, ByVal Motivo As String, ByVal DescricaoCarta As String, ByVal Sequencia As String)
+    Public Sub GravaCarta(ByVal IDNota As Integer, ByVal Chave As String, ByVal DT_Emissao As String, ByVal HR_Emissao As String, ByVal CStat As String, ByVal Motivo As String, ByVal DescricaoCarta As String, ByVal Sequencia As String)
 
         Try
 
             StrSql = "insert into cartacorrecao (NotaFiscal,ChaveAcesso,CodigoRecibo,DescricaoRecibo,Sequencia,Data,Hora,Evento) values("
             StrSql += "'" & IDNota & "',"
             StrSql += "'" & Replace(Chave, "'", "''") & "',"
-            StrSql += "'" & Replace(CStart, "'", "''") & "',"
+            StrSql += "'" & Replace(CStat, "'", "''") & "',"
             StrSql += "'" & Motivo.Replace("'", "''") & "',"
             ' A non-numeric sequence throws here. The catch swallows it and the letter is not
             ' saved.

@@ -119,7 +119,7 @@ Public Class ImportacaoXML
     ''' ImportaXMLCancelamento. It returns the key, and it passes the date, time, status, reason,
     ''' correction text and sequence back through the ByRef parameters.
     ''' </summary>
-    Function ImportaXMLCartaCorrecao(ByVal NomeArquivo As String, ByRef Data As String, ByRef Hora As String, ByRef Cstart As String, ByRef Motivo As String, ByRef DescricaoCarta As String, ByRef Sequencia As String) As String
+    Function ImportaXMLCartaCorrecao(ByVal NomeArquivo As String, ByRef Data As String, ByRef Hora As String, ByRef CStat As String, ByRef Motivo As String, ByRef DescricaoCarta As String, ByRef Sequencia As String) As String
 
         Dim Chave_Carta As String = ""
         Dim Arq As String = ""
@@ -129,7 +129,7 @@ Public Class ImportacaoXML
         ' partway, leaves empty strings instead of the caller's earlier values.
         Data = ""
         Hora = ""
-        Cstart = ""
+        CStat = ""
         Motivo = ""
         DescricaoCarta = ""
         Sequencia = ""
@@ -185,7 +185,7 @@ Public Class ImportacaoXML
                     ' The 6 is the length of "<cStat>" minus one.
                     inicio = inicio + 6
                     Fim = InStr(Arq, "</cStat>")
-                    Cstart = Arq.Substring(inicio, Fim - inicio - 1)
+                    CStat = Arq.Substring(inicio, Fim - inicio - 1)
 
                 End If
 
