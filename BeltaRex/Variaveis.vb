@@ -54,7 +54,7 @@ Public Module Variaveis
         Return ClAcessoAccess
     End Function
     Public Function acertaNumero(ByVal Numero As String, ByVal CasasDecimais As Integer) As String
-        Dim AcessoAdo As New AcessoAdoNet
+        Dim NovoAcessoAdo As New AcessoAdoNet
         Return Utilitarios.AcertaNumero(Numero, CasasDecimais)
     End Function
 
