@@ -318,7 +318,7 @@ Public Class FrmGeraBoleto
         LcNomeBoleto = NfeBoleto.Nome_Completo_Arquivo_Boleto
         ' Success is judged only by the generator reporting a file name.
         If LcNomeBoleto.Length = 0 Then
-            ImprimeBoleto = CBool(False)
+            ImprimeBoleto = False
         End If
         NfeBoleto = Nothing
     End Function
@@ -418,8 +418,7 @@ Public Class FrmGeraBoleto
             Dim listaBoletos As List(Of System.IO.FileInfo) = recuperaBoletos(Nome_Boleto)
 
             For Each boleto As System.IO.FileInfo In listaBoletos
-                Dim FullName = boleto.FullName
-                Mensagem.Attachments.Add(New System.Net.Mail.Attachment(FullName))
+                Mensagem.Attachments.Add(New System.Net.Mail.Attachment(boleto.FullName))
             Next
 
             client.Send(Mensagem)

@@ -84,27 +84,27 @@ Public Class AdoFuncionario
             Do While Dr.Read
                 Dim Lc As New Funcionario
                 Lc.CodFuncionario = CLng(Dr.Item("CodFuncionario").ToString)
-                Lc.NomeFunc = CStr(Dr.Item("NomeFunc").ToString)
+                Lc.NomeFunc = Dr.Item("NomeFunc").ToString
                 If IsNumeric(Dr.Item("ValorDaComicao")) Then
                     Lc.ValorDaComicao = CSng(Dr.Item("ValorDaComicao").ToString)
                 Else
                     Lc.ValorDaComicao = 0
                 End If
-                Lc.FiliacaoPai = CStr(Dr.Item("FiliacaoPai").ToString)
-                Lc.FiliacaoMae = CStr(Dr.Item("FiliacaoMae").ToString)
-                Lc.Naturalidade = CStr(Dr.Item("Naturalidade").ToString)
-                Lc.Rua = CStr(Dr.Item("Rua").ToString)
-                Lc.Bairro = CStr(Dr.Item("Bairro").ToString)
-                Lc.Complemento = CStr(Dr.Item("Complemento").ToString)
-                Lc.Cidade = CStr(Dr.Item("Cidade").ToString)
-                Lc.Estado = CStr(Dr.Item("Estado").ToString)
-                Lc.CEP = CStr(Dr.Item("CEP").ToString)
-                Lc.Fone1 = CStr(Dr.Item("Fone1").ToString)
-                Lc.Fone2 = CStr(Dr.Item("Fone2").ToString)
-                Lc.CPF = CStr(Dr.Item("CPF").ToString)
-                Lc.RG = CStr(Dr.Item("RG").ToString)
-                Lc.NumCT = CStr(Dr.Item("NumCT").ToString)
-                Lc.Funcao = CStr(Dr.Item("Funcao").ToString)
+                Lc.FiliacaoPai = Dr.Item("FiliacaoPai").ToString
+                Lc.FiliacaoMae = Dr.Item("FiliacaoMae").ToString
+                Lc.Naturalidade = Dr.Item("Naturalidade").ToString
+                Lc.Rua = Dr.Item("Rua").ToString
+                Lc.Bairro = Dr.Item("Bairro").ToString
+                Lc.Complemento = Dr.Item("Complemento").ToString
+                Lc.Cidade = Dr.Item("Cidade").ToString
+                Lc.Estado = Dr.Item("Estado").ToString
+                Lc.CEP = Dr.Item("CEP").ToString
+                Lc.Fone1 = Dr.Item("Fone1").ToString
+                Lc.Fone2 = Dr.Item("Fone2").ToString
+                Lc.CPF = Dr.Item("CPF").ToString
+                Lc.RG = Dr.Item("RG").ToString
+                Lc.NumCT = Dr.Item("NumCT").ToString
+                Lc.Funcao = Dr.Item("Funcao").ToString
                 If IsDate(Dr.Item("DataNasci")) Then
                     Lc.DataNasci = Format(CDate(Dr.Item("DataNasci")), "dd/MM/yy")
                 Else
@@ -121,7 +121,7 @@ Public Class AdoFuncionario
                     Lc.DataDemissao = Nothing
                 End If
                 Lc.Ativo = CBool(Dr.Item("Ativo").ToString)
-                Lc.Obs = CStr(Dr.Item("Obs").ToString)
+                Lc.Obs = Dr.Item("Obs").ToString
                 Lc.Salario = CDbl(IIf(Not IsDBNull(Dr.Item("Salario")), Dr.Item("Salario"), 0))
                 Lc.Inss = CDbl(IIf(Not IsDBNull(Dr.Item("Inss")), Dr.Item("Inss"), 0))
                 lista.Add(Lc)

@@ -478,8 +478,7 @@ Public Class FrmNotaEntrada
         ' The note is looked up by Geral.LcNumNota after the dialog closes. There is no Try here,
         ' so an empty result throws.
         ListaNFE = DaoNFE.Lista(Geral.LcNumNota, "", "", "", 0, False)
-        Dim Nota As NotaFiscalEntrada = ListaNFE(0)
-        CarregaNota(Nota)
+        CarregaNota(ListaNFE(0))
         CarregaProdutos(CodNFE.Text)
     End Sub
 

@@ -60,7 +60,7 @@ Public Class FrmResponsavelTecnico
 
         Try
             ' Only the first record is shown; an empty list leaves the fields as they were.
-            If CBool(Lista IsNot Nothing) AndAlso Lista.Count > 0 Then
+            If Lista IsNot Nothing AndAlso Lista.Count > 0 Then
                 LbCodigo.Text = Lista(0).Codigo
                 Empresa.Text = Lista(0).Empresa
                 cnpj.Text = Lista(0).Cnpj

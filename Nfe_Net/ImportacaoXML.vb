@@ -2507,14 +2507,14 @@ Public Class ImportacaoXML
             For i = 0 To Ds.Tables("prod").Rows.Count - 1
                 Dim NotaDados As New NotaFiscalDados
 
-                NotaDados.CodProduto = Produtos.Rows(i).Item("cProd").ToString.ToString
+                NotaDados.CodProduto = Produtos.Rows(i).Item("cProd").ToString
                 NotaDados.NomeProduto = Produtos.Rows(i).Item("xProd").ToString
                 NotaDados.CFOP = Produtos.Rows(i).Item("CFOP").ToString
                 NotaDados.NCM = Produtos.Rows(i).Item("NCM").ToString
                 NotaDados.Unidade = Produtos.Rows(i).Item("uCom").ToString.Replace(".", ",")
-                NotaDados.Quantidade = CDec(Produtos.Rows(i).Item("qCom").ToString.ToString.Replace(".", ","))
+                NotaDados.Quantidade = CDec(Produtos.Rows(i).Item("qCom").ToString.Replace(".", ","))
                 NotaDados.ValorUnitario = CDec(Produtos.Rows(i).Item("vUnCom").ToString.Replace(".", ","))
-                NotaDados.ValorTotal = CDec(Produtos.Rows(i).Item("vProd").ToString.ToString.Replace(".", ","))
+                NotaDados.ValorTotal = CDec(Produtos.Rows(i).Item("vProd").ToString.Replace(".", ","))
                 NotaDados.Item = i + 1
                 ListaNotaDados.Add(NotaDados)
                 ImportaProdutoNota = True
