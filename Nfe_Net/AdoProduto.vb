@@ -597,9 +597,9 @@ Public Class AdoProduto
             ' array de colunas.
             Dim engine As String
             Select Case ClAcesso.TipoBanco
-                Case AcessoAdoNet.TipodoBanco.Access : engine = "Access"
-                Case AcessoAdoNet.TipodoBanco.MySql : engine = "MySql"
-                Case AcessoAdoNet.TipodoBanco.SqlServer : engine = "SqlServer"
+                Case AcessoAdoNet.TipodoBanco.Access : engine = ColunasImpostoProduto.TIPO_ACCESS
+                Case AcessoAdoNet.TipodoBanco.MySql : engine = ColunasImpostoProduto.TIPO_MYSQL
+                Case AcessoAdoNet.TipodoBanco.SqlServer : engine = ColunasImpostoProduto.TIPO_SQLSERVER
                 Case Else : engine = ""
             End Select
             ' The migrator gets ColunaExiste and ExecutaSql as callbacks, so it checks and alters
