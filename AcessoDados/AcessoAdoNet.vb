@@ -759,32 +759,32 @@ L1:
         Utilitarios.NomeProjeto = varNomeProjeto
         Dim path = Utilitarios.NomeArquivoIni()
         Dim tipo As String
-        Dim direita As Boolean = CBool(IIf(Leini(path, "ConfigBanco", "DESCRIPTOGRAFADO", True) = "S", True, False))
-        If Not direita Then
+        Dim Descriptografado As Boolean = CBool(IIf(Leini(path, "ConfigBanco", "DESCRIPTOGRAFADO", True) = "S", True, False))
+        If Not Descriptografado Then
             tipo = Leini(path, "ConfigBanco", "TipoBanco", True)
             Select Case tipo.ToUpper
                 Case "ACCESS"
-                    direita = True
+                    Descriptografado = True
                 Case "MYSQL"
-                    direita = True
+                    Descriptografado = True
                 Case "SQLSERVER"
-                    direita = True
+                    Descriptografado = True
                 Case "PARADOX"
-                    direita = True
+                    Descriptografado = True
                 Case "DBF"
-                    direita = True
+                    Descriptografado = True
                 Case "FIREBIRD"
-                    direita = True
+                    Descriptografado = True
                 Case Else
-                    direita = False
+                    Descriptografado = False
             End Select
         End If
-        tipo = Leini(path, "ConfigBanco", "TipoBanco", direita)
-        varServidor = Leini(path, "ConfigBanco", "Servidor", direita)
-        varUsuario = Leini(path, "ConfigBanco", "Usuario", direita)
-        varSenha = Leini(path, "ConfigBanco", "Senha", direita)
-        varBancoDados = Leini(path, "ConfigBanco", "BancoDados", direita)
-        varPorta = Leini(path, "ConfigBanco", "Porta", direita)
+        tipo = Leini(path, "ConfigBanco", "TipoBanco", Descriptografado)
+        varServidor = Leini(path, "ConfigBanco", "Servidor", Descriptografado)
+        varUsuario = Leini(path, "ConfigBanco", "Usuario", Descriptografado)
+        varSenha = Leini(path, "ConfigBanco", "Senha", Descriptografado)
+        varBancoDados = Leini(path, "ConfigBanco", "BancoDados", Descriptografado)
+        varPorta = Leini(path, "ConfigBanco", "Porta", Descriptografado)
 
         Select Case tipo.ToUpper
             Case "ACCESS"

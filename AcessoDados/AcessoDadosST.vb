@@ -678,7 +678,7 @@ Public Class AcessoDadosST
     Public Sub LerConfiguracao(Optional secao As String = "ConfigBanco")
         SyncLock _lockConfig
             Try
-                Dim write As New ProcessaArquivosIni
+                Dim ArquivoIni As New ProcessaArquivosIni
                 Dim strNomeArquivo As String = Utilitarios.NomeArquivoIni()
 
                 ' Verifica se o arquivo INI existe antes de tentar ler
@@ -699,26 +699,26 @@ Public Class AcessoDadosST
                 ' The flag passed to every later Leini call is True when DESCRIPTOGRAFADO is
                 ' "S". It is also True when TipoBanco, read with True, already names a known
                 ' type. Otherwise it is False.
-                Dim strDescriptografado As String = write.Leini(strNomeArquivo, secao, "DESCRIPTOGRAFADO", True)
+                Dim strDescriptografado As String = ArquivoIni.Leini(strNomeArquivo, secao, "DESCRIPTOGRAFADO", True)
                 Dim strTipo As String, strTipoN As String
                 Dim validacao As Boolean = strDescriptografado = "S"
 
                 If Not validacao Then
-                    strTipo = If(write.Leini(strNomeArquivo, secao, "TipoBanco", True), "")
+                    strTipo = If(ArquivoIni.Leini(strNomeArquivo, secao, "TipoBanco", True), "")
 
                     ' DBF passes this check but has no case below. A non-empty, unmatched name
                     ' leaves TipoBanco unchanged and still marks the configuration as read.
                     validacao = {"ACCESS", "MYSQL", "SQLSERVER", "PARADOX", "DBF", "FIREBIRD"}.Contains(strTipo.ToUpper())
                 End If
 
-                strTipoN = If(write.Leini(strNomeArquivo, secao, "TipoBanco", validacao), "")
+                strTipoN = If(ArquivoIni.Leini(strNomeArquivo, secao, "TipoBanco", validacao), "")
 
-                Servidor = If(write.Leini(strNomeArquivo, secao, "Servidor", validacao), "")
-                Usuario = If(write.Leini(strNomeArquivo, secao, "Usuario", validacao), "")
-                Senha = If(write.Leini(strNomeArquivo, secao, "Senha", validacao), "")
-                BancoDados = If(write.Leini(strNomeArquivo, secao, "BancoDados", validacao), "")
+                Servidor = If(ArquivoIni.Leini(strNomeArquivo, secao, "Servidor", validacao), "")
+                Usuario = If(ArquivoIni.Leini(strNomeArquivo, secao, "Usuario", validacao), "")
+                Senha = If(ArquivoIni.Leini(strNomeArquivo, secao, "Senha", validacao), "")
+                BancoDados = If(ArquivoIni.Leini(strNomeArquivo, secao, "BancoDados", validacao), "")
                 ' When the key is missing, the port falls back to "3306".
-                Porta = If(write.Leini(strNomeArquivo, secao, "Porta", validacao), "3306")
+                Porta = If(ArquivoIni.Leini(strNomeArquivo, secao, "Porta", validacao), "3306")
 
                 Select Case strTipoN.ToUpper()
                     Case "ACCESS"

@@ -271,7 +271,7 @@ Public Class RemessaSicoob
             Dim Item As String = ""
             Dim NumSeq As Integer = 1
             Dim ValrTest As Integer = 0
-            Dim Cpcgcpg As String = ""
+            Dim CpfCnpjPagador As String = ""
             RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
             Item = "756"
             Item = Item + AcertaNumero(Lote, 4, 0)
@@ -282,9 +282,9 @@ Public Class RemessaSicoob
             Item = Item + " "
             Item = Item + "01"
             ' The same rule as for the emitter: digits only, and more than 11 means CNPJ.
-            Cpcgcpg = ListaBoleto.Lista_Pagador.CPF_CNPJ_Pagador.Replace(".", "").Replace("-", "").Replace("/", "").Trim
-            Item = Item + IIf(Cpcgcpg.Length > 11, "2", "1") ' tpinc do pagador
-            Item = Item + AcertaNumero(Cpcgcpg, 15, 0)
+            CpfCnpjPagador = ListaBoleto.Lista_Pagador.CPF_CNPJ_Pagador.Replace(".", "").Replace("-", "").Replace("/", "").Trim
+            Item = Item + IIf(CpfCnpjPagador.Length > 11, "2", "1") ' tpinc do pagador
+            Item = Item + AcertaNumero(CpfCnpjPagador, 15, 0)
             Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Nome_Pagador, 40)
             Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Endereco_Pagador, 40)
             Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Bairro_Pagador, 15)
@@ -315,7 +315,7 @@ Public Class RemessaSicoob
             Dim Item As String = ""
             Dim NumSeq As Integer = 1
             Dim ValrTest As Integer = 0
-            Dim Cpcgcpg As String = ""
+            Dim CpfCnpjPagador As String = ""
             RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
             Item = "756"
             Item = Item + AcertaNumero(Lote, 4, 0)
