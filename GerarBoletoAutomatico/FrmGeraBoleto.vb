@@ -255,9 +255,9 @@ Public Class FrmGeraBoleto
             ' list still yields "OK".
             Dim Contas As List(Of ContasReceber) = DAOContas.ListaReceita(0, NumeroNota, "", "", "", "", "", "")
 
-            For Each Reeceita As ContasReceber In Contas
+            For Each Receita As ContasReceber In Contas
 
-                If Not ImprimeBoleto(Reeceita) Then Throw New Exception("Erro  gerando o Boleto")
+                If Not ImprimeBoleto(Receita) Then Throw New Exception("Erro  gerando o Boleto")
 
             Next
             GeraBoleto = "OK"
