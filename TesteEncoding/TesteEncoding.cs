@@ -23,7 +23,7 @@ public class TesteEncoding
         if (!ok) falhas++;
         Console.WriteLine("{0,-26} {1}", nome, ok ? "OK" : "FALHOU");
         Console.WriteLine("   lido: " + primeiraLinha);
-        if (!ok) Console.WriteLine("   esp.: INSERT INTO cfop (codigo, descricao) VALUES ('5101', 'Venda de produção do estabelecimento');");
+        if (!ok) Console.WriteLine("   esp.: " + ESPERADO);
     }
 
     public static int Main()
@@ -40,11 +40,11 @@ public class TesteEncoding
         string semBom = Path.Combine(pasta, "utf8_sem_bom.sql");
         string ansi = Path.Combine(pasta, "ansi_1252.sql");
 
-        File.WriteAllText(bom, "INSERT INTO cfop (codigo, descricao) VALUES ('5101', 'Venda de produção do estabelecimento');\r\n", new UTF8Encoding(true));
-        File.WriteAllText(semBom, "INSERT INTO cfop (codigo, descricao) VALUES ('5101', 'Venda de produção do estabelecimento');\r\n", new UTF8Encoding(false));
+        File.WriteAllText(bom, ESPERADO + "\r\n", new UTF8Encoding(true));
+        File.WriteAllText(semBom, ESPERADO + "\r\n", new UTF8Encoding(false));
         // Code page 1252 stores each accent as one byte, so the reader must fall back from UTF-8
         // to get "produção" right.
-        File.WriteAllText(ansi, "INSERT INTO cfop (codigo, descricao) VALUES ('5101', 'Venda de produção do estabelecimento');\r\n", Encoding.GetEncoding(1252));
+        File.WriteAllText(ansi, ESPERADO + "\r\n", Encoding.GetEncoding(1252));
 
         // Loaded by name through reflection so the method can be reached even if it is not public.
         Assembly nfe = Assembly.Load("NFe");
