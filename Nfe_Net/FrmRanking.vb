@@ -19,11 +19,11 @@ Public Class FrmRanking
         CmdGerarRelatorio.Enabled = False
         Dim Txt As String = Me.Text
         Me.Text = "Gerando Relatório, Aguarde"
-        GeralRel()
+        GeraRelatorio()
         Me.Text = Txt
         CmdGerarRelatorio.Enabled = True
     End Sub
-    Public Sub GeralRel()
+    Public Sub GeraRelatorio()
         Try
 
 

@@ -7,7 +7,7 @@ Public Class FrmRelCliente
     ''' window owned by this form. The search text goes into only one filter; the other two are
     ''' passed as empty strings.
     ''' </summary>
-    Public Sub GeralRel()
+    Public Sub GeraRelatorio()
         Try
             Dim nomeFiltro As String = ""
             Dim bairroFiltro As String = ""
@@ -97,11 +97,11 @@ Public Class FrmRelCliente
 
     Private Sub CmdVisualisar_Click(sender As Object, e As EventArgs) Handles CmdVisualisar.Click
         ' Disabling the button stops a second click from starting another report while this one is
-        ' built. GeralRel catches every exception, so the lines after it always run and the button
+        ' built. GeraRelatorio catches every exception, so the lines after it always run and the button
         ' comes back.
         CmdVisualisar.Enabled = False
         Me.Text = "Gerando Relatório...... Aguarde"
-        GeralRel()
+        GeraRelatorio()
         Me.Text = "Relatório Clientes"
         CmdVisualisar.Enabled = True
     End Sub

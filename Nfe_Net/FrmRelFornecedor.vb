@@ -1,5 +1,5 @@
 Public Class FrmRelFornecedor
-    Public Sub GeralRel()
+    Public Sub GeraRelatorio()
         Try
             Dim Titulo As String = ""
             Dim RazaoSocial As String = ""
@@ -44,12 +44,12 @@ Public Class FrmRelFornecedor
     End Sub
 
     Private Sub CmdVisualisar_Click(sender As Object, e As EventArgs) Handles CmdVisualisar.Click
-        ' The button stays disabled while GeralRel runs; GeralRel catches its own exceptions, so
+        ' The button stays disabled while GeraRelatorio runs; GeraRelatorio catches its own exceptions, so
         ' the title and button are always restored.
         CmdVisualisar.Enabled = False
         Me.Text = "Gerando Relatório.....Aguarde"
 
-        GeralRel()
+        GeraRelatorio()
 
         Me.Text = "Relatório Fornecedor"
         CmdVisualisar.Enabled = True

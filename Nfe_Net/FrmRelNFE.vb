@@ -29,7 +29,7 @@ Public Class FrmRelNFE
     End Sub
 
 
-    Sub GeralRel()
+    Sub GeraRelatorio()
         Try
 
             Dim NomeEmpresa As String = ""
@@ -97,11 +97,11 @@ Public Class FrmRelNFE
     End Sub
 
     Private Sub CmdVisualisar_Click(sender As Object, e As EventArgs) Handles CmdVisualisar.Click
-        ' GeralRel catches every exception, so the title and button are always restored
+        ' GeraRelatorio catches every exception, so the title and button are always restored
         ' afterwards.
         CmdVisualisar.Enabled = False
         Me.Text = "Gerando Relatório...... Aguarde"
-        GeralRel()
+        GeraRelatorio()
         Me.Text = "Relatório de Nota Fiscal de Entrada"
         CmdVisualisar.Enabled = True
     End Sub

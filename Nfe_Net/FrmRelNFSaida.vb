@@ -24,7 +24,7 @@ Public Class FrmRelNFSaida
         '**************************************************************
 
     End Sub
-    Sub GeralRel()
+    Sub GeraRelatorio()
         Try
             Dim NomeEmpresa As String = ""
             Dim FiltroTelaConsulta As String = " Notas Fiscais Emitidas "
@@ -92,7 +92,7 @@ Public Class FrmRelNFSaida
             End If
 
             Tela.Text = "Relatório de Notas Fiscais de Saida"
-            ' Shown non-modal with this form as owner, so GeralRel returns as soon as the viewer
+            ' Shown non-modal with this form as owner, so GeraRelatorio returns as soon as the viewer
             ' opens.
             Tela.Show(Me)
         Catch ex As Exception
@@ -104,11 +104,11 @@ Public Class FrmRelNFSaida
     End Sub
 
     Private Sub CmdVisualisar_Click(sender As Object, e As EventArgs) Handles CmdVisualisar.Click
-        ' Disabled while the report is built to block repeat clicks. GeralRel catches every
+        ' Disabled while the report is built to block repeat clicks. GeraRelatorio catches every
         ' exception, so the lines after it always run and the button comes back.
         CmdVisualisar.Enabled = False
         Text = "Gerando Relatório, Aguarde"
-        GeralRel()
+        GeraRelatorio()
         Text = "Relatório de Nota Fiscal de Saida"
         CmdVisualisar.Enabled = True
     End Sub

@@ -1,7 +1,7 @@
 Public Class FrmRelProduto
     Dim ListaGrupo As New List(Of Grupo)
     Dim DaoGrupo As New AdoGrupo
-    Public Sub GeralRel()
+    Public Sub GeraRelatorio()
         Try
             Dim Titulo As String = ""
             Dim Nome As String = ""
@@ -52,7 +52,7 @@ Public Class FrmRelProduto
 
     Private Sub FrmRelProduto_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' ListaGrupo is loaded once here and serves both the combo and the name lookup in
-        ' GeralRel.
+        ' GeraRelatorio.
         ListaGrupo = DaoGrupo.Lista(0, "", False)
 
         ' The members are set before DataSource so the binding uses them from the start.
@@ -71,7 +71,7 @@ Public Class FrmRelProduto
         CmdVisualisar.Enabled = False
         Me.Text = "Gerando Relatório"
 
-        GeralRel()
+        GeraRelatorio()
 
         Me.Text = "Relatório Produtos"
         CmdVisualisar.Enabled = True

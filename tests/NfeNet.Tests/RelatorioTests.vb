@@ -35,7 +35,7 @@ Public Class RelatorioTests
             Janela.Show()
             Controle(Of TextBox)(Janela, "TextBox1").Text = Nome
             Controle(Of RadioButton)(Janela, "Juridico").Checked = True
-            Janela.GeralRel()
+            Janela.GeraRelatorio()
             Dim Rpt = Relatorio(Janela)
             Dim Linhas = DirectCast(Rpt.Database.Tables(0).DataSource, List(Of cliente))
             Assert.Equal({"Jurídico"}, Linhas.Select(Function(C) C.TipoCliente).ToArray())
@@ -61,7 +61,7 @@ Public Class RelatorioTests
             Janela.Show()
             Controle(Of TextBox)(Janela, "TxtNome").Text = Nome
             Controle(Of ComboBox)(Janela, "CboGrupo").SelectedValue = Grupo.Contagem
-            Janela.GeralRel()
+            Janela.GeraRelatorio()
             Dim Linhas = DirectCast(Relatorio(Janela).Database.Tables(0).DataSource, List(Of Produto))
             Assert.Equal({Nome}, Linhas.Select(Function(P) P.Descricao).ToArray())
             Assert.Equal(Nome, Linhas(0).NomeGrupo)
