@@ -62,7 +62,7 @@ Public Class AdoConfiguracao
     ''' </summary>
     Function Incluir(ByVal Lc As Configuracao) As Boolean
 
-        Dim sRetorno As Boolean = False
+        Dim Retorno As Boolean = False
         Try
 
             StrSql = "Insert into configuracoes(id,LocalTxtServidor,LocalTxtLocal,LocalImagemServidor,LocalImagemLocal,"
@@ -95,7 +95,7 @@ Public Class AdoConfiguracao
 
             ClUtil.IniciaBase()
             If ClAcesso.ExecutaSql(StrSql, False, 0) > 0 Then
-                sRetorno = True
+                Retorno = True
             End If
 
         Catch ex As Exception
@@ -103,13 +103,13 @@ Public Class AdoConfiguracao
 
         End Try
 
-        Return sRetorno
+        Return Retorno
 
     End Function
 
     Function Alterar(ByVal Lc As Configuracao) As Boolean
 
-        Dim sRetorno As Boolean = False
+        Dim Retorno As Boolean = False
         ' With Id 0 there is no row to target, so the method returns False without running any
         ' SQL.
         If Lc.Id = 0 Then
@@ -151,7 +151,7 @@ Public Class AdoConfiguracao
 
             ClUtil.IniciaBase()
             If ClAcesso.ExecutaSql(StrSql, False, 0) > 0 Then
-                sRetorno = True
+                Retorno = True
             End If
 
         Catch ex As Exception
@@ -159,7 +159,7 @@ Public Class AdoConfiguracao
 
         End Try
 
-        Return sRetorno
+        Return Retorno
 
     End Function
 
