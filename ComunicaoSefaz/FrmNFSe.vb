@@ -921,7 +921,7 @@ Partial Public Class FrmNFSe
             Next
 
             Lista.Add(Lista_Transmissao)
-            Call New Relatorio.Gera_Danfe_NFSe().bjo(Lista)
+            Call New Relatorio.Gera_Danfe_NFSe().Gera_Danfe_NFSe(Lista)
 
         Catch ex As Exception
 

@@ -21,7 +21,7 @@ Public Class Gera_Danfe_NFSe
     ''' Only the first NFSe in Lista is used. An empty list throws, the exception is caught below,
     ''' and no report opens.
     ''' </summary>
-    Public Sub bjo(Lista As List(Of NFSe))
+    Public Sub Gera_Danfe_NFSe(Lista As List(Of NFSe))
         Try
 
             ' The URL is captured before QrCode is overwritten with the image file path.
