@@ -213,7 +213,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
 
         End Try
     End Function
-    Private Function VeriricaSeJatemFicha(ByVal CodigoProduto As Long, ByVal NumeroVenda As String, ByVal Tipo As String, ByVal Item As Integer) As Boolean
+    Private Function VerificaSeJaTemFicha(ByVal CodigoProduto As Long, ByVal NumeroVenda As String, ByVal Tipo As String, ByVal Item As Integer) As Boolean
         'Verifica se ja existe ficha de estoque para a mesma nota e item
         'Para evitar que aumente ou baixe o estoque mais de uma vez
         Dim Resposta As Boolean = False
@@ -248,7 +248,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Dim intContaItensNota As Integer = 0
         Dim retorno As Boolean = False
         For intContaItensNota = 0 To DadosItemNota.Count - 1
-            If Not VeriricaSeJatemFicha(DadosItemNota(intContaItensNota).CodProduto, Dadosnota.NumeroNota, "S", DadosItemNota(intContaItensNota).Item) Then
+            If Not VerificaSeJaTemFicha(DadosItemNota(intContaItensNota).CodProduto, Dadosnota.NumeroNota, "S", DadosItemNota(intContaItensNota).Item) Then
                 retorno = BaixaEstoque(Dadosnota, DadosItemNota(intContaItensNota).Quantidade, DadosItemNota(intContaItensNota).CodProduto, DadosItemNota(intContaItensNota).ValorUnitario - Math.Round(DadosItemNota(intContaItensNota).Desconto / DadosItemNota(intContaItensNota).Quantidade, 2), DadosItemNota(intContaItensNota).Unidade, NumeroPedido, DadosItemNota(intContaItensNota).Item, DadosItemNota(intContaItensNota).Codigo)
             Else
                 retorno = True
@@ -260,7 +260,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Dim intContaItensNota As Integer = 0
         Dim retorno As Boolean = False
         For intContaItensNota = 0 To DadosItemNota.Count - 1
-            If Not VeriricaSeJatemFicha(DadosItemNota(intContaItensNota).CodProduto, Dadosnota.NumeroNota, "E", DadosItemNota(intContaItensNota).Item) Then
+            If Not VerificaSeJaTemFicha(DadosItemNota(intContaItensNota).CodProduto, Dadosnota.NumeroNota, "E", DadosItemNota(intContaItensNota).Item) Then
                 retorno = EntradaEstoque(Dadosnota, DadosItemNota(intContaItensNota).Quantidade, DadosItemNota(intContaItensNota).CodProduto, DadosItemNota(intContaItensNota).ValorUnitario - Math.Round(DadosItemNota(intContaItensNota).Desconto / DadosItemNota(intContaItensNota).Quantidade, 2), DadosItemNota(intContaItensNota).Unidade, DadosItemNota(intContaItensNota).Item, DadosItemNota(intContaItensNota).Codigo)
             End If
         Next

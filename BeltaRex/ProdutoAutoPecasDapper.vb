@@ -294,7 +294,7 @@ Public Class ProdutoAutoPecasDapper
     ''' the product on that invoice counts. An error returns False, so the caller then posts the
     ''' line.
     ''' </summary>
-    Private Function VeriricaSeJatemFicha(CodigoProduto As Long, NumeroVenda As String, Tipo As String, Item As Integer) As Boolean
+    Private Function VerificaSeJaTemFicha(CodigoProduto As Long, NumeroVenda As String, Tipo As String, Item As Integer) As Boolean
         Dim ret As Boolean = False
         Try
             ' Busca o produto usando Dapper
@@ -344,7 +344,7 @@ Public Class ProdutoAutoPecasDapper
         Dim successo As Boolean = False
         Dim vezes As Integer
         For vezes = 0 To DadosItemNota.Count - 1
-            If VeriricaSeJatemFicha(DadosItemNota(vezes).CodProduto, Dadosnota.NumeroNota, "S", DadosItemNota(vezes).Item) = False Then
+            If VerificaSeJaTemFicha(DadosItemNota(vezes).CodProduto, Dadosnota.NumeroNota, "S", DadosItemNota(vezes).Item) = False Then
                 successo = BaixaEstoque(Dadosnota, DadosItemNota(vezes).Quantidade, DadosItemNota(vezes).CodProduto, DadosItemNota(vezes).ValorUnitario - Math.Round(DadosItemNota(vezes).Desconto / DadosItemNota(vezes).Quantidade, 2), DadosItemNota(vezes).Unidade, NumeroPedido, DadosItemNota(vezes).Item, DadosItemNota(vezes).Codigo)
             Else
                 successo = True
@@ -362,7 +362,7 @@ Public Class ProdutoAutoPecasDapper
         Dim vezes As Integer
 
         For vezes = 0 To DadosItemNota.Count - 1
-            If VeriricaSeJatemFicha(DadosItemNota(vezes).CodProduto, Dadosnota.NumeroNota, "E", DadosItemNota(vezes).Item) = False Then
+            If VerificaSeJaTemFicha(DadosItemNota(vezes).CodProduto, Dadosnota.NumeroNota, "E", DadosItemNota(vezes).Item) = False Then
                 successo = EntradaEstoque(Dadosnota, DadosItemNota(vezes).Quantidade, DadosItemNota(vezes).CodProduto, DadosItemNota(vezes).ValorUnitario - Math.Round(DadosItemNota(vezes).Desconto / DadosItemNota(vezes).Quantidade, 2), DadosItemNota(vezes).Unidade, DadosItemNota(vezes).Item, DadosItemNota(vezes).Codigo)
             End If
         Next
