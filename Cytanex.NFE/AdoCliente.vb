@@ -306,11 +306,12 @@ Public Class AdoCliente
                 cliente.Endereco = Texto(Dr, colunas, "Rua")
                 cliente.TipoCliente = Texto(Dr, colunas, "TipoCliente")
                 ' The CPF property holds either document: the cpf column for a "Físico" person
-                ' type, otherwise the CGC column.
+                ' type, otherwise the CGC column, which then also goes to CNPJ.
                 If DadosClienteFenravan.TipoPessoa(cliente.TipoCliente) = "Físico" Then
                     cliente.CPF = Texto(Dr, colunas, "cpf")
                 Else
                     cliente.CPF = Texto(Dr, colunas, "CGC")
+                    cliente.CNPJ = Texto(Dr, colunas, "CGC")
                 End If
                 cliente.InscricaoEstadual = Texto(Dr, colunas, "IE")
                 cliente.Cidade = Texto(Dr, colunas, "Cidade")
@@ -345,6 +346,7 @@ Public Class AdoCliente
                 cliente.ISSQN = CSng(If(Valor(Dr, colunas, "ISSQN"), 0))
                 cliente.ValorServico = CSng(If(Valor(Dr, colunas, "ValorContrato"), 0))
                 cliente.Servico = Texto(Dr, colunas, "Servico")
+                cliente.ObsServico = Texto(Dr, colunas, "ObsServico")
                 cliente.DataNascimento = Texto(Dr, colunas, "DataNasc")
                 cliente.Contato = Texto(Dr, colunas, "Contato")
                 cliente.rg = Texto(Dr, colunas, "Rg")
@@ -401,10 +403,10 @@ Public Class AdoCliente
             Dim valoresSql As New List(Of String)
 
             Dim sData As String
-            ' Produces a hash-delimited month-first literal, e.g. 5 March 1990 becomes #03/05/90#.
+            ' Produces a hash-delimited month-first literal, e.g. 5 March 1990 becomes #03/05/1990#.
             ' A text that is not a date is written as unquoted SQL Null.
             If IsDate(Cliente.DataNascimento) Then
-                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yy") & "#"
+                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yyyy") & "#"
             Else
                 sData = "Null"
             End If
@@ -496,7 +498,7 @@ Public Class AdoCliente
 
             Dim sData As String
             If IsDate(Cliente.DataNascimento) Then
-                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yy") & "#"
+                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yyyy") & "#"
             Else
                 sData = "Null"
             End If
@@ -504,10 +506,12 @@ Public Class AdoCliente
             AdicionaSet(colunas, pares, "NomeCliente", "'" & Cliente.Nome.Replace("'", "''") & "'")
             AdicionaSet(colunas, pares, "fantasia", "'" & Cliente.fantasia.Replace("'", "''") & "'")
             AdicionaSet(colunas, pares, "cgc", "'" & Replace(Cliente.CNPJ, "'", "''") & "'")
-            AdicionaSet(colunas, pares, "CPF", "'" & Replace(Cliente.CPF, "'", "''") & "'")
+            If DadosClienteFenravan.TipoPessoa(Cliente.TipoCliente) = "Físico" Then
+                AdicionaSet(colunas, pares, "CPF", "'" & Replace(Cliente.CPF, "'", "''") & "'")
+            End If
             AdicionaSet(colunas, pares, "rua", "'" & Cliente.Endereco.Replace("'", "''") & "'")
             AdicionaSet(colunas, pares, "IE", "'" & Replace(Cliente.InscricaoEstadual, "'", "''") & "'")
-            AdicionaSet(colunas, pares, "LimiteCredito", "'" & Cliente.LimiteCredito & "'")
+            AdicionaSet(colunas, pares, "LimiteCredito", "'" & Cliente.LimiteCredito.ToString.Replace(",", ".") & "'")
             AdicionaSet(colunas, pares, "CreditoUtilizado", Cliente.LimiteUtilizado.ToString.Replace(",", "."))
             AdicionaSet(colunas, pares, "Numero", "'" & Cliente.Numero.Replace("'", "''") & "'")
             AdicionaSet(colunas, pares, "Complemento", "'" & Cliente.Complemento.Replace("'", "''") & "'")
