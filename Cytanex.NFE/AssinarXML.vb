@@ -69,6 +69,7 @@ Public Class AssinarXML
                 xmlStringAssinado = xmlStringAssinado.Substring(xmlStringAssinado.IndexOf("<NFe"), xmlStringAssinado.Length - xmlStringAssinado.IndexOf("<NFe"))
             Else
                 MessageBox.Show(oAD.vResultadoString, "Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return ""
             End If
 
             Dim vArqXSD As String = "C:\Unimake\UniNFe\schemas\nfe_v2.00.xsd"
@@ -87,7 +88,9 @@ Public Class AssinarXML
                     settings.ValidationType = ValidationType.Schema
 
                     ' Carrega o arquivo de Schema (XSD), já que você está fazendo a validação com XML 
-                    settings.Schemas.Add("http://www.portalfiscal.inf.br/nfe", XmlReader.Create(vArqXSD))
+                    Using xsdReader As XmlReader = XmlReader.Create(vArqXSD)
+                        settings.Schemas.Add("http://www.portalfiscal.inf.br/nfe", xsdReader)
+                    End Using
 
                     ' Carrega o XML que você está validando
                     Using Reader As XmlReader = XmlReader.Create(xmlValidarNFe, settings)
@@ -96,9 +99,13 @@ Public Class AssinarXML
                         Loop
                     End Using
 
-                    ' Reported whenever reading completes; schema violations show only through
-                    ' Resultado.
-                    RespostaAssinatura = "Arquivo Validado com sucesso"
+                    ' Reported when reading completes and Resultado is still True.
+                    If Resultado Then
+                        RespostaAssinatura = "Arquivo Validado com sucesso"
+                    Else
+                        RespostaAssinatura = "Arquivo não passou na validação do schema"
+                        xmlValidarNFe = ""
+                    End If
                 Catch err As System.Exception
                     RespostaAssinatura = err.Message
                     ' An empty return tells the caller validation failed.
@@ -109,9 +116,9 @@ Public Class AssinarXML
             End If
 
         Catch ex As Exception
-            ' Failures elsewhere show the full exception and return whatever path was built so
-            ' far.
+            ' Failures elsewhere show the full exception and return an empty path.
             MsgBox(ex.ToString())
+            xmlValidarNFe = ""
         End Try
         Return xmlValidarNFe
     End Function
@@ -166,7 +173,8 @@ Public Class AssinarXML
         ' it.
         X509Store1.Open(OpenFlags.OpenExistingOnly)
         ColCertificate = (X509Store1.Certificates)
-        ColCertificate.Find(X509FindType.FindByTimeValid, DateTime.Now, False)
+        X509Store1.Close()
+        ColCertificate = ColCertificate.Find(X509FindType.FindByTimeValid, DateTime.Now, False)
 
         ColCertificate0 = ColCertificate.Find(X509FindType.FindByKeyUsage, X509KeyUsageFlags.DigitalSignature, False)
         ColCertificateF = ColCertificate.Find(X509FindType.FindBySubjectDistinguishedName, strNomeCerticado, False)
