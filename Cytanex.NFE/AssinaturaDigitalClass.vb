@@ -52,6 +52,7 @@ Public Class AssinaturaDigitalClass
             ' pCertificado itself. When several certificates share the subject, the first one
             ' returned is used.
             Dim collection1 As X509Certificate2Collection = store.Certificates.Find(X509FindType.FindBySubjectDistinguishedName, vNumeroSerialDoCertificado, False)
+            store.Close()
 
             If collection1.Count = 0 Then
                 vResultado = 2
