@@ -126,7 +126,7 @@ Public Class BoletosBancario
             rR = Split(ex.ToString.ToUpper, "LINE")
             BeltaRex.Variaveis.TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             BeltaRex.Variaveis.TrataErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            BeltaRex.Variaveis.TrataErro.LinhaErro = rR(1)
+            BeltaRex.Variaveis.TrataErro.LinhaErro = If(rR.Length > 1, rR(1), "")
             BeltaRex.Variaveis.TrataErro.ProcessaErro()
         End Try
     End Sub
@@ -243,7 +243,7 @@ Public Class BoletosBancario
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Public Sub AcertaInstrucoes(ByVal LcValor As Decimal, ByVal RsCedente As DataSet, ByRef DadosCedenteNFE As CedenteNFe, ByVal LcImprimeMora As Boolean,
@@ -657,6 +657,9 @@ Public Class BoletosBancario
 
                     ' When ImprimeMora is set, the amount is printed instead of the rate. For
                     ' example, an installment of 1000 at 2% gives a monthly interest of 20.00.
+                    TextoInstrucao1 = ""
+                    TextoInstrucao2 = ""
+                    TextoInstrucao3 = ""
                     If moraDec > 0 Then
                         If imprimeMoraBoolean = True Then
                             Dim ValorMora As Decimal = CDec(FormatNumber(VlParcela * (moraDec / 100), 2))
@@ -689,15 +692,15 @@ Public Class BoletosBancario
                     End If
                     If RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString.Length > 0 Then
                         If TextoInstrucao2.Length > 0 Then
-                            TextoInstrucao2 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString
+                            TextoInstrucao3 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString
                         Else
                             TextoInstrucao2 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString
                         End If
                     End If
                     If RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString.Length > 0 Then
                         If TextoInstrucao2.Length > 0 Then
-                            If TextoInstrucao2.Length > 0 Then
-                                TextoInstrucao3 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString
+                            If TextoInstrucao3.Length > 0 Then
+                                TextoInstrucao3 = TextoInstrucao3 & " " & RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString
                             Else
                                 TextoInstrucao3 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString
                             End If
@@ -779,7 +782,7 @@ Public Class BoletosBancario
                     objBoleto.Instrucao1 = TextoInstrucao1
                     objBoleto.Instrucao2 = TextoInstrucao2
                     objBoleto.Instrucao3 = TextoInstrucao3
-                    objBoleto.Instrucao4 = InstrucaoBoleto
+                    objBoleto.Instrucao4 = TextoInstrucao4
                     objBoleto.NomeSacado = ListaCliente(0).Nome
                     objBoleto.RgSacado = ""
                     objBoleto.Especie = "R$"
@@ -1071,15 +1074,15 @@ Public Class BoletosBancario
                 End If
                 If RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString.Length > 0 Then
                     If TextoInstrucao2.Length > 0 Then
-                        TextoInstrucao2 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString
+                        TextoInstrucao3 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString
                     Else
                         TextoInstrucao2 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao2").ToString
                     End If
                 End If
                 If RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString.Length > 0 Then
                     If TextoInstrucao2.Length > 0 Then
-                        If TextoInstrucao2.Length > 0 Then
-                            TextoInstrucao3 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString
+                        If TextoInstrucao3.Length > 0 Then
+                            TextoInstrucao3 = TextoInstrucao3 & " " & RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString
                         Else
                             TextoInstrucao3 = "            " & RsConsulta1.Tables(0).Rows(0).Item("instrucao3").ToString
                         End If
@@ -1157,7 +1160,7 @@ Public Class BoletosBancario
                 objBoleto.Instrucao1 = TextoInstrucao1
                 objBoleto.Instrucao2 = TextoInstrucao2
                 objBoleto.Instrucao3 = TextoInstrucao3
-                objBoleto.Instrucao4 = InstrucaoBoleto
+                objBoleto.Instrucao4 = TextoInstrucao4
                 objBoleto.NomeSacado = ListaCliente(0).Nome
                 objBoleto.RgSacado = ""
                 objBoleto.Especie = "R$"
@@ -1892,7 +1895,7 @@ Public Class BoletosBancario
                     Case "44"
                         Percentual = 0
                     Case "66"
-                        Percentual = ListaConta.PercMora1
+                        Percentual = ListaConta.PercMora2
                     Case Else
                         Percentual = 0
                 End Select
@@ -2049,7 +2052,7 @@ Public Class BoletosBancario
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -2098,12 +2101,15 @@ Public Class BoletosBancario
 
                 Dim Stream = DirectCast(crystal.ExportToStream(CrystalDecisions.[Shared].ExportFormatType.PortableDocFormat), IO.Stream)
                 ' WriteAllBytes creates the file or overwrites an existing one at caminhoDestino.
-                Using memoryStream As IO.MemoryStream = New IO.MemoryStream
-                    Stream.CopyTo(memoryStream)
-                    IO.File.WriteAllBytes(caminhoDestino, memoryStream.ToArray())
-                End Using
-                Stream.Close()
-                Stream.Dispose()
+                Try
+                    Using memoryStream As IO.MemoryStream = New IO.MemoryStream
+                        Stream.CopyTo(memoryStream)
+                        IO.File.WriteAllBytes(caminhoDestino, memoryStream.ToArray())
+                    End Using
+                Finally
+                    Stream.Close()
+                    Stream.Dispose()
+                End Try
 
                 Return True
 
@@ -2192,7 +2198,7 @@ Public Class BoletosBancario
                 Banco_Sicoob.CodInstrucao1 = ListaConta(0).CodInstrucao1
                 Banco_Sicoob.CPF_CNPJ = UtilNFe.FormatarCNPJAlfanumerico(ListaEmitente(0).CNPJ)
                 Banco_Sicoob.DiasInstrucao2 = ListaConta(0).DiasInstrucao2
-                Banco_Sicoob.DigitoConta = ListaConta(0).DigitoConta
+                Banco_Sicoob.DigitoConta = IIf(ListaConta(0).DigitoConta.Length > 0, ListaConta(0).DigitoConta, Banco_Sicoob.DigitoConta)
                 Banco_Sicoob.EspecieDoc = ListaConta(0).EspecieDoc
                 Banco_Sicoob.Instrucao1 = ListaConta(0).Instrucao1
                 Banco_Sicoob.instrucao2 = ListaConta(0).instrucao2
@@ -2397,7 +2403,7 @@ Public Class BoletosBancario
                 Banco_Itau.CodInstrucao1 = ListaConta(0).CodInstrucao1
                 Banco_Itau.CPF_CNPJ = UtilNFe.FormatarCNPJAlfanumerico(ListaEmitente(0).CNPJ)
                 Banco_Itau.DiasInstrucao2 = ListaConta(0).DiasInstrucao2
-                Banco_Itau.DigitoConta = ListaConta(0).DigitoConta
+                Banco_Itau.DigitoConta = IIf(ListaConta(0).DigitoConta.Length > 0, ListaConta(0).DigitoConta, Banco_Itau.DigitoConta)
                 Banco_Itau.EspecieDoc = ListaConta(0).EspecieDoc
                 Banco_Itau.Instrucao1 = ListaConta(0).Instrucao1
                 Banco_Itau.instrucao2 = ListaConta(0).instrucao2
