@@ -62,7 +62,7 @@ Public Class ComissaoSelvinix
             T.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
             ' The line number is read from the text after the first "LINE" in the upper-cased
             ' exception text.
-            T.LinhaErro = CInt(Lines(1))
+            If Lines.Length > 1 Then T.LinhaErro = CInt(Val(Lines(1)))
             T.ProcessaErro()
         End Try
 
@@ -292,9 +292,9 @@ Public Class ComissaoSelvinix
 
     ''' <summary>
     ''' Returns the rate in percent by where the sale price falls: below the limit 0.5, limit to
-    ''' minimum 1, minimum to list price 1.5, list price or more 2. Errors are skipped, so unread
-    ''' product fields stay 0. A product that is not found then gives 2 for any non-negative sale
-    ''' price.
+    ''' minimum 1, minimum to list price 1.5, list price or more 2. A failed product lookup throws
+    ''' to the caller. A product that is not found leaves the fields 0 and then gives 2 for any
+    ''' non-negative sale price.
     ''' </summary>
     Private Function CalculaPercentualComissao(codigoproduto As Integer, ValorUnitarioVenda As Double, QuantidadeUnidade As Double, ByRef ValorMinimo As Double, ByRef LcLimiteVenda As Double) As Double
         On Error Resume Next
@@ -323,6 +323,11 @@ Public Class ComissaoSelvinix
                 End If
             End Using
         End Using
+        If Err.Number <> 0 Then
+            Dim ErroConsulta As String = Err.Description
+            On Error GoTo 0
+            Throw New Exception(ErroConsulta)
+        End If
         ValorMinimo = minimovenda
         LcLimiteVenda = LimiteVenda
         ' When the item's unit quantity differs from the product's QtdMedida, prices are compared
@@ -332,7 +337,7 @@ Public Class ComissaoSelvinix
             minimovenda = minimovenda / QtdMedida
             LimiteVenda = LimiteVenda / QtdMedida
             ValorUnitarioVenda = ValorUnitarioVenda / QuantidadeUnidade
-            Preco = Preco / QuantidadeUnidade
+            Preco = Preco / QtdMedida
         End If
 
         ' Only this first test is unrounded; the others compare at four decimals. Example: with
@@ -389,9 +394,9 @@ Public Class ComissaoSelvinix
     Public Function Exlui_Comissao(Nf As String, Cliente As String) As Boolean Implements IComissao.Exlui_Comissao
         Exlui_Comissao = False
 
-        ' The trailing % removes every row whose NF starts with Nf for that customer. A
+        ' Only the rows whose NF equals Nf for that customer are removed. A
         ' non-numeric Cliente throws from CInt before anything runs, and there is no Try here.
-        StrSql = "Delete From aliD201 where NF like'" & Replace(Nf, "'", "''") & "%' and cliente='" & CInt(Cliente) & "'"
+        StrSql = "Delete From aliD201 where NF ='" & Replace(Nf, "'", "''") & "' and cliente='" & Right("00000" & CInt(Cliente), 5) & "'"
         Using acessobase As AcessoDadosST = InciciaAcessoBase()
             If acessobase.ExecutaSql(StrSql) Then
                 Exlui_Comissao = True
