@@ -129,8 +129,7 @@ Public Class ComissaoSelvinixDapper
             For i = 0 To DadosItemNota.Count - 1
                 Dim ValorMinimo, LimiteVenda As Double
                 ' ValorMinimo and LimiteVenda come back ByRef from the product lookup and are
-                ' stored with the row. A lookup error gives rate 0 and sets Erro, but the insert
-                ' still goes ahead.
+                ' stored with the row. A lookup error sets Erro and stops the loop before the insert.
                 Dim PercentualComissao As Double = CalculaPercentualComissao(DadosItemNota(i).CodProduto, DadosItemNota(i).ValorUnitario, DadosItemNota(i).Com, ValorMinimo, LimiteVenda)
 
                 ' The rate is a percentage: total 200 at 1.5 gives 3.00, held as Single.
@@ -253,14 +252,14 @@ Public Class ComissaoSelvinixDapper
             ' These are reported in the product's own unit, before the per-unit scaling below.
             ValorMinimo = lcMinimoVenda
             LcLimiteVenda = lcLimiteVendaProduto
-            ' When the item's Com differs from QtdMedida, the thresholds are divided by QtdMedida
-            ' and the sale and list prices by Com. With QtdMedida 12 and Com 1, MinimoVenda 60
-            ' becomes 5 and LimiteVenda 48 becomes 4.
+            ' When the item's Com differs from QtdMedida, the thresholds and the list price are
+            ' divided by QtdMedida and the sale price by Com. With QtdMedida 12 and Com 1,
+            ' MinimoVenda 60 becomes 5 and LimiteVenda 48 becomes 4.
             If lcQtdMedida <> QuantidadeUnidade Then
                 lcMinimoVenda = lcMinimoVenda / lcQtdMedida
                 lcLimiteVendaProduto = lcLimiteVendaProduto / lcQtdMedida
                 ValorUnitarioVenda = ValorUnitarioVenda / QuantidadeUnidade
-                lcPreco = lcPreco / QuantidadeUnidade
+                lcPreco = lcPreco / lcQtdMedida
             End If
 
             '2% - Todas as vendas acima da tabela.
@@ -288,12 +287,13 @@ Public Class ComissaoSelvinixDapper
 
         Catch ex As Exception
             Erro = ex.Message
+            Throw
         End Try
         Return lcResultado
     End Function
 
     ''' <summary>
-    ''' The nf match is a prefix (LIKE with "%" appended), so Nf "12" also removes rows of nf "123".
+    ''' The nf match is exact, so Nf "12" removes only rows of nf "12".
     ''' A non-numeric Cliente makes CInt throw, which returns False. The result is True only when at
     ''' least one row was removed.
     ''' </summary>
@@ -301,8 +301,8 @@ Public Class ComissaoSelvinixDapper
         Dim result As Boolean = False
 
         Try
-            Dim sql = "DELETE FROM alid201 WHERE nf LIKE @nf AND cliente = @cliente"
-            Dim resultadoexec = _conn.Execute(sql, New With {.nf = Nf & "%", .cliente = CInt(Cliente)}, _trans)
+            Dim sql = "DELETE FROM alid201 WHERE nf = @nf AND cliente = @cliente"
+            Dim resultadoexec = _conn.Execute(sql, New With {.nf = Nf, .cliente = CInt(Cliente)}, _trans)
 
             If resultadoexec <> 0 Then
                 result = True
