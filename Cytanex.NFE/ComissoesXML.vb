@@ -166,7 +166,9 @@ Public Class ValesSelvinixDapper
 		Try
 			Dim iten = Me.ListaItens(NumeroVales, "")
 			Dim DAOProd As New BeltaRex.DAOProduto()
+			Dim valesProcessados As New HashSet(Of String)
 			For Each i As ValeItens In iten
+				If Not valesProcessados.Add(i.Numero) Then Continue For
 				Dim QueryHist = "SELECT * FROM HistoricoProduto WHERE nf = @NF"
 				Dim parameterHist As New Dapper.DynamicParameters()
 				' History rows are keyed by "V-" plus the voucher number padded to six digits:
@@ -205,10 +207,11 @@ Public Class ValesSelvinixDapper
 
 					_conn.Execute(queryHistI, parmHistmI, _trans)
 
-					' santa1 is reset, not adjusted. santa2 and california are incremented, and
+					' santa1, santa2 and california are incremented, and
 					' QuantEstoque is replaced with the computed balance.
-					Dim querypI = "UPDATE Produtos SET santa1 = 0, santa2 = santa2 + @Santa2, california = california + @California, QuantEstoque = @Saldo WHERE codigo = @Codigo"
+					Dim querypI = "UPDATE Produtos SET santa1 = santa1 + @Santa, santa2 = santa2 + @Santa2, california = california + @California, QuantEstoque = @Saldo WHERE codigo = @Codigo"
 					Dim parmPI As New Dapper.DynamicParameters()
+					parmPI.Add("@Santa", santa)
 					parmPI.Add("@Santa2", santa2)
 					parmPI.Add("@California", california)
 					parmPI.Add("@Saldo", Saldo)
