@@ -39,7 +39,7 @@ Public Class ContasReceberAutoPecas
             Dim Linha As String() = Split(ex.ToString.ToUpper, "LINE")
             NovoErro.DescricaoErro = ex.ToString & vbCr & vbCr
             NovoErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            NovoErro.LinhaErro = CInt(Linha(1))
+            NovoErro.LinhaErro = If(Linha.Length > 1, CInt(Val(Linha(1))), 0)
             NovoErro.ProcessaErro()
         End Try
     End Sub
@@ -121,7 +121,7 @@ Public Class ContasReceberAutoPecas
         conseguiu = True
         Dim i As Integer = 0
         Dim VtVencimento As Date
-        Dim VtValor As Single = 0
+        Dim VtValor As Decimal = 0
         Dim DaoCliente As BeltaRex.DAOCliente = New BeltaRex.DAOCliente(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
 
         Try
@@ -138,38 +138,40 @@ Public Class ContasReceberAutoPecas
                     ' Looking up the instalment key decides between insert and update, so running
                     ' again for the same note rewrites its existing instalments instead of adding
                     ' new rows.
+                    Me.Erro = Nothing
                     Dim lista As List(Of ContasReceber) = Me.ListaReceita(0, NumeroFatura, "", "", "", "", "", "")
+                    If Not String.IsNullOrEmpty(Me.Erro) Then Throw New Exception(Me.Erro)
                     Select Case i
                         Case 1
                             VtVencimento = CDate(DadosNota.Vencimento1)
-                            VtValor = CSng(DadosNota.ValorPromissoria1)
+                            VtValor = CDec(DadosNota.ValorPromissoria1)
                         Case 2
                             VtVencimento = CDate(DadosNota.Vencimento2)
-                            VtValor = CSng(DadosNota.ValorPromissoria2)
+                            VtValor = CDec(DadosNota.ValorPromissoria2)
                         Case 3
                             VtVencimento = CDate(DadosNota.Vencimento3)
-                            VtValor = CSng(DadosNota.ValorPromissoria3)
+                            VtValor = CDec(DadosNota.ValorPromissoria3)
                         Case 4
                             VtVencimento = CDate(DadosNota.Vencimento4)
-                            VtValor = CSng(DadosNota.ValorPromissoria4)
+                            VtValor = CDec(DadosNota.ValorPromissoria4)
                         Case 5
                             VtVencimento = CDate(DadosNota.Vencimento5)
-                            VtValor = CSng(DadosNota.ValorPromissoria5)
+                            VtValor = CDec(DadosNota.ValorPromissoria5)
                         Case 6
                             VtVencimento = CDate(DadosNota.Vencimento6)
-                            VtValor = CSng(DadosNota.ValorPromissoria6)
+                            VtValor = CDec(DadosNota.ValorPromissoria6)
                         Case 7
                             VtVencimento = CDate(DadosNota.Vencimento7)
-                            VtValor = CSng(DadosNota.ValorPromissoria7)
+                            VtValor = CDec(DadosNota.ValorPromissoria7)
                         Case 8
                             VtVencimento = CDate(DadosNota.Vencimento8)
-                            VtValor = CSng(DadosNota.ValorPromissoria8)
+                            VtValor = CDec(DadosNota.ValorPromissoria8)
                         Case 9
                             VtVencimento = CDate(DadosNota.Vencimento9)
-                            VtValor = CSng(DadosNota.ValorPromissoria9)
+                            VtValor = CDec(DadosNota.ValorPromissoria9)
                         Case 10
                             VtVencimento = CDate(DadosNota.Vencimento10)
-                            VtValor = CSng(DadosNota.ValorPromissoria10)
+                            VtValor = CDec(DadosNota.ValorPromissoria10)
                     End Select
                     ' CPF, CNPJ and phone come from the first customer returned, so the lookup
                     ' must find at least one customer.
@@ -212,13 +214,14 @@ Public Class ContasReceberAutoPecas
                         BeltaRex.Variaveis.StrSql &= " where auton=" & lista.Item(0).Codigo
 
                     End If
-                    If BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False) <> 0 Then
-                        conseguiu = True
+                    If BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False) = 0 Then
+                        conseguiu = False
                     End If
                 Next
             End If
 
         Catch ex As Exception
+            conseguiu = False
             Me.Erro = ex.Message
         End Try
         Return conseguiu
@@ -390,8 +393,8 @@ Public Class ContasReceberAutoPecas
             BeltaRex.Variaveis.StrSql &= "'" & CodCliente.Replace("'", "''") & "',"
             BeltaRex.Variaveis.StrSql &= "'" & Fatura.Replace("'", "''") & "',"
             BeltaRex.Variaveis.StrSql &= "'" & Format(CDate(Vencimento), "yyyy-MM-dd") & "',"
-            ' Under a comma-decimal culture, for example, 1234,56 becomes the SQL literal 1234.56.
-            BeltaRex.Variaveis.StrSql &= Valor.ToString.Replace(".", "").Replace(",", ".") & ","
+            ' The value is written with a dot as decimal mark under any culture, for example 1234.56.
+            BeltaRex.Variaveis.StrSql &= Valor.ToString(System.Globalization.CultureInfo.InvariantCulture) & ","
             BeltaRex.Variaveis.StrSql &= "'" & NossoNumero.Replace("'", "''") & "')"
             BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False)
         Catch ex As Exception
