@@ -122,7 +122,7 @@ Public Class ContasReceberAutoPecasDapper
     ''' <summary>
     ''' Posts one faturacliente row per installment, but only when Condicao_Pagamento is exactly
     ''' "1 - A Prazo" after trimming. Any other condition writes nothing. Sucesso starts as True
-    ''' and is never set back, so failures show up only in Erro.
+    ''' and is set back to False when an error stops the posting, with the message in Erro.
     ''' </summary>
     Public Function LancaReceita(DadosNota As BeltaRex.Percistencia.NotaFiscal) As Boolean Implements IContasReceber.LancaReceita
 
@@ -132,7 +132,7 @@ Public Class ContasReceberAutoPecasDapper
 
         Dim wx As Integer = 0
         Dim Lc_Vencimento As Date
-        Dim Lc_Valor As Single = 0
+        Dim Lc_Valor As Decimal = 0
         Dim Alterou As Integer = 0
 
         Dim daoCliente As BeltaRex.DAOCliente = New BeltaRex.DAOCliente(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
@@ -155,39 +155,41 @@ Public Class ContasReceberAutoPecasDapper
                     ' Looking up the key first makes reposting the same note update existing
                     ' rows instead of duplicating them. The row updated is the first match's
                     ' auton.
+                    Me.Erro = Nothing
                     Dim lista As List(Of ContasReceber) = Me.ListaReceita(0, fatura, "", "", "", "", "", "")
+                    If Not String.IsNullOrEmpty(Me.Erro) Then Throw New Exception(Me.Erro)
 
                     Select Case wx
                         Case 1
                             Lc_Vencimento = DadosNota.Vencimento1
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria1)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria1)
                         Case 2
                             Lc_Vencimento = DadosNota.Vencimento2
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria2)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria2)
                         Case 3
                             Lc_Vencimento = DadosNota.Vencimento3
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria3)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria3)
                         Case 4
                             Lc_Vencimento = DadosNota.Vencimento4
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria4)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria4)
                         Case 5
                             Lc_Vencimento = DadosNota.Vencimento5
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria5)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria5)
                         Case 6
                             Lc_Vencimento = DadosNota.Vencimento6
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria6)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria6)
                         Case 7
                             Lc_Vencimento = DadosNota.Vencimento7
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria7)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria7)
                         Case 8
                             Lc_Vencimento = DadosNota.Vencimento8
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria8)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria8)
                         Case 9
                             Lc_Vencimento = DadosNota.Vencimento9
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria9)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria9)
                         Case 10
                             Lc_Vencimento = DadosNota.Vencimento10
-                            Lc_Valor = CSng(DadosNota.ValorPromissoria10)
+                            Lc_Valor = CDec(DadosNota.ValorPromissoria10)
                     End Select
 
                     ' The client is read again for every installment. When it is not found,
@@ -224,6 +226,7 @@ Public Class ContasReceberAutoPecasDapper
             End If
 
         Catch ex As Exception
+            Sucesso = False
             Me.Erro = ex.Message
         End Try
 
