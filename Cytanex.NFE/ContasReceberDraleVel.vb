@@ -59,8 +59,8 @@ Public Class ContasReceberDralevel
             Dim Pos() As String = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            ' Pos(1) is the upper-cased trace text that follows the first "LINE" marker.
-            tr.LinhaErro = Pos(1)
+            ' Pos(1), when present, is the upper-cased trace text that follows the first "LINE" marker.
+            If Pos.Length > 1 Then tr.LinhaErro = Pos(1)
 
             tr.ProcessaErro()
 
@@ -132,14 +132,14 @@ Public Class ContasReceberDralevel
         Dim RetornoSql As Boolean = False
         Dim Parcela As Integer = 0
         Dim LcData As Date
-        Dim LcValorAcresimo As Single = 0
-        Dim LcValorParcela As Single = 0
+        Dim LcValorAcresimo As Decimal = 0
+        Dim LcValorParcela As Decimal = 0
         InciciaAcessoBase()
         ' Earlier instalments of this invoice are removed first, so issuing it again replaces them
-        ' instead of adding duplicates. The match is by prefix, so number 12 also removes rows
-        ' whose nf is 120 or 1234. An empty number skips the delete.
+        ' instead of adding duplicates. The match is on the exact number. An empty number skips
+        ' the delete.
         If DadosNota.NumeroNota.Length > 0 Then
-            StrSql = "Delete from alid015 where nf like '" & Replace(DadosNota.NumeroNota, "'", "''") & "%'"
+            StrSql = "Delete from alid015 where nf = '" & Replace(DadosNota.NumeroNota, "'", "''") & "'"
 
             ClAcesso.ExecutaSql(StrSql, False, 0, False)
 
@@ -151,26 +151,26 @@ Public Class ContasReceberDralevel
             Select Case Parcela
                 Case 1
                     LcData = DadosNota.Vencimento1
-                    LcValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria1)
+                    LcValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria1)
                 Case 2
                     LcData = DadosNota.Vencimento2
-                    LcValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria2)
+                    LcValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria2)
                 Case 3
                     LcData = DadosNota.Vencimento3
-                    LcValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria3)
+                    LcValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria3)
                 Case 4
                     LcData = DadosNota.Vencimento4
-                    LcValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria4)
+                    LcValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria4)
                 Case 5
                     LcData = DadosNota.Vencimento5
-                    LcValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria5)
+                    LcValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria5)
             End Select
             StrSql = "Insert alid015(nf,cliente,TPMONET,valor,data,DTVENC,"
             ' An instalment due today is written as already paid. DTPAGTO is set, and VALPAGO
-            ' takes ValorNota, the whole invoice value, not this instalment's value.
+            ' takes this instalment's value.
             If LcData.Date = Date.Today Then
                 StrSql &= "DTPAGTO,"
-                LcValorAcresimo = Convert.ToSingle(DadosNota.ValorNota)
+                LcValorAcresimo = LcValorParcela
             Else
                 LcValorAcresimo = 0
             End If
