@@ -50,7 +50,7 @@ Public Class ContasReceberIndustrial
             Dim st As String() = Split(ex.ToString.ToUpper, "LINE")
             Tratar.DescricaoErro = ex.ToString & vbCr & vbCr
             Tratar.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            Tratar.LinhaErro = st(1)
+            If st.Length > 1 Then Tratar.LinhaErro = st(1)
             Tratar.ProcessaErro()
         End Try
 
@@ -134,7 +134,7 @@ Public Class ContasReceberIndustrial
         Dim RetaternoOK As Boolean = False
         Dim Contador As Integer = 0
         Dim DataVenc As Date
-        Dim ValorPago As Single = 0, ValorParcela As Single = 0
+        Dim ValorPago As Decimal = 0, ValorParcela As Decimal = 0
 
         Try
             InciciaAcessoBase()
@@ -161,11 +161,11 @@ Public Class ContasReceberIndustrial
 
 
             ' Earlier NFE entries for this invoice are removed first, so running this again
-            ' replaces the entries instead of duplicating them. The trailing % matches every NF
-            ' that starts with this number.
+            ' replaces the entries instead of duplicating them. Only entries whose NF equals this
+            ' number are matched.
             If DadosNota.NumeroNota.Length > 0 Then
 
-                BeltaRex.Variaveis.StrSql = "Delete from receita where nf like '" & Replace(DadosNota.NumeroNota, "'", "''") & "%' and TIPORD='NFE'"
+                BeltaRex.Variaveis.StrSql = "Delete from receita where nf = '" & Replace(DadosNota.NumeroNota, "'", "''") & "' and TIPORD='NFE'"
 
                 BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False)
             End If
@@ -180,19 +180,19 @@ Public Class ContasReceberIndustrial
                 Select Case Contador
                     Case 1
                         DataVenc = DadosNota.Vencimento1
-                        ValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria1)
+                        ValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria1)
                     Case 2
                         DataVenc = DadosNota.Vencimento2
-                        ValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria2)
+                        ValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria2)
                     Case 3
                         DataVenc = DadosNota.Vencimento3
-                        ValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria3)
+                        ValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria3)
                     Case 4
                         DataVenc = DadosNota.Vencimento4
-                        ValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria4)
+                        ValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria4)
                     Case 5
                         DataVenc = DadosNota.Vencimento5
-                        ValorParcela = Convert.ToSingle(DadosNota.ValorPromissoria5)
+                        ValorParcela = Convert.ToDecimal(DadosNota.ValorPromissoria5)
                 End Select
                 BeltaRex.Variaveis.StrSql = "Insert receita(NF,CLIENTE,TPMONET,valor,data,DTVENC,"
 
@@ -200,9 +200,10 @@ Public Class ContasReceberIndustrial
                 ' DTPAGTO is added to the column list here and its value is added further down
                 ' under the same test. Both tests must stay identical so columns and values keep
                 ' lining up.
-                If DataVenc = Date.Now Then
+                Dim PagoHoje As Boolean = (DataVenc.Date = Date.Today)
+                If PagoHoje Then
                     BeltaRex.Variaveis.StrSql &= "DTPAGTO,"
-                    ValorPago = Convert.ToSingle(DadosNota.ValorNota)
+                    ValorPago = ValorParcela
                 Else
                     ValorPago = 0
                 End If
@@ -214,7 +215,7 @@ Public Class ContasReceberIndustrial
                 ' "00042" and 123456 becomes "23456".
                 BeltaRex.Variaveis.StrSql &= "'" & Right("00000" & DadosNota.Cliente.ToString, 5) & "',"
                 BeltaRex.Variaveis.StrSql &= "'" & Codigo & "',"
-                ' Single.ToString follows the current culture, which may write a comma as the
+                ' ToString follows the current culture, which may write a comma as the
                 ' decimal separator. The comma becomes a dot for the SQL literal, so "150,5"
                 ' becomes 150.5.
                 BeltaRex.Variaveis.StrSql &= ValorParcela.ToString.Replace(",", ".") & ","
@@ -223,7 +224,7 @@ Public Class ContasReceberIndustrial
                 BeltaRex.Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
                 BeltaRex.Variaveis.StrSql &= "#" & Format(DataVenc, "MM/dd/yy") & "#,"
                 ' Keep this test identical to the one that adds DTPAGTO to the column list.
-                If DataVenc = Date.Now Then
+                If PagoHoje Then
                     BeltaRex.Variaveis.StrSql &= "#" & Format(DataVenc, "MM/dd/yy") & "#,"
                 End If
 
@@ -260,8 +261,8 @@ Public Class ContasReceberIndustrial
 
         InciciaAcessoBase()
         ' Unlike the delete in LancaReceita, this one filters by client rather than TIPORD. NF is
-        ' again a prefix match.
-        BeltaRex.Variaveis.StrSql = "Delete From receita where NF like'" & Replace(NumeroNF, "'", "''") & "%' and cliente=" & Cliente
+        ' matched exactly, as there.
+        BeltaRex.Variaveis.StrSql = "Delete From receita where NF ='" & Replace(NumeroNF, "'", "''") & "' and cliente=" & Cliente
         ' True only when ExecutaSql reports success. An exception from here is not caught in this
         ' method.
         If BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False) Then
