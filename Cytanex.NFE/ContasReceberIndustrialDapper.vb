@@ -123,11 +123,10 @@ Public Class ContasReceberIndustrialDapper
             'Exclui contas a receber já lançadas tipo ord = NFE
             If DadosNota.NumeroNota.Length > 0 Then
 
-                ' The trailing % makes this a prefix match, so note 12 also removes NFE rows
-                ' whose nf starts with 12, such as 120. Rows with other TIPORD values are
-                ' kept. An empty note number skips the delete.
-                sql = "DELETE FROM receita WHERE nf LIKE @nf AND TIPORD = @tipord"
-                _conn.Execute(sql, New With {.nf = DadosNota.NumeroNota & "%", .tipord = "NFE"}, transaction:=_trans, commandType:=Nothing)
+                ' Only NFE rows whose nf equals the note number are removed. Rows with other
+                ' TIPORD values are kept. An empty note number skips the delete.
+                sql = "DELETE FROM receita WHERE nf = @nf AND TIPORD = @tipord"
+                _conn.Execute(sql, New With {.nf = DadosNota.NumeroNota, .tipord = "NFE"}, transaction:=_trans, commandType:=Nothing)
 
             End If
 
@@ -140,26 +139,26 @@ Public Class ContasReceberIndustrialDapper
             While wx <= nParcelas
 
                 Dim Lc_Vencimento As Date
-                Dim Lc_Valor As Single = 0
-                Dim Lc_ValorPago As Single = 0
+                Dim Lc_Valor As Decimal = 0
+                Dim Lc_ValorPago As Decimal = 0
 
 
                 Select Case wx
                     Case 1
                         Lc_Vencimento = DadosNota.Vencimento1
-                        Lc_Valor = CSng(DadosNota.ValorPromissoria1)
+                        Lc_Valor = CDec(DadosNota.ValorPromissoria1)
                     Case 2
                         Lc_Vencimento = DadosNota.Vencimento2
-                        Lc_Valor = CSng(DadosNota.ValorPromissoria2)
+                        Lc_Valor = CDec(DadosNota.ValorPromissoria2)
                     Case 3
                         Lc_Vencimento = DadosNota.Vencimento3
-                        Lc_Valor = CSng(DadosNota.ValorPromissoria3)
+                        Lc_Valor = CDec(DadosNota.ValorPromissoria3)
                     Case 4
                         Lc_Vencimento = DadosNota.Vencimento4
-                        Lc_Valor = CSng(DadosNota.ValorPromissoria4)
+                        Lc_Valor = CDec(DadosNota.ValorPromissoria4)
                     Case 5
                         Lc_Vencimento = DadosNota.Vencimento5
-                        Lc_Valor = CSng(DadosNota.ValorPromissoria5)
+                        Lc_Valor = CDec(DadosNota.ValorPromissoria5)
                     ' Installments past the fifth fall due on the emission date with value 0.
                     Case Else
                         Lc_Vencimento = DadosNota.Emissao
@@ -167,10 +166,10 @@ Public Class ContasReceberIndustrialDapper
                 End Select
 
                 ' An installment counts as paid at posting only when its due date equals
-                ' Date.Now. In that case VALPAGO takes the whole note value and DTPAGTO the
-                ' due date.
-                If Lc_Vencimento = Date.Now Then
-                    Lc_ValorPago = CSng(DadosNota.ValorNota)
+                ' today's date. In that case VALPAGO takes the installment value and DTPAGTO
+                ' the due date.
+                If Lc_Vencimento.Date = Date.Today Then
+                    Lc_ValorPago = Lc_Valor
                 Else
                     Lc_ValorPago = 0
                 End If
@@ -178,7 +177,7 @@ Public Class ContasReceberIndustrialDapper
                 Dim sqlI As String = "INSERT INTO receita (NF, CLIENTE, TPMONET, valor, data, DTVENC, DTPAGTO, VALPAGO, Acrescimo, TIPORD) VALUES (@nf, @cliente, @tpmonet, @valor, @data, @dtvenc, @dtpagto, @valpago, @acrescimo, @tipord)"
                 ' The client code is left-padded to five digits, so 42 becomes "00042". Longer
                 ' codes keep only their last five digits, so 123456 becomes "23456".
-                If _conn.Execute(sqlI, New With {.nf = DadosNota.NumeroNota, .cliente = Right("00000" & DadosNota.Cliente.ToString(), 5), .tpmonet = TipoMoneta, .valor = Lc_Valor, .data = DadosNota.Emissao, .dtvenc = Lc_Vencimento, .dtpagto = If(Lc_Vencimento = Date.Now, Lc_Vencimento, Nothing), .valpago = Lc_ValorPago, .acrescimo = DadosNota.Acrescimo, .tipord = "NFE"}, transaction:=_trans, commandType:=Nothing) Then
+                If _conn.Execute(sqlI, New With {.nf = DadosNota.NumeroNota, .cliente = Right("00000" & DadosNota.Cliente.ToString(), 5), .tpmonet = TipoMoneta, .valor = Lc_Valor, .data = DadosNota.Emissao, .dtvenc = Lc_Vencimento, .dtpagto = If(Lc_Vencimento.Date = Date.Today, CType(Lc_Vencimento, Date?), Nothing), .valpago = Lc_ValorPago, .acrescimo = DadosNota.Acrescimo, .tipord = "NFE"}, transaction:=_trans, commandType:=Nothing) Then
                     Sucesso = True
                 End If
 
@@ -196,7 +195,7 @@ Public Class ContasReceberIndustrialDapper
     End Function
 
     ''' <summary>
-    ''' Deletes the client's rows whose NF starts with NumeroNF, whatever their TIPORD. Returns
+    ''' Deletes the client's rows whose NF equals NumeroNF, whatever their TIPORD. Returns
     ''' True only when at least one row was removed.
     ''' </summary>
     Public Function Exclui_Contas(NumeroNF As String, Cliente As Long) As Boolean Implements IContasReceber.Exclui_Contas
@@ -204,11 +203,11 @@ Public Class ContasReceberIndustrialDapper
         Dim Resp As Boolean = False
 
         Try
-            Dim sql As String = "DELETE FROM receita WHERE NF LIKE ? AND cliente = ?"
+            Dim sql As String = "DELETE FROM receita WHERE NF = ? AND cliente = ?"
             Using cmd = _conn.CreateCommand()
                 cmd.CommandText = sql
                 cmd.Transaction = _trans
-                cmd.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter() With {.Value = NumeroNF & "%"})
+                cmd.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter() With {.Value = NumeroNF})
                 cmd.Parameters.Add(New MySql.Data.MySqlClient.MySqlParameter() With {.Value = Cliente})
                 If cmd.ExecuteNonQuery() Then
                     Resp = True
