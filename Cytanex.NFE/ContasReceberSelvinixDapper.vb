@@ -198,26 +198,26 @@ Public Class ContasReceberSelvinixDapper
             End If
             For x As Decimal = 1 To DadosNota.QuantidadeParcela
                 Dim Vencimento As Date
-                Dim ValorPromisoria As Single = 0
-                Dim ValorPago As Single = 0
+                Dim ValorPromisoria As Decimal = 0
+                Dim ValorPago As Decimal = 0
                 Dim NF As String
 
                 Select Case x
                     Case 1
                         Vencimento = CDate(DadosNota.Vencimento1)
-                        ValorPromisoria = Convert.ToSingle(DadosNota.ValorPromissoria1)
+                        ValorPromisoria = Convert.ToDecimal(DadosNota.ValorPromissoria1)
                     Case 2
                         Vencimento = CDate(DadosNota.Vencimento2)
-                        ValorPromisoria = Convert.ToSingle(DadosNota.ValorPromissoria2)
+                        ValorPromisoria = Convert.ToDecimal(DadosNota.ValorPromissoria2)
                     Case 3
                         Vencimento = CDate(DadosNota.Vencimento3)
-                        ValorPromisoria = Convert.ToSingle(DadosNota.ValorPromissoria3)
+                        ValorPromisoria = Convert.ToDecimal(DadosNota.ValorPromissoria3)
                     Case 4
                         Vencimento = CDate(DadosNota.Vencimento4)
-                        ValorPromisoria = Convert.ToSingle(DadosNota.ValorPromissoria4)
+                        ValorPromisoria = Convert.ToDecimal(DadosNota.ValorPromissoria4)
                     Case 5
                         Vencimento = CDate(DadosNota.Vencimento5)
-                        ValorPromisoria = Convert.ToSingle(DadosNota.ValorPromissoria5)
+                        ValorPromisoria = Convert.ToDecimal(DadosNota.ValorPromissoria5)
                     ' Only five instalment slots exist; any further instalment gets the issue date
                     ' as due date and an amount of zero.
                     Case Else
@@ -233,8 +233,8 @@ Public Class ContasReceberSelvinixDapper
                 ' so running this twice for one invoice creates no duplicates.
                 lista = ListaReceita(0, NF, "", "", "", "", "", "")
                 If lista.Count = 0 Then
-                    If Vencimento = Date.Now Then
-                        ValorPago = Convert.ToSingle(DadosNota.ValorNota)
+                    If Vencimento.Date = Date.Today Then
+                        ValorPago = ValorPromisoria
                     Else
                         ValorPago = 0
                     End If
@@ -245,7 +245,7 @@ Public Class ContasReceberSelvinixDapper
                     ' Codes longer than five digits keep only their last five.
                     If _conn.Execute(sql, New With {.nf = NF, .cliente = Right("00000" & DadosNota.Cliente.ToString(), 5),
                                      .tpmonet = CodTipoMoeda, .valor = ValorPromisoria, .data = DadosNota.Emissao,
-                                     .dtvenc = Vencimento, .dtpagto = If(Vencimento = Date.Now, Vencimento, CDate("0:00")),
+                                     .dtvenc = Vencimento, .dtpagto = If(Vencimento.Date = Date.Today, Vencimento, CDate("0:00")),
                                      .valpago = ValorPago, .acrescimo = DadosNota.Acrescimo, .tipord = "NFE"}, _trans) Then
                         ' The result is True when at least one instalment was written. An
                         ' exception anywhere sets it back to False, even if earlier instalments
@@ -279,9 +279,9 @@ Public Class ContasReceberSelvinixDapper
         Try
             sql = "DELETE FROM alid015 " &
                     "WHERE NF LIKE @nf AND cliente = @cliente"
-            ' The trailing wildcard matches every NF that starts with the given text, which takes
-            ' in all "/nn" instalments of the invoice.
-            If _conn.Execute(sql, New With {.nf = NumeroNF & "%", .cliente = Right("00000" & Cliente, 5)}, _trans) Then
+            ' The slash and trailing wildcard match every "/nn" instalment of the given invoice
+            ' and no other invoice.
+            If _conn.Execute(sql, New With {.nf = NumeroNF & "/%", .cliente = Right("00000" & Cliente, 5)}, _trans) Then
                 ret = True
             End If
         Catch ex As Exception
