@@ -75,6 +75,7 @@ Public Class Controle_Arquivo_Txt_Nfe
             If Right(ConfiguracaoNFE.CaminhoRetorno, 1) <> "\" Then ConfiguracaoNFE.CaminhoRetorno = ConfiguracaoNFE.CaminhoRetorno & "\"
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -181,11 +182,11 @@ Public Class Controle_Arquivo_Txt_Nfe
             Texto += "|" & CNPJ
         End If
         CPF = List_Cliente(0).CPF.Replace(".", "").Replace("-", "").Replace("/", "").Replace(" ", "")
-        If CPF.Length > 0 Then
+        If CPF.Length > 0 AndAlso CNPJ.Length = 0 Then
             Texto = "E03"
             Texto += "|" & CPF
         End If
-        fluxoTexto.WriteLine(Texto)
+        If CNPJ.Length > 0 OrElse CPF.Length > 0 Then fluxoTexto.WriteLine(Texto)
 
         ' From here List_Cidade holds the customer's city, so nothing after Grupo_E can get the
         ' issuer's city from it.
@@ -431,9 +432,11 @@ Public Class Controle_Arquivo_Txt_Nfe
         LcNota += "|" & acertaNumero(ListaDadosNota.Item(I).ValorTotal * (ListaDadosNota.Item(I).Icms / 100), 2).Replace(",", ".")
         LcNota += "|4"
         LcNota += "|" & acertaNumero(List_Cfop(0).PercentualMargemvalorAgregadoIcmsSubstituicao.ToString, 2).Replace(",", ".")
-        LcNota += "|" & acertaNumero(ListaDadosNota.Item(I).ValorTotal, 2).Replace(",", ".")
+        Dim _BaseST As Single = ListaDadosNota.Item(I).ValorTotal
+        _BaseST = _BaseST + (_BaseST * (Convert.ToSingle(List_Cfop(0).PercentualMargemvalorAgregadoIcmsSubstituicao) / 100))
+        LcNota += "|" & acertaNumero(_BaseST, 2).Replace(",", ".")
         LcNota += "|" & acertaNumero(ListaDadosNota.Item(I).Icms, 2).Replace(",", ".")
-        LcNota += "|" & acertaNumero(ListaDadosNota.Item(I).ValorTotal * (ListaDadosNota.Item(I).Icms / 100), 2).Replace(",", ".")
+        LcNota += "|" & acertaNumero(_BaseST * (ListaDadosNota.Item(I).Icms / 100) - ListaDadosNota.Item(I).ValorTotal * (ListaDadosNota.Item(I).Icms / 100), 2).Replace(",", ".")
         fluxoTexto.WriteLine(LcNota)
     End Sub
 
@@ -492,9 +495,9 @@ Public Class Controle_Arquivo_Txt_Nfe
         Dim LcPathEnviar As String = ""
 
         '****** Efetua a Coleta das informações de Caminho para armazenar os arquivos
-        LeXMLConfiguracao()
-        LcPathEnviar = ConfiguracaoNFE.Caminhoenviar
         Try
+            LeXMLConfiguracao()
+            LcPathEnviar = ConfiguracaoNFE.Caminhoenviar
             ' The file name is the note number, "_01_55_", and today's date as day_month_two-digit
             ' year. It is also stored in GlNomeArquivoNotaEmProcesso for later steps.
             Texto = ListNotas.NumeroNota & "_01_55_" & Format(Date.Now, "dd_MM_yy") & "-nfe.txt"
