@@ -49,14 +49,14 @@ Public Class DAOMDFDadosDapper
     End Function
 
     Public Function Atualiza(ByVal codigo As Long, ByVal CodigoMDF As Integer, ByVal numeroNfe As String, ByVal chaveAcesso As String, ByVal cliente As String, ByVal valor As Decimal) As Boolean
-        Dim parametros = New With {.CodigoMDF = CodigoMDF, .NumeroNfe = numeroNfe, .ChaveAcesso = chaveAcesso, .Cliente = cliente, .Valor = valor}
-        Dim result = Me.Execute("UPDATE MDFDados SET NumeroNfe = @NumeroNfe, ChaveAcesso = @ChaveAcesso, Cliente = @Cliente, Valor = @Valor WHERE CodigoMDF = @CodigoMDF", parametros)
+        Dim parametros = New With {.Codigo = codigo, .CodigoMDF = CodigoMDF, .NumeroNfe = numeroNfe, .ChaveAcesso = chaveAcesso, .Cliente = cliente, .Valor = valor}
+        Dim result = Me.Execute("UPDATE MDFDados SET NumeroNfe = @NumeroNfe, ChaveAcesso = @ChaveAcesso, Cliente = @Cliente, Valor = @Valor WHERE Codigo = @Codigo AND CodigoMDF = @CodigoMDF", parametros)
         Return result > 0
     End Function
 
     Public Function Exclui(ByVal codigo As Long) As Boolean
         Dim parametros = New With {.Codigo = codigo}
-        Dim result = Me.Execute("DELETE FROM MDFDados WHERE CodigoMDF = @Codigo", parametros)
+        Dim result = Me.Execute("DELETE FROM MDFDados WHERE Codigo = @Codigo", parametros)
         Return result > 0
     End Function
     ''' <summary>
