@@ -60,6 +60,12 @@ Public Module DivisorScript
             ' markers, until the same character closes it.
             If delimitadorAberto.HasValue Then
                 atual.Append(c)
+                ' In quoted strings a backslash escapes the next character, which never closes it.
+                If c = "\"c AndAlso delimitadorAberto.Value <> "`"c AndAlso i + 1 < texto.Length Then
+                    atual.Append(texto(i + 1))
+                    i += 2
+                    Continue While
+                End If
                 If c = delimitadorAberto.Value Then delimitadorAberto = Nothing
                 i += 1
                 Continue While
