@@ -35,9 +35,9 @@ Public Class EmitenteAutoPecas : Implements IEmitente
                 Fornecedor.Codigo = Dr.Tables(0).Rows(i).Item("Codigo").ToString
                 Fornecedor.Nome = Dr.Tables(0).Rows(i).Item("RAZAO").ToString
                 Fornecedor.CNPJ = Dr.Tables(0).Rows(i).Item("CGC").ToString
-                ' CPF is fixed to twelve zeros here, because the empresa columns read are
+                ' CPF is fixed to eleven zeros here, because the empresa columns read are
                 ' company (CGC) fields.
-                Fornecedor.CPF = "000000000000"
+                Fornecedor.CPF = "00000000000"
                 Fornecedor.Bairro = Dr.Tables(0).Rows(i).Item("BAIRRO").ToString
                 Fornecedor.CEP = Dr.Tables(0).Rows(i).Item("CEP").ToString
                 Fornecedor.Complemento = Dr.Tables(0).Rows(i).Item("Complemento").ToString
