@@ -255,8 +255,8 @@ Public Class ExecutorAtualizacoes
     Private Shared Function PegarTrava(ByVal conexao As IDbConnection, ByVal banco As AcessoDados.AcessoDadosST.TipodoBanco) As Boolean
         Select Case banco
             Case AcessoDados.AcessoDadosST.TipodoBanco.Access : Return True
-            Case AcessoDados.AcessoDadosST.TipodoBanco.SqlServer : Using cmd = conexao.CreateCommand() : cmd.CommandText = "DECLARE @r int; EXEC @r = sp_getapplock @Resource = 'NFe_AtualizacaoBanco', @LockMode = 'Exclusive', @LockOwner = 'Session', @LockTimeout = 30000; SELECT @r;" : Return Convert.ToInt32(cmd.ExecuteScalar()) >= 0 : End Using
-            Case AcessoDados.AcessoDadosST.TipodoBanco.MySql : Using cmd = conexao.CreateCommand() : cmd.CommandText = "SELECT GET_LOCK('NFe_AtualizacaoBanco', 30);" : Return Convert.ToInt32(cmd.ExecuteScalar()) = 1 : End Using
+            Case AcessoDados.AcessoDadosST.TipodoBanco.SqlServer : Using cmd = conexao.CreateCommand() : cmd.CommandText = "DECLARE @r int; EXEC @r = sp_getapplock @Resource = 'NFe_AtualizacaoBanco', @LockMode = 'Exclusive', @LockOwner = 'Session', @LockTimeout = 30000; SELECT @r;" : cmd.CommandTimeout = 0 : Return Convert.ToInt32(cmd.ExecuteScalar()) >= 0 : End Using
+            Case AcessoDados.AcessoDadosST.TipodoBanco.MySql : Using cmd = conexao.CreateCommand() : cmd.CommandText = "SELECT GET_LOCK('NFe_AtualizacaoBanco', 30);" : cmd.CommandTimeout = 0 : Return Convert.ToInt32(cmd.ExecuteScalar()) = 1 : End Using
             Case Else : Return True
         End Select
     End Function
