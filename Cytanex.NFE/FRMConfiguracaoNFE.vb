@@ -62,7 +62,7 @@ Public Class FRMConfiguracaoNFE
 
     ''' <summary>
     ''' Writes the option file, the e-mail body, the database values and then the certificate, in
-    ''' that order. Any failure outside the inner database Try ends in the error message.
+    ''' that order. Any failure ends in the error message.
     ''' </summary>
     Private Sub CMDSalvar_Click(sender As Object, e As EventArgs) Handles CMDSalvar.Click
 
@@ -375,6 +375,7 @@ Public Class FRMConfiguracaoNFE
                 If (ADO_LOCAL.Item1.State = ConnectionState.Open) AndAlso (Not ADO_LOCAL.Item2 Is Nothing) Then
                     ADO_LOCAL.Item2.Rollback()
                 End If
+                Throw
 
             End Try
 
@@ -382,7 +383,10 @@ Public Class FRMConfiguracaoNFE
             ' of the list is saved.
             If (OptUnife.Checked = False) AndAlso (ListaCertificado.Count > 0) Then
 
-                Salva_Certificado(ListaCertificado.Item(0))
+                Dim CertificadoAtual As BeltaRex.Percistencia.Certificado = ListaCertificado.Item(0)
+                CertificadoAtual.CSC = CSC.Text
+                CertificadoAtual.Token = Token.Text
+                Salva_Certificado(CertificadoAtual)
 
             End If
 
@@ -803,7 +807,9 @@ Public Class FRMConfiguracaoNFE
         If Localizar.ShowDialog() = DialogResult.OK AndAlso Localizar.FileNames.Length > 0 Then
 
             ArquivoLogo.Text = Localizar.FileName
+            Dim ImagemAnterior As Image = LogoIMG.Image
             LogoIMG.Image = Image.FromFile(Localizar.FileName)
+            If ImagemAnterior IsNot Nothing Then ImagemAnterior.Dispose()
 
         End If
 
