@@ -31,9 +31,9 @@ Public Class FRMEnviarEmail
             Diretorio = Diretorio & "Autorizados\"
             AbrirArquivo.InitialDirectory = Diretorio
             AbrirArquivo.Title = "Buscar o Arquivo XML"
-            AbrirArquivo.Filter = "Arquivos XML | *. xml"
+            AbrirArquivo.Filter = "Arquivos XML | *.xml"
 
-            AbrirArquivo.ShowDialog()
+            If AbrirArquivo.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             Dim Arquivos As String = AbrirArquivo.FileName
 
@@ -55,6 +55,8 @@ Public Class FRMEnviarEmail
     ''' </summary>
     Function EnviaEmail() As Boolean
         Dim Conectou As Boolean = True
+        Dim message As System.Net.Mail.MailMessage = Nothing
+        Dim mailClient As SmtpClient = Nothing
         Try
 
             If Para.Text.Length = 0 Then
@@ -78,13 +80,13 @@ Public Class FRMEnviarEmail
             End If
             Dim myCredential As New Net.NetworkCredential(ConfiguracoesEmail.UsuarioEmail, ConfiguracoesEmail.SenhaEmail)
 
-            Dim message As New System.Net.Mail.MailMessage
+            message = New System.Net.Mail.MailMessage
 
             message.From = New MailAddress(ConfiguracoesEmail.EmailEnvio)
 
-            ' Each piece becomes a MailAddress. An empty piece, such as one after a trailing ";",
-            ' makes MailAddress throw, and the whole send ends in the Catch with nothing sent.
-            Dim Enviar() As String = Para.Text.Split(";")
+            ' Each non-empty piece becomes a MailAddress. Empty pieces, such as one after a
+            ' trailing ";", are dropped.
+            Dim Enviar() As String = Para.Text.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
             For i As Integer = 0 To Enviar.Length - 1
                 message.To.Add(New MailAddress(Enviar(i)))
@@ -93,7 +95,7 @@ Public Class FRMEnviarEmail
             ' Here the accountant and finance addresses all go into To, alongside the customer.
             If EmailContabilidade.Text.Trim.Length > 0 Then
 
-                Dim EnviarContabilidade() As String = EmailContabilidade.Text.Split(";")
+                Dim EnviarContabilidade() As String = EmailContabilidade.Text.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
                 For i As Integer = 0 To EnviarContabilidade.Length - 1
                     message.To.Add(New MailAddress(EnviarContabilidade(i)))
@@ -102,7 +104,7 @@ Public Class FRMEnviarEmail
 
             If EmailFinanceiro.Text.Trim.Length > 0 Then
 
-                Dim EnviarFinanceiro() As String = EmailFinanceiro.Text.Split(";")
+                Dim EnviarFinanceiro() As String = EmailFinanceiro.Text.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
                 For i As Integer = 0 To EnviarFinanceiro.Length - 1
                     message.To.Add(New MailAddress(EnviarFinanceiro(i)))
@@ -122,7 +124,7 @@ Public Class FRMEnviarEmail
             ' makes CInt throw into the Catch.
             If Porta.Text.Length = 0 Then : Porta.Text = "587" : End If
 
-            Dim mailClient As New SmtpClient(ConfiguracoesEmail.ServidorSMPT, CInt(Porta.Text))
+            mailClient = New SmtpClient(ConfiguracoesEmail.ServidorSMPT, CInt(Porta.Text))
             mailClient.UseDefaultCredentials = False
             mailClient.Credentials = myCredential
             ' When SSl is False, EnableSsl keeps the SmtpClient default of False.
@@ -150,6 +152,9 @@ Public Class FRMEnviarEmail
             Conectou = False
             MsgBox(ex.ToString)
 
+        Finally
+            If message IsNot Nothing Then message.Dispose()
+            If mailClient IsNot Nothing Then mailClient.Dispose()
         End Try
         Return Conectou
 
@@ -169,7 +174,7 @@ Public Class FRMEnviarEmail
             Dim Enviar() As String = Para.Text.Split(";")
 
             For i As Integer = 0 To Enviar.Length - 1
-                message.To = Enviar(i)
+                message.To &= Enviar(i) & ";"
             Next
 
             If EmailContabilidade.Text.Trim.Length > 0 Then
@@ -177,7 +182,7 @@ Public Class FRMEnviarEmail
                 Dim EnviarFinanceiro() As String = EmailContabilidade.Text.Split(";")
 
                 For i As Integer = 0 To EnviarFinanceiro.Length - 1
-                    message.Cc = EnviarFinanceiro(i)
+                    message.Cc &= EnviarFinanceiro(i) & ";"
                 Next
             End If
 
@@ -186,7 +191,7 @@ Public Class FRMEnviarEmail
                 Dim EnviarFinanceiro() As String = EmailFinanceiro.Text.Split(";")
 
                 For i As Integer = 0 To EnviarFinanceiro.Length - 1
-                    message.Bcc = EnviarFinanceiro(i)
+                    message.Bcc &= EnviarFinanceiro(i) & ";"
                 Next
             End If
 
@@ -234,6 +239,8 @@ Public Class FRMEnviarEmail
     ''' </summary>
     Function EnviaEmailBoleto() As Boolean
         Dim Conectou As Boolean = True
+        Dim message As System.Net.Mail.MailMessage = Nothing
+        Dim mailClient As SmtpClient = Nothing
         Try
 
             If EmailFinanceiro.Text.Length = 0 Then
@@ -248,11 +255,11 @@ Public Class FRMEnviarEmail
             ConfiguracoesEmail = BeltaRex.DAOConfiguracoes.BuscaConfiguracoesEmail
             Dim myCredential As New Net.NetworkCredential(ConfiguracoesEmail.UsuarioEmail, ConfiguracoesEmail.SenhaEmail)
 
-            Dim message As New System.Net.Mail.MailMessage
+            message = New System.Net.Mail.MailMessage
 
             message.From = New MailAddress(ConfiguracoesEmail.EmailEnvio)
 
-            Dim Enviar() As String = EmailFinanceiro.Text.Split(";")
+            Dim Enviar() As String = EmailFinanceiro.Text.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
             For i As Integer = 0 To Enviar.Length - 1
                 message.To.Add(New MailAddress(Enviar(i)))
@@ -267,7 +274,7 @@ Public Class FRMEnviarEmail
 
             If Porta.Text.Length = 0 Then : Porta.Text = "587" : End If
 
-            Dim mailClient As New SmtpClient(ConfiguracoesEmail.ServidorSMPT, CInt(Porta.Text))
+            mailClient = New SmtpClient(ConfiguracoesEmail.ServidorSMPT, CInt(Porta.Text))
             mailClient.UseDefaultCredentials = False
             mailClient.Credentials = myCredential
             If ConfiguracoesEmail.SSl = True Then
@@ -284,6 +291,9 @@ Public Class FRMEnviarEmail
             Conectou = False
             MsgBox(ex.ToString)
 
+        Finally
+            If message IsNot Nothing Then message.Dispose()
+            If mailClient IsNot Nothing Then mailClient.Dispose()
         End Try
         Return Conectou
 
@@ -379,7 +389,7 @@ Public Class FRMEnviarEmail
             AbrirArquivo.Title = "Buscar o Arquivo PDF"
             AbrirArquivo.Filter = "Arquivos PDF | *.PDF"
 
-            AbrirArquivo.ShowDialog()
+            If AbrirArquivo.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             Dim Arquivos As String = AbrirArquivo.FileName
 
@@ -390,7 +400,7 @@ Public Class FRMEnviarEmail
             End If
         Catch ex As Exception
             MsgBox("Ocorreu o seguinte erro Buscando o Arquivo:" & Chr(13) & ex.ToString, MsgBoxStyle.Information, "Aviso")
-            Arquivo.Text = ""
+            ArquivoPDF.Text = ""
         End Try
     End Sub
 
@@ -404,7 +414,7 @@ Public Class FRMEnviarEmail
             AbrirArquivo.Title = "Buscar o Arquivo PDF do Boleto"
             AbrirArquivo.Filter = "Arquivos PDF | *.PDF"
 
-            AbrirArquivo.ShowDialog()
+            If AbrirArquivo.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             Dim Arquivos As String = AbrirArquivo.FileName
 
@@ -415,7 +425,6 @@ Public Class FRMEnviarEmail
             End If
         Catch ex As Exception
             MsgBox("Ocorreu o seguinte erro Buscando o Arquivo:" & Chr(13) & ex.ToString, MsgBoxStyle.Information, "Aviso")
-            Arquivo.Text = ""
         End Try
     End Sub
 End Class
