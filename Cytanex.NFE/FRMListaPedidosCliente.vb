@@ -175,14 +175,17 @@ Public Class FRMListaPedidosCliente
                 End If
             End If
             ' Converting the masked text to a date throws on blank or invalid input; the error is
-            ' shown by the handler below.
-            DataFinal = DataF.Text
-            If NumeroPedido.Text.Length > 0 Then
-                ' With an order number given, the start date is widened so the period cannot hide
-                ' that order.
-                DataInicial = "01/01/01"
-            Else
-                DataInicial = DataI.Text
+            ' shown by the handler below. The SELVINIX search reads the text boxes itself and
+            ' skips this conversion.
+            If BeltaRex.UtilNFe.Gl_SistemaImplementado.ToUpper <> "SELVINIX" Then
+                DataFinal = DataF.Text
+                If NumeroPedido.Text.Length > 0 Then
+                    ' With an order number given, the start date is widened so the period cannot hide
+                    ' that order.
+                    DataInicial = "01/01/01"
+                Else
+                    DataInicial = DataI.Text
+                End If
             End If
             If BeltaRex.UtilNFe.Gl_SistemaImplementado.ToUpper = "SELVINIX" Then
                 If NumeroPedido.Text.Length > 0 Then
