@@ -20,8 +20,8 @@ Partial Public Class FrmNotaFiscalSaida
     ''' <summary>
     ''' Merges the given items into List_NotaDados by product code. A product that is already on the
     ''' note only gets its quantity and total updated, and a new product becomes a new line with tax
-    ''' data taken from its ICMS rows for the client's state. Any exception is swallowed with no
-    ''' message.
+    ''' data taken from its ICMS rows for the client's state. Any exception is shown in a message
+    ''' box.
     ''' </summary>
     Public Sub Acrescentaitens(Lista_ITens As List(Of ValeItens))
         Try
@@ -95,7 +95,7 @@ Partial Public Class FrmNotaFiscalSaida
                         If Logx.Length > 0 Then
                             Logx &= vbCr
                         End If
-                        Logx &= "Imposto não cadastrado para o Produto:" & List_Produto(0).Nome
+                        Logx &= "Imposto não cadastrado para o Produto:" & Lista_ITens(I).Nomeproduto
                     End If
 
                     ' The first tax row returned supplies the line's CFOP and CST.
@@ -120,7 +120,7 @@ Partial Public Class FrmNotaFiscalSaida
                     Next
 
                     'ListaIcms
-                    X_Dados.Icms = List_Cfop(Posx).AliquotaICMS
+                    X_Dados.Icms = If(List_Cfop.Count > 0, List_Cfop(Posx).AliquotaICMS, 0)
 
                     If List_Cfop.Count > 0 Then
                         X_Dados.Pis = IIf(List_Cfop.Count > 0, List_Cfop(Posx).AliquotaPis, 0)
@@ -135,16 +135,16 @@ Partial Public Class FrmNotaFiscalSaida
                     End If
 
 
-                    X_Dados.AliquotaICMSST = List_Cfop(Posx).AliquotaIcmsSubstituicao
+                    X_Dados.AliquotaICMSST = If(List_Cfop.Count > 0, List_Cfop(Posx).AliquotaIcmsSubstituicao, 0)
 
                     ' The ST base is only set when the ST rate is positive, and it is the total
                     ' plus the MVA percentage with no base reduction. For example, 100.00 with an
                     ' MVA of 40 gives 140.00.
-                    If List_Cfop(Posx).AliquotaIcmsSubstituicao > 0 Then X_Dados.BaseCalculoICMSST = AcertaNumero(X_Dados.ValorTotal + (X_Dados.ValorTotal * (X_Dados.PercentualValorAgregado / 100)), 2)
+                    If List_Cfop.Count > 0 AndAlso List_Cfop(Posx).AliquotaIcmsSubstituicao > 0 Then X_Dados.BaseCalculoICMSST = AcertaNumero(X_Dados.ValorTotal + (X_Dados.ValorTotal * (X_Dados.PercentualValorAgregado / 100)), 2)
                     ' Concatenating "" turns Nothing into an empty string before Trim. Left then
                     ' keeps the two-digit code, so "01 - text" gives "01".
-                    X_Dados.CstCofins = Microsoft.VisualBasic.Left((List_Cfop(Posx).SituacaoTributariaConfins & "").Trim(), 2)
-                    X_Dados.CstPis = Microsoft.VisualBasic.Left((List_Cfop(Posx).SituacaoTributariaPIS & "").Trim(), 2)
+                    X_Dados.CstCofins = If(List_Cfop.Count > 0, Microsoft.VisualBasic.Left((List_Cfop(Posx).SituacaoTributariaConfins & "").Trim(), 2), "")
+                    X_Dados.CstPis = If(List_Cfop.Count > 0, Microsoft.VisualBasic.Left((List_Cfop(Posx).SituacaoTributariaPIS & "").Trim(), 2), "")
 
                     If X_Dados.Pis > 0 Then
                         ' The PIS and COFINS base is the full line total. For example, 200.00 at
@@ -179,6 +179,7 @@ Partial Public Class FrmNotaFiscalSaida
             CalculaValoresNota()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
 
@@ -323,7 +324,7 @@ Partial Public Class FrmNotaFiscalSaida
                         If logx.Length > 0 Then
                             logx &= vbCr
                         End If
-                        logx &= "Imposto não cadastrado para o Produto:" & List_Produto(0).Nome
+                        logx &= "Imposto não cadastrado para o Produto:" & Lista_ITens(I).Nomeproduto
                     End If
 
                     If List_Cfop.Count > 0 Then
@@ -345,7 +346,7 @@ Partial Public Class FrmNotaFiscalSaida
                     Next
 
                     'ListaIcms
-                    X_Dados.Icms = List_Cfop(posx).AliquotaICMS
+                    X_Dados.Icms = If(List_Cfop.Count > 0, List_Cfop(posx).AliquotaICMS, 0)
 
 
                     If List_Cfop.Count > 0 Then
@@ -361,11 +362,11 @@ Partial Public Class FrmNotaFiscalSaida
                     End If
 
 
-                    X_Dados.AliquotaICMSST = List_Cfop(posx).AliquotaIcmsSubstituicao
+                    X_Dados.AliquotaICMSST = If(List_Cfop.Count > 0, List_Cfop(posx).AliquotaIcmsSubstituicao, 0)
 
-                    If List_Cfop(posx).AliquotaIcmsSubstituicao > 0 Then X_Dados.BaseCalculoICMSST = AcertaNumero(X_Dados.ValorTotal + (X_Dados.ValorTotal * (X_Dados.PercentualValorAgregado / 100)), 2)
-                    X_Dados.CstCofins = Microsoft.VisualBasic.Left((List_Cfop(posx).SituacaoTributariaConfins & "").Trim(), 2)
-                    X_Dados.CstPis = Microsoft.VisualBasic.Left((List_Cfop(posx).SituacaoTributariaPIS & "").Trim(), 2)
+                    If List_Cfop.Count > 0 AndAlso List_Cfop(posx).AliquotaIcmsSubstituicao > 0 Then X_Dados.BaseCalculoICMSST = AcertaNumero(X_Dados.ValorTotal + (X_Dados.ValorTotal * (X_Dados.PercentualValorAgregado / 100)), 2)
+                    X_Dados.CstCofins = If(List_Cfop.Count > 0, Microsoft.VisualBasic.Left((List_Cfop(posx).SituacaoTributariaConfins & "").Trim(), 2), "")
+                    X_Dados.CstPis = If(List_Cfop.Count > 0, Microsoft.VisualBasic.Left((List_Cfop(posx).SituacaoTributariaPIS & "").Trim(), 2), "")
 
                     If X_Dados.Pis > 0 Then
                         X_Dados.BasePis = X_Dados.ValorTotal
@@ -691,13 +692,15 @@ Partial Public Class FrmNotaFiscalSaida
                     ' already expired.
                     Dim dias As Integer = DateDiff(DateInterval.Day, Date.Today, CDate(TextoData))
                     If dias < 30 Then
-                        With New FrmCertificadoValidade
+                        Using frmValidade As New FrmCertificadoValidade
+                        With frmValidade
                             .LbValidade.Text = validade
                             ' An expired count is shown as a positive number. For example, expiry
                             ' 5 days ago gives dias = -5 and the text "Vencido á: 5 dia(s)".
                             .LbResto.Text = CStr(IIf(dias < 0, "Vencido á: " & (dias * -1) & " dia(s)", dias & " dia(s)"))
                             .ShowDialog()
                         End With
+                        End Using
 
                     End If
 
