@@ -137,10 +137,10 @@ Public Class FenravanSintegra
 
                         auxitem.Cnpj = DT1.Rows(auxcont).Item("Cgc").ToString
                         If Len(auxitem.Cnpj) = 0 Then
-                            Stop
+                            ' A blank CNPJ is passed on as read.
                         End If
                         If auxitem.Cnpj = "   .   .   /    -  " Then
-                            Stop
+                            ' A mask-only CNPJ is passed on as read.
                         End If
                         auxitem.CPF = ""
                         auxitem.CodNF = DT1.Rows(auxcont).Item("NUMERONF").ToString
@@ -217,7 +217,7 @@ Public Class FenravanSintegra
                         End If
                         ' When estoque has no matching row the unit is "UN".
                         If dt2.Tables(0).Rows.Count > 0 Then
-                            If Not dt2.Tables(0).Rows(0).Item("medida") Is Nothing Then
+                            If Not IsDBNull(dt2.Tables(0).Rows(0).Item("medida")) Then
                                 auxitem.Unidade = dt2.Tables(0).Rows(0).Item("medida").ToString
                             Else
                                 auxitem.Unidade = "UN"
@@ -237,7 +237,7 @@ Public Class FenravanSintegra
                         auxitem.Quantidade = CSng(DT1.Rows(auxcont).Item("Quantidade").ToString)
                         auxitem.ReducaoBaseCalculo = 0
                         auxitem.Valor = CSng(DT1.Rows(auxcont).Item("SubTotal"))
-                        auxitem.ValorIPI = CSng(DT1.Rows(auxcont).Item("IPI"))
+                        auxitem.ValorIPI = (auxitem.AliquotaIPI / 100) * auxitem.Valor
 
                     Else
                         auxitem.AliquotaICms = CSng(DT1.Rows(auxcont).Item("Icms").ToString)
@@ -245,7 +245,7 @@ Public Class FenravanSintegra
                         auxitem.AliquotaIPI = CSng(DT1.Rows(auxcont).Item("Ipi").ToString)
 
                         If auxitem.AliquotaICms > 0 Then
-                            auxitem.BaseCalculoIcms = CDbl(DT1.Rows(auxcont).Item("ValorTotal").ToString) * (CSng(IIf(IsNumeric(DT1.Rows(auxcont).Item("Base").ToString), DT1.Rows(auxcont).Item("Base").ToString, 100)) / 100)
+                            auxitem.BaseCalculoIcms = CDbl(DT1.Rows(auxcont).Item("ValorTotal").ToString) * (CSng(If(DT1.Columns.Contains("Base") AndAlso IsNumeric(DT1.Rows(auxcont).Item("Base").ToString), DT1.Rows(auxcont).Item("Base").ToString, "100")) / 100)
                             auxitem.BaseCalculoIcmsST = 0
                         Else
                             auxitem.BaseCalculoIcms = 0
@@ -263,7 +263,7 @@ Public Class FenravanSintegra
                         auxitem.ReducaoBaseCalculo = 0
                         auxitem.Unidade = DT1.Rows(auxcont).Item("Unidade").ToString
                         auxitem.Valor = CSng(DT1.Rows(auxcont).Item("ValorTotal"))
-                        auxitem.ValorIPI = CSng(DT1.Rows(auxcont).Item("IPI"))
+                        auxitem.ValorIPI = (auxitem.AliquotaIPI / 100) * auxitem.Valor
 
                     End If
                     Retorno.Add(auxitem)
@@ -1039,7 +1039,7 @@ Public Class FenravanSintegra
                     ' Rows whose codigo is empty or holds only spaces produce no record.
                     If Dt1.Rows(a).Item("codigo").ToString.Replace(" ", "").Length > 0 Then
                         Dim aux1 As New Registro60RD
-                        Dim auxdesconto As Single = RecuperaDesconto(Dt1.Rows(a).Item("CODIGO").ToString)
+                        Dim auxdesconto As Single = RecuperaDescontoData(Dt1.Rows(a).Item("DATA").ToString)
                         Dim auxTotal As Single = CSng(Dt1.Rows(a).Item("SomaDeTOTAL").ToString)
                         Dim auxquantidade As String = ""
                         ' The quantity is formatted to three decimals and its separators are
@@ -1056,7 +1056,7 @@ Public Class FenravanSintegra
                         auxTotalS = Replace(auxTotalS, ",", "")
                         auxTotalS = Replace(auxTotalS, ".", "")
                         Dim auxValorICM As String = ""
-                        auxValorICM = AcessoDados.Utilitarios.AcertaNumero(Dt1.Rows(a).Item("SomaDeVALORICM").ToString, 3)
+                        auxValorICM = AcessoDados.Utilitarios.AcertaNumero(Dt1.Rows(a).Item("SomaDeVALORICM").ToString, 2)
                         auxValorICM = Replace(auxValorICM, ",", "")
                         auxValorICM = Replace(auxValorICM, ".", "")
                         aux1.Tipo = "60"
@@ -1073,7 +1073,7 @@ Public Class FenravanSintegra
                         aux1.ValorLiquido = Right("0000000000000000" & auxTotalS, 16)
                         aux1.BaseCalculoIcms = Right("0000000000000000" & auxTotalS, 16)
                         aux1.ValorIcms = Right("0000000000000" & auxValorICM, 13)
-                        aux1.BaseCalculoIcms = Space(19)
+                        aux1.Brancos = Space(19)
                         local.Add(aux1)
                     End If
 
@@ -1111,16 +1111,15 @@ Public Class FenravanSintegra
                         Dim auxTotal As Single = CSng(DT1.Rows(a).Item("total").ToString)
                         auxTotal = auxTotal - (auxdesconto * auxTotal)
                         Dim auxquantidade As String = ""
-                        auxquantidade = AcessoDados.Utilitarios.AcertaNumero(DT1.Rows(a).Item("SomaDeQUANTIDADE").ToString, 3)
+                        auxquantidade = AcessoDados.Utilitarios.AcertaNumero(DT1.Rows(a).Item("QUANTIDADE").ToString, 3)
                         auxquantidade = Replace(auxquantidade, ",", "")
                         auxquantidade = Replace(auxquantidade, ".", "")
-                        auxTotal = auxTotal - (auxdesconto * auxTotal)
                         Dim auxTotalS As String = ""
                         auxTotalS = AcessoDados.Utilitarios.AcertaNumero(auxTotal.ToString, 2)
                         auxTotalS = Replace(auxTotalS, ",", "")
                         auxTotalS = Replace(auxTotalS, ".", "")
                         Dim auxValorICM As String = ""
-                        auxValorICM = AcessoDados.Utilitarios.AcertaNumero(DT1.Rows(a).Item("SomaDeVALORICM").ToString, 3)
+                        auxValorICM = AcessoDados.Utilitarios.AcertaNumero(DT1.Rows(a).Item("VALORICM").ToString, 2)
                         auxValorICM = Replace(auxValorICM, ",", "")
                         auxValorICM = Replace(auxValorICM, ".", "")
                         ' For pedido values 7, 7, 8 in that order this gives item numbers 001,
@@ -1163,8 +1162,7 @@ Public Class FenravanSintegra
 
         ''' <summary>
         ''' Builds one 60R record per product and tax code over the range, labelled with the month
-        ''' of DataI. Errors are swallowed here: no ErroEncontrado is raised and the rows built so
-        ''' far are returned.
+        ''' of DataI. On an error ErroEncontrado is raised and the rows built so far are returned.
         ''' </summary>
         Public Function GeraRegistro60RM(DataI As Date, Dataf As Date) As List(Of Registro60RM) Implements ICupomFiscal.GeraRegistro60RM
             Dim local As New List(Of Registro60RM)
@@ -1192,7 +1190,6 @@ Public Class FenravanSintegra
                         auxquantidade = AcessoDados.Utilitarios.AcertaNumero(DT1.Rows(a).Item("SomaDeQUANTIDADE").ToString, 3)
                         auxquantidade = Replace(auxquantidade, ",", "")
                         auxquantidade = Replace(auxquantidade, ".", "")
-                        auxTotal = auxTotal - (auxDesconto * auxTotal)
                         Dim auxTotalS As String = ""
                         auxTotalS = AcessoDados.Utilitarios.AcertaNumero(auxTotal.ToString, 2)
                         auxTotalS = Replace(auxTotalS, ",", "")
@@ -1213,7 +1210,7 @@ Public Class FenravanSintegra
                     End If
                 Next
             Catch ex As Exception
-
+                RaiseEvent ErroEncontrado(ex.Message)
             End Try
 
             Return local
@@ -1264,7 +1261,7 @@ Public Class FenravanSintegra
             If SistemaDBF Then
                 StrSql = "SELECT ALTERACA.DATA, ALTERACA.CODIGO, ALTERACA.DESCRICAO, Sum(ALTERACA.QUANTIDADE) AS SomaDeQUANTIDADE, Sum(ALTERACA.TOTAL) AS SomaDeTOTAL"
                 StrSql &= " FROM(ALTERACA)GROUP BY ALTERACA.DATA, ALTERACA.CODIGO, ALTERACA.DESCRICAO "
-                StrSql &= "HAVING (((ALTERACA.DATA)=#" & Format(Data, "MM/dd/yy") & "#));"
+                StrSql &= "HAVING (((ALTERACA.DATA)=#" & Format(CDate(Data), "MM/dd/yy") & "#));"
                 IniciaBase()
                 dt = ClAcesso.ObtemDataset(StrSql)
                 For a = 0 To dt.Tables(0).Rows.Count - 1
