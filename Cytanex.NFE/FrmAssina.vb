@@ -3,8 +3,8 @@ Imports System.Text
 Imports System.Xml
 Public Class FrmAssina
     Private Sub CmdBuscar_Click(sender As Object, e As EventArgs) Handles CmdBuscar.Click
+        Dim Titulo As String = Me.Text
         Try
-            Dim Titulo As String = Me.Text
             Dim NomeArquivo As String = ""
             ' DoEvents repaints the new title before the blocking query runs.
             Me.Text = "Aguarde, efetuando consulta na SEFAZ..."
@@ -28,7 +28,9 @@ Public Class FrmAssina
             Application.DoEvents()
 
         Catch ex As Exception
-
+            Me.Text = Titulo
+            Me.Cursor = Cursors.Default
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -100,18 +102,20 @@ Public Class FrmAssina
         Dim ArquivoASS As String = ""
 
 
-        ' Signing is allowed only when the status code is 100 (authorized). The text is converted
-        ' to a number for this comparison.
-        If Me.CodigoResposta.Text = 100 Then
+        ' Signing is allowed only when the status code is 100 (authorized). The text is compared
+        ' as text, so an empty or non-numeric status is simply not 100.
+        If Me.CodigoResposta.Text = "100" Then
 
             ' ValidaNfe returns the path of the signed file, which replaces the original after the
-            ' backup is made.
+            ' backup is made. An empty path means signing or validation failed.
             ArquivoASS = Asn.ValidaNfe(Arquivo.Text)
 
-            If System.IO.File.Exists(Arquivo.Text) Then
+            If ArquivoASS.Length = 0 Then
+                If Not String.IsNullOrEmpty(Asn.RespostaAssinatura) Then MsgBox(Asn.RespostaAssinatura)
+            ElseIf System.IO.File.Exists(Arquivo.Text) Then
                 Dim sBackup As String
                 sBackup = Arquivo.Text & "-Back"
-                File.Copy(Me.Arquivo.Text, sBackup)
+                File.Copy(Me.Arquivo.Text, sBackup, True)
                 Kill(Arquivo.Text)
                 File.Copy(ArquivoASS, Arquivo.Text)
             End If
@@ -139,7 +143,7 @@ Public Class FrmAssina
         AcertaProtocolo = False
 
         Try
-            Using reader As StreamReader = New StreamReader(NomeArquivo, Encoding.GetEncoding(1252))
+            Using reader As StreamReader = New StreamReader(NomeArquivo, Encoding.UTF8)
 
                 ConteudoArquivo = reader.ReadToEnd
 
@@ -151,6 +155,7 @@ Public Class FrmAssina
             End If
 
             I = ConteudoArquivo.IndexOf(">")
+            If Not ConteudoArquivo.TrimStart().StartsWith("<?xml") Then I = -1
 
 
             Dim Cabecalho As String
@@ -189,7 +194,7 @@ Public Class FrmAssina
             If System.IO.File.Exists(Arquivo.Text) Then
                 Dim sBackup As String
                 sBackup = Arquivo.Text & "-Back"
-                File.Copy(Arquivo.Text, sBackup)
+                File.Copy(Arquivo.Text, sBackup, True)
                 Kill(Arquivo.Text)
             End If
 
