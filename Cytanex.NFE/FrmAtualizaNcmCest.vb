@@ -237,7 +237,7 @@ Public Class FrmAtualizaNcmCest
         If leitura.VigenciaFim.HasValue AndAlso leitura.VigenciaFim.Value.Date < Date.Today Then
             If MsgBox("A vigência do arquivo terminou em " & Format(leitura.VigenciaFim.Value, "dd/MM/yyyy") _
                       & ", ou seja, ele já está vencido. Gravar mesmo assim?",
-                      MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "Atualizar NCM") <> MsgBoxResult.Yes Then Return
+                      MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "Atualizar NCM") <> MsgBoxResult.Yes Then Return
         End If
         Dim erro = ""
         Dim gravados As Integer
@@ -370,6 +370,9 @@ Public Class FrmAtualizaNcmCest
             ' The second run recomputes against the current data, so the count reported below
             ' comes from this run and not from the preview.
             corrigidos = _dao.CorrigirCestDaTabelaNcm(False, erro)
+        Catch ex As Exception
+            erro = ex.Message
+            corrigidos = Nothing
         Finally
             Cursor = Cursors.Default
             _lblAndamento.Text = ""
