@@ -141,7 +141,7 @@ Partial Public Class FrmCadastroIcmsProduto
                 TxtCST.Items.Add("ICMS 90 - Outras")
             End If
         Catch ex As Exception
-
+            MsgBox("Não foi possível ler a configuração do emitente: " & ex.Message, MsgBoxStyle.Exclamation, "Aviso")
         End Try
 
 
