@@ -33,6 +33,7 @@ Partial Public Class FrmCadastroIcmsProduto
     Private Sub Item_DoubleClick(sender As Object, e As EventArgs) Handles Item.DoubleClick
         ' A Short holds row indexes only up to 32767.
         Dim Nlinha As Short
+        If Item.CurrentCell Is Nothing Then Exit Sub
         Nlinha = Item.CurrentCell.RowIndex
         AliquotaInternaDestino.Text = Item.Rows(Nlinha).Cells("TAliquotaInternaDestino").Value
         TxtAliquotaICMS.Text = Item.Rows(Nlinha).Cells("Aliquota").Value
