@@ -9,7 +9,7 @@ Partial Public Class FrmCadastroIcmsProduto
     Public Sub HabilitaCampos()
         ' This baseline runs before every branch, so controls that only some branches change don't
         ' carry over from the last code. These are ModalidadeST, Label33, IcmsDesoneracao,
-        ' MotivoDesoneracao and the Label5 and Label32 captions. The Label6, Label8, Label9 and
+        ' MotivoDesoneracao and the Label5, Label6 and Label32 captions. The Label8, Label9 and
         ' Label10 captions, Label32 visibility and the Left positions are not part of it and keep
         ' what the last branch set.
         ModalidadeST.Visible = False
@@ -18,6 +18,7 @@ Partial Public Class FrmCadastroIcmsProduto
 
         Label5.Text = "Aliquota de ICMS - Interestadual"
         Label32.Text = "Mod.Det.BC. ICMS ST"
+        Label6.Text = "Percentual de Redução da Base de Calculo"
         IcmsDesoneracao.Visible = False
         MotivoDesoneracao.Visible = False
 
@@ -124,9 +125,8 @@ Partial Public Class FrmCadastroIcmsProduto
                 TxtAliquotaConsumidor.Text = 0
                 TxtReducaoBaseCalculo.Visible = True
                 Label6.Visible = True
-                ' The baseline doesn't reset this caption. After 201, 202 or 203, the codes that
-                ' show Label6 without setting its text (10, 20, 30, 51, 70, 90) keep "% Redução BC
-                ' Icms ST" until 900 sets a new caption.
+                ' The baseline resets this caption on the next call, so codes that show Label6
+                ' without setting its text get the baseline caption.
                 Label6.Text = "% Redução BC Icms ST"
                 TxtReducaoBaseCalculo.Text = 0
                 TxtAliquotaIcmsST.Visible = True
@@ -309,9 +309,14 @@ Partial Public Class FrmCadastroIcmsProduto
                 ModalidadeBcST.Visible = True
 
                 Label32.Visible = True
-                ' This branch doesn't refill ModalidadeBcST, so it shows whichever list the
-                ' previous code loaded, either the six-item list or the four-item list of 51. The
-                ' Label32 caption set here is replaced by the baseline on the next call.
+                ModalidadeBcST.Items.Clear()
+                ModalidadeBcST.Items.Add("0 - Preco Tabelado ou Maximo Sugerido")
+                ModalidadeBcST.Items.Add("1 - Lista(Negativa(Valor)")
+                ModalidadeBcST.Items.Add("2 - Lista(Positiva(Valor)")
+                ModalidadeBcST.Items.Add("3 - Lista(Neutra(Valor)")
+                ModalidadeBcST.Items.Add("4 - Margem Valor Agregado %")
+                ModalidadeBcST.Items.Add("5 - Pauta(Valor)")
+                ' The Label32 caption set here is replaced by the baseline on the next call.
                 Label32.Text = "Modalidade ICMS"
                 ModalidadeST.Visible = True
                 Label33.Visible = True
@@ -656,9 +661,15 @@ Partial Public Class FrmCadastroIcmsProduto
                 ModalidadeST.Items.Add("5 - Pauta(Valor)")
 
             Case "ICMS 900 - outros"
-                ' This branch never touches ModalidadeBcST or Label32. The list stays visible from
-                ' the baseline with the items left by the previous code, and Label32 keeps its
-                ' previous visibility.
+                ' This branch never touches Label32, which keeps its previous visibility. The list
+                ' stays visible from the baseline and is refilled here.
+                ModalidadeBcST.Items.Clear()
+                ModalidadeBcST.Items.Add("0 - Preco Tabelado ou Maximo Sugerido")
+                ModalidadeBcST.Items.Add("1 - Lista(Negativa(Valor)")
+                ModalidadeBcST.Items.Add("2 - Lista(Positiva(Valor)")
+                ModalidadeBcST.Items.Add("3 - Lista(Neutra(Valor)")
+                ModalidadeBcST.Items.Add("4 - Margem Valor Agregado %")
+                ModalidadeBcST.Items.Add("5 - Pauta(Valor)")
                 ModalidadeST.Visible = True
                 Label33.Visible = True
                 ModalidadeST.Items.Clear()
@@ -671,8 +682,8 @@ Partial Public Class FrmCadastroIcmsProduto
 
                 TxtAliquotaICMS.Visible = True
                 Label5.Visible = True
-                ' This overrides the baseline Label5 caption. The Label6 and Label8 captions set
-                ' in this branch carry into later codes, because the baseline doesn't reset them.
+                ' This overrides the baseline Label5 caption. The Label8 caption set in this
+                ' branch carries into later codes, because the baseline doesn't reset it.
                 Label5.Text = "Aliquota de ICMS"
                 Label6.Text = "Percentual de Redução da Base de Calculo"
                 TxtAliquotaConsumidor.Visible = True
