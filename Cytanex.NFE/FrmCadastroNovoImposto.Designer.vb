@@ -264,6 +264,7 @@ Partial Class FrmCadastroNovoImposto
         Me.Grid_Excluir.ReadOnly = True
         Me.Grid_Excluir.Text = "Excluir"
         Me.Grid_Excluir.ToolTipText = "Exclui o imposto"
+        Me.Grid_Excluir.UseColumnTextForButtonValue = True
         '
         'Grid_Alterar
         '
@@ -272,6 +273,7 @@ Partial Class FrmCadastroNovoImposto
         Me.Grid_Alterar.ReadOnly = True
         Me.Grid_Alterar.Text = "Alterar"
         Me.Grid_Alterar.ToolTipText = "Modifica os dados do Imposto"
+        Me.Grid_Alterar.UseColumnTextForButtonValue = True
         '
         'FrmCadastroNovoImposto
         '
