@@ -30,10 +30,10 @@ Public Class FrmCadastroNovoImposto
         End Set
     End Property
     Public Sub New(Nome_do_Projeto As String, Sistema_Implementado As String)
-        ' These uppercased values go only into the fields, not into UtilNFe, which the data calls
+        ' These uppercased values go through the properties into UtilNFe, which the data calls
         ' below use. Passing Nothing throws here.
-        Me.GlNomeProjeto = Nome_do_Projeto.ToUpper
-        Me.SistemaImplementado = Sistema_Implementado.ToUpper
+        Me.Nome_do_Projeto = Nome_do_Projeto.ToUpper
+        Me.Sistema_Implementado = Sistema_Implementado.ToUpper
         InitializeComponent()
 
     End Sub
