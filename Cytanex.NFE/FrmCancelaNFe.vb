@@ -318,10 +318,10 @@ Public Class FrmCancelaNFe
                 If Chave Is Nothing OrElse Chave.Length = 0 Then
                     Chave = TxtChave.Text
                 End If
-                If TxtChave.Text.Length = 0 Then
+                If Chave.Length = 0 Then
                     Chave = TxtChave.Text
                 End If
-                If TxtProtocolo.Text.Length = 0 Then
+                If String.IsNullOrEmpty(LcProtocolo) Then
                     LcProtocolo = TxtProtocolo.Text
                 End If
 
@@ -380,7 +380,7 @@ Public Class FrmCancelaNFe
                 UtilNFe.LeConfiguracaoSomaNFE()
                 Dim eFornecedor = False
                 ' Items and the supplier flag are loaded only for a positive numeric code. The
-                ' flag passed to ClGeraXml is EVenda's return value.
+                ' flag passed to ClGeraXml is the supplier flag that EVenda sets.
                 If IsNumeric(Codigo) AndAlso CInt(Codigo) > 0 Then
                     ' Each Using over TransacaoAdo.Conexao disposes the connection at End Using,
                     ' so the connection is fetched again whenever it is missing or closed. The
@@ -392,7 +392,7 @@ Public Class FrmCancelaNFe
                         Using DaoNota = New DAONotaFiscalDapper(Con, TransacaoAdo.Trans)
                             ListaProdutos = DaoNota.Busca_Dados_Nota(Codigo, "")
                         End Using
-                        eFornecedor = EVenda(Codigo, eFornecedor, TransacaoAdo)
+                        EVenda(Codigo, eFornecedor, TransacaoAdo)
                     End Using
 
                 End If
@@ -525,7 +525,7 @@ Public Class FrmCancelaNFe
                                         End If
 
 
-                                        DaoNota.GravaHistorico(0, NumeroNotaNFE, Chave, "Gerando Cancelamento da NFe Resposta Sefaz:" & ListaResposta.Codigo & " - " & ListaResposta.Descricao, LcCancelamentoSucesso, "")
+                                        DaoNota.GravaHistorico(0, NumeroNotaNFE, Chave, "Gerando Cancelamento da NFe Resposta Sefaz:" & ListaResposta.Codigo & " - " & ListaResposta.Descricao, True, "")
                                         TransacaoAdo.Trans.Commit()
 
                                     Catch ex As Exception
@@ -662,10 +662,11 @@ Public Class FrmCancelaNFe
                 ClTransmite.AmbienteNFe = BeltaRex.TipoAmbiente.Producao
             End If
             ClTransmite.Local_Armazenamento = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
-            ' An exception during transmission is swallowed, and the response created at the start
-            ' is returned.
+            ' An exception during transmission returns the response created at the start, with the
+            ' error message as its description.
             ListaResposta = ClTransmite.Cancelar(NumeroNota, lcvalor, tipoEmissao)
         Catch ex As Exception
+            ListaResposta.Descricao = ex.Message
         End Try
 
         Return ListaResposta
@@ -674,10 +675,10 @@ Public Class FrmCancelaNFe
         Dim Dao As New AdoGravaArquivo
 
         ' A record is saved only when none exists for this number. Cancelling the same note again
-        ' therefore adds no duplicate. The date is stored as text in "dd/MM/yy".
+        ' therefore adds no duplicate. The date goes in the current culture's short form.
         If Dao.Lista(Nfe, 1, 1, "", "").Count = 0 Then
             Dim LcCaminho As String = BuscaCaminhoCompleto(LcChave, Nfe)
-            Dao.Salva_Registro(Nfe, 1, Format(Date.Now, "dd/MM/yy"), LcCaminho, 1)
+            Dao.Salva_Registro(Nfe, 1, Format(Date.Now, "d"), LcCaminho, 1)
         End If
     End Sub
     ''' <summary>
@@ -759,6 +760,10 @@ Public Class FrmCancelaNFe
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles c.Click
         Dim Ind As Short
+        If Item.CurrentCell Is Nothing Then
+            MsgBox("Selecione a Nota para o cancelamento.", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
         Ind = Item.CurrentCell.RowIndex
         Dim Codigo As String = ""
         Dim NumeroNotaNFE As String = ""
@@ -799,15 +804,18 @@ Public Class FrmCancelaNFe
         Try
             Dim DaoNota = New DAONotaFiscal(TransacaoAdo.conexao, TransacaoAdo.Trans)
             ListaProdutos = DaoNota.Busca_Dados_Nota(Codigo, "")
+            ' EVenda disposes the connection it is given, so it reads through its own
+            ' connection, before the writes below.
+            Dim eFornecedor = False
+            Dim EhVenda As Boolean = EVenda(Codigo, eFornecedor, GetConexao())
             Me.Text = "Marcando nota como cancelada..."
             Application.DoEvents()
             'Cancela a Nota Fiscal 
             DaoNota.Cancela_Nota(Codigo, Justificativa.Text, LcProtocolo)
-            Dim eFornecedor = False
             ' Receivables and commission are removed only for a sale to a customer, not a
             ' supplier. Stock and fiscal stock are each reversed unless their NaoBaixa setting is
             ' True.
-            If EVenda(Codigo, eFornecedor, TransacaoAdo) Then
+            If EhVenda Then
                 'Exclui  o contas a Receber
                 If eFornecedor = False Then
                     Me.Text = "Excluindo o contas a Receber"
@@ -862,6 +870,10 @@ Public Class FrmCancelaNFe
             If TransacaoAdo.conexao.State = ConnectionState.Open AndAlso TransacaoAdo.Trans IsNot Nothing Then
                 TransacaoAdo.Trans.Rollback()
             End If
+            Cursor = Cursors.Default
+            Me.Text = LcCaption
+            MsgBox(String.Format("Ocorreu um erro: {0}{1}Caminho:{2}", ex.Message, Chr(13), ex.StackTrace))
+            Exit Sub
         End Try
 
         Cursor = Cursors.Default
@@ -924,6 +936,10 @@ Public Class FrmCancelaNFe
                 LcCodigo = LcLista(0).Codigo
             End If
         End If
+        If LcCodigo.Length = 0 Then
+            MsgBox("Selecione a Nota para o envio do e-mail.", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
 
         Dim Dao As New DAOCliente(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
         Dim ListaCliente As New List(Of Cliente)
@@ -938,7 +954,7 @@ Public Class FrmCancelaNFe
 
         Dim Arquivo As String
         Dim Tela As New FRMEnviarEmail
-        Tela.Para.Text = ListaCliente(0).Email
+        If ListaCliente.Count > 0 Then Tela.Para.Text = ListaCliente(0).Email
         UtilNFe.LeConfiguracaoSomaNFE()
         Arquivo = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
         If Microsoft.VisualBasic.Right(Arquivo, 1) <> "\" Then
@@ -996,7 +1012,7 @@ Public Class FrmCancelaNFe
             End If
             Dim ListaResposta As NotaFiscalEletronica.RespostaProcessamento = ClGeraXml.EfetuaConsultaNFE(TxtChave.Text, FormaEmissao)
             If ListaResposta.Cstart.Length > 0 Then
-                If ListaResposta.Cstart.LastIndexOf("135") > 0 OrElse ListaResposta.Cstart.LastIndexOf("101") > 0 OrElse ListaResposta.Cstart.LastIndexOf("155") > 0 Then 'Cancelamento de NFe homologado 
+                If ListaResposta.Cstart.LastIndexOf("135") >= 0 OrElse ListaResposta.Cstart.LastIndexOf("101") >= 0 OrElse ListaResposta.Cstart.LastIndexOf("155") >= 0 Then 'Cancelamento de NFe homologado 
 
                     Dim CON = GetConexao()
                     Try
@@ -1008,8 +1024,13 @@ Public Class FrmCancelaNFe
                                 NumeroNotaNFE = ListaNota1(0).NumeroNota
                                 Cliente = ListaNota1(0).Cliente
                                 LcEmissao = ListaNota1(0).Emissao
+                                ListaProdutos = Dao.Busca_Dados_Nota(Codigo, "")
                             End If
                         End If
+                        ' EVenda disposes the connection it is given, so it reads through its own
+                        ' connection, before the writes below.
+                        Dim eFornecedor As Boolean = False
+                        Dim EhVenda As Boolean = EVenda(Codigo, eFornecedor, GetConexao())
                         ' The event number and the status are recorded before the cancel mark,
                         ' inside the same transaction.
                         Dao.GravaNumeroEvento(0, Evento.Text, TxtChave.Text)
@@ -1018,8 +1039,7 @@ Public Class FrmCancelaNFe
                         Application.DoEvents()
                         'Cancela a Nota Fiscal 
                         Dao.Cancela_Nota(Codigo, Justificativa.Text, Protocolo)
-                        Dim eFornecedor As Boolean = False
-                        If EVenda(Codigo, eFornecedor, CON) Then
+                        If EhVenda Then
                             'Exclui  o contas a Receber
                             Me.Text = "Excluindo o contas a Receber"
                             Application.DoEvents()
@@ -1069,7 +1089,7 @@ Public Class FrmCancelaNFe
                             CON.Trans.Rollback()
                         End If
                         ' After rollback the exception is rethrown, and the outer Catch ends it
-                        ' with no message.
+                        ' with an error message.
                         Throw
                     End Try
                     Cursor = Cursors.Default
@@ -1081,6 +1101,8 @@ Public Class FrmCancelaNFe
             End If
 
         Catch ex As Exception
+            Cursor = Cursors.Default
+            MsgBox(String.Format("Ocorreu um erro: {0}{1}Caminho:{2}", ex.Message, Chr(13), ex.StackTrace))
 
 
         End Try
