@@ -177,9 +177,9 @@ Public Class FrmCartaCorrecaoEletronica
                 Exit Sub
             End If
 
-            ' The 15-character minimum is checked on the raw text, before line breaks become
-            ' spaces and Trim runs. Text padded with spaces can pass here and be sent shorter.
-            If Ocorrencia.Text.Length < 15 Then
+            ' The 15-character minimum is checked on the text as it is sent, after line breaks
+            ' become spaces and Trim runs.
+            If Ocorrencia.Text.Replace(vbCr, " ").Replace(vbLf, " ").Trim.Length < 15 Then
                 MsgBox("A ocorrencia deve ter no minimo 15 caracteres", MsgBoxStyle.Information, "Aviso")
                 Ocorrencia.Focus()
                 Exit Sub
@@ -213,8 +213,9 @@ Public Class FrmCartaCorrecaoEletronica
                     ' GravaCarta, GravaProtocolo, GravaNumeroEvento and SalvaCarta share one
                     ' transaction that commits only after all of them succeed. Any exception rolls
                     ' back all of them, but a file already copied stays on disk. The confirmation
-                    ' message below shows in both cases.
+                    ' message below shows only after the commit; otherwise the error is shown.
                     Dim ConexaoContexto = Variaveis.GetConexao()
+                    Dim CartaGravada As Boolean = False
                     Try
                         Dim DaoNota As New DAONotaFiscal(ConexaoContexto.Item1, ConexaoContexto.Item2)
                         DaoNota.GravaCarta(NumeroNota.Text, Chave.Text, Resposta.Codigo, Resposta.Descricao, CInt(Sequencia.Text), CDate(Data.Text), Hora.Text, TextoOcorrencia)
@@ -243,12 +244,17 @@ Public Class FrmCartaCorrecaoEletronica
 
                         SalvaCarta(Sequencia.Text)
                         If ConexaoContexto.Item1.State = ConnectionState.Open AndAlso ConexaoContexto.Item2 IsNot Nothing Then ConexaoContexto.Item2.Commit()
+                        CartaGravada = True
                     Catch ex As Exception
                         If ConexaoContexto.Item1.State = ConnectionState.Open AndAlso ConexaoContexto.Item2 IsNot Nothing Then ConexaoContexto.Item2.Rollback()
+                        Me.Cursor = Cursors.Default
+                        MsgBox(Resposta.Descricao & ", mas a carta não foi gravada no banco de dados: " & ex.Message, MsgBoxStyle.Critical, "Aviso")
                     End Try
                     CarregaGrid()
                     Me.Cursor = Cursors.Default
-                    MsgBox(Resposta.Descricao & " e lançamentos Confirmados.", MsgBoxStyle.Information, "Aviso")
+                    If CartaGravada Then
+                        MsgBox(Resposta.Descricao & " e lançamentos Confirmados.", MsgBoxStyle.Information, "Aviso")
+                    End If
                 Case 5
                     MsgBox("Resposta:" + Resposta.Codigo + " - " + Resposta.Descricao, MsgBoxStyle.Information, "Aviso")
                 Case Else
@@ -271,7 +277,9 @@ Public Class FrmCartaCorrecaoEletronica
 
             Me.Text = Titulo
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            Me.Text = Titulo
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
         Finally
             If File.Exists(VC_Situacao_Aplicacao_folder) Then
                 File.Delete(VC_Situacao_Aplicacao_folder)
@@ -284,7 +292,7 @@ Public Class FrmCartaCorrecaoEletronica
 
     ''' <summary>
     ''' Builds the event XML and transmits it directly. The lot number is read fresh here;
-    ''' Nprotocolo is not used. Any transmission exception returns the empty response created above.
+    ''' Nprotocolo is not used. Any transmission exception is passed on to the caller.
     ''' </summary>
     Public Function CartaDireto(ByVal NumeroNota As String, Chave As String, Protocolo As String, Motivo As String, CodigoEstado As String, NumeroEvento As String, data As String, Hora As String, CaminhoGeral As String) As BeltaRex.Percistencia.respostaSefaz
         Dim utilitario As New Util()
@@ -315,7 +323,7 @@ Public Class FrmCartaCorrecaoEletronica
             transmissao.Local_Armazenamento = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
             resposta = transmissao.CartaCorrecao(NumeroNota, arqCartaCorrecao, NumeroEvento, CaminhoGeral, Emissao.Text, Chave)
         Catch ex As Exception
-
+            Throw
         End Try
         Return resposta
     End Function
@@ -342,7 +350,7 @@ Public Class FrmCartaCorrecaoEletronica
                 Throw New Exception(String.Format("O arquivo XML {0} não foi encontrado para emitir a carta de correção.", Arquivo_NFe))
             End If
 
-            AdoGravaArquivo.Salva_Registro(Nfe.Text, 2, Format(Now, "dd/MM/yyyy"), Arquivo_NFe, CInt(Sequencia.Text))
+            AdoGravaArquivo.Salva_Registro(Nfe.Text, 2, Format(Now, "d"), Arquivo_NFe, CInt(Sequencia.Text))
         End If
     End Sub
 
@@ -374,16 +382,16 @@ Public Class FrmCartaCorrecaoEletronica
         Dim Caminho_Arquivo = UtilNFe.Get_Caminho_NFe_Completo(BeltaRex.Percistencia.TipoServico.CartaCorrecao, Chave.Text, Emissao.Text, Nfe.Text, CInt(Sequencia.Text), transmissaoDireta, "")
         If Variaveis.Transmissao_Direta() = False Then
             Dim NFe_Email As String = Caminho_Arquivo.Item1
-            If NFe_Email.Length = 0 Then
+            If NFe_Email.Length > 0 Then
                 Dim NomeCarta_no_Destino = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
                 If Strings.Right(NomeCarta_no_Destino, 1) <> "\" Then
                     NomeCarta_no_Destino = NomeCarta_no_Destino & "\"
                 End If
                 NomeCarta_no_Destino = NomeCarta_no_Destino & "Autorizados\"
                 NomeCarta_no_Destino = NomeCarta_no_Destino & Format(Date.Now, "yyyyMM") & "\"
-                NomeCarta_no_Destino = "CC_" & Chave.Text & "_" & Sequencia.Text & ".xml"
+                NomeCarta_no_Destino = NomeCarta_no_Destino & "CC_" & Chave.Text & "_" & Sequencia.Text & ".xml"
 
-                File.Copy(NFe_Email, NomeCarta_no_Destino)
+                Copia(NFe_Email, NomeCarta_no_Destino)
                 CartaEmail = NFe_Email
 
             End If
