@@ -200,10 +200,10 @@ Public Class FrmConsultaNFE
             IO.Directory.CreateDirectory(dir)
         End If
 
-        ' Salva com indentação
+        ' Salva sem indentação
         Dim settings As New XmlWriterSettings() With {
             .Encoding = New UTF8Encoding(False),
-            .Indent = True,
+            .Indent = False,
             .NewLineHandling = NewLineHandling.Entitize
         }
         Using fs As New IO.FileStream(caminho, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
@@ -243,12 +243,12 @@ Public Class FrmConsultaNFE
                 Dim DaoComissao As New DAOComissaoDapper(BeltaRex.Variaveis.ClAcesso.ConexaoBase, Resultado.Item2)
                 Dim DaoReceber As New DAOContasReceberDapper(BeltaRex.Variaveis.ClAcesso.ConexaoBase, Resultado.Item2)
                 ListaDados_Nota = DaoNotaFiscal.Pesquisa_ChaveAcesso(Me.Chave.Text)
-                ListaItens = DaoNotaFiscal.Busca_Dados_Nota(CodigoNota, "")
 
                 ' Nothing is written before this check. With no match the method leaves without
                 ' Commit, and Finally still disposes the connection.
                 If ListaDados_Nota.Count > 0 Then
                     CodigoNota = ListaDados_Nota(0).Codigo
+                    ListaItens = DaoNotaFiscal.Busca_Dados_Nota(CodigoNota, "")
                     NumeroNota = ListaDados_Nota(0).NumeroNota
                     ChaveAcesso = Me.Chave.Text
                     ProtocoloNota = Me.Protocolo.Text
@@ -321,6 +321,8 @@ Public Class FrmConsultaNFE
                         End If
                     End If
                 Else
+                    Me.Cursor = Cursors.Default
+                    Me.Text = AntText
                     Exit Sub
                 End If
 
@@ -340,8 +342,9 @@ Public Class FrmConsultaNFE
                 DaoReceber = Nothing
             End Using
         Catch ex As Exception
-            ' All writes made through the shared transaction are undone, and no message is shown.
+            ' All writes made through the shared transaction are undone, and the error is shown.
             Resultado.Item2.Rollback()
+            MsgBox("Erro cancelando a nota:" & ex.Message, vbInformation, "Aviso")
         Finally
             If Not LcCon Is Nothing Then
                 LcCon.Dispose()
@@ -488,8 +491,9 @@ Public Class FrmConsultaNFE
                 GravaArquivoXmlLocal(ArquivoAjustado, ChaveAcesso, False, False, False, "", "NFe", NomeArquivo.Caminho)
                 GravaArquivoXmlLocal(ArquivoAjustado, ChaveAcesso, True, False, False, "", "NFe", NomeArquivo.nome)
             End If
-
+            Resultado = True
         Catch ex As Exception
+            Erro = ex.Message
         End Try
         RecuperaXML = Resultado
     End Function
@@ -1112,9 +1116,8 @@ Public Class FrmConsultaNFE
 
         If IO.File.Exists(ArquivoorigemLevantaLoja) Then
 
-            ' File.Copy does not overwrite. A file with this key already in the validation folder
-            ' makes it throw.
-            IO.File.Copy(ArquivoorigemLevantaLoja, ArquivoDestino)
+            ' A file with this key already in the validation folder is overwritten.
+            IO.File.Copy(ArquivoorigemLevantaLoja, ArquivoDestino, True)
 
             'Aguarde uns Segundos-----Inicio
             LcTempo = CType(BeltaRex.Variaveis.ConfigSoma.Espera, Long)
@@ -1207,7 +1210,8 @@ Public Class FrmConsultaNFE
                 'Copia para meses....
 
                 PastaAutorizadosMensal = PastaAutorizadosMensal & ".XML"
-                IO.File.Copy(Caminhoconsulta, PastaAutorizadosMensal)
+                IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(PastaAutorizadosMensal))
+                IO.File.Copy(Caminhoconsulta, PastaAutorizadosMensal, True)
 
                 If Not Me.FrmSaida Is Nothing Then
                     Me.FrmSaida.Protocolo.Text = Protocolo.Text
@@ -1292,8 +1296,8 @@ Public Class FrmConsultaNFE
                 'A nota ainda ñao esta salva...
                 Dim Caminho As String = BuscaCaminhoCompletoCancelado(LcChave, Nfe)
                 If Caminho.Length > 0 Then
-                    ' The date is stored as dd/MM/yy, a two-digit year.
-                    GravaLista.Salva_Registro(Nfe, 1, Format(Date.Now, "dd/MM/yy"), Caminho, 1)
+                    ' The date goes in the current culture's short form, as Salva_Registro's CDate reads it.
+                    GravaLista.Salva_Registro(Nfe, 1, Format(Date.Now, "d"), Caminho, 1)
                 End If
 
             End If
@@ -1309,7 +1313,7 @@ Public Class FrmConsultaNFE
                 'A nota ainda ñao esta salva...
                 Dim Caminho As String = BuscaCaminhoCompleto(LcChave)
                 If Caminho.Length > 0 Then
-                    GravaLista.Salva_Registro(Nfe, 1, Format(Date.Now, "dd/MM/yy"), Caminho, 0)
+                    GravaLista.Salva_Registro(Nfe, 1, Format(Date.Now, "d"), Caminho, 0)
                 End If
 
             End If
