@@ -39,7 +39,7 @@ Public Class FrmExportaXMLsaida
             ' Called right after binding, so the checkbox bound to Eletronica starts inverted.
             MarcaDesmarca()
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation, "Aviso")
         End Try
     End Sub
 
@@ -135,11 +135,11 @@ Public Class FrmExportaXMLsaida
                 End Using
             End If
             If Ler.Length > 0 Then
-                ' Keeps only the text between the first and second "=", from the "pasta=" line
+                ' Keeps all the text after the first "=", from the "pasta=" line
                 ' that GravaPasta writes.
-                rETORNO = Ler.Split("=")(1)
+                rETORNO = Ler.Substring(Ler.IndexOf("=") + 1)
             Else
-                rETORNO = "1"
+                rETORNO = ""
             End If
         Catch ex As Exception
             MsgBox(ex.ToString)
@@ -152,10 +152,10 @@ Public Class FrmExportaXMLsaida
             Pasta.Text = Pastas
             Me.Pastas.SelectedPath = Pastas
         End If
-        ' CDate parses with the current culture, so this day-first pattern only gives the first
-        ' day of the current month (for example 01/03/yyyy) under a day-first date format.
-        DataI.Value = CDate(Format(Date.Now, "01/MM/yyyy"))
-        DataF.Value = CDate(Format(Date.Now, "dd/MM/yyyy"))
+        ' Built from the date parts, so the start is the first day of the current month
+        ' under any date format.
+        DataI.Value = New Date(Date.Today.Year, Date.Today.Month, 1)
+        DataF.Value = Date.Today
 
 
     End Sub
