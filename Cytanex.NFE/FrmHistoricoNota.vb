@@ -46,7 +46,7 @@ Public Class FrmHistoricoNota
 
     Private Sub CmdConsultar_Click(sender As Object, e As EventArgs) Handles CmdConsultar.Click
         Dim consultaFrm As New FrmConsultaNFE
-        Dim i As Int16
+        Dim i As Integer
         Dim Chave As String
         ' With no current cell, as on an empty grid, nothing opens.
         If DataGrid.CurrentCell Is Nothing Then
