@@ -67,8 +67,8 @@ Public Class FrmInutilizacao
         IO.File.Create(ArquivoNFe).Close()
 
 
+        Dim oldMensage As String = Me.Text
         Try
-            Dim oldMensage As String = Me.Text
 
             Dim ClNumInutilizado As New DAONumerosInutilizados
             Dim ClInutilizado As numerosinutilizados
@@ -204,6 +204,9 @@ Public Class FrmInutilizacao
             Me.Text = oldMensage
             Me.Cursor = Cursors.Default
         Catch ex As Exception
+            Me.Text = oldMensage
+            Me.Cursor = Cursors.Default
+            MsgBox("Não foi possível concluir a inutilização: " & ex.Message, vbInformation, "Aviso")
             If IO.File.Exists(ArquivoNFe) Then
                 IO.File.Delete(ArquivoNFe)
             End If
@@ -246,14 +249,15 @@ Public Class FrmInutilizacao
 
             Dim Resposta As Percistencia.respostaSefaz = CnxDireta.Inutilizar(Sequencia, RetornoXML)
 
-            ' Only code "102" counts as confirmed. Any other code, or an exception (swallowed
+            ' Only code "102" counts as confirmed. Any other code, or an exception (reported
             ' below), returns False.
             Ok = (Resposta.Codigo = "102")
             TxtProtocolo.Text = Resposta.Protocolo
             TxtResposta.Text = Resposta.Descricao
 
         Catch ex As Exception
-
+            TxtResposta.Text = ex.Message
+            MsgBox("Falha na transmissão da inutilização: " & ex.Message, vbInformation, "Aviso")
         End Try
 
         Return Ok
