@@ -639,7 +639,7 @@ Public Class FrmItemNota
     Private Sub ChkEditarCalculados_CheckedChanged(sender As Object, e As EventArgs) Handles ChkEditarCalculados.CheckedChanged
         ' Unchecking locks the boxes again, so AplicaCampos skips them and keeps whatever value
         ' the item already has. The colour matches the one set in MontaCampos.
-        For Each campo In _campos.Where(Function(c) c.Calculado)
+        For Each campo In _campos.Where(Function(c) c.Calculado AndAlso c.Propriedade <> "CodProduto")
             Dim cx = _caixas(campo.Propriedade)
             cx.ReadOnly = Not ChkEditarCalculados.Checked
             cx.BackColor = If(cx.ReadOnly, Color.FromArgb(238, 241, 245), Color.White)
