@@ -16,6 +16,7 @@ Public Class FrmListaArquivoContigencia
                 PathDir = PathDir & "\"
             End If
             PathDir = PathDir & "Contigencia\"            'Carrega os Arquivo da NF-e Gerada
+            If System.IO.Directory.Exists(PathDir) Then
             For Each arquivo As String In System.IO.Directory.GetFiles(PathDir, "*")
                 Dim PartesDoArquivo As String()
                 PartesDoArquivo = arquivo.ToString().Split(IO.Path.DirectorySeparatorChar)
@@ -23,6 +24,7 @@ Public Class FrmListaArquivoContigencia
                 Arquivos.Items.Add(PartesDoArquivo(PartesDoArquivo.Length - 1))
 
             Next
+            End If
         End If
 
     End Sub
