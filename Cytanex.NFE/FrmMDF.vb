@@ -97,6 +97,8 @@ Public Class FrmMDF
         If mensagem.Length = 0 Then
             If SalvaMDF() Then
                 MsgBox("MDF Salva com sucesso!", MsgBoxStyle.Information, "Aviso")
+            Else
+                MsgBox("Erro Salvando o MDF")
             End If
         Else
             MsgBox(mensagem, MsgBoxStyle.Information, "Erros Encontrados")
@@ -114,9 +116,9 @@ Public Class FrmMDF
             If IsNumeric(Me.Serie.Text) = False Then Me.Serie.Text = CStr(1)
             If IsDate(Me.Emissao.Text) = False Then Me.Emissao.Text = Format(Date.Now, "dd/MM/yy")
             If IsDate(Me.HoraEmissao.Text) = False Then Me.HoraEmissao.Text = Format(Date.Now, "HH:mm")
-            If IsDate(Me.DataViagem.Text) = False Then Me.DataViagem.Text = Format(Date.Now, "dd/MM/yy")
-            ' Only the hour wraps past midnight. At 23:50 this gives 00:20, and DataViagem keeps
-            ' today's date.
+            If IsDate(Me.DataViagem.Text) = False Then Me.DataViagem.Text = Format(If(IsDate(Me.HoraViagem.Text), Date.Now, Date.Now.AddMinutes(30)), "dd/MM/yy")
+            ' When both are blank, the date and hour come from the same moment, so a start past
+            ' midnight falls on the next day.
             If IsDate(Me.HoraViagem.Text) = False Then Me.HoraViagem.Text = Format(Date.Now.AddMinutes(30), "HH:mm")
 
 
@@ -290,9 +292,11 @@ Public Class FrmMDF
             ' the save (0 for a new manifest).
             PreencheListaDados(MDF.Codigo)
             Retorno = DaoMDF.GravaMDF(MDF, listaMdfDados, MDF.Codigo)
-            ' The code is written back so a later GERAR MDF skips saving again.
-            Codigo.Text = CStr(MDF.Codigo)
-            Status.Text = "MDF salva"
+            If Retorno Then
+                ' The code is written back so a later save uses this stored manifest.
+                Codigo.Text = CStr(MDF.Codigo)
+                Status.Text = "MDF salva"
+            End If
 
         Catch ex As Exception
         End Try
@@ -323,6 +327,7 @@ Public Class FrmMDF
         If UFCarregamento.Text.Trim.Length > 0 Then
             PreencheCidade(UFCarregamento.Text, MunicipioCarregamento)
         Else
+            MunicipioCarregamento.DataSource = Nothing
             MunicipioCarregamento.Items.Clear()
         End If
     End Sub
@@ -331,19 +336,20 @@ Public Class FrmMDF
         If UFDescarregamento.Text.Trim.Length > 0 Then
             PreencheCidade(UFDescarregamento.Text, MunicipioDesCarregamento)
         Else
+            MunicipioDesCarregamento.DataSource = Nothing
             MunicipioDesCarregamento.Items.Clear()
         End If
     End Sub
 
     Private Sub MunicipioCarregamento_SelectedIndexChanged(sender As Object, e As EventArgs) Handles MunicipioCarregamento.SelectedIndexChanged
-        ' SelectedValue is cleared to "" in PreencheCidade, which this length check skips.
-        If MunicipioCarregamento.SelectedValue.ToString.Length > 0 Then
+        ' PreencheCidade clears the selection, which these checks skip.
+        If MunicipioCarregamento.SelectedValue IsNot Nothing AndAlso MunicipioCarregamento.SelectedValue.ToString.Length > 0 Then
             Me.IBGECidadeCarregamento.Text = CStr(MunicipioCarregamento.SelectedValue.ibgecidade)
         End If
     End Sub
 
     Private Sub MunicipioDesCarregamento_SelectedIndexChanged(sender As Object, e As EventArgs) Handles MunicipioDesCarregamento.SelectedIndexChanged
-        If MunicipioDesCarregamento.SelectedValue.ToString.Length > 0 Then
+        If MunicipioDesCarregamento.SelectedValue IsNot Nothing AndAlso MunicipioDesCarregamento.SelectedValue.ToString.Length > 0 Then
             Me.IBGECidadeDesCarregamento.Text = CStr(MunicipioDesCarregamento.SelectedValue.ibgecidade)
         End If
     End Sub
@@ -352,20 +358,16 @@ Public Class FrmMDF
         Dim mensagem As String = ValidaForm()
         If mensagem.Length = 0 Then
             Dim podeSalva As Boolean = True
-            ' Save only when no stored code exists. Otherwise MDF and listaMdfDados keep the
-            ' values from the last save, and later edits on screen do not reach the file.
-            If IsNumeric(Codigo.Text) Then
-                If CInt(Codigo.Text) > 0 Then podeSalva = False
-            End If
-
+            ' Save before every generation, so edits made on screen since the last save reach
+            ' the file. A stored code in Codigo is passed on to the save.
             If podeSalva Then
                 If SalvaMDF() = False Then
                     MsgBox("Erro Salvando o MDF")
+                    Exit Sub
                 End If
             End If
 
-            ' The file is generated even when the save above failed, from whatever fields were
-            ' assigned before the failure.
+            ' The file is generated from the fields just saved.
             Dim X As New GeraXmlMDF()
             X._MDF = MDF
             X.ListaDados = listaMdfDados
