@@ -77,8 +77,8 @@ Public Class FrmNaturezaOperacao
             End If
 
             If PosicaoReg = PosicaodoRegistro.Seguinte Then
-                If Posicao < Registros.Count - 1 Then
-                    Posicao += 1
+                If Posicao < Registros.Count Then
+                    ' After a delete the following record already sits at this index.
                 Else
                     ' Used after a delete. When the removed record was the last one, step back one
                     ' so the index stays inside the shorter list.
@@ -351,7 +351,7 @@ Public Class FrmNaturezaOperacao
             End If
 
         Catch ex As Exception
-
+            MsgBox("Ocorreu o seguinte Erro Excluindo o Registro:" & ex.Message, MsgBoxStyle.Information, "Aviso")
         End Try
 
     End Sub
