@@ -60,7 +60,7 @@ Partial Public Class FrmNotaFiscalSaida
                     If CreditoClienteOK(ListaPedidoCliente(0).Cliente, ListaPedidoCliente(0).ValorNota) = False Then
                         List_Cliente = Dao_Cliente.PesquisaCliente_Codigo(ListaPedidoCliente(0).Cliente)
                         FrmSenha = New SenhaLiberacao
-                        FrmSenha.Msg.Text = "Cliente com Credito Insuficiente." & vbCr & "Limite de Credito:" & Format(List_Cliente(0).LimiteCredito, "Currency") & vbCr & "Utilizado:" & Format(List_Cliente(0).LimiteUtilizado + CSng(TxtTotalNota.Text), "Currency")
+                        FrmSenha.Msg.Text = "Cliente com Credito Insuficiente." & vbCr & "Limite de Credito:" & Format(List_Cliente(0).LimiteCredito, "Currency") & vbCr & "Utilizado:" & Format(List_Cliente(0).LimiteUtilizado + CSng(ListaPedidoCliente(0).ValorNota), "Currency")
                         SenhaLiberada = False
                         FrmSenha.ShowDialog()
                         ' SenhaLiberada is cleared before the dialog opens so that an earlier
@@ -240,9 +240,9 @@ Partial Public Class FrmNotaFiscalSaida
                     nota.UFANP = List_Produto(0).UFANP
                 End If
 
-                ' The purchase order of the first item is copied to every item.
-                nota.OrdemCompra = Lista_Dados_Produto(0).OrdemCompra
-                nota.NumeroOrdemCompra = Lista_Dados_Produto(0).NumeroOrdemCompra
+                ' Each item carries its own purchase order.
+                nota.OrdemCompra = Lista_Dados_Produto(i).OrdemCompra
+                nota.NumeroOrdemCompra = Lista_Dados_Produto(i).NumeroOrdemCompra
                 Dim cpf As String = List_Cliente(0).CNPJ.Replace(".", "").Replace("/", "").Replace("-", "").Replace(" ", "")
                 Dim cnpj As String = List_Cliente(0).CPF.Replace(".", "").Replace("/", "").Replace("-", "").Replace(" ", "")
                 Dim posc As Integer = 0
@@ -255,6 +255,7 @@ Partial Public Class FrmNotaFiscalSaida
                         Exit For
                     End If
                 Next
+                If List_Cfop.Count = 0 Then Throw New Exception("Imposto não cadastrado para o Produto:" & List_Produto(0).Nome)
                 If cpf.Length > 0 Then
                     If List_Cfop.Count > 0 Then
                         nota.Icms = CDec(List_Cfop(posc).AliquotaICMS)
@@ -338,7 +339,7 @@ Partial Public Class FrmNotaFiscalSaida
                     If TipoOperacao.Text = "0 - Entrada" Then tp = "Entrada"
                     ' The tax rows are reloaded with the operation type, and posc from the earlier
                     ' lookup is reused to index this list.
-                    List_Cfop = Dao_PRoduto.Lista_IcmsProduto(CLng(CodPro.Text), List_Cliente(0).Estado, 0, tp, "", "")
+                    List_Cfop = Dao_PRoduto.Lista_IcmsProduto(CLng(Lista_Dados_Produto(i).CodigoProduto), List_Cliente(0).Estado, 0, tp, "", "")
 
                     Dim vdifal As String()
                     ' pICMSInter holds a rate followed by "%", and the text before "%" becomes the
