@@ -22,7 +22,7 @@ Partial Public Class FrmNotaFiscalSaida
                     MsgBox("A quantidade que possui a unidade deve ser numérica.", vbInformation, "Aviso")
                     TxtCom.Focus()
                     ' Selects the whole field so the next keystroke replaces the rejected entry.
-                    SendKeys.Send("{Home} +{End}")
+                    SendKeys.Send("{Home}+{End}")
                     Exit Sub
                 End If
             Else
@@ -36,7 +36,7 @@ Partial Public Class FrmNotaFiscalSaida
                 Else
                     MsgBox("A quantidade deve ser numérica.", vbInformation, "Aviso")
                     TxtQuantidade.Focus()
-                    SendKeys.Send("{Home} +{End}")
+                    SendKeys.Send("{Home}+{End}")
                     Exit Sub
                 End If
             End If
@@ -47,7 +47,7 @@ Partial Public Class FrmNotaFiscalSaida
                 Else
                     MsgBox("O Valor Unitário deve ser numérico.", vbInformation, "Aviso")
                     TxtValorUnitario.Focus()
-                    SendKeys.Send("{Home} +{End}")
+                    SendKeys.Send("{Home}+{End}")
                     Exit Sub
                 End If
             End If
@@ -77,7 +77,7 @@ Partial Public Class FrmNotaFiscalSaida
                 Else
                     MsgBox("A quantidade que possui a unidade deve ser numerica.", vbInformation, "Aviso")
                     TxtCom.Focus()
-                    SendKeys.Send("{Home} +{End}")
+                    SendKeys.Send("{Home}+{End}")
                     Exit Sub
                 End If
             Else
