@@ -216,7 +216,7 @@ Partial Public Class FrmNotaFiscalSaida
             Nota_Fiscal.Status = TxtStatus.Text
             Nota_Fiscal.ValorNota = CDec(TxtTotalNota.Text)
             Nota_Fiscal.ValorProduto = CDec(TxtTotalProdutos.Text)
-            Nota_Fiscal.Vendedor = CInt(CodVendedor.Text)
+            Nota_Fiscal.Vendedor = IIf(IsNumeric(CodVendedor.Text) = True, CodVendedor.Text, 0)
             Nota_Fiscal.ValorIPI = CDec(totalipi.Text)
             Nota_Fiscal.FinalidadeEmissao = FinalidadeEmissao.Text
             Nota_Fiscal.FomaEmissao = FormaEmissao.Text
@@ -398,6 +398,7 @@ Partial Public Class FrmNotaFiscalSaida
                 CodigoNota.Text = Nota_Fiscal.Codigo
                 NumeroNota.Text = Nota_Fiscal.NumeroNota
                 MsgBox("Nota Gravada com Sucesso.", MsgBoxStyle.Information, "Aviso")
+                Return True
 
             End If
         End If
@@ -482,7 +483,7 @@ Partial Public Class FrmNotaFiscalSaida
             VIS.Text = ""
             LBIcmsOrigem.Visible = False
             IcmsOrigem.Text = ""
-            Natureza.Text = ""
+            If SistemaImplementado.ToUpper <> "SELVINIX" Then Natureza.Text = ""
             LcLiberadoSefaz = False
             ' New lists are assigned instead of clearing the old ones, so any other holder of the
             ' old lists keeps its items.
@@ -553,17 +554,16 @@ Partial Public Class FrmNotaFiscalSaida
             End If
             If CodProduto.Text.Length > 0 Then
                 Call LeConfiguracaoSomaNFE()
-                ' With manual codes the text is searched as typed. Otherwise it must be numeric,
-                ' because CLng on other text raises and the swallowed error also skips
-                ' preencheCFOP.
+                ' With manual codes the text is searched as typed. Otherwise non-numeric text is
+                ' reported as an unknown code.
                 If Variaveis.ConfigSoma.CodigoManual = True Then
                     List_Produto = Dao_PRoduto.PesquisaProduto_CodigoManual(CodProduto.Text)
-                Else
+                ElseIf IsNumeric(CodProduto.Text) Then
                     List_Produto = Dao_PRoduto.PesquisaProdutos_Codigo(CLng(CodProduto.Text))
                 End If
 
 
-                If List_Produto.Count > 0 Then
+                If (Variaveis.ConfigSoma.CodigoManual = True OrElse IsNumeric(CodProduto.Text)) AndAlso List_Produto.Count > 0 Then
                     ' The unit value comes from the entry cost instead of the sale price when
                     ' UsarPrecoCusto is checked.
                     If UsarPrecoCusto.Checked = True Then
