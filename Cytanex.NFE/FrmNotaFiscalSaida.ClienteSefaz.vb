@@ -7,7 +7,7 @@ Partial Public Class FrmNotaFiscalSaida
         Try
             If CodPro.Text.Length > 0 Then
 
-                If PesquisarFornecedor.Text = "SIM" Then
+                If PesquisarFornecedor.Text = "SIM" OrElse Lc_Gerando_NFe_Devolucao_Modo_Automatio Then
                     ' This flag records which table filled List_Cliente. The context-menu actions
                     ' rely on it.
                     _listaClienteEhFornecedor = True
@@ -396,8 +396,8 @@ Partial Public Class FrmNotaFiscalSaida
                         If CInt(Strings.Left(List_Cliente(0).TipoContribuinte, 1)) = 1 Then
                             Consumidor.Text = "0 - Não"
                         End If
-                        NomeCliente.Text = List_Cliente(0).Nome
                     End If
+                    NomeCliente.Text = List_Cliente(0).Nome
                 Else
                     Consumidor.Text = "0 - Não"
                     NomeCliente.Text = List_Cliente(0).Nome
