@@ -79,7 +79,7 @@ Partial Public Class FrmNotaFiscalSaida
             LcBaseCalculo = CalculaBaseIcms(ListaDadosNFe, posicaoLinha)
 
             ' An empty or missing CRT makes Substring throw here, and the whole calculation drops
-            ' to the Finally.
+            ' to the Catch, which zeroes the line, and then to the Finally.
             Dim CrtSoma = Variaveis.ConfigSoma.CRT
             If IsNumeric(CrtSoma.Substring(0, 1)) Then
                 Crt = CInt(CrtSoma.Substring(0, 1))
@@ -102,7 +102,7 @@ Partial Public Class FrmNotaFiscalSaida
                 PadraoDifal = RecuperaInformacaoDifal(CInt(ListaDadosNFe(posicaoLinha).CodigoImposto), Estado)
 
                 Dim NaturezaItem = RecuperaNaturezaOperacao()
-                If NaturezaItem IsNot Nothing AndAlso NaturezaItem.CFOPPadrao.Trim().Length > 0 Then
+                If PadraoDifal IsNot Nothing AndAlso NaturezaItem IsNot Nothing AndAlso NaturezaItem.CFOPPadrao.Trim().Length > 0 Then
                     PadraoDifal.CFOP = NaturezaItem.CFOPPadrao.Trim()
                 End If
 
@@ -124,13 +124,19 @@ Partial Public Class FrmNotaFiscalSaida
                     ListaDadosNFe(posicaoLinha).pICMSInter = CStr(PadraoDifal.PerInterEstadual)
                     ListaDadosNFe(posicaoLinha).VIcmsRemetente = 0
 
+                Else
+                    ZeraDifal(ListaDadosNFe, posicaoLinha)
                 End If
             Else
                 ZeraDifal(List_NotaDados, posicaoLinha)
             End If
 
         Catch ex As Exception
+            Try
+                ZeraDifal(ListaDadosNFe, posicaoLinha)
+            Catch exZera As Exception
 
+            End Try
         Finally
             ' Runs even when the calculation throws, so the screen and invoice totals are always
             ' refreshed from whatever the list holds.
@@ -359,10 +365,11 @@ Partial Public Class FrmNotaFiscalSaida
         ' The base is zero unless the first CFOP entry carries a positive ICMS rate. List_Cfop
         ' must hold at least one entry, or this throws.
         Base_Icms = CDec(IIf(List_Cfop(0).AliquotaICMS > 0, CalculaBaseIcms(List_NotaDados, Linha), 0))
-        ' The value uses the line's own Icms rate. For example, a base of 1000 at 18% gives
-        ' 180.00, rounded to 2 places before and after the text conversion.
-        Valor_Icms = Math.Round(CDec(AcessoDados.Utilitarios.AcertaNumero(CStr(Math.Round(Base_Icms * (List_NotaDados(Linha).Icms / 100), 2)), 2)), 2)
+        ' The value uses the rate resolved above, which the line then keeps. For example, a base
+        ' of 1000 at 18% gives 180.00, rounded to 2 places before and after the text conversion.
+        Valor_Icms = Math.Round(CDec(AcessoDados.Utilitarios.AcertaNumero(CStr(Math.Round(Base_Icms * (Aliquota_Icms / 100), 2)), 2)), 2)
 
+        List_NotaDados(Linha).Icms = Aliquota_Icms
         List_NotaDados(Linha).BaseIcms = Base_Icms
         List_NotaDados(Linha).ValorIcms = Math.Round(Valor_Icms, 2)
 
