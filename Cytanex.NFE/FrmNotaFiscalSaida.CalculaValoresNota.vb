@@ -78,7 +78,7 @@ Partial Public Class FrmNotaFiscalSaida
                 tipoContribuinte = List_Cliente(0).TipoContribuinte
             End If
             Dim tipoCliente As String = ComunicaoSefaz.SelecaoImposto.TipoClienteDe(tipoContribuinte)
-            If MsgBox(ComunicaoSefaz.SelecaoImposto.MensagemSemImposto(codigoCfop, abrangencia, tipoContribuinte, "", 0) & vbCrLf & vbCrLf & "Cadastrar agora no imposto geral?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "Imposto do item") <> MsgBoxResult.Yes Then
+            If MsgBox(ComunicaoSefaz.SelecaoImposto.MensagemSemImposto(codigoCfop, abrangencia, tipoContribuinte, "", 0) & vbCrLf & vbCrLf & "Cadastrar agora no imposto geral?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Imposto do item") <> MsgBoxResult.Yes Then
                 Return False
             End If
             Using frmImposto As New FrmImpostoGeral()
@@ -131,6 +131,7 @@ Partial Public Class FrmNotaFiscalSaida
                     icms.AliquotaICMS = Convert.ToSingle(difal.PerInterEstadual)
                     icms.AliquotaIcmsConsumidor = Convert.ToSingle(difal.PerInterno)
                     icms.Estado = difal.Estado
+                    If listaImposto Is Nothing Then listaImposto = New List(Of IcmsProduto)()
                     listaImposto.Add(icms)
                 Else
                     Dim codigoCfop As String = partesCfop(0).Trim()
@@ -152,7 +153,7 @@ Partial Public Class FrmNotaFiscalSaida
                     SemImposto = partesCfop(0).Trim().Length > 0
                 End If
             End If
-            If listaImposto.Count > 0 Then
+            If listaImposto IsNot Nothing AndAlso listaImposto.Count > 0 Then
                 If listaImposto(0).CST Is Nothing OrElse listaImposto(0).CST.Length = 0 Then
                     mensagem = String.Format("O produto:{0} com o CFOP:{1} para o estado:{2} não possui CST definido no cadastro de imposto.", ProdutoID, CFOP, Estado)
                 End If
