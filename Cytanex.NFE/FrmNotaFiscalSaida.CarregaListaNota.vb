@@ -80,6 +80,7 @@ Partial Public Class FrmNotaFiscalSaida
             Linha_nota.VIcmsFCPDestino = 0
             Linha_nota.VIcmsDestino = 0
             Linha_nota.VIcmsRemetente = 0
+            Linha_nota.ValorTotal = CDec(TxtValorTotal.Text)
 
             If List_NotaDados IsNot Nothing Then
 
