@@ -640,7 +640,7 @@ Partial Public Class FrmNotaFiscalSaida
 
             Lanca_Item(True)
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
         End Try
     End Sub
 
