@@ -175,12 +175,39 @@ Partial Public Class FrmNotaFiscalSaida
 
                 For z As Integer = 0 To List_NotaDados.Count - 1
                     If List_NotaDados(z).Item = LinhaAtual.Text Then
+                        Dim CFOP As String() = TxtCfop.Text.Split("-")
+                        'Em caso de venda para área livre de comércio deve-se verificar o novo cfop
+                        List_Cfop = ImpostoPelaRegraGeral(List_Produto(0).Codigo, 0, List_Cliente(0).Estado, CFOP(0).Trim)
+                        If List_Cfop Is Nothing OrElse List_Cfop.Count = 0 Then
+                            'Se não houver regra especifica, verificar se há uma regra geral para o tipo de cliente
+                            If List_Cfop Is Nothing OrElse List_Cfop.Count = 0 Then
+
+                                ' Tax-rule registration is offered only in interactive use, not
+                                ' while a return invoice is being generated automatically. After
+                                ' it is offered, the rules are read again.
+                                If CalculaNota AndAlso Not Lc_Gerando_NFe_Devolucao_Modo_Automatio AndAlso
+                                        OferecerCadastroImposto(CFOP(0).Trim) Then
+
+                                    List_Cfop = ImpostoPelaRegraGeral(List_Produto(0).Codigo, 0, List_Cliente(
+                                    0).Estado, CFOP(0).Trim)
+                                End If
+                            End If
+                            If List_Cfop Is Nothing OrElse List_Cfop.Count = 0 Then
+                                ErroLancandoModoAutomatico = True
+                                MsgBox("Não há regra de imposto cadastrada para o CFOP escolhido.", MsgBoxStyle.Information, "Aviso")
+                                Exit Sub
+                            End If
+                            ' Index is reset so that it stays inside the reloaded list.
+                            If Index >= List_Cfop.Count() Then
+                                Index = 0
+                            End If
+                        End If
+
                         ' This is called before any field of the matched item is overwritten.
                         EsqueceCalculoDoItem(List_NotaDados(z))
 
                         Dim Pis As Decimal = 0
                         Dim confins As Decimal = 0
-                        Dim CFOP As String() = TxtCfop.Text.Split("-")
                         Dim reducao As String = ""
                         If CFOP.Length > 1 Then reducao = CFOP(1).Trim
                         List_NotaDados(z).NomeProduto = NomeProduto.Text
@@ -200,27 +227,6 @@ Partial Public Class FrmNotaFiscalSaida
                         List_NotaDados(z).CodProduto = CodPro.Text
                         List_NotaDados(z).Com = TxtCom.Text
                         List_NotaDados(z).ClassificacaoFiscal = List_Produto(0).ClassificacaoFiscal
-                        'Em caso de venda para área livre de comércio deve-se verificar o novo cfop
-                        List_Cfop = ImpostoPelaRegraGeral(List_Produto(0).Codigo, 0, List_Cliente(0).Estado, CFOP(0).Trim)
-                        If List_Cfop Is Nothing OrElse List_Cfop.Count = 0 Then
-                            'Se não houver regra especifica, verificar se há uma regra geral para o tipo de cliente
-                            If List_Cfop.Count = 0 Then
-
-                                ' Tax-rule registration is offered only in interactive use, not
-                                ' while a return invoice is being generated automatically. After
-                                ' it is offered, the rules are read again.
-                                If CalculaNota AndAlso Not Lc_Gerando_NFe_Devolucao_Modo_Automatio AndAlso
-                                        OferecerCadastroImposto(CFOP(0).Trim) Then
-
-                                    List_Cfop = ImpostoPelaRegraGeral(List_Produto(0).Codigo, 0, List_Cliente(
-                                    0).Estado, CFOP(0).Trim)
-                                End If
-                            End If
-                            ' Index is reset so that it stays inside the reloaded list.
-                            If Index >= List_Cfop.Count() Then
-                                Index = 0
-                            End If
-                        End If
 
                         Dim ExibeCampoDifal As Boolean = False
                         Dim descricaocst, valorFrete As String
@@ -430,7 +436,7 @@ Partial Public Class FrmNotaFiscalSaida
                 If ConfigSoma.VerificaEstoque Then
                     If ConfigSoma.NaoBaixaEstoqueFiscal = False Then
                         'Verifica o estoque apenas se o estoque for diferente de fiscal
-                        If CSng(List_Produto(0).EstoqueExibicao) < (CSng(TxtCom.Text) * CSng(TxtQuantidade.Text)) Then
+                        If CSng(EstoqueAtual) < (CSng(TxtCom.Text) * CSng(TxtQuantidade.Text)) Then
                             MsgBox("O estoque Fiscal do Produto é insuficiente!" & vbLf & vbLf &
                                    "Estoque Atual: " & List_Produto(0).EstoqueExibicao, MsgBoxStyle.Critical, "Aviso")
                             Exit Sub
@@ -438,7 +444,7 @@ Partial Public Class FrmNotaFiscalSaida
                     Else
                         If ConfigSoma.NaoBaixaEstoque = False Then
                             'Verifica o estoque apenas se o estoque for de movimentação
-                            If CSng(List_Produto(0).EstoqueExibicao) < (CSng(TxtCom.Text) * CSng(TxtQuantidade.Text)) Then
+                            If CSng(EstoqueAtual) < (CSng(TxtCom.Text) * CSng(TxtQuantidade.Text)) Then
                                 MsgBox("O estoque do Produto é insuficiente!" & vbLf & vbLf &
                                    "Estoque Atual: " & List_Produto(0).EstoqueExibicao, MsgBoxStyle.Critical, "Aviso")
                                 Exit Sub
@@ -505,6 +511,7 @@ Partial Public Class FrmNotaFiscalSaida
             FRM_PesquisaNotaSaida = New FRMPesquisaNotaSaida
             FRM_PesquisaNotaSaida.Show(Me)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
