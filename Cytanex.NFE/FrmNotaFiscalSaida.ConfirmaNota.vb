@@ -162,7 +162,7 @@ Partial Public Class FrmNotaFiscalSaida
                         Exit Sub
                     End If
                 End If
-                If Modelo.Text <> "55 - NF-e" And Modelo.Text <> "55 - NF-e" Then
+                If Modelo.Text <> "55 - NF-e" And Modelo.Text <> "65 - NFC-e" Then
                     MsgBox("O Modelo do Documento fiscal deve ser" & vbCr & vbCr & "55 - NF-e ou 65 - NFC-e", MsgBoxStyle.Information, "Aviso")
                     Exit Sub
                 End If
@@ -226,11 +226,11 @@ Partial Public Class FrmNotaFiscalSaida
 
                 ' Natureza is set only when empty, comparing states without case. The same state
                 ' gives an in-state sale. A different state gives an out-of-state sale unless the
-                ' emitter's state is "EX", which gives an international sale.
+                ' client's state is "EX", which gives an international sale.
                 If Natureza.Text.Length = 0 Then
                     If Lista_Clientes(0).Estado.ToUpper = List_Emitente(0).Estado.ToUpper Then
                         Natureza.Text = "VENDA NO ESTADO"
-                    ElseIf Lista_Clientes(0).Estado.ToUpper <> List_Emitente(0).Estado.ToUpper AndAlso List_Emitente(0).Estado.ToUpper <> "EX" Then
+                    ElseIf Lista_Clientes(0).Estado.ToUpper <> List_Emitente(0).Estado.ToUpper AndAlso Lista_Clientes(0).Estado.ToUpper <> "EX" Then
                         Natureza.Text = "VENDA FORA DO ESTADO"
                     Else
                         Natureza.Text = "VENDA INTERNACIONAL"
@@ -444,7 +444,7 @@ Partial Public Class FrmNotaFiscalSaida
                                 LcDadosTransp.Transportadora.Text = DadosTransp.Transportadora
                                 ' Any "2" in TipoTransp makes the freight the recipient's,
                                 ' otherwise it is the emitter's.
-                                If DadosTransp.TipoTransp.LastIndexOf("2") > -1 Then
+                                If DadosTransp.TipoTransp IsNot Nothing AndAlso DadosTransp.TipoTransp.LastIndexOf("2") > -1 Then
                                     LcDadosTransp.tipo.Text = "1 - DESTINATARIO"
                                 Else
                                     LcDadosTransp.tipo.Text = "0- EMITENTE"
