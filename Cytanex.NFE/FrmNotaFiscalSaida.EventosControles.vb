@@ -42,9 +42,9 @@ Partial Public Class FrmNotaFiscalSaida
     End Sub
 
     Private Sub LcDadosTransp_Dados_XML(ByVal Chave As String, ByVal Status As String, ByVal NumeroNota As String, ByVal NProtocolo As String, ByVal NRecibo As String) Handles LcDadosTransp.Dados_XML
-        ChaveAcesso.Text = Chave
         TxtStatus.Text = Status
         Me.NumeroNota.Text = NumeroNota
+        ChaveAcesso.Text = Chave
         Protocolo.Text = NProtocolo
         Recibo.Text = NRecibo
         ' The UI is pumped so the new values repaint while the caller is still working.
@@ -462,6 +462,7 @@ Partial Public Class FrmNotaFiscalSaida
             End If
             LcFrmCarta.Show(Me)
         Catch ex As Exception
+            MsgBox(ex.ToString)
         End Try
     End Sub
 
@@ -470,16 +471,20 @@ Partial Public Class FrmNotaFiscalSaida
         Dim LcCaminhoXml As String = ""
         Dim CaminhoPdf As String = ""
         ' "SIM" means the recipient is looked up among suppliers instead of clients.
-        If PesquisarFornecedor.Text.ToUpper = "SIM" Then
-            ListaDestinatario = New DAOFornecedor().PesquisaFornecedor_Para_Emissao_Nota(CInt(CodCliente.Text), "")
-        Else
-            ListaDestinatario = New DAOCliente(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado).PesquisaCliente_Codigo(CLng(CodCliente.Text))
+        If IsNumeric(CodCliente.Text) Then
+            If PesquisarFornecedor.Text.ToUpper = "SIM" Then
+                ListaDestinatario = New DAOFornecedor().PesquisaFornecedor_Para_Emissao_Nota(CInt(CodCliente.Text), "")
+            Else
+                ListaDestinatario = New DAOCliente(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado).PesquisaCliente_Codigo(CLng(CodCliente.Text))
+            End If
         End If
 
 
         Dim FrmEnviarEmail As New FRMEnviarEmail
         ' The email recipient is taken from the first record returned.
-        FrmEnviarEmail.Para.Text = ListaDestinatario(0).Email
+        If ListaDestinatario IsNot Nothing AndAlso ListaDestinatario.Count > 0 Then
+            FrmEnviarEmail.Para.Text = ListaDestinatario(0).Email
+        End If
 
         ' Separators and spaces are removed and uppercase accented letters mapped to plain ones so
         ' the client name can form part of the PDF file name.
@@ -500,7 +505,7 @@ Partial Public Class FrmNotaFiscalSaida
             ' A cancellation XML named after the note number takes precedence. Otherwise the
             ' authorized procNFe file named after the access key is looked up.
             If File.Exists(caminhoenviar) Then
-                FrmEnviarEmail.Arquivo.Text = caminhoenviar
+                LcCaminhoXml = caminhoenviar
             Else
                 Caminho = Local & "Autorizados\" & Format(Now, "yyyyMM") & "\"
 
