@@ -49,7 +49,7 @@ Partial Public Class FrmNotaFiscalSaida
 
                     FrmSenha.Msg.Text = "Cliente com Credito Insuficiente." & Chr(13) &
                         "Limite de Credito:" & Format(List_Cliente(0).LimiteCredito, "Currency") & Chr(13) &
-                        "Utilizado:" & Format(List_Cliente(0).LimiteUtilizado + CSng(TxtTotalNota.Text), "Currency")
+                        "Utilizado:" & Format(List_Cliente(0).LimiteUtilizado + CSng(ListPedido.Item(0).ValorNota), "Currency")
                     ' Reset before the modal prompt so a release granted for an earlier prompt
                     ' cannot carry over. If it is still False afterwards, the note is cleared and
                     ' loading stops.
@@ -158,8 +158,8 @@ Partial Public Class FrmNotaFiscalSaida
                 DadosNota.CFOP = List_Cfop(0).CFOP
 
                 'proximo item importação openCart
-                DadosNota.OrdemCompra = TotalProdutos(0).OrdemCompra
-                DadosNota.NumeroOrdemCompra = TotalProdutos(0).NumeroOrdemCompra
+                DadosNota.OrdemCompra = TotalProdutos(ir).OrdemCompra
+                DadosNota.NumeroOrdemCompra = TotalProdutos(ir).NumeroOrdemCompra
 
 
                 'QUANDO EXISTE CFOP POR CADASTRO CLIENTE, PISTA PARA OUTROS 
@@ -354,6 +354,8 @@ Partial Public Class FrmNotaFiscalSaida
 
         End If
 
+        If ListPedido.Count = 0 Then Exit Sub
+
         Dim Diferenca_nota = ListPedido.Item(0).ValorProduto - ValorSubtotal
 
 
@@ -364,9 +366,9 @@ Partial Public Class FrmNotaFiscalSaida
 
             Dim Item_nt As Integer = List_NotaDados.Count - 1
 
-            ' Example: ValorNota 100.00 with three items of 33.33 gives 0.01, so the last item
+            ' Example: ValorProduto 100.00 with three items of 33.33 gives 0.01, so the last item
             ' becomes 33.34.
-            Dim diferenca = ListPedido.Item(0).ValorNota - ValorSubtotal
+            Dim diferenca = ListPedido.Item(0).ValorProduto - ValorSubtotal
 
             List_NotaDados(Item_nt).ValorTotal += diferenca
             ' Quantidade of the last item must be non-zero here.
@@ -457,13 +459,13 @@ Partial Public Class FrmNotaFiscalSaida
     End Sub
 
     Private Sub CadastroNaturezaDeOperaçõesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CadastroNaturezaDeOperaçõesToolStripMenuItem.Click
-        ' Any failure opening this screen is ignored silently.
+        ' Any failure opening this screen is shown to the user.
         Try
             Dim FrmNatOprc As New FrmNaturezaOperacao()
 
             FrmNatOprc.Show(Me)
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Aviso")
         End Try
 
     End Sub
@@ -483,7 +485,7 @@ Partial Public Class FrmNotaFiscalSaida
 
             FrmCancelamento.Show(Me)
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Aviso")
         End Try
     End Sub
 
@@ -493,7 +495,7 @@ Partial Public Class FrmNotaFiscalSaida
 
             FrmNatOprc.Show(Me)
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Aviso")
         End Try
     End Sub
 
