@@ -43,9 +43,9 @@ Partial Public Class FrmNotaFiscalSaida
                     List_Cliente = Dao_Cliente.PesquisaCliente_Codigo(ListaPedidos(0).Cliente)
                     FrmSenha = New SenhaLiberacao
                     ' TxtTotalNota still holds the previous note's value here, because it is
-                    ' overwritten with ValorNota further down. Empty text makes the Single
-                    ' conversion throw.
-                    FrmSenha.Msg.Text = "Cliente com Credito Insuficiente." & vbCr & "Limite de Credito:" & Format(List_Cliente(0).LimiteCredito, "Currency") & vbCr & "Utilizado:" & Format(List_Cliente(0).LimiteUtilizado + CType(TxtTotalNota.Text, Single), "Currency")
+                    ' overwritten with ValorNota further down, so the order's ValorNota is
+                    ' used directly.
+                    FrmSenha.Msg.Text = "Cliente com Credito Insuficiente." & vbCr & "Limite de Credito:" & Format(List_Cliente(0).LimiteCredito, "Currency") & vbCr & "Utilizado:" & Format(List_Cliente(0).LimiteUtilizado + ListaPedidos(0).ValorNota, "Currency")
                     ' Reset before each dialog. Only the dialog setting SenhaLiberada to True lets
                     ' the note continue, otherwise the screen is cleared.
                     SenhaLiberada = False
@@ -417,9 +417,9 @@ pulaicms2:
                 CodCliente.Text = Codigo_Fornecedor
                 PesquisarFornecedor.Text = "SIM"
             End If
-            ' Empty or non-numeric CodCliente throws here, and the Catch below then skips
-            ' refreshing the grid.
-            If CInt(CodCliente.Text) > 0 Then
+            ' Customer data is loaded only for a numeric, positive CodCliente. The grid is
+            ' refreshed either way.
+            If IsNumeric(CodCliente.Text) AndAlso CInt(CodCliente.Text) > 0 Then
                 Call PreencheDadosCliente(False)
             End If
 
