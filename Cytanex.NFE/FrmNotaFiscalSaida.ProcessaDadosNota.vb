@@ -35,10 +35,10 @@ Partial Public Class FrmNotaFiscalSaida
 
     Public Sub ProcessaTransportadora(Linha As String)
 
-        ' Split cuts at every "=", so only the text up to a second "=" reaches the value. A line
-        ' with no "=" whose whole text matches a key has no Propriedade(1) and throws. Keys that
-        ' match no Case are ignored.
-        Dim Propriedade = Linha.Split("=")
+        ' Split cuts at the first "=" only, so a value may itself contain "=". A line with no
+        ' "=" whose whole text matches a key has no Propriedade(1) and throws. Keys that match no
+        ' Case are ignored.
+        Dim Propriedade = Linha.Split(New Char() {"="c}, 2)
 
         Select Case Propriedade(0)
             Case "TipoTransp"
@@ -74,7 +74,7 @@ Partial Public Class FrmNotaFiscalSaida
     End Sub
     Public Sub ProcessaDadosNota(Linha As String)
 
-        Dim Propriedade = Linha.Split("=")
+        Dim Propriedade = Linha.Split(New Char() {"="c}, 2)
 
         Select Case Propriedade(0)
             Case "VendedorID"
@@ -159,8 +159,8 @@ Partial Public Class FrmNotaFiscalSaida
                     DadosNF.OutrasDespesas = 0
                 End If
             Case "InformacoesComplementares"
-                ' Each "|" becomes vbLf followed by vbCr, so "Obs A|Obs B" ends up as two lines.
-                DadosNF.InformacoesComplementares = Propriedade(1).Replace("|", vbLf & vbCr)
+                ' Each "|" becomes vbCrLf, so "Obs A|Obs B" ends up as two lines.
+                DadosNF.InformacoesComplementares = Propriedade(1).Replace("|", vbCrLf)
             Case "tipoMonetario"
                 DadosNF.tipoMonetario = Propriedade(1)
 
@@ -169,7 +169,7 @@ Partial Public Class FrmNotaFiscalSaida
     End Sub
     Public Sub ProcessaClente(Linha As String)
 
-        Dim Propriedade = Linha.Split("=")
+        Dim Propriedade = Linha.Split(New Char() {"="c}, 2)
 
         ' Each line rebuilds the customer. The current first entry is copied into a new Cliente,
         ' this line's single field is applied, and the copy replaces index 0, so values from
