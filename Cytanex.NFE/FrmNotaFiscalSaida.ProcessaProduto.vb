@@ -237,8 +237,8 @@ Partial Public Class FrmNotaFiscalSaida
     End Sub
     Public Sub salvaProdutos()
 
-        ' Any exception ends the method without a message, and DadosItemNota is then not added to
-        ' List_Dados_Nota_Fiscal.
+        ' Any exception ends the method and is passed on to the caller, and DadosItemNota is then
+        ' not added to List_Dados_Nota_Fiscal.
         Try
 
 
@@ -369,7 +369,7 @@ Partial Public Class FrmNotaFiscalSaida
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
