@@ -68,12 +68,12 @@ Partial Public Class FrmNotaFiscalSaida
             End If
             Passo = "ListaCliente = Dao_Cliente.PesquisaCliente_Codigo(ListaCliente(0).Codigo)"
             ListaCliente = Dao_Cliente.PesquisaCliente_Codigo(ListaCliente(0).Codigo)
-            If List_Cliente.Count = 0 Then
+            If ListaCliente.Count = 0 Then
                 Throw New Exception("Erro Encontrado nos dados do Cliente. Verifique e pesquise a Venda do Qualator LV novamente.")
             End If
         Catch ex As Exception
-            ' The message shows the stack trace and the step, not the exception text.
-            MsgBox(String.Format("{0} - {1} Posição: {2}", ex.StackTrace, Chr(13), Passo))
+            ' The message shows the exception text, the stack trace and the step.
+            MsgBox(String.Format("{0}{1}{2} - {1} Posição: {3}", ex.Message, Chr(13), ex.StackTrace, Passo))
 
         End Try
 
@@ -96,9 +96,10 @@ Partial Public Class FrmNotaFiscalSaida
                 ' The product tax defaults are updated only after the DIFAL record is committed.
                 AcertaImpostoPadrao()
             Catch ex As Exception
-                ' This failure is rolled back and not shown here. The re-read below is what
-                ' detects that nothing was saved.
+                ' This failure is rolled back and shown here. The re-read below then checks
+                ' whether a record is stored.
                 Repositorio?.Rollback()
+                MsgBox(ex.ToString)
             End Try
 
             PadraoDifal = Repositorio.ObterPorEstado(_DifalPadrao.Estado)
@@ -177,7 +178,7 @@ Partial Public Class FrmNotaFiscalSaida
         Dim Diretorio = LePadrao()
         With Open
             .InitialDirectory = Diretorio
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then .FileName = ""
         End With
         Dim ArquivoSelecionado As String = Open.FileName
         If ArquivoSelecionado.Length = 0 Then
@@ -272,8 +273,9 @@ Partial Public Class FrmNotaFiscalSaida
                 HabiltaDifaldetro()
             End If
         Catch ex As Exception
-            ' Errors here are only logged, so the form can stay partly filled without any message.
+            ' Errors here are logged and shown, as the form can stay partly filled.
             GeraLog("FrmNotaFiscalSaida.PreencheFormulario- " & ex.ToString, "")
+            MsgBox("Ocorreu o seguinte erro preenchendo o formulário:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Aviso")
         End Try
     End Sub
 
