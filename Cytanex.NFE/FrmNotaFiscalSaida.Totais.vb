@@ -88,7 +88,7 @@ Partial Public Class FrmNotaFiscalSaida
             ' These names must match the grid's column names or the assignment throws. The footer
             ' totals change only when CalcularTotais runs afterwards.
             linha.Cells("TxT_BaseCalculoIcms").Value = V_Base_Icms
-            linha.Cells("Txt_ICMS").Value = V_Icms
+            linha.Cells("Txt_ValIcms").Value = V_Icms
             linha.Cells("Txt_BaseIcmsST").Value = V_BaseIcmsST
             linha.Cells("Txt_IcmsST").Value = V_Valor_Icms_ST
         Catch ex As Exception
@@ -260,7 +260,7 @@ Partial Public Class FrmNotaFiscalSaida
         CFOPPadrao.Text = ""
         OperacaoNatureza.Text = ""
 
-        ' Any exception is swallowed, leaving CFOPPadrao and OperacaoNatureza cleared.
+        ' On any exception a message is shown, leaving CFOPPadrao and OperacaoNatureza cleared.
         Try
             If Natureza.Text.Length > 0 Then
                 List_Natureza = DaoOperacao.PesquisaNatureza_Nome(Natureza.Text)
@@ -282,7 +282,7 @@ Partial Public Class FrmNotaFiscalSaida
             End If
 
         Catch ex As Exception
-
+            MsgBox("Ocorreu o seguinte erro Pesquisando a Natureza de Operação :" + ex.Message)
         End Try
     End Sub
 
