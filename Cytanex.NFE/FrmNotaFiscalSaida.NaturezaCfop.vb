@@ -287,7 +287,12 @@ Partial Public Class FrmNotaFiscalSaida
                 MsgBox(String.Format("O CFOP {0} não está cadastrado no imposto de {1} produto(s) para o estado {2}. Esses itens ficaram com o CFOP anterior:", Cfo, NaoEncontrados.Count, List_Cliente(0).Estado) & vbNewLine & vbNewLine & Lista & vbNewLine & vbNewLine & "Cadastre o CFOP no cadastro de imposto do produto antes de confirmar a nota.", vbOKOnly + vbInformation, "Aviso")
             End If
         Catch ex As Exception
-
+            MsgBox("Ocorreu o seguinte erro alterando o CFOP dos itens:" & ex.Message)
+            Try
+                Preenchegrid()
+                CalculaValoresNota()
+            Catch
+            End Try
         End Try
     End Sub
     Sub BuscaCFOPPadrao()
