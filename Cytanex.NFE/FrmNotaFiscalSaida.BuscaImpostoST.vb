@@ -89,10 +89,6 @@ Partial Public Class FrmNotaFiscalSaida
                     ' Reloads the settings before Variaveis.ConfigSoma is read below.
                     UtilNFe.LeConfiguracaoSomaNFE()
 
-                    If Erros.Length > 0 Then
-                        MsgBox(Erros, MsgBoxStyle.Information, "Erros Encontrados.")
-                    End If
-
                     Dim lc_Cst As String = Nothing
                     Dim Base As Decimal = 0
                     Dim Aliquota As Decimal = 0
@@ -198,21 +194,24 @@ Partial Public Class FrmNotaFiscalSaida
                     End If
                 End If
             Next
+            If Erros.Length > 0 Then
+                MsgBox(Erros, MsgBoxStyle.Information, "Erros Encontrados.")
+            End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erros Encontrados.")
         End Try
 
     End Sub
 
     ''' <summary>
-    ''' Both search forms route to the same loader, and load errors end here without a message.
+    ''' Both search forms route to the same loader, and load errors end here with a message.
     ''' </summary>
     Private Sub FRM_PesquisaNotaSaida_Nota_Fiscal_Selecionada(Numero_da_Nota As String, ParaDuplicar As Boolean) Handles FRM_PesquisaNotaSaida.Nota_Fiscal_Selecionada
         Try
             Pesquisa_NFe_Codigo(Numero_da_Nota, ParaDuplicar)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erros Encontrados.")
         End Try
     End Sub
 
@@ -221,7 +220,7 @@ Partial Public Class FrmNotaFiscalSaida
             Pesquisa_NFe_Codigo(Numero_da_Nota, ParaDuplicar)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erros Encontrados.")
         End Try
     End Sub
 
@@ -249,9 +248,8 @@ Partial Public Class FrmNotaFiscalSaida
             If frm IsNot Nothing Then frm.Etapa("Calculando os valores")
 
             If ParaDuplicar = False Then
-                ' Locks editing when the status is authorized, cancelled, or contains "Denega"
-                ' after its first character.
-                If TxtStatus.Text = "Autorizado o uso da NF-e" Or TxtStatus.Text = "CANCELADA" Or TxtStatus.Text.LastIndexOf("Denega") > 0 Then
+                ' Locks editing when the status is authorized, cancelled, or contains "Denega".
+                If TxtStatus.Text = "Autorizado o uso da NF-e" Or TxtStatus.Text = "CANCELADA" Or TxtStatus.Text.LastIndexOf("Denega") >= 0 Then
                     bloqueiaCampos(False, True)
                 Else
 
@@ -285,7 +283,7 @@ Partial Public Class FrmNotaFiscalSaida
             End If
 
         Catch ex As Exception
-            ' Rethrows to the caller after Finally runs. Both selection handlers discard it.
+            ' Rethrows to the caller after Finally runs. Both selection handlers show its message.
             Throw
 
         Finally
