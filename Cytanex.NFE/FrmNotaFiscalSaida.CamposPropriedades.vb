@@ -60,6 +60,7 @@ Partial Public Class FrmNotaFiscalSaida
         ' Runs before InitializeComponent: an already configured system name is pushed back
         ' through the setter, so the backing field and both globals agree from the start.
         If Not String.IsNullOrEmpty(AcessoDados.Utilitarios.SistemaImplementado) Then Sistema_Implementado = AcessoDados.Utilitarios.SistemaImplementado
+        If Not String.IsNullOrWhiteSpace(Sist_Implementado) Then Sistema_Implementado = Sist_Implementado
 
         InitializeComponent()
         AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
