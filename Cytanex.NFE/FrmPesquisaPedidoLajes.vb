@@ -33,8 +33,10 @@ Public Class FrmPesquisaPedidoLajes
         Next
 
         ' Rebinding the product grid rebuilds its rows, which clears any quantities, prices and
-        ' ticks already entered.
-        FiltraProduto()
+        ' ticks already entered, so it is only bound here the first time.
+        If DataGridView2.DataSource Is Nothing Then
+            FiltraProduto()
+        End If
 
     End Sub
 
@@ -181,7 +183,8 @@ Public Class FrmPesquisaPedidoLajes
             e.Handled = True
             Exit Sub
         End If
-        If CType(sender, TextBox).Text.Contains("0") And e.KeyChar = "0"c Then
+        If CType(sender, TextBox).Text = "0" And e.KeyChar = "0"c Then
+            e.Handled = True
             SendKeys.Send(",")
             Exit Sub
         End If
