@@ -2,8 +2,8 @@ Imports BeltaRex
 Public Class FrmRelComissao
     Dim DtRel As DataSet
     ''' <summary>
-    ''' One report object per form; each click on Imprimir sets its data source and parameters again
-    ''' on this same instance.
+    ''' Each click on Imprimir makes a new report object and sets its data source and parameters
+    ''' on it.
     ''' </summary>
     Dim Rel As New CrysRElComissaoSintetico
     Protected GlNomeProjeto As String
@@ -134,6 +134,8 @@ Public Class FrmRelComissao
         End If
         '----------------------------------------
         Me.Cursor = Cursors.WaitCursor
+        ' A new report object per click, so values of an earlier click are not kept.
+        Rel = New CrysRElComissaoSintetico
         ' Bound only after all rows have been added.
         Rel.SetDataSource(DtRel)
         '-------------------------------------
