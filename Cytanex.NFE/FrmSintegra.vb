@@ -81,6 +81,8 @@ Public Class FrmSintegra
         ' DoEvents repaints the title and cursor before the long run begins.
         Application.DoEvents()
 
+        Try
+
         Dim GerarSin As New ProcessaSintegra
         Dim Registro50 As New List(Of Registro50)
         Dim DTMenu As New DtMenuSintegra
@@ -134,13 +136,13 @@ Public Class FrmSintegra
                 vlrIcms1 = item.ValorIcms.Substring(11)
 
                 Dim vlrNota As String = item.ValorTotal
-                ' The comma is only read as the decimal point by CSng under a culture that uses a
+                ' The comma is only read as the decimal point by CDec under a culture that uses a
                 ' comma separator.
                 Dim vlrIcms As String = vlrIcms2 & "," & vlrIcms1
 
                 If incluirItem Then
-                    regs.Rows(lin)("Valor") = CSng(regs.Rows(lin)("Valor")) + CSng(vlrNota)
-                    regs.Rows(lin)("ICMS") = CSng(regs.Rows(lin)("ICMS")) + CSng(vlrIcms)
+                    regs.Rows(lin)("Valor") = CDec(regs.Rows(lin)("Valor")) + CDec(vlrNota)
+                    regs.Rows(lin)("ICMS") = CDec(regs.Rows(lin)("ICMS")) + CDec(vlrIcms)
                 Else
                     ' Rows.Add fills columns by position, so the Menu table's columns must run
                     ' Tipo, CFOP, Valor, ICMS.
@@ -153,8 +155,8 @@ Public Class FrmSintegra
                         linha(0) = "SAIDA"
                     End If
                     linha(1) = item.CFOP
-                    linha(2) = CSng(vlrNota)
-                    linha(3) = CSng(vlrIcms)
+                    linha(2) = CDec(vlrNota)
+                    linha(3) = CDec(vlrIcms)
                     regs.Rows.Add(linha)
                 End If
             End If
@@ -164,9 +166,15 @@ Public Class FrmSintegra
         DataGridView1.AutoGenerateColumns = False
         DataGridView1.DataSource = regs
 
-        Text = Titulo
-        Application.DoEvents()
-        Application.UseWaitCursor = False
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
+            Exit Sub
+        Finally
+            Text = Titulo
+            Application.DoEvents()
+            Application.UseWaitCursor = False
+            CmdGerar.Enabled = True
+        End Try
 
         MsgBox("Sintegra Processado com Sucesso.", vbInformation, "Aviso")
     End Sub
@@ -211,7 +219,7 @@ Public Class FrmSintegra
         Cam = Cam & "localDBF.txt"
 
         If File.Exists(Cam) Then
-            Dim Leitor As New StreamReader(Cam, Encoding.GetEncoding(1252))
+            Dim Leitor As New StreamReader(Cam, Encoding.UTF8)
             Dim Local As String = Leitor.ReadToEnd
             Leitor.Close()
 
