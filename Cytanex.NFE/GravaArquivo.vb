@@ -24,7 +24,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
             Dim artErro() As String = Split(ex.ToString.ToUpper, "LINE")
             Erro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Erro.Metodo = "NCMSelvinix.InciciaAcessoBase" & Chr(13)
-            Erro.LinhaErro = CInt(artErro(1))
+            Erro.LinhaErro = If(artErro.Length > 1, CInt(Val(artErro(1))), 0)
             Erro.ProcessaErro()
         End Try
     End Sub
@@ -35,6 +35,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
     ''' </summary>
     Public Function Grava_Em_Disco(NF As String, Tipo As Integer, Data As String, LocalArquivo As String) As String Implements IGravaArquivo.Grava_Em_Disco
         Dim RL As String
+        Variaveis.IniciaBase()
         StrSql = "Select Arquivo from ArquivoXml where Nf=@NF"
         Dim Arquivo() As Byte
 
@@ -72,6 +73,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
         ' Any existing file at LocalArquivo is overwritten. When no record matches, Arquivo is
         ' Nothing and WriteAllBytes throws.
         IO.File.WriteAllBytes(LocalArquivo, Arquivo)
+        RL = LocalArquivo
         Return RL
     End Function
 
@@ -86,7 +88,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
             Variaveis.IniciaBase()
             ' NF is embedded with its single quotes doubled. The evento filter applies only
             ' when evento is greater than 0.
-            StSql = "Select * From ArquivoXml where NF='" & Replace(NF, "'", "''") & "' and tipo=" & Tipo & IIf(evento > 0, " and evento=" & evento, "")
+            StSql = "Select * From ArquivoXml where NF='" & Replace(If(ClAcesso.TipoBanco = AcessoDadosST.TipodoBanco.MYSQL, Replace(NF, "\", "\\"), NF), "'", "''") & "' and tipo=" & Tipo & IIf(evento > 0, " and evento=" & evento, "")
             ' With both dates valid, the range is inclusive (BETWEEN). With only DataI valid,
             ' only that day matches. When DataI is not a date, DataF is ignored and no date
             ' filter applies.
@@ -123,7 +125,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
 
             Ds.Dispose()
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return ListaArquivos
@@ -147,14 +149,14 @@ Public Class GravaArquivo : Implements IGravaArquivo
                     ' parameters must be added in the same order as the columns.
                     Using TrataA As New OleDbCommand("Insert Into ArquivoXML (data,NF,Tipo,Arquivo,evento) Values (@Data,@NF,@Tipo,@Arquivo,@Evento)", ClAcesso.ConexaoBase)
                         ' Each database receives the date in its own form: Access gets
-                        ' dd/MM/yy text, MySQL a DateTime, and SQL Server yyyy/MM/dd text.
+                        ' a Date, MySQL a DateTime, and SQL Server yyyy/MM/dd text.
                         ' Data is parsed with the current culture first.
-                        TrataA.Parameters.AddWithValue("@Data", Format(CDate(Data), "dd/MM/yy"))
+                        TrataA.Parameters.Add("@Data", OleDbType.Date).Value = CDate(Data)
                         TrataA.Parameters.AddWithValue("@NF", NF)
                         TrataA.Parameters.AddWithValue("@Tipo", Tipo)
                         TrataA.Parameters.AddWithValue("@Arquivo", IO.File.ReadAllBytes(LocalArquivo))
                         TrataA.Parameters.AddWithValue("@Evento", evento)
-                        TrataA.ExecuteNonQuery()
+                        result = TrataA.ExecuteNonQuery() > 0
                     End Using
 
 
@@ -169,7 +171,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
                         TrataM.Parameters.AddWithValue("@Tipo", Tipo)
                         TrataM.Parameters.AddWithValue("@Arquivo", IO.File.ReadAllBytes(LocalArquivo))
                         TrataM.Parameters.AddWithValue("@Evento", evento)
-                        TrataM.ExecuteNonQuery()
+                        result = TrataM.ExecuteNonQuery() > 0
                     End Using
 
 
@@ -183,7 +185,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
                         TrataS.Parameters.AddWithValue("@Tipo", Tipo)
                         TrataS.Parameters.AddWithValue("@Arquivo", IO.File.ReadAllBytes(LocalArquivo))
                         TrataS.Parameters.AddWithValue("@Evento", evento)
-                        TrataS.ExecuteNonQuery()
+                        result = TrataS.ExecuteNonQuery() > 0
                     End Using
 
 
