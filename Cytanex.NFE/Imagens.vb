@@ -10,7 +10,7 @@ Public Class Imagens
             'Salvar a imagem para o memory stream
             img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
             'converte para byte[]
-            Return ms.GetBuffer()
+            Return ms.ToArray()
         End Using
     End Function
 
@@ -21,10 +21,10 @@ Public Class Imagens
 
     ''' Retorna image da array de bytes
     Public Shared Function ByteArrayToImage(ByVal data As Byte()) As Image
-        Using ms As New MemoryStream(data)
-            'converte para image
-            Return Image.FromStream(ms)
-        End Using
+        ' The stream must stay open for the lifetime of the image.
+        Dim ms As New MemoryStream(data)
+        'converte para image
+        Return Image.FromStream(ms)
     End Function
 
     ''' <summary>
