@@ -18,9 +18,9 @@ Public Class Importacao_NCM_CEST
     Public Sub VerificaNCMCEST()
         Try
 
-            ' Cut the path back to its folder, e.g. "C:\dados\tabela.csv" becomes "C:\dados". With
-            ' no backslash, Substring throws, and the empty catch below means neither import runs.
-            LcCaminho = LcCaminho.Substring(0, LcCaminho.LastIndexOf("\"))
+            ' Cut the path back to its folder, e.g. "C:\dados\tabela.csv" becomes "C:\dados". A path
+            ' with no backslash is kept as it is, and the imports still run.
+            If LcCaminho.LastIndexOf("\") >= 0 Then LcCaminho = LcCaminho.Substring(0, LcCaminho.LastIndexOf("\"))
             If File.Exists(LcArquivoNCM) Then
                 ImportaNCM()
             End If
@@ -30,7 +30,7 @@ Public Class Importacao_NCM_CEST
             End If
 
         Catch ex As Exception
-
+            MsgBox("Erro verificando NCM/CEST: " & Chr(13) & ex.ToString)
         End Try
     End Sub
 
@@ -54,13 +54,13 @@ Public Class Importacao_NCM_CEST
                     LimpaTbCEST()
 
                     ' This file is read as UTF-8, while the NCM file is read as ISO-8859-1.
-                    Dim MyFile As New StreamReader(LcArquivoCEst, Encoding.GetEncoding("UTF-8"))
+                    Using MyFile As New StreamReader(LcArquivoCEst, Encoding.GetEncoding("UTF-8"))
 
                     Dim LinhaLeitura As String
                     Dim Dados As String()
                     LinhaLeitura = MyFile.ReadLine()
 
-                    Do While Not MyFile.EndOfStream
+                    Do While LinhaLeitura IsNot Nothing
 
                         ' The separator is chosen per line, and a semicolon takes precedence over
                         ' a comma.
@@ -68,6 +68,8 @@ Public Class Importacao_NCM_CEST
                             Dados = LinhaLeitura.Split(";")
                         ElseIf LinhaLeitura.Contains(",") Then
                             Dados = LinhaLeitura.Split(",")
+                        Else
+                            Dados = New String() {LinhaLeitura}
                         End If
 
                         ' The header row, whose first field is "CEST" in any case, is skipped.
@@ -80,7 +82,7 @@ Public Class Importacao_NCM_CEST
                         LinhaLeitura = MyFile.ReadLine()
                     Loop
 
-                    MyFile.Close()
+                    End Using
                     ' The file is deleted only after the whole read completes. If an exception is
                     ' thrown earlier, the file stays for another run.
                     File.Delete(LcArquivoCEst)
@@ -98,6 +100,7 @@ Public Class Importacao_NCM_CEST
             ImportaCEST = True
 
         Catch ex As Exception
+            MsgBox("Erro importando CEST: " & Chr(13) & ex.ToString)
             ImportaCEST = False
         End Try
     End Function
@@ -173,7 +176,7 @@ Public Class Importacao_NCM_CEST
 
 #Region "Importacao NCM"
     ''' <summary>
-    ''' Unlike ImportaCEST, an exception here is shown to the user before returning False.
+    ''' As in ImportaCEST, an exception here is shown to the user before returning False.
     ''' </summary>
     Public Function ImportaNCM() As Boolean
         Dim mSemErros = True
@@ -182,17 +185,17 @@ Public Class Importacao_NCM_CEST
                 If File.Exists(LcArquivoNCM) Then
                     LimpaTbNCM()
 
-                    Dim MyFile As New StreamReader(LcArquivoNCM, System.Text.Encoding.GetEncoding("ISO-8859-1"))
+                    Using MyFile As New StreamReader(LcArquivoNCM, System.Text.Encoding.GetEncoding("ISO-8859-1"))
 
                     Dim LinhaLeitura As String
                     Dim Dados As String()
                     LinhaLeitura = MyFile.ReadLine()
-                    Do While Not MyFile.EndOfStream
+                    Do While LinhaLeitura IsNot Nothing
 
                         ' This file is split on semicolons only. The header row starts with
-                        ' "CODIGO".
+                        ' "CODIGO". Blank lines, such as one at the end of the file, are skipped.
                         Dados = LinhaLeitura.Split(";")
-                        If Dados(0).ToUpper <> "CODIGO" Then
+                        If LinhaLeitura.Length > 0 AndAlso Dados(0).ToUpper <> "CODIGO" Then
                             RaiseEvent Processando("Importando NCM - " & Dados(0))
                             ProcessaNCM(Dados, ClAcesso)
                         End If
@@ -200,7 +203,7 @@ Public Class Importacao_NCM_CEST
                         LinhaLeitura = MyFile.ReadLine()
                     Loop
 
-                    MyFile.Close()
+                    End Using
                     File.Delete(LcArquivoNCM)
                 Else
                     MsgBox("O Arquivo " & LcArquivoNCM & " não foi encontrado.", MsgBoxStyle.Information, "Aviso")
@@ -250,8 +253,8 @@ Public Class Importacao_NCM_CEST
             If RegistroExiste Then
                 'Atualiza
                 Variaveis.StrSql = "update Ncm set tipo='" & DescricaoNcm.Replace("'", "''") & "',"
-                ' The description is cut to 250 characters after its quotes are doubled.
-                Variaveis.StrSql = Variaveis.StrSql & "descricao='" & Left(Descricao.Replace("'", "''"), 250) & "',"
+                ' The description is cut to 250 characters before its quotes are doubled.
+                Variaveis.StrSql = Variaveis.StrSql & "descricao='" & Left(Descricao, 250).Replace("'", "''") & "',"
                 Variaveis.StrSql = Variaveis.StrSql & "nacionalfederal = " & NacionalFederal.ToString.Replace(",", ".") & ","
                 Variaveis.StrSql = Variaveis.StrSql & "importadosfederal = " & ImportadosFederal.ToString.Replace(",", ".") & ","
                 Variaveis.StrSql = Variaveis.StrSql & "estadual = " & Estadual.ToString.Replace(",", ".") & ","
@@ -270,7 +273,7 @@ Public Class Importacao_NCM_CEST
                 Variaveis.StrSql = "insert into Ncm (NCM,tipo,descricao,nacionalfederal,importadosfederal,estadual,municipal,vigenciainicio,vigenciafim,chave,versao,fonte,aliqNac,CEST) values("
                 Variaveis.StrSql = Variaveis.StrSql & "'" & NCM.Replace("'", "''") & "',"
                 Variaveis.StrSql = Variaveis.StrSql & "'" & DescricaoNcm.Replace("'", "''") & "',"
-                Variaveis.StrSql = Variaveis.StrSql & "'" & Left(Descricao.Replace("'", "''"), 250) & "',"
+                Variaveis.StrSql = Variaveis.StrSql & "'" & Left(Descricao, 250).Replace("'", "''") & "',"
                 Variaveis.StrSql = Variaveis.StrSql & NacionalFederal.ToString.Replace(",", ".") & ","
                 Variaveis.StrSql = Variaveis.StrSql & ImportadosFederal.ToString.Replace(",", ".") & ","
                 Variaveis.StrSql = Variaveis.StrSql & Estadual.ToString.Replace(",", ".") & ","
