@@ -38,7 +38,7 @@ Public Class InutilizadosFenravan
             Dim Local As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Local.DescricaoErro = ex.ToString & vbCr & vbCr
             Local.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            Local.LinhaErro = ErroMsg(1)
+            If ErroMsg.Length > 1 Then Local.LinhaErro = CInt(Val(ErroMsg(1)))
             Local.ProcessaErro()
         End Try
     End Sub
@@ -166,7 +166,7 @@ Public Class Inutilizadosindustrial
             Dim Local As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Local.DescricaoErro = ex.ToString & vbCr & vbCr
             Local.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            Local.LinhaErro = ErroMsg(1)
+            If ErroMsg.Length > 1 Then Local.LinhaErro = CInt(Val(ErroMsg(1)))
             Local.ProcessaErro()
         End Try
     End Sub
@@ -279,7 +279,7 @@ Public Class InutilizadosDralevel
             Dim Local As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Local.DescricaoErro = ex.ToString & vbCr & vbCr
             Local.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            Local.LinhaErro = ErroMsg(1)
+            If ErroMsg.Length > 1 Then Local.LinhaErro = CInt(Val(ErroMsg(1)))
             Local.ProcessaErro()
         End Try
     End Sub
@@ -410,7 +410,7 @@ Public Class InutilizadosSelvinix
             Dim Local As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Local.DescricaoErro = ex.ToString & vbCr & vbCr
             Local.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            Local.LinhaErro = ErroMsg(1)
+            If ErroMsg.Length > 1 Then Local.LinhaErro = CInt(Val(ErroMsg(1)))
             Local.ProcessaErro()
         End Try
     End Sub
