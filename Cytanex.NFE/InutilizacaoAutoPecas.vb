@@ -36,7 +36,8 @@ Public Class InutilizacaoAutoPecas
             ControleErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
             ' The line number is read from the text after the first "LINE" in the upper-cased
             ' exception.
-            ControleErro.LinhaErro = CInt(LinhaErro(1))
+            Dim NumLinha As Integer
+            If LinhaErro.Length > 1 AndAlso Integer.TryParse(Split(LinhaErro(1).Trim, vbCr)(0), NumLinha) Then ControleErro.LinhaErro = NumLinha
             ControleErro.ProcessaErro()
         End Try
     End Sub
