@@ -929,9 +929,9 @@ Public NotInheritable Class LeiauteTela
             Dim grupos As New Dictionary(Of String, GrupoAcoes)(StringComparer.OrdinalIgnoreCase)
             For Each a In _mapa.Acoes
                 Dim b = TryCast(Achar(a.Nome), Button)
-                ' A button already placed in a card field stays there and is left out of the
-                ' strip.
-                If b Is Nothing OrElse TypeOf b.Parent Is BlocoTela Then Continue For
+                ' A button already placed in a card field or title stays there and is left out
+                ' of the strip.
+                If b Is Nothing OrElse TypeOf b.Parent Is BlocoTela OrElse TypeOf b.Parent Is CartaoTela Then Continue For
                 If a.Grupo = "" Then
                     EstiloBotao(b, Tons(a.Acao), a.Solido, If(a.Solido, Tons(a.Acao).Cor, Tons(a.Acao).Fundo))
                     b.Dock = DockStyle.None
@@ -981,7 +981,7 @@ Public NotInheritable Class LeiauteTela
                                       End Sub
             For Each a In _mapa.Acoes
                 Dim b = TryCast(Achar(a.Nome), Button)
-                If b Is Nothing OrElse TypeOf b.Parent Is BlocoTela Then Continue For
+                If b Is Nothing OrElse TypeOf b.Parent Is BlocoTela OrElse TypeOf b.Parent Is CartaoTela Then Continue For
                 EstiloBotao(b, Tons(a.Acao), a.Solido, If(a.Solido, Tons(a.Acao).Cor, Tons(a.Acao).Fundo))
                 b.Dock = DockStyle.None
                 b.Anchor = AnchorStyles.Top Or AnchorStyles.Left
