@@ -9,6 +9,7 @@ Public Class ListaNotaEntrada
     ''' </summary>
     Event Resposta(Chave As String, Dados As List(Of NotaFiscalDados), CodigoCliente As Integer, codigoFornecedor As Integer, Estado As String)
     Dim ListaFornecedor As New List(Of fornecedor)
+    Dim ChavesItens As String = ""
     Private Sub CarregaFornecedor()
         Dim DaoFornecedor As New DAOFornecedor
         ListaFornecedor = DaoFornecedor.Pesquisafornecedor_Todos
@@ -81,6 +82,7 @@ Public Class ListaNotaEntrada
         If Chaves.Length > 0 Then
             ListaItem = DaoNotaEntrada.ListaDados(0, Chaves)
         End If
+        ChavesItens = Chaves
 
 
         Me.GridItens.AutoGenerateColumns = False
@@ -137,6 +139,10 @@ Public Class ListaNotaEntrada
             Estado_dest = ListaC(0).Estado
         End If
 
+        If Me.GridItens.RowCount > 0 AndAlso ChavesItens <> NomeNota Then
+            MsgBox("Os itens exibidos não pertencem à nota selecionada. Mostre os itens novamente para continuar.", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
         DadosNota = PreenchedadosNota(CNPJ)
         RaiseEvent Resposta(Chave, DadosNota, Codigo, vf, Estado_dest)
         Me.Close()
