@@ -69,7 +69,9 @@ Public Class MDFFenravan
 
             err.DescricaoErro = ex.ToString & vbCr & vbCr
             err.Metodo = "MDFFenravan.InciciaAcessoBase" & vbCr
-            err.LinhaErro = Div(1)
+            If Div.Length > 1 Then
+                err.LinhaErro = Div(1)
+            End If
             err.ProcessaErro()
         End Try
 
@@ -84,12 +86,17 @@ Public Class MDFFenravan
             Dim Campo As String = ""
             Str_Sql = "SELECT * From MDFDados (nolock) "
             If ID > 0 Then
-                Campo = "Codigo=" & IDNota
+                Campo = "Codigo=" & ID
             End If
-            If IDNota > 0 AndAlso Campo.Length > 0 Then
-                Campo = "CodigoMDF=" & IDNota
+            If IDNota > 0 Then
+                If Campo.Length > 0 Then
+                    Campo &= " And "
+                End If
+                Campo &= "CodigoMDF=" & IDNota
             End If
-
+            If Campo.Length > 0 Then
+                Str_Sql &= " where " & Campo
+            End If
 
             Str_Sql &= " Order by codigo"
 
