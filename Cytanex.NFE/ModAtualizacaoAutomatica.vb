@@ -56,6 +56,7 @@ Public Module ModAtualizacaoAutomatica
 
             If LcCNPJ.Length = 0 Then
                 LogFluxo("saida: CNPJ do emitente vazio")
+                FrmAguarde.Close()
                 Return False
             End If
 
@@ -63,6 +64,7 @@ Public Module ModAtualizacaoAutomatica
             LogFluxo($"WS: versao=[{LcVersaoWS}] atualizar={LcPodeAtualizar} validade=[{LcDataPermissaoUso}] dataServidor=[{LcDataServidorWS}] offline={LcConexaoOffline} erro=[{LcErroWS}]")
 
             If LcConexaoOffline Then
+                FrmAguarde.Close()
                 Return True
             End If
 
@@ -452,7 +454,7 @@ Public Module ModAtualizacaoAutomatica
         Try
             ClAcesso = AcessoAdoNet.Inicia()
             ClAcesso.NomeProjeto = BeltaRex.UtilNFe.Gl_NomeProjeto
-            Variaveis.StrSql = "Update Configuracao set UltimaAtualizacao=false"
+            Variaveis.StrSql = "Update Configuracao set AtualizandoVersao=" & If(LcAtualizando, "1", "0")
             ClAcesso.ExecutaSql(Variaveis.StrSql, False)
             ClAcesso.FechaConexao()
         Catch ex As Exception
@@ -608,9 +610,9 @@ Public Module ModAtualizacaoAutomatica
 
     Public Sub descompactaArquivo(arquivoOrigem As String, arquivoDestino As String)
         Try
-            Dim streamFonte As New FileStream(arquivoOrigem, FileMode.Open, FileAccess.Read)
-            Dim streamDestino As New FileStream(arquivoDestino, FileMode.Create, FileAccess.Write)
-            Dim streamDescompactado As New GZipStream(streamFonte, CompressionMode.Decompress, True)
+            Using streamFonte As New FileStream(arquivoOrigem, FileMode.Open, FileAccess.Read)
+            Using streamDestino As New FileStream(arquivoDestino, FileMode.Create, FileAccess.Write)
+            Using streamDescompactado As New GZipStream(streamFonte, CompressionMode.Decompress, True)
             Dim bytesLidos As Integer
             Dim buffer(4096) As Byte
             Do
@@ -623,6 +625,9 @@ Public Module ModAtualizacaoAutomatica
             streamFonte.Close()
             streamDescompactado.Close()
             streamDestino.Close()
+            End Using
+            End Using
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
