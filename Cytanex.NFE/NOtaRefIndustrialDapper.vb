@@ -60,12 +60,18 @@ Public Class NotaRefIndustrialDapper
     End Function
 
     Public Function incluir(Dados As List(Of BeltaRex.NotaReferencia), Optional conn As IDbConnection = Nothing, Optional trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.incluir
+        Dim tr As IDbTransaction = Nothing
+        Dim ownsTr As Boolean = False
         Try
-            ' Uses the caller's transaction when one is passed. Otherwise it begins a
-            ' RepeatableRead transaction on conn, or on _conn when conn is missing. The
-            ' constructor's _trans is never used here.
-            Dim tr As IDbTransaction = If(trans, (If(conn, _conn)).BeginTransaction(IsolationLevel.RepeatableRead))
+            ' Uses the caller's transaction when one is passed, or the constructor's _trans
+            ' when conn is also missing. Otherwise it begins a RepeatableRead transaction on
+            ' conn, or on _conn when conn is missing.
             Dim connection As IDbConnection = If(conn, _conn)
+            tr = If(trans, If(conn Is Nothing, _trans, Nothing))
+            If tr Is Nothing Then
+                tr = connection.BeginTransaction(IsolationLevel.RepeatableRead)
+                ownsTr = True
+            End If
 
             For Each nota In Dados
                 Dim strSQL As String = "INSERT INTO NotaReferencia " &
@@ -94,12 +100,20 @@ Public Class NotaRefIndustrialDapper
                 connection.Execute(strSQL, parameters, tr)
             Next
 
-            ' Commits only when neither conn nor trans was passed. In every other case, committing
+            ' Commits only when this method began the transaction. In every other case, committing
             ' is left to the caller.
-            If trans Is Nothing AndAlso conn Is Nothing Then tr.Commit()
+            If ownsTr Then tr.Commit()
             Return True
         Catch ex As Exception
+            If ownsTr Then
+                Try
+                    tr.Rollback()
+                Catch
+                End Try
+            End If
             Return False
+        Finally
+            If ownsTr Then tr.Dispose()
         End Try
     End Function
 
