@@ -35,7 +35,7 @@ Public Class NaturezaAutoPecas
             Dim arrerro() As String = Split(ex.ToString().ToUpper(), "LINE")
             tratarerro.DescricaoErro = ex.ToString() & vbCr & vbCr
             tratarerro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            tratarerro.LinhaErro = arrerro(1)
+            If arrerro.Length > 1 Then tratarerro.LinhaErro = arrerro(1)
             tratarerro.ProcessaErro()
         End Try
     End Sub
@@ -85,7 +85,7 @@ Public Class NaturezaAutoPecas
             Dim arrerro() As String = Split(ex.ToString().ToUpper(), "LINE")
             tratarerro.DescricaoErro = ex.ToString() & vbCr & vbCr
             tratarerro.Metodo = "ListaNatureza.crialista" & vbCr
-            tratarerro.LinhaErro = arrerro(1)
+            If arrerro.Length > 1 Then tratarerro.LinhaErro = arrerro(1)
             tratarerro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de Natureza:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -199,7 +199,7 @@ Public Class NaturezaAutoPecas
 
         Try
             InciciaAcessoBase()
-            StrSql = "Select * from NaturezaNotaSaida where entrada=0"
+            StrSql = "Select * from NaturezaNotaSaida where entrada=0 and origem='" & Replace(Origem, "'", "''") & "'"
             Ds = ClAcesso.ObtemDataset(StrSql, "")
             Lista = CriaLista(Ds)
             Ds.Dispose()
@@ -255,7 +255,7 @@ Public Class NaturezaAutoPecas
                     If Condicao.Length > 0 Then Condicao = Condicao & " and "
                     Condicao = Condicao & "nome='" & Nome.Replace("'", "''") & "'"
                 End If
-                StrSql = "Select NaoCalcularDifal from naturezaoperacao "
+                StrSql = "Select NaoCalcularDifal from NaturezaNotaSaida "
                 If Condicao.Length > 0 Then StrSql = StrSql & " where " & Condicao
                 Using Ds = Cl.ObtemDataset(StrSql, "")
                     If Ds.Tables(0).Rows.Count > 0 Then
