@@ -51,8 +51,8 @@ Public Class NaturezaAutoPecasDapper
         ' The flag is flipped on read, mirroring SalvaNatureza, which also flips it when writing
         ' NaoGeraFinaceiro.
         dado.LancaReceita = Not X.LancaReceita
-        dado.UsarFornecedor = If(X.UsarFornecedor = True, False, False)
-        dado.NaoCalcularDifal = If(X.NaoCalcularDifal = True, False, False)
+        dado.UsarFornecedor = If(X.UsarFornecedor = True, True, False)
+        dado.NaoCalcularDifal = If(X.NaoCalcularDifal = True, True, False)
 
         lista.Add(dado)
       Next
@@ -116,9 +116,9 @@ Public Class NaturezaAutoPecasDapper
     Dim lista As New List(Of NaturezaOperacao)()
 
     Try
-      Dim sql As String = "SELECT * FROM NaturezaNotaSaida WHERE entrada = 0"
+      Dim sql As String = "SELECT * FROM NaturezaNotaSaida WHERE entrada = 0 AND origem = @origem"
 
-      Dim resultado As List(Of NaturezaOperacao) = _conn.Query(Of NaturezaOperacao)(sql, transaction:=_trans, buffered:=True).ToList()
+      Dim resultado As List(Of NaturezaOperacao) = _conn.Query(Of NaturezaOperacao)(sql, New With {.origem = Origem}, transaction:=_trans, buffered:=True).ToList()
 
       lista = CriaLista(resultado)
 
