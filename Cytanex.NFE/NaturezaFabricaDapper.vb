@@ -31,7 +31,7 @@ Public Class NaturezaFabricaDapper
         dado.Origem = X.Origem.ToString()
         ' Flipped on read to match the negated NaoGeraFinaceiro written by SalvaNatureza.
         dado.LancaReceita = Not X.LancaReceita
-        dado.UsarFornecedor = Not X.UsarFornecedor
+        dado.UsarFornecedor = X.UsarFornecedor
 
         lista.Add(dado)
       Next
@@ -128,7 +128,7 @@ Public Class NaturezaFabricaDapper
       Else
         Dim sql As String = "UPDATE naturezaoperacao SET Nome = @nome, NaoGeraFinaceiro = @naogera, UsarFornecedor = @usarfornecedor, CFOP = @cfop WHERE codigo = @codigo"
 
-        If _conn.Execute(sql, New With {.nome = Natureza.Nome, .cfop = Natureza.CFOPPadrao, .naogera = If(Natureza.LancaReceita = True, 0, 1), .usarfornecedor = If(Not Natureza.UsarFornecedor = True, 1, 0), .codigo = Natureza.Codigo}, transaction:=_trans) <> 0 Then
+        If _conn.Execute(sql, New With {.nome = Natureza.Nome, .cfop = Natureza.CFOPPadrao, .naogera = If(Natureza.LancaReceita = True, 0, 1), .usarfornecedor = If(Natureza.UsarFornecedor = True, 1, 0), .codigo = Natureza.Codigo}, transaction:=_trans) <> 0 Then
           SalvaNatureza = True
         End If
       End If
