@@ -74,8 +74,8 @@ Public Class NaturezaFenravanDapper : Implements INaturezaOperacao
                 ' True and -1 for False. Negating here restores the object value, so both sides
                 ' must change together.
                 Item2.LancaReceita = Not (item.LancaReceita)
-                Item2.UsarFornecedor = (If(item.UsarFornecedor, 0, 0) <> 0)
-                Item2.NaoCalcularDifal = (If(item.NaoCalcularDifal, 0, 0) <> 0)
+                Item2.UsarFornecedor = (If(item.UsarFornecedor, -1, 0) <> 0)
+                Item2.NaoCalcularDifal = (If(item.NaoCalcularDifal, -1, 0) <> 0)
                 ' NULL text columns come back as empty strings, never Nothing.
                 Item2.CfopDentro = If(item.CfopDentro IsNot Nothing, item.CfopDentro.ToString(), "")
                 Item2.CfopFora = If(item.CfopFora IsNot Nothing, item.CfopFora.ToString(), "")
