@@ -30,7 +30,7 @@ Public Class NaturezaIndustrial
             Dim linhaserro() As String = Split(ex.ToString.ToUpper, "LINE")
             erro.DescricaoErro = ex.ToString + vbCr + vbCr
             erro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            erro.LinhaErro = CInt(linhaserro(1))
+            If linhaserro.Length > 1 Then erro.LinhaErro = CInt(Val(linhaserro(1)))
             erro.ProcessaErro()
         End Try
     End Sub
@@ -89,7 +89,7 @@ Public Class NaturezaIndustrial
             Dim linhaserro() As String = Split(Ex.ToString.ToUpper, "LINE")
             erro.DescricaoErro = Ex.ToString + vbCr + vbCr
             erro.Metodo = "ListaNatureza.crialista" & vbCr
-            erro.LinhaErro = CInt(linhaserro(1))
+            If linhaserro.Length > 1 Then erro.LinhaErro = CInt(Val(linhaserro(1)))
             erro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de Natureza:" & vbCr & Ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
