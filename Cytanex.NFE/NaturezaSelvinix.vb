@@ -38,13 +38,13 @@ Public Class NaturezaSelvinix
 
             Dim TrataErro As TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             ' Linha(1) is the text after the first "LINE" in the upper-cased exception text,
-            ' and it is parsed as the line number.
+            ' and its leading digits are parsed as the line number, or 0 when there are none.
             Dim Linha() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString + vbCr + vbCr
 
             TrataErro.Metodo = "Fornecedor.InciciaAcessoBase" + vbCr
 
-            TrataErro.LinhaErro = CInt(Linha(1))
+            TrataErro.LinhaErro = LinhaDoErro(Linha)
             TrataErro.ProcessaErro()
 
         End Try
@@ -63,6 +63,19 @@ Public Class NaturezaSelvinix
 
         End If
         Return ""
+    End Function
+
+    Private Shared Function LinhaDoErro(Linha() As String) As Integer
+        Dim Numero As Integer = 0
+        If Linha.Length > 1 Then
+            Dim Texto As String = Linha(1).Trim
+            Dim Fim As Integer = 0
+            While Fim < Texto.Length AndAlso Char.IsDigit(Texto(Fim))
+                Fim += 1
+            End While
+            Integer.TryParse(Texto.Substring(0, Fim), Numero)
+        End If
+        Return Numero
     End Function
 
     ''' <summary>
@@ -130,7 +143,7 @@ Public Class NaturezaSelvinix
 
             TrataErro.Metodo = "ListaNatureza.crialista" + vbCr
 
-            TrataErro.LinhaErro = CInt(Linha(1))
+            TrataErro.LinhaErro = LinhaDoErro(Linha)
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de Natureza:" + vbCr + ex.Message, vbCritical, "Erro Criando Lista")
 
