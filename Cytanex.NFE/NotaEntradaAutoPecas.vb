@@ -122,6 +122,7 @@ Public Class NotaEntradaAutoPecas
                 index += 1
             Loop
         Catch ex As Exception
+            Throw
 
         End Try
         Return mat
@@ -216,6 +217,7 @@ Public Class NotaEntradaAutoPecas
                 mat.Add(m)
             Loop
         Catch ex As Exception
+            Throw
 
         End Try
         Return mat
@@ -303,6 +305,7 @@ Public Class NotaEntradaAutoPecas
                 mat = CriarLista(dr)
             End Using
         Catch ex As Exception
+            Throw
 
         Finally
             ' dr is still Nothing if the connection or query failed. The Close call is wrapped
@@ -339,8 +342,8 @@ Public Class NotaEntradaAutoPecas
                     Where += " ItensEntradaNf.CodigoNota=" & CodNFE
                 End If
 
-                ' ListaCodigos throws on an invalid code. That exception is caught below, so
-                ' the method then returns an empty list.
+                ' ListaCodigos throws on an invalid code. That exception passes on to the
+                ' caller.
                 If Parametros.Length > 0 Then
                     If Where.Length = 0 Then
                         Where = " Where "
@@ -355,6 +358,7 @@ Public Class NotaEntradaAutoPecas
                 mat = CriarListaDados(dr)
             End Using
         Catch ex As Exception
+            Throw
 
         Finally
             Try
