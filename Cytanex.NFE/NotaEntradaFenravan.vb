@@ -118,6 +118,7 @@ Public Class NotaEntradaFenravan
                 lista.Add(p)
             Loop
         Catch ex As Exception
+            Throw
         End Try
         Return lista
     End Function
@@ -203,6 +204,7 @@ Public Class NotaEntradaFenravan
                 lst = CriarLista(dr)
             End Using
         Catch ex As Exception
+            Throw
         Finally
             Try
                 dr.Close()
@@ -316,6 +318,7 @@ Public Class NotaEntradaFenravan
                 lista.Add(p)
             Loop
         Catch ex As Exception
+            Throw
         End Try
         Return lista
     End Function
@@ -355,6 +358,7 @@ Public Class NotaEntradaFenravan
                 lst = CriarListaDados(dr)
             End Using
         Catch ex As Exception
+            Throw
         Finally
             Try
                 dr.Close()
