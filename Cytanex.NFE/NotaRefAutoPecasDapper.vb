@@ -80,14 +80,17 @@ Public Class NotaRefAutoPecasDapper : Implements INotaRef
 
 
     Public Function incluir(Dados As List(Of NotaReferencia), Optional conn As IDbConnection = Nothing, Optional trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.incluir
+        Dim t As IDbTransaction = Nothing
+        Dim ownsTrans As Boolean = False
         Try
 
-            Dim t = trans
-            If (trans Is Nothing) Then
+            t = If(trans, If(conn Is Nothing, _trans, Nothing))
+            If (t Is Nothing) Then
                 ' With no transaction passed in, one is opened at RepeatableRead on the given
-                ' connection, or else the stored one. The stored _trans is never used by this
-                ' method.
+                ' connection, or else the stored one. The stored _trans is used when neither
+                ' a connection nor a transaction is passed in.
                 t = If(conn, _conn).BeginTransaction(IsolationLevel.RepeatableRead)
+                ownsTrans = True
             End If
 
             Dim myConn = If(conn, _conn)
@@ -147,15 +150,25 @@ Public Class NotaRefAutoPecasDapper : Implements INotaRef
 
             Next
 
-            ' This commits only when neither a connection nor a transaction was supplied.
+            ' This commits only when the transaction was opened by this method.
             ' Otherwise the supplied transaction's owner decides when to commit.
-            If (trans Is Nothing AndAlso conn Is Nothing) Then
+            If (ownsTrans) Then
                 t.Commit()
             End If
 
             Return True
         Catch ex As Exception
+            If (ownsTrans) Then
+                Try
+                    t.Rollback()
+                Catch
+                End Try
+            End If
             Return False
+        Finally
+            If (ownsTrans) Then
+                t.Dispose()
+            End If
         End Try
 
     End Function
@@ -171,7 +184,7 @@ Public Class NotaRefAutoPecasDapper : Implements INotaRef
             p.Add("@CodNota", CodNota)
 
             Dim myConn = If(conn, _conn)
-            ' Unlike incluir, a missing transaction falls back to the one given to the
+            ' A missing transaction falls back to the one given to the
             ' constructor.
             Dim myTrans = If(trans, _trans)
 
