@@ -21,8 +21,10 @@ Public Class NotaRefFenravan
             ControleErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ControleErro.Metodo = "NotaRefFenravan.InciciaAcessoBase" & vbCr
             ' The line number is the text after the first "LINE" in the upper-cased exception
-            ' text.
-            ControleErro.LinhaErro = CInt(LinhaErro(1))
+            ' text, or 0 when there is none.
+            Dim NumLinha As Integer = 0
+            If LinhaErro.Length > 1 Then Integer.TryParse(Split(LinhaErro(1).Trim, vbCr)(0).Trim, NumLinha)
+            ControleErro.LinhaErro = NumLinha
             ControleErro.ProcessaErro()
         End Try
     End Sub
@@ -44,10 +46,12 @@ Public Class NotaRefFenravan
     ''' </summary>
     Public Function incluir(Dados As List(Of BeltaRex.NotaReferencia), Optional ByVal conn As IDbConnection = Nothing, Optional ByVal trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.incluir
         Dim rt As Boolean = False
+        Dim clAcesso As AcessoDados.AcessoDadosST = Nothing
         Try
             Dim cont As Integer = 0
             If conn Is Nothing Then
-                conn = IniciaBase.ConexaoBase
+                clAcesso = IniciaBase()
+                conn = clAcesso.ConexaoBase
                 trans = conn.BeginTransaction(IsolationLevel.RepeatableRead)
             End If
             Using cmd = conn.CreateCommand
@@ -90,6 +94,7 @@ Public Class NotaRefFenravan
                     rt = cmd.ExecuteNonQuery
                 Next
             End Using
+            If clAcesso IsNot Nothing Then trans.Commit()
         Catch ex As Exception
             Dim ControleErro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim LinhaErro As String() = Split(ex.ToString.ToUpper, "LINE")
@@ -99,6 +104,11 @@ Public Class NotaRefFenravan
             ' Logged and rethrown so the caller sees a failed insert, with the original message
             ' and stack trace as text.
             Throw New Exception(String.Format("Ocorreu o seguinte erro incluindo a nota Referenciada. {0}Mesagem: {1}{2}Caminho:{3}", vbCr, ex.Message, vbCr, ex.StackTrace))
+        Finally
+            If clAcesso IsNot Nothing Then
+                If trans IsNot Nothing Then trans.Dispose()
+                clAcesso.Dispose()
+            End If
         End Try
         Return rt
     End Function
@@ -162,10 +172,12 @@ Public Class NotaRefFenravan
     ''' </summary>
     Public Function Excluir(ByVal CodNota As Integer, Optional ByVal conn As IDbConnection = Nothing, Optional ByVal trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.Excluir
         Dim rt As Boolean = False
+        Dim clAcesso As AcessoDados.AcessoDadosST = Nothing
         Try
             StrSql = "Delete From NotaReferencia Where CodNota=" & CodNota
             If conn Is Nothing Then
-                conn = IniciaBase.ConexaoBase
+                clAcesso = IniciaBase()
+                conn = clAcesso.ConexaoBase
                 trans = conn.BeginTransaction(IsolationLevel.RepeatableRead)
             End If
             Using cmd = conn.CreateCommand
@@ -173,6 +185,7 @@ Public Class NotaRefFenravan
                 cmd.CommandText = StrSql
                 rt = cmd.ExecuteNonQuery
             End Using
+            If clAcesso IsNot Nothing Then trans.Commit()
         Catch ex As Exception
             Dim ControleErro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim LinhaErro As String() = Split(ex.ToString.ToUpper, "LINE")
@@ -180,6 +193,11 @@ Public Class NotaRefFenravan
             ControleErro.Metodo = "NotaRefAutoPecas.PesquisaNota" & vbCr
             ControleErro.ProcessaErro()
             Throw New Exception(String.Format("Ocorreu o seguinte erro Excluindo as notas Referencias. {0}Mesagem: {1}{2}Caminho:{3}", vbCr, ex.Message, vbCr, ex.StackTrace))
+        Finally
+            If clAcesso IsNot Nothing Then
+                If trans IsNot Nothing Then trans.Dispose()
+                clAcesso.Dispose()
+            End If
         End Try
         Return rt
     End Function
