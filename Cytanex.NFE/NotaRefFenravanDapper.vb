@@ -71,11 +71,17 @@ Public Class NotaRefFenravanDapper
     ''' <param name="Dados">Notas referencia para incluir</param>
     ''' <returns>true - sucesso, false - erro</returns>
     Public Function incluir(Dados As List(Of NotaReferencia), Optional conn As IDbConnection = Nothing, Optional trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.incluir
+        Dim transc As IDbTransaction = Nothing
+        Dim propria As Boolean = False
         Try
-            ' Without trans, a RepeatableRead transaction is opened on the active connection and
-            ' committed only after every row is inserted. A passed trans is left for the caller to
-            ' commit.
-            Dim transc = If(trans, (If(conn, _conn)).BeginTransaction(IsolationLevel.RepeatableRead))
+            ' Without trans (or the constructor's one when conn is also missing), a RepeatableRead
+            ' transaction is opened on the active connection and committed only after every row is
+            ' inserted. A passed trans is left for the caller to commit.
+            transc = If(trans, If(conn Is Nothing, _trans, Nothing))
+            If transc Is Nothing Then
+                transc = (If(conn, _conn)).BeginTransaction(IsolationLevel.RepeatableRead)
+                propria = True
+            End If
             Dim connAtiva = If(conn, _conn)
             For Each nota In Dados
                 Dim sql As String = "INSERT INTO NotaReferencia (Tipo, Numero, ChaveAcesso, Modelo, Serie, UF, MesAno, TipoCliente, CNPJ, CPF, Isento, IE, CodNota) " &
@@ -98,12 +104,16 @@ Public Class NotaRefFenravanDapper
 
                 connAtiva.Execute(sql, mp, transc)
             Next
-            If trans Is Nothing Then
+            If propria Then
                 transc.Commit()
             End If
             incluir = True
         Catch ex As Exception
             incluir = False
+        Finally
+            If propria Then
+                transc.Dispose()
+            End If
         End Try
     End Function
     ''' <summary>
