@@ -40,7 +40,7 @@ Public Class PedidoAutoPecas
             PosErro = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            tr.LinhaErro = CInt(PosErro(1))
+            If PosErro.Length > 1 Then tr.LinhaErro = CInt(PosErro(1))
             tr.ProcessaErro()
         End Try
 

@@ -36,7 +36,7 @@ Public Class PedidoFenravan
             Dim TmpLinha As String() = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
             Tra.DescricaoErro = ex.ToString & vbCr & vbCr
             Tra.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            Tra.LinhaErro = CInt(TmpLinha(1))
+            If TmpLinha.Length > 1 Then Tra.LinhaErro = CInt(TmpLinha(1))
             Tra.ProcessaErro()
         End Try
     End Sub

@@ -38,7 +38,7 @@ Public Class PedidoSelvinix
             Dim x() As String = Split(ex.ToString.ToUpper, "LINE")
             Err1.DescricaoErro = ex.ToString & vbCrLf & vbCr
             Err1.Metodo = "ClienteSelvinix.InciciaAcessoBase" & Chr(13)
-            Err1.LinhaErro = x(1)
+            If x.Length > 1 Then Err1.LinhaErro = x(1)
             Err1.ProcessaErro()
         End Try
     End Function

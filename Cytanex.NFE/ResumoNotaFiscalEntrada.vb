@@ -19,7 +19,7 @@ Public Class ResumoNotaFiscalEntrada
             Dim LErro() As String = Split(ex.ToString.ToUpper, "LINE")
             Er.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Er.Metodo = "Fornecedor.InciciaAcessoBase" & Chr(13)
-            Er.LinhaErro = LErro(1)
+            If LErro.Length > 1 Then Er.LinhaErro = LErro(1)
             Er.ProcessaErro()
         End Try
     End Sub
@@ -62,7 +62,7 @@ Public Class ResumoNotaFiscalEntrada
             Dim LErro() As String = Split(ex.ToString.ToUpper, "LINE")
             Er.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Er.Metodo = "ResumoNotaFiscalEntrada.crialista" & Chr(13)
-            Er.LinhaErro = LErro(1)
+            If LErro.Length > 1 Then Er.LinhaErro = LErro(1)
             Er.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de fornecedores:" & Chr(13) & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         End Try
