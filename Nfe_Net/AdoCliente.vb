@@ -299,6 +299,7 @@ Public Class AdoCliente
                 C.ISSQN = IIf(Not IsDBNull(Dr("ISSQN")), Dr("ISSQN"), 0)
                 C.ValorServico = IIf(Not IsDBNull(Dr("ValorContrato")), Dr("ValorContrato"), 0)
                 C.Servico = IIf(Not IsDBNull(Dr("Servico")), Dr("Servico").ToString, vbNullString)
+                C.ObsServico = Dr("ObsServico").ToString
                 C.DataNascimento = IIf(Not IsDBNull(Dr("DataNasc")), Dr("DataNasc").ToString, vbNullString)
                 C.Contato = IIf(Not IsDBNull(Dr("Contato")), Dr("Contato").ToString, vbNullString)
                 C.rg = IIf(Not IsDBNull(Dr("Rg")), Dr("Rg"), Nothing)
@@ -377,7 +378,7 @@ Public Class AdoCliente
             StrSql = StrSql & "'" & Cliente.ObsServico.Replace("'", "''") & "',"
             'Pessoal 
             If IsDate(Cliente.DataNascimento) Then
-                StrSql = StrSql & "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yy") & "#,"
+                StrSql = StrSql & "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yyyy") & "#,"
             Else
                 StrSql = StrSql & "Null,"
             End If
@@ -436,7 +437,7 @@ Public Class AdoCliente
             StrSql = StrSql & "CPF='" & Replace(Cliente.CPF, "'", "''") & "',"
             StrSql = StrSql & "rua='" & Cliente.Endereco.Replace("'", "''") & "',"
             StrSql = StrSql & "IE='" & Replace(Cliente.InscricaoEstadual, "'", "''") & "',"
-            StrSql = StrSql & "LimiteCredito='" & Cliente.LimiteCredito & "',"
+            StrSql = StrSql & "LimiteCredito='" & Cliente.LimiteCredito.ToString.Replace(",", ".") & "',"
             StrSql = StrSql & "CreditoUtilizado=" & Cliente.LimiteUtilizado.ToString.Replace(",", ".") & ","
             StrSql = StrSql & "Numero='" & Cliente.Numero.Replace("'", "''") & "',"
             StrSql = StrSql & "Complemento='" & Cliente.Complemento.Replace("'", "''") & "',"
