@@ -450,7 +450,7 @@ Partial Public Class FrmNotaFiscalSaida
         End Select
     End Sub
     Public Sub ProcessaEntrega(ByVal Linha As String)
-        Dim Linha_split() As String = Linha.Split("="c)
+        Dim Linha_split() As String = Linha.Split(New Char() {"="c}, 2)
         ' Each key holds one value, and a repeated key overwrites the earlier one. DadosEntrega
         ' must already exist when this runs.
         Select Case Linha_split(0)
