@@ -10,8 +10,8 @@ Public Class DtMenuSintegra
         Dim Menu As New DataTable("Menu")
         Menu.Columns.Add("Tipo", GetType(String))
         Menu.Columns.Add("CFOP", GetType(String))
-        Menu.Columns.Add("Valor", GetType(Single))
-        Menu.Columns.Add("ICMS", GetType(Single))
+        Menu.Columns.Add("Valor", GetType(Decimal))
+        Menu.Columns.Add("ICMS", GetType(Decimal))
         Tables.Add(Menu)
     End Sub
 
