@@ -156,9 +156,10 @@ Public Class GravaArquivoDapper
             t.DescricaoErro = ex.ToString & vbCr & vbCr
             t.Metodo = "GravaArquivoDapper.Lista" & vbCr
             t.ProcessaErro()
+            Throw
         End Try
 
-        ' On error, whatever was gathered before the failure is returned, usually an empty list.
+        ' On error, the exception is passed on after TratamentoErro records it, so no partial list is returned.
         Return listaArquivos
     End Function
 
