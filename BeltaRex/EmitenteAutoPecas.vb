@@ -36,7 +36,7 @@ Public Class EmitenteAutoPecas
                 ClEmitente.Nome = Dr.Tables(0).Rows(i).Item("RAZAO").ToString
                 ClEmitente.CNPJ = Dr.Tables(0).Rows(i).Item("CGC").ToString
                 ' CPF is not read from the table, and every row gets this fixed string.
-                ClEmitente.CPF = "000000000000"
+                ClEmitente.CPF = "00000000000"
                 ClEmitente.Bairro = Dr.Tables(0).Rows(i).Item("BAIRRO").ToString
                 ClEmitente.CEP = Dr.Tables(0).Rows(i).Item("CEP").ToString
                 ClEmitente.Complemento = Dr.Tables(0).Rows(i).Item("Complemento").ToString

@@ -54,7 +54,7 @@ Public Class emitenteFenravan
                 DadosEmitente.Codigo = CLng(Dr.Tables(0).Rows(i).Item("Codigo").ToString)
                 DadosEmitente.Nome = Dr.Tables(0).Rows(i).Item("RAZAO").ToString
                 DadosEmitente.CNPJ = Dr.Tables(0).Rows(i).Item("CGC").ToString
-                DadosEmitente.CPF = "000000000000"
+                DadosEmitente.CPF = "00000000000"
                 DadosEmitente.Bairro = Dr.Tables(0).Rows(i).Item("BAIRRO").ToString
                 DadosEmitente.CEP = Dr.Tables(0).Rows(i).Item("CEP").ToString
                 DadosEmitente.Complemento = Dr.Tables(0).Rows(i).Item("Complemento").ToString

@@ -43,7 +43,7 @@ Public Class emitenteFenravan
                 Cliente.Codigo = Dr.Tables(0).Rows(i)("Codigo").ToString()
                 Cliente.Nome = Dr.Tables(0).Rows(i)("RAZAO").ToString()
                 Cliente.CNPJ = Dr.Tables(0).Rows(i)("CGC").ToString()
-                Cliente.CPF = "000000000000"
+                Cliente.CPF = "00000000000"
                 Cliente.Bairro = Dr.Tables(0).Rows(i)("BAIRRO").ToString()
                 Cliente.CEP = Dr.Tables(0).Rows(i)("CEP").ToString()
                 Cliente.Complemento = Dr.Tables(0).Rows(i)("Complemento").ToString()
@@ -98,7 +98,7 @@ Public Class emitenteFenravan
             Dim PosIni As String() = Split(ex.ToString.ToUpper, "LINE")
             tE.DescricaoErro = ex.ToString() & vbCr & vbCr
             tE.Metodo = "ClienteSelvinix.InciciaAcessoBase" & vbCr
-            tE.LinhaErro = PosIni(1)
+            If PosIni.Length > 1 Then tE.LinhaErro = PosIni(1)
             tE.ProcessaErro()
 
         End Try
