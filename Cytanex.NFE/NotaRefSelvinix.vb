@@ -26,7 +26,7 @@ Public Class NotaRefSelvinix
             ControleErro.Metodo = "NotaRefSelvinix.InciciaAcessoBase" & vbCr
             ' The line number is taken from the text after the first "LINE" in the upper-cased
             ' exception text.
-            ControleErro.LinhaErro = CInt(LinhaErro(1))
+            If LinhaErro.Length > 1 Then ControleErro.LinhaErro = CInt(LinhaErro(1))
             ControleErro.ProcessaErro()
         End Try
     End Sub
@@ -44,15 +44,17 @@ Public Class NotaRefSelvinix
 
     ''' <summary>
     ''' Inserts one row per item on a single command. A given conn and trans are used as they are,
-    ''' so the rows join the caller's transaction; otherwise a transaction is begun here on the
-    ''' shared connection.
+    ''' so the rows join the caller's transaction; otherwise a transaction is begun and committed
+    ''' here on a connection opened for the call.
     ''' </summary>
     Public Function incluir(Dados As List(Of BeltaRex.NotaReferencia), Optional ByVal conn As IDbConnection = Nothing, Optional ByVal trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.incluir
         Dim rt As Boolean = False
+        Dim clAcesso As AcessoDados.AcessoDadosST = Nothing
         Try
             Dim cont As Integer = 0
             If conn Is Nothing Then
-                conn = BeltaRex.Variaveis.IniciaBaseAccess.ConexaoBase
+                clAcesso = BeltaRex.Variaveis.IniciaBaseAccess
+                conn = clAcesso.ConexaoBase
                 trans = conn.BeginTransaction(IsolationLevel.RepeatableRead)
             End If
             Using cmd As MySqlCommand = conn.CreateCommand
@@ -97,6 +99,7 @@ Public Class NotaRefSelvinix
                     rt = cmd.ExecuteNonQuery
                 Next
             End Using
+            If clAcesso IsNot Nothing Then trans.Commit()
         Catch ex As Exception
             Dim ControleErro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim LinhaErro As String() = Split(ex.ToString.ToUpper, "LINE")
@@ -106,6 +109,11 @@ Public Class NotaRefSelvinix
             ' Logged and then rethrown, so a failed insert reaches the caller, with the original
             ' message and stack trace in the text.
             Throw New Exception(String.Format("Ocorreu o seguinte erro incluindo a nota Referenciada. {0}Mesagem: {1}{2}Caminho:{3}", vbCr, ex.Message, vbCr, ex.StackTrace))
+        Finally
+            If clAcesso IsNot Nothing Then
+                If trans IsNot Nothing Then trans.Dispose()
+                clAcesso.Dispose()
+            End If
         End Try
         Return rt
     End Function
@@ -177,10 +185,12 @@ Public Class NotaRefSelvinix
     ''' </summary>
     Public Function Excluir(ByVal CodNota As Integer, Optional ByVal conn As IDbConnection = Nothing, Optional ByVal trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.Excluir
         Dim rt As Boolean = False
+        Dim clAcesso As AcessoDados.AcessoDadosST = Nothing
         Try
             StrSql = "Delete From NotaReferencia Where CodNota=" & CodNota
             If conn Is Nothing Then
-                conn = BeltaRex.Variaveis.IniciaBaseAccess.ConexaoBase
+                clAcesso = BeltaRex.Variaveis.IniciaBaseAccess
+                conn = clAcesso.ConexaoBase
                 trans = conn.BeginTransaction(IsolationLevel.RepeatableRead)
             End If
             Using cmd As MySqlCommand = conn.CreateCommand
@@ -188,6 +198,7 @@ Public Class NotaRefSelvinix
                 cmd.CommandText = StrSql
                 rt = cmd.ExecuteNonQuery
             End Using
+            If clAcesso IsNot Nothing Then trans.Commit()
         Catch ex As Exception
             Dim ControleErro As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim LinhaErro As String() = Split(ex.ToString.ToUpper, "LINE")
@@ -195,6 +206,11 @@ Public Class NotaRefSelvinix
             ControleErro.Metodo = "NotaRefAutoPecas.PesquisaNota" & vbCr
             ControleErro.ProcessaErro()
             Throw New Exception(String.Format("Ocorreu o seguinte erro excluindo a nota Referenciada. {0}Mesagem: {1}{2}Caminho:{3}", vbCr, ex.Message, vbCr, ex.StackTrace))
+        Finally
+            If clAcesso IsNot Nothing Then
+                If trans IsNot Nothing Then trans.Dispose()
+                clAcesso.Dispose()
+            End If
         End Try
         Return rt
     End Function

@@ -65,12 +65,15 @@ Public Class NotaRefSelvinixDapper
     End Function
 
     Public Function incluir(Dados As List(Of NotaReferencia), Optional conn As IDbConnection = Nothing, Optional trans As IDbTransaction = Nothing) As Boolean Implements INotaRef.incluir
+        Dim transaction As IDbTransaction = Nothing
+        Dim propria As Boolean = False
         Try
-            Dim transaction As IDbTransaction = trans
-            If trans Is Nothing Then
-                ' Without a caller transaction, one is opened at RepeatableRead so the whole
-                ' batch commits together.
+            transaction = If(trans, If(conn Is Nothing, _trans, Nothing))
+            If transaction Is Nothing Then
+                ' Without a caller transaction (or the constructor's one when conn is also
+                ' missing), one is opened at RepeatableRead so the whole batch commits together.
                 transaction = (If(conn, _conn)).BeginTransaction(IsolationLevel.RepeatableRead)
+                propria = True
             End If
 
             Dim activeConn = If(conn, _conn)
@@ -97,15 +100,19 @@ Public Class NotaRefSelvinixDapper
                 activeConn.Execute(sql, Param, transaction)
             Next
 
-            ' Only a transaction opened here with the object's own connection is committed. A
-            ' caller's transaction is left for the caller to commit.
-            If trans Is Nothing AndAlso conn Is Nothing Then
+            ' Only a transaction opened here is committed. A caller's or the constructor's
+            ' transaction is left for its owner to commit.
+            If propria Then
                 transaction.Commit()
             End If
 
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            If propria Then
+                transaction.Dispose()
+            End If
         End Try
     End Function
 
@@ -117,8 +124,7 @@ Public Class NotaRefSelvinixDapper
             Param.Add("@CodNota", CodNota)
 
             Dim activeConn As IDbConnection = If(conn, _conn)
-            ' Unlike incluir, this falls back to the constructor's transaction when none is
-            ' passed.
+            ' This falls back to the constructor's transaction when none is passed.
             Dim activeTrans As IDbTransaction = If(trans, _trans)
 
             activeConn.Execute(sql, Param, activeTrans)
