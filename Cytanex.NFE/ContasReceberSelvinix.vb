@@ -39,7 +39,7 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
             Dim arrayErro As String() = Split(ex.ToString.ToUpper, "LINE")
             trataerro.DescricaoErro = ex.ToString & vbCr & vbCr
             trataerro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            trataerro.LinhaErro = arrayErro(1)
+            If arrayErro.Length > 1 Then trataerro.LinhaErro = arrayErro(1)
             trataerro.ProcessaErro()
         End Try
     End Function
@@ -147,7 +147,7 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
 
     Public Function LancaReceita(DadosNota As NotaFiscal) As Boolean Implements IContasReceber.LancaReceita
         LancaReceita = False
-        Dim Pos As Integer = 0, Dtx As Date, Vlmora As Single = 0, ValorParc As Single = 0, itx As Integer, BuscaTpmonet As String = ""
+        Dim Pos As Integer = 0, Dtx As Date, Vlmora As Decimal = 0, ValorParc As Decimal = 0, itx As Integer, BuscaTpmonet As String = ""
         Dim DaoTipo As New DaoTipoMonetario, ListaTipoMonetario As New List(Of TipoMonetario)
         BeltaRex.Variaveis.GlErro = ""
         Try
@@ -195,22 +195,22 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                 Select Case Nx
                     Case 1
                         Dtx = CDate(DadosNota.Vencimento1)
-                        ValorParc = CSng(DadosNota.ValorPromissoria1)
+                        ValorParc = CDec(DadosNota.ValorPromissoria1)
                     Case 2
                         Dtx = CDate(DadosNota.Vencimento2)
-                        ValorParc = CSng(DadosNota.ValorPromissoria2)
+                        ValorParc = CDec(DadosNota.ValorPromissoria2)
 
                     Case 3
                         Dtx = CDate(DadosNota.Vencimento3)
-                        ValorParc = CSng(DadosNota.ValorPromissoria3)
+                        ValorParc = CDec(DadosNota.ValorPromissoria3)
 
                     Case 4
                         Dtx = CDate(DadosNota.Vencimento4)
-                        ValorParc = CSng(DadosNota.ValorPromissoria4)
+                        ValorParc = CDec(DadosNota.ValorPromissoria4)
 
                     Case 5
                         Dtx = CDate(DadosNota.Vencimento5)
-                        ValorParc = CSng(DadosNota.ValorPromissoria5)
+                        ValorParc = CDec(DadosNota.ValorPromissoria5)
 
                 End Select
                 ' The document key is the note number, a slash and the two-digit instalment
@@ -226,9 +226,9 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                     ' DTPAGTO is added to the column list only under this condition. The same test
                     ' further down adds its value, so the two tests must stay identical or the
                     ' columns and values will not line up.
-                    If Dtx = CDate(Date.Now) Then
+                    If Dtx.Date = Date.Today Then
                         Variaveis.StrSql += "DTPAGTO,"
-                        Vlmora = CSng(DadosNota.ValorNota)
+                        Vlmora = ValorParc
                     Else
                         Vlmora = 0
                     End If
@@ -247,7 +247,7 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                     Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
                     Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM/dd/yy") & "#,"
                     ' This must match the earlier test that added DTPAGTO to the column list.
-                    If Dtx = CDate(Date.Now) Then
+                    If Dtx.Date = Date.Today Then
                         Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM/dd/yy") & "#,"
                     End If
 
@@ -288,9 +288,9 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
         Exclui_Contas = False
         Try
 
-            ' The LIKE prefix removes every instalment row whose document starts with the note
-            ' number, for that client only.
-            Variaveis.StrSql = "Delete From alid015 where NF Like'" & TextoSql(NumeroNF) & "%' and cliente='" & Right("00000" & Cliente.ToString, 5) & "'"
+            ' The slash and wildcard remove every "/nn" instalment row of the note and no other
+            ' note, for that client only.
+            Variaveis.StrSql = "Delete From alid015 where NF Like'" & TextoSql(NumeroNF) & "/%' and cliente='" & Right("00000" & Cliente.ToString, 5) & "'"
             Dim itx As Int16 = 0
 
             Using db As AcessoDadosST = InciciaAcessoBase()
