@@ -34,7 +34,7 @@ Public Class ValesSelvinix
             Dim CodeError() As String = Split(Ex.ToString.ToUpper, "LINE")
             ctErro.DescricaoErro = Ex.ToString & vbCr & vbCr
             ctErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            ctErro.LinhaErro = CodeError(1)
+            If CodeError.Length > 1 Then ctErro.LinhaErro = CodeError(1)
             ctErro.ProcessaErro()
         End Try
 
@@ -81,7 +81,7 @@ Public Class ValesSelvinix
             Dim CodeError() As String = Split(ex.ToString.ToUpper, "LINE")
             ctErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ctErro.Metodo = "Produtolidis.crialista" & vbCr
-            ctErro.LinhaErro = CodeError(1)
+            If CodeError.Length > 1 Then ctErro.LinhaErro = CodeError(1)
             ctErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de Vales:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -113,7 +113,7 @@ Public Class ValesSelvinix
             Dim CodeError() As String = Split(ex.ToString.ToUpper, "LINE")
             ctErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ctErro.Metodo = "Valelidis.CriaListaItem" & vbCr
-            ctErro.LinhaErro = CodeError(1)
+            If CodeError.Length > 1 Then ctErro.LinhaErro = CodeError(1)
             ctErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista dos dados do Vales:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -177,8 +177,8 @@ Public Class ValesSelvinix
     End Function
 
     ''' <summary>
-    ''' For each voucher item, every history row recorded for that voucher has its quantities added
-    ''' back to the product's stock.
+    ''' For each voucher, once however many items it has, every history row recorded for that
+    ''' voucher has its quantities added back to the product's stock.
     ''' </summary>
     Public Function EstornaVales(NumeroVales As String) As Boolean Implements IVales.EstornaVales
 
@@ -189,7 +189,9 @@ Public Class ValesSelvinix
         Dim ds As DataSet
         ListItens = ListaItens(NumeroVales, "")
         DaoProduto = New BeltaRex.DAOProduto
+        Dim ValesProcessados As New HashSet(Of String)
         For i As Integer = 0 To ListItens.Count - 1
+            If Not ValesProcessados.Add(ListItens(i).Numero) Then Continue For
             Call InciciaAcessoBase()
             '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             ' Recupera a linha da digitacao da nota
@@ -246,9 +248,9 @@ Public Class ValesSelvinix
                 ' "anterior" holds the stock before the reversal and "Saldo" the stock after it.
                 BeltaRex.Variaveis.StrSql = BeltaRex.Variaveis.StrSql & Qtdanterior.ToString.Replace(",", ".") & "," & TipoEntradaPosterior.ToString.Replace(",", ".") & ")"
                 BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False)
-                ' santa1 is zeroed while santa2 and california are incremented, and QuantEstoque
-                ' is set to the recomputed total.
-                BeltaRex.Variaveis.StrSql = "Update Produtos set santa1=0,santa2=santa2+" & TipoEntradaAnteriorB.ToString.Replace(",", ".") &
+                ' santa1, santa2 and california are incremented, and QuantEstoque is set to the
+                ' recomputed total.
+                BeltaRex.Variaveis.StrSql = "Update Produtos set santa1=santa1+" & TipoEntradaAnterior.ToString.Replace(",", ".") & ",santa2=santa2+" & TipoEntradaAnteriorB.ToString.Replace(",", ".") &
                                        ", california=california+" & TipoEntradaAnteriorC.ToString.Replace(",", ".")
                 BeltaRex.Variaveis.StrSql = BeltaRex.Variaveis.StrSql & ", QuantEstoque=" & TipoEntradaPosterior.ToString.Replace(",", ".")
                 BeltaRex.Variaveis.StrSql = BeltaRex.Variaveis.StrSql & " Where codigo=" & CLng(ds.Tables(0).Rows(ic).Item("produto").ToString).ToString
