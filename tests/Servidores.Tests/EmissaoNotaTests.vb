@@ -132,9 +132,12 @@ Public Class EmissaoNotaTests
     ''' <summary>
     ''' "E-mail" of the authorised note (FRMDadosTransp.CmdEmail_Click, then "Enviar" in FRMEnviarEmail)
     ''' through the SMTP server of the e-mail settings (table configuracoes), here a local SMTP peer.
+    ''' A recipient list ending in ";" is sent to the one address it names.
     ''' </summary>
-    <Fact>
-    Public Sub EmailDaNotaAutorizadaChegaComOXml()
+    <Theory>
+    <InlineData("compras@cliente.example")>
+    <InlineData("compras@cliente.example;")>
+    Public Sub EmailDaNotaAutorizadaChegaComOXml(Para As String)
         Dim Lista = Itens()
         Dim Nota = NovaNota(Lista)
         Gravada(Nota, Lista, 10).Dispose()
@@ -156,7 +159,7 @@ Public Class EmissaoNotaTests
                 Dim Caminhos = UtilNFe.Get_Caminho_NFe_Completo(0, Nota.ChaveAcesso, CStr(Nota.Emissao), Nota.NumeroNota, 0, False, Nota.NomeCliente)
                 Campo(Janela, "Arquivo").Text = If(File.Exists(Caminhos.Item1), Caminhos.Item1, Caminhos.Item2)
                 Janela.Show()
-                Campo(Janela, "Para").Text = "compras@cliente.example"
+                Campo(Janela, "Para").Text = Para
                 CType(Campo(Janela, "CmdEnviaEmail"), Button).PerformClick()
             End Using
 

@@ -124,7 +124,8 @@ Public Class EventosNotaTests
         Assert.Equal("CANCELADA", Gravada.Status)
         Assert.Matches("^1\d{14}$", Gravada.ProtocoloCancelamento)
         Dim Historico = New DAONotaFiscal(Conexao, Nothing).PesquisaHistorico(Nota.NumeroNota, "", "", "", "")
-        Assert.Contains(Historico, Function(H) H.Retorno.StartsWith("Gerando Cancelamento da NFe Resposta Sefaz:135"))
+        ' The approved cancellation is recorded as confirmed (Libera).
+        Assert.Contains(Historico, Function(H) H.Retorno.StartsWith("Gerando Cancelamento da NFe Resposta Sefaz:135") AndAlso H.Libera)
         ' Then ImprimeCancelamento (direct transmission) hands the note's authorised XML to UniDANFE
         ' (C:\Unimake\unidanfe.exe, put there by scripts/test.sh), which writes the DANFE beside it.
         Dim Xml = UtilNFe.Get_Caminho_NFe_Completo(0, Nota.ChaveAcesso, CStr(Nota.Emissao), Nota.NumeroNota).CaminhoAutorizado

@@ -1,0 +1,46 @@
+Imports System.IO
+Imports System.Reflection
+Imports Xunit
+Imports Cytanex.NFE
+
+''' <summary>
+''' An order brought as a TXT into the invoice window (Buscar Pedido TXT: FrmNotaFiscalSaida.ProcessaArquivo).
+''' </summary>
+<Collection("Janelas")>
+Public Class NotaTxtTests
+
+    ''' <summary>
+    ''' The note's complementary information keeps a value holding "=" whole, and each "|" becomes
+    ''' a line break (CR LF).
+    ''' </summary>
+    <Fact>
+    Public Sub InformacoesComplementaresComIgualEQuebraDeLinha()
+        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
+        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
+        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
+            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
+            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
+        Dim Acima = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not File.Exists(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"))
+            Acima = Acima.Parent
+        End While
+        File.Copy(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+
+        Dim Arquivo = Path.GetTempFileName()
+        File.WriteAllLines(Arquivo, {"Informacoes Nota", "InformacoesComplementares=Desconto=5%|Entregar pela manha", "Fim Informacoes Nota"},
+                           Text.Encoding.GetEncoding("ISO-8859-1"))
+        Try
+            Using Janela As New FrmNotaFiscalSaida("FENRAVAN")
+                Janela.ProcessaArquivo(Arquivo)
+                Dim DadosNF = GetType(FrmNotaFiscalSaida).GetField("DadosNF", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Janela)
+                Dim Informacoes = CStr(DadosNF.GetType().GetField("InformacoesComplementares").GetValue(DadosNF))
+                Assert.Equal("Desconto=5%" & vbCrLf & "Entregar pela manha", Informacoes)
+            End Using
+        Finally
+            File.Delete(Arquivo)
+        End Try
+    End Sub
+
+End Class
