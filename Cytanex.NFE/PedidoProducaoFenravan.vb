@@ -180,9 +180,11 @@ Public Class PedidoProducaoFenravan
                     Preco_Unit = 0
                 End If
                 ' The unit price is derived from the line subtotal: SubTotal 10.00 over Quantidade
-                ' 3 gives 3.33333. A zero Quantidade has no finite price, and the resulting
-                ' exception discards the whole list.
-                Preco_Unit = Math.Round(Produto.SubTotal / Produto.Quantidade, 5)
+                ' 3 gives 3.33333. A zero Quantidade has no finite price, so the ValorUnit value
+                ' read above is kept.
+                If Produto.Quantidade <> 0 Then
+                    Preco_Unit = Math.Round(Produto.SubTotal / Produto.Quantidade, 5)
+                End If
                 Produto.Selecao = "SIM"
                 Produto.Unidade = Dr("Unidade").ToString
                 Produto.ValorTotal = CDec(Dr("Total").ToString)
@@ -193,7 +195,11 @@ Public Class PedidoProducaoFenravan
                 ' 4 gives DescontoTotal 10 and DescontoUnitario 2.5.
                 If IsNumeric(Dr("Desconto").ToString) Then
                     Produto.DescontoTotal = Math.Round(Produto.SubTotal - Produto.ValorTotal, 4)
-                    Produto.DescontoUnitario = Math.Round(Produto.DescontoTotal / Produto.Quantidade, 3)
+                    If Produto.Quantidade <> 0 Then
+                        Produto.DescontoUnitario = Math.Round(Produto.DescontoTotal / Produto.Quantidade, 3)
+                    Else
+                        Produto.DescontoUnitario = 0
+                    End If
                 Else
                     Produto.DescontoTotal = 0
                     Produto.DescontoUnitario = 0
@@ -201,7 +207,7 @@ Public Class PedidoProducaoFenravan
                 ' Keeps Quantidade times ValorUnitario equal to SubTotal: 3 x 3.33333 = 9.99999
                 ' differs from 10.00, so the unit price becomes 10 / 3 without the 5-place
                 ' rounding.
-                If CDec(Produto.Quantidade * Produto.ValorUnitario) <> Produto.SubTotal Then
+                If Produto.Quantidade <> 0 AndAlso CDec(Produto.Quantidade * Produto.ValorUnitario) <> Produto.SubTotal Then
                     Produto.ValorUnitario = CDec(Produto.SubTotal / Produto.Quantidade)
                 End If
                 lista.Add(Produto)
@@ -342,7 +348,7 @@ Public Class PedidoProducaoFenravan
             InciciaAcessoBase()
             ' The # date literal is read month first, so both ends are formatted MM/dd/yy whatever
             ' the user's locale order; Between includes both DataI and DataF.
-            BeltaRex.Variaveis.StrSql = "SELECT * FROM tblProducao WHERE (Emissao Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#) and Cancelado=false Order by Codigo Desc"
+            BeltaRex.Variaveis.StrSql = "SELECT * FROM tblProducao WHERE (Emissao Between #" & Format(DataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#) and Cancelado=false Order by Codigo Desc"
             Dr = BeltaRex.Variaveis.ClAcesso.ObtemDataRead(BeltaRex.Variaveis.StrSql)
             Lista = CriaLista(Dr)
             Dr.Close()
