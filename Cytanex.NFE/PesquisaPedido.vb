@@ -32,7 +32,7 @@ Public Class PesquisaPedido
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         Finally
             CmdConfirma.Enabled = True
             Me.Text = old
