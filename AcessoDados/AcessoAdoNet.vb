@@ -170,17 +170,20 @@ Public Class AcessoAdoNet
                 Dim TransacaoOle As OleDbTransaction
                 TransacaoOle = ConexaoBase.BeginTransaction(IsolationLevel.ReadCommitted)
                 Trans = TransacaoOle
+                retorno = True
                 Exit Select
         End Select
         If varTipobanco = TipodoBanco.MySql Then
             Dim TransacaoOle As MySql.Data.MySqlClient.MySqlTransaction
             TransacaoOle = ConexaoBase.BeginTransaction(IsolationLevel.ReadCommitted)
             Trans = TransacaoOle
+            retorno = True
         End If
         If varTipobanco = TipodoBanco.SqlServer Then
             Dim TransacaoOle As SqlClient.SqlTransaction
             TransacaoOle = ConexaoBase.BeginTransaction(IsolationLevel.ReadCommitted)
             Trans = TransacaoOle
+            retorno = True
         End If
         Return retorno
     End Function
@@ -432,6 +435,7 @@ Public Class AcessoAdoNet
     ''' running another command.
     ''' </summary>
     Public Function ObtemDataRead(ByVal StrSql As String) As IDataReader
+        Dim Repetiu As Boolean = False
         On Error GoTo L1
 L0:
 
@@ -480,11 +484,11 @@ L0:
 
 L1:
         ErroOcorrido = Err.Description
-        ' Error 5 retries from L0, which reopens the connection and rebuilds the command. Any
-        ' other error is logged and Nothing is returned.
-        If Err.Number = 5 Then
-            Err.Number = 0
-            GoTo L0
+        ' Error 5 retries once from L0, which reopens the connection and rebuilds the command. Any
+        ' other error, or a second failure, is logged and Nothing is returned.
+        If Err.Number = 5 AndAlso Not Repetiu Then
+            Repetiu = True
+            Resume L0
         End If
         GeraLog("ObtemDataRead", ErroOcorrido, StrSql)
         Return Nothing
@@ -621,15 +625,22 @@ L1:
                 Comando.Connection = ConexaoBase
 
             End If
-            Retorno = Comando.ExecuteNonQuery()
+            Dim UltimoId As Object = Nothing
+            If LcRetornoId And varTipobanco = TipodoBanco.SqlServer AndAlso StrSql.ToUpper.IndexOf("INSERT") > -1 Then
+                ' scope_identity answers only inside the batch of the insert, so it is read there.
+                Comando.CommandText = StrSql & ";SELECT scope_identity() as Id;"
+                Using Leitor As IDataReader = Comando.ExecuteReader()
+                    If Leitor.Read() Then UltimoId = Leitor(0)
+                    Leitor.Close()
+                    Retorno = CShort(Math.Min(Leitor.RecordsAffected, Int16.MaxValue))
+                End Using
+            Else
+                Retorno = CShort(Math.Min(Comando.ExecuteNonQuery(), Int16.MaxValue))
+            End If
             If LcRetornoId And varTipobanco = TipodoBanco.SqlServer Then
                 If Retorno > 0 Then
                     If StrSql.ToUpper.IndexOf("INSERT") > -1 Then
-                        StrSql = "SELECT scope_identity() as Id;"
-                        Comando.Connection = ConexaoBase
-                        Comando.Transaction = Trans
-                        Comando.CommandText = StrSql
-                        LcUltimoID = CLng(Comando.ExecuteScalar)
+                        LcUltimoID = CLng(UltimoId)
                     End If
                 End If
             End If
@@ -661,7 +672,7 @@ L1:
                 Call IO.Directory.CreateDirectory(Path)
             End If
 
-            Using Arq As Object = New System.IO.StreamWriter(Path & Microsoft.VisualBasic.Format(Date.Now, "dd-MM-yyyy") & ".Txt", True)
+            Using Arq As System.IO.StreamWriter = New System.IO.StreamWriter(Path & Microsoft.VisualBasic.Format(Date.Now, "dd-MM-yyyy") & ".Txt", True)
                 Arq.WriteLine("Função:" & Funcao & "          Hora:" & Microsoft.VisualBasic.Format(Date.Now, "HH:mm:ss"))
                 Arq.WriteLine("-------------------------------------------------------------------")
                 Arq.WriteLine(Descricao)
@@ -830,6 +841,9 @@ L1:
     ' IDisposable
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not Me.disposedValue Then
+            If disposing AndAlso ConexaoBase IsNot Nothing Then
+                ConexaoBase.Dispose()
+            End If
 
         End If
         Me.disposedValue = True
