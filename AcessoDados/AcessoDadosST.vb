@@ -164,6 +164,7 @@ Public Class AcessoDadosST
             ' invalid, and AbreConexao then closes it and reopens.
             Using cmdTeste As IDbCommand = _conexaoBase.CreateCommand()
                 cmdTeste.CommandTimeout = 3
+                If _transacaoAtiva AndAlso _transacao IsNot Nothing Then cmdTeste.Transaction = _transacao
                 cmdTeste.CommandText = "SELECT 1"
                 cmdTeste.ExecuteScalar()
             End Using
@@ -180,10 +181,9 @@ Public Class AcessoDadosST
 
             ' Só lê o INI se for solicitado forçar ou se a configuração ainda não foi carregada
             If lerConfiguracaoNovamente OrElse Not _configuracaoLida Then
-                ' LerConfiguracao is called without arguments, so a reread always loads the
-                ' default [ConfigBanco] section, whichever section this instance was created
-                ' from.
-                LerConfiguracao()
+                ' LerConfiguracao is given this instance's own section, so a reread loads the
+                ' section this instance was created from.
+                LerConfiguracao(_secaoINI)
                 ' After a fresh read, the SELECT 1 probe is skipped, so an already open
                 ' connection is reused based on its State alone.
                 VerificaConexao = False
@@ -484,14 +484,24 @@ Public Class AcessoDadosST
                 ' Triggers are turned off only for the duration of this statement, and only on
                 ' SQL Server with ProcessaTrigger set.
                 DesativaTriger(comando)
-                LcRetorno = comando.ExecuteNonQuery()
-                ' The id is read on the same command and therefore the same session, which is
-                ' what SCOPE_IDENTITY and LAST_INSERT_ID need. The test matches any statement
-                ' whose upper-cased text contains INSERT anywhere.
+                Try
+                comando.CommandText = strSql
+                Dim resultadoScalar As Object = Nothing
+                ' SCOPE_IDENTITY answers only inside the batch of the insert, so on SQL Server it
+                ' is read in that same batch; LAST_INSERT_ID needs only the same session. The test
+                ' matches any statement whose upper-cased text contains INSERT anywhere.
+                If LcRetornoId AndAlso Me.TipoBanco = TipodoBanco.SqlServer AndAlso strSql.ToUpperInvariant().Contains("INSERT") Then
+                    comando.CommandText = strSql & ";SELECT SCOPE_IDENTITY();"
+                    Using leitor As IDataReader = comando.ExecuteReader()
+                        If leitor.Read() Then resultadoScalar = leitor(0)
+                        leitor.Close()
+                        LcRetorno = leitor.RecordsAffected
+                    End Using
+                Else
+                    LcRetorno = comando.ExecuteNonQuery()
+                End If
                 If LcRetornoId AndAlso Me.TipoBanco = TipodoBanco.SqlServer AndAlso LcRetorno > 0 _
                     AndAlso strSql.ToUpperInvariant().Contains("INSERT") Then
-                    comando.CommandText = "SELECT SCOPE_IDENTITY();"
-                    Dim resultadoScalar As Object = comando.ExecuteScalar()
                     If resultadoScalar IsNot Nothing AndAlso Not IsDBNull(resultadoScalar) Then
                         ' SCOPE_IDENTITY returns a decimal, so it goes through CLng. A NULL
                         ' result leaves LcUltimoID unchanged.
@@ -509,7 +519,9 @@ Public Class AcessoDadosST
                 End If
 
 
-                AtivaTriger(comando)
+                Finally
+                    AtivaTriger(comando)
+                End Try
             Catch ex As Exception
                 ErroOcorrido = ex.Message
                 GeraLog("ExecutaSql", ex.ToString(), strSql)
@@ -550,7 +562,18 @@ Public Class AcessoDadosST
             End If
 
             'FIX 07: Sem desativacao de trigger em 'Transação'
-            retorno = _cmdTrans.ExecuteNonQuery()
+            Dim resultadoScope As Object = Nothing
+            If lcRetornoId AndAlso TipoBanco = TipodoBanco.SqlServer AndAlso strSql.ToUpperInvariant().Contains("INSERT") Then
+                ' SCOPE_IDENTITY answers only inside the batch of the insert, so it is read there.
+                _cmdTrans.CommandText = strSql & ";SELECT SCOPE_IDENTITY();"
+                Using leitor As IDataReader = _cmdTrans.ExecuteReader()
+                    If leitor.Read() Then resultadoScope = leitor(0)
+                    leitor.Close()
+                    retorno = leitor.RecordsAffected
+                End Using
+            Else
+                retorno = _cmdTrans.ExecuteNonQuery()
+            End If
 
             'RETORNA ID (Dados no servidor)
             'passo 1: iniciar somente se o comando sql for um 'insert' ja que o retorno se aplica somente a este caso
@@ -563,7 +586,7 @@ Public Class AcessoDadosST
                 Select Case TipoBanco
 
                     Case TipodoBanco.SqlServer
-                        sqlRetornaId = "SELECT SCOPE_IDENTITY();"
+                        If resultadoScope IsNot Nothing AndAlso Not IsDBNull(resultadoScope) Then lcUltimoID = CLng(resultadoScope)
 
                     Case TipodoBanco.MySql
                         sqlRetornaId = "SELECT LAST_INSERT_ID();"
