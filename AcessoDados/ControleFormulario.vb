@@ -333,7 +333,7 @@ Public Class ControleFormulario
                         If LcTipo = "String".ToUpper Then
                             LcCamposAlt = LcCamposAlt & LcCampo & "='" & Formulario.Controls(LcInd).Text.Replace("'", "''") & "'"
                         Else
-                            LcCamposAlt = LcCamposAlt & LcCampo & "=" & ValorNumericoSql(Formulario.Controls(LcInd).Text.Replace(",", "."))
+                            LcCamposAlt = LcCamposAlt & LcCampo & "=" & If(Formulario.Controls(LcInd).Text.Trim.Length > 0, ValorNumericoSql(Formulario.Controls(LcInd).Text.Replace(",", ".")), "0")
                         End If
                     Case "System.Windows.Forms.CheckBox"
                         Dim Check1 As CheckBox : Check1 = Formulario.Controls(LcInd)
@@ -760,7 +760,7 @@ Public Class ControleFormulario
                     Else
                         Select Case LcNomeCampo.ToUpper
                             Case "CPF"
-                                If Formulario.Controls(LcInd).Text.Replace(".", "").Replace(".", "").Trim.Length > 0 Then
+                                If Formulario.Controls(LcInd).Text.Replace(".", "").Replace(".", "").Replace("-", "").Trim.Length > 0 Then
                                     If ClUtil.ValidaCPF(Formulario.Controls(LcInd).Text) = False Then
                                         If LcMsgeErro.Length > 0 Then
                                             LcMsgeErro &= vbCr
@@ -793,8 +793,8 @@ Public Class ControleFormulario
                                         LcMsgeErro &= LcNomeCampo & " é requerido."
                                     End If
                                 End If
-                            Case "CEP,CEP1,CEP2,CEP3"
-                                If Formulario.Controls(LcInd).Text.Replace(".", "").Replace(".", "").Trim.Length = 0 Then
+                            Case "CEP", "CEP1", "CEP2", "CEP3"
+                                If Formulario.Controls(LcInd).Text.Replace(".", "").Replace(".", "").Replace("-", "").Trim.Length = 0 Then
                                     If LcReq Then
 
                                         If LcMsgeErro.Length > 0 Then
@@ -893,7 +893,8 @@ Public Class ControleFormulario
                         PosicaoRegistro -= 1
                     End If
                 Else
-                    PosicaoRegistro += 1
+                    ' The rows after the deleted one move down one place on reload, so the same
+                    ' position shows the next record.
                 End If
                 DataSet.Clear()
                 ' Rebuilds the data and the column structure from scratch after the delete.
@@ -910,7 +911,7 @@ Public Class ControleFormulario
                 MsgBox("Falha Excluindo Registro! Tente novamente.", MsgBoxStyle.Information, "Aviso")
             End If
         Catch ex As Exception
-
+            MsgBox(ex.ToString())
         End Try
 
     End Sub
