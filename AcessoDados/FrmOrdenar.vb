@@ -37,12 +37,14 @@ Public Class FrmOrdenar
     Public Sub OrdenaForm()
 
         Dim Codigo As String = ClControle.FormAtual.Controls("Codigo").Text
-        Dim I As Short = 0
+        Dim I As Integer = 0
+        Dim Copia As DataSet = Nothing
 
         Try
             If Ordem.Text.Length > 0 Then
                 Dim aux As Object = ClControle.RetornaCampoPesquisa(Ordem.Text)
 
+                Copia = ClControle.DataSete.Copy()
                 ClControle.DataSete.Clear()
 
                 Dim Sql As String = "Select * from " + ClControle.FormAtual.Name + " order by " & aux
@@ -58,7 +60,12 @@ Public Class FrmOrdenar
                 Next
             End If
         Catch ex As Exception
-
+            If Copia IsNot Nothing AndAlso ClControle.DataSete IsNot Nothing Then
+                ClControle.DataSete.Clear()
+                ClControle.DataSete.Merge(Copia)
+                DataSet = ClControle.DataSete
+            End If
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
