@@ -115,7 +115,7 @@ Public Class FrmPesquisa   ' Esta rotina efetua a pesquisa do registro
     ''' </summary>
     Sub EfetuaPesquisa(ByVal Direcao As Short)
         ' Esta rotuna efetua a pesquisa
-        Dim I As Int16 = 0          ' Esta variável tem a função de controle do laco da pesquisa
+        Dim I As Integer = 0          ' Esta variável tem a função de controle do laco da pesquisa
         Dim CampoPesquisar As String = ClControle.RetornaCampoPesquisa(CampoPesquisa.Text)
         Dim ValorPesquisar As String = Valor.Text
         Dim AchouRegistro As Boolean = False
@@ -189,6 +189,12 @@ Public Class FrmPesquisa   ' Esta rotina efetua a pesquisa do registro
         If Me.OptIgual.Checked = True Then
             If ValorPesquisado.ToUpper = ValorPesquisar.ToUpper Then
                 LocalizaDados = True
+            ElseIf DataSet.Tables(0).Columns(CampoPesquisar).DataType Is GetType(Date) Then
+                Dim DataCampo As Date
+                Dim DataValor As Date
+                If Date.TryParse(ValorPesquisado, DataCampo) AndAlso Date.TryParse(ValorPesquisar, DataValor) AndAlso DataCampo.Date = DataValor.Date Then
+                    LocalizaDados = True
+                End If
             End If
         End If
 
