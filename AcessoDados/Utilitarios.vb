@@ -97,7 +97,7 @@ Public Class Utilitarios
                     Select Case tipoBanco
                         Case AcessoAdoNet.TipodoBanco.Access
                             Return Sql
-                        Case AcessoAdoNet.TipodoBanco.SqlServer
+                        Case AcessoAdoNet.TipodoBanco.SqlServer, AcessoAdoNet.TipodoBanco.FireBird
                             Data = GeraDataMySql(Data)
                         Case AcessoAdoNet.TipodoBanco.MySql
                             Data = GeraDataMySql(Data)
@@ -112,12 +112,7 @@ Public Class Utilitarios
             End If
         Loop
 
-        Sql = Sql.Replace("true", "1")
-        Sql = Sql.Replace("True", "1")
-        Sql = Sql.Replace("TRUE", "1")
-        Sql = Sql.Replace("false", "0")
-        Sql = Sql.Replace("False", "0")
-        Sql = Sql.Replace("FALSE", "0")
+        Sql = RegularExpressions.Regex.Replace(Sql, "'[^']*'|""[^""]*""|`[^`]*`|\[[^\]]*\]|\btrue\b|\bfalse\b", Function(m As Match) If(Char.IsLetter(m.Value(0)), If(m.Value.ToLower() = "true", "1", "0"), m.Value), RegularExpressions.RegexOptions.IgnoreCase)
 
         Sql = RegularExpressions.Regex.Replace(Sql, RegularExpressions.Regex.Escape("(nolock)"), "", RegularExpressions.RegexOptions.IgnoreCase)
 
@@ -160,9 +155,9 @@ Public Class Utilitarios
             StrMes = Mat(0)
             StrAno = Mat(2)
             DataTrabalho = StrDia & "/" & StrMes & "/" & StrAno
-            ' CDate parses the day/month/year text with the current culture, so a two-digit year
-            ' comes back with four digits.
-            StrAno = Format(CDate(DataTrabalho), "yyyy")
+            ' The day/month/year text is parsed independently of the current culture, so a
+            ' two-digit year comes back with four digits.
+            StrAno = Format(DateTime.ParseExact(DataTrabalho, New String() {"d/M/yyyy", "d/M/yy"}, System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AllowWhiteSpaces), "yyyy")
 
 
             ' Acerta o Separador 
@@ -379,7 +374,7 @@ Public Class Utilitarios
         End If
         ValidaCPF = False
 
-        If Val(Mid(valor, 10, 1)) = Soma1 And Val(Mid(valor, 11, 1)) = Soma2 Then
+        If Val(valor) > 0 And Val(Mid(valor, 10, 1)) = Soma1 And Val(Mid(valor, 11, 1)) = Soma2 Then
             ValidaCPF = True
         End If
     End Function
@@ -421,7 +416,7 @@ Public Class Utilitarios
             ' Characters before the separator go to LcNumeroDecima, which holds the integer part,
             ' and the ones after it go to LcNumeroFrente.
             If LcControleVirgula <> 0 Then
-                If LcLetra <> "," Or LcLetra = "." Then
+                If LcLetra <> "," And LcLetra <> "." Then
                     LcNumeroFrente = LcNumeroFrente & LcLetra
                 End If
             Else
