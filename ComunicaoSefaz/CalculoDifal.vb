@@ -566,7 +566,11 @@ Public Class ProvedorCertificadoSefaz
             Dim m As String = ""
             ' Uses the same Carregar as Obter, so an empty answer here means Obter would return a
             ' certificate.
-            If Carregar(registro, m) IsNot Nothing Then Return ""
+            Dim cert = Carregar(registro, m)
+            If cert IsNot Nothing Then
+                cert.Dispose()
+                Return ""
+            End If
             motivos.Add(m)
         Next
 
