@@ -370,17 +370,17 @@ Public Class CalculoImposto
             Randomize()
             ' Assigning the Double to a String formats it with the current culture.
             Retorno = CDbl(Rnd())
-            ' Splitting on "," requires a culture whose decimal separator is a comma. Without one,
-            ' index 1 does not exist, the catch runs, and NumeroAleatorio keeps its previous
-            ' value.
-            Retorno = Retorno.Split(",")(1)
+            ' Splitting on the current culture's decimal separator keeps the fraction digits. When
+            ' there is no fraction part, index 1 does not exist, the catch runs, and
+            ' NumeroAleatorio keeps its previous value.
+            Retorno = Retorno.Split(System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator.ToCharArray())(1)
             Dados_NFCe.NumeroAleatorio = Right("00000000" & Retorno, 8)
         Catch ex As Exception
             Dim objControleErro As New ControleErro
             objControleErro.ErroOcorrido("ComunicacaoSefaz", "CalculoImposto", ex.Message, "", "GeraNumeroAleatorio")
             RaiseEvent Erro_CalculoImposto(ex.Message)
         End Try
-        Return Dados_NFCe.NumeroAleatorio = Right("00000000" & Retorno, 8)
+        Return Dados_NFCe.NumeroAleatorio
     End Function
     ''' <summary>
     ''' Builds the 44-digit access key from 43 digits plus a check digit: UF code (2), year and
@@ -684,7 +684,7 @@ Public Class CalculoImposto
                 Dados_NFCe.TipoOperacao = 1
             End If
             'DestinoOperacao
-            If Dados_NFCe.DestinoOperacao < 1 And Dados_NFCe.DestinoOperacao > 3 Then
+            If Dados_NFCe.DestinoOperacao < 1 Or Dados_NFCe.DestinoOperacao > 3 Then
                 AcrescentaErro("O Destino da Operação deve ser 1=Operação interna; 2=Operação interestadual; 3=Operação com exterior.")
             End If
             'Codigo do Municipio de ocorrencia do Fato geradore do Imposto
@@ -718,7 +718,7 @@ Public Class CalculoImposto
                 AcrescentaErro("Inform o Tipo de Ambiente 1=Produção 2=Homologação ")
             End If
             'Finalidade de emissão da NF
-            If Dados_NFCe.FinalidadeEmissao < 1 And Dados_NFCe.FinalidadeEmissao > 4 Then AcrescentaErro("Informe a finalidade de emissão  1=NF-e normal; 2=NF-e complementar; 3=NF-e de ajuste; 4=Devolução de mercadoria")
+            If Dados_NFCe.FinalidadeEmissao < 1 Or Dados_NFCe.FinalidadeEmissao > 4 Then AcrescentaErro("Informe a finalidade de emissão  1=NF-e normal; 2=NF-e complementar; 3=NF-e de ajuste; 4=Devolução de mercadoria")
             'Indicador de presença do Comparecimento do comprador
             If Dados_NFCe.PresenteNoEstabelecimento <> 0 And Dados_NFCe.PresenteNoEstabelecimento <> 1 And Dados_NFCe.PresenteNoEstabelecimento <> 2 And Dados_NFCe.PresenteNoEstabelecimento <> 3 And Dados_NFCe.PresenteNoEstabelecimento <> 4 And Dados_NFCe.PresenteNoEstabelecimento <> 9 Then
                 AcrescentaErro("Informe O indicador de Presença do Consumidor: 0=Não se aplica (por exemplo, Nota Fiscal complementar ou de ajuste); 1=Operação presencial; 2=Operação não presencial, pela Internet; 3=Operação não presencial, Teleatendimento; 4=NFC-e em operação com entrega a domicílio; 9=Operação não presencial, outros.")
@@ -758,7 +758,7 @@ Public Class CalculoImposto
             If Not Dados_NFCe.Exportacao Is Nothing Then
                 Dados_NFCe.Exportacao.LocDespacho = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.LocDespacho, 60))
                 Dados_NFCe.Exportacao.LocExporta = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.LocExporta, 60))
-                Dados_NFCe.Exportacao.UFSaidaPais = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.UFSaidaPais, 0))
+                Dados_NFCe.Exportacao.UFSaidaPais = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.UFSaidaPais, 2))
             End If
 
         Catch ex As Exception
@@ -881,7 +881,7 @@ Public Class CalculoImposto
                         AcrescentaErro("A Inscrição Estadual do cliente deve ter no minimo 2 Caracteres")
                     End If
                     Dados_NFCe.Destinatario.InscricaoEstadual = TruncaTexto(Dados_NFCe.Destinatario.InscricaoEstadual, 14)
-                    If Not Valida_Inscricao(Dados_NFCe.Destinatario.InscricaoEstadual, Dados_NFCe.Emitente.Estado) Then
+                    If Not Valida_Inscricao(Dados_NFCe.Destinatario.InscricaoEstadual, Dados_NFCe.Destinatario.Estado) Then
                         AcrescentaErro("A inscrição Estadual: " & Dados_NFCe.Destinatario.InscricaoEstadual & " Não é Válida para o Estado " & Dados_NFCe.Destinatario.Estado)
                     End If
                 End If
@@ -895,7 +895,7 @@ Public Class CalculoImposto
             Dados_NFCe.Destinatario.InscricaoSuframa = LimpaCPFCNPJCEP(Dados_NFCe.Destinatario.InscricaoSuframa)
             Dados_NFCe.Destinatario.InscricaoSuframa = TruncaTexto(Dados_NFCe.Destinatario.InscricaoSuframa, 8)
             Dados_NFCe.Destinatario.NomePais = LimpaCPFCNPJCEP(Dados_NFCe.Destinatario.NomePais)
-            Dados_NFCe.Destinatario.NomePais = TruncaTexto(Dados_NFCe.Destinatario.InscricaoSuframa, 60)
+            Dados_NFCe.Destinatario.NomePais = TruncaTexto(Dados_NFCe.Destinatario.NomePais, 60)
             'O sistema deve informar o nome ou o codigo do Pais
             If Dados_NFCe.Destinatario.NomePais.Length < 2 Then
                 ' A country name shorter than two characters defaults to BRASIL with code 1058.
@@ -1010,12 +1010,12 @@ Public Class CalculoImposto
             'tag:IM 
             Dados_NFCe.Emitente.InscricaoMunicipal = LimpaCPFCNPJCEP(Dados_NFCe.Emitente.InscricaoMunicipal)
 
-            Dados_NFCe.Emitente.InscricaoEstadual = TruncaTexto(Dados_NFCe.Emitente.InscricaoEstadual, 15)
+            Dados_NFCe.Emitente.InscricaoMunicipal = TruncaTexto(Dados_NFCe.Emitente.InscricaoMunicipal, 15)
             'tag: CNAE Fiscal
             Dados_NFCe.Emitente.CNAE = LimpaCPFCNPJCEP(Dados_NFCe.Emitente.CNAE)
             Dados_NFCe.Emitente.CNAE = TruncaTexto(Dados_NFCe.Emitente.CNAE, 7)
             'Codigo de Regime Tributário
-            If Dados_NFCe.Emitente.RegimeTributario < 1 And Dados_NFCe.Emitente.RegimeTributario > 3 Then AcrescentaErro("O Codigo do regime Tributario CRT deve ser: 1=Simples Nacional; 2=Simples Nacional, excesso sublimite de receita bruta; 3=Regime Normal.")
+            If Dados_NFCe.Emitente.RegimeTributario < 1 Or Dados_NFCe.Emitente.RegimeTributario > 3 Then AcrescentaErro("O Codigo do regime Tributario CRT deve ser: 1=Simples Nacional; 2=Simples Nacional, excesso sublimite de receita bruta; 3=Regime Normal.")
         Catch ex As Exception
             AcrescentaErro(ex.ToString())
             Dim objControleErro As New ControleErro
@@ -1065,7 +1065,8 @@ Public Class CalculoImposto
                 End If
 
             End If
-            If Erros.Length > 0 Then ValidaProduto()
+            If Not Dados_NFCe.Destinatario Is Nothing Then ValidaDestinatario()
+            If Erros.Length = 0 Then ValidaProduto()
             ' The header step, and with it key generation, runs only while no error has been
             ' collected.
             If Erros.Length = 0 Then ValidaCabecalho()
@@ -1087,6 +1088,7 @@ Public Class CalculoImposto
             Dim objControleErro As New ControleErro
             Dim msg As String = "Erro Validando Dados Recebidos"
             objControleErro.ErroOcorrido("ComunicacaoSefaz", "DadosNFCe", msg, "", "ExiteErroNosDadosRecebidos")
+            Retorno = True
         End Try
         Return Retorno
     End Function
