@@ -304,7 +304,7 @@ Public Class CertificadoDigital
 
     ''' <summary>
     ''' Uri "" references the whole document. Only the enveloped transform is added, so default
-    ''' canonicalization applies. Any exception is swallowed, and the document comes back unsigned.
+    ''' canonicalization applies. Any exception is passed on to the caller.
     ''' </summary>
     Public Function Assinar_CTE(Certificado As X509Certificate2, doc As XmlDocument, tagAssinatura As String, atributoId As String) As XmlDocument
         Try
@@ -336,6 +336,7 @@ Public Class CertificadoDigital
             doc.DocumentElement.AppendChild(doc.ImportNode(signature, True))
 
         Catch ex As Exception
+            Throw
         End Try
         ' This is the same instance the caller passed in, not a copy.
         Return doc ' Retorna o documento original (assinado)
@@ -401,6 +402,7 @@ Public Class CertificadoDigital
                     ' Always true in this branch, so the list is re-read after the save.
                     If Lista_Certificado.Count = 0 Then _
                          Lista_Certificado = Ado.Lista(CNPJ, "", "", False)
+                    Enviar_Base64 = Lista_Certificado(0).Base64.Length > 0
                 End If
             End If
 
@@ -598,20 +600,21 @@ Public Class CertificadoDigital
                     Dim Info() As String = Certificado.Subject.Split(",")(0).Split(":")
 
                     Certificado_Grade.CNPJ = Info(1)
-                    Certificado_Grade.CSC = ""
+                    Certificado_Grade.CSC = Lista.CSC
                     Certificado_Grade.Hora = Format(Certificado.NotAfter, "HH:mm:ss")
                     Certificado_Grade.Nome = Info(0).Replace("CN=", "")
                     Certificado_Grade.Serie = Certificado.SerialNumber
-                    Certificado_Grade.Token = ""
+                    Certificado_Grade.Token = Lista.Token
                     Certificado_Grade.Vencimento = Certificado.GetExpirationDateString
                     Certificado_Grade.Senha_Certificado = InputBox("Entre com Senha do Certificado Digital.", "Senha do Certificado", "")
                     Certificado_Grade.Base64 = Convert.ToBase64String(Certificado.Export(X509ContentType.Pfx, Certificado_Grade.Senha_Certificado))
 
                     Ado = New BeltaRex.ADO.AdoCertificado(GlNomeProjeto, SistemaImplementado, GlSigla)
+                    Certificado_Grade.ID = Lista.ID
                     If Lista.ID = 0 Then
-                        Ado.Salvar(Lista)
+                        Ado.Salvar(Certificado_Grade)
                     Else
-                        Ado.Alterar(Lista)
+                        Ado.Alterar(Certificado_Grade)
                     End If
 
                 End If
@@ -634,6 +637,8 @@ Public Class CertificadoDigital
 
             Store.Close()
         Catch ex As Exception
+        Finally
+            If Store IsNot Nothing Then Store.Close()
         End Try
         Recupera_Certificado_Instalado = Certificado
 
