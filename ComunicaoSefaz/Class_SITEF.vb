@@ -17,6 +17,10 @@ Public Class Class_SITEF
     ''' or 52 on a later pass of the loop.
     ''' </summary>
     Private mObjForm50 As TefFuncaoInterativa = New TefFuncaoInterativa()
+    ' Document, date and time sent by the last FazerRequisicao, reused when finishing.
+    Private mDocumentoFiscal As String = ""
+    Private mDataFiscal As String = ""
+    Private mHoraFiscal As String = ""
 
 #Region "Chamadas da API do Sitef"
 
@@ -54,11 +58,10 @@ Public Class Class_SITEF
         ByVal DataFiscal As String, ByVal HoraFiscal As String) As Integer
 
     ''' <summary>
-    ''' Declared without a return type, so the result reaches the wrapper below as Object and is
-    ''' converted with CInt.
+    ''' Declared with an Integer return type, which the wrapper below passes on through CInt.
     ''' </summary>
     Declare Function ObtemQuantidadeTransacoesPendentes Lib "CliSiTef32I.dll" (ByVal DataFiscal As String,
-        ByVal CupomFiscal As String)
+        ByVal CupomFiscal As String) As Integer
 
     Declare Function KeepAlivePinPad Lib "CliSiTef32I.dll" () As Integer
 
@@ -109,9 +112,10 @@ Public Class Class_SITEF
             ' The same additional parameter is sent by InicializarTef, so keep the two in step.
             Dim ParamAdicionais As String = "[MultiplosCupons=1]"
 
-            ' Any exception, including DllNotFoundException, is swallowed and leaves Retorno at 0.
+            ' Any exception, including DllNotFoundException, is swallowed and returned as 8.
             Retorno = ConfiguraIntSiTefInterativoEx(IP, CodLoja, Terminal, reservado, ParamAdicionais)
         Catch ex As Exception
+            Retorno = 8
         End Try
 
         Return Retorno
@@ -223,7 +227,9 @@ Public Class Class_SITEF
             End If
 
         Catch ex As Exception
-
+            ' A missing library or a failed call is reported as 8, the DLL's own code for
+            ' CliSiTef not found or faulty, so callers do not take it for success.
+            _retorno = 8
         End Try
 
         Return _retorno
@@ -370,9 +376,9 @@ Public Class Class_SITEF
 
             _continuar = 0
 
-            ' The whole 20000-byte buffer is decoded as UTF-8, NULs are removed and the result is
+            ' The whole 20000-byte buffer is decoded as UTF-8, cut at the first NUL and the result is
             ' trimmed. Every branch below sees the trimmed text, not the raw field.
-            Dim _StrRecebido As String = System.Text.Encoding.UTF8.GetString(_buffer_recebido_sitef).Replace(Chr(0), "").Trim
+            Dim _StrRecebido As String = System.Text.Encoding.UTF8.GetString(_buffer_recebido_sitef).Split(Chr(0))(0).Trim
             Dim _StrTratada As String = ""
 
             Dim _voltar As Boolean = False
@@ -1071,11 +1077,15 @@ Public Class Class_SITEF
             Dim DtAtualStr As String = ""
             Dim HrAtualStr As String = ""
 
-            ' Both Data and Hora are needed; either one alone falls back to now. A Nothing
-            ' argument throws, which is caught, and False is returned.
+            ' Both Data and Hora are needed; either one alone falls back to the date and time of
+            ' the last request when finishing its document (or a blank one), else to now. A
+            ' Nothing argument throws, which is caught, and False is returned.
             If Data.Length > 0 And Hora.Length > 0 Then
                 DtAtualStr = Data
                 HrAtualStr = Hora
+            ElseIf mDataFiscal.Length > 0 AndAlso (String.IsNullOrWhiteSpace(_documentoVinculado) OrElse _documentoVinculado = mDocumentoFiscal) Then
+                DtAtualStr = mDataFiscal
+                HrAtualStr = mHoraFiscal
             Else
                 DtAtualStr = DateTime.Now.ToString("yyyyMMdd")
                 HrAtualStr = DateTime.Now.ToString("HHmmss")
@@ -1086,7 +1096,7 @@ Public Class Class_SITEF
             Dim RndNumber As Integer = rnd.Next(999999)
 
             If String.IsNullOrWhiteSpace(_documentoVinculado) Then
-                _documentoVinculado = RndNumber.ToString("000000")
+                _documentoVinculado = If(mDocumentoFiscal.Length > 0, mDocumentoFiscal, RndNumber.ToString("000000"))
             End If
 
             ' Any nonzero DLL result converts to True.
@@ -1214,6 +1224,8 @@ Public Class Class_SITEF
             End If
 
         Catch ex As Exception
+            If _retorno = 10000 Then Me.FinalizarOperacao(0, _documentoVinculado)
+            Throw
         End Try
 
         Return _retorno
@@ -1312,9 +1324,12 @@ Public Class Class_SITEF
         Dim DtAtual As Date = Date.Now
         Dim DtAtualStr As String = DtAtual.ToString("yyyyMMdd")
         Dim HrAtualStr As String = DtAtual.ToString("HHmmss")
-        ' N2 is culture-dependent, so 1500 is sent as "1,500.00" under en-US.
+        mDocumentoFiscal = _documento
+        mDataFiscal = DtAtualStr
+        mHoraFiscal = HrAtualStr
+        ' Sent without grouping and with a comma as decimal mark, so 1500 is sent as "1500,00".
         ' Inicia_Sitef_Interativo formats the value with AcertarNumero instead.
-        Dim ValorStr As String = _valor.ToString("N2")
+        Dim ValorStr As String = _valor.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture).Replace(".", ",")
 
 
         GerarLogProcessoExecucao("-------------------------------------------------------------------------------------")
@@ -1521,7 +1536,7 @@ Public Class Class_SITEF
     ''' </summary>
     Public Function Verifica_Arquivo_Configuracao_Clisitef(ByVal List_Tef_Config As PTef_Config) As Boolean
 
-        ' Nothing sets this to True, so every path returns False.
+        ' Set to True once both files have been checked and written.
         Dim _retorno As Boolean = False
 
         Try
@@ -1665,6 +1680,8 @@ Public Class Class_SITEF
                 End Using
 
             End If
+
+            _retorno = True
 
         Catch ex As Exception
         End Try
