@@ -113,7 +113,7 @@ Public Class Class_Tef_Administrativo
         Dim _financeiro As Boolean = False
         Try
 
-            ' A coupon survives here only when an earlier call threw before cleanup. Otherwise
+            ' The coupon is cleared at the end of every call, success or error, so
             ' each call builds a fresh one from the current Numero_NF.
             If mCupomVenda Is Nothing Then
                 mCupomVenda = New Class_Tef_Cupom With {.TipoOperacao = "Adm",
@@ -121,8 +121,8 @@ Public Class Class_Tef_Administrativo
                                                     .ValorTotal = 0}
             End If
             mTefSoftwareExpress.gCupomVenda = mCupomVenda
-            ' CInt throws on an empty or non-numeric Numero_NF. The Catch swallows that, so the
-            ' call returns False and the cleanup below is skipped.
+            ' CInt throws on an empty or non-numeric Numero_NF. The Catch shows the error, clears
+            ' the coupon and the call returns False.
             Dim _RetornoTefOperacao As Integer = mTefSoftwareExpress.Administrativo(CInt(Numero_NF), "")
 
             If _RetornoTefOperacao = 0 Then
@@ -138,6 +138,8 @@ Public Class Class_Tef_Administrativo
             Call LimparRetornoTef()
 
         Catch ex As Exception
+            Call ExibirMensagem(ex.Message)
+            Call LimparRetornoTef()
         End Try
 
         Return _financeiro
