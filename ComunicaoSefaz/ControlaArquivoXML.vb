@@ -136,10 +136,9 @@ Public Class ControlaArquivoXML
 
                 If Not Configuracao(0).LocalArquivoXML Is Nothing Then
 
-                    ' Length is used as a Boolean, so any non-zero length counts as True. When
-                    ' EnderecoSchema is empty or LocalArquivoXML is Nothing, nothing is saved and
-                    ' the method still returns True.
-                    If Configuracao(0).EnderecoSchema.Length Then
+                    ' When LocalArquivoXML is empty or Nothing, nothing is saved and the method
+                    ' still returns True.
+                    If Configuracao(0).LocalArquivoXML.Length > 0 Then
 
                         endereco_para_salvar = Configuracao(0).LocalArquivoXML
 
@@ -642,14 +641,14 @@ Public Class ControlaArquivoXML
                     cacheSchema.Add("http://www.portalfiscal.inf.br/nfe",
                                     nfeSchemaPath)
 
-                    If nfeSchemaPath_S.Length > 0 Then
+                    If Not nfeSchemaPath_S.EndsWith(IO.Path.DirectorySeparatorChar) Then
 
                         cacheSchema.Add("http://www.w3.org/2000/09/xmldsig#",
                                         nfeSchemaPath_S)
 
                     End If
 
-                    If nfeSchemaPath_P.Length > 0 Then
+                    If Not nfeSchemaPath_P.EndsWith(IO.Path.DirectorySeparatorChar) Then
 
                         cacheSchema.Add("http://www.portalfiscal.inf.br/nfe",
                                         nfeSchemaPath_P)
@@ -721,7 +720,7 @@ Public Class ControlaArquivoXML
 
         Try
             ' Verificar se existem configurações válidas
-            If Configuracao.Count = 0 Then
+            If Configuracao_NFSe.Count = 0 Then
                 Throw New Exception("Não foi feita a Configuração do Sistema.")
             End If
 
@@ -796,7 +795,7 @@ Public Class ControlaArquivoXML
 
         Try
             ' Verificar se existem configurações válidas
-            If Configuracao.Count = 0 Then
+            If Configuracao_NFSe.Count = 0 Then
                 Throw New Exception("Não foi feita a Configuração do Sistema.")
             End If
 
@@ -1147,7 +1146,7 @@ Public Class ControlaArquivoXML
 
                 RetornoSefaz = RetornoSefaz.Replace("<?xml version=""1.0""?>", "")
                 nfeIni &= RetornoSefaz
-                nfeIni &= "</procEventoNFe>"
+                nfeIni &= "</nfeProc>"
 
                 nfeIni = nfeIni.Replace("</enviNFe>", "")
 
@@ -1665,8 +1664,10 @@ Public Class ControlaArquivoXML
 
                 cacheSchema.Add("http://www.portalfiscal.inf.br/mdfe",
                                 nfeSchemaPath)
-                cacheSchema.Add("http://www.portalfiscal.inf.br/mdfe",
-                                nfeSchemaPath_Par)
+                If Not nfeSchemaPath_Par.EndsWith(IO.Path.DirectorySeparatorChar) Then
+                    cacheSchema.Add("http://www.portalfiscal.inf.br/mdfe",
+                                    nfeSchemaPath_Par)
+                End If
 
                 ValidaArquvioXMLSchema.Schemas.Add(cacheSchema)
 
