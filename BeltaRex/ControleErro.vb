@@ -40,7 +40,7 @@ Public Class ControleErro
                 mensagemMail.Attachments.Add(New System.Net.Mail.Attachment(fileAnexo(nArq)))
             Next
 
-            Dim servidorSMTP As New System.Net.Mail.SmtpClient(_ServidorSMPT)
+            Dim servidorSMTP As New System.Net.Mail.SmtpClient(_ServidorSMPT, CInt(_Porta))
             servidorSMTP.UseDefaultCredentials = False
             servidorSMTP.Credentials = credenciais
             Try
