@@ -30,7 +30,7 @@ Public Class DestinoCadastroTela
         Dim mtb = TryCast(c, MaskedTextBox)
         ' ToString(False, False) drops both the prompt and the literal characters, so only the
         ' typed characters come back.
-        If mtb IsNot Nothing Then Return mtb.MaskedTextProvider.ToString(False, False).Trim()
+        If mtb IsNot Nothing AndAlso mtb.MaskedTextProvider IsNot Nothing Then Return mtb.MaskedTextProvider.ToString(False, False).Trim()
         Dim combo = TryCast(c, ComboBox)
         If combo IsNot Nothing Then
             Dim item = If(combo.SelectedItem IsNot Nothing,
