@@ -80,7 +80,7 @@ Public Class DevolucaoNFe
                         ValorInput = CInt(ValorInput) - 1
 
                         If CInt(ValorInput) >= ListaChaves.Count OrElse CInt(ValorInput) < 0 Then
-                            ValorInput = 1
+                            ValorInput = 0
                         End If
 
                         LsChaveAcesso = ListaChaves(ValorInput).ChaveAcesso
