@@ -105,9 +105,10 @@ Public Class EmiteNFCe
             End If
             If Dados_NFCe.Destinatario IsNot Nothing Then
                 If Dados_NFCe.Destinatario.CPF.Length > 0 Or Dados_NFCe.Destinatario.CNPJ.Length > 0 Then
+                    ValidaDestinatario()
                 End If
             End If
-            If Me.Erros.Length > 0 Then
+            If Me.Erros.Length = 0 Then
                 ValidaProduto()
             End If
 
@@ -253,10 +254,10 @@ Public Class EmiteNFCe
         Try
             Dados_NFCe.Destinatario.CPF = LimpaCPFCNPJCEP(Dados_NFCe.Destinatario.CPF)
             Dados_NFCe.Destinatario.CNPJ = LimpaCPFCNPJCEP(Dados_NFCe.Destinatario.CNPJ)
-            If Dados_NFCe.Destinatario.CPF.Length > 0 And Dados_NFCe.Destinatario.CPF.Length < 11 And Dados_NFCe.Destinatario.CPF.Length > 11 Then
+            If Dados_NFCe.Destinatario.CPF.Length > 0 And Dados_NFCe.Destinatario.CPF.Length <> 11 Then
                 AcrescentaErro("O CPF do Cliente deve ter 11 Números")
             End If
-            If Dados_NFCe.Destinatario.CNPJ.Length > 0 And Dados_NFCe.Destinatario.CNPJ.Length < 14 And Dados_NFCe.Destinatario.CNPJ.Length > 14 Then
+            If Dados_NFCe.Destinatario.CNPJ.Length > 0 And Dados_NFCe.Destinatario.CNPJ.Length <> 14 Then
                 AcrescentaErro("O CNPJ do Cliente deve ter 14 Números")
             End If
             ' At least one of CNPJ or CPF must remain after cleaning. Both may be present, and
@@ -363,7 +364,7 @@ Public Class EmiteNFCe
                         AcrescentaErro("A Inscrição Estadual do cliente deve ter no minimo 2 Caracteres")
                     End If
                     Dados_NFCe.Destinatario.InscricaoEstadual = TruncaTexto(Dados_NFCe.Destinatario.InscricaoEstadual, 14)
-                    If Valida_Inscricao(Dados_NFCe.Destinatario.InscricaoEstadual, Dados_NFCe.Emitente.Estado) = False Then
+                    If Valida_Inscricao(Dados_NFCe.Destinatario.InscricaoEstadual, Dados_NFCe.Destinatario.Estado) = False Then
                         AcrescentaErro("A inscrição Estadual: " & Dados_NFCe.Destinatario.InscricaoEstadual & " Não é Válida para o Estado " & Dados_NFCe.Destinatario.Estado)
                     End If
                 End If
@@ -400,10 +401,10 @@ Public Class EmiteNFCe
         Try
             Dados_NFCe.Emitente.CPF = LimpaCPFCNPJCEP(Dados_NFCe.Emitente.CPF)
             Dados_NFCe.Emitente.CNPJ = LimpaCPFCNPJCEP(Dados_NFCe.Emitente.CNPJ)
-            If Dados_NFCe.Emitente.CPF.Length > 0 And Dados_NFCe.Emitente.CPF < 11 And Dados_NFCe.Emitente.CPF > 11 Then
+            If Dados_NFCe.Emitente.CPF.Length > 0 And Dados_NFCe.Emitente.CPF.Length <> 11 Then
                 AcrescentaErro("O CPF do Emitente deve ter 11 Números")
             End If
-            If Dados_NFCe.Emitente.CNPJ.Length > 0 And Dados_NFCe.Emitente.CNPJ < 14 And Dados_NFCe.Emitente.CNPJ > 14 Then
+            If Dados_NFCe.Emitente.CNPJ.Length > 0 And Dados_NFCe.Emitente.CNPJ.Length <> 14 Then
                 AcrescentaErro("O CNPJ do Emitente deve ter 14 Números")
             End If
             If Dados_NFCe.Emitente.CNPJ.Length = 0 And Dados_NFCe.Emitente.CPF.Length = 0 Then
@@ -482,10 +483,10 @@ Public Class EmiteNFCe
             End If
 
             Dados_NFCe.Emitente.InscricaoMunicipal = LimpaCPFCNPJCEP(Dados_NFCe.Emitente.InscricaoMunicipal)
-            Dados_NFCe.Emitente.InscricaoEstadual = TruncaTexto(Dados_NFCe.Emitente.InscricaoEstadual, 15)
+            Dados_NFCe.Emitente.InscricaoMunicipal = TruncaTexto(Dados_NFCe.Emitente.InscricaoMunicipal, 15)
             Dados_NFCe.Emitente.CNAE = LimpaCPFCNPJCEP(Dados_NFCe.Emitente.CNAE)
             Dados_NFCe.Emitente.CNAE = TruncaTexto(Dados_NFCe.Emitente.CNAE, 7)
-            If Dados_NFCe.Emitente.RegimeTributario < 1 And Dados_NFCe.Emitente.RegimeTributario > 3 Then
+            If Dados_NFCe.Emitente.RegimeTributario < 1 Or Dados_NFCe.Emitente.RegimeTributario > 3 Then
                 AcrescentaErro("O Codigo do regime Tributario CRT deve ser: 1=Simples Nacional; 2=Simples Nacional, excesso sublimite de receita bruta; 3=Regime Normal.")
             End If
         Catch ex As Exception
@@ -615,7 +616,7 @@ Public Class EmiteNFCe
             ' Truncation comes before cleaning, so removed characters can leave the stored text
             ' shorter than 60.
             Dados_NFCe.NaturezaOperacao = LimpaTexto(TruncaTexto(Dados_NFCe.NaturezaOperacao, 60))
-            If Dados_NFCe.FormaPagamento < 0 And Dados_NFCe.FormaPagamento > 2 Then
+            If Dados_NFCe.FormaPagamento < 0 Or Dados_NFCe.FormaPagamento > 2 Then
                 Dados_NFCe.FormaPagamento = 2
             End If
             If Dados_NFCe.NumeroNota.Length = 0 Then
@@ -635,10 +636,10 @@ Public Class EmiteNFCe
                 Dados_NFCe.DataSaida = ""
                 Dados_NFCe.HoraSaida = ""
             End If
-            If Dados_NFCe.TipoOperacao < 0 And Dados_NFCe.TipoOperacao > 1 Then
+            If Dados_NFCe.TipoOperacao < 0 Or Dados_NFCe.TipoOperacao > 1 Then
                 Dados_NFCe.TipoOperacao = 1
             End If
-            If Dados_NFCe.DestinoOperacao < 1 And Dados_NFCe.DestinoOperacao > 3 Then
+            If Dados_NFCe.DestinoOperacao < 1 Or Dados_NFCe.DestinoOperacao > 3 Then
                 AcrescentaErro("O Destino da Operação deve ser 1=Operação interna; 2=Operação interestadual; 3=Operação com exterior.")
             End If
             If Dados_NFCe.CodigoMunicipio.Length <> 7 Then
@@ -646,10 +647,10 @@ Public Class EmiteNFCe
             End If
 
             If Dados_NFCe.Modelo = "55" Then
-                If Dados_NFCe.TipoImpressaoDanfe < 0 And Dados_NFCe.TipoImpressaoDanfe > 5 Then Dados_NFCe.TipoImpressaoDanfe = 1
+                If Dados_NFCe.TipoImpressaoDanfe < 0 Or Dados_NFCe.TipoImpressaoDanfe > 5 Then Dados_NFCe.TipoImpressaoDanfe = 1
             End If
             If Dados_NFCe.Modelo = "65" Then
-                If Dados_NFCe.TipoImpressaoDanfe < 4 And Dados_NFCe.TipoImpressaoDanfe > 5 Then Dados_NFCe.TipoImpressaoDanfe = 4
+                If Dados_NFCe.TipoImpressaoDanfe < 4 Or Dados_NFCe.TipoImpressaoDanfe > 5 Then Dados_NFCe.TipoImpressaoDanfe = 4
             End If
             If Dados_NFCe.Modelo = "55" Then
                 ' Model 55 accepts only TipoEmissao 1 or 6, and model 65 only 1 or 9.
@@ -665,7 +666,7 @@ Public Class EmiteNFCe
             If Dados_NFCe.TipoAmbiente <> 1 And Dados_NFCe.TipoAmbiente <> 2 Then
                 AcrescentaErro("Inform o Tipo de Ambiente 1=Produção 2=Homologação ")
             End If
-            If Dados_NFCe.FinalidadeEmissao < 1 And Dados_NFCe.FinalidadeEmissao > 4 Then
+            If Dados_NFCe.FinalidadeEmissao < 1 Or Dados_NFCe.FinalidadeEmissao > 4 Then
                 AcrescentaErro("Informe a finalidade de emissão  1=NF-e normal; 2=NF-e complementar; 3=NF-e de ajuste; 4=Devolução de mercadoria")
             End If
             If Dados_NFCe.PresenteNoEstabelecimento <> 0 And Dados_NFCe.PresenteNoEstabelecimento <> 1 And Dados_NFCe.PresenteNoEstabelecimento <> 2 And Dados_NFCe.PresenteNoEstabelecimento <> 3 And Dados_NFCe.PresenteNoEstabelecimento <> 4 And Dados_NFCe.PresenteNoEstabelecimento <> 9 Then
@@ -685,7 +686,7 @@ Public Class EmiteNFCe
             ' Cut to 256 characters and then cleaned, so the stored justification can end up
             ' shorter than the 15 characters just checked.
             Dados_NFCe.JustificativaContigencia = LimpaTexto(TruncaTexto(Dados_NFCe.JustificativaContigencia, 256))
-            If Erros.Length > 0 Then
+            If Erros.Length = 0 Then
                 Util.GeraLog("EniteNF", "Inicio Verificação da Chave de Acesso", Dados_NFCe.NumeroNota)
                 ' An existing 44-character key is kept as it is; any other length triggers a new
                 ' one.
@@ -703,7 +704,7 @@ Public Class EmiteNFCe
             If Dados_NFCe.Exportacao IsNot Nothing Then
                 Dados_NFCe.Exportacao.LocDespacho = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.LocDespacho, 60))
                 Dados_NFCe.Exportacao.LocExporta = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.LocExporta, 60))
-                Dados_NFCe.Exportacao.UFSaidaPais = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.UFSaidaPais, 0))
+                Dados_NFCe.Exportacao.UFSaidaPais = LimpaTexto(TruncaTexto(Dados_NFCe.Exportacao.UFSaidaPais, 2))
             End If
 
         Catch ex As Exception
@@ -858,8 +859,8 @@ Public Class EmiteNFCe
             Dim chave As String
             Call GeraNumeroAleatorio()
             chave = RecuperaCodigoIBGEEstado(Dados_NFCe.Emitente.Estado)
-            ' AAMM is taken from the current clock, not from DataEmissao.
-            chave = chave & Format(Date.Now(), "yyMM")
+            ' AAMM is taken from DataEmissao, which ValidaCabecalho has already made a valid date.
+            chave = chave & Format(CDate(Dados_NFCe.DataEmissao), "yyMM")
             chave = chave & Dados_NFCe.Emitente.CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Replace(",", "").Trim
             chave = chave & Dados_NFCe.Modelo
             chave = chave & Right("000" & Dados_NFCe.Serie, 3)
@@ -1338,7 +1339,7 @@ Public Class EmiteNFCe
                 TotaliaNota.TotalSeguro += Dados_NFCe.Produtos(I).Seguro
                 TotaliaNota.TotalTributos += Dados_NFCe.Produtos(I).TotalTributo
                 TotaliaNota.TotalValorIcmsST += Dados_NFCe.Produtos(I).ICMS.ValorIcmsST
-                TotaliaNota.ValorTotalProduto += CDec(Dados_NFCe.Produtos(I).ValorTotal + Dados_NFCe.Produtos(I).Frete + Dados_NFCe.Produtos(I).Outros + Dados_NFCe.Produtos(I).PercentualDevIPI + Dados_NFCe.Produtos(I).ICMS.ValorIcmsST + Dados_NFCe.Produtos(I).Desconto)
+                TotaliaNota.ValorTotalProduto += CDec(Dados_NFCe.Produtos(I).ValorTotal + Dados_NFCe.Produtos(I).Frete + Dados_NFCe.Produtos(I).Outros + Dados_NFCe.Produtos(I).ValorIPIDevolucao + Dados_NFCe.Produtos(I).ICMS.ValorIcmsST - Dados_NFCe.Produtos(I).Desconto)
             Next
             Dados_NFCe.TotaisNotaFiscal = TotaliaNota
         Catch ex As Exception
