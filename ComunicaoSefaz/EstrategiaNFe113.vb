@@ -41,7 +41,7 @@ Public Class EstrategiaNFe113
             {"versao", Me.Versao},
             {"xmlns", "http://www.portalfiscal.inf.br/nfe"}
         }).AbrirTagComAtributos("infInut", New Dictionary(Of String, String) From {
-            {"Id", $"NFe{chaveInutilizacao}"}
+            {"Id", $"ID{chaveInutilizacao}"}
         })
     End Sub
 
@@ -53,7 +53,7 @@ Public Class EstrategiaNFe113
             {"versao", Me.Versao},
             {"xmlns", "http://www.portalfiscal.inf.br/nfe"}
         }).AbrirTagComAtributos("infCanc", New Dictionary(Of String, String) From {
-            {"Id", $"NFe{chave}"}
+            {"Id", $"ID{chave}"}
         })
     End Sub
 
