@@ -217,12 +217,15 @@ Partial Public Class FrmConfiguracao
                     Exit Sub
                 End If
             End If
-            ' The success message appears only when SalvaConfiguracao returns True. A False result
-            ' gives no message.
+            ' SalvaConfiguracao logs its own errors and returns False, so a False result is
+            ' reported as a failed save.
             If New AdoConfiguracao(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado, "").SalvaConfiguracao(config) Then
                 MsgBox("Salvo com sucesso!", MsgBoxStyle.Information, "Aviso")
+            Else
+                MsgBox("Erro ao salvar a configuração.", MsgBoxStyle.Critical, "Erro")
             End If
         Catch ex As Exception
+            MsgBox("Erro ao salvar a configuração: " & ex.Message, MsgBoxStyle.Critical, "Erro")
         End Try
     End Sub
 
@@ -263,8 +266,11 @@ Partial Public Class FrmConfiguracao
                 ' The list is reloaded so the grid shows the row just added.
                 CarregaWS()
                 MsgBox("Salvo com sucesso!", MsgBoxStyle.Information, "Aviso")
+            Else
+                MsgBox("Erro ao salvar a configuração.", MsgBoxStyle.Critical, "Erro")
             End If
         Catch ex As Exception
+            MsgBox("Erro ao salvar a configuração: " & ex.Message, MsgBoxStyle.Critical, "Erro")
         End Try
     End Sub
 End Class
