@@ -99,7 +99,7 @@ Partial Public Class FrmConfiguracao
             Item.Serie = Serie.Text
             ' IsNumeric accepts decimals and large values. CInt rounds to even, so "2.5" stores 2.
             ' A value beyond Integer range throws, and the Catch ends the handler without saving
-            ' or showing a message.
+            ' and shows the error.
             Item.NumeroNF = CInt(NumeroNF.Text)
             Dim Ado As New BeltaRex.ADO.AdoSerie(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
 
@@ -113,7 +113,7 @@ Partial Public Class FrmConfiguracao
                 MsgBox("Salvo com sucesso!", MsgBoxStyle.Information, "Aviso")
             End If
         Catch ex As Exception
-
+            MsgBox("Ocorreu o seguinte erro Salvando os Dados:" & ex.Message, MsgBoxStyle.Information, "Aviso")
         End Try
     End Sub
 
@@ -421,7 +421,7 @@ Partial Public Class FrmConfiguracao
         Try
             Dim ado As New BeltaRex.ADO.AdoConfiguracao(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado, "")
             ListaConfig_MDFe = ado.RecuperaConfiguracao_MDFe
-            If ListaConfig.Count > 0 Then
+            If ListaConfig_MDFe.Count > 0 Then
                 ' Only the first MDF-e configuration record is shown.
                 OptModoHomologacao_MDFe.Checked = ListaConfig_MDFe(0).Homologacao_MDFe
                 LocalShemaMDFe.Text = ListaConfig_MDFe(0).LocalArquivoSchema_MFDe
@@ -441,7 +441,7 @@ Partial Public Class FrmConfiguracao
         Try
             Dim ado As New BeltaRex.ADO.AdoConfiguracao(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado, "")
             ListaConfig_NFSe = ado.RecuperaConfiguracao_NFSe
-            If ListaConfig.Count > 0 Then
+            If ListaConfig_NFSe.Count > 0 Then
                 ' Only the first NFS-e configuration record is shown.
                 OptModoHomologacao_NFSe.Checked = ListaConfig_NFSe(0).Homologacao_NFSe
                 LocalShemaNFSe.Text = ListaConfig_NFSe(0).LocalArquivoSchema_NFSe
@@ -527,10 +527,12 @@ Partial Public Class FrmConfiguracao
                     'Fecha o arquivo
                     arq.Close()
                 End Using
+                Return True
             End If
 
         Catch ex As System.IO.IOException
-
+            MsgBox("Ocorreu o seguinte erro gravando a configuração da impressora:" & ex.Message, MsgBoxStyle.Information, "Aviso")
+            Return False
         End Try
     End Function
 #Region "ExcluiSerieNF"
@@ -565,7 +567,7 @@ Partial Public Class FrmConfiguracao
             Pesquisar_Certificado_Instalado_Arquivo()
 
         Catch ex As Exception
-
+            MsgBox("Certificado não Selecionado", MsgBoxStyle.Information, "Aviso")
         End Try
     End Sub
 
@@ -586,8 +588,8 @@ Partial Public Class FrmConfiguracao
             Dim Senha_Certificado As String = ""
             Dim Base64 As String = ""
 
-            ' Declaracoes.ListaEmitente must have at least one entry. Otherwise the Catch ends the
-            ' method silently.
+            ' Declaracoes.ListaEmitente must have at least one entry. Otherwise the Catch passes
+            ' the error to the caller.
             cert = Certificado.Exibe_Certificados_Instalado(Declaracoes.ListaEmitente(0).CNPJ, Me, Senha_Certificado)
             If Not (cert Is Nothing) Then
                 found = True
@@ -598,15 +600,15 @@ Partial Public Class FrmConfiguracao
                 cert = Certificado.Exibe_Certificados_Arquivo(Declaracoes.ListaEmitente(0).CNPJ, Senha_Certificado)
                 If Not (cert Is Nothing) Then
                     found = True
-                    ' A certificate picked from a file is exported as PFX with no password.
-                    Base64 = Convert.ToBase64String(cert.Export(Security.Cryptography.X509Certificates.X509ContentType.Pfx))
+                    ' A certificate picked from a file is exported as PFX protected by Senha_Certificado.
+                    Base64 = Convert.ToBase64String(cert.Export(Security.Cryptography.X509Certificates.X509ContentType.Pfx, Senha_Certificado))
                 End If
             End If
             If found Then
                 ' Takes the subject text before the first comma and splits it on ":", so a subject
                 ' like "CN=LOJA A:12345678000100, OU=..., C=BR" gives the name "LOJA A" and the
-                ' CNPJ "12345678000100". If that part has no colon, Cnpj(1) throws, the Catch ends
-                ' the method and nothing is stored.
+                ' CNPJ "12345678000100". If that part has no colon, Cnpj(1) throws, the Catch passes
+                ' the error to the caller and nothing is stored.
                 Dim Cnpj As String() = cert.Subject.Split(","c)(0).Split(":"c)
                 If Token.Text.Length = 0 Then
                     ' A default token is set only when the box is empty. Any token already typed
@@ -657,7 +659,7 @@ Partial Public Class FrmConfiguracao
 
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 End Class
