@@ -5,8 +5,8 @@ Partial Public Class FrmConfiguracao
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Saves the certificate and confirms only on success. A False result or an exception closes
-    ''' without any message, so a failed save looks the same as a cancelled one.
+    ''' Saves the certificate and confirms only on success. A False result or an exception shows
+    ''' an error message.
     ''' </summary>
     Private Sub Salva_Certificado(ByVal Lista As Certificado)
         Try
@@ -14,11 +14,12 @@ Partial Public Class FrmConfiguracao
             If (PercistenciaCert.Salvar(Lista)) Then
                 MsgBox("Salvo com sucesso!", MsgBoxStyle.Information, "Aviso")
             Else
+                MsgBox("Ocorreu um erro salvando os dados")
                 Return
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erro")
         End Try
     End Sub
 
@@ -30,16 +31,16 @@ Partial Public Class FrmConfiguracao
         Try
             Pesquisar_Certificado_Instalado_Arquivo()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erro")
         End Try
     End Sub
 
     Private Sub Label15_MouseMove(sender As Object, e As MouseEventArgs) Handles Label15.MouseMove
-        Cursor = Cursors.Hand
+        Label15.Cursor = Cursors.Hand
     End Sub
 
     Private Sub CertificandoFind_MouseMove(sender As Object, e As MouseEventArgs) Handles CertificandoFind.MouseMove
-        Cursor = Cursors.Hand
+        CertificandoFind.Cursor = Cursors.Hand
     End Sub
 
     Private Sub Grid_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles Grid.CellContentClick
@@ -49,9 +50,10 @@ Partial Public Class FrmConfiguracao
     Private Sub Grid_KeyDown(sender As Object, e As KeyEventArgs) Handles Grid.KeyDown
         Try
             If e.KeyCode = Keys.Delete Then
-                ' Delete clears every printer row, not just the selected one, by binding a fresh
-                ' empty list.
-                ListaI = New List(Of ConfImpressora)
+                ' Delete removes only the selected printer row, by binding a fresh copy of the
+                ' list without it.
+                ListaI = New List(Of ConfImpressora)(ListaI)
+                ListaI.RemoveAt(Grid.CurrentRow.Index)
                 ' Set before binding so the designer's columns are kept and the grid does not add
                 ' its own columns.
                 Grid.AutoGenerateColumns = False
@@ -120,7 +122,7 @@ Partial Public Class FrmConfiguracao
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erro")
         End Try
 
     End Sub
@@ -132,13 +134,15 @@ Partial Public Class FrmConfiguracao
             dados.LocalArquivoSchema_NFSe = LocalShemaNFSe.Text
             dados.LocalArquivoXML_NFSe = LocalArquivoXMLNFSe.Text
             Dim PercistenciaConf As New BeltaRex.ADO.AdoConfiguracao(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
-            ' A False result shows nothing, and exceptions are swallowed too.
+            ' A False result or an exception shows an error message.
             If PercistenciaConf.SalvaConfiguracao_NFSe(dados) Then
                 MsgBox("Salvo com sucesso!", MsgBoxStyle.Information, "Aviso")
+            Else
+                MsgBox("Ocorreu um erro salvando os dados")
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erro")
         End Try
 
     End Sub
