@@ -90,8 +90,8 @@ Public Class FrmConfiguracao_Terminal
                 _TEF_Config.Tef_PinPadPorta = PortaPinPad.Text
                 _TEF_Config.Tef_QRCodeColetarPeloPinPad = OptCDColetarPeloPinPad.Checked
                 _TEF_Config.Tef_MantemConexaoAtiva = OptConexaoAtiva.Checked
-                ' A non-numeric timeout makes CInt throw. The catch then returns False with no
-                ' message, and both files have already been deleted by that point.
+                ' A non-numeric timeout makes CInt throw. The catch then shows the error and returns
+                ' False, and both files have already been deleted by that point.
                 _TEF_Config.Tef_TimeOutConexao = CInt(TimeOutConexao.Text)
                 _TEF_Config.Tef_Ambiente_Teste = OptAmbienteTeste.Checked
                 _TEF_Config.Tef_Inicio_Ambiente_Teste = DataInicioTeste.Text
@@ -106,23 +106,20 @@ Public Class FrmConfiguracao_Terminal
                 _TEF_Config.Tef_Token = Token.Text
                 _TEF_Config.Tef_URLTLS = URLTLS.Text
 
-                ' NomeProjeto reads the shared global, but SistemaImplementado is the local field,
-                ' which stays empty until the Sistema_Implementado property is assigned.
-                Dim objSitef As New AdoTEF_Clisitef(NomeProjeto, SistemaImplementado)
+                ' NomeProjeto and Sistema_Implementado both read the shared globals.
+                Dim objSitef As New AdoTEF_Clisitef(NomeProjeto, Sistema_Implementado)
                 _Result = objSitef.Incluir_Terminal(_TEF_Config)
 
-                ' _Result reflects only the database insert. The configuration-file check decides
-                ' only whether the message is shown.
+                ' _Result is True only when both the database insert and the configuration-file
+                ' check succeed.
                 If _Result Then
                     Dim objClisitef As New Class_SITEF
-                    If objClisitef.Verifica_Arquivo_Configuracao_Clisitef(_TEF_Config) Then
-                        MsgBox("Salvo com sucesso!", MsgBoxStyle.Information, "Aviso")
-                    End If
+                    _Result = objClisitef.Verifica_Arquivo_Configuracao_Clisitef(_TEF_Config)
                 End If
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
         End Try
         Return _Result
     End Function
@@ -147,10 +144,10 @@ Public Class FrmConfiguracao_Terminal
     Private Sub Busca_Config_Terminal()
         Try
             Dim _TEF_Config As New List(Of PTef_Config)
-            Dim objSitef As New AdoTEF_Clisitef(NomeProjeto, SistemaImplementado)
+            Dim objSitef As New AdoTEF_Clisitef(NomeProjeto, Sistema_Implementado)
             _TEF_Config = objSitef.Pesquisa_Configuracao_Terminal(Terminal.Text)
-            ' These defaults fill only empty fields. When no row is found, fields not reset in the
-            ' Else branch keep the values of the previously selected terminal.
+            ' These defaults fill only empty fields. When no row is found, the Else branch resets
+            ' the remaining fields and sets these defaults again.
             If CboTipoPinpad.Text.Length = 0 Then CboTipoPinpad.Text = "Compartilhado"
             If PortaPinPad.Text.Length = 0 Then PortaPinPad.Text = "AUTO_USB"
             If TimeOutConexao.Text.Length = 0 Then TimeOutConexao.Text = "10"
@@ -201,6 +198,13 @@ Public Class FrmConfiguracao_Terminal
                 TipoProxy.Text = ""
                 EnderecoProxy.Text = ""
                 Token.Text = ""
+                CboTipoPinpad.Text = "Compartilhado"
+                PortaPinPad.Text = "AUTO_USB"
+                TimeOutConexao.Text = "10"
+                TransacoesHabilitadas.Text = "7;8;16;26;27;"
+                CboRecargaCelular.Text = "0-Nao Solicita"
+                TipoComunicacaoExterna.Text = "TLSGWP"
+                URLTLS.Text = "tls-prod.fiservapp.com"
             End If
         Catch ex As Exception
 
