@@ -95,6 +95,7 @@ Public Class FrmDownloadXMLEntrada
             End Select
 
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
 
         End Try
     End Sub
@@ -128,5 +129,9 @@ Public Class FrmDownloadXMLEntrada
 
         End Try
 
+    End Sub
+
+    Private Sub ClTransmite_Erro(Descricao As String) Handles ClTransmite.onErro_Recepcao_NF_Entrada_Chave
+        LbResposta.Text = Descricao
     End Sub
 End Class
