@@ -3,7 +3,7 @@ Imports BeltaRex.ADO
 
 ''' <summary>
 ''' Sends closure (110112) or cancellation (110111) for the manifest in Lista_MDFe and stores the
-''' response; all errors are silently ignored.
+''' response; errors while loading the issuer, sending or storing the response are shown to the user.
 ''' </summary>
 Public Class FrmEventosMDF
     Private Lista_Emitente As List(Of Emitente)
@@ -68,7 +68,7 @@ Public Class FrmEventosMDF
             Dim Ado_Emitente As New DAOEmitente(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
             Lista_Emitente = Ado_Emitente.RecuperaDadosEmitente("", "")
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbCritical, "Aviso")
         End Try
     End Sub
 
@@ -159,7 +159,7 @@ Public Class FrmEventosMDF
 
                     ClTransmite = New TransmissaoMDFe(BeltaRex.UtilNFe.Gl_NomeProjeto, BeltaRex.UtilNFe.Gl_SistemaImplementado)
                     ' Needs at least one issuer loaded; if the list is empty or Nothing, the
-                    ' exception is swallowed below and nothing is transmitted.
+                    ' exception is reported below and nothing is transmitted.
                     ClTransmite.Encerra_MDFe(NumeroMDFe.Text, ChaveAcesso.Text, ProtocoloMDFe.Text, NumeroEvento.Text, Lista_Emitente(0).CNPJ, Lista_Emitente(0).Estado, UFEnc.Text, CodigoCidade, DataEncerramento.Text)
                 ElseIf Evento.Text.Contains("110111") Then
 
@@ -174,7 +174,7 @@ Public Class FrmEventosMDF
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbCritical, "Aviso")
         End Try
     End Sub
 
@@ -211,20 +211,26 @@ Public Class FrmEventosMDF
             ' code just shows the returned reason in Status.
             If CodigoSefaz = "135" Then
                 If Evento.Text.ToUpper Like "*ENCERRAMENTO*" Then
-                    Ado_MDFe.Atualiza_Encerramento_MDFe(Lista_Transmissao.Id, _Protocolo, _DataAutorizacao)
-                    MsgBox("MDF-e Encerrado com sucesso!", vbInformation + vbOK, "Aviso")
+                    If Ado_MDFe.Atualiza_Encerramento_MDFe(Lista_Transmissao.Id, _Protocolo, _DataAutorizacao) Then
+                        MsgBox("MDF-e Encerrado com sucesso!", vbInformation + vbOKOnly, "Aviso")
+                    Else
+                        MsgBox("MDF-e Encerrado na SEFAZ, mas ocorreu um erro gravando o encerramento.", vbCritical, "Aviso")
+                    End If
                 End If
 
                 If Evento.Text.ToUpper Like "*CANCELAMENTO*" Then
-                    Ado_MDFe.Atualiza_Cancelamento_MDFe(Lista_Transmissao.Id, _Protocolo, _DataAutorizacao)
-                    MsgBox("MDF-e Cancelado com sucesso!", vbInformation + vbOK, "Aviso")
+                    If Ado_MDFe.Atualiza_Cancelamento_MDFe(Lista_Transmissao.Id, _Protocolo, _DataAutorizacao) Then
+                        MsgBox("MDF-e Cancelado com sucesso!", vbInformation + vbOKOnly, "Aviso")
+                    Else
+                        MsgBox("MDF-e Cancelado na SEFAZ, mas ocorreu um erro gravando o cancelamento.", vbCritical, "Aviso")
+                    End If
                 End If
 
 
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbCritical, "Aviso")
         End Try
     End Sub
 
