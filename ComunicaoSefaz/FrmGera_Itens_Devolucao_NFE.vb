@@ -323,7 +323,7 @@ Public Class FrmGera_Itens_Devolucao_NFE
             Next
             Retorno = True
         Catch ex As Exception
-
+            MessageBox.Show("Erro ao gravar impostos: " & ex.Message)
         End Try
         Return Retorno
     End Function
@@ -483,7 +483,7 @@ Public Class FrmGera_Itens_Devolucao_NFE
             ' Refresh repaints the caption before the loop, which blocks the UI thread.
             OptTodos.Refresh()
             For Each myrow As DataGridViewRow In GridN.Rows
-                If Not myrow.IsNewRow Then
+                If Not myrow.IsNewRow AndAlso Convert.ToBoolean(myrow.Cells("OptSelecao").Value) <> OptTodos.Checked Then
                     myrow.Cells("OptSelecao").Value = OptTodos.Checked
                     Verifica_Lancamento_De_Item(myrow.Index, OptTodos.Checked)
 
