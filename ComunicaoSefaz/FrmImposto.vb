@@ -195,6 +195,8 @@ Public Class FrmImposto
                         NewItem.NomeDesoneracao = "7-SUFRAMA"
                     Case 8
                         NewItem.NomeDesoneracao = "8-Venda a Órgão Público"
+                    Case 9
+                        NewItem.NomeDesoneracao = "9-Outros"
                     Case 10
                         NewItem.NomeDesoneracao = "10-Deficiente Condutor (Convênio ICMS 38/12)"
                     Case 11
@@ -213,7 +215,7 @@ Public Class FrmImposto
             GridCST.DataSource = Resultado
 
         Catch ex As Exception
-
+            MsgBox("Ocorreu o seguinte erro Processando a informação:" & vbCr & ex.Message, vbCritical, "Aviso")
         End Try
 
     End Sub
@@ -456,6 +458,7 @@ Public Class FrmImposto
     End Sub
 
     Private Sub GridCFOP_DoubleClick(sender As Object, e As EventArgs) Handles GridCFOP.DoubleClick
+        If GridCFOP.CurrentCell Is Nothing Then Exit Sub
         Dim RowIndex As Int16 = GridCFOP.CurrentCell.RowIndex
 
         CodigoCFOP.Text = GridCFOP.Rows(RowIndex).Cells("TxtIDCfop").Value
