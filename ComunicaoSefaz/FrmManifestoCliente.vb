@@ -25,7 +25,7 @@ Public Class FrmManifestoCliente
 
     Private Sub CmdManifestar_Click(sender As Object, e As EventArgs) Handles CmdManifestar.Click
 
-        Transmissao = New TransmissaoNFe(GlNomeProjeto, GlNomeProjeto, "")
+        Transmissao = New TransmissaoNFe(GlNomeProjeto, SistemaImplementado, "")
         Dim Seq_Evento As Integer = 1
         Dim data_Evento As String = Format(Now, "dd/MM/yyyy")
         ' A blank or non-numeric event number falls back to 1.
@@ -39,6 +39,10 @@ Public Class FrmManifestoCliente
         If Codigo(0).Trim = "210240" Then
             Transmissao.Manifesto_Destinatario(Seq_Evento, data_Evento, txtChave.Text, CbCodigo.Text, txtJustificativa.Text)
         Else
+            If Codigo.Length < 2 Then
+                Resposta.Text = "Informe o código e a descrição separados por ""–""."
+                Exit Sub
+            End If
             Transmissao.Manifesto_Gerais(txtChave.Text, Codigo(0).Trim, Codigo(1).Trim)
         End If
 
