@@ -227,10 +227,14 @@ Partial Public Class FrmNFSe
             _Retorno = ClTransmite.Transmitir(Lista_Transmissao)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation, "Atenção")
         End Try
         Return _Retorno
     End Function
+
+    Private Sub ClTransmite_Erro(Descricao As String) Handles ClTransmite.onErro_TransmissaoNFSe
+        ErroRetorno.Text = Descricao
+    End Sub
 
     Private Function Valida_Dados_Transmissao() As Boolean
         Dim _Retorno As Boolean = True
@@ -263,7 +267,7 @@ Partial Public Class FrmNFSe
             End If
 
         Catch ex As Exception
-
+            _Retorno = False
         End Try
         Return _Retorno
     End Function
@@ -392,7 +396,7 @@ Partial Public Class FrmNFSe
                 Lista_Transmissao.Lista_Cliente.Bairro = If(Dado.Bairro, "")
                 ' Telefone uses a space as its prompt character, so unfilled positions are stored
                 ' as spaces. They are stripped before sending.
-                Lista_Transmissao.Lista_Cliente.Fone1 = If(Dado.Fone1.Replace(" ", "").Trim, "")
+                Lista_Transmissao.Lista_Cliente.Fone1 = If(Dado.Fone1, "").Replace(" ", "").Trim
                 Lista_Transmissao.Lista_Cliente.CodCidade = Dado.CodCidade
             Next
 
@@ -931,9 +935,11 @@ Partial Public Class FrmNFSe
 
     Private Sub CmdPesuisarNFSe_Click(sender As Object, e As EventArgs) Handles CmdPesuisarNFSe.Click
         Call Limpa_Campos()
-        Dim frm As New FrmPequisaNFSe
-        AddHandler frm.NFSeSelecionada, AddressOf Pesquisa_NFSe_Completo
-        frm.ShowDialog(Me)
+        Using frm As New FrmPequisaNFSe
+            AddHandler frm.NFSeSelecionada, AddressOf Pesquisa_NFSe_Completo
+            frm.ShowDialog(Me)
+            RemoveHandler frm.NFSeSelecionada, AddressOf Pesquisa_NFSe_Completo
+        End Using
     End Sub
 
     Private Sub Pesquisa_NFSe_Completo(Id As Integer)
@@ -1075,7 +1081,9 @@ Partial Public Class FrmNFSe
 
         AddHandler PicConvenio.Paint, Sub(sender As Object, e As PaintEventArgs)
                                           e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
-                                          e.Graphics.FillEllipse(New SolidBrush(cor), 0, 0, PicConvenio.Width - 1, PicConvenio.Height - 1)
+                                          Using brush As New SolidBrush(cor)
+                                              e.Graphics.FillEllipse(brush, 0, 0, PicConvenio.Width - 1, PicConvenio.Height - 1)
+                                          End Using
                                       End Sub
     End Sub
 
