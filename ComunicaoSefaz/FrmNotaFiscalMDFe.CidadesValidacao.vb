@@ -145,13 +145,15 @@ Partial Public Class FrmNotaFiscalMDFe
         End Try
     End Sub
     ''' <summary>
-    ''' Items are appended with no duplicate check, so the same NF-e picked twice is counted twice
+    ''' Items already in the list are skipped, so the same NF-e picked twice is counted once
     ''' in the quantity and the total. Lista_NFe_Vinculadas must already exist before this handler
     ''' runs.
     ''' </summary>
     Private Sub ReceberNFeSelecionadas(Lista As List(Of NFe))
         For Each N In Lista
-            Lista_NFe_Vinculadas.Add(N)
+            If Not Lista_NFe_Vinculadas.Exists(Function(V) V.ChaveAcesso = N.ChaveAcesso AndAlso V.NumeroNF = N.NumeroNF) Then
+                Lista_NFe_Vinculadas.Add(N)
+            End If
         Next
 
         ' The DataSource is cleared first because assigning the same List instance again would not
@@ -318,7 +320,8 @@ Partial Public Class FrmNotaFiscalMDFe
 
 FimFuncao:
         Catch ex As Exception
-
+            Validou = False
+            MsgBox(String.Format("Erro encontrado:{0}Menssagem{1}{2}Rastreamento: {3} ", vbNewLine, ex.Message, vbNewLine, ex.StackTrace))
         End Try
         Valida_Dados_Transmissao = Validou
     End Function
