@@ -294,7 +294,7 @@ Partial Public Class FrmNotaFiscalMDFe
 
     ''' <summary>
     ''' A new TransmissaoMDFe is made on each call, and its events reach the handlers below. Any
-    ''' error is swallowed and gives False.
+    ''' error is shown to the user and gives False.
     ''' </summary>
     Private Function Transmite_MDFe() As Boolean
 
@@ -309,11 +309,19 @@ Partial Public Class FrmNotaFiscalMDFe
 
         Catch ex As Exception
 
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
+
         End Try
 
         Return _Retorno
 
     End Function
+
+    Private Sub ClTransmite_Erro(Descricao As String) Handles ClTransmite.onErro_Transmissao
+
+        ErroRetorno.Text = Descricao
+
+    End Sub
 
     ''' <summary>
     ''' The protocol is saved at once against Lista_Transmissao.Id. It therefore depends on the Id
@@ -398,11 +406,15 @@ Partial Public Class FrmNotaFiscalMDFe
 
             Lista_Transmissao.ChaveAcesso = _ChaveAcesso
             ' Status.Text is set in both branches above, so the saved status matches the form.
-            Call New ADO.AdoMDFe(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado).Atualiza_Status_MDFe(Lista_Transmissao.Id, Status.Text, Lista_Transmissao.Transmitida, _ChaveAcesso, _Protocolo, _DataAutorizacao, _Motivo, Lista_Transmissao.TextoCRCod)
+            If Not New ADO.AdoMDFe(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado).Atualiza_Status_MDFe(Lista_Transmissao.Id, Status.Text, Lista_Transmissao.Transmitida, _ChaveAcesso, _Protocolo, _DataAutorizacao, _Motivo, Lista_Transmissao.TextoCRCod) Then
+                MsgBox("Erro gravando o retorno da SEFAZ no MDF-e.", MsgBoxStyle.Critical, "Aviso")
+            End If
 
             Application.DoEvents()
 
         Catch ex As Exception
+
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
 
         End Try
 
@@ -443,6 +455,8 @@ Partial Public Class FrmNotaFiscalMDFe
             AddHandler frm_Pesquisa_Nfe.NDFeSelecionada, AddressOf Pesquisa_NFDe_Completo
 
             frm_Pesquisa_Nfe.ShowDialog(Me)
+
+            frm_Pesquisa_Nfe.Dispose()
 
         Catch ex As Exception
 
@@ -530,14 +544,14 @@ Partial Public Class FrmNotaFiscalMDFe
 
             End If
 
+            NomeProprietario_Veiculo.Text = Lista_Transmissao.Nome_Proprietario_Veiculo
+            CNPJCPFProprietario_Veiculo.Text = Lista_Transmissao.CNPJ_CPF_Propietario_Veiculo
+            IEProprietario_Veiculo.Text = Lista_Transmissao.IE_Propietario_Veiculo
+            RNTRCProprietario_Veiculo.Text = Lista_Transmissao.RNTRC_propietario_Veiculo
+
             If Verifica_Se_Informa_Produto_Predominante() Then
 
                 GroupTerceirizado.Enabled = True
-
-                NomeProprietario_Veiculo.Text = Lista_Transmissao.Nome_Proprietario_Veiculo
-                CNPJCPFProprietario_Veiculo.Text = Lista_Transmissao.CNPJ_CPF_Propietario_Veiculo
-                IEProprietario_Veiculo.Text = Lista_Transmissao.IE_Propietario_Veiculo
-                RNTRCProprietario_Veiculo.Text = Lista_Transmissao.RNTRC_propietario_Veiculo
 
                 'Produto Predominante
 
@@ -578,7 +592,7 @@ Partial Public Class FrmNotaFiscalMDFe
             QuantidadeNFe.Text = Lista_Transmissao.Quant_NFe_Vinculado
 
             ValorTotalCarga.Text = Utilitarios.AcertarNumero(Lista_Transmissao.ValorTotal, 2).ToString.Replace(".", ",")
-            PesoCarga.Text = CInt(Lista_Transmissao.Peso_Carga)
+            PesoCarga.Text = Lista_Transmissao.Peso_Carga.ToString
             UNCarga.Text = Lista_Transmissao.Unid_Medida_Carga
 
             ' A new list keeps the grid apart from the list inside Lista_Transmissao. Both still
