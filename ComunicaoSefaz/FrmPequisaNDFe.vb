@@ -36,6 +36,7 @@ Public Class FrmPequisaNDFe
             GridNFe.DataSource = Lista_NDFe
             GridNFe.Refresh()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
