@@ -33,7 +33,7 @@ Public Class FrmPequisaNFSe
             GridNFe.Refresh()
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
