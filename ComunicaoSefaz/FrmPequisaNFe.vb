@@ -26,7 +26,7 @@ Public Class FrmPequisaNFe
             GridNFe.DataSource = Lista_NFe
             GridNFe.Refresh()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
