@@ -77,8 +77,8 @@ Public Class FrmRecuperaXML
       Dim ArquivoXML As List(Of BeltaRex.Percistencia.ArquivoXML) = ADO.Recuperar(Format(Inicio.Value, "dd/MM/yyyy"), Format(Final.Value, "dd/MM/yyyy"), "", BeltaRex.Percistencia.TipoServico.NaoSelecionado, "", Selecao)
 
 
-      ' Any exception in this loop jumps to the empty Catch, so the files after it are not written
-      ' and the completion message is not shown.
+      ' Any exception in this loop jumps to the Catch, which shows the error, so the files after it
+      ' are not written and the completion message is not shown.
       For I As Integer = 0 To ArquivoXML.Count - 1
         Dim Arquivo As New Xml.XmlDocument
         Dim NomeArquivo As String = LocalArquivo.Text
@@ -119,7 +119,7 @@ Public Class FrmRecuperaXML
       Next
       MsgBox("Processo Concluido")
     Catch ex As Exception
-
+      MsgBox(ex.Message, MsgBoxStyle.Critical, "Aviso")
     End Try
 
   End Sub
