@@ -134,13 +134,14 @@ Public Class FrmSitef2
 
     ''' <summary>
     ''' Runs on a worker thread, so InicializarTef does not block the form. Any exception is
-    ''' discarded here. The completion handler sees only what ended up in mStatusTefInicio.
+    ''' rethrown here and reaches the completion handler through e.Error.
     ''' </summary>
     Private Sub bkgInicioTef_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) _
         Handles bkgInicioTef.DoWork
         Try
             mStatusTefInicio = mTefSoftwareExpress.InicializarTef(Declaracoes.Lista_Tef_Config)
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -151,7 +152,10 @@ Public Class FrmSitef2
     Private Sub bkgInicioTef_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) _
         Handles bkgInicioTef.RunWorkerCompleted
         Try
-            If mStatusTefInicio > 0 Then
+            If e.Error IsNot Nothing Then
+                ExibirMensagem(e.Error.Message, 3000)
+                Me.Refresh()
+            ElseIf mStatusTefInicio > 0 Then
                 ExibirMensagem(mTefSoftwareExpress.MensagemTef(mStatusTefInicio), 3000)
                 Me.Refresh()
             Else
@@ -656,6 +660,7 @@ Public Class FrmSitef2
             Me.Close()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -680,6 +685,7 @@ Public Class FrmSitef2
             Me.Close()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -705,6 +711,7 @@ Public Class FrmSitef2
             Me.Close()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -776,6 +783,7 @@ Public Class FrmSitef2
             Me.Close()
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
         Return mRetorno
