@@ -282,6 +282,8 @@ Public Class Gera_Arquivo_NFe_XML
         ' as False.
         If _contexto.Dados.Clientes?.Count > 0 Then
             _contexto.Dados.Cliente = _contexto.Dados.Clientes(0)
+        Else
+            _contexto.Dados.Cliente = Nothing
         End If
 
         ' The city is matched by exact state and name. With no match the result is Nothing.
