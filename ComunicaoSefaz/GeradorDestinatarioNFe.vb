@@ -91,6 +91,7 @@ Public Class GeradorDestinatarioNFe
         construtor.FecharTag("enderDest")
 
         ' State and municipal registration fields apply only to domestic recipients.
+        ' Recipients abroad get only indIEDest "9".
         If Not exterior Then
 
             Dim indIE As String = "1"
@@ -113,6 +114,8 @@ Public Class GeradorDestinatarioNFe
             If Not String.IsNullOrEmpty(cliente.InscricaoMunicipal) Then
                 construtor.AdicionarElemento("IM", FormatadorXML.LimparTexto(cliente.InscricaoMunicipal))
             End If
+        Else
+            construtor.AdicionarElemento("indIEDest", "9")
         End If
 
         If Not String.IsNullOrEmpty(cliente.Email) Then
