@@ -77,9 +77,9 @@ Public Class GeradorIdentificacaoNFe
         construtor.AdicionarElemento("idDest", idDest)
 
         ' Código Município do Fato Gerador (para reforma tributária - sempre presente no ide)
-        If contexto.Dados.CidadeCliente IsNot Nothing Then
-            ' cMunFG is omitted when the customer city is not loaded.
-            construtor.AdicionarElemento("cMunFG", contexto.Dados.CidadeCliente.IBGECidade)
+        If contexto.Dados.CidadeEmitente IsNot Nothing Then
+            ' cMunFG is omitted when the issuer city is not loaded.
+            construtor.AdicionarElemento("cMunFG", contexto.Dados.CidadeEmitente.IBGECidade)
         End If
 
         ' Tipo de Impressão DANFE (1=Retrato/A4, 4=NFC-e)
@@ -139,7 +139,7 @@ Public Class GeradorIdentificacaoNFe
     End Sub
 
     ''' <summary>
-    ''' Only five states are mapped, and ToUpper makes the lookup case-insensitive. Any other
+    ''' All 27 federative units are mapped, and ToUpper makes the lookup case-insensitive. Any other
     ''' code returns "35", and an Estado of Nothing throws NullReferenceException.
     ''' </summary>
     Private Function ObterCodigoUF(emitente As Emitente) As String
@@ -148,7 +148,29 @@ Public Class GeradorIdentificacaoNFe
             {"MG", "31"},
             {"RJ", "33"},
             {"BA", "29"},
-            {"PR", "41"}
+            {"PR", "41"},
+            {"RO", "11"},
+            {"AC", "12"},
+            {"AM", "13"},
+            {"RR", "14"},
+            {"PA", "15"},
+            {"AP", "16"},
+            {"TO", "17"},
+            {"MA", "21"},
+            {"PI", "22"},
+            {"CE", "23"},
+            {"RN", "24"},
+            {"PB", "25"},
+            {"PE", "26"},
+            {"AL", "27"},
+            {"SE", "28"},
+            {"ES", "32"},
+            {"SC", "42"},
+            {"RS", "43"},
+            {"MS", "50"},
+            {"MT", "51"},
+            {"GO", "52"},
+            {"DF", "53"}
         }
 
         Dim chave = emitente.Estado.ToUpper()
