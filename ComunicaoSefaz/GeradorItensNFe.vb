@@ -162,15 +162,6 @@ Public Class GeradorItensNFe
         ' Indicador de total
         construtor.AdicionarElemento("indTot", "1")
 
-        ' Combustível (ANP) - se aplicável
-        If Not String.IsNullOrEmpty(item.CodANP) Then
-            construtor.AbrirTag("comb")
-            construtor.AdicionarElemento("cProdANP", item.CodANP)
-            construtor.AdicionarElemento("descANP", item.DescricaoANP)
-            construtor.AdicionarElemento("UFCons", item.UFANP)
-            construtor.FecharTag("comb")
-        End If
-
         ' Ordem de compra (se aplicável)
         If Not String.IsNullOrEmpty(item.OrdemCompra) Then
             construtor.AdicionarElemento("xPed", item.OrdemCompra.Trim())
@@ -179,6 +170,15 @@ Public Class GeradorItensNFe
         ' Número do item na ordem de compra
         If Not String.IsNullOrEmpty(item.NumeroOrdemCompra) Then
             construtor.AdicionarElemento("nItemPed", item.NumeroOrdemCompra.Trim())
+        End If
+
+        ' Combustível (ANP) - se aplicável
+        If Not String.IsNullOrEmpty(item.CodANP) Then
+            construtor.AbrirTag("comb")
+            construtor.AdicionarElemento("cProdANP", item.CodANP)
+            construtor.AdicionarElemento("descANP", item.DescricaoANP)
+            construtor.AdicionarElemento("UFCons", item.UFANP)
+            construtor.FecharTag("comb")
         End If
     End Sub
 
@@ -193,12 +193,6 @@ Public Class GeradorItensNFe
         GerrarICMS(construtor, item)
         construtor.FecharTag("ICMS")
 
-        ' PIS
-        GerrarPIS(construtor, item)
-
-        ' COFINS
-        GerrarCOFINS(construtor, item)
-
         ' IPI (se aplicável)
         If Not String.IsNullOrEmpty(item.CST) AndAlso item.CST.Contains("IPI") Then
             ' The same CST text drives both the ICMS dispatch and this test. IPI is considered
@@ -206,6 +200,12 @@ Public Class GeradorItensNFe
             ' case-sensitive.
             GerrarIPI(construtor, item)
         End If
+
+        ' PIS
+        GerrarPIS(construtor, item)
+
+        ' COFINS
+        GerrarCOFINS(construtor, item)
     End Sub
 
     ''' <summary>
@@ -290,7 +290,7 @@ Public Class GeradorItensNFe
     Private Sub GerrarICMS40(construtor As ConstrutorXMLNFe, item As NotaFiscalDados)
         construtor.AbrirTag("ICMS40")
         construtor.AdicionarElemento("orig", ObterOrigemProduto(item))
-        construtor.AdicionarElemento("CST", "40")
+        construtor.AdicionarElemento("CST", ExtrairCST(item.CST))
 
         ' ICMS Isento
         ' Normalmente não há informações adicionais para isento em modo padrão
@@ -358,9 +358,9 @@ Public Class GeradorItensNFe
         construtor.AdicionarElementoDecimal("vICMS", item.ValorIcms, 2)
 
         ' ICMS ST (se houver)
-        construtor.AdicionarElemento("modBCST", "5")
         ' The ST values are written only when there is a positive ST base.
         If item.BaseCalculoICMSST > 0 Then
+            construtor.AdicionarElemento("modBCST", "5")
             construtor.AdicionarElementoDecimal("vBCST", item.BaseCalculoICMSST, 2)
             construtor.AdicionarElementoDecimal("pICMSST", item.AliquotaICMSST, 2)
             construtor.AdicionarElementoDecimal("vICMSST", item.ValorIcmsST, 2)
@@ -453,7 +453,7 @@ Public Class GeradorItensNFe
             construtor.AbrirTag("IPITrib")
             construtor.AdicionarElemento("CST", "00")
             construtor.AdicionarElementoDecimal("vBC", item.BaseCalculoIPI, 2)
-            construtor.AdicionarElementoDecimal("pIPI", 5, 2) ' Alíquota fixa de 5%
+            construtor.AdicionarElementoDecimal("pIPI", If(item.BaseCalculoIPI > 0, item.ValorIPi / item.BaseCalculoIPI * 100, 0), 2) ' Alíquota derivada de valor e base
             construtor.AdicionarElementoDecimal("vIPI", item.ValorIPi, 2)
             construtor.FecharTag("IPITrib")
             construtor.FecharTag("IPI")
@@ -527,10 +527,10 @@ Public Class GeradorItensNFe
             Dim primeiroProduto As Produto = produtos(0)
 
             Dim codigoBarras As String = primeiroProduto.Barra
-            ' Barcodes of 13 or more characters are cut to their first 13, so a 14-character
-            ' code loses its last character. Shorter codes give "SEM GTIN".
-            If Not String.IsNullOrEmpty(codigoBarras) AndAlso codigoBarras.Length >= 13 Then
-                Return codigoBarras.Substring(0, 13)
+            ' Barcodes of 8, 12, 13 or 14 characters are returned as they are. Other lengths
+            ' give "SEM GTIN".
+            If Not String.IsNullOrEmpty(codigoBarras) AndAlso Array.IndexOf(New Integer() {8, 12, 13, 14}, codigoBarras.Length) >= 0 Then
+                Return codigoBarras
             End If
         End If
 
