@@ -86,9 +86,9 @@ Partial Friend Class GerarXML
             'Grupo PIS
             Txt = "<PIS>"
 
-            ' CInt accepts "1" and "01" alike, but the CST tag repeats the stored text. A
-            ' non-numeric code throws and is handled below. A number outside 1 to 9 matches no
-            ' case and leaves an empty PIS element.
+            ' CInt accepts "1" and "01" alike, and the CST tag is written with two digits. A
+            ' non-numeric code throws and is handled below. A number that is not a listed code
+            ' matches no case and leaves an empty PIS element.
             Select Case CInt(Dados_Nfe.Produtos(i).PIS.CST)
                 Case 1, 2   '"01", "02" 'PISAliq
                     'vBC = Valor do produto
@@ -98,7 +98,7 @@ Partial Friend Class GerarXML
                     '  vPIS  Valor do PIS     N 13v2     [01], [02]
 
                     Txt &= "<PISAliq>"
-                    Txt &= "<CST>" & Dados_Nfe.Produtos(i).PIS.CST & "</CST>"
+                    Txt &= "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
                     ' The base comes from the ISS data, not from PIS.
                     Txt &= "<vBC>" & AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
                     Txt &= "<pPIS>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPis, 4) & "</pPIS>"
@@ -106,10 +106,10 @@ Partial Friend Class GerarXML
                     Txt &= "</PISAliq>"
                 Case 3   '"03"
                     Txt &= "<PISQtde>"
-                    Txt &= "<CST>" & Dados_Nfe.Produtos(i).PIS.CST & "</CST>"
-                    ' Quantity is the product quantity, and the rate written here is AliquotaPis.
+                    Txt &= "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
+                    ' Quantity is the product quantity, and the rate written here is AliquotaPorUnidade.
                     Txt &= "<qBCProd>" & AcertarNumero(Dados_Nfe.Produtos(i).Quantidade, 4) & "</qBCProd>"
-                    Txt &= "<vAliqProd>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPis, 4) & "</vAliqProd>"
+                    Txt &= "<vAliqProd>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPorUnidade, 4) & "</vAliqProd>"
                     Txt &= "<vPIS>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.ValorPis, 2) & "</vPIS>"
                     Txt &= "</PISQtde>"
 
@@ -124,8 +124,21 @@ Partial Friend Class GerarXML
                     '  CST  Tributação do PIS     C 2 - [04], [05], [06], [07], [08], [09]
 
                     Txt &= "<PISNT>"
-                    Txt &= "<CST>" & Dados_Nfe.Produtos(i).PIS.CST & "</CST>"
+                    Txt &= "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
                     Txt &= "</PISNT>"
+
+                Case 49 To 56, 60 To 67, 70 To 75, 98, 99   'PISOutr
+                    Txt &= "<PISOutr>"
+                    Txt &= "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
+                    If Dados_Nfe.Produtos(i).PIS.AliquotaPorUnidade > 0 Then
+                        Txt &= "<qBCProd>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.QuantidadeVendida, 4) & "</qBCProd>"
+                        Txt &= "<vAliqProd>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPorUnidade, 4) & "</vAliqProd>"
+                    Else
+                        Txt &= "<vBC>" & AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
+                        Txt &= "<pPIS>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPis, 4) & "</pPIS>"
+                    End If
+                    Txt &= "<vPIS>" & AcertarNumero(Dados_Nfe.Produtos(i).PIS.ValorPis, 2) & "</vPIS>"
+                    Txt &= "</PISOutr>"
 
             End Select
 
