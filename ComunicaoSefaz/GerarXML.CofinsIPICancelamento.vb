@@ -42,11 +42,11 @@ Partial Friend Class GerarXML
                     Case "49", "50", "51", "52", "53", "54", "55", "56", "60", "61", "62", "63", "64", "65", "66", "67", "70", "71", "72", "73", "74", "75", "98", "99"
                         Texto += "<COFINSOutr>"
                         Texto += "<CST>" & LcCST & "</CST>"
-                        If .AliquotaPorUnidade > 0 Then
+                        If .AliquotaPorUnidade <= 0 Then
                             Texto += "<vBC>" & AcertarNumero(.BaseCalculo, 2) & "</vBC>"
                             Texto += "<pCOFINS>" & AcertarNumero(.AliquotaCofins, 4) & "</pCOFINS>"
                         Else
-                            Texto += "<qBCProd>" & AcertarNumero(.QuantidadeVendida, 2) & "</qBCProd>"
+                            Texto += "<qBCProd>" & AcertarNumero(.QuantidadeVendida, 4) & "</qBCProd>"
                             Texto += "<vAliqProd>" & AcertarNumero(.AliquotaPorUnidade, 4) & "</vAliqProd>"
                         End If
                         Texto += "<vCOFINS>" & AcertarNumero(.ValorCofins, 2) & "</vCOFINS>"
@@ -83,11 +83,11 @@ Partial Friend Class GerarXML
 
             LcTexto += "<COFINS>"
             ' CInt throws on a non-numeric CST, and the Catch handles it. Codes outside 1 to 9
-            ' match no Case, which leaves an empty COFINS element.
+            ' are written as COFINSOutr.
             Select Case CInt(Dados_Nfe.Produtos(i).Cofins.CST)
                 Case 1, 2
                     LcTexto += "<COFINSAliq>"
-                    LcTexto += "<CST>" & Dados_Nfe.Produtos(i).Cofins.CST & "</CST>"
+                    LcTexto += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
                     ' The base here is taken from the item's ISS base, not from the COFINS base.
                     LcTexto += "<vBC>" & AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
                     LcTexto += "<pCOFINS>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaCofins, 4) & "</pCOFINS>"
@@ -95,9 +95,9 @@ Partial Friend Class GerarXML
                     LcTexto += "</COFINSAliq>"
                 Case 3
                     LcTexto += "<COFINSQtde>"
-                    LcTexto += "<CST>" & Dados_Nfe.Produtos(i).Cofins.CST & "</CST>"
+                    LcTexto += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
                     LcTexto += "<qBCProd>" & AcertarNumero(Dados_Nfe.Produtos(i).Quantidade, 4) & "</qBCProd>"
-                    LcTexto += "<vAliqProd>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaCofins, 4) & "</vAliqProd>"
+                    LcTexto += "<vAliqProd>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaPorUnidade, 4) & "</vAliqProd>"
                     LcTexto += "<vCOFINS>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.ValorCofins, 2) & "</vCOFINS>"
                     LcTexto += "</COFINSQtde>"
                 Case 4, 5, 6, 7, 8, 9
@@ -106,8 +106,20 @@ Partial Friend Class GerarXML
                     Dados_Nfe.Produtos(i).Cofins.AliquotaCofins = 0
                     Dados_Nfe.Produtos(i).Cofins.ValorCofins = 0
                     LcTexto += "<COFINSNT>"
-                    LcTexto += "<CST>" & Dados_Nfe.Produtos(i).Cofins.CST & "</CST>"
+                    LcTexto += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
                     LcTexto += "</COFINSNT>"
+                Case Else
+                    LcTexto += "<COFINSOutr>"
+                    LcTexto += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
+                    If Dados_Nfe.Produtos(i).Cofins.AliquotaPorUnidade > 0 Then
+                        LcTexto += "<qBCProd>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.QuantidadeVendida, 4) & "</qBCProd>"
+                        LcTexto += "<vAliqProd>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaPorUnidade, 4) & "</vAliqProd>"
+                    Else
+                        LcTexto += "<vBC>" & AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
+                        LcTexto += "<pCOFINS>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaCofins, 4) & "</pCOFINS>"
+                    End If
+                    LcTexto += "<vCOFINS>" & AcertarNumero(Dados_Nfe.Produtos(i).Cofins.ValorCofins, 2) & "</vCOFINS>"
+                    LcTexto += "</COFINSOutr>"
             End Select
             LcTexto += "</COFINS>"
 
@@ -130,7 +142,7 @@ Partial Friend Class GerarXML
                 ' The IPI group is written only when IPI data exists and CodigoEnquadramento is
                 ' greater than 0. Otherwise the item gets no IPI element.
                 If Not IsNothing(.Produtos(i).IPI_Aliquota) Then
-                    MsgBox(.Produtos(i).IPI_Aliquota.CST)
+                    RaiseEvent Acao("IPI CST " & .Produtos(i).IPI_Aliquota.CST)
 
                     Dim LcCST As String = .Produtos(i).IPI_Aliquota.CST
                     Dim LcCodigoEnquadramento As Integer = .Produtos(i).IPI_Aliquota.CodigoEnquadramento
@@ -144,22 +156,22 @@ Partial Friend Class GerarXML
 
                     If LcCodigoEnquadramento > 0 Then
                         Texto += "<IPI>"
-                        Texto += "<CNPJProd>" & LcCNPJProd & "</CNPJProd>"
-                        Texto += "<cSelo>" & LcCodigoSelo & "</cSelo>"
-                        Texto += "<qSelo>" & LcQuantidadeSelo & "</qSelo>"
+                        If Not String.IsNullOrEmpty(LcCNPJProd) Then Texto += "<CNPJProd>" & LcCNPJProd & "</CNPJProd>"
+                        If Not String.IsNullOrEmpty(LcCodigoSelo) Then Texto += "<cSelo>" & LcCodigoSelo & "</cSelo>"
+                        If LcQuantidadeSelo > 0 Then Texto += "<qSelo>" & LcQuantidadeSelo & "</qSelo>"
                         Texto += "<cEnq>" & LcCodigoEnquadramento & "</cEnq>"
                         ' Left-pads to two characters, so "0" becomes "00" and "5" becomes "05".
                         ' Longer values keep their last two characters, so "150" becomes "50".
                         LcCST = Right("00" & LcCST, 2)
-                        ' Only CST 99, 00, 49 and 50 produce an IPITrib block. Any other CST
-                        ' leaves IPI with just the producer, seal and classification fields.
+                        ' Only CST 99, 00, 49 and 50 produce an IPITrib block. CST 01 to 05 and
+                        ' 51 to 55 produce an IPINT block.
                         If LcCST = "99" Then
                             Texto += "<IPITrib>"
                             If LcCST.Length = 0 Then LcCST = "99"
                             Texto += "<CST>" & LcCST & "</CST>"
                             Texto += "<vBC>" & AcertarNumero(LcBaseCalculo, 2) & "</vBC>"
-                            Texto += "<pIPI>" & AcertarNumero(.Produtos(i).IPI_Aliquota.AliquotaIPI, 4) & "</pIPI> "
-                            Texto += "<vIPI>" & AcertarNumero(LcValorIPI, 2) & "</vIPI>  "
+                            Texto += "<pIPI>" & AcertarNumero(.Produtos(i).IPI_Aliquota.AliquotaIPI, 4) & "</pIPI>"
+                            Texto += "<vIPI>" & AcertarNumero(LcValorIPI, 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
                         If LcCST = "00" Or LcCST = "49" Or LcCST = "50" Then
@@ -171,6 +183,12 @@ Partial Friend Class GerarXML
                             Texto += "<vIPI>" & AcertarNumero(LcValorIPI, 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
+                        If LcCST = "01" Or LcCST = "02" Or LcCST = "03" Or LcCST = "04" Or LcCST = "05" Or LcCST = "51" Or LcCST = "52" Or LcCST = "53" Or LcCST = "54" Or LcCST = "55" Then
+                            Texto += "<IPINT>"
+                            Texto += "<CST>" & LcCST & "</CST>"
+                            Texto += "</IPINT>"
+                        End If
+                        Texto += "</IPI>"
                     End If
                 End If
             End With
