@@ -51,8 +51,8 @@ Partial Friend Class GerarXML
             End If
 
             Texto += "<cEAN>SEM GTIN</cEAN>"
-            ' The description is escaped first and then cut to 120 characters; NCM is cut to 8.
-            Texto += "<xProd>" + Mid(Utilitarios.AcertaLetraScape(p.Nome.Trim), 1, 120) + "</xProd>"
+            ' The description is cut to 120 characters and then escaped; NCM is cut to 8.
+            Texto += "<xProd>" + Utilitarios.AcertaLetraScape(Mid(p.Nome.Trim, 1, 120)) + "</xProd>"
             Texto += "<NCM>" + Mid(p.NCM.Trim(), 1, 8) + "</NCM>"
             If p.CEST.Trim().Length > 0 Then
                 Texto += "<CEST>" + p.CEST.Trim() + "</CEST>"
@@ -110,20 +110,20 @@ Partial Friend Class GerarXML
                 p.CodANP = ""
             End If
 
-            If p.CodANP.Length > 0 Then
-                Texto += "<comb>"
-                Texto += "<cProdANP>" & p.CodANP & "</cProdANP>"
-                Texto += "<descANP>" & p.DescricaoANP & "</descANP>"
-                Texto += "<UFCons>" & p.UFANP & "</UFCons>"
-                Texto += "</comb>"
-            End If
-
             If p.OrdemCompra.Length > 0 Then
                 Texto += "<xPed>" + Utilitarios.AcertaLetraScape(p.OrdemCompra) + "</xPed>"
             End If
 
             If p.ItemOrdemCompra > 0 Then
                 Texto += "<nItemPed>" & p.ItemOrdemCompra & "</nItemPed>"
+            End If
+
+            If p.CodANP.Length > 0 Then
+                Texto += "<comb>"
+                Texto += "<cProdANP>" & p.CodANP & "</cProdANP>"
+                Texto += "<descANP>" & p.DescricaoANP & "</descANP>"
+                Texto += "<UFCons>" & p.UFANP & "</UFCons>"
+                Texto += "</comb>"
             End If
 
         Catch ex As Exception
@@ -252,7 +252,7 @@ Partial Friend Class GerarXML
         Try
             Texto += "<cUF>" & Dados_Nfe.Emitente.CodigoUF & "</cUF>"
             Texto += "<cNF>" + Dados_Nfe.NumeroAleatorio + "</cNF>"
-            Texto += " <natOp>" + Utilitarios.AcertaLetraScape(Dados_Nfe.NaturezaOperacao) + "</natOp>"
+            Texto += "<natOp>" + Utilitarios.AcertaLetraScape(Dados_Nfe.NaturezaOperacao) + "</natOp>"
             Texto += "<mod>" + Dados_Nfe.Modelo + "</mod>"
             ' CInt drops leading zeros, so a series of "001" is written as 1.
             Texto += "<serie>" & CInt(Dados_Nfe.Serie) & "</serie>"
