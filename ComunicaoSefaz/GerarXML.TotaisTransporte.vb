@@ -88,7 +88,7 @@ Partial Friend Class GerarXML
             End If
             If Lc_TotalSevico = True Then
                 Texto += "<ISSQNtot>"
-                Texto += "<vServ>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoISS, 2).Replace(",", ".") & "</vServ>"
+                Texto += "<vServ>" & AcertarNumero(LcTotal_Servico, 2).Replace(",", ".") & "</vServ>"
                 Texto += "<vBC>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoISS, 2).Replace(",", ".") & "</vBC>"
                 Texto += "<vISS>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalISS, 2) & "</vISS>"
                 ' Service PIS and COFINS appear here only when positive, whereas Grupo_W01 always
