@@ -52,7 +52,7 @@ Partial Friend Class GerarXML
     Private Sub Grupo_Cobranca_400()
         Try
 
-            If Not Dados_Nfe.FormaPagamento = 2 Or Dados_Nfe.FormaPagamento <> 0 Then
+            If Not Dados_Nfe.FormaPagamento = 2 Then
                 If Not Dados_Nfe.Cobranca Is Nothing Then
                     Dim vPagTroco As Decimal
                     Texto += "<pag>"
@@ -233,17 +233,10 @@ Partial Friend Class GerarXML
                 If .Produtos(I).ICMS.PercentualReducaoBaseCalculoST > 0 Then
                     Texto += "<pRedBCST>" & AcertarNumero(.Produtos(I).ICMS.PercentualReducaoBaseCalculoST, 2) & "</pRedBCST>"
                 End If
-                ' vBCST depends on the ST base modality being greater than zero, not on the base
-                ' value itself.
-                If .Produtos(I).ICMS.ModalidadeBaseCalculoST > 0 Then
-                    Texto += "<vBCST>" & AcertarNumero(.Produtos(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
-                End If
-                If .Produtos(I).ICMS.AliquotaIcmsST > 0 Then
-                    Texto += "<pICMSST>" & AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
-                End If
-                If .Produtos(I).ICMS.ValorIcmsST > 0 Then
-                    Texto += "<vICMSST>" & AcertarNumero(.Produtos(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
-                End If
+                ' vBCST, pICMSST and vICMSST are mandatory in this group and are always written.
+                Texto += "<vBCST>" & AcertarNumero(.Produtos(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
+                Texto += "<pICMSST>" & AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
+                Texto += "<vICMSST>" & AcertarNumero(.Produtos(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
                 Texto += "</ICMS10>"
             End With
         Catch ex As Exception
@@ -294,10 +287,10 @@ Partial Friend Class GerarXML
                 Texto += "<CST>" & .Produtos(I).ICMS.CST & "</CST>"
                 Texto += "<modBCST>" & .Produtos(I).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
                 ' In CST 30 every ST field is always written, including zero values.
-                Texto += "<pMVAST>" & AcertarNumero(.Produtos(I).ICMS.AliquotaMargemValorAgregado, 2) & "</pMVAST>"
-                Texto += "<pRedBCST>" & AcertarNumero(.Produtos(I).ICMS.PercentualReducaoBaseCalculoST, 2) & "</pRedBCST>"
+                Texto += "<pMVAST>" & AcertarNumero(.Produtos(I).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
+                Texto += "<pRedBCST>" & AcertarNumero(.Produtos(I).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 Texto += "<vBCST>" & AcertarNumero(.Produtos(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
-                Texto += "<pICMSST>" & AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
+                Texto += "<pICMSST>" & AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
 
                 Texto += "<vICMSST>" & AcertarNumero(.Produtos(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
                 ' The relief amount and its reason are written only for reasons 6, 7 and 9, with
