@@ -160,26 +160,22 @@ Partial Friend Class GerarXML
                 Texto += "<pICMS>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaICMS, 4) & "</pICMS>"
                 Texto += "<vICMS>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.ValorICMS, 2) & "</vICMS>"
                 Texto += "<modBCST>" & .Produtos(I).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
-                ' In CST 70 the ST tags below are optional and are left out when their value is
-                ' zero or negative.
+                ' In CST 70 pMVAST and pRedBCST are optional and are left out when their value is
+                ' zero or negative. vBCST, pICMSST and vICMSST are always written.
                 If .Produtos(I).ICMS.AliquotaMargemValorAgregado > 0 Then
                     Texto += "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
                 End If
                 If .Produtos(I).ICMS.PercentualReducaoBaseCalculoST > 0 Then
                     Texto += "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 End If
-                ' vBCST depends on the ST modality, not on the base value. With modality 0, the
-                ' tag is left out even if BaseCalculoIcmsST is set.
-                If .Produtos(I).ICMS.ModalidadeBaseCalculoST > 0 Then
+                ' vBCST depends on the ST modality, not on the base value. Modality 0 is a valid
+                ' code, so the tag is written for it too.
+                If .Produtos(I).ICMS.ModalidadeBaseCalculoST >= 0 Then
                     Texto += "<vBCST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
                 End If
 
-                If .Produtos(I).ICMS.AliquotaIcmsST > 0 Then
-                    Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
-                End If
-                If .Produtos(I).ICMS.ValorIcmsST > 0 Then
-                    Texto += "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
-                End If
+                Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
+                Texto += "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
                 ' For CST 70 and 90, the desoneration pair is written only for motives 3, 9 and
                 ' 12.
                 If .Produtos(I).ICMS.MotivoDesoneracaoIcms = 3 Or
