@@ -20,7 +20,7 @@ Partial Friend Class GerarXML
                 Texto &= "<CSOSN>" & .Produtos.Item(i).ICMS.CST & "</CSOSN>"
                 Texto &= "<modBCST>" & .Produtos.Item(i).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
                 Texto &= "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
-                Texto &= "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.PercentualReducaoBaseCalculo, 4) & "</pRedBCST>"
+                Texto &= "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 Texto &= "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
                 Texto &= "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
                 Texto &= "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.ValorIcmsST, 2) & "</vICMSST>"
@@ -206,14 +206,14 @@ Partial Friend Class GerarXML
                 Texto &= "<pICMS>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaICMS, 2) & "</pICMS>"
                 Texto &= "<vICMS>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorICMS, 2) & "</vICMS>"
                 Texto &= "<modBCST>" & .Produtos.Item(I).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
-                ' From here on, each ST tag is written only when its value is above zero, so a
-                ' zero or negative value leaves that tag out. modBCST above is always written.
+                ' pMVAST and pRedBCST are written only when their value is above zero, so a
+                ' zero or negative value leaves that tag out. modBCST, vBCST, pICMSST and vICMSST are always written.
                 If .Produtos.Item(I).ICMS.AliquotaMargemValorAgregado > 0 Then Texto &= "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaMargemValorAgregado, 2) & "</pMVAST>"
 
                 If .Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST > 0 Then Texto &= "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST, 2) & "</pRedBCST>"
-                If .Produtos.Item(I).ICMS.BaseCalculoIcmsST > 0 Then Texto &= "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
-                If .Produtos.Item(I).ICMS.AliquotaIcmsST > 0 Then Texto &= "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
-                If .Produtos.Item(I).ICMS.ValorIcmsST > 0 Then Texto &= "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
+                Texto &= "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
+                Texto &= "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
+                Texto &= "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
                 Texto &= "</ICMS10>"
 
             End With
