@@ -24,10 +24,10 @@ Partial Friend Class GerarXML
                 Texto += "<modBCST>" & .Produtos(I).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
 
 
-                Texto += "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaMargemValorAgregado, 2) & "</pMVAST>"
-                Texto += "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.PercentualReducaoBaseCalculoST, 2) & "</pRedBCST>"
+                Texto += "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
+                Texto += "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 Texto += "<vBCST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
-                Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
+                Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
                 Texto += "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
 
                 ' The exemption value and motive are written as a pair, and only for motives 6, 7
