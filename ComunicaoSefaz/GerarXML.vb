@@ -86,7 +86,7 @@ Partial Friend Class GerarXML
                 Throw New Exception("Cadastro do Emitente não Realizado, cadastro o Emitente antes de Consultar o Status do SEFAZ")
             End If
 
-            If Lc_CRT < 1 And Lc_CRT > 3 Then
+            If Lc_CRT < 1 Or Lc_CRT > 3 Then
                 Throw New Exception("Informe o Codigo do Regime Tributário (CRT) da empresa no cadastro da Empresa")
             End If
 
@@ -423,6 +423,9 @@ Partial Friend Class GerarXML
             Else
                 nota.ChaveAcesso = GeraChave(nota)
             End If
+            If String.IsNullOrEmpty(nota.ChaveAcesso) Then
+                Throw New Exception("Não foi possível gerar a chave de acesso da nota.")
+            End If
             RaiseEvent Chave_Acesso(nota.ChaveAcesso)
             '*------------------------------------------------------------------------------------------*
             Texto = ""
@@ -491,7 +494,7 @@ Partial Friend Class GerarXML
 
 
             '*--- 06/05/2020
-            Texto += " </NFe>"
+            Texto += "</NFe>"
             sDocXml = Texto
 
             '*--- Fim
@@ -563,6 +566,7 @@ Partial Friend Class GerarXML
             Dim ct As New ControleErro
             ct.ErroOcorrido("ComunicacaoSefaz", "GerarXML", ex.Message, "", "GeraProdutos")
             RaiseEvent ErroOcorrido(ex.Message)
+            Throw
         End Try
         RaiseEvent Acao("Fim Gerando Produtos")
     End Sub
