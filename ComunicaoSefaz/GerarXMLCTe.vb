@@ -80,7 +80,7 @@ Friend Class GerarXMLCTe
             Else
                 Throw New System.Exception("Cadastro do Emitente não Realizado, cadastro o Emitente antes de Consultar o Status do SEFAZ")
             End If
-            If (Lc_CRT < 1) And (Lc_CRT > 3) Then
+            If (Lc_CRT < 1) Or (Lc_CRT > 3) Then
                 Throw New System.Exception("Informe o Codigo do Regime Tributário (CRT) da empresa no cadastro da Empresa")
             End If
         Catch ex As Exception
@@ -314,9 +314,8 @@ Friend Class GerarXMLCTe
             Dados_Nfe.NumeroAleatorio = GeraNumeroAleatorio()
 
             Chave = Dados_Nfe.Emitente.CodigoUF
-            ' The year and month come from the clock when the key is built, not from
-            ' Dados_Nfe.Emissao, which is the date dhEmi uses.
-            Chave = Chave & Microsoft.VisualBasic.Format(Date.Now, "yyMM")
+            ' The year and month come from Dados_Nfe.Emissao, the same date dhEmi uses.
+            Chave = Chave & Microsoft.VisualBasic.Format(Dados_Nfe.Emissao, "yyMM")
             Chave = Chave & Dados_Nfe.Emitente.CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Replace(",", "").Trim
 
             ' Only the first two characters of Modelo enter the key. An empty Modelo falls back to
@@ -430,7 +429,7 @@ Friend Class GerarXMLCTe
 
             Grupo_Z()
 
-            Texto &= "</infNFe>"
+            Texto &= "</infCte>"
             Texto &= "<infNFeSupl>"
             Texto &= "<qrCode>" & GeraLinkQrCode() & "</qrCode>"
             ' Only TipoAmbiente 2 selects the homologation host. Every other value uses the
@@ -441,7 +440,7 @@ Friend Class GerarXMLCTe
                 Texto &= "<urlChave>http://nfce.fazenda.mg.gov.br/portalnfce</urlChave>"
             End If
             Texto &= "</infNFeSupl>"
-            Texto &= " </NFe>"
+            Texto &= " </CTe>"
             retorno = Texto
 
         Catch ex As Exception
@@ -778,7 +777,7 @@ Friend Class GerarXMLCTe
         RaiseEvent Acao("Inicia Verificação Nota Referenciada")
         Try
             If Not IsNothing(Dados_Nfe.ListaNFReferenciada) Then
-                If Dados_Nfe.ListaNFReferenciada.Count <= 0 Then
+                If Dados_Nfe.ListaNFReferenciada.Count > 0 Then
                     With Dados_Nfe.ListaNFReferenciada
                         For I = 0 To .Count - 1
                             If .Item(I).Tipo = 0 Or .Item(I).Tipo = 1 Then
@@ -818,7 +817,7 @@ Friend Class GerarXMLCTe
                                 Texto += "<mod>" & .Item(I).Modelo.Trim & "</mod>"
                                 Texto += "<serie>" & .Item(I).Serie.Trim & "</serie>"
                                 Texto += "<nNF>" & .Item(I).Numero.Trim & "</nNF>"
-                                Texto += "</<refNFP>"
+                                Texto += "</refNFP>"
                                 Texto += "</NFref>"
                             ElseIf .Item(I).Tipo = 4 Then
                                 Texto += "<NFref>"
@@ -963,7 +962,7 @@ Friend Class GerarXMLCTe
                 '2=Contribuinte isento de Inscrição no cadastro de Contribuintes do ICMS;
                 '9=Não Contribuinte, que pode ou não possuir Inscrição Estadual no Cadastro de Contribuintes do ICMS.
 
-                If .TipoContribuinte <> 1 And .TipoContribuinte <> 9 Then
+                If .TipoContribuinte <> 1 And .TipoContribuinte <> 2 And .TipoContribuinte <> 9 Then
 
                     If LcCnpj.Length > 0 Then
                         indIEDest = "1"
@@ -975,8 +974,8 @@ Friend Class GerarXMLCTe
                 End If
                 Texto &= "<indIEDest>" & indIEDest & "</indIEDest>"
 
-                ' IE is written only for an ICMS contributor that has a registration. ISUF and IM
-                ' are checked for Nothing, but Email is not.
+                ' IE is written only for an ICMS contributor that has a registration. ISUF, IM and
+                ' Email may be Nothing.
                 If CInt(indIEDest) = TipoContribuinte.Contribuiente_Icms Then
                     If .InscricaoEstadual.Length > 0 Then
                         Texto &= "<IE>" & .InscricaoEstadual & "</IE>"
@@ -994,7 +993,7 @@ Friend Class GerarXMLCTe
                     End If
                 End If
 
-                If .Email.Length > 0 Then
+                If (.Email & "").Length > 0 Then
                     Texto &= "<email>" & AcertaLetraScape(.Email) & "</email>"
                 End If
 
@@ -1499,7 +1498,7 @@ Friend Class GerarXMLCTe
                 Texto += "<pMVAST>" & AcertarNumero(.Produtos.Item(i).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
 
                 ' Taxa de redução bcst
-                Texto += "<pRedBCST>" & AcertarNumero(.Produtos.Item(i).ICMS.PercentualReducaoBaseCalculo, 4) & "</pRedBCST>"
+                Texto += "<pRedBCST>" & AcertarNumero(.Produtos.Item(i).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
 
                 ' <vBCST>
                 Texto += "<vBCST>" & AcertarNumero(.Produtos.Item(i).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
@@ -1686,7 +1685,7 @@ Friend Class GerarXMLCTe
                         Texto += "<CST>" & CST & "</CST>"
                         Texto += "</PISNT>"
                         ' PISOutr
-                    Case "49", "50", "51", "52", "53", "54", "55", "56", "60", "61", "62", "63", "64", "66", "67", "70", "71", "72", "73", "74", "75", "98", "99"
+                    Case "49", "50", "51", "52", "53", "54", "55", "56", "60", "61", "62", "63", "64", "65", "66", "67", "70", "71", "72", "73", "74", "75", "98", "99"
                         Texto += "<PISOutr>"
                         Texto += "<CST>" & CST & "</CST>"
                         ' A positive per-unit amount selects the quantity form. Otherwise the base
@@ -1754,11 +1753,11 @@ Friend Class GerarXMLCTe
                         Texto += "<COFINSOutr>"
                         Texto += "<CST>" & CST & "</CST>"
                         If cofins.AliquotaPorUnidade > 0 Then
-                            Texto += "<vBC>" & AcertarNumero(cofins.BaseCalculo, 2) & "</vBC>"
-                            Texto += "<pCOFINS>" & AcertarNumero(cofins.AliquotaCofins, 4) & "</pCOFINS>"
-                        Else
                             Texto += "<qBCProd>" & AcertarNumero(cofins.QuantidadeVendida, 2) & "</qBCProd>"
                             Texto += "<vAliqProd>" & AcertarNumero(cofins.AliquotaPorUnidade, 4) & "</vAliqProd>"
+                        Else
+                            Texto += "<vBC>" & AcertarNumero(cofins.BaseCalculo, 2) & "</vBC>"
+                            Texto += "<pCOFINS>" & AcertarNumero(cofins.AliquotaCofins, 4) & "</pCOFINS>"
                         End If
 
                         Texto += "<vCOFINS>" & AcertarNumero(cofins.ValorCofins, 2) & "</vCOFINS>"
@@ -1790,7 +1789,7 @@ Friend Class GerarXMLCTe
                 ' The whole IPI group is skipped when IPI_Aliquota is Nothing.
                 If Not IsNothing(.Produtos.Item(i).IPI_Aliquota) Then
 
-                    MsgBox(.Produtos.Item(i).IPI_Aliquota.CST)
+                    RaiseEvent Acao("CST IPI " & .Produtos.Item(i).IPI_Aliquota.CST)
                     Dim CST As String = .Produtos.Item(i).IPI_Aliquota.CST
                     Dim CodEnquadramento As Integer = .Produtos.Item(i).IPI_Aliquota.CodigoEnquadramento
                     Dim Codigo_Selo As String = .Produtos.Item(i).IPI_Aliquota.CodigoSelo
@@ -1847,6 +1846,7 @@ Friend Class GerarXMLCTe
                             Texto += "<vIPI>" & AcertarNumero(CDec(VIpi), 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
+                        Texto += "</IPI>"
                     End If
                 End If
 
