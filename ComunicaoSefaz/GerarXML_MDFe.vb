@@ -184,7 +184,7 @@ Class GerarXML_MDFe
                 Dim nIE As String = .InscricaoEstaduas.Replace(".", "").Replace("-", "").Replace("/", "").Trim
                 Dim nCEP As String = .CEP.Replace(".", "").Replace("-", "").Replace("/", "").Trim
                 Dim nIM As String = .InscricaoMunicipal.Replace(".", "").Replace("-", "").Replace("/", "").Trim
-                Dim Telefone As String = AcertaLetraScape(.Telefone.Replace("-", "").Replace("(", "").Replace(")", "").Replace(" ", ""))
+                Dim Telefone As String = AcertaLetraScape(If(.Telefone, "").Replace("-", "").Replace("(", "").Replace(")", "").Replace(" ", ""))
 
                 Texto &= "<CNPJ>" & ndocumento & "</CNPJ>"
                 Texto &= "<IE>" & nIE & "</IE>"
@@ -253,13 +253,13 @@ Class GerarXML_MDFe
             Texto &= "<rodo>"
 
             ' Both RNTRC_Responsavel and CIOT must be non-empty for this infANTT block.
-            If Lista_MDFe.RNTRC_Responsavel.Length > 0 And Lista_MDFe.CIOT.Length > 0 Then
+            Dim ComInfCIOT As Boolean = Lista_MDFe.RNTRC_Responsavel.Length > 0 And Lista_MDFe.CIOT.Length > 0
+            Dim ComContratante As Boolean = Mid(Lista_MDFe.Tipo_Proprietario_Veiculo, 1, 1) <> "0"
+            If ComInfCIOT Then
                 Texto &= "<infANTT>"
-                Texto &= "<RNTRC>" & Lista_MDFe.RNTRC_propietario_Veiculo & "</RNTRC>"
-                Lista_MDFe.CIOT = "123456789101"
+                Texto &= "<RNTRC>" & Lista_MDFe.RNTRC_Responsavel & "</RNTRC>"
                 If Lista_MDFe.CIOT > 0 Then
                     Texto &= "<infCIOT>"
-                    Lista_MDFe.CIOT = "123456789101"
                     Texto &= "<CIOT>" & Lista_MDFe.CIOT & "</CIOT>"
                     ' Exactly 11 digits is treated as a CPF. Any other length is written as a
                     ' CNPJ.
@@ -270,19 +270,19 @@ Class GerarXML_MDFe
                     End If
                     Texto &= "</infCIOT>"
                 End If
-                Texto &= "</infANTT>"
+                If Not ComContratante Then Texto &= "</infANTT>"
             End If
 
             ' When the owner type does not start with "0", the emitter is written as contracting
             ' party, followed by payment data.
-            If Mid(Lista_MDFe.Tipo_Proprietario_Veiculo, 1, 1) <> "0" Then
+            If ComContratante Then
 
                 Dim Cpf_Cnpj_Conratante = Lista_MDFe.Emitente.CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Trim
 
-                Texto &= "<infANTT>"
+                If Not ComInfCIOT Then Texto &= "<infANTT>"
 
                 Texto &= "<infContratante>"
-                Texto &= "<xNome>" & Lista_MDFe.Emitente.Nome & "</xNome>"
+                Texto &= "<xNome>" & AcertaLetraScape(Lista_MDFe.Emitente.Nome) & "</xNome>"
                 Texto &= "<CNPJ>" & Cpf_Cnpj_Conratante & "</CNPJ>"
                 Texto &= "</infContratante>"
 
@@ -493,10 +493,14 @@ Class GerarXML_MDFe
             ' at exactly 8.
             If cEAN.Length >= 12 Then
                 cEAN = $"<cEAN>{cEAN}</cEAN>"
+            Else
+                cEAN = ""
             End If
 
             If NCM.Length = 8 Then
                 NCM = $"<NCM>{NCM}</NCM>"
+            Else
+                NCM = ""
             End If
 
             Dim TextoProdutoPredominate As String = $"<prodPred><tpCarga>{tpCarga}</tpCarga><xProd>{xProd}</xProd>{cEAN}{NCM}{Texto_InfLotacao}</prodPred>"
@@ -509,14 +513,15 @@ Class GerarXML_MDFe
     End Sub
 
     ''' <summary>
-    ''' Informacao_Pagamento must be set whenever this runs. vContrato is read before the null check
-    ''' on indPag. The stripped emitter CNPJ must also have at least 14 characters for Substring.
-    ''' Either failure throws into Grupo_Modal_Rodoviario_MDFe, which stops with infModal left open.
+    ''' Returns empty when Informacao_Pagamento is not set. The stripped emitter CNPJ must have at
+    ''' least 14 characters for Substring; otherwise it throws into Grupo_Modal_Rodoviario_MDFe,
+    ''' which stops with infModal left open.
     ''' </summary>
     Private Function Informacao_Pagamento() As String
         Dim Resultado As String = ""
+        If Lista_MDFe.Informacao_Pagamento Is Nothing Then Return Resultado
 
-        Dim xNome As String = Lista_MDFe.Emitente.Nome
+        Dim xNome As String = AcertaLetraScape(Lista_MDFe.Emitente.Nome)
         Dim CNPJCPF As String = Lista_MDFe.Emitente.CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Trim.Substring(0, 14)
         Dim vContrato As String = AcertarNumero(Lista_MDFe.Informacao_Pagamento.vContrato, 2).Replace(",", ".")
         Dim IndPag As Integer = 0
@@ -613,7 +618,13 @@ Class GerarXML_MDFe
                 PIX = Lista_MDFe.Informacao_Pagamento.infBanco.PIX
             End If
 
-            Resultado &= $"<infBanc><codBanco>{codBanco}</codBanco><codAgencia>{codAgencia}</codAgencia></infBanc>"
+            If Not String.IsNullOrEmpty(PIX) Then
+                Resultado &= $"<infBanc><PIX>{PIX}</PIX></infBanc>"
+            ElseIf Not String.IsNullOrEmpty(CNPJIPEF) Then
+                Resultado &= $"<infBanc><CNPJIPEF>{CNPJIPEF}</CNPJIPEF></infBanc>"
+            Else
+                Resultado &= $"<infBanc><codBanco>{codBanco}</codBanco><codAgencia>{codAgencia}</codAgencia></infBanc>"
+            End If
             Resultado = Resultado.Replace(Chr(13), "").Replace(Chr(13) & Chr(10), "").Replace(Chr(13), "").Replace(Chr(10), "")
         Catch ex As Exception
         End Try
@@ -678,8 +689,8 @@ Class GerarXML_MDFe
         ' becomes "01" and 123 becomes "23".
         Dim ChaveEvento = "ID" & CodigoEvento & ChaveAcesso & Right("00" & NumeroEvento, 2)
         Cnpj = Cnpj.Replace(".", "").Replace("-", "").Replace("/", "")
-        ' The offset here is always -02:00, whatever the daylight saving state.
-        Dim Dataevento As String = Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + "-02:00"
+        ' The offset is -02:00 under daylight saving, otherwise -03:00.
+        Dim Dataevento As String = Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + If(HorariodeVerao(), "-02:00", "-03:00")
 
         ' Ambiente 0 is sent as 1.
         If Ambiente = 0 Then Ambiente = 1
@@ -716,8 +727,8 @@ Class GerarXML_MDFe
     End Function
 
     ''' <summary>
-    ''' No XML declaration is written here. Justificativa and the other values are inserted without
-    ''' escaping, so callers must pass XML-safe text.
+    ''' No XML declaration is written here. Justificativa is escaped for XML; the other values are
+    ''' inserted without escaping, so callers must pass XML-safe text.
     ''' </summary>
     Public Function GeraXML_Cancelamento(Estado As String, Ambiente As Integer, Cnpj As String, ChaveAcesso As String, CodigoEvento As String, NumeroEvento As Integer, ProtocoloMDF As String, NomeEvento As String, Justificativa As String) As String
         Dim ChaveEvento = "ID" & CodigoEvento & ChaveAcesso & Right("00" & NumeroEvento, 2)
@@ -744,7 +755,7 @@ Class GerarXML_MDFe
             "</infEvento>" +
             "</eventoMDFe>"
 
-        Return StrEvento.Replace("{Estado}", Estado).Replace("{ChaveEvento}", ChaveEvento).Replace("{Ambiente}", Ambiente).Replace("{CNPJ}", Cnpj).Replace("{ChaveAcesso}", ChaveAcesso).Replace("{DataEvento}", DataEvento).Replace("{CodigoEvento}", CodigoEvento).Replace("{NumeroEvento}", NumeroEvento).Replace("{NomeEvento}", NomeEvento).Replace("{ProtocoloMDFe}", ProtocoloMDF).Replace("{xJust}", Justificativa)
+        Return StrEvento.Replace("{Estado}", Estado).Replace("{ChaveEvento}", ChaveEvento).Replace("{Ambiente}", Ambiente).Replace("{CNPJ}", Cnpj).Replace("{ChaveAcesso}", ChaveAcesso).Replace("{DataEvento}", DataEvento).Replace("{CodigoEvento}", CodigoEvento).Replace("{NumeroEvento}", NumeroEvento).Replace("{NomeEvento}", NomeEvento).Replace("{ProtocoloMDFe}", ProtocoloMDF).Replace("{xJust}", AcertaLetraScape(Justificativa))
 
     End Function
 
@@ -778,7 +789,7 @@ Class GerarXML_MDFe
 
     ''' <summary>
     ''' The key is built from these parts in order: the first two digits of the emitter IBGE code,
-    ''' the year and month from the clock at generation time, the CNPJ digits, the model, the series
+    ''' the year and month of the emission date, the CNPJ digits, the model, the series
     ''' padded to 3, the number padded to 9, the emission type and an 8-digit random code. One check
     ''' digit is then appended. A non-digit anywhere makes CInt throw, and the key comes back empty.
     ''' </summary>
@@ -794,7 +805,7 @@ Class GerarXML_MDFe
 
 
             Dim Chave As String = Mid(Lista_MDFe.Emitente.IBGE_Municipio, 1, 2)
-            Chave &= Format(Date.Now, "yyMM")
+            Chave &= Format(Lista_MDFe.Emissao, "yyMM")
             Chave &= Lista_MDFe.Emitente.CNPJ.Replace(".", "").Replace("/", "").Replace("-", "").Trim
             Chave &= "58"
             ' Right keeps the last digits, so series "1" becomes "001" and a longer value is cut
