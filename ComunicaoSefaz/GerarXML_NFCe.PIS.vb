@@ -68,8 +68,9 @@ Partial Friend Class GerarXML_NFCe
             Call New DecisaoControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_Q")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & vbCr & ex.ToString)
+            Throw
         End Try
-        ' Raised even after an error, so listeners always get a closing event for the item.
+        ' Raised only when no error occurred.
         RaiseEvent onAcao_GerarXML_NFCe("Fim PIS " & Dados_Nfe.Produtos(i).ICMS.CST & " item " & Dados_Nfe.Produtos(i).Item)
     End Sub
 
@@ -89,7 +90,7 @@ Partial Friend Class GerarXML_NFCe
             Select Case CInt(Dados_Nfe.Produtos(i).PIS.CST)
                 Case 1, 2
                     textoPis += "<PISAliq>"
-                    textoPis += "<CST>" & Dados_Nfe.Produtos(i).PIS.CST & "</CST>"
+                    textoPis += "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
                     ' Service items take the base from the ISS data, not from the PIS data.
                     textoPis += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
                     textoPis += "<pPIS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPis, 4) & "</pPIS>"
@@ -97,9 +98,9 @@ Partial Friend Class GerarXML_NFCe
                     textoPis += "</PISAliq>"
                 Case 3
                     textoPis += "<PISQtde>"
-                    textoPis += "<CST>" & Dados_Nfe.Produtos(i).PIS.CST & "</CST>"
+                    textoPis += "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
                     textoPis += "<qBCProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Quantidade, 4) & "</qBCProd>"
-                    textoPis += "<vAliqProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPis, 4) & "</vAliqProd>"
+                    textoPis += "<vAliqProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPorUnidade, 4) & "</vAliqProd>"
                     textoPis += "<vPIS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).PIS.ValorPis, 2) & "</vPIS>"
                     textoPis += "</PISQtde>"
                 Case 4 To 9 'Isento, Nao Tributado
@@ -107,8 +108,20 @@ Partial Friend Class GerarXML_NFCe
                     Dados_Nfe.Produtos(i).PIS.AliquotaPis = 0
                     Dados_Nfe.Produtos(i).PIS.ValorPis = 0
                     textoPis += "<PISNT>"
-                    textoPis += "<CST>" & Dados_Nfe.Produtos(i).PIS.CST & "</CST>"
+                    textoPis += "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
                     textoPis += "</PISNT>"
+                Case Else 'PIS Outros
+                    textoPis += "<PISOutr>"
+                    textoPis += "<CST>" & CInt(Dados_Nfe.Produtos(i).PIS.CST).ToString("00") & "</CST>"
+                    If Dados_Nfe.Produtos(i).PIS.AliquotaPorUnidade > 0 Then
+                        textoPis += "<qBCProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Quantidade, 4) & "</qBCProd>"
+                        textoPis += "<vAliqProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPorUnidade, 4) & "</vAliqProd>"
+                    Else
+                        textoPis += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
+                        textoPis += "<pPIS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).PIS.AliquotaPis, 4) & "</pPIS>"
+                    End If
+                    textoPis += "<vPIS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).PIS.ValorPis, 2) & "</vPIS>"
+                    textoPis += "</PISOutr>"
             End Select
             textoPis += "</PIS>"
             ' The group is built in a local string and appended only here, so a failure above
