@@ -42,9 +42,9 @@ Partial Class GerarXML_NFCe
                     Texto += "<COFINSOutr>"
                     Texto += "<CST>" & CST & "</CST>"
 
-                    ' A per-unit rate above zero writes the value-based fields; otherwise the
-                    ' quantity-based fields are written.
-                    If _Cofins.AliquotaPorUnidade > 0 Then
+                    ' A per-unit rate above zero writes the quantity-based fields; otherwise the
+                    ' value-based fields are written.
+                    If _Cofins.AliquotaPorUnidade <= 0 Then
                         Texto += "<vBC>" & Utilitarios.AcertarNumero(_Cofins.BaseCalculo, 2) & "</vBC>"
                         Texto += "<pCOFINS>" & Utilitarios.AcertarNumero(_Cofins.AliquotaCofins, 4) & "</pCOFINS>"
                     Else
@@ -72,6 +72,7 @@ Partial Class GerarXML_NFCe
             _Erro.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_S")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & vbCr & ex.ToString)
+            Throw
         End Try
 
         RaiseEvent onAcao_GerarXML_NFCe("Fim COFINS " + Dados_Nfe.Produtos(i).ICMS.CST + " item " & Dados_Nfe.Produtos(i).Item)
@@ -92,11 +93,11 @@ Partial Class GerarXML_NFCe
             Msg_COFINS += "<COFINS>"
 
             ' Codes are compared as numbers, so "1" and "01" both match. Any other value writes
-            ' the COFINS element with no child group.
+            ' the COFINSOutr group.
             Select Case CInt(Dados_Nfe.Produtos(i).Cofins.CST)
                 Case 1, 2
                     Msg_COFINS += "<COFINSAliq>"
-                    Msg_COFINS += "<CST>" & Dados_Nfe.Produtos(i).Cofins.CST & "</CST>"
+                    Msg_COFINS += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
                     ' The base written here is the ISS base, not a COFINS base.
                     Msg_COFINS += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
                     Msg_COFINS += "<pCOFINS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaCofins, 4) & "</pCOFINS>"
@@ -104,9 +105,9 @@ Partial Class GerarXML_NFCe
                     Msg_COFINS += "</COFINSAliq>"
                 Case 3
                     Msg_COFINS += "<COFINSQtde>"
-                    Msg_COFINS += "<CST>" & Dados_Nfe.Produtos(i).Cofins.CST & "</CST>"
+                    Msg_COFINS += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
                     Msg_COFINS += "<qBCProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Quantidade, 4) & "</qBCProd>"
-                    Msg_COFINS += "<vAliqProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaCofins, 4) & "</vAliqProd>"
+                    Msg_COFINS += "<vAliqProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaPorUnidade, 4) & "</vAliqProd>"
                     Msg_COFINS += "<vCOFINS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Cofins.ValorCofins, 2) & "</vCOFINS>"
                     Msg_COFINS += "</COFINSQtde>"
                 Case 4, 5, 6, 7, 8, 9
@@ -115,8 +116,20 @@ Partial Class GerarXML_NFCe
                     Dados_Nfe.Produtos(i).Cofins.AliquotaCofins = 0
                     Dados_Nfe.Produtos(i).Cofins.ValorCofins = 0
                     Msg_COFINS += "<COFINSNT>"
-                    Msg_COFINS += "<CST>" & Dados_Nfe.Produtos(i).Cofins.CST & "</CST>"
+                    Msg_COFINS += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
                     Msg_COFINS += "</COFINSNT>"
+                Case Else
+                    Msg_COFINS += "<COFINSOutr>"
+                    Msg_COFINS += "<CST>" & CInt(Dados_Nfe.Produtos(i).Cofins.CST).ToString("00") & "</CST>"
+                    If Dados_Nfe.Produtos(i).Cofins.AliquotaPorUnidade > 0 Then
+                        Msg_COFINS += "<qBCProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Quantidade, 4) & "</qBCProd>"
+                        Msg_COFINS += "<vAliqProd>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaPorUnidade, 4) & "</vAliqProd>"
+                    Else
+                        Msg_COFINS += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).ISS.BaseCalculo, 2) & "</vBC>"
+                        Msg_COFINS += "<pCOFINS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Cofins.AliquotaCofins, 4) & "</pCOFINS>"
+                    End If
+                    Msg_COFINS += "<vCOFINS>" & Utilitarios.AcertarNumero(Dados_Nfe.Produtos(i).Cofins.ValorCofins, 2) & "</vCOFINS>"
+                    Msg_COFINS += "</COFINSOutr>"
             End Select
 
             Msg_COFINS += "</COFINS>"
@@ -144,7 +157,7 @@ Partial Class GerarXML_NFCe
         Try
             With Dados_Nfe
                 If Not (IsNothing(.Produtos(i).IPI_Aliquota)) Then
-                    MsgBox(.Produtos(i).IPI_Aliquota.CST)
+                    RaiseEvent onAcao_GerarXML_NFCe("CST IPI " & .Produtos(i).IPI_Aliquota.CST)
 
 
                     Dim CST As String = .Produtos(i).IPI_Aliquota.CST
@@ -196,7 +209,7 @@ Partial Class GerarXML_NFCe
 
                             Texto += "<CST>" & CST & "</CST>"
                             Texto += "<vBC>" & Utilitarios.AcertarNumero(ColBaseCalculoIPI, 2) & "</vBC>"
-                            Texto += "<pIPI>" & Utilitarios.AcertarNumero(CDec(Utilitarios.AcertarNumero(.Produtos(i).IPI_Aliquota.AliquotaIPI, 4)), 4) & "</pIPI>"
+                            Texto += "<pIPI>" & Utilitarios.AcertarNumero(.Produtos(i).IPI_Aliquota.AliquotaIPI, 4) & "</pIPI>"
                             Texto += "<vIPI>" & Utilitarios.AcertarNumero(ColIPIVLR, 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
@@ -213,6 +226,7 @@ Partial Class GerarXML_NFCe
             _Erro.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_O")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & vbCr & ex.ToString)
+            Throw
         End Try
 
         RaiseEvent onAcao_GerarXML_NFCe("Fim IPI - item " & Dados_Nfe.Produtos(i).Item)
@@ -270,12 +284,12 @@ Partial Class GerarXML_NFCe
     Private Sub Grupo_IS(Item As Integer)
         Try
 
-            ' The IS group is written only when the loaded rate is numeric and converts to an
-            ' integer above zero. Otherwise nothing is appended and the running total is
+            ' The IS group is written only when the loaded rate is numeric and converts to a
+            ' number above zero. Otherwise nothing is appended and the running total is
             ' unchanged. If any of the three Carrega_ fields is still Nothing, the exception is
             ' logged and this item gets no IS group.
             If IsNumeric(_ImpostoNovoAliquotas.IS_) Then
-                If Convert.ToInt32(_ImpostoNovoAliquotas.IS_) > 0 Then
+                If Convert.ToDecimal(_ImpostoNovoAliquotas.IS_) > 0 Then
 
                     ' FormatNumber rounds to two decimals and returns a string, which is converted
                     ' back to Decimal. For example, 12.346 becomes 12.35 before it is added to the
