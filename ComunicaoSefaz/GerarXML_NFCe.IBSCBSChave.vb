@@ -418,8 +418,8 @@ Partial Friend Class GerarXML_NFCe
             Dados_Nfe.NumeroAleatorio = GeraNumeroAleatorio()
 
             Dim ChaveAcesso As String = Dados_Nfe.Emitente.CodigoUF
-            ' The year and month come from the current clock, not from DataEmissao.
-            ChaveAcesso &= Format(Date.Now, "yyMM")
+            ' The year and month come from DataEmissao.
+            ChaveAcesso &= Format(CDate(Dados_Nfe.DataEmissao), "yyMM")
             ChaveAcesso &= Utilitarios.Remove_Mascaras(Dados_Nfe.Emitente.CNPJ)
             ' An empty model defaults to 65, and only the first two characters of a longer one are
             ' used.
