@@ -201,6 +201,7 @@ Partial Friend Class GerarXML_NFCe
         Catch ex As Exception
             Call New DecisaoControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_Imposto_Item")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("Fim Imposto ICMS")
     End Sub
@@ -271,7 +272,7 @@ Partial Friend Class GerarXML_NFCe
             ' justification.
             If Dados_Nfe.TipoEmissao <> 1 Then
                 If Utilitarios.HorariodeVerao = True Then
-                    Texto += "<dhCont>" & Format(CDate(Dados_Nfe.DataContigencia), "yyyy-MM-dd") & "T" & Format(Date.Now(), "HH:mm:ss") & "-02:00</dhCont>"
+                    Texto += "<dhCont>" & Format(If(IsDate(Dados_Nfe.DataContigencia), CDate(Dados_Nfe.DataContigencia), CDate(Dados_Nfe.DataEmissao)), "yyyy-MM-dd") & "T" & Format(Date.Now(), "HH:mm:ss") & "-02:00</dhCont>"
                 ElseIf IsDate(Dados_Nfe.DataContigencia) Then
                     Texto += "<dhCont>" & Format(CDate(Dados_Nfe.DataContigencia), "yyyy-MM-dd") & "T" & Format(Date.Now(), "HH:mm:ss") & "-03:00</dhCont>"
                 Else
