@@ -8,7 +8,7 @@ Partial Friend Class GerarXML_NFCe
         RaiseEvent onAcao_GerarXML_NFCe("Inicia Verificação Nota Referenciada")
         Try
             If Not IsNothing(Dados_Nfe.ListaNFReferenciada) Then
-                If Dados_Nfe.ListaNFReferenciada.Count <= 0 Then
+                If Dados_Nfe.ListaNFReferenciada.Count > 0 Then
                     Dim arr = Dados_Nfe.ListaNFReferenciada
                     For I = 0 To arr.Count - 1
                         ' Types 0 and 1 reference an electronic note by access key, 3 writes
@@ -278,6 +278,7 @@ Partial Friend Class GerarXML_NFCe
             Dim Controle As New ControleErro
             Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "ST_InsterEstadual")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
+            Throw
         End Try
         ' These item lookups sit outside the Try, so an invalid i throws to the caller instead of
         ' being logged.
