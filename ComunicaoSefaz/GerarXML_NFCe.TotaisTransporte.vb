@@ -93,13 +93,6 @@ Partial Friend Class GerarXML_NFCe
                 Texto += "</ICMSTot>"
             End If
 
-            ' This runs after ICMSTot and before ISSQNtot, so moving the call changes the order of
-            ' elements inside <total>. Gerar_Total_Reforma checks the same flag again, so calling
-            ' it elsewhere has no effect when the flag is off.
-            If Declaracoes.ListaEmitente(0).UsarReformaTributaria Then
-                Gerar_Total_Reforma()
-            End If
-
             If Lc_Servico = True Then
                 Texto += "<ISSQNtot>"
                 Texto += "<vServ>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoISS, 2).Replace(",", ".") & "</vServ>"
@@ -117,6 +110,13 @@ Partial Friend Class GerarXML_NFCe
                 ' so the stored value must be in a form that culture can read.
                 Texto += "<dCompet>" & Format(CDate(Dados_Nfe.DataEmissao), "yyyy-MM-dd") & "</dCompet>"
                 Texto += "</ISSQNtot>"
+            End If
+
+            ' This runs after ICMSTot and ISSQNtot, so moving the call changes the order of
+            ' elements inside <total>. Gerar_Total_Reforma checks the same flag again, so calling
+            ' it elsewhere has no effect when the flag is off.
+            If Declaracoes.ListaEmitente(0).UsarReformaTributaria Then
+                Gerar_Total_Reforma()
             End If
             Texto += "</total>"
         Catch ex As Exception
@@ -255,7 +255,9 @@ Partial Friend Class GerarXML_NFCe
             Finalidade = CInt(Dados_Nfe.FinalidadeEmissao)
             ConsumidorFinal = CInt(Dados_Nfe.ConsumidorFinal)
             If Dados_Nfe.Destinatario IsNot Nothing Then
-                If Dados_Nfe.Destinatario.TipoContribuinte <> 1 And Dados_Nfe.Destinatario.TipoContribuinte <> 9 Then
+                If Dados_Nfe.Destinatario.TipoContribuinte = 1 Then
+                    contribuinteDestino = 1
+                ElseIf Dados_Nfe.Destinatario.TipoContribuinte <> 1 And Dados_Nfe.Destinatario.TipoContribuinte <> 9 Then
                     ' A recipient of any other type counts as 1 only if it has a state
                     ' registration. With an empty one it stays 9.
                     If Dados_Nfe.Destinatario.InscricaoEstadual.Length > 0 Then
@@ -266,7 +268,7 @@ Partial Friend Class GerarXML_NFCe
                 End If
             End If
             ' True only for a final consumer in an operation with Destino 2 and Finalidade 1 when
-            ' the recipient counts as 9. A recipient with TipoContribuinte 1 or 9, or no recipient
+            ' the recipient counts as 9. A recipient with TipoContribuinte 9, or no recipient
             ' at all, keeps the default of 9.
             If ConsumidorFinal = 1 And Destino = 2 And Finalidade = 1 And contribuinteDestino = 9 Then
                 Lc_Ok = True
