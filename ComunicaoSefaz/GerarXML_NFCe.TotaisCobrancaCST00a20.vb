@@ -103,7 +103,7 @@ Partial Friend Class GerarXML_NFCe
     End Sub
     Private Sub Grupo_Cobranca_400()
         Try
-            If Dados_Nfe.FormaPagamento = 2 = False Or Dados_Nfe.FormaPagamento <> 0 Then
+            If Dados_Nfe.FormaPagamento <> 2 Then
                 If Not Dados_Nfe.Cobranca Is Nothing Then
                     Texto &= "<pag>"
                     Dim VlrTotalItensCobranca As Decimal = 0.0
@@ -236,6 +236,7 @@ Partial Friend Class GerarXML_NFCe
         Catch ex As Exception
             Call New DecisaoControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, , "Gera_CST_00")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("Fim CST 00 item " & Dados_Nfe.Produtos.Item(I).Item)
     End Sub
@@ -275,6 +276,7 @@ Partial Friend Class GerarXML_NFCe
             ' For this CST only, the full exception text is also reported, together with the item
             ' number.
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(I).Item & vbCr & ex.ToString)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("Fim CST 10 item " & Dados_Nfe.Produtos.Item(I).Item)
     End Sub
@@ -296,6 +298,7 @@ Partial Friend Class GerarXML_NFCe
         Catch ex As Exception
             Call New DecisaoControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, , "Gera_CST_20")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("Fim CST 20 item " & Dados_Nfe.Produtos.Item(I).Item)
     End Sub
