@@ -12,10 +12,10 @@ Partial Friend Class GerarXML_NFCe
                 Texto += "<orig>" & .Produtos.Item(I).ICMS.Origem & "</orig>"
                 Texto += "<CST>" & .Produtos.Item(I).ICMS.CST & "</CST>"
                 Texto += "<modBCST>" & .Produtos.Item(I).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
-                Texto += "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaMargemValorAgregado, 2) & "</pMVAST>"
-                Texto += "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST, 2) & "</pRedBCST>"
+                Texto += "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
+                Texto += "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 Texto += "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
-                Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
+                Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
                 Texto += "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
                 ' The desoneration pair is written only for motive codes 6, 7 and 9. Any other
                 ' code, including zero, leaves out both tags.
@@ -32,10 +32,11 @@ Partial Friend Class GerarXML_NFCe
             ' This reads Produtos.Item(I) again, so it assumes the index itself was not what
             ' failed.
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(I).Item & vbCr & ex.ToString)
+            Throw
 
         End Try
 
-        ' The end event is raised even when the Try failed.
+        ' The end event is raised only when the Try succeeded.
         RaiseEvent onAcao_GerarXML_NFCe("Fim CST 30 item " & Dados_Nfe.Produtos.Item(I).Item)
 
     End Sub
@@ -67,6 +68,7 @@ Partial Friend Class GerarXML_NFCe
             Call New CytanexControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_CST_40_41_50")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(i).Item & vbCr & ex.ToString)
+            Throw
 
         End Try
 
@@ -102,6 +104,7 @@ Partial Friend Class GerarXML_NFCe
             Call New CytanexControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_CST_51")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(I).Item & vbCr & ex.ToString)
+            Throw
 
         End Try
 
@@ -146,6 +149,7 @@ Partial Friend Class GerarXML_NFCe
             Call New CytanexControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_CST_60")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(I).Item & vbCr & ex.ToString)
+            Throw
 
         End Try
 
@@ -154,8 +158,8 @@ Partial Friend Class GerarXML_NFCe
     End Sub
 
     ''' <summary>
-    ''' Appends the ICMS70 element for item I. The normal ICMS tags are always written, while each
-    ''' ST tag after modBCST is optional.
+    ''' Appends the ICMS70 element for item I. The normal ICMS tags are always written, while
+    ''' pMVAST and pRedBCST are optional.
     ''' </summary>
     Private Sub Gera_CST_70(ByVal I As Short)
 
@@ -174,9 +178,9 @@ Partial Friend Class GerarXML_NFCe
 
                 Texto += "<modBCST>" & .Produtos.Item(I).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
 
-                ' Each ST tag in this routine is written only when its value is greater than zero.
+                ' pMVAST and pRedBCST are written only when their value is greater than zero.
                 ' A zero or negative value leaves the tag out entirely, and does not write it as
-                ' 0.
+                ' 0. vBCST, pICMSST and vICMSST are always written.
                 If .Produtos.Item(I).ICMS.AliquotaMargemValorAgregado > 0 Then
                     Texto += "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
                 End If
@@ -185,15 +189,9 @@ Partial Friend Class GerarXML_NFCe
                     Texto += "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 End If
 
-                If .Produtos.Item(I).ICMS.BaseCalculoIcmsST > 0 Then
-                    Texto += "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
-                End If
-                If .Produtos.Item(I).ICMS.AliquotaIcmsST > 0 Then
-                    Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
-                End If
-                If .Produtos.Item(I).ICMS.ValorIcmsST > 0 Then
-                    Texto += "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
-                End If
+                Texto += "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
+                Texto += "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
+                Texto += "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
                 ' Here desoneration applies only to motive codes 3, 9 and 12.
                 If .Produtos.Item(I).ICMS.MotivoDesoneracaoIcms = 3 Or .Produtos.Item(I).ICMS.MotivoDesoneracaoIcms = 9 Or .Produtos.Item(I).ICMS.MotivoDesoneracaoIcms = 12 Then
                     Texto += "<vICMSDeson>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsDesoneracao, 2) & "</vICMSDeson>"
@@ -207,6 +205,7 @@ Partial Friend Class GerarXML_NFCe
             Call New CytanexControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_CST_70")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(I).Item & vbCr & ex.ToString)
+            Throw
 
         End Try
 
@@ -258,6 +257,7 @@ Partial Friend Class GerarXML_NFCe
             Call New CytanexControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Gera_CST_90")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(I).Item & vbCr & ex.ToString)
+            Throw
 
         End Try
 
@@ -288,6 +288,7 @@ Partial Friend Class GerarXML_NFCe
             Call New CytanexControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Cst_101")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos.Item(i).Item & vbCr & ex.ToString)
+            Throw
 
         End Try
 
