@@ -23,13 +23,13 @@ Partial Friend Class GerarXML_NFCe
                 Texto += "</ICMSSN102>"
             End With
         Catch ex As Exception
-            ' A failure midway leaves the tags already appended in Texto; the error is logged and
-            ' reported, and the method still returns normally.
+            ' A failure midway is logged, reported and rethrown, so no half-written group is sent.
             Dim Controle As New DecisaoControleErros.ControleErro
             Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Cst_102_103_300_400")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             ' Chr(13) puts the stack trace on its own line after the item number.
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & Chr(13) & ex.ToString)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("fIM CST " & Dados_Nfe.Produtos(i).ICMS.CST & " item " & Dados_Nfe.Produtos(i).Item)
     End Sub
@@ -63,6 +63,7 @@ Partial Friend Class GerarXML_NFCe
             Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Cst_201")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & Chr(13) & ex.ToString)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("fIM CST " & Dados_Nfe.Produtos(i).ICMS.CST & " item " & Dados_Nfe.Produtos(i).Item)
     End Sub
@@ -92,6 +93,7 @@ Partial Friend Class GerarXML_NFCe
             Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Cst_202_203")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & Chr(13) & ex.ToString)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("Fim CST " & Dados_Nfe.Produtos(i).ICMS.CST & " item " & Dados_Nfe.Produtos(i).Item)
     End Sub
@@ -128,6 +130,7 @@ Partial Friend Class GerarXML_NFCe
             Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Cst_500")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & Chr(13) & ex.ToString)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("Fim CST " & Dados_Nfe.Produtos(i).ICMS.CST & " item " & Dados_Nfe.Produtos(i).Item)
     End Sub
@@ -165,6 +168,7 @@ Partial Friend Class GerarXML_NFCe
             Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Cst_900")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
             RaiseEvent onAcao_GerarXML_NFCe("Erro do item " & Dados_Nfe.Produtos(i).Item & Chr(13) & ex.ToString)
+            Throw
         End Try
         RaiseEvent onAcao_GerarXML_NFCe("Fim CST " & Dados_Nfe.Produtos(i).ICMS.CST & " item " & Dados_Nfe.Produtos(i).Item)
     End Sub
@@ -179,9 +183,8 @@ Partial Friend Class GerarXML_NFCe
                 Texto += "<ICMS00>"
                 ' Origin is always 0 in this group, whatever ICMS.Origem holds.
                 Texto += "<orig>0</orig>"
-                ' The code comes from the item's ISS data, while every other field comes from its
-                ' ICMS data.
-                Texto += "<CST>" & .Produtos(I).ISS.CST & "</CST>"
+                ' The code and every other field come from the item's ICMS data.
+                Texto += "<CST>" & .Produtos(I).ICMS.CST & "</CST>"
                 Texto += "<modBC>" & .Produtos(I).ICMS.ModalidadeBaseCalculo & "</modBC>"
                 Texto += "<vBC>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.BaseCalculo, 2) & "</vBC>"
                 ' In the normal-regime groups the rate is written with 2 decimal places, not 4 as
