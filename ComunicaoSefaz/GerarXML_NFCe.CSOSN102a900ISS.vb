@@ -62,7 +62,7 @@ Partial Friend Class GerarXML_NFCe
                 ' Percentage tags pass 4 to AcertarNumero and money tags pass 2. Keep that pairing
                 ' when adding tags.
                 Texto += "<pMVAST>" & AcertarNumero(.Produtos(i).ICMS.AliquotaMargemValorAgregado, 4) & "</pMVAST>"
-                Texto += "<pRedBCST>" & AcertarNumero(.Produtos(i).ICMS.PercentualReducaoBaseCalculo, 4) & "</pRedBCST>"
+                Texto += "<pRedBCST>" & AcertarNumero(.Produtos(i).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 Texto += "<vBCST>" & AcertarNumero(.Produtos(i).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
                 Texto += "<pICMSST>" & AcertarNumero(.Produtos(i).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
                 Texto += "<vICMSST>" & AcertarNumero(.Produtos(i).ICMS.ValorIcmsST, 2) & "</vICMSST>"
