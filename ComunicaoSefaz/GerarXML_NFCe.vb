@@ -424,16 +424,16 @@ Partial Friend Class GerarXML_NFCe
             End With
 
         Catch ex As Exception
-            ' The exception is not rethrown, so the caller goes on to the totals with whatever
-            ' items were already written.
+            ' The exception is rethrown, so the caller stops and returns no partial document.
             Dim C As New DecisaoControleErros.ControleErro
             C.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "GeraProdutos")
             RaiseEvent onAcao_GerarXML_NFCe(ex.Message)
+            Throw
 
         End Try
 
 
-        ' This event fires even after an error.
+        ' This event fires only when no error occurred.
         RaiseEvent onAcao_GerarXML_NFCe("Fim Gerando Produtos")
 
     End Sub
