@@ -161,7 +161,7 @@ Public Class GerarXML_NFSe
                 Texto += "<fone>" & Remove_Mascaras(Lista_NFSe.Lista_Cliente.Fone1) & "</fone>"
             End If
 
-            If Lista_NFSe.Lista_Cliente.Email.Length > 0 Then
+            If (Lista_NFSe.Lista_Cliente.Email & "").Length > 0 Then
                 Texto += "<email>" & AcertaLetraScape(Lista_NFSe.Lista_Cliente.Email).Trim & "</email>"
             End If
             Texto += "</toma>"
@@ -189,7 +189,8 @@ Public Class GerarXML_NFSe
                 Texto += "</serv>"
             Next
         Catch ex As Exception
-
+            Dim Controle As New DecisaoControleErros.ControleErro
+            Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFSe", ex.Message, "", "Gera_Servicos_DPS")
         End Try
     End Sub
     Private Sub Gera_Valores_DPS()
@@ -228,7 +229,8 @@ Public Class GerarXML_NFSe
 
             Texto += "</valores>"
         Catch ex As Exception
-
+            Dim Controle As New DecisaoControleErros.ControleErro
+            Controle.ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFSe", ex.Message, "", "Gera_Valores_DPS")
         End Try
     End Sub
 
@@ -343,7 +345,7 @@ Public Class GerarXML_NFSe
         Texto += "<e101101>"
         Texto += "<xDesc>Cancelamento de NFS-e</xDesc>"
         Texto += "<cMotivo>1</cMotivo>"
-        Texto += "<xMotivo>" & Justificativa & "</xMotivo>"
+        Texto += "<xMotivo>" & AcertaLetraScape(Justificativa & "").Trim & "</xMotivo>"
 
         Texto += "</e101101>"
         Texto += "</infPedReg>"
