@@ -137,10 +137,11 @@ Class GerarXML_NFe
 
             'Horário de verão: usa o identificador de fuso -02:00; fora dele, -03:00.
             'É obrigatório o uso do identificador do fuso horário em todos os campos de DATA/HORA.
+            Dim DataEvento As Date = Date.Now
             If HorariodeVerao() = True Then
-                Gera_XML_Manifesto_Destinatario += "<dhEvento>" + Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + "-02:00</dhEvento>"
+                Gera_XML_Manifesto_Destinatario += "<dhEvento>" + Format(DataEvento, "yyyy-MM-dd") + "T" + Format(DataEvento, "HH:mm:ss") + "-02:00</dhEvento>"
             Else
-                Gera_XML_Manifesto_Destinatario += "<dhEvento>" + Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + "-03:00</dhEvento>"
+                Gera_XML_Manifesto_Destinatario += "<dhEvento>" + Format(DataEvento, "yyyy-MM-dd") + "T" + Format(DataEvento, "HH:mm:ss") + "-03:00</dhEvento>"
             End If
 
 
