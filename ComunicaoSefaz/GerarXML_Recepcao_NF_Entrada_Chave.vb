@@ -38,7 +38,8 @@ Public Class GerarXML_Recepcao_NF_Entrada_Chave
             Manifesto0 = Manifesto0 & "<chNFe>" & ChaveAcesso & "</chNFe>"
             ' Local clock time is always stamped with a fixed -03:00 offset, whatever the
             ' machine's time zone.
-            Manifesto0 = Manifesto0 & "<dhEvento>" & Format(Date.Now, "yyyy-MM-dd") & "T" & Format(Date.Now, "HH:mm:ss") & "-03:00</dhEvento>"
+            Dim DataEvento As Date = Date.Now
+            Manifesto0 = Manifesto0 & "<dhEvento>" & Format(DataEvento, "yyyy-MM-dd") & "T" & Format(DataEvento, "HH:mm:ss") & "-03:00</dhEvento>"
 
             Manifesto0 = Manifesto0 & "<tpEvento>" & CodigoManifesto & "</tpEvento>"
             Manifesto0 = Manifesto0 & "<nSeqEvento>1</nSeqEvento>"
@@ -46,6 +47,9 @@ Public Class GerarXML_Recepcao_NF_Entrada_Chave
 
             Manifesto0 = Manifesto0 & "<detEvento versao=" & Aspas & "1.00" & Aspas & ">"
             Manifesto0 = Manifesto0 & "<descEvento>" & DescricaoManifesto & "</descEvento>"
+            If Justificativa <> "" Then
+                Manifesto0 = Manifesto0 & "<xJust>" & Justificativa & "</xJust>"
+            End If
 
             Manifesto0 = Manifesto0 & "</detEvento>"
 
