@@ -126,8 +126,8 @@ Public Class Recepcao_Manifesto_NF_Entrada
 
 
                     ElseIf CInt(Cstart) = 137 Then
-                        ' Throwing here lands in the outer Catch, which ends the loop without
-                        ' raising onErro.
+                        ' Throwing here lands in the outer Catch, which ends the loop and
+                        ' raises onErro.
                         Throw New Exception(Xmotivo)
                     End If
 
@@ -140,7 +140,9 @@ Public Class Recepcao_Manifesto_NF_Entrada
                 RaiseEvent onResposta_Recepcao_Manifesto_NF_Entrada(Cstart, "", "", Xmotivo)
 
             Loop While _UltimoNSU < _MaximoNSU
+            Result = True
         Catch ex As Exception
+            RaiseEvent onErro_Recepcao_Manifesto_NF_Entrada(ex.Message)
 
         End Try
 
@@ -292,10 +294,9 @@ Public Class Recepcao_Manifesto_NF_Entrada
             Dim dadosStr As String
             Dim _NSU As String
             xmlRes = New ArrayList
-            Dim Res As MemoryStream
-            Dim saida As MemoryStream
 
             For i = 0 To xnList.Count - 1
+                Try
 
                 dadosStr = xnList(i).InnerXml
                 ' Leaves only the Base64 text of the entry.
@@ -306,25 +307,24 @@ Public Class Recepcao_Manifesto_NF_Entrada
                 ' coming before schema and returns "" when "schema" is absent.
                 _NSU = RecuperaNSU_Cabecalho(xnList(i).OuterXml)
 
-                Res = New MemoryStream(Convert.FromBase64String(dadosStr))
-                saida = New MemoryStream()
-
                 ' Each entry is Base64 of a GZip stream whose content is UTF-8 XML.
-                Dim decompressor As New System.IO.Compression.GZipStream(Res, System.IO.Compression.CompressionMode.Decompress)
-                decompressor.CopyTo(saida)
-
-
-                Dim xml_Descompact As String = System.Text.Encoding.UTF8.GetString(saida.ToArray)
+                Dim xml_Descompact As String
+                Using Res As New MemoryStream(Convert.FromBase64String(dadosStr)), saida As New MemoryStream(), decompressor As New System.IO.Compression.GZipStream(Res, System.IO.Compression.CompressionMode.Decompress)
+                    decompressor.CopyTo(saida)
+                    xml_Descompact = System.Text.Encoding.UTF8.GetString(saida.ToArray)
+                End Using
 
                 ' Reassigning Dados does not affect xnList, which still walks the nodes of the
                 ' original reply.
                 Dados = New Xml.XmlDocument
                 Dados.LoadXml(xml_Descompact)
 
-                ' GeraListaNota swallows its own errors, so one bad document is skipped. A decode
-                ' or decompress error stops the remaining entries and returns False.
+                ' GeraListaNota reports its own errors, so one bad document is skipped. A decode
+                ' or decompress error is reported through onErro and the remaining entries still run.
                 GeraListaNota(Dados, _NSU)
-
+                Catch ex As Exception
+                    RaiseEvent onErro_Recepcao_Manifesto_NF_Entrada(ex.Message)
+                End Try
             Next
 
         Catch ex As Exception
@@ -381,7 +381,7 @@ Public Class Recepcao_Manifesto_NF_Entrada
             End If
 
         Catch ex As Exception
-
+            RaiseEvent onErro_Recepcao_Manifesto_NF_Entrada(ex.Message)
         End Try
 
     End Sub
@@ -437,7 +437,7 @@ Public Class Recepcao_Manifesto_NF_Entrada
 
             Next
         Catch ex As Exception
-
+            RaiseEvent onErro_Recepcao_Manifesto_NF_Entrada(ex.Message)
         End Try
 
     End Sub
