@@ -218,8 +218,8 @@ NovaTentativa:
 
     ''' <summary>
     ''' This depends on ChaveAcesso and ClGeraArquivoXml having been set by
-    ''' RecuperaXML_Entrada_Chave. Every exception is swallowed and returns False, the same as
-    ''' "not found", which the caller treats as a reason to retry.
+    ''' RecuperaXML_Entrada_Chave. Exceptions propagate to the caller. False means "not
+    ''' found", which the caller treats as a reason to retry.
     ''' </summary>
     Public Function Processa_Retorno_Consulta_Chave_Entrada(ByRef XmlString As String) As Boolean
         Dim Ret As Boolean = False
@@ -265,11 +265,10 @@ NovaTentativa:
                 ArquivoRetorno = ArquivoRetorno.ToString.Replace("</docZip></loteDistDFeInt>", "")
                 ' docZip holds base64-encoded GZip data, and the decompressed bytes are
                 ' decoded as UTF-8.
-                Dim StreamMy As New MemoryStream(Convert.FromBase64String(ArquivoRetorno))
-                Dim StreamOut As New MemoryStream()
-                Dim MyZipControl As New GZipStream(StreamMy, CompressionMode.Decompress)
-                MyZipControl.CopyTo(StreamOut)
-                XmlString = Encoding.UTF8.GetString(StreamOut.ToArray())
+                Using StreamMy As New MemoryStream(Convert.FromBase64String(ArquivoRetorno)), StreamOut As New MemoryStream(), MyZipControl As New GZipStream(StreamMy, CompressionMode.Decompress)
+                    MyZipControl.CopyTo(StreamOut)
+                    XmlString = Encoding.UTF8.GetString(StreamOut.ToArray())
+                End Using
                 Ret = True
                 RaiseEvent onResposta_Recepcao_NF_Entrada_Chave("", "", "", "XML Encontrado", "", "")
             Else
@@ -277,6 +276,7 @@ NovaTentativa:
             End If
 
         Catch ex As Exception
+            Throw
         End Try
         Return Ret
     End Function
