@@ -124,6 +124,10 @@ Public Class SituacaoContribuinteSefaz
 
         ' Ninguém tem inscrição. As UFs sem o serviço entram como ressalva.
         Dim semServico = resultados.Where(Function(r) r.Status = StatusConsultaUF.SemServico).Count()
+        If semServico = resultados.Count Then
+            situacao.Explicacao = "Nenhuma UF consultada oferece a consulta de cadastro da SEFAZ."
+            Return situacao
+        End If
         situacao.EhContribuinte = False
         situacao.TipoContribuinte = NaoContribuinte
         situacao.Explicacao = "Não tem inscrição estadual em nenhuma UF consultada." _
