@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Text
+Imports System.Text.RegularExpressions
 
 ''' <summary>
 ''' Limpeza e leitura de texto vindo de fora (CSV do IBPT, planilhas do Sped).
@@ -99,9 +100,14 @@ Public NotInheritable Class TextoDoArquivo
     Public Shared Function ParaDecimal(texto As String) As Decimal
         Dim txt = (If(texto, "")).Trim().Replace("%", "")
         If txt.Length = 0 Then Return 0D
-        ' Dot is turned into comma so pt-BR reads it as decimal. Example: "1.5%" becomes "1,5"
-        ' and gives 1.5.
-        txt = txt.Replace(".", ",")
+        ' With a comma present, or dots grouping thousands ("1.500"), dots are thousands
+        ' separators and are dropped. Otherwise dot is turned into comma so pt-BR reads it as
+        ' decimal. Example: "1.5%" becomes "1,5" and gives 1.5.
+        If txt.Contains(",") OrElse Regex.IsMatch(txt, "^[-+]?[1-9]\d{0,2}(\.\d{3})+$") Then
+            txt = txt.Replace(".", "")
+        Else
+            txt = txt.Replace(".", ",")
+        End If
         Dim valor As Decimal
         If Decimal.TryParse(txt, Globalization.NumberStyles.Any,
             New Globalization.CultureInfo("pt-BR"), valor) Then Return valor
