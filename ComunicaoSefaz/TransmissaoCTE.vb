@@ -95,6 +95,7 @@ Public Class TransmissaoCTE
     End Function
     Function SefazemOperacao(Optional ByVal Modelo As String = "55") As Boolean
         Dim EstaEmOperacao As Boolean = False
+        Dim ClWs As WsStatusSefaz.NFeStatusServico4 = Nothing
         Try
 
             ClGeraArquivoXml = New GerarXMLCTe
@@ -128,7 +129,7 @@ Public Class TransmissaoCTE
 
             SetaSegurancaNet()
 
-            Dim ClWs As New WsStatusSefaz.NFeStatusServico4
+            ClWs = New WsStatusSefaz.NFeStatusServico4
             Dim ObjResposta_Servico = New Object
             Dim Class_Certificado As New CertificadoDigital(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
             Dim Documento_Certificado As Security.Cryptography.X509Certificates.X509Certificate2
@@ -152,9 +153,6 @@ Public Class TransmissaoCTE
 
             Dim lista_node As XmlNode() = ObjResposta_Servico(0)
 
-
-            ClWs.Dispose()
-
             ' Case-insensitive search for "em opera" in the reply text. Any other reply returns
             ' False.
             If ObjResposta_Servico.innertext.ToString.ToUpper.Contains("em opera".ToUpper) Then
@@ -168,6 +166,8 @@ Public Class TransmissaoCTE
             RaiseEvent onErro_Transmissao(ex.Message)
             Erro = ex.Message
 
+        Finally
+            If ClWs IsNot Nothing Then ClWs.Dispose()
         End Try
 
         Return EstaEmOperacao
@@ -195,6 +195,7 @@ Public Class TransmissaoCTE
     Function TransmitirNFCTe(ByVal DadosNFCe As NotaFiscalCTE) As Boolean
         Dim Status As Boolean = False
         Dim LcControl As New ControlaArquivoXML
+        Dim CWs As WsAutorizarNFCe.NFeAutorizacao4 = Nothing
         Try
 
             ClGeraArquivoXml = New GerarXMLCTe
@@ -226,7 +227,7 @@ Public Class TransmissaoCTE
 
             SetaSegurancaNet()
 
-            Dim CWs As New WsAutorizarNFCe.NFeAutorizacao4
+            CWs = New WsAutorizarNFCe.NFeAutorizacao4
             Dim ObjResposta_Servico = New Object
             Dim Class_Certificado As New CertificadoDigital(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
             Dim Documento_Certificado As Security.Cryptography.X509Certificates.X509Certificate2
@@ -287,8 +288,6 @@ Public Class TransmissaoCTE
 
             ObjResposta_Servico = CWs.nfeAutorizacaoLote(LcArquivoLoteXmlCertificado)
 
-            CWs.Dispose()
-
             ' ChaveAcesso is set inside this call, so the saves below use the key from the reply.
             Status = ProcessaRetornoEmissaoNFCe(ObjResposta_Servico, LcArquivoAssinado, DadosNFCe.NumeroNF)
 
@@ -314,6 +313,8 @@ Public Class TransmissaoCTE
             RaiseEvent onErro_Transmissao(ex.Message)
             Erro = ex.Message
 
+        Finally
+            If CWs IsNot Nothing Then CWs.Dispose()
         End Try
         Return Status
     End Function
