@@ -211,6 +211,8 @@ Public Class TransmissaoMDFe
             End Try
         Catch ex As Exception
             Retorno = False
+            Grava_Log_Resposta(ex.Message, Lista.NumeroNF, Lista.ChaveAcesso)
+            RaiseEvent onErro_Transmissao(ex.Message)
         End Try
         Return Retorno
 
@@ -295,6 +297,8 @@ Public Class TransmissaoMDFe
             End If
         Else
             Console.WriteLine("Nó retMDFe não encontrado.")
+            Grava_Log_Resposta("Nó retMDFe não encontrado. " & doc.InnerXml, List.NumeroNF, List.ChaveAcesso)
+            Throw New Exception("Nó retMDFe não encontrado.")
         End If
         Dim ArquivoXMl As New XmlDocument
 
@@ -453,7 +457,7 @@ Public Class TransmissaoMDFe
                     novoCadastro.Ender = novoEndereco
                 End If
 
-                dados.Cadastros = New List(Of Cadastro)
+                If dados.Cadastros Is Nothing Then dados.Cadastros = New List(Of Cadastro)
                 dados.Cadastros.Add(novoCadastro)
 
                 dados.UF = dados.UF
@@ -538,8 +542,8 @@ Public Class TransmissaoMDFe
             Grava_Log_Resposta(Rerorno, Lista.NumeroNF, Lista.ChaveAcesso)
             Throw New Exception(Rerorno)
         End If
-        GravaArquivoXmlLocal(xmlDoc, Lista.NumeroNF + "-ValidadoCanc", True)
-        Dim XmlEnveloadp As String = EnveloparEventos(Lista.Emitente.Estado, StrXmlAssinado, CertificadoSelecionado)
+        GravaArquivoXmlLocal(xmlAssinado, Lista.NumeroNF + "-ValidadoCanc", True)
+        Dim XmlEnveloadp As String = EnveloparEventos(CodigoIBGE(Lista.Emitente.Estado), StrXmlAssinado, CertificadoSelecionado)
 
         ' This service expects its WSDL namespace URI as the SOAPAction.
         Dim decRetorno = Transmite_SEFAZ_Eventos(XmlEnveloadp, endereco, "http://www.portalfiscal.inf.br/mdfe/wsdl/MDFeRecepcaoEvento", CertificadoSelecionado)
@@ -600,8 +604,8 @@ Public Class TransmissaoMDFe
             Grava_Log_Resposta(Rerorno, NumeroMDFe, ChaveAcesso)
             Throw New Exception(Rerorno)
         End If
-        GravaArquivoXmlLocal(xmlDoc, NumeroMDFe + "-ValidadoEnc", True)
-        Dim XmlEnveloadp As String = EnveloparEventos(EstadoEmitente, StrXmlAssinado, CertificadoSelecionado)
+        GravaArquivoXmlLocal(xmlAssinado, NumeroMDFe + "-ValidadoEnc", True)
+        Dim XmlEnveloadp As String = EnveloparEventos(CodigoIBGE(EstadoEmitente), StrXmlAssinado, CertificadoSelecionado)
 
         Dim decRetorno = Transmite_SEFAZ_Eventos(XmlEnveloadp, endereco, "http://www.portalfiscal.inf.br/mdfe/wsdl/MDFeRecepcaoEvento", CertificadoSelecionado)
 
