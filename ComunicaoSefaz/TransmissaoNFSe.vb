@@ -33,7 +33,16 @@ Public Class TransmissaoNFSe
 
     Private Certificado As System.Security.Cryptography.X509Certificates.X509Certificate2
 
-    Public Property AmbienteNFe As Integer = 0
+    Private _AmbienteNFe As Integer = 0
+    Public Property AmbienteNFe As Integer
+        Get
+            Return _AmbienteNFe
+        End Get
+        Set(value As Integer)
+            _AmbienteNFe = value
+            Declaracoes.Ambiente = value
+        End Set
+    End Property
     Public Property Local_Armazenamento As String = ""
     Public Property Local_Armazenamento_Chave As String = ""
 
@@ -400,7 +409,8 @@ Public Class TransmissaoNFSe
             End If
 
         Catch ex As Exception
-
+            RaiseEvent onErro_TransmissaoNFSe(ex.Message)
+            Declaracoes.Erro = ex.Message
         End Try
 
     End Function
@@ -452,6 +462,8 @@ Public Class TransmissaoNFSe
                 Dim parsedJson As JObject = JObject.Parse(result)
                 Dim _nfseXml As String = parsedJson("nfseXmlGZipB64").ToString()
                 retornoString = DescompactarNfseXml(_nfseXml)
+            Else
+                retornoString = result
             End If
 
         Catch ex As WebException
@@ -615,7 +627,9 @@ Public Class TransmissaoNFSe
             End Try
 
         Catch ex As Exception
-
+            Cancelar = False
+            RaiseEvent onErro_TransmissaoNFSe(ex.Message)
+            Declaracoes.Erro = ex.Message
         End Try
 
 
