@@ -176,8 +176,10 @@ Public Class Transmissao_BaixarNFe
 
             Loop While _UltimoNSU < _MaximoNSU
 
-        Catch ex As Exception
+            retorno = True
 
+        Catch ex As Exception
+            RaiseEvent onErro_Transmissao(ex.Message)
         End Try
 
         Return retorno
@@ -359,8 +361,8 @@ Public Class Transmissao_BaixarNFe
     End Sub
 
     ''' <summary>
-    ''' Each docZip holds Base64 text of a GZip stream that decompresses to UTF-8 XML. Any failure
-    ''' stops the remaining documents and returns False.
+    ''' Each docZip holds Base64 text of a GZip stream that decompresses to UTF-8 XML. A document
+    ''' that fails is reported through onErro_Transmissao and the remaining documents still run.
     ''' </summary>
     Private Function DescompactaNFE(ByVal Dados As Xml.XmlDocument) As Boolean
 
@@ -373,6 +375,7 @@ Public Class Transmissao_BaixarNFe
             Dim NSU As String = ""
 
             For i As Integer = 0 To XmlNota.Count - 1
+                Try
 
                 Dim conteudo As String = XmlNota.Item(i).InnerXml
 
@@ -383,20 +386,22 @@ Public Class Transmissao_BaixarNFe
 
                 Dim base64Arquivo As String = conteudo
                 Dim Arquivo As Byte() = Convert.FromBase64String(base64Arquivo)
-                Dim arquivoCompactado As New MemoryStream(Arquivo)
-                Dim ArquivoDecompriomido As New MemoryStream
-
-                Dim gzip As New System.IO.Compression.GZipStream(arquivoCompactado,
+                Dim conteudoArquivo As String
+                Using arquivoCompactado As New MemoryStream(Arquivo), ArquivoDecompriomido As New MemoryStream,
+                      gzip As New System.IO.Compression.GZipStream(arquivoCompactado,
                                                                  System.IO.Compression.CompressionMode.Decompress)
-                gzip.CopyTo(ArquivoDecompriomido)
-                Dim conteudoArquivo As String = System.Text.Encoding.UTF8.GetString(ArquivoDecompriomido.ToArray())
+                    gzip.CopyTo(ArquivoDecompriomido)
+                    conteudoArquivo = System.Text.Encoding.UTF8.GetString(ArquivoDecompriomido.ToArray())
+                End Using
 
                 Dados = New Xml.XmlDocument
 
                 Dados.LoadXml(conteudoArquivo)
 
                 GeraListaNota(Dados, NSU)
-
+                Catch ex As Exception
+                    RaiseEvent onErro_Transmissao(ex.Message)
+                End Try
             Next
 
         Catch ex As Exception
@@ -464,7 +469,7 @@ Public Class Transmissao_BaixarNFe
             End If
 
         Catch ex As Exception
-
+            RaiseEvent onErro_Transmissao(ex.Message)
         End Try
     End Sub
 
@@ -522,7 +527,7 @@ Public Class Transmissao_BaixarNFe
 
             Next
         Catch ex As Exception
-
+            RaiseEvent onErro_Transmissao(ex.Message)
         End Try
     End Sub
 
