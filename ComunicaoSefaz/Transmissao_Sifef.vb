@@ -64,8 +64,8 @@ Public Class Transmissao_Sifef
             Dim Ado As New ADO.AdoTEF_Clisitef(GlNomeProjeto, SistemaImplementado)
 
             Dim formConfiguracao = New FrmConfiguracao_Terminal
-            formConfiguracao.Sistema_Implementado = "FENRAVAN"
-            formConfiguracao.NomeProjeto = "FENRAVAN"
+            formConfiguracao.Sistema_Implementado = SistemaImplementado
+            formConfiguracao.NomeProjeto = GlNomeProjeto
 
             formConfiguracao.ShowDialog(_FormEvent)
 
@@ -154,6 +154,9 @@ Public Class Transmissao_Sifef
             formCreditoDebito.ShowDialog(_FormEvent)
 
             Transacao_TEF = Transacao_Tef_Aprovado
+            If IsNothing(Lista_Retorno) Then
+                Lista_Retorno = New PTef_Transacoes
+            End If
             ' The sort uses Codigo only and List.Sort is not stable. If a Codigo/Indice pair
             ' repeats, the last one handled in the loop wins.
             Lista_TefRetorno.Sort(Function(P1, P2) P1.Codigo.CompareTo(P2.Codigo))
@@ -236,6 +239,7 @@ Public Class Transmissao_Sifef
             formDisponibilidade._Numero_NF = _Numero_NF
             formDisponibilidade._Operador = _NomeOperador
             formDisponibilidade._Valor = 0
+            Transacao_Tef_Aprovado = False
             formDisponibilidade.ShowDialog(_FormEvent)
 
             Confirma_Cancela_Transacoes = Transacao_Tef_Aprovado
@@ -268,6 +272,7 @@ Public Class Transmissao_Sifef
             formCreditoDebito._Operador = _NomeOperador
             formCreditoDebito._Valor = Valor
             formCreditoDebito._Codigo_Autorizacao = Codigo_Autorizacao
+            Transacao_Tef_Aprovado = False
             formCreditoDebito.ShowDialog(_FormEvent)
 
             Cancela_Credito_Debito_Pix = Transacao_Tef_Aprovado
@@ -289,6 +294,7 @@ Public Class Transmissao_Sifef
             formAdministrativo._Numero_NF = _senharecarga
             formAdministrativo._Operador = _NomeOperador
             formAdministrativo._Valor = 0
+            Transacao_Tef_Aprovado = False
             formAdministrativo.ShowDialog(_FormEvent)
 
             Administrativo = Transacao_Tef_Aprovado
