@@ -147,7 +147,7 @@ Friend Class Utilitarios
     End Function
 
     Public Shared Function DiferencaDias(ByVal DataMaior As Date, ByVal DataMenor As Date) As Integer
-        Return DataMaior.Subtract(DataMenor).TotalDays
+        Return DataMaior.Subtract(DataMenor).Days
     End Function
 
     Public Shared Function Get_Nome_Situacao_NFe(ByVal Codigo As Integer) As String
@@ -280,7 +280,8 @@ Friend Class Utilitarios
                 Retorno = AdoXML.Alterar(ArquivoPercistencia)
             End If
         Catch ex As Exception
-
+            Dim Erro As New ControleErro
+            Erro.ErroOcorrido("ComunicacaoSefaz", "Utilitarios", ex.Message, "", "Grava_XML_Base_Dados")
         End Try
         Return Retorno
     End Function
