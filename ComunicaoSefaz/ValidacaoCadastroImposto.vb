@@ -175,7 +175,7 @@ Public NotInheritable Class ValidacaoCadastroImposto
             Case "EXTERIOR", "EX" : Return "operação com o exterior"
             Case Else
                 Return "a UF " & d.Abrangencia &
-                    If(String.Equals(d.Abrangencia, d.UfEmitente, StringComparison.OrdinalIgnoreCase),
+                    If(String.Equals(If(d.Abrangencia, "").Trim(), If(d.UfEmitente, "").Trim(), StringComparison.OrdinalIgnoreCase),
                        " (mesmo estado do emitente)", " (outro estado)")
         End Select
     End Function
