@@ -561,13 +561,17 @@ Public NotInheritable Class ValidacaoFiscalNota
             ' Quando a nota não está por dentro, mas a configuração pede o cálculo por dentro,
             ' confere também nesse modo para não acusar divergência onde o valor segue a configuração.
             Dim conferido As ResultadoCalculoDifal = calculo
+            Dim porDentroConferido As Boolean = porDentro
             ' This applies when the note is computed por fora but the configuration asks for por
             ' dentro. The por dentro result replaces the first one only if it matches the stored
             ' DIFAL within 0.02. The replacement then also drives the FCP comparison.
             If Not porDentro AndAlso dados.DifalPorDentroPorConfiguracao Then
                 Dim porDentroCadastro As ResultadoCalculoDifal =
                     CalculoDifal.Calcular(item.ValorTotal, aliquotaInter, item.AliquotaInternaDestino, item.pFCPUFDest, True)
-                If Math.Abs(porDentroCadastro.Difal - item.VIcmsDestino) <= 0.02D Then conferido = porDentroCadastro
+                If Math.Abs(porDentroCadastro.Difal - item.VIcmsDestino) <= 0.02D Then
+                    conferido = porDentroCadastro
+                    porDentroConferido = True
+                End If
             End If
 
             Dim modoExato As String = If(porDentro, "por dentro", "por fora")
@@ -582,7 +586,7 @@ Public NotInheritable Class ValidacaoFiscalNota
             ' FCP is compared only when the item has an FCP rate.
             If item.pFCPUFDest > 0D AndAlso Math.Abs(conferido.Fcp - item.VIcmsFCPDestino) > 0.02D Then
                 Acrescenta(achados, GravidadeFiscal.Erro, numero, item.NomeProduto, "FCP",
-                    "O FCP está " & Moeda(item.VIcmsFCPDestino) & " e a conta " & modoExato & " dá " & Moeda(calculo.Fcp) & ".")
+                    "O FCP está " & Moeda(item.VIcmsFCPDestino) & " e a conta " & If(porDentroConferido, "por dentro", "por fora") & " dá " & Moeda(conferido.Fcp) & ".")
             End If
 
             ' A SEFAZ confere o DIFAL numa conta só: base informada x (alíquota interna - interestadual).
@@ -850,9 +854,10 @@ Public NotInheritable Class ValidacaoFiscalNota
         Dim t As String = If(texto, "").Replace("%", "").Trim()
         If t.Length = 0 Then Return 0D
         Dim v As Decimal
-        ' Decimal.TryParse here follows the current thread culture for the decimal and group
-        ' separators.
-        If Decimal.TryParse(t, v) Then Return v
+        ' A comma is taken as the decimal separator, the same as a dot, and parsed with the
+        ' invariant culture so the thread culture does not matter.
+        t = t.Replace(",", ".")
+        If Decimal.TryParse(t, System.Globalization.NumberStyles.Number, System.Globalization.CultureInfo.InvariantCulture, v) Then Return v
         Return 0D
     End Function
 
