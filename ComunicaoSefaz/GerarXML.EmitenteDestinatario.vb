@@ -202,8 +202,7 @@ Partial Friend Class GerarXML
                     .Nome.Length > 0 And
                     .CodigoMunicipio.Length > 0 And
                     .Estado.Length > 0 And
-                    .CEP.Length >= 8 And
-                    .Fone.Length > 0 Then
+                    .CEP.Length >= 8 Then
 
 
                     Texto &= "<enderDest>"
@@ -218,7 +217,7 @@ Partial Friend Class GerarXML
                         Texto &= "<cMun>" & .CodigoMunicipio.Trim & "</cMun>"
                     End If
 
-                    Texto &= " <xMun>" & Utilitarios.AcertaLetraScape(.NomeCidade).Trim & "</xMun>"
+                    Texto &= "<xMun>" & Utilitarios.AcertaLetraScape(.NomeCidade).Trim & "</xMun>"
 
 
                     Texto &= "<UF>" & .Estado.Trim & "</UF>"
@@ -232,8 +231,7 @@ Partial Friend Class GerarXML
                     End If
 
 
-                    ' Inside the address, a phone of 6 characters or fewer is dropped even though
-                    ' a non-empty phone was required to enter the block.
+                    ' Inside the address, a phone of 6 characters or fewer is dropped.
                     If .Fone.Length > 6 Then Texto &= "<fone>" & .Fone & "</fone>"
                     Texto &= "</enderDest>"
 
