@@ -33,9 +33,9 @@ Public Class BoletoItau
                 LcBol.CNPJCPFPagador = formataCPFCNPJ(ListaBoletoGerar(i).Lista_Pagador.CPF_CNPJ_Pagador)
                 ' Seq numbers the slips from 1 in input order, whatever their NossoNumero.
                 LcBol.Codigo = Seq
-                ' The label comes from the raw length: exactly 11 characters gives "CPF: ", any
-                ' other length gives "CNPJ: ".
-                LcBol.CPFCNPJBeneficiario = IIf(ListaBoletoGerar(i).Lista_Emitente.CPF_CNPJ.Length = 11, "CPF: ", "CNPJ: ") & formataCPFCNPJ(ListaBoletoGerar(i).Lista_Emitente.CPF_CNPJ)
+                ' The label comes from the length without punctuation: exactly 11 characters gives
+                ' "CPF: ", any other length gives "CNPJ: ".
+                LcBol.CPFCNPJBeneficiario = IIf(ListaBoletoGerar(i).Lista_Emitente.CPF_CNPJ.Replace(",", "").Replace(".", "").Replace("/", "").Replace("-", "").Replace(" ", "").Length = 11, "CPF: ", "CNPJ: ") & formataCPFCNPJ(ListaBoletoGerar(i).Lista_Emitente.CPF_CNPJ)
                 LcBol.DataDoc = Format(CDate(ListaBoletoGerar(i).DataDoc), "dd/MM/yyyy")
                 LcBol.DataProcess = Format(Date.Today, "dd/MM/yyyy")
                 LcBol.EnderecoBeneficiario = ListaBoletoGerar(i).Lista_Emitente.Endereco
@@ -109,7 +109,7 @@ Public Class BoletoItau
                 End If
 
                 If LcBol.Lista_Emitente.Instrucao3.Length > 0 Then
-                    If LcBol.Instrucao1.Length > 0 Then
+                    If Not String.IsNullOrEmpty(LcBol.Instrucao1) Then
                         If LcBol.Instrucao2 Is Nothing Then
                             LcBol.Instrucao2 = ""
                         End If
@@ -125,8 +125,8 @@ Public Class BoletoItau
                 End If
 
                 If LcBol.Lista_Emitente.Instrucao4.Length > 0 Then
-                    If LcBol.Instrucao1.Length > 0 Then
-                        If LcBol.Instrucao2.Length > 0 Then
+                    If Not String.IsNullOrEmpty(LcBol.Instrucao1) Then
+                        If Not String.IsNullOrEmpty(LcBol.Instrucao2) Then
                             If LcBol.Instrucao3 Is Nothing Then
                                 LcBol.Instrucao3 = ""
                             End If
@@ -155,6 +155,8 @@ Public Class BoletoItau
                 rpt.SetDataSource(L_Bol)
                 Exib.Crystal.ReportSource = rpt
                 Exib.ShowDialog()
+                Exib.Dispose()
+                rpt.Dispose()
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -214,7 +216,7 @@ Public Class BoletoItau
             LcCodigoBarra = Mid(LcCodigoBarra, 1, 4) & LcSoma & Mid(LcCodigoBarra, 5, 43)
 
         Catch ex As Exception
-
+            Throw
         End Try
         Return LcCodigoBarra
 
@@ -265,7 +267,7 @@ Public Class BoletoItau
             Dim Barra3 As String = Linha3 & Mod10C
 
             ' Substring is zero-based, so index 4 is the fifth character where GeraCodigoBarra put
-            ' its digit. An empty barcode throws here and "" is returned.
+            ' its digit. An empty barcode throws here.
             DigitoCodigo = CInt(CodigoBarra.Substring(4, 1))
             Dim Dig As String = DigitoCodigo
             Dim DatValor As String
@@ -282,6 +284,7 @@ Public Class BoletoItau
             GeraLinhaDigitavel = GeraLinhaDigitavel & Mid(Barra3, 1, 5) & "." & Mid(Barra3, 6, 6) & " "
             GeraLinhaDigitavel = GeraLinhaDigitavel & Dig & " " & DatValor
         Catch ex As Exception
+            Throw
         End Try
         Return GeraLinhaDigitavel
 
