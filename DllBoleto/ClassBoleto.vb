@@ -60,6 +60,7 @@ Public Class ClassBoleto
             End If
 
 
+            Gera_Boleto_Remessa = True
         Catch ex As Exception
             Gera_Boleto_Remessa = False
         End Try
