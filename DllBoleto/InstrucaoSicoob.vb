@@ -24,7 +24,7 @@ Public Class InstrucaoSicoob
             ' Every entry in this list sets Banco to "Itau" and DiasMora to 0. Neither field
             ' varies from one instruction to the next.
             _itemTp.Banco = "Itau"
-            _itemTp.Codigo = "    "
+            _itemTp.Codigo = "02"
             _itemTp.Descricao = "02-DEVOLVER APÓS 05 DIAS DO VENCIMENTO"
             _itemTp.DiasMora = 0
             _instrucao.Add(_itemTp)
