@@ -35,8 +35,8 @@ Public Class RemessaItau
 
     ''' <summary>
     ''' Returns the lines built, header first and trailer last. Any exception here, including a
-    ''' Nothing list, is swallowed and the lines built so far are returned. The list is returned
-    ''' even if writing the file failed. With an empty list no header is written, but a trailer
+    ''' Nothing list, a slip that fails validation or a failed file write, is passed on to the
+    ''' caller. With an empty list no header is written, but a trailer
     ''' still is, numbered 000001.
     ''' </summary>
     Public Function GeraRemessa(ByVal ListaBoletoGerar As List(Of PBoleto)) As ArrayList
@@ -65,8 +65,8 @@ Public Class RemessaItau
             For intX = 0 To ListaBoletoGerar.Count - 1
                 ListaBoleto = New PBoleto
                 ListaBoleto = ListaBoletoGerar(intX)
-                ' The Boolean result is ignored, so a slip that fails validation or formatting is
-                ' left out of the file without any notice to the caller.
+                ' A slip that fails validation or formatting raises its exception, which stops the
+                ' run and reaches the caller.
                 Me.GeraDetalhes()
             Next
 
@@ -74,14 +74,15 @@ Public Class RemessaItau
             Me.GeraTrailer()
 
             'Escrever no arquivo
-            Me.EscreveArquivo()
+            If Not Me.EscreveArquivo() Then
+                Throw New IOException("Não foi possível gravar o arquivo de remessa.")
+            End If
 
 
         Catch ex As Exception
-
+            Throw
         End Try
-        ' Returned even when EscreveArquivo failed, so a non-empty list does not prove the file
-        ' was written.
+        ' Reached only when every line was built and the file was written.
         Return _Lista
     End Function
 
@@ -146,6 +147,7 @@ Public Class RemessaItau
 
         Catch ex As Exception
             bolOk = False
+            Throw
         End Try
 
         Return bolOk
@@ -157,7 +159,7 @@ Public Class RemessaItau
     ''' exactly one character, since it is appended without padding. Instrucao2 must also be empty
     ''' or at least two characters long. The company identifier sits at columns 38-62 and the nosso
     ''' número at 63-70, the slices ProcessaRetorno reads back. Any exception, including the
-    ''' validation messages below, is caught here and only becomes a False result.
+    ''' validation messages below, is passed on to the caller with its message.
     ''' </summary>
     Private Function GeraDetalhes() As Boolean
         Dim Registro As String
@@ -183,9 +185,9 @@ Public Class RemessaItau
                 ' the inscription type below.
                 CPF_CNPJ = ListaBoleto.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", "")
                 CNPJ_CPFPagador = ListaBoleto.Lista_Pagador.CPF_CNPJ_Pagador.Replace(".", "").Replace("-", "").Replace("/", "")
-                ' These checks throw only to reach the Catch below. A payer missing any of
-                ' document, address, district, city, postal code or state is dropped from the
-                ' file, and the message text is discarded.
+                ' These checks throw to stop the run. A payer missing any of document, address,
+                ' district, city, postal code or state stops generation, and the message names
+                ' the client.
                 If CNPJ_CPFPagador.Trim.Length = 0 Then
                     Throw New System.Exception("CPF/CNPJ do cliente: " & ListaBoleto.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
                 End If
@@ -411,8 +413,9 @@ Public Class RemessaItau
             bolOk = True
         Catch ex As Exception
             ' Reached by the validation Throws above and by any conversion failure, for example a
-            ' date CDate cannot read; the slip is simply left out.
+            ' date CDate cannot read; the exception is passed on.
             bolOk = False
+            Throw
         End Try
 
         Return bolOk
@@ -611,14 +614,15 @@ Public Class RemessaItau
                 End If
 
             Catch ex As Exception
-                ' Any failure stops reading at that line and shows the full exception in a modal
-                ' message box; records added before it are still returned.
+                ' Any failure stops reading at that line, shows the full exception in a modal
+                ' message box and then passes it on to the caller.
                 MsgBox(ex.ToString)
+                Throw
             Finally
             End Try
 
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return _Retorno
