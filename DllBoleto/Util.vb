@@ -207,9 +207,10 @@ Friend Module Util
             End If
 
             ' Interleaved 2 of 5 encodes digits in pairs, so the 44-digit barcode fits.
-            Dim b As Image = BarcodeLib.Barcode.DoEncode(BarcodeLib.TYPE.Interleaved2of5, CodigoBarra, False, COR_DAS_BARRAS, COR_DE_FUNDO, LARGURA_BARRA, ALTURA_BARRA)
+            Using b As Image = BarcodeLib.Barcode.DoEncode(BarcodeLib.TYPE.Interleaved2of5, CodigoBarra, False, COR_DAS_BARRAS, COR_DE_FUNDO, LARGURA_BARRA, ALTURA_BARRA)
 
-            b.Save(LcDado, System.Drawing.Imaging.ImageFormat.Png)
+                b.Save(LcDado, System.Drawing.Imaging.ImageFormat.Png)
+            End Using
 
         Catch ex As Exception
             MsgBox(ex.Message)
