@@ -274,6 +274,7 @@ Public Class ADOCabecalhoNFe
             StrSql &= " order by DataAutorizacao,Id"
             dr = Me.ClAcesso.ObtemDataRead(StrSql, False)
             CabecalhoNFe = CriarLista(dr)
+            dr.Dispose()
             ' For these two status filters, when Utilitarios.SistemaImplementado is "FENRAVAN",
             ' unlaunched rows whose key exists in tblnotafiscalentrada are marked Lancado=1. The
             ' update is not limited by the filters above. It runs after the list is built, so the
@@ -287,9 +288,6 @@ Public Class ADOCabecalhoNFe
                     StrSql &= " where CabecalhoNFe.lancado=0"
                     Me.Afetados = Me.ClAcesso.ExecutaSql(StrSql, False, 0, False)
                 End If
-            End If
-            If Not Me.ClAcesso.TransacaoEstaAtiva Then
-                dr.Dispose()
             End If
         Catch ex As Exception
         Finally
@@ -558,11 +556,12 @@ Public Class ADOCabecalhoNFe
                 NomeTabela = Construtor.QuoteIdentifier("CabecalhoNFe" & _Sigla)
             End Using
             StrSql = "Select Arquivo from " & NomeTabela & " where ID=" & CStr(Id)
-            Dim dr As IDataReader = Me.ClAcesso.ObtemDataRead(StrSql, False)
-            Dim Enc As Text.Encoding = Text.Encoding.UTF8
-            While dr.Read
-                ByteDados = Enc.GetString(CType(dr.Item("Arquivo"), Byte()))
-            End While
+            Using dr As IDataReader = Me.ClAcesso.ObtemDataRead(StrSql, False)
+                Dim Enc As Text.Encoding = Text.Encoding.UTF8
+                While dr.Read
+                    ByteDados = Enc.GetString(CType(dr.Item("Arquivo"), Byte()))
+                End While
+            End Using
 
         Catch ex As Exception
         Finally
