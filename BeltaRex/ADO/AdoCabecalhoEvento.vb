@@ -59,6 +59,7 @@ Public Class AdoCabecalhoEvento
                 Lista.Add(Cl)
             End While
         Catch ex As Exception
+            Throw
         Finally
             Try
                 ' The connection is closed only outside a transaction, so a caller's open
@@ -109,8 +110,7 @@ Public Class AdoCabecalhoEvento
 
             dr = ClAcesso.ObtemDataRead(StrSql, False)
             Lista = CriarLista(dr)
-            ' The reader is disposed only outside a transaction, matching the connection rule.
-            If ClAcesso.TransacaoEstaAtiva = False Then dr.Dispose()
+            dr.Dispose()
         Catch ex As Exception
         Finally
             Try
