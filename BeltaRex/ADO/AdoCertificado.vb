@@ -6,6 +6,7 @@ Namespace ADO
         Private ClAcesso As AcessoDadosST
         Private Afetados As Integer = 0
         Private _Sigla As String = ""
+        Private _FalhaLista As Boolean = False
         Protected ReadOnly GlNomeProjeto As String
         Protected ReadOnly SistemaImplementado As String
         Public Sub New(NomeProjeto As String, Sistema_Implementado As String, Optional Sigla As String = "")
@@ -29,7 +30,7 @@ Namespace ADO
                 Sql &= "CSC='" & Aspas(Certificado.CSC) & "',"
                 Sql &= "Token='" & Aspas(Certificado.Token) & "',"
                 Sql &= "Senha='" & Aspas(Certificado.Senha_Certificado) & "',"
-                Sql &= "Vencimento=#" & Format(Certificado.Vencimento, "MM/dd/yyyy") & "#,"
+                Sql &= "Vencimento=#" & Format(Certificado.Vencimento, "MM\/dd\/yyyy") & "#,"
                 Sql &= "Base64='" & Aspas(Certificado.Base64) & "',"
                 Sql &= "Thumbprint='" & Aspas(Certificado.Thumbprint) & "'"
                 Sql &= " Where Id=" & Certificado.ID
@@ -44,7 +45,9 @@ Namespace ADO
                     blRetorno = True
                 End If
             Catch ex As Exception
-
+                Dim clErro As New ControleErro
+                clErro.ErroOcorrido("BeltaRex", "AdoCertificado", ex.Message,
+                                    Sql, "Alterar")
             Finally
                 Try
                     If ClAcesso IsNot Nothing Then
@@ -66,7 +69,7 @@ Namespace ADO
             Dim blRetorno As Boolean = False
             Dim Sql As String = ""
             Try
-                Sql = "Delete from Certificado"
+                Sql = "Delete from Certificado" & _Sigla
 
                 Sql &= " Where Id=" & ID
                 Using ClAcesso As AcessoDadosST = AcessoDadosST.GetClasseConexao(False)
@@ -79,7 +82,9 @@ Namespace ADO
                     blRetorno = True
                 End If
             Catch ex As Exception
-
+                Dim clErro As New ControleErro
+                clErro.ErroOcorrido("BeltaRex", "AdoCertificado", ex.Message,
+                                    Sql, "Excluir")
             Finally
                 Try
                     If ClAcesso IsNot Nothing Then
@@ -104,6 +109,9 @@ Namespace ADO
             Dim AcessoSalvar As AcessoDadosST = Nothing
             Try
                 Dim antigo As List(Of Percistencia.Certificado) = Lista(Certificado.CNPJ)
+                If _FalhaLista Then
+                    Throw New InvalidOperationException("Nao foi possivel consultar o certificado anterior para gravar o certificado.")
+                End If
                 If antigo.Count > 0 Then
                     HerdarDoAnterior(Certificado, antigo(0))
                 End If
@@ -173,7 +181,7 @@ Namespace ADO
             Sql &= "'" & Aspas(Certificado.Token) & "',"
             Sql &= "'" & Aspas(Certificado.Senha_Certificado) & "',"
             Sql &= "'" & Aspas(Certificado.Base64) & "',"
-            Sql &= "#" & Format(Certificado.Vencimento, "MM/dd/yyyy") & "#,"
+            Sql &= "#" & Format(Certificado.Vencimento, "MM\/dd\/yyyy") & "#,"
             Sql &= "'" & Aspas(Certificado.Thumbprint) & "')"
             Return Sql
         End Function
@@ -208,6 +216,7 @@ Namespace ADO
         Public Function Lista(Optional CNPJ As String = "", Optional Serie As String = "", Optional Nome As String = "", Optional Ativo As Boolean = False) As List(Of Percistencia.Certificado)
             Dim Objs As New List(Of Percistencia.Certificado)
             Dim Sql As String = ""
+            _FalhaLista = False
             Try
 
                 Dim SqlWhere As String = ""
@@ -254,7 +263,7 @@ Namespace ADO
                         Else
                             SqlWhere &= " and "
                         End If
-                        SqlWhere &= "Vencimento >=#" & Format(Date.Today, "MM/dd/yyyy") & "#"
+                        SqlWhere &= "Vencimento >=#" & Format(Date.Today, "MM\/dd\/yyyy") & "#"
 
                     End If
                     Sql &= SqlWhere
@@ -267,6 +276,7 @@ Namespace ADO
                     End Using
                 End Using
             Catch ex As Exception
+                _FalhaLista = True
                 MsgBox(ex.ToString)
 
             Finally
