@@ -52,8 +52,8 @@ Public Class AdoConfiguracao
     ''' </summary>
     ''' <returns>retorno: lista de configurações</returns>
     Function RecuperaConfiguracao() As List(Of Configuracao)
-        ' Returns one entry per table row. Any error while reading is caught here without logging,
-        ' so the caller receives only the rows read so far, which is often an empty list.
+        ' Returns one entry per table row. Any error while reading is passed on to the caller
+        ' after the connection is released.
         Dim Lista As New List(Of Configuracao)
         Dim sSql As String = ""
         Try
@@ -84,7 +84,7 @@ Public Class AdoConfiguracao
                 Lista.Add(retorno)
             Loop
         Catch ex As Exception
-
+            Throw
         Finally
             Try
                 ' While a transaction is open, the connection is left for the code that owns that
@@ -93,8 +93,8 @@ Public Class AdoConfiguracao
                     ClAcesso.Dispose()
                 End If
             Catch exc As Exception
-                ' Only errors raised while disposing are logged. Errors from the query stop at the
-                ' Catch above.
+                ' Only errors raised while disposing are logged here. Errors from the query are
+                ' passed on by the Catch above.
                 Dim objErro As New LordeRio.ControleErro
                 Call objErro.ErroOcorrido("BeltaRex",
                                       "AdoConfiguracao",
@@ -217,8 +217,8 @@ Public Class AdoConfiguracao
             Dim Lista As New List(Of Configuracao)
             ' This must run before GetClasseConexao below. RecuperaConfiguracao assigns and
             ' disposes the ClAcesso field itself, so calling it later would dispose the connection
-            ' this method uses. If that read fails, the list comes back empty and an Insert
-            ' follows.
+            ' this method uses. If that read fails, its error is raised here and nothing is
+            ' written.
             Lista = RecuperaConfiguracao()
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = IIf(Gl_NomeProjeto IsNot Nothing, Gl_NomeProjeto, Utilitarios.NomeProjeto)
@@ -255,7 +255,12 @@ Public Class AdoConfiguracao
                 retorno = True
             End If
         Catch ex As Exception
-
+            Dim xEx As New LordeRio.ControleErro
+            Call xEx.ErroOcorrido("BeltaRex",
+                                  "AdoConfiguracao",
+                                  ex.Message,
+                                  sSql,
+                                  "SalvaConfiguracao")
         Finally
             Try
                 If (ClAcesso.TransacaoEstaAtiva = False) Then
@@ -321,7 +326,12 @@ Public Class AdoConfiguracao
                 retorno = True
             End If
         Catch ex As Exception
-
+            Dim xEx As New LordeRio.ControleErro
+            Call xEx.ErroOcorrido("BeltaRex",
+                                  "AdoConfiguracao",
+                                  ex.Message,
+                                  sSql,
+                                  "SalvaConfiguracao_MDFe")
         Finally
             Try
                 If (ClAcesso.TransacaoEstaAtiva = False) Then
@@ -378,7 +388,12 @@ Public Class AdoConfiguracao
                 retorno = True
             End If
         Catch ex As Exception
-
+            Dim xEx As New LordeRio.ControleErro
+            Call xEx.ErroOcorrido("BeltaRex",
+                                  "AdoConfiguracao",
+                                  ex.Message,
+                                  sSql,
+                                  "SalvaConfiguracao_NFSe")
         Finally
             Try
                 If (ClAcesso.TransacaoEstaAtiva = False) Then
