@@ -160,7 +160,7 @@ Public Class ClienteFenravan
             Dim Ln() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
             Tratamento.Metodo = "ClienteSelvinix.InciciaAcessoBase" & vbCr
-            If Ln.Length > 1 Then Tratamento.LinhaErro = CInt(Ln(1))
+            If Ln.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Ln(1)))
             Tratamento.ProcessaErro()
         End Try
         Return Acesso
@@ -524,7 +524,7 @@ Public Class ClienteFenravan
             Dim Ln() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
             Tratamento.Metodo = "ClienteSelvinix.AlteraCreditoCliente" & vbCr
-            If Ln.Length > 1 Then Tratamento.LinhaErro = CInt(Ln(1))
+            If Ln.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Ln(1)))
             Tratamento.ProcessaErro()
         Finally
             If ClAcesso IsNot Nothing Then ClAcesso.Dispose()

@@ -63,7 +63,7 @@ Public Class ClienteFenroTro
             VetErro = Split(ex.ToString.ToUpper, "LINE")
             TratErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TratErro.Metodo = "Clienteautopecas.InciciaAcessoBase" & vbCr
-            If VetErro.Length > 1 Then TratErro.LinhaErro = VetErro(1)
+            If VetErro.Length > 1 Then TratErro.LinhaErro = CInt(Val(VetErro(1)))
             TratErro.ProcessaErro()
         End Try
     End Function
@@ -76,7 +76,7 @@ Public Class ClienteFenroTro
             VetErro = Split(ex.ToString.ToUpper, "LINE")
             TratErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TratErro.Metodo = "ClienteFenravan.AlteraCreditoCliente" & vbCr
-            If VetErro.Length > 1 Then TratErro.LinhaErro = VetErro(1)
+            If VetErro.Length > 1 Then TratErro.LinhaErro = CInt(Val(VetErro(1)))
             TratErro.ProcessaErro()
             Return False
         End Try
@@ -441,7 +441,7 @@ Public Class ClienteFenroTro
             Dim VetErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TratErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TratErro.Metodo = "ClienteSelvinix.AlteraCreditoCliente" & vbCr
-            If VetErro.Length > 1 Then TratErro.LinhaErro = VetErro(1)
+            If VetErro.Length > 1 Then TratErro.LinhaErro = CInt(Val(VetErro(1)))
             TratErro.ProcessaErro()
         End Try
     End Sub

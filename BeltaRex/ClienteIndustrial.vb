@@ -31,7 +31,7 @@ Partial Public Class ClienteIndustrial
             ' The text after the first "LINE" in the upper-cased exception text is converted to
             ' the line number. If the trace has no line information, element 1 does not exist and
             ' this throws inside the handler.
-            If privDescricaoErro.Length > 1 Then Tratamento.LinhaErro = CType(privDescricaoErro(1), Integer)
+            If privDescricaoErro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(privDescricaoErro(1)))
 
             Tratamento.ProcessaErro()
 
@@ -181,7 +181,7 @@ Partial Public Class ClienteIndustrial
 
             Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
             Tratamento.Metodo = "ClienteFabrica.AlteraCreditoCliente" & vbCr
-            If privDescricaoErro.Length > 1 Then Tratamento.LinhaErro = CType(privDescricaoErro(1), Integer)
+            If privDescricaoErro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(privDescricaoErro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Acertando as Cidades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
 
@@ -215,7 +215,7 @@ Partial Public Class ClienteIndustrial
 
             Tratamento.Metodo = "ClientefABRICA.AlteraCreditoCliente" & vbCrLf
 
-            If privDescricaoErro.Length > 1 Then Tratamento.LinhaErro = CType(privDescricaoErro(1), Integer)
+            If privDescricaoErro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(privDescricaoErro(1)))
 
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")

@@ -38,7 +38,7 @@ Partial Public Class ClienteSelvinix
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.InciciaAcessoBase" + vbCr
-            If PartesErro.Length > 1 Then cls.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then cls.LinhaErro = CInt(Val(PartesErro(1)))
             cls.ProcessaErro()
         End Try
     End Function
@@ -159,7 +159,7 @@ Partial Public Class ClienteSelvinix
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.AlteraCreditoCliente" + vbCr
-            If PartesErro.Length > 1 Then cls.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then cls.LinhaErro = CInt(Val(PartesErro(1)))
             cls.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Acertando as Cidades:" + vbCr + excp.Message, vbOKOnly + vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -195,7 +195,7 @@ Partial Public Class ClienteSelvinix
 
             cls.DescricaoErro = excp.ToString + vbCr + vbCr
             cls.Metodo = "ClienteSelvinix.AlteraCreditoCliente" + vbCr
-            If PartesErro.Length > 1 Then cls.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then cls.LinhaErro = CInt(Val(PartesErro(1)))
             cls.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Alterando o Credito do Cliente:" + vbCr + excp.Message, vbOKOnly + vbCritical, "Erro alterando o Credito do Cliente")
         Finally

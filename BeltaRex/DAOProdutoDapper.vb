@@ -135,7 +135,7 @@ Public Class DAOProdutoDapper
             Dim linhaInicio = Split(ex.ToString.ToUpper, "LINE")
             objetoerro.DescricaoErro = ex.ToString & vbCr & vbCr
             objetoerro.Metodo = "DAOProduto.MostraCodigoProduto" & vbCr
-            If linhaInicio.Length > 1 Then objetoerro.LinhaErro = CInt(linhaInicio(1))
+            If linhaInicio.Length > 1 Then objetoerro.LinhaErro = CInt(Val(linhaInicio(1)))
             objetoerro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando o Codigo do Produto:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Buscando Codigo do Produto")
 
@@ -187,7 +187,7 @@ Public Class DAOProdutoDapper
             Dim linhaInicio = Split(ex.ToString.ToUpper, "LINE")
             objetoerro.DescricaoErro = ex.ToString & vbCr & vbCr
             objetoerro.Metodo = "DAOProduto.MostraNomeProdutoPeloCodigo" & vbCr
-            If linhaInicio.Length > 1 Then objetoerro.LinhaErro = CInt(linhaInicio(1))
+            If linhaInicio.Length > 1 Then objetoerro.LinhaErro = CInt(Val(linhaInicio(1)))
             objetoerro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando o Nome do Produto:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Buscando Nome do Produto")
         End Try

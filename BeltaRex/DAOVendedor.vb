@@ -48,7 +48,7 @@ Public Class DAOVendedor
                 Erro = Split(ex.ToString.ToUpper, "LINE")
                 .DescricaoErro = ex.ToString & vbCr & vbCr
                 .Metodo = "DAOVendedor.MostraCodigoVendedor" & vbCr
-                If Erro.Length > 1 Then .LinhaErro = Erro(1)
+                If Erro.Length > 1 Then .LinhaErro = CInt(Val(Erro(1)))
                 .ProcessaErro()
             End With
             MsgBox("Ocorreu o seguinte erro Buscando o Codigo do Vendedor:" & vbCr & ex.Message, vbCritical + vbOKOnly, "Erro Buscando Codigo do Vendedor")
@@ -79,7 +79,7 @@ Public Class DAOVendedor
                 Erro = Split(ex.ToString.ToUpper, "LINE")
                 .DescricaoErro = ex.ToString & vbCr & vbCr
                 .Metodo = "DAOVendedor.MostraNomePeloCodigo" & vbCr
-                If Erro.Length > 1 Then .LinhaErro = Erro(1)
+                If Erro.Length > 1 Then .LinhaErro = CInt(Val(Erro(1)))
                 .ProcessaErro()
             End With
             MsgBox("Ocorreu o seguinte erro Buscando o Nome do Vendedor:" & vbCr & ex.Message, vbCritical + vbOKOnly, "Erro Buscando Nome do Vendedor")

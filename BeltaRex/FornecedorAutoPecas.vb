@@ -17,7 +17,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
         End Try
     End Sub
@@ -56,7 +56,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "FornecedorFenravan.crialista" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de fornecedores:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
 
@@ -83,7 +83,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_CNPJ" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CNPJ:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -115,7 +115,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_Codigo" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Codigo:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -144,7 +144,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_CPF" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CPF:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -175,7 +175,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -206,7 +206,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally
@@ -342,7 +342,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor para emissao de NFe:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         End Try
@@ -373,7 +373,7 @@ Public Class FornecedorAutoPecas
             Dim PartesErro As String() = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.PesquisaFornecedor_Transportadora" & vbCr
-            If PartesErro.Length > 1 Then tr.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then tr.LinhaErro = CInt(Val(PartesErro(1)))
             tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         Finally

@@ -19,7 +19,7 @@ Public Class FornecedorFenravan
 
             ErroX.DescricaoErro = ex.ToString & vbCr & vbCr
             ErroX.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Linha(1))
+            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Val(Linha(1)))
             ErroX.ProcessaErro()
         End Try
 
@@ -55,7 +55,7 @@ Public Class FornecedorFenravan
 
             ErroX.DescricaoErro = ex.ToString & vbCr & vbCr
             ErroX.Metodo = "FornecedorFenravan.crialista" & vbCr
-            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Linha(1))
+            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Val(Linha(1)))
             ErroX.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de fornecedores:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         End Try
@@ -85,7 +85,7 @@ Public Class FornecedorFenravan
 
             ErroX.DescricaoErro = ex.ToString & vbCr & vbCr
             ErroX.Metodo = "Fornecedor.PesquisaFornecedor_CNPJ" & vbCr
-            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Linha(1))
+            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Val(Linha(1)))
             ErroX.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CNPJ:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
@@ -119,7 +119,7 @@ Public Class FornecedorFenravan
 
             ErroX.DescricaoErro = ex.ToString & vbCr & vbCr
             ErroX.Metodo = "Fornecedor.PesquisaFornecedor_Codigo" & vbCr
-            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Linha(1))
+            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Val(Linha(1)))
             ErroX.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Codigo:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
@@ -153,7 +153,7 @@ Public Class FornecedorFenravan
 
             ErroX.DescricaoErro = ex.ToString & vbCr & vbCr
             ErroX.Metodo = "Fornecedor.PesquisaFornecedor_CPF" & vbCr
-            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Linha(1))
+            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Val(Linha(1)))
             ErroX.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CPF:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
@@ -186,7 +186,7 @@ Public Class FornecedorFenravan
 
             ErroX.DescricaoErro = ex.ToString & vbCr & vbCr
             ErroX.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Linha(1))
+            If Linha.Length > 1 Then ErroX.LinhaErro = CInt(Val(Linha(1)))
             ErroX.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally

@@ -24,7 +24,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
         End Try
     End Sub
@@ -65,7 +65,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(EX.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = EX.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedorfabrica.crialista" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de fornecedores:" & vbCr & EX.Message,
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
@@ -92,7 +92,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(EX.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = EX.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.PesquisaFornecedor_CNPJ" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CNPJ:" & vbCr & EX.Message,
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
@@ -119,7 +119,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(EX.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = EX.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.PesquisaFornecedor_Codigo" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Codigo:" & vbCr & EX.Message,
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
@@ -150,7 +150,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(EX.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = EX.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.PesquisaFornecedor_CPF" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CPF:" & vbCr & EX.Message,
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
@@ -183,7 +183,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(EX.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = EX.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & EX.Message,
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
@@ -214,7 +214,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(EX.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = EX.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & EX.Message,
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
@@ -356,7 +356,7 @@ Public Class FornecedorINdustrial
             Dim Parte() As String = Split(EX.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = EX.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCrLf
-            If Parte.Length > 1 Then TrataErro.LinhaErro = Parte(1)
+            If Parte.Length > 1 Then TrataErro.LinhaErro = CInt(Val(Parte(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor para emissao de NFe:" & vbCr & EX.Message,
                 MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")

@@ -27,7 +27,7 @@ Public Class Fornecedorlidis
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             ClControleDeErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ClControleDeErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Linhas(1))
+            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Val(Linhas(1)))
             ClControleDeErro.ProcessaErro()
 
         End Try
@@ -68,7 +68,7 @@ Public Class Fornecedorlidis
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             ClControleDeErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ClControleDeErro.Metodo = "FornecedorSelvinix.crialista" & vbCr
-            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Linhas(1))
+            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Val(Linhas(1)))
             ClControleDeErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de fornecedores:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         End Try
@@ -94,7 +94,7 @@ Public Class Fornecedorlidis
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             ClControleDeErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ClControleDeErro.Metodo = "Fornecedor.PesquisaFornecedor_CNPJ" & vbCr
-            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Linhas(1))
+            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Val(Linhas(1)))
             ClControleDeErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CNPJ:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
@@ -129,7 +129,7 @@ Public Class Fornecedorlidis
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             ClControleDeErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ClControleDeErro.Metodo = "Fornecedor.PesquisaFornecedor_Codigo" & vbCr
-            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Linhas(1))
+            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Val(Linhas(1)))
             ClControleDeErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Codigo:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
@@ -159,7 +159,7 @@ Public Class Fornecedorlidis
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             ClControleDeErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ClControleDeErro.Metodo = "Fornecedor.PesquisaFornecedor_CPF" & vbCr
-            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Linhas(1))
+            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Val(Linhas(1)))
             ClControleDeErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por CPF:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
@@ -190,7 +190,7 @@ Public Class Fornecedorlidis
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             ClControleDeErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ClControleDeErro.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Linhas(1))
+            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Val(Linhas(1)))
             ClControleDeErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally
@@ -220,7 +220,7 @@ Public Class Fornecedorlidis
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             ClControleDeErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ClControleDeErro.Metodo = "Fornecedor.PesquisaFornecedor_nome" & vbCr
-            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Linhas(1))
+            If Linhas.Length > 1 Then ClControleDeErro.LinhaErro = CInt(Val(Linhas(1)))
             ClControleDeErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando fornecedor por Nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         Finally

@@ -557,7 +557,7 @@ Public Class NotaAutoPecas
                 Dim Texto() As String = Split(ex.ToString.ToUpper, "LINE")
                 .DescricaoErro = ex.ToString & vbCr & vbCr
                 .Metodo = "NotaFenravan.CriaListaDados" & vbCr
-                If Texto.Length > 1 Then .LinhaErro = Texto(1)
+                If Texto.Length > 1 Then .LinhaErro = CInt(Val(Texto(1)))
                 .ProcessaErro()
             End With
         End Try
@@ -1410,7 +1410,7 @@ Public Class NotaAutoPecas
                 Dim Texto() As String = Split(ex.ToString.ToUpper, "LINE")
                 .DescricaoErro = ex.ToString & vbCr & vbCr
                 .Metodo = "NotaFenravan.CriaListaDados" & vbCr
-                If Texto.Length > 1 Then .LinhaErro = Texto(1)
+                If Texto.Length > 1 Then .LinhaErro = CInt(Val(Texto(1)))
                 .ProcessaErro()
             End With
         End Try

@@ -232,7 +232,7 @@ Public Class NotaFenravan
             Dim Linha() As String = Split(ex.ToString.ToUpper, "LINE")
             trat.DescricaoErro = ex.ToString & vbCr & vbCr
             trat.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If Linha.Length > 1 Then trat.LinhaErro = Linha(1)
+            If Linha.Length > 1 Then trat.LinhaErro = CInt(Val(Linha(1)))
             trat.ProcessaErro()
 
         End Try
@@ -745,7 +745,7 @@ Public Class NotaFenravan
             Dim Linha() As String = Split(ex.ToString.ToUpper, "LINE")
             trat.DescricaoErro = ex.ToString & vbCr & vbCr
             trat.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            If Linha.Length > 1 Then trat.LinhaErro = Linha(1)
+            If Linha.Length > 1 Then trat.LinhaErro = CInt(Val(Linha(1)))
             trat.ProcessaErro()
 
         End Try
@@ -2017,7 +2017,7 @@ Public Class NotaFenravan
             Dim Linha() As String = Split(ex.ToString.ToUpper, "LINE")
             trat.DescricaoErro = ex.ToString & vbCr & vbCr
             trat.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            If Linha.Length > 1 Then trat.LinhaErro = Linha(1)
+            If Linha.Length > 1 Then trat.LinhaErro = CInt(Val(Linha(1)))
             trat.ProcessaErro()
 
         End Try

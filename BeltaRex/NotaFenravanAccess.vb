@@ -239,7 +239,7 @@ Public Class NotaFenravanAccess
             Linhas = Split(Ex.ToString.ToUpper, "LINE")
             objErro.DescricaoErro = Ex.ToString & vbCr & vbCr
             objErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If Linhas.Length > 1 Then objErro.LinhaErro = Linhas(1)
+            If Linhas.Length > 1 Then objErro.LinhaErro = CInt(Val(Linhas(1)))
             objErro.ProcessaErro()
         End Try
 
@@ -774,7 +774,7 @@ Public Class NotaFenravanAccess
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             objErro.DescricaoErro = ex.ToString & vbCr & vbCr
             objErro.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            If Linhas.Length > 1 Then objErro.LinhaErro = Linhas(1)
+            If Linhas.Length > 1 Then objErro.LinhaErro = CInt(Val(Linhas(1)))
             objErro.ProcessaErro()
         End Try
         Return Lista
@@ -1817,7 +1817,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Linhas = Split(ex.ToString.ToUpper, "LINE")
             objErro.DescricaoErro = ex.ToString & vbCr & vbCr
             objErro.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            If Linhas.Length > 1 Then objErro.LinhaErro = Linhas(1)
+            If Linhas.Length > 1 Then objErro.LinhaErro = CInt(Val(Linhas(1)))
             objErro.ProcessaErro()
         End Try
         Return Lista

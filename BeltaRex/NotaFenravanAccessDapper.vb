@@ -212,7 +212,7 @@ Partial Public Class NotaFenravanAccessDapper
             Dim x() As String = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If x.Length > 1 Then tr.LinhaErro = CInt(x(1))
+            If x.Length > 1 Then tr.LinhaErro = CInt(Val(x(1)))
             tr.ProcessaErro()
         End Try
     End Sub

@@ -200,7 +200,7 @@ Partial Public Class NotaFenravanDapper
             Dim PartesLinha() As String = Split(ex.ToString.ToUpper, "LINE")
             Controle.DescricaoErro = ex.ToString & vbCr & vbCr
             Controle.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If PartesLinha.Length > 1 Then Controle.LinhaErro = CInt(PartesLinha(1))
+            If PartesLinha.Length > 1 Then Controle.LinhaErro = CInt(Val(PartesLinha(1)))
             Controle.ProcessaErro()
         End Try
     End Sub
@@ -784,7 +784,7 @@ Partial Public Class NotaFenravanDapper
             Dim PartesLinha() As String = Split(ex.ToString.ToUpper, "LINE")
             Controle.DescricaoErro = ex.ToString & vbCr & vbCr
             Controle.Metodo = "NotaFenravanDapper.CriaListaDados" & vbCr
-            If PartesLinha.Length > 1 Then Controle.LinhaErro = CInt(PartesLinha(1))
+            If PartesLinha.Length > 1 Then Controle.LinhaErro = CInt(Val(PartesLinha(1)))
             Controle.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de dados Nota Fiscal:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -1812,7 +1812,7 @@ Partial Public Class NotaFenravanDapper
             Dim PartesLinha() As String = Split(ex.ToString.ToUpper, "LINE")
             Controle.DescricaoErro = ex.ToString & vbCr & vbCr
             Controle.Metodo = "NotaFenravanDapper.CriaListaDados" & vbCr
-            If PartesLinha.Length > 1 Then Controle.LinhaErro = CInt(PartesLinha(1))
+            If PartesLinha.Length > 1 Then Controle.LinhaErro = CInt(Val(PartesLinha(1)))
             Controle.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de dados Nota Fiscal:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try

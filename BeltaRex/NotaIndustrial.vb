@@ -45,7 +45,7 @@ Public Class NotaIndustrial
             Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() + vbCrLf & vbCr
             lErro.Metodo = "Fornecedor.iniciabase" & vbCr
-            If PartesErro.Length > 1 Then lErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then lErro.LinhaErro = CInt(Val(PartesErro(1)))
             lErro.ProcessaErro()
         End Try
     End Sub
@@ -784,7 +784,7 @@ Public Class NotaIndustrial
             lErro.Metodo = "NotaFenravan.CriaListaDados" & vbCr
             ' PartesErro(1) is the text after the first "LINE" in the uppercased exception text. The split
             ' needs at least one occurrence.
-            If PartesErro.Length > 1 Then lErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then lErro.LinhaErro = CInt(Val(PartesErro(1)))
             lErro.ProcessaErro()
         End Try
 
@@ -1691,7 +1691,7 @@ Public Class NotaIndustrial
             Dim PartesErro As String() = Split(Exception.ToString().ToUpper(), "LINE")
             lErro.DescricaoErro = Exception.ToString() & vbCrLf & vbCr
             lErro.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            If PartesErro.Length > 1 Then lErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then lErro.LinhaErro = CInt(Val(PartesErro(1)))
             lErro.ProcessaErro()
         End Try
 

@@ -46,7 +46,7 @@ Partial Public Class NotaIndustrialDapper
             Dim linhas() As String = Split(ex.ToString.ToUpper, "LINE")
             Erro.DescricaoErro = ex.ToString & vbCr & vbCr
             Erro.Metodo = "NotaIndustrialDapper.iniciabase" & vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = linhas(1)
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
         End Try
 

@@ -173,7 +173,7 @@ Public Class NotaSelvinix
             Dim Resp() As String = Split(EX.ToString.ToUpper, "LINE")
             Err.DescricaoErro = EX.ToString & vbCr & vbCr
             Err.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If Resp.Length > 1 Then Err.LinhaErro = Resp(1)
+            If Resp.Length > 1 Then Err.LinhaErro = CInt(Val(Resp(1)))
             Err.ProcessaErro()
         End Try
 
@@ -622,7 +622,7 @@ Public Class NotaSelvinix
             Dim Resp() As String = Split(ex.ToString.ToUpper, "LINE")
             Err.DescricaoErro = ex.ToString & vbCr & vbCr
             Err.Metodo = "NotaSelvinix.CriaListaDados" & vbCr
-            If Resp.Length > 1 Then Err.LinhaErro = Resp(1)
+            If Resp.Length > 1 Then Err.LinhaErro = CInt(Val(Resp(1)))
             Err.ProcessaErro()
         End Try
         Return (ret)
@@ -1417,7 +1417,7 @@ Public Class NotaSelvinix
             Dim Resp() As String = Split(ex.ToString.ToUpper, "LINE")
             Err.DescricaoErro = ex.ToString & vbCr & vbCr
             Err.Metodo = "NotaFenravan.CriaListaDados" & vbCr
-            If Resp.Length > 1 Then Err.LinhaErro = Resp(1)
+            If Resp.Length > 1 Then Err.LinhaErro = CInt(Val(Resp(1)))
             Err.ProcessaErro()
         End Try
         Return (ret)

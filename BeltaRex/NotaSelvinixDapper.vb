@@ -203,7 +203,7 @@ Public Class NotaSelvinixDapper
             Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "Fornecedor.InciciaAcessoBase" + vbCr
-            If PartesErro.Length > 1 Then Cl.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then Cl.LinhaErro = CInt(Val(PartesErro(1)))
             Cl.ProcessaErro()
         End Try
     End Sub
@@ -710,7 +710,7 @@ Public Class NotaSelvinixDapper
             Cl.Metodo = "NotaSelvinixDapper.CriaListaDados" + vbCr
             ' PartesErro(1) is the text after the first "LINE" in the uppercased trace, so the trace
             ' has to carry line information for this index to exist.
-            If PartesErro.Length > 1 Then Cl.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then Cl.LinhaErro = CInt(Val(PartesErro(1)))
             Cl.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de dados Nota Fiscal:" + vbCr + ex.Message, vbCritical, "Erro Criando Lista")
         End Try
@@ -1726,7 +1726,7 @@ Public Class NotaSelvinixDapper
             Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
             Cl.DescricaoErro = ex.ToString + vbCr + vbCr
             Cl.Metodo = "NotaSelvinixDapper.CriaListaDados" + vbCr
-            If PartesErro.Length > 1 Then Cl.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then Cl.LinhaErro = CInt(Val(PartesErro(1)))
             Cl.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de dados Nota Fiscal:" + vbCr + ex.Message, vbCritical, "Erro Criando Lista")
         End Try

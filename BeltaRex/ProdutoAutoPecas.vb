@@ -797,7 +797,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
             Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If PartesErro.Length > 1 Then TrataErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(PartesErro(1)))
             TrataErro.ProcessaErro()
         End Try
     End Sub
@@ -903,7 +903,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
             Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.crialista" & vbCr
-            If PartesErro.Length > 1 Then TrataErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(PartesErro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -959,7 +959,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
             Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.PesquisaProduto_CodigoManual" & vbCr
-            If PartesErro.Length > 1 Then TrataErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(PartesErro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por codigo manual:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por codigo manual")
         Finally
@@ -992,7 +992,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
             Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCr
-            If PartesErro.Length > 1 Then TrataErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(PartesErro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por Nome")
         Finally
@@ -1022,7 +1022,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
             Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCr
-            If PartesErro.Length > 1 Then TrataErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(PartesErro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro uscando todos os produtos:")
         Finally
@@ -1269,7 +1269,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
             Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             TrataErro.Metodo = "ProdutoSelvinix.Exclui_Icms_PRoduto" & vbCr
-            If PartesErro.Length > 1 Then TrataErro.LinhaErro = PartesErro(1)
+            If PartesErro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(PartesErro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Excluindo item do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Excluindo item do ICMS")
         End Try

@@ -50,7 +50,7 @@ Public Class ProdutoINdustrial
             Dim linhaerro = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "Fornecedor.iniciabase" & vbCrLf
-            If linhaerro.Length > 1 Then TrataErro.LinhaErro = linhaerro(1)
+            If linhaerro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(linhaerro(1)))
             TrataErro.ProcessaErro()
 
         End Try
@@ -176,7 +176,7 @@ Public Class ProdutoINdustrial
             Dim linhaerro = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "ProdutoFabrica.crialista" & vbCrLf
-            If linhaerro.Length > 1 Then TrataErro.LinhaErro = linhaerro(1)
+            If linhaerro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(linhaerro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -247,7 +247,7 @@ Public Class ProdutoINdustrial
             Dim linhaerro = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "ProdutoFabrica.PesquisaProduto_Nome" & vbCrLf
-            If linhaerro.Length > 1 Then TrataErro.LinhaErro = linhaerro(1)
+            If linhaerro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(linhaerro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por Nome")
         End Try
@@ -269,7 +269,7 @@ Public Class ProdutoINdustrial
             Dim linhaerro = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "ProdutoFabrica.PesquisaProduto_Nome" & vbCrLf
-            If linhaerro.Length > 1 Then TrataErro.LinhaErro = linhaerro(1)
+            If linhaerro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(linhaerro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro uscando todos os produtos:")
         End Try
@@ -514,7 +514,7 @@ Public Class ProdutoINdustrial
             Dim linhaerro = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "ProdutoFabrica.Grava_Icms_Produto" & vbCrLf
-            If linhaerro.Length > 1 Then TrataErro.LinhaErro = linhaerro(1)
+            If linhaerro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(linhaerro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Gravando os dados do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro ravando os dados do ICMS:")
         End Try
@@ -551,7 +551,7 @@ Public Class ProdutoINdustrial
             Dim linhaerro = Split(ex.ToString.ToUpper, "LINE")
             TrataErro.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             TrataErro.Metodo = "ProdutoFabrica.Exclui_Icms_PRoduto" & vbCrLf
-            If linhaerro.Length > 1 Then TrataErro.LinhaErro = linhaerro(1)
+            If linhaerro.Length > 1 Then TrataErro.LinhaErro = CInt(Val(linhaerro(1)))
             TrataErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Excluindo item do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Excluindo item do ICMS")
         End Try

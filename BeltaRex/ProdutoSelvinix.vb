@@ -45,7 +45,7 @@ Public Class ProdutoSelvinix
             Dim lincolunha() = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "Fornecedor.InciciaAcessoBase" & vbCrLf
-            If lincolunha.Length > 1 Then Tratamento.LinhaErro = lincolunha(1)
+            If lincolunha.Length > 1 Then Tratamento.LinhaErro = CInt(Val(lincolunha(1)))
             Tratamento.ProcessaErro()
         End Try
 
@@ -327,7 +327,7 @@ Public Class ProdutoSelvinix
             Dim lincolunha() = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoSelvinix.PesquisaProduto_Nome" & vbCrLf
-            If lincolunha.Length > 1 Then Tratamento.LinhaErro = lincolunha(1)
+            If lincolunha.Length > 1 Then Tratamento.LinhaErro = CInt(Val(lincolunha(1)))
             Tratamento.ProcessaErro()
 
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCrLf & ex.Message, vbCritical, "Erro Pesquisando Produto por Nome")
@@ -367,7 +367,7 @@ Public Class ProdutoSelvinix
             Dim lincolunha() = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoSelvinix.PesquisaProduto_Nome" & vbCrLf
-            If lincolunha.Length > 1 Then Tratamento.LinhaErro = lincolunha(1)
+            If lincolunha.Length > 1 Then Tratamento.LinhaErro = CInt(Val(lincolunha(1)))
             Tratamento.ProcessaErro()
 
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCrLf & ex.Message, vbCritical, "Erro uscando todos os produtos:")
@@ -663,7 +663,7 @@ Public Class ProdutoSelvinix
             Dim lincolunha() = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoSelvinix.Exclui_Icms_PRoduto" & vbCrLf
-            If lincolunha.Length > 1 Then Tratamento.LinhaErro = lincolunha(1)
+            If lincolunha.Length > 1 Then Tratamento.LinhaErro = CInt(Val(lincolunha(1)))
             Tratamento.ProcessaErro()
 
             MsgBox("Ocorreu o seguinte erro Excluindo item do ICMS" & vbCrLf & ex.Message, vbCritical, "Erro Excluindo item do ICMS")

@@ -21,7 +21,7 @@ Public Class UnidadeIndustrial
             linhas = Split(ex.ToString.ToUpper, "LINE")
             objTrata.DescricaoErro = ex.ToString & vbCr & vbCr
             objTrata.Metodo = "UnidadeFabrica.InciciaAcessoBase" & vbCr
-            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(Val(linhas(1)))
             objTrata.ProcessaErro()
 
         End Try
@@ -60,7 +60,7 @@ Public Class UnidadeIndustrial
             linhas = Split(ex.ToString.ToUpper, "LINE")
             objTrata.DescricaoErro = ex.ToString & vbCr & vbCr
             objTrata.Metodo = "UnidadeFabbrica.ListaUnidade" & vbCr
-            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(Val(linhas(1)))
             objTrata.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro criando a Lista de Unidades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         End Try
@@ -115,7 +115,7 @@ Public Class UnidadeIndustrial
             linhas = Split(ex.ToString.ToUpper, "LINE")
             objTrata.DescricaoErro = ex.ToString & vbCr & vbCr
             objTrata.Metodo = "UnidadeFabrica.ListaUnidade" & vbCr
-            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(Val(linhas(1)))
             objTrata.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando lista de Unindades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         End Try

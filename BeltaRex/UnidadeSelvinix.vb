@@ -31,7 +31,7 @@ Public Class UnidadeSelvinix
             linhas = Split(ex.ToString.ToUpper, "LINE")
             objTrata.DescricaoErro = ex.ToString & vbCr & vbCr
             objTrata.Metodo = "UnidadeSelvinix.InciciaAcessoBase" & vbCr
-            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(Val(linhas(1)))
             objTrata.ProcessaErro()
         End Try
     End Function
@@ -72,7 +72,7 @@ Public Class UnidadeSelvinix
             linhas = Split(ex.ToString.ToUpper, "LINE")
             objTrata.DescricaoErro = ex.ToString & vbCr & vbCr
             objTrata.Metodo = "UnidadeSelvinix.ListaUnidade" & vbCr
-            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(Val(linhas(1)))
             objTrata.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro criando a Lista de Unidades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         End Try
@@ -153,7 +153,7 @@ Public Class UnidadeSelvinix
             linhas = Split(ex.ToString.ToUpper, "LINE")
             objTrata.DescricaoErro = ex.ToString & vbCr & vbCr
             objTrata.Metodo = "UnidadeSelvinix.ListaUnidade" & vbCr
-            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then objTrata.LinhaErro = CInt(Val(linhas(1)))
             objTrata.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando lista de Unindades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         Finally

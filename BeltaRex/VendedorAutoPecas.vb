@@ -37,7 +37,7 @@ Public Class VendedorAutoPecas
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "ClienteSelvinix.InciciaAcessoBase" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
         End Try
     End Function
@@ -73,7 +73,7 @@ Public Class VendedorAutoPecas
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VendedorFenravan.PCrialista" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
         End Try
 
@@ -108,7 +108,7 @@ Public Class VendedorAutoPecas
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VededorFenravan.PesquisaVendedor_Codigo" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
         End Try
         Return LsRetorno
@@ -134,7 +134,7 @@ Public Class VendedorAutoPecas
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VededorFenravan.PesquisaVendedor_Nome" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
         End Try
         Return LsRetorno

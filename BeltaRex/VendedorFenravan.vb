@@ -24,7 +24,7 @@ Public Class VendedorFenravan
             Dim A = Split(ex.ToString.ToUpper, "LINE")
             Tr.DescricaoErro = ex.ToString + vbCr + vbCr
             Tr.Metodo = "ClienteSelvinix.InciciaAcessoBase" + vbCr
-            If A.Length > 1 Then Tr.LinhaErro = A(1)
+            If A.Length > 1 Then Tr.LinhaErro = CInt(Val(A(1)))
             Tr.ProcessaErro()
         End Try
     End Sub
@@ -54,7 +54,7 @@ Public Class VendedorFenravan
             Dim A = Split(ex.ToString.ToUpper, "LINE")
             Tr.DescricaoErro = ex.ToString + vbCr + vbCr
             Tr.Metodo = "VendedorFenravan.PCrialista" + vbCr
-            If A.Length > 1 Then Tr.LinhaErro = A(1)
+            If A.Length > 1 Then Tr.LinhaErro = CInt(Val(A(1)))
             Tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro criando a Lista de Vendedores:" & vbCr & ex.Message, vbCritical, "Erro Buscando Lista de Vendedores")
         End Try
@@ -84,7 +84,7 @@ Public Class VendedorFenravan
             Dim A = Split(ex.ToString.ToUpper, "LINE")
             Tr.DescricaoErro = ex.ToString + vbCr + vbCr
             Tr.Metodo = "VededorFenravan.PesquisaVendedor_Codigo" + vbCr
-            If A.Length > 1 Then Tr.LinhaErro = A(1)
+            If A.Length > 1 Then Tr.LinhaErro = CInt(Val(A(1)))
             Tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Vendedor por Codigo:" & vbCr & ex.Message, vbCritical, "Erro Pesquisando Vendedor por Codigo")
         Finally
@@ -115,7 +115,7 @@ Public Class VendedorFenravan
             Dim A = Split(ex.ToString.ToUpper, "LINE")
             Tr.DescricaoErro = ex.ToString + vbCr + vbCr
             Tr.Metodo = "VededorFenravan.PesquisaVendedor_Nome" + vbCr
-            If A.Length > 1 Then Tr.LinhaErro = A(1)
+            If A.Length > 1 Then Tr.LinhaErro = CInt(Val(A(1)))
             Tr.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Vendedor por Nome:" & vbCr & ex.Message, vbCritical, "Erro Pesquisando Vendedor por Nome")
         Finally

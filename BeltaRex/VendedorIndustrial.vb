@@ -24,7 +24,7 @@ Public Class VendedorIndustrial
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VendedorFabrica.InciciaAcessoBase" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
         End Try
     End Sub
@@ -57,7 +57,7 @@ Public Class VendedorIndustrial
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VendedorFabrica.PCrialista" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
             ' The dialog comes after ProcessaErro, so the report is made before the user answers
             ' it.
@@ -90,7 +90,7 @@ Public Class VendedorIndustrial
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VededorFabrica.PesquisaVendedor_Codigo" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Vendedor por Codigo:" & vbCr & ex.Message _
            , vbCritical, "Erro Pesquisando Vendedor por Codigo")
@@ -118,7 +118,7 @@ Public Class VendedorIndustrial
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VededorFabrica.PesquisaVendedor_Nome" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Vendedor por Nome:" & vbCr & ex.Message _
            , vbCritical, "Erro Pesquisando Vendedor por Nome")

@@ -31,7 +31,7 @@ Public Class VendedorSelvinix
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VendedorSelvinix.InciciaAcessoBase" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
         End Try
     End Function
@@ -65,7 +65,7 @@ Public Class VendedorSelvinix
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VendedorSelvinix.PCrialista" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro criando a Lista de Vendedores:" & vbCr & ex.Message, vbCritical, "Erro Buscando Lista de Vendedores")
         End Try
@@ -101,7 +101,7 @@ Public Class VendedorSelvinix
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VededorSelvinix.PesquisaVendedor_Codigo" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Vendedor por Codigo:" & vbCr & ex.Message _
            , vbCritical, "Erro Pesquisando Vendedor por Codigo")
@@ -130,7 +130,7 @@ Public Class VendedorSelvinix
             linhas = Split(ex.ToString.ToUpper, "LINE", -1)
             Erro.DescricaoErro = ex.ToString() + vbCr + vbCr
             Erro.Metodo = "VededorSelvinix.PesquisaVendedor_Nome" + vbCr
-            If linhas.Length > 1 Then Erro.LinhaErro = CInt(linhas(1))
+            If linhas.Length > 1 Then Erro.LinhaErro = CInt(Val(linhas(1)))
             Erro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Vendedor por Nome:" & vbCr & ex.Message _
            , vbCritical, "Erro Pesquisando Vendedor por Nome")

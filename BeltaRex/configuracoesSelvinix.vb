@@ -29,7 +29,7 @@ Public Class configuracoesSelvinix
             Dim s() As String = Split(ex.ToString.ToUpper, "LINE")
             t.DescricaoErro = ex.ToString & vbCr & vbCr
             t.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If s.Length > 1 Then t.LinhaErro = CInt(s(1))
+            If s.Length > 1 Then t.LinhaErro = CInt(Val(s(1)))
             t.ProcessaErro()
         End Try
     End Sub

@@ -248,7 +248,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "Fornecedor.InciciaAcessoBase" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
         End Try
     End Sub
@@ -465,7 +465,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_CodigoManual" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por codigo manual:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por codigo manual")
         Finally
@@ -498,7 +498,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por Nome")
 
@@ -528,7 +528,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro uscando todos os produtos:")
 
@@ -841,7 +841,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoSelvinix.Grava_Icms_Produto" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Gravando os dados do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro ravando os dados do ICMS:")
         End Try
@@ -873,7 +873,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoSelvinix.Exclui_Icms_PRoduto" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Excluindo item do ICMS" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Excluindo item do ICMS")
 
@@ -1396,7 +1396,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoFenravan.PesquisaProduto_Nome" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Produto por nome:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Produto por Nome")
 
@@ -1548,7 +1548,7 @@ Public Class produtoFenravan
             Dim Erro() As String = Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
             Tratamento.Metodo = "ProdutoFenravan.Lista_Produto_Contabil" & vbCrLf
-            If Erro.Length > 1 Then Tratamento.LinhaErro = CType(Erro(1), Integer)
+            If Erro.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Erro(1)))
             Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Buscando todos os produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro uscando todos os produtos:")
 

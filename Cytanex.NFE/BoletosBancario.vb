@@ -126,7 +126,7 @@ Public Class BoletosBancario
             rR = Split(ex.ToString.ToUpper, "LINE")
             BeltaRex.Variaveis.TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             BeltaRex.Variaveis.TrataErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            BeltaRex.Variaveis.TrataErro.LinhaErro = If(rR.Length > 1, rR(1), "")
+            BeltaRex.Variaveis.TrataErro.LinhaErro = If(rR.Length > 1, CInt(Val(rR(1))), 0)
             BeltaRex.Variaveis.TrataErro.ProcessaErro()
         End Try
     End Sub

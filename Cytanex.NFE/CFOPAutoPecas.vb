@@ -23,7 +23,7 @@ Public Class CFOPAutoPecas
             Dim s() As String = Split(ex.ToString.ToUpper, "LINE")
             ct.DescricaoErro = ex.ToString & vbCr & vbCr
             ct.Metodo = "CFOPAutoPecas.InciciaAcessoBase" & vbCr
-            If s.Length > 1 Then ct.LinhaErro = s(1)
+            If s.Length > 1 Then ct.LinhaErro = CInt(Val(s(1)))
             ct.ProcessaErro()
         End Try
     End Sub
@@ -114,7 +114,7 @@ Public Class CFOPAutoPecasDapper
             Dim s() As String = Split(ex.ToString.ToUpper, "LINE")
             ct.DescricaoErro = ex.ToString & vbCr & vbCr
             ct.Metodo = "CFOPAutoPecas.InciciaAcessoBase" & vbCr
-            If s.Length > 1 Then ct.LinhaErro = s(1)
+            If s.Length > 1 Then ct.LinhaErro = CInt(Val(s(1)))
             ct.ProcessaErro()
         End Try
     End Sub

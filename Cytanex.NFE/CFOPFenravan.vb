@@ -19,7 +19,7 @@ Public Class CFOPFenravan
             Dim s() As String = Split(ex.ToString.ToUpper, "LINE")
             ct.DescricaoErro = ex.ToString & vbCr & vbCr
             ct.Metodo = "CFOPFenravan.InciciaAcessoBase" & vbCr
-            If s.Length > 1 Then ct.LinhaErro = s(1)
+            If s.Length > 1 Then ct.LinhaErro = CInt(Val(s(1)))
             ct.ProcessaErro()
         End Try
     End Sub

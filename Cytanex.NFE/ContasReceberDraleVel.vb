@@ -60,7 +60,7 @@ Public Class ContasReceberDralevel
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
             ' Pos(1), when present, is the upper-cased trace text that follows the first "LINE" marker.
-            If Pos.Length > 1 Then tr.LinhaErro = Pos(1)
+            If Pos.Length > 1 Then tr.LinhaErro = CInt(Val(Pos(1)))
 
             tr.ProcessaErro()
 

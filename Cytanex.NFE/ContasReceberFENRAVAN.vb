@@ -52,7 +52,7 @@ Public Class ContasReceberFenravan
             Dim Pos() As String = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If Pos.Length > 1 Then tr.LinhaErro = Pos(1)
+            If Pos.Length > 1 Then tr.LinhaErro = CInt(Val(Pos(1)))
 
             tr.ProcessaErro()
 

@@ -50,7 +50,7 @@ Public Class ContasReceberIndustrial
             Dim st As String() = Split(ex.ToString.ToUpper, "LINE")
             Tratar.DescricaoErro = ex.ToString & vbCr & vbCr
             Tratar.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If st.Length > 1 Then Tratar.LinhaErro = st(1)
+            If st.Length > 1 Then Tratar.LinhaErro = CInt(Val(st(1)))
             Tratar.ProcessaErro()
         End Try
 

@@ -39,7 +39,7 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
             Dim arrayErro As String() = Split(ex.ToString.ToUpper, "LINE")
             trataerro.DescricaoErro = ex.ToString & vbCr & vbCr
             trataerro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If arrayErro.Length > 1 Then trataerro.LinhaErro = arrayErro(1)
+            If arrayErro.Length > 1 Then trataerro.LinhaErro = CInt(Val(arrayErro(1)))
             trataerro.ProcessaErro()
         End Try
     End Function

@@ -80,7 +80,7 @@ Public Class EmitenteIndustrial
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             ' Pos(1) is the trace text that follows the first "LINE" marker.
             tr.Metodo = "ClienteSelvinix.InciciaAcessoBase" & vbCr
-            If Pos.Length > 1 Then tr.LinhaErro = Pos(1)
+            If Pos.Length > 1 Then tr.LinhaErro = CInt(Val(Pos(1)))
 
             tr.ProcessaErro()
 

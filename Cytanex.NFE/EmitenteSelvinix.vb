@@ -81,7 +81,7 @@ Public Class EmitenteSelvinix
             Dim Vetor() As String = Strings.Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Tratamento.Metodo = "ClienteSelvinix.InciciaAcessoBase" & Chr(13)
-            If Vetor.Length > 1 Then Tratamento.LinhaErro = Vetor(1)
+            If Vetor.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Vetor(1)))
             Tratamento.ProcessaErro()
         End Try
         ' Reached only after a failure. A caller's Using accepts Nothing, and the next member call
@@ -350,7 +350,7 @@ Public Class EmitenteDralevel
             Dim Vetor() As String = Strings.Split(ex.ToString.ToUpper, "LINE")
             Tratamento.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Tratamento.Metodo = "EmitenteDraleVel.InciciaAcessoBase" & Chr(13)
-            If Vetor.Length > 1 Then Tratamento.LinhaErro = Vetor(1)
+            If Vetor.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Vetor(1)))
             Tratamento.ProcessaErro()
         End Try
     End Function

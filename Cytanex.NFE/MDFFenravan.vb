@@ -70,7 +70,7 @@ Public Class MDFFenravan
             err.DescricaoErro = ex.ToString & vbCr & vbCr
             err.Metodo = "MDFFenravan.InciciaAcessoBase" & vbCr
             If Div.Length > 1 Then
-                err.LinhaErro = Div(1)
+                err.LinhaErro = CInt(Val(Div(1)))
             End If
             err.ProcessaErro()
         End Try

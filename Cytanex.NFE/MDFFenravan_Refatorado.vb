@@ -41,7 +41,7 @@ Public Class MDFFenravan_Refatorado
       Dim TextoErro As String() = Split(ex.ToString.ToUpper(), "LINE")
       Erro.DescricaoErro = ex.ToString & vbCr & vbCr
       Erro.Metodo = "MDFFenravan.InciciaAcessoBase" & vbCr
-      If TextoErro.Length > 1 Then Erro.LinhaErro = CInt(TextoErro(1))
+      If TextoErro.Length > 1 Then Erro.LinhaErro = CInt(Val(TextoErro(1)))
       Erro.ProcessaErro()
     End Try
   End Sub

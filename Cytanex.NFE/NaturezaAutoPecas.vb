@@ -35,7 +35,7 @@ Public Class NaturezaAutoPecas
             Dim arrerro() As String = Split(ex.ToString().ToUpper(), "LINE")
             tratarerro.DescricaoErro = ex.ToString() & vbCr & vbCr
             tratarerro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If arrerro.Length > 1 Then tratarerro.LinhaErro = arrerro(1)
+            If arrerro.Length > 1 Then tratarerro.LinhaErro = CInt(Val(arrerro(1)))
             tratarerro.ProcessaErro()
         End Try
     End Sub
@@ -85,7 +85,7 @@ Public Class NaturezaAutoPecas
             Dim arrerro() As String = Split(ex.ToString().ToUpper(), "LINE")
             tratarerro.DescricaoErro = ex.ToString() & vbCr & vbCr
             tratarerro.Metodo = "ListaNatureza.crialista" & vbCr
-            If arrerro.Length > 1 Then tratarerro.LinhaErro = arrerro(1)
+            If arrerro.Length > 1 Then tratarerro.LinhaErro = CInt(Val(arrerro(1)))
             tratarerro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de Natureza:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try

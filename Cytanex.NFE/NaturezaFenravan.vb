@@ -38,7 +38,7 @@ Public Class NaturezaFenravan
             Dim Linha As String() = Strings.Split(ex.ToString.ToUpper, "LINE")
             Controle.DescricaoErro = ex.ToString & vbCr & vbCr
             Controle.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If Linha.Length > 1 Then Controle.LinhaErro = Linha(1)
+            If Linha.Length > 1 Then Controle.LinhaErro = CInt(Val(Linha(1)))
             Controle.ProcessaErro()
         End Try
     End Sub
@@ -108,7 +108,7 @@ Public Class NaturezaFenravan
             Dim Linha As String() = Strings.Split(ex.ToString.ToUpper, "LINE")
             Controle.DescricaoErro = ex.ToString & vbCr & vbCr
             Controle.Metodo = "ListaNatureza.crialista" & vbCr
-            If Linha.Length > 1 Then Controle.LinhaErro = Linha(1)
+            If Linha.Length > 1 Then Controle.LinhaErro = CInt(Val(Linha(1)))
             Controle.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de Natureza:" & Chr(13) & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.ApplicationModal, "Erro Criando Lista")
         End Try

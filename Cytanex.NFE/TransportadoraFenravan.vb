@@ -18,7 +18,7 @@ Public Class TransportadoraFenravan
 
            ger.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
            ger.Metodo = "Fornecedor.InciciaAcessoBase" & vbCrLf
-           If ArrayErro.Length > 1 Then ger.LinhaErro = ArrayErro(1)
+           If ArrayErro.Length > 1 Then ger.LinhaErro = CInt(Val(ArrayErro(1)))
            ger.ProcessaErro()
        End Try
    End Sub
@@ -52,7 +52,7 @@ Public Class TransportadoraFenravan
            Dim ArrayErro() As String = Split(ex.ToString.ToUpper, "LINE")
            ger.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
            ger.Metodo = "FornecedorFenravan.crialista" & vbCrLf
-           If ArrayErro.Length > 1 Then ger.LinhaErro = ArrayErro(1)
+           If ArrayErro.Length > 1 Then ger.LinhaErro = CInt(Val(ArrayErro(1)))
            ger.ProcessaErro()
            MsgBox("Ocorreu o seguinte erro Criando a lista de Transportadora:" & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Erro Criando a lista de Transportadora")
        End Try
