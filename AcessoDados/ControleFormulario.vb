@@ -241,7 +241,7 @@ Public Class ControleFormulario
                             LcCamposInc = LcCamposInc & LcCampo
                             If IsDate(Formulario.Controls(LcInd).Text) Then
                                 If Formulario.Controls(LcInd).Text.LastIndexOf("/") > 0 Then
-                                    LcValoresInc = LcValoresInc & "#" & Format(CDate(Formulario.Controls(LcInd).Text), "MM/dd/yy") & "#"
+                                    LcValoresInc = LcValoresInc & "#" & Format(CDate(Formulario.Controls(LcInd).Text), "MM\/dd\/yy") & "#"
                                 End If
                                 ' Text holding a colon is treated as a time of day and stored with
                                 ' today's date in front, as 'yyyy-MM-dd hh:mm'.
@@ -348,7 +348,7 @@ Public Class ControleFormulario
                             If IsDate(Formulario.Controls(LcInd).Text) Then
                                 If LcCamposAlt.Length > 0 Then LcCamposAlt = LcCamposAlt & ","
                                 If Formulario.Controls(LcInd).Text.LastIndexOf("/") > 0 Then
-                                    LcCamposAlt = LcCamposAlt & LcCampo & "=#" & Format(CDate(Formulario.Controls(LcInd).Text), "MM/dd/yy") & "#"
+                                    LcCamposAlt = LcCamposAlt & LcCampo & "=#" & Format(CDate(Formulario.Controls(LcInd).Text), "MM\/dd\/yy") & "#"
                                 End If
                                 If Formulario.Controls(LcInd).Text.LastIndexOf(":") > 0 Then
                                     LcCamposAlt = LcCamposAlt & LcCampo & "=" & "'" & Format(Date.Today, "yyyy-MM-dd") & " " & Formulario.Controls(LcInd).Text & "'"

@@ -581,7 +581,7 @@ Public Class AdoNcmCest
         If Not valor.HasValue Then Return "Null"
         ' Access takes date literals between # in month/day/year order; other databases get an ISO
         ' 'yyyy-MM-dd' string.
-        If EhAccess() Then Return "#" & valor.Value.ToString("MM/dd/yyyy") & "#"
+        If EhAccess() Then Return "#" & valor.Value.ToString("MM\/dd\/yyyy") & "#"
         Return "'" & valor.Value.ToString("yyyy-MM-dd") & "'"
     End Function
 

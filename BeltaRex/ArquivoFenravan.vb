@@ -110,7 +110,7 @@ Public Class ArquivoFenravan
             ' Applied only when both dates are given. Between includes both ends, and the literals
             ' use a two-digit year.
             If DataI.Length > 0 And DataF.Length > 0 Then
-                Where = " Where (Data between #" & Format(CDate(DataI), "MM/dd/yy") & "# and #" & Format(CDate(DataF), "MM/dd/yy") & "#)"
+                Where = " Where (Data between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#)"
             End If
 
             ' A non-numeric NF is ignored. Doubling single quotes keeps the value inside the SQL

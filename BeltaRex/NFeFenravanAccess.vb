@@ -70,7 +70,7 @@ Public Class NFeFenravanAccess
                     ' Dates are parsed with the current culture, then written as #MM/dd/yyyy#
                     ' literals, which the query syntax reads as month/day. Both ends of the
                     ' range are included.
-                    sSQL = sSQL & " and (Emissao between #" & Format(CDate(DataI), "MM/dd/yyyy") & "# and #" & Format(CDate(DataF), "MM/dd/yyyy") & "#)"
+                    sSQL = sSQL & " and (Emissao between #" & Format(CDate(DataI), "MM\/dd\/yyyy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yyyy") & "#)"
                 End If
 
                 If Cliente.Length > 0 Then

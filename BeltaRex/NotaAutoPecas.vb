@@ -122,7 +122,7 @@ Public Class NotaAutoPecas
         LcSql &= "'" & CodRecibo & "',"
         LcSql &= "'" & DescricaoRecibo & "',"
         LcSql &= Sequencia & ","
-        LcSql &= "'" & Format(data, "MM/dd/yy") & "',"
+        LcSql &= "'" & Format(data, "MM\/dd\/yy") & "',"
         LcSql &= "'" & hora & "',"
         LcSql &= "'" & Motivo & "')"
 

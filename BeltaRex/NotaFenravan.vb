@@ -1767,7 +1767,7 @@ Public Class NotaFenravan
     Public Function JaEmitidaNotaComDataPosterior(ByVal dataEmissao As Date) As Boolean Implements INotaFiscal.JaEmitidaNotaComDataPosterior
         Try
 
-            Dim LcSql As String = "Select * from NotaFiscalSaida where emissao>#" & Format(dataEmissao, "MM/dd/yy") & "#"
+            Dim LcSql As String = "Select * from NotaFiscalSaida where emissao>#" & Format(dataEmissao, "MM\/dd\/yy") & "#"
 
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             LcSql = UtilNFe.AcertaSql(LcSql, TipoBase)

@@ -186,7 +186,7 @@ Public Class NotaFenravanAccess
         Sql += Sequencia & ","
         ' The date is written month first inside #...#, which Access reads as month/day/year: day
         ' 5 of month 3 becomes #03/05/yy#.
-        Sql += "#" & Format(data, "MM/dd/yy") & "#,"
+        Sql += "#" & Format(data, "MM\/dd\/yy") & "#,"
         Sql += "'" & Replace(hora, "'", "''") & "',"
         Sql += "'" & Replace(Motivo, "'", "''") & "')"
 
@@ -931,17 +931,17 @@ Public Class NotaFenravanAccess
                 "horaContigencia,justificativa,TipoOperacao,ChaveComplementar,ConsumidorFinal,DestinoOperacao,TipoAtendimento,NomeVendedorImprimir,ValorTotalFCP,ValorTotalICMSDestino,ValorTotalICMSEmitente," &
                     "efornecedor,modelo,ValorTotalIPI_Devolucao,CalculaDifalPorDentro,ValorIcmsDesoneracao,Recebedor,Recebedor_CNPJ,Recebedor_IE," &
             "Recebedor_Endereco,Recebedor_Numero,Recebedor_Complemento,Recebedor_Municipio,Recebedor_CodMunicipio,Recebedor_UF,Recebedor_CEP,Recebedor_Tel,Recebedor_Email,Recebedor_Bairro" &
-                " ) values ('" & Replace(Nota.NumeroNota, "'", "''") & "'" & ",#" & Format(Nota.Emissao, "MM/dd/yy") & "#," &
+                " ) values ('" & Replace(Nota.NumeroNota, "'", "''") & "'" & ",#" & Format(Nota.Emissao, "MM\/dd\/yy") & "#," &
                 "'" & Replace(Nota.Natureza, "'", "''") & "'," & Nota.Cliente & ",'" & Left(Nota.Transportadora.ToString(), 60).Replace("'", "''") & "','" & Nota.TipoTrans.ToString.Replace("'", "''") & "','" &
                 Nota.PlacaTrans.ToString.Replace("'", "''") & "','" & Nota.UFTrans.ToString.Replace("'", "''") & "','" & Replace(Nota.CNPJTrans, "'", "''") & "','" & Left(Nota.EndTrans.ToString(), 60).Replace("'", "''") & "','" & Left(Nota.MunicipioTrans.ToString(), 60).Replace("'", "''") & "','" & Nota.UFmunic.ToString().Replace("'", "''") & "','" & Nota.InscricaoTransp.ToString().Replace("'", "''") & "'," &
                 Nota.ValorProduto.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorNota.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.Vendedor & ",'" & Nota.FoneTransp.ToString().Replace("'", "''") & "','" & Nota.CepTransp.ToString().Replace("'", "''") & "','" & Nota.FormaPagamanto.ToString().Replace("'", "''") & "','" & Nota.dias.ToString().Replace("'", "''") & "',"
                 ' Each due date goes through CDate, so a Vencimento holding text that is not a
                 ' date fails the whole save.
-                If Nota.Vencimento1 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento1), "MM/dd/yy") & "#,"
-                If Nota.Vencimento2 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento2), "MM/dd/yy") & "#,"
-                If Nota.Vencimento3 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento3), "MM/dd/yy") & "#,"
-                If Nota.Vencimento4 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento4), "MM/dd/yy") & "#,"
-                If Nota.Vencimento5 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento5), "MM/dd/yy") & "#,"
+                If Nota.Vencimento1 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento1), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento2 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento2), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento3 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento3), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento4 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento4), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento5 IsNot Nothing Then LcSql += "#" & Format(CDate(Nota.Vencimento5), "MM\/dd\/yy") & "#,"
 
                 LcSql += "'" & Nota.CodicaoPagamento.ToString().Replace("'", "''") & "','" & Nota.Status.ToString().Replace("'", "''") & "'," & Nota.Desconto.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.BaseCalculoIcms.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorIcms.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" & Nota.LocalEntrega.ToString.Replace("'", "''") & "','" & Nota.Oc.ToString.Replace("'", "''") & "','" & Nota.EnderecoEntrega.ToString().Replace("'", "''") & "'," & Nota.Acrescimo.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.BaseCalculoIcmsSubst.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" & Replace(Nota.ChaveAcesso, "'", "''") & "','" & (Nota.InformacoesComplementares.Replace("'", "''")) & "'," & Nota.ValorIcmsSubst.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" & Replace(Variaveis.GlMaquina, "'", "''") & "','" & Nota.NomeCliente.Replace("'", "''") & "'," & Nota.ValorPromissoria1.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorPromissoria2.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorPromissoria3.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorPromissoria4.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorPromissoria5.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.VlIcmsdoDesconto.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.VlSemDesconto.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.QuantidadeParcela.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" & Replace(Nota.FomaEmissao, "'", "''") & "','" & Replace(Nota.FinalidadeEmissao, "'", "''") & "',"
 
@@ -951,7 +951,7 @@ Public Class NotaFenravanAccess
                 ' Dates that do not parse are stored as null instead of failing the save.
                 ' HoraSaida goes in as a time-only literal.
                 If IsDate(Nota.DataSaida) Then
-                    LcSql += "#" & Format(CDate(Nota.DataSaida), "MM/dd/yy") & "#,"
+                    LcSql += "#" & Format(CDate(Nota.DataSaida), "MM\/dd\/yy") & "#,"
                 Else
                     LcSql += "null,"
                 End If
@@ -962,7 +962,7 @@ Public Class NotaFenravanAccess
                 End If
 
                 If IsDate(Nota.DataContigencia) Then
-                    LcSql += "#" & Format(CDate(Nota.DataContigencia), "MM/dd/yy") & "#,"
+                    LcSql += "#" & Format(CDate(Nota.DataContigencia), "MM\/dd\/yy") & "#,"
                 Else
                     LcSql += "null,"
                 End If
@@ -999,17 +999,17 @@ Public Class NotaFenravanAccess
                 ' The update writes the series again from configuration. It leaves Maquina,
                 ' VlIcmsdoDesconto, VlSemDesconto, QuantidadeParcela and DataHoraRecibo as they
                 ' were inserted.
-                LcSql = "Update NotaFiscalSaida set codnota='" & Replace(Nota.NumeroNota, "'", "''") & "',NomeVendedorImprimir='" & Nota.NomeVendedorImprimir.Replace("'", "''") & "',emissao=#" & Format(Nota.Emissao, "MM/dd/yy") & "#," &
+                LcSql = "Update NotaFiscalSaida set codnota='" & Replace(Nota.NumeroNota, "'", "''") & "',NomeVendedorImprimir='" & Nota.NomeVendedorImprimir.Replace("'", "''") & "',emissao=#" & Format(Nota.Emissao, "MM\/dd\/yy") & "#," &
                 "natureza='" & Replace(Nota.Natureza, "'", "''") & "',codcliente=" & Nota.Cliente & ",TipoOperacao='" & Replace(Nota.TipoOperacao, "'", "''") & "',ChaveComplementar='" & Replace(Nota.ChaveComplementar, "'", "''") & "',transportadora='" & Left(Nota.Transportadora.ToString(), 60).Replace("'", "''") & "',TIPOTRANS='" & Nota.TipoTrans.ToString.Replace("'", "''") & "',PLACATRANS='" &
                     Nota.PlacaTrans.ToString.Replace("'", "''") & "',UFTRANS='" & Nota.UFTrans.ToString.Replace("'", "''") & "',CGCCPFTRAN='" & Replace(Nota.CNPJTrans, "'", "''") & "',ENDTRANS='" & Left(Nota.EndTrans.ToString(), 60).Replace("'", "''") & "',MUNICTRANS='" & Left(Nota.MunicipioTrans.ToString(), 60).Replace("'", "''") & "',UFMUNIC='" & Nota.UFmunic.ToString().Replace("'", "''") & "',INSCEST='" & Nota.InscricaoTransp.ToString().Replace("'", "''") & "'," &
                     "valortotalproduto=" & Nota.ValorProduto.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",valortotalnota=" & Nota.ValorNota.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",Vendedor=" & Nota.Vendedor & ",fonetransp='" & Nota.FoneTransp.ToString().Replace("'", "''") & "',cep='" & Nota.CepTransp.ToString().Replace("'", "''") & "',formapag='" & Nota.FormaPagamanto.ToString().Replace("'", "''") & "',dias='" & Nota.dias.ToString().Replace("'", "''") & "',CalculaDifalPorDentro=" & Nota.CalculaDifalPorDentro & ","
                 ' A Vencimento that is Nothing is skipped, so the column keeps its previous date
                 ' instead of being cleared.
-                If Nota.Vencimento1 IsNot Nothing Then LcSql += "Vencimento1=#" & Format(CDate(Nota.Vencimento1), "MM/dd/yy") & "#,"
-                If Nota.Vencimento2 IsNot Nothing Then LcSql += "vencimento2=#" & Format(CDate(Nota.Vencimento2), "MM/dd/yy") & "#,"
-                If Nota.Vencimento3 IsNot Nothing Then LcSql += "vencimento3=#" & Format(CDate(Nota.Vencimento3), "MM/dd/yy") & "#,"
-                If Nota.Vencimento4 IsNot Nothing Then LcSql += "vencimento4=#" & Format(CDate(Nota.Vencimento4), "MM/dd/yy") & "#,"
-                If Nota.Vencimento5 IsNot Nothing Then LcSql += "vencimento5=#" & Format(CDate(Nota.Vencimento5), "MM/dd/yy") & "#,"
+                If Nota.Vencimento1 IsNot Nothing Then LcSql += "Vencimento1=#" & Format(CDate(Nota.Vencimento1), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento2 IsNot Nothing Then LcSql += "vencimento2=#" & Format(CDate(Nota.Vencimento2), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento3 IsNot Nothing Then LcSql += "vencimento3=#" & Format(CDate(Nota.Vencimento3), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento4 IsNot Nothing Then LcSql += "vencimento4=#" & Format(CDate(Nota.Vencimento4), "MM\/dd\/yy") & "#,"
+                If Nota.Vencimento5 IsNot Nothing Then LcSql += "vencimento5=#" & Format(CDate(Nota.Vencimento5), "MM\/dd\/yy") & "#,"
                 LcSql += "ValorPromissoria1=" & Nota.ValorPromissoria1.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ","
                 LcSql += "ValorPromissoria2=" & Nota.ValorPromissoria2.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ","
                 LcSql += "ValorPromissoria3=" & Nota.ValorPromissoria3.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ","
@@ -1022,7 +1022,7 @@ Public Class NotaFenravanAccess
                     "finalidadeEmissao='" & Replace(Nota.FinalidadeEmissao, "'", "''") & "',valoricmssubst=" & Nota.ValorIcmsSubst.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",BasePIS=" & Nota.BasePIS.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",ValorPIS=" & Nota.ValorPIS.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",BaseCOFINS=" & Nota.BaseCOFINS.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",valortotalipi=" & Nota.ValorIPI.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",NumeroPedido='" & Nota.NumeroPedido.ToString().Replace("'", "''") & "',valorfrete=" & Nota.frete.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",valorseguro=" & Nota.seguro.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",outrasdespacessorias=" & Nota.outrasdespesas.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",ValorCofins=" & Nota.ValorCofins.ToString().Replace(",", ".").Replace("R", "").Replace("$", "") & ",Peso='" & Replace(Nota.Peso, "'", "''") & "',Volume='" & Replace(Nota.Volume, "'", "''") & "',ProtocoloNfe='" & Replace(Nota.Protocolo, "'", "''") & "',TipoNota='Nfe'," &
                     "UFVeiculo='" & Replace(Nota.UFVeiculo, "'", "''") & "',rntc='" & Replace(Nota.RNTC, "'", "''") & " ',"
                 If IsDate(Nota.DataContigencia) Then
-                    LcSql += "datacontigencia=#" & Format(CDate(Nota.DataContigencia), "MM/dd/yy") & "#,"
+                    LcSql += "datacontigencia=#" & Format(CDate(Nota.DataContigencia), "MM\/dd\/yy") & "#,"
                 Else
                     LcSql += "datacontigencia=null,"
                 End If
@@ -1031,7 +1031,7 @@ Public Class NotaFenravanAccess
                 LcSql += "TipoAtendimento='" & Nota.TipoAtendimento.Replace("'", "''") & "',"
                 LcSql += "horacontigencia='" & Replace(Nota.HoraContigencia, "'", "''") & "',justificativa='" & Replace(Nota.Justificativa, "'", "''") & "',Especie='" & Replace(Nota.Especie, "'", "''") & " ',LiberadaSefaz=" & Nota.LiberadaSefaz & ","
                 If IsDate(Nota.DataSaida) Then
-                    LcSql += "DataSaida=#" & Format(CDate(Nota.DataSaida), "MM/dd/yy") & "#,"
+                    LcSql += "DataSaida=#" & Format(CDate(Nota.DataSaida), "MM\/dd\/yy") & "#,"
                 Else
                     LcSql += "DataSaida=null,"
                 End If
@@ -1249,7 +1249,7 @@ Public Class NotaFenravanAccess
                             "'" & DadosNota(I).Item.ToString.Replace("'", "''") & "'," & DadosNota(I).Quantidade.ToString.Replace(",", ".") & "," & DadosNota(I).ValorUnitario.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," &
                             "'" & DadosNota(I).Unidade.ToString().Replace("'", "''") & "'," &
                             "" & DadosNota(I).Com.ToString().Replace(",", ".") & ",'" & DadosNota(I).NomeProduto.Replace("'", "''") & "'," &
-                            NumeroSql(DadosNota(I).CodProduto) & ",#" & Format(Nota.Emissao, "MM/dd/yy") & "#,'" & LcCSt.Replace("'", "''") & "'," &
+                            NumeroSql(DadosNota(I).CodProduto) & ",#" & Format(Nota.Emissao, "MM\/dd\/yy") & "#,'" & LcCSt.Replace("'", "''") & "'," &
                             "" & NumeroSql(DadosNota(I).Icms) & ",'" & Replace(DadosNota(I).CFOP, "'", "''") & "','" & Replace(DadosNota(I).ClassificacaoFiscal, "'", "''") & "'," & DadosNota(I).PercentualValorAgregado.ToString.Replace(",", ".") & "," & DadosNota(I).ReducaoBase.ToString().Replace(",", ".") & ",'" &
                             "" & Nota.Codigo & "'," & DadosNota(I).Pis.ToString.Replace(",", ".") & "," & DadosNota(I).confins.ToString().Replace(",", ".") & "," &
                            "" & DadosNota(I).AliquotaICMSST.ToString().Replace(",", ".") & ",'" & DadosNota(I).ModalidadeBaseICMSSubst.Replace("'", "''") & "'," & DadosNota(I).BaseCalculoICMSST.ToString().Replace(",", ".") & "," & DadosNota(I).ValorIcmsST.ToString().Replace(",", ".") & "," & DadosNota(I).ImpostoGeral.ToString().Replace(",", ".") & ",'" & DadosNota(I).OrdemCompra.ToString().Replace(",", ".").Replace("'", "''") & "','" & DadosNota(I).NumeroOrdemCompra.ToString().Replace(",", ".").Replace("'", "''") & "'," &
@@ -1404,7 +1404,7 @@ Public Class NotaFenravanAccess
         Try
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             ' Between includes both ends, so notes issued on DataI and on DataF are returned.
-            Dim Sql = "Select * from NotaFiscalSaida WHERE (emissao Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#)"
+            Dim Sql = "Select * from NotaFiscalSaida WHERE (emissao Between #" & Format(DataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#)"
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
                 Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)
@@ -1456,10 +1456,10 @@ Public Class NotaFenravanAccess
             If IsDate(DataI) Then
                 If IsDate(dataF) Then
                     Filtro += " And  "
-                    Filtro += " (NotaFiscalSaida.emissao between #" & Format(CDate(DataI), "MM/dd/yy") & "# And #" & Format(CDate(dataF), "MM/dd/yy") & "#)"
+                    Filtro += " (NotaFiscalSaida.emissao between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# And #" & Format(CDate(dataF), "MM\/dd\/yy") & "#)"
                 Else
                     Filtro += " And  "
-                    Filtro += " (NotaFiscalSaida.emissao = #" & Format(CDate(DataI), "MM/dd/yy") & "#)"
+                    Filtro += " (NotaFiscalSaida.emissao = #" & Format(CDate(DataI), "MM\/dd\/yy") & "#)"
                 End If
             End If
 
@@ -1564,7 +1564,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             ' adds no filter.
             If IsDate(DataI) And IsDate(dataF) Then
                 Filtro += " And  "
-                Filtro += " (emissao Between #" & Format(CDate(DataI), "MM/dd/yy") & "# And #" & Format(CDate(dataF), "MM/dd/yy") & "#)"
+                Filtro += " (emissao Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# And #" & Format(CDate(dataF), "MM\/dd\/yy") & "#)"
             End If
 
             If SoNF Then
@@ -1600,7 +1600,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
     Public Function JaEmitidaNotaComDataPosterior(dataEmissao As Date) As Boolean Implements INotaFiscal.JaEmitidaNotaComDataPosterior
         Dim LcRetorno As Boolean
         Try
-            Dim Sql = "Select * from NotaFiscalSaida where emissao>#" & Format(dataEmissao, "MM/dd/yy") & "#"
+            Dim Sql = "Select * from NotaFiscalSaida where emissao>#" & Format(dataEmissao, "MM\/dd\/yy") & "#"
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             Sql = UtilNFe.AcertaSql(Sql, TipoBase)
             Using Ds = New DataSet
@@ -1683,7 +1683,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
         Dim Sql = "UPDATE NotaFiscalSaida set status='CANCELADA', valorproduto=0, valornota=0,"
         Sql += "MotivoCancelamento='" & Replace(LcMotivo, "'", "''") & "',"
         Sql += "ProtocoloCancelamento='" & Replace(LcPRotocolo, "'", "''") & "',"
-        Sql += "DataCancelamento=#" & Format(Date.Now(), "MM/dd/yy") & "#"
+        Sql += "DataCancelamento=#" & Format(Date.Now(), "MM\/dd\/yy") & "#"
         Sql += " where codigo=" & Codigo
         Sql = UtilNFe.AcertaSql(Sql, TipoBase)
         Using Cmd As New OleDbCommand
@@ -1735,7 +1735,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
             Dim Sql = ""
             If Codigo = 0 Then
                 Sql = "insert into HistoricoNFE (data,nf,chave,Retorno,Libera,maquina,cliente) values("
-                Sql += "#" & Format(Date.Now, "MM/dd/yy") & "#,"
+                Sql += "#" & Format(Date.Now, "MM\/dd\/yy") & "#,"
                 Sql += "'" & Replace(Nota, "'", "''") & "',"
                 Sql += "'" & Replace(Chave, "'", "''") & "',"
                 Sql += "'" & Status.Replace("'", "''") & "',"
@@ -1854,7 +1854,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
                 If LcFiltro.Length > 0 Then
                     LcFiltro += " and "
                 End If
-                LcFiltro += "((HistoricoNFE.data)" & " Between #" & Format(CDate(dataI), "MM/dd/yy") & "# And #" & Format(CDate(DataF), "MM/dd/yy") & "#)"
+                LcFiltro += "((HistoricoNFE.data)" & " Between #" & Format(CDate(dataI), "MM\/dd\/yy") & "# And #" & Format(CDate(DataF), "MM\/dd\/yy") & "#)"
 
             End If
             If LcFiltro.Length > 0 Then

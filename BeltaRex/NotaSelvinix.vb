@@ -128,7 +128,7 @@ Public Class NotaSelvinix
         sSql = sSql & "@CodRecibo,"
         sSql = sSql & "@DescricaoRecibo,"
         sSql = sSql & Sequencia & ","
-        sSql = sSql & "'" & Format(data, "MM/dd/yy") & "',"
+        sSql = sSql & "'" & Format(data, "MM\/dd\/yy") & "',"
         sSql = sSql & "@Hora,"
         sSql = sSql & "@Motivo)"
         Using command As MySqlClient.MySqlCommand = adoConn.CreateCommand()
@@ -666,7 +666,7 @@ Public Class NotaSelvinix
         Dim ret As Boolean = False
         Dim Sql As String
         Sql = "UPDATE alid050 set status='CANCELADA', valorproduto=0, valornota=0,MotivoCancelamento=@Motivo,ProtocoloCancelamento=@Protocolo" &
-              ",DataCancelamento='" & Format(Date.Now, "MM/dd/yy") & "' where codigo=" & Codigo
+              ",DataCancelamento='" & Format(Date.Now, "MM\/dd\/yy") & "' where codigo=" & Codigo
         Using command As MySqlClient.MySqlCommand = adoConn.CreateCommand()
             command.Transaction = adoTrans
             command.CommandText = Sql

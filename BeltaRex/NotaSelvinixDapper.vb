@@ -166,7 +166,7 @@ Public Class NotaSelvinixDapper
                                    .CodigoRecibo = CodRecibo,
                                    .DescricaoRecibo = DescricaoRecibo,
                                    .Sequencia = Sequencia,
-                                   .Data = Format(data, "MM/dd/yy"),
+                                   .Data = Format(data, "MM\/dd\/yy"),
                                    .Hora = hora,
                                    .Evento = Motivo}
 

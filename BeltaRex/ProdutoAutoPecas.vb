@@ -121,7 +121,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Sql &= "'" & Replace(NumeroNota, "'", "''") & "',"
         Sql &= "'" & ListProduto(0).Base & "',"
         Sql &= "'" & Descricao.Replace("'", "''") & "',"
-        Sql &= "#" & Format(Date.Today, "MM/dd/yy") & "#,"
+        Sql &= "#" & Format(Date.Today, "MM\/dd\/yy") & "#,"
         Sql &= Quantidade.ToString.Replace(",", ".") & ","
         Sql &= ValorUnitario.ToString.Replace(",", ".") & ","
         Sql &= TotalItem.ToString.Replace(",", ".") & ","
@@ -152,7 +152,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Sql &= "'" & Replace(NumeroNota, "'", "''") & "',"
         Sql &= "'" & ListProduto(0).Base & "',"
         Sql &= "'" & Descricao.Replace("'", "''") & "',"
-        Sql &= "#" & Format(Date.Today, "MM/dd/yy") & "#,"
+        Sql &= "#" & Format(Date.Today, "MM\/dd\/yy") & "#,"
         Sql &= Quantidade.ToString.Replace(",", ".") & ","
         Sql &= ValorUnitario.ToString.Replace(",", ".") & ","
         Sql &= TotalItem.ToString.Replace(",", ".") & ","
@@ -301,9 +301,9 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Try
             InciciaAcessoBase()
             If item > 0 Then
-                strSQl = "Select * from fichadeestoque (nolock) where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Replace(Tipo, "'", "''") & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM/dd/yy") & "# and item=" & item
+                strSQl = "Select * from fichadeestoque (nolock) where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Replace(Tipo, "'", "''") & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM\/dd\/yy") & "# and item=" & item
             Else
-                strSQl = "Select * from fichadeestoque (nolock) where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Replace(Tipo, "'", "''") & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM/dd/yy") & "#"
+                strSQl = "Select * from fichadeestoque (nolock) where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Replace(Tipo, "'", "''") & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM\/dd\/yy") & "#"
             End If
             Dim Dr As DataSet = ClAcesso.ObtemDataset(strSQl)
             If Dr.Tables(0).Rows.Count > 0 Then
@@ -1439,7 +1439,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Dim resposta As Boolean = False
         Dim TotalDoItem As Decimal = Quantidade * Unitario
         Dim Sql As String = "insert into fichadeestoque(codigo,Data,Tipo,Quantidade,Saldo,clifor,Natureza,NF,descricao,codpeca,Unitario,Total,vendedor,Anterior,item,CodigoAutoItem)values("
-        Sql &= "'" & Replace(CodUsuario, "'", "''") & "',#" & Format(Date.Today, "MM/dd/yy") & "#,'" & Replace(Lc_Tipo_Operacao, "'", "''") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".") & ",'" & Left(Cliente.Replace("'", "''"), 50) & "','" & LcNatureza.Replace("'", "''") & "',"
+        Sql &= "'" & Replace(CodUsuario, "'", "''") & "',#" & Format(Date.Today, "MM\/dd\/yy") & "#,'" & Replace(Lc_Tipo_Operacao, "'", "''") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".") & ",'" & Left(Cliente.Replace("'", "''"), 50) & "','" & LcNatureza.Replace("'", "''") & "',"
         Sql &= "'" & Replace(NumeroNota, "'", "''") & "',"
         Sql &= "'" & NomePeca.Replace("'", "''") & "',"
         Sql &= codigo & ","
@@ -1463,7 +1463,7 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Dim resposta As Boolean = False
         Dim TotalDoItem As Decimal = Quantidade * Unitario
         Dim Sql As String = "insert into fichadeestoque(codigo,Data,Tipo,Quantidade,Saldo,clifor,Natureza,NF,descricao,codpeca,unitario,total,item)values("
-        Sql &= "'" & Replace(CodUsuario, "'", "''") & "',#" & Format(Date.Today, "MM/dd/yy") & "#,'E'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".") & ",'" & Left(Cliente.Replace("'", "''"), 50) & "','Est-NF-e',"
+        Sql &= "'" & Replace(CodUsuario, "'", "''") & "',#" & Format(Date.Today, "MM\/dd\/yy") & "#,'E'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".") & ",'" & Left(Cliente.Replace("'", "''"), 50) & "','Est-NF-e',"
         Sql &= "'" & Replace(NumeroNota, "'", "''") & "',"
         Sql &= "'" & Descricao.Replace("'", "''") & "',"
         Sql &= "'" & codigo & "',"

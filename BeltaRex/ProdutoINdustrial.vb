@@ -697,7 +697,7 @@ Public Class ProdutoINdustrial
         Dim sql As String = "Insert into TblFichaEstoque(CodMercadoria,Quantidade,data,tipo,Cliente,Saldo,Status)values("
         ' Dates go between # delimiters with the month first. Quant is the unit-multiplied
         ' quantity and is always positive, whichever direction the stock moved.
-        sql = sql & codigo & "," & Quant.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM/dd/yy") & "#,"
+        sql = sql & codigo & "," & Quant.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,"
         sql = sql & "'NF-e Nº: " & DadosNotas.NumeroNota.Replace("'", "''") & "','" & DadosNotas.NomeCliente.Replace("'", "''") & "',"
         ' Status is 'S' for every movement written here, including additions made with Tipo 1.
         ' Saldo is the stock after the change.
@@ -756,7 +756,7 @@ Public Class ProdutoINdustrial
         sql = sql & " Where codigo=" & Codigo_Produto
         If ClAcesso.ExecutaSql(sql, False, 0, False) Then
             sql = "Insert into TblFichaEstoque(CodMercadoria,Quantidade,data,tipo,Cliente,Saldo,Status)values("
-            sql = sql & Codigo_Produto & "," & quantidade.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM/dd/yy") & "#,"
+            sql = sql & Codigo_Produto & "," & quantidade.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,"
             sql = sql & "'Estorno NF-e Nº: " & Nf.Replace("'", "''") & "','" & Cliente1.Replace("'", "''") & "',"
             sql = sql & Quantidade1.ToString.Replace(",", ".") & ",'E')"
             ClAcesso.ExecutaSql(sql, False, 0, False)
@@ -827,7 +827,7 @@ Public Class ProdutoINdustrial
         sql = sql & " Where codigo=" & Codigo_Produto
         If ClAcesso.ExecutaSql(sql, False, 0, False) Then
             sql = "Insert into TblFichaEstoque(CodMercadoria,Quantidade,data,tipo,Cliente,Saldo,Status)values("
-            sql = sql & Codigo_Produto & "," & quantidade.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM/dd/yy") & "#,"
+            sql = sql & Codigo_Produto & "," & quantidade.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,"
             sql = sql & "'Estorno NF-e Nº: " & Nf.Replace("'", "''") & "','" & Cliente1.Replace("'", "''") & "',"
             sql = sql & Quantidade1.ToString.Replace(",", ".") & ",'E')"
             ClAcesso.ExecutaSql(sql, False, 0, False)

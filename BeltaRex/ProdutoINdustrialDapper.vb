@@ -564,7 +564,7 @@ Partial Public Class ProdutoINdustrialDapper
             ' The tipo text must keep the "NF-e Nº: " prefix, because Estorna_Item finds the
             ' original movement by it. The date is today's date stored as MM/dd/yy text, not the
             ' note's date. A Nothing NomeCliente throws here and the method returns False.
-            Return _conn.Execute(SQL, New With {.codigo = codigo, .quantidade = Quant, .data = Format(Date.Today, "MM/dd/yy"), .tipo = "NF-e Nº: " & DadosNotas.NumeroNota, .cliente = DadosNotas.NomeCliente.Replace("'", "''"), .saldo = Saldo, .status = "S"}, _trans) <> 0
+            Return _conn.Execute(SQL, New With {.codigo = codigo, .quantidade = Quant, .data = Format(Date.Today, "MM\/dd\/yy"), .tipo = "NF-e Nº: " & DadosNotas.NumeroNota, .cliente = DadosNotas.NomeCliente.Replace("'", "''"), .saldo = Saldo, .status = "S"}, _trans) <> 0
 
         Catch ex As Exception
             Erro = ex.Message
@@ -629,7 +629,7 @@ Partial Public Class ProdutoINdustrialDapper
                                       "(@codigo, @quantidade, @data, @tipo, @cliente, @saldo, @status)"
                 ' The reversal ledger row has status "E". Its insert result is ignored, so True
                 ' only means the stock UPDATE hit a row.
-                _conn.Execute(SQLFicha, New With {.codigo = Codigo_Produto, .quantidade = EstoqueEstorno, .data = Format(Date.Today, "MM/dd/yy"), .tipo = "Estorno NF-e Nº: " & Nf, .cliente = ClienteNumero.Replace("'", "''"), .saldo = Estoque, .status = "E"}, _trans)
+                _conn.Execute(SQLFicha, New With {.codigo = Codigo_Produto, .quantidade = EstoqueEstorno, .data = Format(Date.Today, "MM\/dd\/yy"), .tipo = "Estorno NF-e Nº: " & Nf, .cliente = ClienteNumero.Replace("'", "''"), .saldo = Estoque, .status = "E"}, _trans)
                 Return True
             End If
 
@@ -695,7 +695,7 @@ Partial Public Class ProdutoINdustrialDapper
                                       "(CodMercadoria, Quantidade, data, tipo, Cliente, Saldo, Status) " & _
                                       "VALUES " & _
                                       "(@codigo, @quantidade, @data, @tipo, @cliente, @saldo, @status)"
-                _conn.Execute(SQLf, New With {.codigo = Codigo_Produto, .quantidade = EstoqueEstorno, .data = Format(Date.Today, "MM/dd/yy"), .tipo = "Estorno NF-e Nº: " & Nf, .cliente = ClienteNumero.Replace("'", "''"), .saldo = Estoque, .status = "E"}, _trans)
+                _conn.Execute(SQLf, New With {.codigo = Codigo_Produto, .quantidade = EstoqueEstorno, .data = Format(Date.Today, "MM\/dd\/yy"), .tipo = "Estorno NF-e Nº: " & Nf, .cliente = ClienteNumero.Replace("'", "''"), .saldo = Estoque, .status = "E"}, _trans)
                 Return True
             End If
 

@@ -884,7 +884,7 @@ Public Class ProdutoSelvinix
         Sql = "insert into HistoricoProduto (produto,descricao,santa,santa2,california,nf,data,tipo,unidade,ClienteForn,CodUnid,anterior,Saldo) values ('"
         Sql = Sql & codigo & "'," & "'" & Descricao.Replace("'", "''") & "'," & santa1.ToString.Replace(",", ".") & "," & santa2.ToString.Replace(",", ".")
         Sql = Sql & "," & california.ToString.Replace(",", ".")
-        Sql = Sql & ",'" & TextoSql(DadosNotas.NumeroNota) & "',#" & Format(DadosNotas.Emissao, "MM/dd/yy") & "#,'" & "S" & "','" & TextoSql(unidade) & "','" & DadosNotas.NomeCliente.Replace("'", "''") & "','" & TextoSql(CodigoUnidade) & "',"
+        Sql = Sql & ",'" & TextoSql(DadosNotas.NumeroNota) & "',#" & Format(DadosNotas.Emissao, "MM\/dd\/yy") & "#,'" & "S" & "','" & TextoSql(unidade) & "','" & DadosNotas.NomeCliente.Replace("'", "''") & "','" & TextoSql(CodigoUnidade) & "',"
         Sql = Sql & Anterior.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".") & ")"
         If ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0 Then
             retorno = True
@@ -975,7 +975,7 @@ Public Class ProdutoSelvinix
             End If
 
             ' The date is compared by day only, in the MM/dd/yy form LancaFichaEstoque writes.
-            Sql = "Select * from Historicoproduto where produto='" & Codigo_Produto & "' and tipo='S' and Nf='" & TextoSql(Nf) & "' and data=#" & Format(Data, "MM/dd/yy") & "#"
+            Sql = "Select * from Historicoproduto where produto='" & Codigo_Produto & "' and tipo='S' and Nf='" & TextoSql(Nf) & "' and data=#" & Format(Data, "MM\/dd\/yy") & "#"
             Dr = ClAcesso.ObtemDataset(Sql, "")
             If Dr.Tables(0).Rows.Count > 0 Then
                 If IsNumeric(Dr.Tables(0).Rows(0)("santa")) Then
@@ -1016,7 +1016,7 @@ Public Class ProdutoSelvinix
             If ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0 Then
                 Sql = "insert into HistoricoProduto (produto,descricao,santa,santa2,california,nf,data,tipo,unidade,codunid,ClienteForn,Anterior,Saldo) values ('"
                 Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1 & "," & santa2 & "," & california
-                Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM/dd/yy") & "#,'" & "CS" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
+                Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM\/dd\/yy") & "#,'" & "CS" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
                 Sql = Sql & saldo.ToString.Replace(",", ".") & "," & ServEstoq.ToString.Replace(",", ".") & ")"
                 ClAcesso.ExecutaSql(Sql, False, 0, False)
             End If
@@ -1104,7 +1104,7 @@ Public Class ProdutoSelvinix
             End If
             Drnota.Dispose()
 
-            Sql = "Select * from Historicoproduto where produto='" & Codigo_Produto & "' and tipo='DS' and Nf='" & TextoSql(Nf) & "' and data=#" & Format(Data, "MM/dd/yy") & "#"
+            Sql = "Select * from Historicoproduto where produto='" & Codigo_Produto & "' and tipo='DS' and Nf='" & TextoSql(Nf) & "' and data=#" & Format(Data, "MM\/dd\/yy") & "#"
             Dr = ClAcesso.ObtemDataset(Sql, "")
             If Dr.Tables(0).Rows.Count > 0 Then
                 If IsNumeric(Dr.Tables(0).Rows(0)("santa")) Then
@@ -1139,7 +1139,7 @@ Public Class ProdutoSelvinix
             If ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0 Then
                 Sql = "insert into HistoricoProduto (produto,descricao,santa,santa2,california,nf,data,tipo,unidade,codunid,ClienteForn,Anterior,Saldo) values ('"
                 Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1 & "," & santa2 & "," & california
-                Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM/dd/yy") & "#,'" & "CS" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
+                Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM\/dd\/yy") & "#,'" & "CS" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
                 Sql = Sql & saldo.ToString.Replace(",", ".") & "," & ServEstoq.ToString.Replace(",", ".") & ")"
                 ClAcesso.ExecutaSql(Sql, False, 0, False)
             End If
@@ -1276,7 +1276,7 @@ Public Class ProdutoSelvinix
                 End If
                 Sql = "insert into HistoricoProduto (produto,descricao,santa,santa2,california,nf,data,tipo,unidade,codunid,ClienteForn,Anterior,Saldo) values ('"
                 Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1 & "," & Srv & "," & california
-                Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM/dd/yy") & "#,'" & "NE" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
+                Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM\/dd\/yy") & "#,'" & "NE" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
                 Sql = Sql & saldo.ToString.Replace(",", ".") & "," & ServEstoq.ToString.Replace(",", ".") & ")"
                 ClAcesso.ExecutaSql(Sql, False, 0, False)
             End If

@@ -782,7 +782,7 @@ Public Class ProdutoSelvinixDapper
                 .santa2 = santa2,
                 .california = california,
                 .nf = DadosNotas.NumeroNota,
-                .data = Format(DadosNotas.Emissao, "MM/dd/yy"),
+                .data = Format(DadosNotas.Emissao, "MM\/dd\/yy"),
                 .tipo = "S",
                 .unidade = unidade,
                 .cliente = DadosNotas.NomeCliente,
@@ -854,7 +854,7 @@ Public Class ProdutoSelvinixDapper
             ' Estorna_Venda passes the current time, so only a sale logged on the same day is
             ' found. Only the first matching row is read, so two items of the same product on
             ' one invoice both reverse that first row's amounts.
-            Dim produto_hs As Object = _conn.QueryFirstOrDefault(Of Object)(sql2, New With {.produto = Codigo_Produto, .nf = Nf, .data = Format(Data, "MM/dd/yy")}, _trans)
+            Dim produto_hs As Object = _conn.QueryFirstOrDefault(Of Object)(sql2, New With {.produto = Codigo_Produto, .nf = Nf, .data = Format(Data, "MM\/dd\/yy")}, _trans)
 
             If produto_hs IsNot Nothing Then
                 saida = If(IsNumeric(produto_hs.santa.ToString()), produto_hs.santa, 0)
@@ -992,7 +992,7 @@ Public Class ProdutoSelvinixDapper
                 Dim sql3 As String = "INSERT INTO HistoricoProduto (produto, descricao, santa, santa2, california, nf, data, tipo, unidade, codunid, ClienteForn, Anterior, Saldo) " &
                     "VALUES (@produto, @descricao, @santa, @santa2, @california, @nf, @data, @tipo, @unidade, @codunid, @cliente, @anterior, @saldo)"
                 ' Lançar inventário de saida
-                _conn.Execute(sql3, New With {.produto = Codigo_Produto, .descricao = Nome, .santa = saida, .santa2 = saida2, .california = saidaCali, .nf = Nf, .data = Format(DateTime.Now, "MM/dd/yy"),
+                _conn.Execute(sql3, New With {.produto = Codigo_Produto, .descricao = Nome, .santa = saida, .santa2 = saida2, .california = saidaCali, .nf = Nf, .data = Format(DateTime.Now, "MM\/dd\/yy"),
                 .tipo = "DS", .unidade = Unid, .codunid = "0", .cliente = ClienteFornecedor, .anterior = ianterior, .saldo = Saldo}, _trans)
                 retrono = True
             End If
@@ -1111,7 +1111,7 @@ Public Class ProdutoSelvinixDapper
                    .santa2 = saida2,
                    .california = saidaCali,
                    .nf = Nf,
-                   .data = Format(DateTime.Now, "MM/dd/yy"),
+                   .data = Format(DateTime.Now, "MM\/dd\/yy"),
                    .tipo = "NE",
                    .unidade = Unid,
                    .codunid = "0",

@@ -114,7 +114,7 @@ Public Class produtoFenravan
         Dim Sql As String = "insert into TblFichaEstoqueF (CodMercadoria,Data,Tipo,Quantidade,Saldo,Cliente)values("
         ' #...# delimits a date literal in the Jet/Access SQL dialect used here. That literal is
         ' read month-first, hence the MM/dd/yy layout.
-        Sql += codigo & ",#" & Format(Date.Today, "MM/dd/yy") & "#,'" & tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
+        Sql += codigo & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,'" & tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
         Sql += ",'" & strCliente.Replace("'", "''") & "')"
         If ClAcesso.ExecutaSql(Sql, False, 0, False) Then
             Status = True
@@ -139,7 +139,7 @@ Public Class produtoFenravan
                     End If
 
                     Dim Sql As String = "insert into TblFichaEstoqueF (CodMercadoria,Data,Tipo,Quantidade,Saldo,Cliente)values("
-                    Sql += codigo & ",#" & Format(Date.Today, "MM/dd/yy") & "#,'" & Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
+                    Sql += codigo & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,'" & Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
                     Sql += ",'" & strCliente.Replace("'", "''") & "')"
                     If ClAcesso.ExecutaSql(Sql, False, 0, False) Then
                         Status = True
@@ -1056,7 +1056,7 @@ Public Class produtoFenravan
 
         End If
         Dim Sql As String = "insert into tblFichaEstoque(CodMercadoria,Data,Tipo,Quantidade,Saldo,Cliente)values("
-        Sql += codigo & ",#" & Format(Date.Today, "MM/dd/yy") & "#,'" & tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
+        Sql += codigo & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,'" & tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
         Sql += ",'" & strCliente.Replace("'", "''") & "')"
         If ClAcesso.ExecutaSql(Sql, False, 0, False) Then
             Status = True
@@ -1071,7 +1071,7 @@ Public Class produtoFenravan
     Function LancaEstornonaFichaEstoque(ByVal codigo As Long, ByVal Descricao As String, ByVal Quantidade As Single, ByVal Saldo As Single, ByVal NumeroNota As String, ByVal Cliente As String, ByVal Tipo As String) As Boolean
         Dim Status As Boolean = False
         Dim Sql As String = "insert into tblFichaEstoque(CodMercadoria,Data,Tipo,Quantidade,Saldo,Cliente)values("
-        Sql += codigo & ",#" & Format(Date.Today, "MM/dd/yy") & "#,'" & Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
+        Sql += codigo & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,'" & Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, "") & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
         Sql += ",'" & Replace(Cliente, "'", "''") & "')"
         If ClAcesso.ExecutaSql(Sql, False, 0, False) Then
             Status = True

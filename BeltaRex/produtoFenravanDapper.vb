@@ -101,7 +101,7 @@ Public Class produtoFenravanDapper
         If Cliente.Length >= 50 Then Cliente_ = Cliente.Substring(0, 50)
         Try
             ' Stored as text with the month first and a two-digit year.
-            Dim Data As String = Format(DateTime.Today, "MM/dd/yy")
+            Dim Data As String = Format(DateTime.Today, "MM\/dd\/yy")
             Dim Sql As String = "INSERT INTO TblFichaEstoqueF (CodMercadoria, Data, Tipo, Quantidade, Saldo, Cliente) VALUES (@codigo, @data, @tipo, @quantidade, @saldo, @cliente)"
             ' The note number, when given, is appended after a space, as "Venda -
             ' NF-eletronica 123".
@@ -129,7 +129,7 @@ Public Class produtoFenravanDapper
         Dim Cliente_ As String = Cliente
         If Cliente.Length >= 50 Then Cliente_ = Cliente.Substring(0, 50)
         Try
-            Dim Data As String = Format(DateTime.Today, "MM/dd/yy")
+            Dim Data As String = Format(DateTime.Today, "MM\/dd\/yy")
             Dim Sql As String = "INSERT INTO TblFichaEstoqueF (CodMercadoria, Data, Tipo, Quantidade, Saldo, Cliente) VALUES (@codigo, @data, @tipo, @quantidade, @saldo, @cliente)"
             Dim params = New With {.codigo = codigo, .data = Data,
                 .tipo = Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, ""),
@@ -610,7 +610,7 @@ Public Class produtoFenravanDapper
         Dim Cliente_ As String = Cliente
         If Cliente.Length >= 50 Then Cliente_ = Cliente.Substring(0, 50)
         Try
-            Dim Data As String = Format(DateTime.Today, "MM/dd/yy")
+            Dim Data As String = Format(DateTime.Today, "MM\/dd\/yy")
             Dim Sql As String = "INSERT INTO tblFichaEstoque (CodMercadoria, Data, Tipo, Quantidade, Saldo, Cliente) VALUES (@codigo, @data, @tipo, @quantidade, @saldo, @cliente)"
             Dim params = New With {.codigo = codigo, .data = Data,
                 .tipo = tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, ""),
@@ -631,7 +631,7 @@ Public Class produtoFenravanDapper
     Private Function LancaEstornonaFichaEstoque(codigo As Long, Descricao As String, Quantidade As Single, Saldo As Single, NumeroNota As String, Cliente As String, Tipo As String) As Boolean
         Dim Processado As Boolean = False
         Try
-            Dim Data As String = Format(DateTime.Today, "MM/dd/yy")
+            Dim Data As String = Format(DateTime.Today, "MM\/dd\/yy")
             Dim Sql As String = "INSERT INTO tblFichaEstoque (CodMercadoria, Data, Tipo, Quantidade, Saldo, Cliente) VALUES (@codigo, @data, @tipo, @quantidade, @saldo, @cliente)"
             Dim params = New With {.codigo = codigo, .data = Data,
                 .tipo = Tipo & IIf(NumeroNota.Length > 0, " " & NumeroNota, ""),

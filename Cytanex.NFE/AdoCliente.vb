@@ -406,7 +406,7 @@ Public Class AdoCliente
             ' Produces a hash-delimited month-first literal, e.g. 5 March 1990 becomes #03/05/1990#.
             ' A text that is not a date is written as unquoted SQL Null.
             If IsDate(Cliente.DataNascimento) Then
-                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yyyy") & "#"
+                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM\/dd\/yyyy") & "#"
             Else
                 sData = "Null"
             End If
@@ -498,7 +498,7 @@ Public Class AdoCliente
 
             Dim sData As String
             If IsDate(Cliente.DataNascimento) Then
-                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yyyy") & "#"
+                sData = "#" & Format(CDate(Cliente.DataNascimento), "MM\/dd\/yyyy") & "#"
             Else
                 sData = "Null"
             End If

@@ -195,7 +195,7 @@ Public Class ComissaoSelvinix
                     StrSql &= ValorPago.ToString.Replace(",", ".") & ","
 
                     ' The date literal is written in #MM/dd/yy# form.
-                    StrSql &= "#" & Format(dadosNota.Emissao, "MM/dd/yy") & "#,"
+                    StrSql &= "#" & Format(dadosNota.Emissao, "MM\/dd\/yy") & "#,"
                     StrSql &= "'" & Right("00000" & CInt(dadosNota.Cliente), 5) & "',"
                     StrSql &= PercentualComissao.ToString.Replace(",", ".") & ","
                     ' valorpago starts at 0 for every new row.
@@ -263,7 +263,7 @@ Public Class ComissaoSelvinix
                     StrSql &= Limite & ","
                     ValorPago = CDbl(DadosItemNota(q).ValorTotal) * (PercentualComissao / 100)
                     StrSql &= ValorPago.ToString.Replace(",", ".") & ","
-                    StrSql &= "#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
+                    StrSql &= "#" & Format(DadosNota.Emissao, "MM\/dd\/yy") & "#,"
                     StrSql &= "'" & Right("00000" & CStr(CInt(DadosNota.Cliente)), 5) & "',"
                     StrSql &= PercentualComissao.ToString.Replace(",", ".") & ","
                     StrSql &= "0,"
@@ -426,14 +426,14 @@ Public Class ComissaoSelvinix
                     Else
                         filtro &= " and "
                     End If
-                    filtro &= "(DTEMIS Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(dataf, "MM/dd/yy") & "#)"
+                    filtro &= "(DTEMIS Between #" & Format(DataI, "MM\/dd\/yy") & "# And #" & Format(dataf, "MM\/dd\/yy") & "#)"
                 Else
                     If filtro.Length = 0 Then
                         filtro = "Where "
                     Else
                         filtro &= " and "
                     End If
-                    filtro &= "(DTEMIS = #" & Format(DataI, "MM/dd/yy") & "#)"
+                    filtro &= "(DTEMIS = #" & Format(DataI, "MM\/dd\/yy") & "#)"
                 End If
             End If
 

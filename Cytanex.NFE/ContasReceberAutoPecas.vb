@@ -188,8 +188,8 @@ Public Class ContasReceberAutoPecas
                         ' number; for example, 150,5 becomes 150.5.
                         BeltaRex.Variaveis.StrSql &= VtValor.ToString.Replace(",", ".") & ","
                         ' Dates are written as month-first #MM/dd/yy# literals.
-                        BeltaRex.Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
-                        BeltaRex.Variaveis.StrSql &= "#" & Format(VtVencimento, "MM/dd/yy") & "#,"
+                        BeltaRex.Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM\/dd\/yy") & "#,"
+                        BeltaRex.Variaveis.StrSql &= "#" & Format(VtVencimento, "MM\/dd\/yy") & "#,"
                         BeltaRex.Variaveis.StrSql &= "'" & DadosCliente.Item(0).CPF.Replace("'", "''") & "',"
                         BeltaRex.Variaveis.StrSql &= "'" & DadosCliente.Item(0).CNPJ.Replace("'", "''") & "',"
                         BeltaRex.Variaveis.StrSql &= "'" & DadosCliente.Item(0).Telefone.Replace("'", "''") & "',"
@@ -201,8 +201,8 @@ Public Class ContasReceberAutoPecas
                         BeltaRex.Variaveis.StrSql &= "nome='" & DadosNota.NomeCliente.Replace("'", "''") & "',"
 
                         BeltaRex.Variaveis.StrSql &= "valor=" & VtValor.ToString.Replace(",", ".") & ","
-                        BeltaRex.Variaveis.StrSql &= "emissao=#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
-                        BeltaRex.Variaveis.StrSql &= "vencimento=#" & Format(VtVencimento, "MM/dd/yy") & "#,"
+                        BeltaRex.Variaveis.StrSql &= "emissao=#" & Format(DadosNota.Emissao, "MM\/dd\/yy") & "#,"
+                        BeltaRex.Variaveis.StrSql &= "vencimento=#" & Format(VtVencimento, "MM\/dd\/yy") & "#,"
                         BeltaRex.Variaveis.StrSql &= "cpf='" & DadosCliente.Item(0).CPF.Replace("'", "''") & "',"
                         BeltaRex.Variaveis.StrSql &= "cnpj='" & DadosCliente.Item(0).CNPJ.Replace("'", "''") & "',"
                         BeltaRex.Variaveis.StrSql &= "fone='" & DadosCliente.Item(0).Telefone.Replace("'", "''") & "',"
@@ -369,7 +369,7 @@ Public Class ContasReceberAutoPecas
             Call InciciaAcessoBase()
             ' The due date is compared as a #MM/dd/yy# literal, the same form LancaReceita writes;
             ' Venciemnto must parse as a date.
-            BeltaRex.Variaveis.StrSql = "update faturacliente set nbanco='" & Replace(LcNossoNumero, "'", "''") & "',LinhaDigitavel='" & Replace(LinhaDigitavel, "'", "''") & "',CodigoBarra='" & Replace(CodigoBarra, "'", "''") & "' where codcliente=" & Val(Cliente) & " and fatura='" & Replace(LcDoc, "'", "''") & "' and vencimento=#" & Format(CDate(Venciemnto), "MM/dd/yy") & "#"
+            BeltaRex.Variaveis.StrSql = "update faturacliente set nbanco='" & Replace(LcNossoNumero, "'", "''") & "',LinhaDigitavel='" & Replace(LinhaDigitavel, "'", "''") & "',CodigoBarra='" & Replace(CodigoBarra, "'", "''") & "' where codcliente=" & Val(Cliente) & " and fatura='" & Replace(LcDoc, "'", "''") & "' and vencimento=#" & Format(CDate(Venciemnto), "MM\/dd\/yy") & "#"
             Dim resultado As Int16 = BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False)
             If resultado <> 0 Then
                 Executado = True

@@ -188,11 +188,11 @@ Public Class ContasReceberDralevel
 
             ' Dates are written as #MM/dd/yy# literals, month first. Day 5 of month 3 is written
             ' #03/05/..#.
-            StrSql &= "#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
-            StrSql &= "#" & Format(LcData, "MM/dd/yy") & "#,"
+            StrSql &= "#" & Format(DadosNota.Emissao, "MM\/dd\/yy") & "#,"
+            StrSql &= "#" & Format(LcData, "MM\/dd\/yy") & "#,"
 
             If LcData.Date = Date.Today Then
-                StrSql &= "#" & Format(LcData, "MM/dd/yy") & "#,"
+                StrSql &= "#" & Format(LcData, "MM\/dd\/yy") & "#,"
             End If
             StrSql &= LcValorAcresimo.ToString.Replace(",", ".") & ","
             StrSql &= DadosNota.Acrescimo.ToString.Replace(",", ".") & ")"

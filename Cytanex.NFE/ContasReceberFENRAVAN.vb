@@ -277,7 +277,7 @@ Public Class ContasReceberFenravan
 
             Dim StrSql As String = "Update tblcontasrec set BoletoGerado=true,NossoNumero='" & Replace(LcNossoNumero, "'", "''") & "'," &
                             "ContaEnviado=''," &
-                            "EnvioBoleto=#" & Format(Date.Today, "MM/dd/yy") & "#"
+                            "EnvioBoleto=#" & Format(Date.Today, "MM\/dd\/yy") & "#"
 
         Catch ex As Exception
 

@@ -221,11 +221,11 @@ Public Class ContasReceberIndustrial
                 BeltaRex.Variaveis.StrSql &= ValorParcela.ToString.Replace(",", ".") & ","
                 ' Dates are written as #month/day/two-digit-year# literals, so day 5 of month 3
                 ' becomes #03/05/yy#.
-                BeltaRex.Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
-                BeltaRex.Variaveis.StrSql &= "#" & Format(DataVenc, "MM/dd/yy") & "#,"
+                BeltaRex.Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM\/dd\/yy") & "#,"
+                BeltaRex.Variaveis.StrSql &= "#" & Format(DataVenc, "MM\/dd\/yy") & "#,"
                 ' Keep this test identical to the one that adds DTPAGTO to the column list.
                 If PagoHoje Then
-                    BeltaRex.Variaveis.StrSql &= "#" & Format(DataVenc, "MM/dd/yy") & "#,"
+                    BeltaRex.Variaveis.StrSql &= "#" & Format(DataVenc, "MM\/dd\/yy") & "#,"
                 End If
 
                 BeltaRex.Variaveis.StrSql &= ValorPago.ToString.Replace(",", ".") & ","

@@ -244,11 +244,11 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                     Variaveis.StrSql &= ValorParc.ToString.Replace(",", ".") & ","
                     ' Dates inserted and updated here use the #MM/dd/yy# literal, while the
                     ' ListaReceita filters compare against 'yyyy-MM-dd' strings.
-                    Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM/dd/yy") & "#,"
-                    Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM/dd/yy") & "#,"
+                    Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM\/dd\/yy") & "#,"
+                    Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM\/dd\/yy") & "#,"
                     ' This must match the earlier test that added DTPAGTO to the column list.
                     If Dtx.Date = Date.Today Then
-                        Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM/dd/yy") & "#,"
+                        Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM\/dd\/yy") & "#,"
                     End If
 
                     Variaveis.StrSql &= Vlmora.ToString.Replace(",", ".") & ","
@@ -258,7 +258,7 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                     Variaveis.StrSql = "Update alid015 set "
                     Variaveis.StrSql &= "TPMONET='" & TextoSql(BuscaTpmonet) & "',"
                     Variaveis.StrSql &= "valor=" & ValorParc.ToString.Replace(",", ".") & ","
-                    Variaveis.StrSql &= "DTVENC=#" & Format(Dtx, "MM/dd/yy") & "#"
+                    Variaveis.StrSql &= "DTVENC=#" & Format(Dtx, "MM\/dd\/yy") & "#"
                     Variaveis.StrSql &= " Where Codigo=" & ListaL(0).Codigo
 
                 End If
@@ -312,7 +312,7 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
             ' Only rows whose due date is before today and with nothing paid count as overdue. A
             ' partly paid instalment is excluded.
             Variaveis.StrSql = "Select * From alid015 where  cliente='" & Right("00000" & CodigoCliente, 5) & "' and " &
-                     "DTVENC<#" & Format(Date.Now, "MM/dd/yy") & "# and VALPAGO=0;"
+                     "DTVENC<#" & Format(Date.Now, "MM\/dd\/yy") & "# and VALPAGO=0;"
             Variaveis.StrSql = AcessoDados.Utilitarios.AcertaSql(Variaveis.StrSql)
 
             Using db As AcessoDadosST = InciciaAcessoBase()

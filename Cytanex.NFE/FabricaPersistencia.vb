@@ -256,7 +256,7 @@ Public Class PedidoIndustrial
             InciciaAcessoBase()
             ' Open orders are not blocked, not invoiced and released, with a forecast date up to
             ' today. Access date literals between # are read month first, hence MM/dd/yy.
-            BeltaRex.Variaveis.StrSql = "Select * from proposta where Bloqueado=false and faturado=false and Liberado=true and Previsao<=#" + Format(Now.Date, "MM/dd/yy") + "#"
+            BeltaRex.Variaveis.StrSql = "Select * from proposta where Bloqueado=false and faturado=false and Liberado=true and Previsao<=#" + Format(Now.Date, "MM\/dd\/yy") + "#"
             Dt = ClAcesso.ObtemDataset(BeltaRex.Variaveis.StrSql, "")
             lista = CriaLista(Dt)
         Catch ex As Exception
@@ -353,7 +353,7 @@ Public Class PedidoIndustrial
         Dim Dt As DataSet = New DataSet
         Try
             InciciaAcessoBase()
-            BeltaRex.Variaveis.StrSql = "SELECT * FROM proposta WHERE (((DTEMIS) Between #" + Format(DataI, "MM/dd/yy") + "# And #" + Format(DataF, "MM/dd/yy") + "#));"
+            BeltaRex.Variaveis.StrSql = "SELECT * FROM proposta WHERE (((DTEMIS) Between #" + Format(DataI, "MM\/dd\/yy") + "# And #" + Format(DataF, "MM\/dd\/yy") + "#));"
             Dt = ClAcesso.ObtemDataset(BeltaRex.Variaveis.StrSql, "")
             lista = CriaLista(Dt)
         Catch ex As Exception
@@ -427,9 +427,9 @@ Public Class PedidoIndustrial
                     Clausula = Clausula + " And "
                 End If
                 If IsDate(DataF) = True Then
-                    Clausula = Clausula + "(proposta.DTEMIS Between #" + Format(DataI, "MM/dd/yy") + "# And #" + Format(DataF, "MM/dd/yy") + "#)"
+                    Clausula = Clausula + "(proposta.DTEMIS Between #" + Format(DataI, "MM\/dd\/yy") + "# And #" + Format(DataF, "MM\/dd\/yy") + "#)"
                 Else
-                    Clausula = Clausula + "(proposta.DTEMIS=#" + Format(DataI, "MM/dd/yy") + ")"
+                    Clausula = Clausula + "(proposta.DTEMIS=#" + Format(DataI, "MM\/dd\/yy") + ")"
                 End If
 
             End If

@@ -102,7 +102,7 @@ Public Class FenravanSintegra
                     ' Both dates are inclusive and written month-first, which is how Access reads
                     ' date literals; the "/" in the format string is the current culture's date
                     ' separator.
-                    StrSql &= " WHERE (COMPRAS.EMISSAO>=#" & Format(dataI, "MM/dd/yy") & "# And COMPRAS.EMISSAO<=#" & Format(DataF, "MM/dd/yy") & "#)"
+                    StrSql &= " WHERE (COMPRAS.EMISSAO>=#" & Format(dataI, "MM\/dd\/yy") & "# And COMPRAS.EMISSAO<=#" & Format(DataF, "MM\/dd\/yy") & "#)"
                 Else
                     ' A blank or null series is reported as '1'. Len of null is null, so the test
                     ' fails and the default is used.
@@ -110,7 +110,7 @@ Public Class FenravanSintegra
                     StrSql &= " FROM tblFornecedor RIGHT JOIN tblNotaFiscalEntrada ON tblFornecedor.CodFornecedor = tblNotaFiscalEntrada.CodFornec"
                     ' Only invoices flagged for Sintegra are listed, and Between includes both
                     ' ends.
-                    StrSql &= " WHERE ((tblNotaFiscalEntrada.Entrada) Between #" & Format(dataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#) and tblNotaFiscalEntrada.sintegra=true"
+                    StrSql &= " WHERE ((tblNotaFiscalEntrada.Entrada) Between #" & Format(dataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#) and tblNotaFiscalEntrada.sintegra=true"
                 End If
                 IniciaBase()
                 Dim Dt = ClAcesso.ObtemDataset(StrSql, "")
@@ -344,7 +344,7 @@ Public Class FenravanSintegra
                 GlErro = ""
                 StrSql = "SELECT tblCliente.CGC,tblCliente.CPF,tblCliente.TipoCliente, tblCliente.IE,NotaFiscalSaida.TipoNota,NotaFiscalSaida.status, NotaFiscalSaida.emissao, tblCliente.UF, IIf(Len([serie])>0,[serie],'1') AS SerieNFE, NotaFiscalSaida.CodNota, NotaFiscalSaida.Codigo, NotaFiscalSaida.Desconto, NotaFiscalSaida.valorfrete, NotaFiscalSaida.valorSeguro, NotaFiscalSaida.outrasdespacessorias,NotaFiscalSaida.valortotalproduto"
                 StrSql &= " FROM tblCliente RIGHT JOIN NotaFiscalSaida ON tblCliente.CodCliente = NotaFiscalSaida.CodCliente"
-                StrSql &= " WHERE (((NotaFiscalSaida.emissao) Between #" & Format(dataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#) and transmitida=true)"
+                StrSql &= " WHERE (((NotaFiscalSaida.emissao) Between #" & Format(dataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#) and transmitida=true)"
                 IniciaBase()
                 Dim Dt = ClAcesso.ObtemDataset(StrSql, "")
                 local = CriaLista(Dt)
@@ -1029,7 +1029,7 @@ Public Class FenravanSintegra
                     ' The HAVING clause filters only grouped columns, so it acts as a row filter.
                     ' Both dates are inclusive and written month-first; the "/" in the format
                     ' string is the current culture's date separator.
-                    StrSql &= " HAVING (ALTERACA.DATA>=#" & Format(DataI, "MM/dd/yy") & "# And ALTERACA.DATA<=#" & Format(Dataf, "MM/dd/yy") & "#) AND ALTERACA.DESCRICAO<>'Desconto'"
+                    StrSql &= " HAVING (ALTERACA.DATA>=#" & Format(DataI, "MM\/dd\/yy") & "# And ALTERACA.DATA<=#" & Format(Dataf, "MM\/dd\/yy") & "#) AND ALTERACA.DESCRICAO<>'Desconto'"
                     StrSql &= " ORDER BY ALTERACA.DATA"
                     IniciaBase()
                     DT = ClAcesso.ObtemDataset(StrSql)
@@ -1095,7 +1095,7 @@ Public Class FenravanSintegra
             Try
                 Dim DT As New DataSet
                 If SistemaDBF Then
-                    StrSql = "Select * from alteraca where data>=#" & Format(DataI, "MM/dd/yy") & "# And data<=#" & Format(Dataf, "MM/dd/yy") & "# order by data"
+                    StrSql = "Select * from alteraca where data>=#" & Format(DataI, "MM\/dd\/yy") & "# And data<=#" & Format(Dataf, "MM\/dd\/yy") & "# order by data"
                     IniciaBase()
                     DT = ClAcesso.ObtemDataset(StrSql)
                 End If
@@ -1171,7 +1171,7 @@ Public Class FenravanSintegra
                 If SistemaDBF Then
                     StrSql = "SELECT ALTERACA.CODIGO, ALTERACA.DESCRICAO, Sum(ALTERACA.QUANTIDADE) AS SomaDeQUANTIDADE, Sum(ALTERACA.TOTAL) AS SomaDeTOTAL, ALTERACA.ALIQUICM"
                     StrSql &= " FROM(ALTERACA)"
-                    StrSql &= " WHERE ALTERACA.DATA>=#" & Format(DataI, "MM/dd/yy") & "# And ALTERACA.DATA<=#" & Format(Dataf, "MM/dd/yy") & "#"
+                    StrSql &= " WHERE ALTERACA.DATA>=#" & Format(DataI, "MM\/dd\/yy") & "# And ALTERACA.DATA<=#" & Format(Dataf, "MM\/dd\/yy") & "#"
                     StrSql &= " GROUP BY ALTERACA.CODIGO, ALTERACA.DESCRICAO, ALTERACA.ALIQUICM"
                     StrSql &= " HAVING (((ALTERACA.DESCRICAO)<>'Desconto'));"
                     IniciaBase()
@@ -1261,7 +1261,7 @@ Public Class FenravanSintegra
             If SistemaDBF Then
                 StrSql = "SELECT ALTERACA.DATA, ALTERACA.CODIGO, ALTERACA.DESCRICAO, Sum(ALTERACA.QUANTIDADE) AS SomaDeQUANTIDADE, Sum(ALTERACA.TOTAL) AS SomaDeTOTAL"
                 StrSql &= " FROM(ALTERACA)GROUP BY ALTERACA.DATA, ALTERACA.CODIGO, ALTERACA.DESCRICAO "
-                StrSql &= "HAVING (((ALTERACA.DATA)=#" & Format(CDate(Data), "MM/dd/yy") & "#));"
+                StrSql &= "HAVING (((ALTERACA.DATA)=#" & Format(CDate(Data), "MM\/dd\/yy") & "#));"
                 IniciaBase()
                 dt = ClAcesso.ObtemDataset(StrSql)
                 For a = 0 To dt.Tables(0).Rows.Count - 1
@@ -1292,7 +1292,7 @@ Public Class FenravanSintegra
             Dim auxTotal As Single = 0
             If SistemaDBF Then
                 StrSql = "SELECT ALTERACA.CODIGO, ALTERACA.DESCRICAO, Sum(ALTERACA.QUANTIDADE) AS SomaDeQUANTIDADE, Sum(ALTERACA.TOTAL) AS SomaDeTOTAL, ALTERACA.ALIQUICM"
-                StrSql &= " FROM(ALTERACA) WHERE (((ALTERACA.DATA)>=#" & Format(DataI, "MM/dd/yy") & "# And (ALTERACA.DATA)<=#" & Format(Dataf, "MM/dd/yy") & "#)) "
+                StrSql &= " FROM(ALTERACA) WHERE (((ALTERACA.DATA)>=#" & Format(DataI, "MM\/dd\/yy") & "# And (ALTERACA.DATA)<=#" & Format(Dataf, "MM\/dd\/yy") & "#)) "
                 StrSql &= " GROUP BY ALTERACA.CODIGO, ALTERACA.DESCRICAO, ALTERACA.ALIQUICM;"
                 IniciaBase()
                 dt = ClAcesso.ObtemDataset(StrSql)

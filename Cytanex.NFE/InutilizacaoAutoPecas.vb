@@ -89,7 +89,7 @@ Public Class InutilizacaoAutoPecas
             ' Dates become #MM/dd/yy# literals and single quotes in text are doubled, so D'Agua is
             ' stored from 'D''Agua'.
             StrSql = "insert into numerosinutilizados (data,numeroinicio,numerofinal,justificativa,Protocolo,RespostaSefaz ) " &
-        "values(#" & Format(DadosInutilizacao.data, "MM/dd/yy") & "#,'" & Replace(DadosInutilizacao.Inicio, "'", "''") & "','" & Replace(DadosInutilizacao.Final, "'", "''") & "','" &
+        "values(#" & Format(DadosInutilizacao.data, "MM\/dd\/yy") & "#,'" & Replace(DadosInutilizacao.Inicio, "'", "''") & "','" & Replace(DadosInutilizacao.Final, "'", "''") & "','" &
         Replace(DadosInutilizacao.Justificativa, "'", "''") & "','" & Replace(DadosInutilizacao.Protocolo, "'", "''") & "','" & Replace(DadosInutilizacao.RespostaSefaz, "'", "''") & "')"
             If ClAcesso.ExecutaSql(StrSql, False, 0, False) Then
                 Grava_Inutilizacao = True
@@ -116,7 +116,7 @@ Public Class InutilizacaoAutoPecas
             If DataI.Length > 0 And dataF.Length > 0 Then
                 ' CDate reads DataI and dataF in the current culture; Between includes both end
                 ' dates.
-                StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM/dd/yy") & "# And #" & Format(CDate(dataF), "MM/dd/yy") & "# order by codigo"
+                StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# And #" & Format(CDate(dataF), "MM\/dd\/yy") & "# order by codigo"
             Else
                 StrSql = "Select * from numerosinutilizados order by codigo"
             End If

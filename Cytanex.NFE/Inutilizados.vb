@@ -86,7 +86,7 @@ Public Class InutilizadosFenravan
             InciciaAcessoBase()
             ' Codigo is not in the column list; it is only read back by the searches.
             Variaveis.StrSql = "insert into numerosinutilizados (data,numeroinicio,numerofinal,justificativa,Protocolo,RespostaSefaz) " &
-                            "values(#" & Format(DadosInutilizacao.data, "MM/dd/yy") & "#," &
+                            "values(#" & Format(DadosInutilizacao.data, "MM\/dd\/yy") & "#," &
                             "'" & Replace(DadosInutilizacao.Inicio, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Final, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Justificativa, "'", "''") & "'," & "'" & Replace(DadosInutilizacao.Protocolo, "'", "''") & "','" & Replace(DadosInutilizacao.RespostaSefaz, "'", "''") & "')"
@@ -109,7 +109,7 @@ Public Class InutilizadosFenravan
             If DataI.Length > 0 And dataF.Length > 0 Then
                 ' CDate reads the bounds in the current culture, and they are then rewritten month
                 ' first for the query.
-                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM/dd/yy") & "# And #" & Format(CDate(dataF), "MM/dd/yy") & "# order by codigo"
+                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# And #" & Format(CDate(dataF), "MM\/dd\/yy") & "# order by codigo"
             Else
                 Variaveis.StrSql = "Select * from numerosinutilizados order by codigo"
             End If
@@ -206,7 +206,7 @@ Public Class Inutilizadosindustrial
         Try
             InciciaAcessoBase()
             Variaveis.StrSql = "insert into numerosinutilizados (data,numeroinicio,numerofinal,justificativa,Protocolo,RespostaSefaz) " &
-                            "values(#" & Format(DadosInutilizacao.data, "MM/dd/yy") & "#," &
+                            "values(#" & Format(DadosInutilizacao.data, "MM\/dd\/yy") & "#," &
                             "'" & Replace(DadosInutilizacao.Inicio, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Final, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Justificativa, "'", "''") & "'," & "'" & Replace(DadosInutilizacao.Protocolo, "'", "''") & "','" & Replace(DadosInutilizacao.RespostaSefaz, "'", "''") & "')"
@@ -224,7 +224,7 @@ Public Class Inutilizadosindustrial
             If DataI.Length > 0 And dataF.Length > 0 Then
                 ' The filter applies only when both bounds are given, and CDate reads them in the
                 ' current culture.
-                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM/dd/yy") & "# And #" & Format(CDate(dataF), "MM/dd/yy") & "# order by codigo"
+                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# And #" & Format(CDate(dataF), "MM\/dd\/yy") & "# order by codigo"
             Else
                 Variaveis.StrSql = "Select * from numerosinutilizados order by codigo"
             End If
@@ -315,7 +315,7 @@ Public Class InutilizadosDralevel
         Try
             InciciaAcessoBase()
             Variaveis.StrSql = "insert into numerosinutilizados (data,numeroinicio,numerofinal,justificativa,Protocolo,RespostaSefaz) " &
-                            "values(#" & Format(DadosInutilizacao.data, "MM/dd/yy") & "#," &
+                            "values(#" & Format(DadosInutilizacao.data, "MM\/dd\/yy") & "#," &
                             "'" & Replace(DadosInutilizacao.Inicio, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Final, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Justificativa, "'", "''") & "'," & "'" & Replace(DadosInutilizacao.Protocolo, "'", "''") & "','" & Replace(DadosInutilizacao.RespostaSefaz, "'", "''") & "')"
@@ -331,7 +331,7 @@ Public Class InutilizadosDralevel
         Try
             InciciaAcessoBase()
             If DataI.Length > 0 And dataF.Length > 0 Then
-                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM/dd/yy") & "# And #" & Format(CDate(dataF), "MM/dd/yy") & "# order by codigo"
+                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# And #" & Format(CDate(dataF), "MM\/dd\/yy") & "# order by codigo"
             Else
                 Variaveis.StrSql = "Select * from numerosinutilizados order by codigo"
             End If
@@ -446,7 +446,7 @@ Public Class InutilizadosSelvinix
         Try
             InciciaAcessoBase()
             Variaveis.StrSql = "insert into numerosinutilizados (data,numeroinicio,numerofinal,justificativa,Protocolo,RespostaSefaz) " &
-                            "values(#" & Format(DadosInutilizacao.data, "MM/dd/yy") & "#," &
+                            "values(#" & Format(DadosInutilizacao.data, "MM\/dd\/yy") & "#," &
                             "'" & Replace(DadosInutilizacao.Inicio, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Final, "'", "''") & "'," &
                             "'" & Replace(DadosInutilizacao.Justificativa, "'", "''") & "'," & "'" & Replace(DadosInutilizacao.Protocolo, "'", "''") & "','" & Replace(DadosInutilizacao.RespostaSefaz, "'", "''") & "')"
@@ -464,7 +464,7 @@ Public Class InutilizadosSelvinix
             If DataI.Length > 0 And dataF.Length > 0 Then
                 ' The filter applies only when both bounds are given, and Between includes both
                 ' end dates.
-                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM/dd/yy") & "# And #" & Format(CDate(dataF), "MM/dd/yy") & "# order by codigo"
+                Variaveis.StrSql = "Select * from numerosinutilizados where data Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# And #" & Format(CDate(dataF), "MM\/dd\/yy") & "# order by codigo"
             Else
                 Variaveis.StrSql = "Select * from numerosinutilizados order by codigo"
             End If

@@ -266,7 +266,7 @@ Public Class NotaEntradaAutoPecas
                     Else
                         Where += " and "
                     End If
-                    Where += "(entradanf.DATA Between #" & Format(CDate(EmissaoI), "MM/dd/yy") & "# and #" & Format(CDate(EmissaoF), "MM/dd/yy") & "#)"
+                    Where += "(entradanf.DATA Between #" & Format(CDate(EmissaoI), "MM\/dd\/yy") & "# and #" & Format(CDate(EmissaoF), "MM\/dd\/yy") & "#)"
                 End If
 
                 ' Single quotes are doubled so the value stays inside its SQL string literal.

@@ -168,7 +168,7 @@ Public Class NotaEntradaFenravan
                     Else
                         StrW &= " and "
                     End If
-                    StrW &= "(tblNotaFiscalEntrada.Emissao Between #" & Format(CDate(EmissaoI), "MM/dd/yy") & "# and #" & Format(CDate(EmissaoF), "MM/dd/yy") & "#)"
+                    StrW &= "(tblNotaFiscalEntrada.Emissao Between #" & Format(CDate(EmissaoI), "MM\/dd\/yy") & "# and #" & Format(CDate(EmissaoF), "MM\/dd\/yy") & "#)"
                 End If
                 If NumNF.Length > 0 Then
                     If StrW.Length = 0 Then

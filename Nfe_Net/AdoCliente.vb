@@ -378,7 +378,7 @@ Public Class AdoCliente
             StrSql = StrSql & "'" & Cliente.ObsServico.Replace("'", "''") & "',"
             'Pessoal 
             If IsDate(Cliente.DataNascimento) Then
-                StrSql = StrSql & "#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yyyy") & "#,"
+                StrSql = StrSql & "#" & Format(CDate(Cliente.DataNascimento), "MM\/dd\/yyyy") & "#,"
             Else
                 StrSql = StrSql & "Null,"
             End If
@@ -457,7 +457,7 @@ Public Class AdoCliente
             If IsDate(Cliente.DataNascimento) Then
                 ' Here the year is written with four digits, so 25 December 1990 is sent as
                 ' #12/25/1990#.
-                StrSql = StrSql & "DataNasc=#" & Format(CDate(Cliente.DataNascimento), "MM/dd/yyyy") & "#,"
+                StrSql = StrSql & "DataNasc=#" & Format(CDate(Cliente.DataNascimento), "MM\/dd\/yyyy") & "#,"
             Else
                 StrSql = StrSql & "DataNasc=Null,"
             End If

@@ -142,7 +142,7 @@ Public Class AdoFuncionario
             StrSql &= "DataDemissao,ValorDaComicao,Ativo,Obs,Salario,Inss)values("
             StrSql &= "'" & TrataAspas(Lc.NomeFunc) & "',"
             If IsDate(Lc.DataNasci) Then
-                StrSql &= "#" & Format(CDate(Lc.DataNasci), "MM/dd/yy") & "#,"
+                StrSql &= "#" & Format(CDate(Lc.DataNasci), "MM\/dd\/yy") & "#,"
             Else
                 StrSql &= "Null,"
             End If
@@ -162,12 +162,12 @@ Public Class AdoFuncionario
             StrSql &= "'" & TrataAspas(Lc.NumCT) & "',"
             StrSql &= "'" & TrataAspas(Lc.Funcao) & "',"
             If IsDate(Lc.DataAdmissao) Then
-                StrSql &= "'" & Format(CDate(Lc.DataAdmissao), "MM/dd/yy") & "',"
+                StrSql &= "'" & Format(CDate(Lc.DataAdmissao), "MM\/dd\/yy") & "',"
             Else
                 StrSql &= "Null,"
             End If
             If IsDate(Lc.DataDemissao) Then
-                StrSql &= "'" & Format(CDate(Lc.DataDemissao), "MM/dd/yy") & "',"
+                StrSql &= "'" & Format(CDate(Lc.DataDemissao), "MM\/dd\/yy") & "',"
             Else
                 StrSql &= "Null,"
             End If
@@ -195,7 +195,7 @@ Public Class AdoFuncionario
                 StrSql = "Update tblfuncionario set "
                 StrSql &= "NomeFunc='" & TrataAspas(Lc.NomeFunc) & "',"
                 If IsDate(Lc.DataNasci) Then
-                    StrSql &= "DataNasci=#" & Format(CDate(Lc.DataNasci), "MM/dd/yy") & "#,"
+                    StrSql &= "DataNasci=#" & Format(CDate(Lc.DataNasci), "MM\/dd\/yy") & "#,"
                 Else
                     StrSql &= "DataNasci=Null,"
                 End If
@@ -215,12 +215,12 @@ Public Class AdoFuncionario
                 StrSql &= "NumCT='" & TrataAspas(Lc.NumCT) & "',"
                 StrSql &= "Funcao='" & TrataAspas(Lc.Funcao) & "',"
                 If IsDate(Lc.DataAdmissao) Then
-                    StrSql &= "DataAdmissao='" & Format(CDate(Lc.DataAdmissao), "MM/dd/yy") & "',"
+                    StrSql &= "DataAdmissao='" & Format(CDate(Lc.DataAdmissao), "MM\/dd\/yy") & "',"
                 Else
                     StrSql &= "DataAdmissao=Null,"
                 End If
                 If IsDate(Lc.DataDemissao) Then
-                    StrSql &= "DataDemissao='" & Format(CDate(Lc.DataDemissao), "MM/dd/yy") & "',"
+                    StrSql &= "DataDemissao='" & Format(CDate(Lc.DataDemissao), "MM\/dd\/yy") & "',"
                 Else
                     StrSql &= "DataDemissao=Null,"
                 End If

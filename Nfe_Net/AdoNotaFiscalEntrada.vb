@@ -46,7 +46,7 @@ Public Class AdoNotaFiscalEntrada
                 End If
                 ' Dates are written as #month/day/year# literals, so 5 March 2024 becomes
                 ' #03/05/24#. Between includes both ends of the range.
-                StrWhere &= " (Emissao Between #" & Format(CDate(DataI), "MM/dd/yy") & "# and #" & Format(CDate(DataF), "MM/dd/yy") & "#)"
+                StrWhere &= " (Emissao Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#)"
             End If
 
             ' Every condition starts with a space and is joined with " and". This keeps the clause
@@ -162,8 +162,8 @@ Public Class AdoNotaFiscalEntrada
             ' added at the same place in both lists. For example, DiferencialCMS fills
             ' DiferencaICMS, and DiferencialCMSE fills DiferencaICMSE.
             StrSql = "Insert into tblNotaFiscalEntrada (Entrada,Emissao,CodFornec,NumNFE,Especie,Serie,CodFiscal,Frete,OutrasDesp,Seguro,BaseCalcIcms,Icms,BaseCalcSIcms,SubIcmsE,ValorIpiE,SubIcms,ValorIpi,NumParcelas,PrimeiraParc,Intervalo,FormaPag,TotalMerc,TotalNFE,BaseCalcIcmsE,IcmsE,TotalMercE,TotalNFEE,MODELO,OPERACAO,VOLUMES,MARCA,DiferencaICMS,DiferencaICMSE,MeiaNota,Finalizado,PercDesconto,Desconto,Indice,CFOP,Sintegra,Filial,ChaveAcesso,ProtocoloAutorizacao) values("
-            StrSql &= "#" & Format(LcNotaFiscalEntrada.Entrada, "MM/dd/yyyy") & "#,"
-            StrSql &= "#" & Format(LcNotaFiscalEntrada.Emissao, "MM/dd/yyyy") & "#,"
+            StrSql &= "#" & Format(LcNotaFiscalEntrada.Entrada, "MM\/dd\/yyyy") & "#,"
+            StrSql &= "#" & Format(LcNotaFiscalEntrada.Emissao, "MM\/dd\/yyyy") & "#,"
             StrSql &= LcNotaFiscalEntrada.CodFornec & ","
             StrSql &= "'" & TrataAspas(LcNotaFiscalEntrada.NumNFE) & "',"
             StrSql &= "'" & TrataAspas(LcNotaFiscalEntrada.Especie) & "',"
@@ -248,8 +248,8 @@ Public Class AdoNotaFiscalEntrada
             If LcNotaFiscalEntrada.COMPLEMENT4 Is Nothing Then LcNotaFiscalEntrada.COMPLEMENT4 = ""
 
             StrSql = "Update tblNotaFiscalEntrada set "
-            StrSql &= "Entrada=#" & Format(LcNotaFiscalEntrada.Entrada, "MM/dd/yyyy") & "#,"
-            StrSql &= "Emissao=#" & Format(LcNotaFiscalEntrada.Emissao, "MM/dd/yyyy") & "#,"
+            StrSql &= "Entrada=#" & Format(LcNotaFiscalEntrada.Entrada, "MM\/dd\/yyyy") & "#,"
+            StrSql &= "Emissao=#" & Format(LcNotaFiscalEntrada.Emissao, "MM\/dd\/yyyy") & "#,"
             StrSql &= "CodFornec=" & LcNotaFiscalEntrada.CodFornec & ","
             StrSql &= "NumNFE='" & TrataAspas(LcNotaFiscalEntrada.NumNFE) & "',"
             StrSql &= "Especie='" & TrataAspas(LcNotaFiscalEntrada.Especie) & "',"

@@ -33,7 +33,7 @@ Public Class AdoRelNFSaida
 
             If IsDate(DataI) And IsDate(DataF) Then
                 If StrWhere.Length > 0 Then StrWhere += " and"
-                StrWhere += "  NotaFiscalSaida.emissao Between #" & Format(CDate(DataI), "MM/dd/yy") & "# and #" & Format(CDate(DataF), "MM/dd/yy") & "#"
+                StrWhere += "  NotaFiscalSaida.emissao Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#"
             End If
 
 
@@ -95,8 +95,8 @@ Public Class AdoRelNFSaida
 
             If IsDate(DataI) And IsDate(DataF) Then
                 If StrWhere.Length > 0 Then StrWhere += " and "
-                StrWhere &= " emissao Between #" & Format(CDate(DataI), "MM/dd/yy") & "# and " _
-                            & "#" & Format(CDate(DataF), "MM/dd/yy") & "#"
+                StrWhere &= " emissao Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and " _
+                            & "#" & Format(CDate(DataF), "MM\/dd\/yy") & "#"
             End If
 
 
@@ -188,7 +188,7 @@ Public Class AdoRelNFSaida
 
             If IsDate(DataI) And IsDate(DataF) Then
                 If StrWhere.Length > 0 Then StrWhere += " and"
-                StrWhere += "  NotaFiscalSaida.emissao Between #" & Format(CDate(DataI), "MM/dd/yy") & "# and #" & Format(CDate(DataF), "MM/dd/yy") & "#"
+                StrWhere += "  NotaFiscalSaida.emissao Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#"
             End If
 
 

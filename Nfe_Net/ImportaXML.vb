@@ -208,7 +208,7 @@ Public Class ImportaXML
                 "valorfrete,valorseguro,seguro,outrasdespacessorias,outrasdespesas,NumeroRecibo,numerolote," & _
                 "ProtocoloNfe,TipoNota,peso,volume,serie,LiberadaSefaz,DataHoraRecibo,UFVeiculo,RNTC,Especie,datasaida,codcliente," & _
                 "transportadora,valordesconto,qntdTransportadora,Sintegra,romaneiogerado,transmitida,NumeroEvento,ConsumidorFinal,DestinoOperacao,TipoAtendimento,nomevendedorimprimir,TipoOperacao,horasaida,ValorTotalFCP,ValorTotalICMSDestino,ValorTotalICMSEmitente,EFORNECEDOR)" & _
-                " values ('" & Replace(Nota.NumeroNota, "'", "''") & "',#" & Format(CDate(Nota.Emissao), "MM/dd/yy") & "#,'" & Replace(Nota.Natureza, "'", "''") & "'," & _
+                " values ('" & Replace(Nota.NumeroNota, "'", "''") & "',#" & Format(CDate(Nota.Emissao), "MM\/dd\/yy") & "#,'" & Replace(Nota.Natureza, "'", "''") & "'," & _
                 CodigoCliente & ",'" & Replace(Nota.Nome_Transp.ToString, "'", "''") & "','" & Replace(Nota.modFrete.ToString, "'", "''") & "','" & Replace(Nota.Placa_Transp.ToString, "'", "''") & "','" _
                 & Replace(Nota.UF_Transp.ToString, "'", "''") & "','" & Replace(Nota.CNPJ_Transp, "'", "''") & "','" & Replace(Nota.Endereco_Transp.ToString, "'", "''") & "','" _
                 & Replace(Nota.Municipio_Transp.ToString, "'", "''") & "','" & Replace(Nota.UF_Transp.ToString, "'", "''") & "','" & Replace(Nota.IE_Transp.ToString, "'", "''") & "'," & Nota.valor_Produtos.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
@@ -233,7 +233,7 @@ Public Class ImportaXML
             ' A missing or invalid departure date is stored as Null instead of failing the
             ' conversion.
             If IsDate(Nota.Data_Saida_Entrada) Then
-                StrSql += "#" & Format(CDate(Nota.Data_Saida_Entrada), "MM/dd/yy") & "#,"
+                StrSql += "#" & Format(CDate(Nota.Data_Saida_Entrada), "MM\/dd\/yy") & "#,"
             Else
                 StrSql += "Null,"
             End If
@@ -343,8 +343,8 @@ Public Class ImportaXML
                     StrSql += LcCodCliente & ","
                     StrSql += "'" & LcNomeCliente.Replace("'", "''") & "',"
                     StrSql += LcValor.ToString.Replace(",", ".") & ","
-                    StrSql += "#" & Format(CDate(Dadosnota.Emissao), "MM/dd/yy") & "#,"
-                    StrSql += "#" & Format(DataVencimento, "MM/dd/yy") & "#,"
+                    StrSql += "#" & Format(CDate(Dadosnota.Emissao), "MM\/dd\/yy") & "#,"
+                    StrSql += "#" & Format(DataVencimento, "MM\/dd\/yy") & "#,"
                     StrSql += "'" & LccpfCliente.Replace("'", "''") & "',"
                     StrSql += "'" & LcCNPJCliente.Replace("'", "''") & "',"
                     StrSql += "'" & LcfoneCliente.Replace("'", "''") & "',"
@@ -750,7 +750,7 @@ Public Class ImportaXML
                             "ValorPis,BaseCofins,ValorCofins,BaseIcms,ValorIcms,cstpis,cstcofins,pFCPUFDest,pICMSInter,PerPartilhaInterestadual,VIcmsFCPDestino,VIcmsDestino,VIcmsRemetente,CodigoImposto,CEST,AliquotaInternaDestino," & _
                             "AliquotaInternaOrigem,CBS,IBS,I_S,cCLASStRIB,CSTIbsCbs,ValorCBS,ValorIBS,ValorIS)" & _
                             " Values ('" & DadosNota(I).Item.ToString & "'," & DadosNota(I).Quantidade.ToString.Replace(",", ".") & "," & DadosNota(I).ValorUnitario.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" _
-                            & Replace(DadosNota(I).Unidade.ToString, "'", "''") & "',1,'" & DadosNota(I).NomeProduto.Replace("'", "''") & "'," & CodigoProduto & ",#" & Format(CDate(Nota.Emissao), "MM/dd/yy") & "#,'" & Replace(DadosNota(I).CST, "'", "''") & "'," & DadosNota(I).AliquotaICMS.ToString.Replace(",", ".") _
+                            & Replace(DadosNota(I).Unidade.ToString, "'", "''") & "',1,'" & DadosNota(I).NomeProduto.Replace("'", "''") & "'," & CodigoProduto & ",#" & Format(CDate(Nota.Emissao), "MM\/dd\/yy") & "#,'" & Replace(DadosNota(I).CST, "'", "''") & "'," & DadosNota(I).AliquotaICMS.ToString.Replace(",", ".") _
                             & "," & Nota.Codigo & ",'" & Replace(DadosNota(I).CFOP, "'", "''") & "','" & Replace(DadosNota(I).NCM, "'", "''") & "'," & DadosNota(I).PercentualValorAgregado.ToString.Replace(",", ".") _
                             & "," & DadosNota(I).PercReducaoBase.ToString.Replace(",", ".") & ",'" & Replace(Nota.NumeroNota, "'", "''") & "'," & DadosNota(I).Aliquota_PIS.ToString.Replace(",", ".") & "," & DadosNota(I).Aliquota_Cofins.ToString.Replace(",", ".") & "," _
                             & DadosNota(I).ValorTotal.ToString.Replace(",", ".") & ",'" & DadosNota(I).modBCST.ToString.Replace("'", "''") & "'," & DadosNota(I).valor_Base_ST.ToString.Replace(",", ".") & "," & DadosNota(I).Valor_Icms_ST.ToString.Replace(",", ".") & ",0," & DadosNota(I).Desconto.ToString.Replace(",", ".") & "," & DadosNota(I).Frete.ToString.Replace(",", ".") & "," & DadosNota(I).Seguro.ToString.Replace(",", ".") _
@@ -842,7 +842,7 @@ Public Class ImportaXML
         StrSql = "insert into fichadeestoque(codigo,Data,Tipo,Quantidade,Saldo,clifor,Natureza,NF,descricao,codpeca,Unitario,Total,vendedor,Anterior,item)values("
         ' The codigo column receives CodUsuario, which both stock callers fill with the product's
         ' codigopesquisa. The same value names the log file.
-        StrSql += "'" & Replace(CodUsuario, "'", "''") & "',#" & Format(Date.Today, "MM/dd/yy") & "#,'" & Lc_Tipo_Operacao & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
+        StrSql += "'" & Replace(CodUsuario, "'", "''") & "',#" & Format(Date.Today, "MM\/dd\/yy") & "#,'" & Lc_Tipo_Operacao & "'," & Quantidade.ToString.Replace(",", ".") & "," & Saldo.ToString.Replace(",", ".")
         ' The customer name is cut to 50 characters after its quotes are doubled, so each doubled
         ' quote counts twice toward the limit.
         StrSql += ",'" & Microsoft.VisualBasic.Left(Cliente.Replace("'", "''"), 50) & "','" & LcNatureza.Replace("'", "''") & "',"
@@ -1155,9 +1155,9 @@ Public Class ImportaXML
                 ' Only rows dated today match, which holds because LancaFichaEstoque always stamps
                 ' Date.Today. A row written on an earlier day is not seen here, so the retry loops
                 ' in BaixaEstoque and EstornaVenda would add another row.
-                StrSql = "Select * from fichadeestoque where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Tipo & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM/dd/yy") & "# and item=" & item
+                StrSql = "Select * from fichadeestoque where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Tipo & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM\/dd\/yy") & "# and item=" & item
             Else
-                StrSql = "Select * from fichadeestoque where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Tipo & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM/dd/yy") & "#"
+                StrSql = "Select * from fichadeestoque where nf='" & Replace(NumeroVenda, "'", "''") & "' and tipo='" & Tipo & "' and codpeca=" & CodigoProduto & " and data=#" & Format(Date.Now, "MM\/dd\/yy") & "#"
             End If
             Dim obj_dataset As DataSet = ClAcesso.ObtemDataset(StrSql, "")
             If obj_dataset.Tables(0).Rows.Count > 0 Then
@@ -1801,7 +1801,7 @@ Public Class ImportaXML
             ' A non-numeric sequence throws here. The catch swallows it and the letter is not
             ' saved.
             StrSql += CInt(Sequencia).ToString & ","
-            StrSql += "'" & Format(CDate(DT_Emissao), "MM/dd/yy") & "',"
+            StrSql += "'" & Format(CDate(DT_Emissao), "MM\/dd\/yy") & "',"
             StrSql += "'" & Replace(HR_Emissao, "'", "''") & "',"
             StrSql += "'" & DescricaoCarta.Replace("'", "''") & "')"
             ClUtil.IniciaBase()

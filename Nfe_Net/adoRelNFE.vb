@@ -46,7 +46,7 @@ Public Class AdoRelNFE
                 If StrWhere.Length > 0 Then StrWhere &= " and"
                 ' The # literal takes month-first dates whatever the machine's locale. Between
                 ' includes both ends, so 01/05/24 to 01/31/24 covers the 5th through the 31st.
-                StrWhere &= " (tblNotaFiscalEntrada.Entrada Between #" & Format(CDate(DataI), "MM/dd/yy") & "# and #" & Format(CDate(DataF), "MM/dd/yy") & "#)"
+                StrWhere &= " (tblNotaFiscalEntrada.Entrada Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#)"
             End If
             If Especie.Length > 0 Then
                 If StrWhere.Length > 0 Then StrWhere &= " and"
@@ -98,7 +98,7 @@ Public Class AdoRelNFE
             End If
             If IsDate(DataI) And IsDate(DataF) Then
                 If StrWhere.Length > 0 Then StrWhere &= " and"
-                StrWhere &= " (tblNotaFiscalEntrada.Entrada Between #" & Format(CDate(DataI), "MM/dd/yy") & "# and #" & Format(CDate(DataF), "MM/dd/yy") & "#)"
+                StrWhere &= " (tblNotaFiscalEntrada.Entrada Between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#)"
             End If
             If CodFornecedor > 0 Then
                 If StrWhere.Length > 0 Then StrWhere &= " and"

@@ -140,7 +140,7 @@ Public Class AdoInformacoesComplementares
                    "VALUES " & _
                    "('" & info.Descricao.Replace("'", "''") & "', " & _
                    "1," & _
-                   "#" & Format(DateTime.Now, "MM/dd/yyyy") & "#)"
+                   "#" & Format(DateTime.Now, "MM\/dd\/yyyy") & "#)"
 
 
             Afetados = ClAcesso.ExecutaSql(vSql, False, 0, False)
@@ -191,7 +191,7 @@ Public Class AdoInformacoesComplementares
             vSql = "UPDATE InformacoesComplementares " & _
                    "SET Descricao = '" & info.Descricao.Replace("'", "''") & "', " & _
                    "Ativo = " & CInt(info.Ativo) & ", " & _
-                   "DataAlteracao = " & "#" & Format(DateTime.Now, "MM/dd/yyyy") & "# " & _
+                   "DataAlteracao = " & "#" & Format(DateTime.Now, "MM\/dd\/yyyy") & "# " & _
                    "WHERE ID = " & info.ID
 
             ' The same commit-or-rollback rule as Insere applies here: at least one affected row
@@ -237,7 +237,7 @@ Public Class AdoInformacoesComplementares
             ClAcesso.IniciaTransacao()
             vSql = "UPDATE InformacoesComplementares " & _
                    "SET Ativo = 0, " & _
-                   "DataAlteracao = " & "#" & Format(DateTime.Now, "MM/dd/yyyy") & "# " & _
+                   "DataAlteracao = " & "#" & Format(DateTime.Now, "MM\/dd\/yyyy") & "# " & _
                    "WHERE ID = " & id
 
             Afetados = ClAcesso.ExecutaSql(vSql, False, 0, False)

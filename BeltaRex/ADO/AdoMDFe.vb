@@ -471,9 +471,9 @@ Public Class AdoMDFe
                 ' dates. Both use month/day/year order after CDate parses the input in the current
                 ' culture.
                 If StringAcesso.IndexOf("OLEDB", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                    SqlCondicao &= "(Emissao between #" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "#" & " and #" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "#)"
+                    SqlCondicao &= "(Emissao between #" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "#" & " and #" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "#)"
                 Else
-                    SqlCondicao &= "(Emissao between '" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "'" & " and '" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "')"
+                    SqlCondicao &= "(Emissao between '" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "'" & " and '" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "')"
                 End If
             End If
 
@@ -547,9 +547,9 @@ Public Class AdoMDFe
                     SqlCondicao &= " and "
                 End If
                 If StringAcesso.IndexOf("OLEDB", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                    SqlCondicao &= "(Emissao between #" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "#" & " and #" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "#)"
+                    SqlCondicao &= "(Emissao between #" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "#" & " and #" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "#)"
                 Else
-                    SqlCondicao &= "(Emissao between '" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "'" & " and '" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "')"
+                    SqlCondicao &= "(Emissao between '" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "'" & " and '" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "')"
                 End If
             End If
             Sql &= SqlFrom & SqlCondicao

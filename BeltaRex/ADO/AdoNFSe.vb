@@ -267,9 +267,9 @@ Namespace ADO
                     ' and other providers get quoted ones. Both use month-first order, so CDate
                     ' parses the input in the current culture and Format reorders it.
                     If xProvider.IndexOf("OLEDB", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                        Sw += "(Emissao between #" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "# and #" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "#)"
+                        Sw += "(Emissao between #" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "# and #" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "#)"
                     Else
-                        Sw += "(Emissao between '" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "' and '" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "')"
+                        Sw += "(Emissao between '" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "' and '" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "')"
                     End If
                 End If
 
@@ -331,9 +331,9 @@ Namespace ADO
                 If EmissaoI.Length > 0 And EmissaoF.Length > 0 Then
                     If Sw.Length = 0 Then Sw = " where " Else Sw += " and "
                     If xProvider.IndexOf("OLEDB", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                        Sw += "(Emissao between #" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "# and #" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "#)"
+                        Sw += "(Emissao between #" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "# and #" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "#)"
                     Else
-                        Sw += "(Emissao between '" & Format(CDate(EmissaoI), "MM/dd/yyyy") & "' and '" & Format(CDate(EmissaoF), "MM/dd/yyyy") & "')"
+                        Sw += "(Emissao between '" & Format(CDate(EmissaoI), "MM\/dd\/yyyy") & "' and '" & Format(CDate(EmissaoF), "MM\/dd\/yyyy") & "')"
                     End If
                 End If
 
