@@ -26,7 +26,7 @@ Public Class NotaRefSelvinix
             ControleErro.Metodo = "NotaRefSelvinix.InciciaAcessoBase" & vbCr
             ' The line number is taken from the text after the first "LINE" in the upper-cased
             ' exception text.
-            If LinhaErro.Length > 1 Then ControleErro.LinhaErro = CInt(LinhaErro(1))
+            If LinhaErro.Length > 1 Then ControleErro.LinhaErro = CInt(Val(LinhaErro(1)))
             ControleErro.ProcessaErro()
         End Try
     End Sub
