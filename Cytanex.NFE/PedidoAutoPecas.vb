@@ -40,7 +40,7 @@ Public Class PedidoAutoPecas
             PosErro = Split(ex.ToString.ToUpper, "LINE")
             tr.DescricaoErro = ex.ToString & vbCr & vbCr
             tr.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If PosErro.Length > 1 Then tr.LinhaErro = CInt(PosErro(1))
+            If PosErro.Length > 1 Then tr.LinhaErro = CInt(Val(PosErro(1)))
             tr.ProcessaErro()
         End Try
 
@@ -394,7 +394,7 @@ Public Class PedidoAutoPecas
             Call InciciaAcessoBase()
             ' The # literals are written month first with a two-digit year. Between includes
             ' both ends.
-            BeltaRex.Variaveis.StrSql = "SELECT * FROM orcamento WHERE (DTEMIS Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#)  and status='Confirmado'"
+            BeltaRex.Variaveis.StrSql = "SELECT * FROM orcamento WHERE (DTEMIS Between #" & Format(DataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#)  and status='Confirmado'"
             ' Tipo 0 keeps orders without NF-e, 1 keeps orders with a cupom, 3 keeps orders
             ' with neither. Any other value adds no emission filter.
             Select Case Tipo
@@ -427,22 +427,27 @@ Public Class PedidoAutoPecas
     ''' </summary>
     Public Function Marca_Pedido_Faturado(NumeroPedido As String, Optional conn As IDbConnection = Nothing, Optional trans As IDbTransaction = Nothing) As Boolean Implements IPedidoCliente.Marca_Pedido_Faturado
         Dim retorno As Integer = 0
+        Dim AbriuConexao As Boolean = False
 
         If conn Is Nothing Then
             conn = Variaveis.IniciaBase().ConexaoBase
             conn.Open()
+            AbriuConexao = True
         End If
-        ' Rows are matched on the codigo column, not on doc. The new status is no longer
-        ' 'Confirmado', so the order drops out of every search here that requires that status,
-        ' and it now matches the NFeEmitida=true listings.
-        BeltaRex.Variaveis.StrSql = "Update orcamento set NFeEmitida=-1,status='NF-e Emitida' where codigo in (" & ListaCodigos(NumeroPedido) & ")"
-        ' The cast throws InvalidCastException unless the connection creates SQL Server
-        ' commands. The command joins the caller's transaction when one is passed.
-        Using comm As SqlClient.SqlCommand = CType(conn.CreateCommand, SqlClient.SqlCommand)
-            comm.Transaction = trans
-            comm.CommandText = BeltaRex.Variaveis.StrSql
-            retorno = comm.ExecuteNonQuery()
-        End Using
+        Try
+            ' Rows are matched on the codigo column, not on doc. The new status is no longer
+            ' 'Confirmado', so the order drops out of every search here that requires that status,
+            ' and it now matches the NFeEmitida=true listings.
+            BeltaRex.Variaveis.StrSql = "Update orcamento set NFeEmitida=-1,status='NF-e Emitida' where codigo in (" & ListaCodigos(NumeroPedido) & ")"
+            ' The command joins the caller's transaction when one is passed.
+            Using comm As IDbCommand = conn.CreateCommand
+                comm.Transaction = trans
+                comm.CommandText = BeltaRex.Variaveis.StrSql
+                retorno = comm.ExecuteNonQuery()
+            End Using
+        Finally
+            If AbriuConexao Then conn.Close()
+        End Try
         ' The affected row count converts to True when at least one row changed and False when
         ' none matched.
         Return retorno
@@ -469,9 +474,9 @@ Public Class PedidoAutoPecas
             If IsDate(DataI) Then
                 If Complemento.Length > 0 Then Complemento = Complemento + " And "
                 If IsDate(DataF) Then
-                    Complemento = Complemento + "(orcamento.DTEMIS Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#)"
+                    Complemento = Complemento + "(orcamento.DTEMIS Between #" & Format(DataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#)"
                 Else
-                    Complemento = Complemento + "(orcamento.DTEMIS=#" & Format(DataI, "MM/dd/yy") & ")"
+                    Complemento = Complemento + "(orcamento.DTEMIS=#" & Format(DataI, "MM\/dd\/yy") & ")"
                 End If
             End If
             If Numero_Pedido.Length > 0 Then
