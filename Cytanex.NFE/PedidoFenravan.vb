@@ -36,7 +36,7 @@ Public Class PedidoFenravan
             Dim TmpLinha As String() = Split(ex.ToString.ToUpper, "LINE", , CompareMethod.Binary)
             Tra.DescricaoErro = ex.ToString & vbCr & vbCr
             Tra.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If TmpLinha.Length > 1 Then Tra.LinhaErro = CInt(TmpLinha(1))
+            If TmpLinha.Length > 1 Then Tra.LinhaErro = CInt(Val(TmpLinha(1)))
             Tra.ProcessaErro()
         End Try
     End Sub
@@ -146,6 +146,8 @@ Public Class PedidoFenravan
             Dim tmp As New PedidoClienteDados
             Do While Dr.Read
                 tmp = New PedidoClienteDados
+                tmpQuantidade = 0
+                TempTotal = 0
                 With Dr
                     tmp.Codigo = 0L
                     tmp.CodigoProduto = .Item("CodMercadoria").ToString
@@ -341,7 +343,7 @@ Public Class PedidoFenravan
             StrSql &= " tblFuncionario ON tblVendas.CodVendedor = tblFuncionario.CodFuncionario WHERE "
             ' Dates go between # in month-first form (the 5th of March is 03/05), whatever the
             ' machine's culture. Between includes both ends.
-            StrSql &= "" & "(tblvendas.DataVenda Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#)"
+            StrSql &= "" & "(tblvendas.DataVenda Between #" & Format(DataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#)"
             Select Case Tipo
                 Case 0 ' em aberto 
                     StrSql &= " and (faturado= false)"
@@ -389,10 +391,10 @@ Public Class PedidoFenravan
                 Retorno = cmd.ExecuteNonQuery()
                 ' The commit also runs on a caller-supplied transaction, so a caller that passes
                 ' conn and trans gets that transaction committed or rolled back here.
-                trans.Commit()
+                If trans IsNot Nothing Then trans.Commit()
             Catch ex As Exception
                 ' The exception is not rethrown; the caller only sees False.
-                trans.Rollback()
+                If trans IsNot Nothing Then trans.Rollback()
             End Try
         End Using
         ' True only when at least one order row was updated.
@@ -436,9 +438,9 @@ Public Class PedidoFenravan
                     TmpWhere &= " And "
                 End If
                 If IsDate(DataF) Then
-                    TmpWhere &= "" & "(tblVendas.DataVenda Between #" & Format(DataI, "MM/dd/yy") & "# And #" & Format(DataF, "MM/dd/yy") & "#)"
+                    TmpWhere &= "" & "(tblVendas.DataVenda Between #" & Format(DataI, "MM\/dd\/yy") & "# And #" & Format(DataF, "MM\/dd\/yy") & "#)"
                 Else
-                    TmpWhere &= "" & "(tblVendas.DataVenda=#" & Format(DataI, "MM/dd/yy") & ")"
+                    TmpWhere &= "" & "(tblVendas.DataVenda=#" & Format(DataI, "MM\/dd\/yy") & ")"
                 End If
             End If
 
