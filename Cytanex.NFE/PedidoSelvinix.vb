@@ -38,7 +38,7 @@ Public Class PedidoSelvinix
             Dim x() As String = Split(ex.ToString.ToUpper, "LINE")
             Err1.DescricaoErro = ex.ToString & vbCrLf & vbCr
             Err1.Metodo = "ClienteSelvinix.InciciaAcessoBase" & Chr(13)
-            If x.Length > 1 Then Err1.LinhaErro = x(1)
+            If x.Length > 1 Then Err1.LinhaErro = CInt(Val(x(1)))
             Err1.ProcessaErro()
         End Try
     End Function
@@ -278,7 +278,7 @@ Public Class PedidoSelvinix
         Try
 
             StrSql = "SELECT proposta.*, ALID200.NOME as NomeVendedor, ALID001.RAZAOSOC as NomeCliente
-                      FROM (proposta LEFT JOIN ALID001 ON proposta.CLIENTE = ALID001.CODIGO) LEFT JOIN ALID200 ON proposta.Vendedor = ALID200.CODIGO where proposta.Bloqueado=false and proposta.faturado=false and proposta.Liberado=true and proposta.Previsao<=#" & Format(Now.Date, "MM/dd/yy") & "#"
+                      FROM (proposta LEFT JOIN ALID001 ON proposta.CLIENTE = ALID001.CODIGO) LEFT JOIN ALID200 ON proposta.Vendedor = ALID200.CODIGO where proposta.Bloqueado=false and proposta.faturado=false and proposta.Liberado=true and proposta.Previsao<=#" & Format(Now.Date, "MM\/dd\/yy") & "#"
 
             Using Ac As AcessoDados.AcessoDadosST = IniciaAcessoBase()
                 Using ds As DataSet = Ac.ObtemDataset(StrSql, "")
@@ -375,7 +375,7 @@ Public Class PedidoSelvinix
             ' adds no filter, so every order with that number is returned.
             Select Case Tipo
                 Case 0
-                    StrSql += " and proposta.Bloqueado=false and faturado=false and Liberado=true and Previsao<=#" & Format(Now.Date, "MM/dd/yy") & "#"
+                    StrSql += " and proposta.Bloqueado=false and faturado=false and Liberado=true and Previsao<=#" & Format(Now.Date, "MM\/dd\/yy") & "#"
                 Case 1
                     StrSql += " and faturado=true "
             End Select
@@ -411,8 +411,8 @@ Public Class PedidoSelvinix
 
 
             StrSql = "SELECT proposta.*, ALID200.NOME as NomeVendedor, ALID001.RAZAOSOC as NomeCliente
-                      FROM (proposta LEFT JOIN ALID001 ON proposta.CLIENTE = ALID001.CODIGO) LEFT JOIN ALID200 ON proposta.Vendedor = ALID200.CODIGO WHERE (((proposta.DTEMIS) Between #" & Format(DataI, "MM/dd/yy") &
-                     "# And #" & Format(DataF, "MM/dd/yy") & "#)"
+                      FROM (proposta LEFT JOIN ALID001 ON proposta.CLIENTE = ALID001.CODIGO) LEFT JOIN ALID200 ON proposta.Vendedor = ALID200.CODIGO WHERE (((proposta.DTEMIS) Between #" & Format(DataI, "MM\/dd\/yy") &
+                     "# And #" & Format(DataF, "MM\/dd\/yy") & "#)"
 
             '0-Emissao
             '1-Faturados
@@ -421,7 +421,7 @@ Public Class PedidoSelvinix
                 Case 0
                     ' The same filter as ListaPedido_Todos_Em_Aberto: not blocked, not invoiced,
                     ' released, and forecast date on or before today.
-                    StrSql += " and proposta.Bloqueado=false and proposta.faturado=false and proposta.Liberado=true and proposta.Previsao<=#" & Format(Now.Date, "MM/dd/yy") & "#"
+                    StrSql += " and proposta.Bloqueado=false and proposta.faturado=false and proposta.Liberado=true and proposta.Previsao<=#" & Format(Now.Date, "MM\/dd\/yy") & "#"
                 Case 1
                     StrSql += " and proposta.faturado=true "
 
@@ -489,10 +489,10 @@ Public Class PedidoSelvinix
                 ' starts with a connector.
                 If sWhere.Length > 0 Then sWhere += " And "
                 If IsDate(DataF) Then
-                    sWhere += "(proposta.DTEMIS Between #" & Format(DataI, "MM/dd/yy") &
-                    "# And #" & Format(DataF, "MM/dd/yy") & "#)"
+                    sWhere += "(proposta.DTEMIS Between #" & Format(DataI, "MM\/dd\/yy") &
+                    "# And #" & Format(DataF, "MM\/dd\/yy") & "#)"
                 Else
-                    sWhere += "(proposta.DTEMIS=#" & Format(DataI, "MM/dd/yy") & ")"
+                    sWhere += "(proposta.DTEMIS=#" & Format(DataI, "MM\/dd\/yy") & ")"
                 End If
             End If
 
