@@ -19,7 +19,7 @@ Public Class ResumoNotaFiscalEntrada
             Dim LErro() As String = Split(ex.ToString.ToUpper, "LINE")
             Er.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Er.Metodo = "Fornecedor.InciciaAcessoBase" & Chr(13)
-            If LErro.Length > 1 Then Er.LinhaErro = LErro(1)
+            If LErro.Length > 1 Then Er.LinhaErro = CInt(Val(LErro(1)))
             Er.ProcessaErro()
         End Try
     End Sub
@@ -62,7 +62,7 @@ Public Class ResumoNotaFiscalEntrada
             Dim LErro() As String = Split(ex.ToString.ToUpper, "LINE")
             Er.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
             Er.Metodo = "ResumoNotaFiscalEntrada.crialista" & Chr(13)
-            If LErro.Length > 1 Then Er.LinhaErro = LErro(1)
+            If LErro.Length > 1 Then Er.LinhaErro = CInt(Val(LErro(1)))
             Er.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de fornecedores:" & Chr(13) & ex.Message, vbCritical, "Erro alterando o Credito do Cliente")
         End Try
@@ -88,7 +88,7 @@ Public Class ResumoNotaFiscalEntrada
             StrSql = StrSql & "'" & DadosResumo.CodigoLeitura.Replace("'", "''") & "',"
             ' Dates inside #...# are read month first, so an Emissao of 05/03/24 (5 March) is
             ' written as #03/05/24#.
-            StrSql = StrSql & "#" & Format(CDate(DadosResumo.Emissao), "MM/dd/yy") & "#,"
+            StrSql = StrSql & "#" & Format(CDate(DadosResumo.Emissao), "MM\/dd\/yy") & "#,"
             StrSql = StrSql & "'" & DadosResumo.NumeroNFE.Replace("'", "''") & "',"
             StrSql = StrSql & "'" & DadosResumo.Hora.Replace("'", "''") & "',"
             StrSql = StrSql & DadosResumo.Evento.ToString.Replace(",", ".") & ","
@@ -96,7 +96,7 @@ Public Class ResumoNotaFiscalEntrada
             StrSql = StrSql & DadosResumo.Manifesto.ToString.Replace(",", ".") & ","
             StrSql = StrSql & DadosResumo.Baixada.ToString.Replace(",", ".") & ","
             ' The import date is always today, whatever DadosResumo holds.
-            StrSql = StrSql & "#" & Format(Date.Now, "MM/dd/yy") & "#)"
+            StrSql = StrSql & "#" & Format(Date.Now, "MM\/dd\/yy") & "#)"
             StrSql = Utilitarios.AcertaSql(StrSql)
             If ClAcesso.ExecutaSql(StrSql, False, 0, False) > 0 Then
                 Retorno = True
@@ -131,10 +131,10 @@ Public Class ResumoNotaFiscalEntrada
                     Filtro = Filtro & " and "
                 End If
                 If IsDate(DataF) Then
-                    Filtro = Filtro & " Emissao between #" & Format(CDate(DataI), "MM/dd/yy") & "# and #" & Format(CDate(DataF), "MM/dd/yy") & "#"
+                    Filtro = Filtro & " Emissao between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#"
 
                 Else
-                    Filtro = Filtro & " Emissao=#" & Format(CDate(DataI), "MM/dd/yy") & "#"
+                    Filtro = Filtro & " Emissao=#" & Format(CDate(DataI), "MM\/dd\/yy") & "#"
                 End If
             End If
             If IsDate(DataImportacaoI) Then
@@ -142,10 +142,10 @@ Public Class ResumoNotaFiscalEntrada
                     Filtro = Filtro & " and "
                 End If
                 If IsDate(DataImportacaoF) Then
-                    Filtro = Filtro & " DataImportacao between #" & Format(CDate(DataImportacaoI), "MM/dd/yy") & "# and #" & Format(CDate(DataImportacaoF), "MM/dd/yy") & "#"
+                    Filtro = Filtro & " DataImportacao between #" & Format(CDate(DataImportacaoI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataImportacaoF), "MM\/dd\/yy") & "#"
 
                 Else
-                    Filtro = Filtro & " DataImportacao=#" & Format(CDate(DataImportacaoI), "MM/dd/yy") & "#"
+                    Filtro = Filtro & " DataImportacao=#" & Format(CDate(DataImportacaoI), "MM\/dd\/yy") & "#"
                 End If
             End If
             ' The status filters go into the SQL as raw text, so each must be a numeric literal
