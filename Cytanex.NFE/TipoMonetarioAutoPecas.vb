@@ -34,7 +34,7 @@ Public Class TipoMonetarioAutoPecas
 
            ger.DescricaoErro = ex.ToString & vbCrLf & vbCrLf
            ger.Metodo = "Fornecedor.InciciaAcessoBase" & vbCrLf
-           If ArrayErro.Length > 1 Then ger.LinhaErro = ArrayErro(1)
+           If ArrayErro.Length > 1 Then ger.LinhaErro = CInt(Val(ArrayErro(1)))
            ger.ProcessaErro()
        End Try
    End Sub
