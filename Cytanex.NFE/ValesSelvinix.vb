@@ -34,7 +34,7 @@ Public Class ValesSelvinix
             Dim CodeError() As String = Split(Ex.ToString.ToUpper, "LINE")
             ctErro.DescricaoErro = Ex.ToString & vbCr & vbCr
             ctErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            If CodeError.Length > 1 Then ctErro.LinhaErro = CodeError(1)
+            If CodeError.Length > 1 Then ctErro.LinhaErro = CInt(Val(CodeError(1)))
             ctErro.ProcessaErro()
         End Try
 
@@ -81,7 +81,7 @@ Public Class ValesSelvinix
             Dim CodeError() As String = Split(ex.ToString.ToUpper, "LINE")
             ctErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ctErro.Metodo = "Produtolidis.crialista" & vbCr
-            If CodeError.Length > 1 Then ctErro.LinhaErro = CodeError(1)
+            If CodeError.Length > 1 Then ctErro.LinhaErro = CInt(Val(CodeError(1)))
             ctErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista de Vales:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -113,7 +113,7 @@ Public Class ValesSelvinix
             Dim CodeError() As String = Split(ex.ToString.ToUpper, "LINE")
             ctErro.DescricaoErro = ex.ToString & vbCr & vbCr
             ctErro.Metodo = "Valelidis.CriaListaItem" & vbCr
-            If CodeError.Length > 1 Then ctErro.LinhaErro = CodeError(1)
+            If CodeError.Length > 1 Then ctErro.LinhaErro = CInt(Val(CodeError(1)))
             ctErro.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Criando a lista dos dados do Vales:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando Lista")
         End Try
@@ -139,7 +139,7 @@ Public Class ValesSelvinix
                     Condicao &= " and "
                 End If
                 ' Each comma becomes a quoted IN item, e.g. "12,15" gives NUMNF in ('12','15').
-                Condicao = "  NUMNF in ('" & Numero.Replace("'", "''").Replace(",", "','") & "')"
+                Condicao &= "  NUMNF in ('" & Numero.Replace("'", "''").Replace(",", "','") & "')"
             End If
             If Clientes.Length > 0 Then
                 If Condicao.Length > 0 Then
@@ -188,6 +188,9 @@ Public Class ValesSelvinix
 
         Dim ds As DataSet
         ListItens = ListaItens(NumeroVales, "")
+        If ListItens Is Nothing Then
+            Return False
+        End If
         DaoProduto = New BeltaRex.DAOProduto
         Dim ValesProcessados As New HashSet(Of String)
         For i As Integer = 0 To ListItens.Count - 1
@@ -243,7 +246,7 @@ Public Class ValesSelvinix
                 BeltaRex.Variaveis.StrSql = BeltaRex.Variaveis.StrSql & TipoEntradaAnterior.ToString.Replace(",", ".") & "," & TipoEntradaAnteriorB.ToString.Replace(",", ".") & "," & TipoEntradaAnteriorC.ToString.Replace(",", ".")
                 ' Month-first date between # delimiters, as in Access SQL date literals. The row
                 ' is typed 'E'.
-                BeltaRex.Variaveis.StrSql += ",'" & ds.Tables(0).Rows(ic).Item("nf").ToString.Replace("'", "''") & "',#" & Format(Date.Now, "MM/dd/yy") & "#,'E','" & ds.Tables(0).Rows(ic).Item("unidade").ToString.Replace("'", "''") & "','"
+                BeltaRex.Variaveis.StrSql += ",'" & ds.Tables(0).Rows(ic).Item("nf").ToString.Replace("'", "''") & "',#" & Format(Date.Now, "MM\/dd\/yy") & "#,'E','" & ds.Tables(0).Rows(ic).Item("unidade").ToString.Replace("'", "''") & "','"
                 BeltaRex.Variaveis.StrSql = BeltaRex.Variaveis.StrSql & "Estorno Vale','" & ds.Tables(0).Rows(ic).Item("CodUnid").ToString.Replace("'", "''") & "',"
                 ' "anterior" holds the stock before the reversal and "Saldo" the stock after it.
                 BeltaRex.Variaveis.StrSql = BeltaRex.Variaveis.StrSql & Qtdanterior.ToString.Replace(",", ".") & "," & TipoEntradaPosterior.ToString.Replace(",", ".") & ")"
@@ -260,6 +263,7 @@ Public Class ValesSelvinix
 
         Next i
 
+        Return True
     End Function
 
     ''' <summary>
@@ -279,7 +283,7 @@ Public Class ValesSelvinix
                 If Condicao.Length > 0 Then
                     Condicao &= " And "
                 End If
-                Condicao = "vales.NUMNF In ('" & Numero.Replace("'", "''").Replace(",", "','") & "')"
+                Condicao &= "vales.NUMNF In ('" & Numero.Replace("'", "''").Replace(",", "','") & "')"
             End If
             If Clientes.Length > 0 Then
                 If Condicao.Length > 0 Then
@@ -324,9 +328,13 @@ Public Class ValesSelvinix
             ' Lista.
             BeltaRex.Variaveis.StrSql = "Update Vales  set baixado=1 where NUMNF In ('" & Numero.Replace("'", "''").Replace(",", "','") & "')"
             BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False)
-
+            Return True
         Catch ex As Exception
-
+            Dim ctErro = TratamentoErro.IniciaControleErro
+            ctErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            ctErro.Metodo = "ValeSelvinix.MarcaFinalizado" & vbCr
+            ctErro.ProcessaErro()
+            Return False
         End Try
 
     End Function
