@@ -98,7 +98,7 @@ Public Class emitenteFenravan
             Dim PosIni As String() = Split(ex.ToString.ToUpper, "LINE")
             tE.DescricaoErro = ex.ToString() & vbCr & vbCr
             tE.Metodo = "ClienteSelvinix.InciciaAcessoBase" & vbCr
-            If PosIni.Length > 1 Then tE.LinhaErro = PosIni(1)
+            If PosIni.Length > 1 Then tE.LinhaErro = CInt(Val(PosIni(1)))
             tE.ProcessaErro()
 
         End Try
