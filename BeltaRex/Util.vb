@@ -83,10 +83,9 @@ Public Class Util
     End Function
     Public Shared Function DiferencaDias(ByVal DataMaior As DateTime, ByVal DataMenor As DateTime) As Integer
         Dim resultado As Integer = 0
-        ' Converting a Double to Integer rounds to the nearest even value rather than truncating.
-        ' So 1.5 days gives 2, 2.5 days gives 2, and 0.4 days gives 0. The result is negative when
+        ' Whole days; the part of a day left over is dropped. The result is negative when
         ' DataMaior is earlier than DataMenor.
-        resultado = CType(DataMaior.Subtract(DataMenor).TotalDays, Integer)
+        resultado = DataMaior.Subtract(DataMenor).Days
         Return resultado
     End Function
     Public Shared Function Get_Nome_Situacao_NFe(ByVal Codigo As Integer) As String
