@@ -450,7 +450,7 @@ Public Class CertificadoDigital
                     CertificadoLocalizado = True
                     ' File certificates are loaded with the Exportable flag, which is what allows
                     ' this export.
-                    Base64 = System.Convert.ToBase64String(X509.Export(X509ContentType.Pfx))
+                    Base64 = System.Convert.ToBase64String(X509.Export(X509ContentType.Pfx, Senha))
                 End If
             End If
 
