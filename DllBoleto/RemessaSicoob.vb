@@ -15,8 +15,8 @@ Public Class RemessaSicoob
     Dim SeqLote As Integer = 0
 
     ''' <summary>
-    ''' Builds the lines in _Lista, writes them to disk and returns the same list. Exceptions are
-    ''' swallowed, so a partly built list can come back with no file written.
+    ''' Builds the lines in _Lista, writes them to disk and returns the same list. Exceptions,
+    ''' including a failed file write, are passed on to the caller.
     ''' </summary>
     Public Function GeraRemessa(ListaBoletoGerar As List(Of PBoleto)) As ArrayList
         Try
@@ -45,8 +45,8 @@ Public Class RemessaSicoob
             For i As Integer = 0 To ListaBoletoGerar.Count - 1
                 ListaBoleto = New PBoleto
                 ListaBoleto = ListaBoletoGerar(i)
-                ' CDec throws on non-numeric text; the catch below then skips the trailers and the
-                ' file, and the list comes back holding only the lines built so far.
+                ' CDec throws on non-numeric text; the exception stops the run and reaches the
+                ' caller.
                 TotalValor = TotalValor + CDec(ListaBoletoGerar(i).ValorDocumento)
                 GeraDetalhes()
             Next
@@ -54,10 +54,12 @@ Public Class RemessaSicoob
             ' already in _Lista.
             GeraTrailerLote(TotalValor)
             GeraTrailer()
-            Me.EscreveArquivo()
+            If Not Me.EscreveArquivo() Then
+                Throw New IOException("Não foi possível gravar o arquivo de remessa.")
+            End If
 
         Catch ex As Exception
-
+            Throw
         End Try
         Return _Lista
     End Function
@@ -106,6 +108,7 @@ Public Class RemessaSicoob
             Retorno = True
         Catch
             Retorno = False
+            Throw
         End Try
         Return Retorno
     End Function
@@ -147,6 +150,7 @@ Public Class RemessaSicoob
             Retorno = True
         Catch
             Retorno = False
+            Throw
         End Try
         Return Retorno
     End Function
@@ -159,8 +163,8 @@ Public Class RemessaSicoob
             Dim ValrTest As Integer = 0
             Dim LoteLtr As Integer = 1
             ' A boleto with an empty NossoNumero gets no segments, yet GeraRemessa has already
-            ' added its value to the batch total. A Nothing NossoNumero throws and is caught, and
-            ' the result stays False.
+            ' added its value to the batch total. A Nothing NossoNumero throws, and the exception
+            ' is passed on.
             If ListaBoleto.NossoNumero.Length > 0 Then
                 GeraDetalhesP(LoteLtr)
                 GeraDetalhesQ(LoteLtr)
@@ -168,6 +172,7 @@ Public Class RemessaSicoob
             End If
             Retorno = True
         Catch
+            Throw
         End Try
         Return Retorno
     End Function
@@ -207,8 +212,8 @@ Public Class RemessaSicoob
             Item = Item + "2"
             Item = Item + "2"
             Item = Item + AcertaString(ListaBoleto.NumeroDoc, 15)
-            ' CType throws if Vencimento cannot be converted to a date, and the segment is then
-            ' not added.
+            ' CType throws if Vencimento cannot be converted to a date, and the exception is
+            ' passed on.
             Item = Item & Format(CType(ListaBoleto.Vencimento, Date), "ddMMyyyy")
             Item = Item & AcertaNumero(CDbl(CDec(ListaBoleto.ValorDocumento)), 15, 2)
             Item = Item & "00000"
@@ -260,6 +265,7 @@ Public Class RemessaSicoob
             Retorno = True
         Catch
             Retorno = False
+            Throw
         End Try
         Return Retorno
     End Function
@@ -304,6 +310,7 @@ Public Class RemessaSicoob
             Retorno = True
         Catch
             Retorno = False
+            Throw
         End Try
         Return Retorno
     End Function
