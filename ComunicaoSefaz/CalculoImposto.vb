@@ -394,9 +394,8 @@ Public Class CalculoImposto
             ' value.
             GeraNumeroAleatorio()
             Dim CodigoEstado As String = RecuperaCodigoIBGEEstado(Dados_NFCe.Emitente.Estado)
-            ' The year and month come from the clock at the moment the key is built, not from
-            ' DataEmissao.
-            Dim ChaveArquivo As String = CodigoEstado & Format(Date.Now, "yyMM")
+            ' The year and month come from DataEmissao.
+            Dim ChaveArquivo As String = CodigoEstado & Format(CDate(Dados_NFCe.DataEmissao), "yyMM")
             ' Only the CNPJ goes into this slot, and the layout counts on it having 14 digits.
             ChaveArquivo += Dados_NFCe.Emitente.CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Replace(",", "").Trim()
             ' Modelo is not padded here, so it must already be two characters ("55" or "65", as

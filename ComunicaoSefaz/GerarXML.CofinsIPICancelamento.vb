@@ -229,15 +229,16 @@ Partial Friend Class GerarXML
         Else
             ' Without a supplied date, the offset is -02:00 during daylight saving time and -03:00
             ' otherwise.
+            Dim DataEvento As Date = Date.Now
             If HorariodeVerao() = True Then
-                Texto += "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") &
+                Texto += "<dhEvento>" & Format(DataEvento, "yyyy-MM-dd") &
          "T" &
-         Format(DateTime.Now, "HH:mm:ss") &
+         Format(DataEvento, "HH:mm:ss") &
          "-02:00</dhEvento>"
             Else
-                Texto += "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") &
+                Texto += "<dhEvento>" & Format(DataEvento, "yyyy-MM-dd") &
          "T" &
-         Format(DateTime.Now, "HH:mm:ss") &
+         Format(DataEvento, "HH:mm:ss") &
          "-03:00</dhEvento>"
             End If
 
@@ -278,15 +279,16 @@ Partial Friend Class GerarXML
          Format(Date.Now, "HH:mm:ss") &
          "-02:00</dhEvento>"
         Else
+            Dim DataEvento As Date = Date.Now
             If HorariodeVerao() = True Then
-                Texto += "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") &
+                Texto += "<dhEvento>" & Format(DataEvento, "yyyy-MM-dd") &
          "T" &
-         Format(DateTime.Now, "HH:mm:ss") &
+         Format(DataEvento, "HH:mm:ss") &
          "-02:00</dhEvento>"
             Else
-                Texto += "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") &
+                Texto += "<dhEvento>" & Format(DataEvento, "yyyy-MM-dd") &
          "T" &
-         Format(DateTime.Now, "HH:mm:ss") &
+         Format(DataEvento, "HH:mm:ss") &
          "-03:00</dhEvento>"
             End If
 

@@ -134,7 +134,8 @@ Partial Class GerarXML
             Cabec = Cabec + "<tpAmb>" & Ambiente & "</tpAmb>"
             Cabec = Cabec + "<CNPJ>" + CNPJ_Emitente + "</CNPJ>"
             Cabec = Cabec + "<chNFe>" + ChaveAcesso + "</chNFe>"
-            Cabec = Cabec + "<dhEvento>" + Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + "-03:00</dhEvento>"
+            Dim DataEvento As Date = Date.Now
+            Cabec = Cabec + "<dhEvento>" + Format(DataEvento, "yyyy-MM-dd") + "T" + Format(DataEvento, "HH:mm:ss") + "-03:00</dhEvento>"
 
             Cabec = Cabec + "<tpEvento>" + CodigoManifesto + "</tpEvento>"
             Cabec += "<nSeqEvento>1</nSeqEvento>"
@@ -173,7 +174,8 @@ Partial Class GerarXML
             Cabec = Cabec + "<CNPJ>" + CNPJ_Emitente + "</CNPJ>"
             Cabec = Cabec + "<chCTe>" + ChaveAcesso + "</chCTe>"
 
-            Cabec = Cabec + "<dhEvento>" + Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + "-03:00</dhEvento>"
+            Dim DataEvento As Date = Date.Now
+            Cabec = Cabec + "<dhEvento>" + Format(DataEvento, "yyyy-MM-dd") + "T" + Format(DataEvento, "HH:mm:ss") + "-03:00</dhEvento>"
             Cabec = Cabec + "<tpEvento>" + "210210" + "</tpEvento>"
             Cabec += "<nSeqEvento>1</nSeqEvento>"
             Cabec += "<verEvento>3.00</verEvento>"

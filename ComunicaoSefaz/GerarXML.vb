@@ -337,10 +337,10 @@ Partial Friend Class GerarXML
             Dados_Nfe.NumeroAleatorio = GeraNumeroAleatorio()
 
             Chave = Dados_Nfe.Emitente.CodigoUF
-            ' Year and month come from the clock at the moment the key is built, not from the
-            ' invoice's emission date. With a two-digit UF code and a 14-digit CNPJ, the key has
-            ' 43 digits before the check digit is added.
-            Chave = Chave & Format(Date.Now, "yyMM")
+            ' Year and month come from the invoice's emission date, as dhEmi does. With a
+            ' two-digit UF code and a 14-digit CNPJ, the key has 43 digits before the check digit
+            ' is added.
+            Chave = Chave & Format(CDate(Dados_Nfe.DataEmissao), "yyMM")
             Chave = Chave & Dados_Nfe.Emitente.CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Replace(",", "").Trim()
             If Dados_Nfe.Modelo.Length > 0 Then
                 Chave = Chave & Left(Dados_Nfe.Modelo, 2)

@@ -440,7 +440,7 @@ Friend Class GerarXMLCTe
                 Texto &= "<urlChave>http://nfce.fazenda.mg.gov.br/portalnfce</urlChave>"
             End If
             Texto &= "</infNFeSupl>"
-            Texto &= " </CTe>"
+            Texto &= "</CTe>"
             retorno = Texto
 
         Catch ex As Exception
@@ -570,15 +570,6 @@ Friend Class GerarXMLCTe
                 If IsNothing(.CodANP) Then
                     .CodANP = ""
                 End If
-                If .CodANP.Length > 0 Then
-                    '====================combunstivel
-                    Texto += "<comb>"
-                    Texto += "<cProdANP>" & .CodANP & "</cProdANP>"
-                    Texto += "<descANP>" & .DescricaoANP & "</descANP>"
-                    Texto += "<UFCons>" & .UFANP & "</UFCons>"
-                    Texto += "</comb>"
-                End If
-
                 ' OrdemCompra is not checked for Nothing, so a Nothing value throws here. The
                 ' error is caught by the handler of this method.
                 If .OrdemCompra.Length > 0 Then
@@ -586,6 +577,14 @@ Friend Class GerarXMLCTe
                 End If
                 If .ItemOrdemCompra > 0 Then
                     Texto += "<nItemPed>" & .ItemOrdemCompra & "</nItemPed>"
+                End If
+                If .CodANP.Length > 0 Then
+                    '====================combunstivel
+                    Texto += "<comb>"
+                    Texto += "<cProdANP>" & .CodANP & "</cProdANP>"
+                    Texto += "<descANP>" & .DescricaoANP & "</descANP>"
+                    Texto += "<UFCons>" & .UFANP & "</UFCons>"
+                    Texto += "</comb>"
                 End If
 
 
@@ -701,7 +700,7 @@ Friend Class GerarXMLCTe
                 Texto &= "<cUF>" & Dados_Nfe.Emitente.CodigoUF & "</cUF>"
                 Texto += "<cCT>" & Dados_Nfe.NumeroAleatorio & "</cCT>"
                 Texto &= "<CFOP>" & Dados_Nfe.CFOP & "</CFOP>"
-                Texto += " <natOp>" & AcertaLetraScape(Dados_Nfe.NaturezaOperacao) & "</natOp>"
+                Texto += "<natOp>" & AcertaLetraScape(Dados_Nfe.NaturezaOperacao) & "</natOp>"
                 Texto &= "<mod>" & Dados_Nfe.Modelo & "</mod>"
                 ' CInt drops leading zeros: "001" is written as 1. The key still uses the 3-digit
                 ' padded form.
@@ -934,7 +933,7 @@ Friend Class GerarXMLCTe
                         Texto = Texto & "<cMun>" & .CodigoMunicipio & "</cMun>"
                     End If
 
-                    Texto = Texto & " <xMun>" & AcertaLetraScape(.NomeCidade) & "</xMun>"
+                    Texto = Texto & "<xMun>" & AcertaLetraScape(.NomeCidade) & "</xMun>"
                     Texto = Texto & "<UF>" & .Estado & "</UF>"
                     If Exterior = False Then
                         ' The CEP is written exactly as stored, with any separators it contains.
@@ -1805,18 +1804,17 @@ Friend Class GerarXMLCTe
                     ' IPI tags are written only when CodigoEnquadramento is positive.
                     If CodEnquadramento > 0 Then
                         Texto += "<IPI>"
-                        Texto += "<CNPJProd>" & CNPJ_PROD & "</CNPJProd>"
-                        Texto += "<cSelo>" & Codigo_Selo & "</cSelo>"
-                        Texto += "<qSelo>" & qtd_selo & "</qSelo>"
+                        If Not String.IsNullOrEmpty(CNPJ_PROD) Then Texto += "<CNPJProd>" & CNPJ_PROD & "</CNPJProd>"
+                        If Not String.IsNullOrEmpty(Codigo_Selo) Then Texto += "<cSelo>" & Codigo_Selo & "</cSelo>"
+                        If qtd_selo > 0 Then Texto += "<qSelo>" & qtd_selo & "</qSelo>"
                         Texto += "<cEnq>" & CodEnquadramento & "</cEnq>"
 
 
                         ' The CST is padded to 2 digits, so "0" becomes "00".
                         CST = Microsoft.VisualBasic.Right("00" & CST, 2)
 
-                        ' IPITrib is written only for CSTs 99, 00, 49 and 50. Example: CST "5"
-                        ' becomes "05", matches neither test, and only the header tags are
-                        ' written.
+                        ' IPITrib is written for CSTs 99, 00, 49 and 50, and IPINT for 01 to 05 and
+                        ' 51 to 55. Example: CST "5" becomes "05" and gets IPINT.
                         If CST = "99" Then
                             Texto += "<IPITrib>"
                             If CST.Length = 0 Then
@@ -1826,8 +1824,8 @@ Friend Class GerarXMLCTe
                             ' BaseCalculo and VIpi are held as strings and converted with CDec,
                             ' which uses the current culture.
                             Texto += "<vBC>" & AcertarNumero(CDec(BaseCalculo), 2) & "</vBC>"
-                            Texto += "<pIPI>" & AcertarNumero(.Produtos.Item(i).IPI_Aliquota.AliquotaIPI, 4) & "</pIPI> "
-                            Texto += "<vIPI>" & AcertarNumero(CDec(VIpi), 2) & "</vIPI>  "
+                            Texto += "<pIPI>" & AcertarNumero(.Produtos.Item(i).IPI_Aliquota.AliquotaIPI, 4) & "</pIPI>"
+                            Texto += "<vIPI>" & AcertarNumero(CDec(VIpi), 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
 
@@ -1845,6 +1843,11 @@ Friend Class GerarXMLCTe
                             Texto += "<pIPI>" & AcertarNumero(CDec(AcertarNumero(.Produtos.Item(i).IPI_Aliquota.AliquotaIPI, 4)), 4) & "</pIPI>"
                             Texto += "<vIPI>" & AcertarNumero(CDec(VIpi), 2) & "</vIPI>"
                             Texto += "</IPITrib>"
+                        End If
+                        If CST = "01" Or CST = "02" Or CST = "03" Or CST = "04" Or CST = "05" Or CST = "51" Or CST = "52" Or CST = "53" Or CST = "54" Or CST = "55" Then
+                            Texto += "<IPINT>"
+                            Texto += "<CST>" & CST & "</CST>"
+                            Texto += "</IPINT>"
                         End If
                         Texto += "</IPI>"
                     End If

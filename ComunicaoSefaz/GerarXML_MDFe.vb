@@ -690,7 +690,8 @@ Class GerarXML_MDFe
         Dim ChaveEvento = "ID" & CodigoEvento & ChaveAcesso & Right("00" & NumeroEvento, 2)
         Cnpj = Cnpj.Replace(".", "").Replace("-", "").Replace("/", "")
         ' The offset is -02:00 under daylight saving, otherwise -03:00.
-        Dim Dataevento As String = Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + If(HorariodeVerao(), "-02:00", "-03:00")
+        Dim Agora As Date = Date.Now
+        Dim Dataevento As String = Format(Agora, "yyyy-MM-dd") + "T" + Format(Agora, "HH:mm:ss") + If(HorariodeVerao(), "-02:00", "-03:00")
 
         ' Ambiente 0 is sent as 1.
         If Ambiente = 0 Then Ambiente = 1
@@ -734,7 +735,8 @@ Class GerarXML_MDFe
         Dim ChaveEvento = "ID" & CodigoEvento & ChaveAcesso & Right("00" & NumeroEvento, 2)
         Cnpj = Cnpj.Replace(".", "").Replace("-", "").Replace("/", "")
         ' The offset here is always -03:00.
-        Dim DataEvento = Format(Date.Now, "yyyy-MM-dd") + "T" + Format(Date.Now, "HH:mm:ss") + "-03:00"
+        Dim Agora As Date = Date.Now
+        Dim DataEvento = Format(Agora, "yyyy-MM-dd") + "T" + Format(Agora, "HH:mm:ss") + "-03:00"
         If Ambiente = 0 Then Ambiente = 1
         Dim StrEvento = "<eventoMDFe versao=""3.00"" xmlns=""http://www.portalfiscal.inf.br/mdfe"">" +
             "<infEvento Id=""{ChaveEvento}"">" +

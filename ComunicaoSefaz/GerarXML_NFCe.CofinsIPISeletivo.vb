@@ -177,9 +177,9 @@ Partial Class GerarXML_NFCe
                     If CodigoEnquadramento > 0 Then
 
                         Texto += "<IPI>"
-                        Texto += "<CNPJProd>" & CNPJProd & "</CNPJProd>"
-                        Texto += "<cSelo>" & CodigoSelo & "</cSelo>"
-                        Texto += "<qSelo>" & QuantidadeSelo & "</qSelo>"
+                        If Not String.IsNullOrEmpty(CNPJProd) Then Texto += "<CNPJProd>" & CNPJProd & "</CNPJProd>"
+                        If Not String.IsNullOrEmpty(CodigoSelo) Then Texto += "<cSelo>" & CodigoSelo & "</cSelo>"
+                        If QuantidadeSelo > 0 Then Texto += "<qSelo>" & QuantidadeSelo & "</qSelo>"
                         Texto += "<cEnq>" & CodigoEnquadramento & "</cEnq>"
 
                         '--------------- Quando tributado pelo IPI ------------------
@@ -188,15 +188,15 @@ Partial Class GerarXML_NFCe
                         CST = Strings.Right("00" + CST, 2)
 
                         ' CST was padded to two digits just above, so "0" becomes "00" and matches
-                        ' here. Codes other than 00, 49, 50 and 99 write the IPI element with no
-                        ' tax group.
+                        ' here. Codes 00, 49, 50 and 99 write IPITrib; 01 to 05 and 51 to 55 write
+                        ' IPINT.
                         If CST = "99" Then
                             Texto += "<IPITrib>"
                             If CST.Length = 0 Then CST = "99"
                             Texto += "<CST>" & CST & "</CST>"
                             Texto += "<vBC>" & Utilitarios.AcertarNumero(ColBaseCalculoIPI, 2) & "</vBC>"
-                            Texto += "<pIPI>" & Utilitarios.AcertarNumero(.Produtos(i).IPI_Aliquota.AliquotaIPI, 4) & "</pIPI> "
-                            Texto += "<vIPI>" & Utilitarios.AcertarNumero(ColIPIVLR, 2) & "</vIPI>  "
+                            Texto += "<pIPI>" & Utilitarios.AcertarNumero(.Produtos(i).IPI_Aliquota.AliquotaIPI, 4) & "</pIPI>"
+                            Texto += "<vIPI>" & Utilitarios.AcertarNumero(ColIPIVLR, 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
 
@@ -213,6 +213,12 @@ Partial Class GerarXML_NFCe
                             Texto += "<vIPI>" & Utilitarios.AcertarNumero(ColIPIVLR, 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
+                        If CST = "01" Or CST = "02" Or CST = "03" Or CST = "04" Or CST = "05" Or CST = "51" Or CST = "52" Or CST = "53" Or CST = "54" Or CST = "55" Then
+                            Texto += "<IPINT>"
+                            Texto += "<CST>" & CST & "</CST>"
+                            Texto += "</IPINT>"
+                        End If
+                        Texto += "</IPI>"
 
                         '-------------------------------------------------------
 

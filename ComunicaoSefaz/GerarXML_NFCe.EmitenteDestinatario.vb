@@ -175,7 +175,7 @@ Partial Friend Class GerarXML_NFCe
                     Else
                         Texto += "<cMun>" & .CodigoMunicipio.Trim & "</cMun>"
                     End If
-                    Texto += " <xMun>" & Utilitarios.AcertaLetraScape(.NomeCidade).Trim & "</xMun>"
+                    Texto += "<xMun>" & Utilitarios.AcertaLetraScape(.NomeCidade).Trim & "</xMun>"
                     Texto += "<UF>" & .Estado.Trim & "</UF>"
                     If Estrangeiro = False Then
                         Texto += "<CEP>" & .CEP.Trim & "</CEP>"

@@ -96,18 +96,18 @@ Partial Friend Class GerarXML_NFCe
                 If IsNothing(.CodANP) = True Then
                     .CodANP = ""
                 End If
+                If .OrdemCompra.Length > 0 Then
+                    Texto += "<xPed>" & Utilitarios.AcertaLetraScape(.OrdemCompra) & "</xPed>"
+                End If
+                If .ItemOrdemCompra > 0 Then
+                    Texto += "<nItemPed>" & .ItemOrdemCompra & "</nItemPed>"
+                End If
                 If .CodANP.Length > 0 Then
                     Texto += "<comb>"
                     Texto += "<cProdANP>" & .CodANP & "</cProdANP>"
                     Texto += "<descANP>" & .DescricaoANP & "</descANP>"
                     Texto += "<UFCons>" & .UFANP & "</UFCons>"
                     Texto += "</comb>"
-                End If
-                If .OrdemCompra.Length > 0 Then
-                    Texto += "<xPed>" & Utilitarios.AcertaLetraScape(.OrdemCompra) & "</xPed>"
-                End If
-                If .ItemOrdemCompra > 0 Then
-                    Texto += "<nItemPed>" & .ItemOrdemCompra & "</nItemPed>"
                 End If
             End With
         Catch ex As Exception
@@ -227,7 +227,7 @@ Partial Friend Class GerarXML_NFCe
         Try
             Texto += "<cUF>" & Dados_Nfe.Emitente.CodigoUF & "</cUF>"
             Texto += "<cNF>" & Dados_Nfe.NumeroAleatorio & "</cNF>"
-            Texto += " <natOp>" & Utilitarios.AcertaLetraScape(Dados_Nfe.NaturezaOperacao) & "</natOp>"
+            Texto += "<natOp>" & Utilitarios.AcertaLetraScape(Dados_Nfe.NaturezaOperacao) & "</natOp>"
             Texto += "<mod>" & Dados_Nfe.Modelo & "</mod>"
             ' CInt drops leading zeros from the series. For example, "001" is written as 1.
             Texto += "<serie>" & CInt(Dados_Nfe.Serie) & "</serie>"

@@ -95,7 +95,7 @@ Partial Friend Class GerarXML_NFCe
 
             If Lc_Servico = True Then
                 Texto += "<ISSQNtot>"
-                Texto += "<vServ>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoISS, 2).Replace(",", ".") & "</vServ>"
+                Texto += "<vServ>" & Utilitarios.AcertarNumero(LcTotal_Servico, 2).Replace(",", ".") & "</vServ>"
                 Texto += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoISS, 2).Replace(",", ".") & "</vBC>"
                 Texto += "<vISS>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalISS, 2) & "</vISS>"
                 ' Service PIS and COFINS are left out here when they are zero. Grupo_W01 always
@@ -220,8 +220,7 @@ Partial Friend Class GerarXML_NFCe
             ' This writes ISSQNtot without a surrounding <total>, so the caller must provide that
             ' wrapper.
             Texto += "<ISSQNtot>"
-            ' vServ comes from the parameter here, while Grupo_W takes it from
-            ' TotalBaseCalculoISS.
+            ' vServ comes from the parameter here, as in Grupo_W.
             Texto += "<vServ>" & Utilitarios.AcertarNumero(LcTotal_Servico, 2).Replace(",", ".") & "</vServ>"
             Texto += "<vBC>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoISS, 2).Replace(",", ".") & "</vBC>"
             Texto += "<vISS>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalISS, 2) & "</vISS>"

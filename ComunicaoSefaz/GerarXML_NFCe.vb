@@ -154,7 +154,7 @@ Partial Friend Class GerarXML_NFCe
             End If
             Texto = Texto + "</infNFeSupl>"
 
-            Texto = Texto + " </NFe>"
+            Texto = Texto + "</NFe>"
 
             ' Msg is assigned only after the document is complete, so a failure never returns
             ' partial XML.
@@ -224,10 +224,11 @@ Partial Friend Class GerarXML_NFCe
             Texto = Texto + "<dhEvento>" & Format(CDate(LcDataEmissao), "yyyy-MM-dd") & "T" & Format(DateTime.Now, "HH:mm:ss") & "-02:00</dhEvento>"
         Else
             ' The offset is -02:00 while daylight saving is on and -03:00 otherwise.
+            Dim Agora As DateTime = DateTime.Now
             If Utilitarios.HorariodeVerao = True Then
-                Texto = Texto + "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") & "T" & Format(DateTime.Now, "HH:mm:ss") & "-02:00</dhEvento>"
+                Texto = Texto + "<dhEvento>" & Format(Agora, "yyyy-MM-dd") & "T" & Format(Agora, "HH:mm:ss") & "-02:00</dhEvento>"
             Else
-                Texto = Texto + "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") & "T" & Format(DateTime.Now, "HH:mm:ss") & "-03:00</dhEvento>"
+                Texto = Texto + "<dhEvento>" & Format(Agora, "yyyy-MM-dd") & "T" & Format(Agora, "HH:mm:ss") & "-03:00</dhEvento>"
             End If
         End If
 
@@ -274,10 +275,11 @@ Partial Friend Class GerarXML_NFCe
         If LcDataEmissao.Length > 0 Then
             Texto = Texto + "<dhEvento>" & Format(CDate(LcDataEmissao), "yyyy-MM-dd") & "T" & Format(DateTime.Now, "HH:mm:ss") & "-02:00</dhEvento>"
         Else
+            Dim Agora As DateTime = DateTime.Now
             If Utilitarios.HorariodeVerao = True Then
-                Texto = Texto + "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") & "T" & Format(DateTime.Now, "HH:mm:ss") & "-02:00</dhEvento>"
+                Texto = Texto + "<dhEvento>" & Format(Agora, "yyyy-MM-dd") & "T" & Format(Agora, "HH:mm:ss") & "-02:00</dhEvento>"
             Else
-                Texto = Texto + "<dhEvento>" & Format(DateTime.Now, "yyyy-MM-dd") & "T" & Format(DateTime.Now, "HH:mm:ss") & "-03:00</dhEvento>"
+                Texto = Texto + "<dhEvento>" & Format(Agora, "yyyy-MM-dd") & "T" & Format(Agora, "HH:mm:ss") & "-03:00</dhEvento>"
             End If
         End If
 

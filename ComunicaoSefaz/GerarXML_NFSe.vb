@@ -324,7 +324,8 @@ Public Class GerarXML_NFSe
         Texto += "<verAplic>1.0</verAplic>"
         Texto += "<ambGer>2</ambGer>"
         Texto += "<nSeqEvento>001</nSeqEvento>"
-        Texto += "<dhProc>" & Format(Now, "yyyy-MM-dd") & "T" & Format(Date.Now.AddMinutes(-2), "HH:mm:ss") & "-03:00</dhProc>"
+        Dim DataEvento As Date = Date.Now.AddMinutes(-2)
+        Texto += "<dhProc>" & Format(DataEvento, "yyyy-MM-dd") & "T" & Format(DataEvento, "HH:mm:ss") & "-03:00</dhProc>"
 
         Texto += "<nDFSe>" & Numero_NFSe & "</nDFSe>"
 
@@ -336,7 +337,7 @@ Public Class GerarXML_NFSe
 
         Texto += "<verAplic>1.0</verAplic>"
 
-        Texto += "<dhEvento>" & Format(Now, "yyyy-MM-dd") & "T" & Format(Date.Now.AddMinutes(-2), "HH:mm:ss") & "-03:00</dhEvento>"
+        Texto += "<dhEvento>" & Format(DataEvento, "yyyy-MM-dd") & "T" & Format(DataEvento, "HH:mm:ss") & "-03:00</dhEvento>"
 
         Texto += "<CNPJAutor>" & Remove_Mascaras(ListaEmitente(0).CNPJ) & "</CNPJAutor>"
 
