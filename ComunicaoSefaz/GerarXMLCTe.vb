@@ -1333,20 +1333,10 @@ Friend Class GerarXMLCTe
                     Texto += "<pRedBCST>" & AcertarNumero(.Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST, 4) & "</pRedBCST>"
                 End If
 
-                ' <vBCST>
-                If .Produtos.Item(I).ICMS.ModalidadeBaseCalculoST > 0 Then
-                    Texto += "<vBCST>" & AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
-                End If
-
-                ' <pICMSST>
-                If .Produtos.Item(I).ICMS.AliquotaIcmsST > 0.0 Then
-                    Texto += "<pICMSST>" & AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
-                End If
-
-                ' <vICMSST>
-                If .Produtos.Item(I).ICMS.ValorIcmsST > 0.0 Then
-                    Texto += "<vICMSST>" & AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
-                End If
+                ' <vBCST>, <pICMSST> and <vICMSST> are mandatory in this group and are always written.
+                Texto += "<vBCST>" & AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
+                Texto += "<pICMSST>" & AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 4) & "</pICMSST>"
+                Texto += "<vICMSST>" & AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
 
                 ' For CST 70 and 90, the exemption tags are written only for reasons 3, 9 and 12.
                 If .Produtos.Item(I).ICMS.MotivoDesoneracaoIcms = 3 Or

@@ -252,22 +252,17 @@ Partial Friend Class GerarXML_NFCe
                 Texto &= "<pICMS>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaICMS, 2) & "</pICMS>"
                 Texto &= "<vICMS>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorICMS, 2) & "</vICMS>"
                 Texto &= "<modBCST>" & .Produtos.Item(I).ICMS.ModalidadeBaseCalculoST & "</modBCST>"
-                ' The optional ST fields below are omitted when their value is zero or negative.
+                ' pMVAST and pRedBCST are omitted when their value is zero or negative.
                 If .Produtos.Item(I).ICMS.AliquotaMargemValorAgregado > 0 Then
                     Texto &= "<pMVAST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaMargemValorAgregado, 2) & "</pMVAST>"
                 End If
                 If .Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST > 0 Then
                     Texto &= "<pRedBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.PercentualReducaoBaseCalculoST, 2) & "</pRedBCST>"
                 End If
-                If .Produtos.Item(I).ICMS.ModalidadeBaseCalculoST > 0 Then
-                    Texto &= "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ModalidadeBaseCalculoST, 2) & "</vBCST>"
-                End If
-                If .Produtos.Item(I).ICMS.AliquotaIcmsST > 0 Then
-                    Texto &= "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
-                End If
-                If .Produtos.Item(I).ICMS.ValorIcmsST > 0 Then
-                    Texto &= "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
-                End If
+                ' vBCST, pICMSST and vICMSST are mandatory in this group and are always written.
+                Texto &= "<vBCST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoIcmsST, 2) & "</vBCST>"
+                Texto &= "<pICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaIcmsST, 2) & "</pICMSST>"
+                Texto &= "<vICMSST>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorIcmsST, 2) & "</vICMSST>"
                 Texto &= "</ICMS10>"
             End With
         Catch ex As Exception
