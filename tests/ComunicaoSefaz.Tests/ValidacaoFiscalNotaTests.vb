@@ -46,4 +46,30 @@ Public Class ValidacaoFiscalNotaTests
         Assert.Equal(New List(Of String) From {"CFOP", "NCM", "Valor do ICMS"}, campos)
     End Sub
 
+    <Fact>
+    Public Sub AliquotaInterestadualComPontoNaCulturaBrasileira()
+        Dim dados As New DadosValidacaoFiscal With {
+            .UfEmitente = "SP", .UfDestinatario = "MG", .DestinoOperacao = 2, .CrtEmitente = 3,
+            .TipoContribuinte = "9 - Não Contribuinte", .DifalPorDentro = False,
+            .CpfDestinatario = "123.456.789-09", .FisicoDestinatario = True, .EnderecoDestinatario = "RUA A",
+            .NumeroDestinatario = "10", .BairroDestinatario = "CENTRO", .CidadeDestinatario = "BELO HORIZONTE",
+            .CepDestinatario = "30110000", .CodigoIbgeMunicipioDestinatario = "3106200"}
+        Dim venda = Item(1, "6108", "84713012", 12D)
+        ' 100.00 x (18 - 12) = 6.00, with the interstate rate written with a dot.
+        venda.pICMSInter = "12.00"
+        venda.AliquotaInternaDestino = 18D
+        venda.VIcmsDestino = 6D
+        dados.Itens.Add(venda)
+
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+            Dim achados = ValidacaoFiscalNota.Validar(dados, New NcmTabela())
+
+            Assert.DoesNotContain(achados, Function(a) a.EhErro AndAlso a.Campo.StartsWith("DIFAL"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+    End Sub
+
 End Class

@@ -21,11 +21,8 @@ Public Class XmlNFeTests
             .CstPis = "07", .CstCofins = "07"}
     End Function
 
-    <Fact>
-    Public Sub NotaGeraOsGruposEOsTotaisDosItens()
-        BancoLocal.Prepara()
-        Dim logger As New LoggerConsole()
-        Dim estrategia As New EstrategiaNFe400()
+    ' Note from an SP issuer to an SP client with two plain items; each Fact changes what it needs.
+    Private Shared Function NotaPadrao(estrategia As EstrategiaNFe400) As ContextoNFe
         Dim contexto As New ContextoNFe With {.Estrategia = estrategia}
         contexto.Dados.Nota = New Percistencia.NotaFiscal With {
             .NumeroNota = "1234", .Modelo = "55", .Natureza = "VENDA", .Emissao = New Date(2025, 1, 10),
@@ -43,7 +40,13 @@ Public Class XmlNFeTests
         contexto.Dados.CidadeEmitente = New Percistencia.Cidade With {.Nome = "SAO PAULO", .Estado = "SP", .IBGECidade = "3550308"}
         contexto.Dados.CidadeCliente = contexto.Dados.CidadeEmitente
         contexto.Dados.ChaveAcesso = Chave
+        Return contexto
+    End Function
 
+    ' Runs the generators in GerarNFe's order and loads the result.
+    Private Shared Function GerarXml(contexto As ContextoNFe, estrategia As EstrategiaNFe400) As XmlDocument
+        BancoLocal.Prepara()
+        Dim logger As New LoggerConsole()
         Call New CalculadorTotalizadores(logger, estrategia).Calcular(contexto)
         Dim construtor = New GeradorCabecalhoNFe(estrategia, logger).GerarCabecalhoNFe(Chave)
         Call New GeradorIdentificacaoNFe(logger, estrategia).Gerar(construtor, contexto)
@@ -59,8 +62,21 @@ Public Class XmlNFeTests
 
         Dim documento As New XmlDocument()
         documento.LoadXml(construtor.Obter())
+        Return documento
+    End Function
+
+    Private Shared Function Espacos(documento As XmlDocument) As XmlNamespaceManager
         Dim ns As New XmlNamespaceManager(documento.NameTable)
         ns.AddNamespace("n", "http://www.portalfiscal.inf.br/nfe")
+        Return ns
+    End Function
+
+    <Fact>
+    Public Sub NotaGeraOsGruposEOsTotaisDosItens()
+        Dim estrategia As New EstrategiaNFe400()
+        Dim contexto = NotaPadrao(estrategia)
+        Dim documento = GerarXml(contexto, estrategia)
+        Dim ns = Espacos(documento)
         Dim valor = Function(caminho As String) documento.SelectSingleNode(caminho, ns)?.InnerText
 
         Assert.Equal("NFe" & Chave, documento.SelectSingleNode("/n:NFe/n:infNFe/@Id", ns).Value)
@@ -76,6 +92,50 @@ Public Class XmlNFeTests
         Assert.Equal(icms.ToString("F2", Globalization.CultureInfo.InvariantCulture), valor("/n:NFe/n:infNFe/n:total/n:ICMSTot/n:vICMS"))
         Assert.Equal("250.00", valor("/n:NFe/n:infNFe/n:total/n:ICMSTot/n:vProd"))
         Assert.Equal((250D + 10D - 5D).ToString("F2", Globalization.CultureInfo.InvariantCulture), valor("/n:NFe/n:infNFe/n:total/n:ICMSTot/n:vNF"))
+    End Sub
+
+    <Fact>
+    Public Sub EmitenteDeSantaCatarinaParaClienteNoExterior()
+        Dim estrategia As New EstrategiaNFe400()
+        Dim contexto = NotaPadrao(estrategia)
+        contexto.Dados.Emitente.Estado = "SC"
+        contexto.Dados.CidadeEmitente = New Percistencia.Cidade With {.Nome = "FLORIANOPOLIS", .Estado = "SC", .IBGECidade = "4205407"}
+        contexto.Dados.Cliente = New Percistencia.Cliente With {
+            .Nome = "CLIENTE EXTERIOR", .Endereco = "AV CORRIENTES", .Numero = "100", .Bairro = "CENTRO",
+            .Pais = "ARGENTINA", .CodigoIBGEPais = "0639", .rg = "AR123"}
+        contexto.Dados.CidadeCliente = New Percistencia.Cidade With {.Nome = "EXTERIOR", .Estado = "EX", .IBGECidade = "9999999"}
+        Dim documento = GerarXml(contexto, estrategia)
+        Dim ns = Espacos(documento)
+
+        ' The state and municipality of the taxable event are the issuer's.
+        Assert.Equal("42", documento.SelectSingleNode("/n:NFe/n:infNFe/n:ide/n:cUF", ns)?.InnerText)
+        Assert.Equal("4205407", documento.SelectSingleNode("/n:NFe/n:infNFe/n:ide/n:cMunFG", ns)?.InnerText)
+        ' A recipient abroad still gets the mandatory indIEDest, right after enderDest.
+        Assert.Equal("9", documento.SelectSingleNode("/n:NFe/n:infNFe/n:dest/n:enderDest/following-sibling::*[1][local-name()='indIEDest']", ns)?.InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub ItensComIpiEComIcmsNaoTributado()
+        Dim estrategia As New EstrategiaNFe400()
+        Dim contexto = NotaPadrao(estrategia)
+        Dim comIpi = contexto.Dados.Itens(0)
+        comIpi.CST = "00-IPI"
+        comIpi.BaseCalculoIPI = 100D
+        comIpi.ValorIPi = 10D
+        Dim naoTributado = contexto.Dados.Itens(1)
+        naoTributado.CST = "41"
+        naoTributado.BaseIcms = 0D
+        naoTributado.Icms = 0D
+        naoTributado.ValorIcms = 0D
+        Dim documento = GerarXml(contexto, estrategia)
+        Dim ns = Espacos(documento)
+
+        ' The schema orders imposto as ICMS, IPI, PIS, COFINS; pIPI is the item's own rate.
+        Dim impostos = documento.SelectNodes("/n:NFe/n:infNFe/n:det[1]/n:imposto/*", ns).Cast(Of XmlNode)().Select(Function(n) n.LocalName)
+        Assert.Equal(New String() {"ICMS", "IPI", "PIS", "COFINS"}, impostos.ToArray())
+        Assert.Equal("10.00", documento.SelectSingleNode("/n:NFe/n:infNFe/n:det[1]/n:imposto/n:IPI/n:IPITrib/n:pIPI", ns)?.InnerText)
+        ' CST 41 keeps its own code in the shared ICMS40 group.
+        Assert.Equal("41", documento.SelectSingleNode("/n:NFe/n:infNFe/n:det[2]/n:imposto/n:ICMS/n:ICMS40/n:CST", ns)?.InnerText)
     End Sub
 
 End Class

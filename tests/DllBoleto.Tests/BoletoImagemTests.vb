@@ -66,4 +66,24 @@ Public Class BoletoImagemTests
         Assert.Same(gerador.Lista_de_Boleto, relatorio.Database.Tables(0).DataSource)
     End Sub
 
+    <Fact>
+    Public Sub BoletoItauSoComTerceiraInstrucaoEBeneficiarioCpf()
+        UsaCulturaBrasileira()
+        ' No interest code and no second instruction, only the third; the issuer's CPF kept with punctuation.
+        Dim cedente = Dados.Cedente(PastaTemporaria())
+        cedente.CPF_CNPJ = "123.456.789-09"
+        cedente.Instrucao3 = "NÃO RECEBER APÓS O VENCIMENTO"
+        Dim boleto = Dados.Boleto(cedente, Pagador("98.765.432/0001-10"), "501", 150.5D, "0-Isento", 0D)
+        Dim gerador As New BoletoItau
+
+        Using New FechaJanelas()
+            gerador.GeraBoleto(New List(Of PBoleto) From {boleto})
+        End Using
+
+        Assert.NotNull(gerador.Lista_de_Boleto)
+        Dim slip = Assert.Single(gerador.Lista_de_Boleto)
+        Assert.Equal("NÃO RECEBER APÓS O VENCIMENTO", slip.Instrucao1)
+        Assert.Equal("CPF: 123.456.789-09", slip.CPFCNPJBeneficiario)
+    End Sub
+
 End Class

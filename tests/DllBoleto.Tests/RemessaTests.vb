@@ -96,4 +96,26 @@ Public Class RemessaTests
         Assert.Equal("000001" & "000007", Campo(linhas(6), 18, 29))
     End Sub
 
+    <Theory>
+    <InlineData(True, False)>
+    <InlineData(False, True)>
+    Public Sub RemessaEmPastaInexistenteFalhaParaQuemChama(itau As Boolean, sicoob As Boolean)
+        UsaCulturaBrasileira()
+        Dim pasta = PastaTemporaria()
+        Dim cedente = Dados.Cedente(pasta)
+        Dim boleto = Dados.Boleto(cedente, Pagador("98.765.432/0001-10"), "501", 150.5D, "2-Taxa Mensal", 2D)
+        If sicoob Then
+            cedente.Agencia = "3069" : cedente.Conta = "123456" : cedente.DigitoConta = "7"
+            boleto.Especie = "02" : boleto.NumeroDoc = "1234"
+        End If
+        Dim lista As New List(Of PBoleto) From {boleto}
+
+        ' The same slip goes through when its folder exists, so only the write can fail below.
+        Assert.True(New ClassBoleto(itau, sicoob, False, False).Gera_Boleto_Remessa(True, False, lista))
+        Assert.True(File.Exists(Path.Combine(pasta, "Remessa.txt")))
+
+        cedente.ArquivoRemessa = Path.Combine(pasta, "NaoExiste")
+        Assert.False(New ClassBoleto(itau, sicoob, False, False).Gera_Boleto_Remessa(True, False, lista))
+    End Sub
+
 End Class

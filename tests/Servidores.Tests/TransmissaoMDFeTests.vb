@@ -88,4 +88,42 @@ Public Class TransmissaoMDFeTests
         Assert.Equal("58001000000701", Chave.Substring(20, 14))
     End Sub
 
+    ''' <summary>
+    ''' A third-party vehicle (owner type 1) with a CIOT, the payment the window records for it and an
+    ''' emission date in the previous month.
+    ''' </summary>
+    <Fact>
+    Public Sub MDFeDeVeiculoTerceirizadoComCiotDoMesAnterior()
+        Dim Manifesto = ManifestoRodoviario(CStr(New ADO.AdoSerie(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Reserva_Numero_MDFe()))
+        Dim Emissao = New Date(Date.Today.Year, Date.Today.Month, 1).AddDays(-1)
+        With Manifesto
+            .Emissao = Emissao
+            .Tipo_Proprietario_Veiculo = 1 : .RNTRC_Responsavel = "12345678" : .CIOT = "987654321098"
+            .CNPJ_CPF_Propietario_Veiculo = "11.222.333/0001-81" : .IE_Propietario_Veiculo = "" : .Nome_Proprietario_Veiculo = "TRANSPORTES TERCEIRO LTDA"
+            .RNTRC_propietario_Veiculo = "87654321"
+            .Produto_Predominante = New Percistencia.Produto_Predominate With {.tpCarga = "05-Carga geral", .xProd = "MERCADORIAS DIVERSAS", .cEAN = "", .NCM = ""}
+            .Informacao_Lotacao = New Percistencia.Informacao_Lotacao With {
+                .Carrega_CEP = "01310-100", .Carrega_latitude = "", .Carrega_longitude = "",
+                .Descarrega_CEP = "01310-100", .Descarrega_latitude = "", .Descarrega_longitude = ""}
+            .Informacao_Pagamento = New Percistencia.Informacao_Pagamento With {.indPag = "0-A Vista", .vContrato = 1500D}
+        End With
+        Dim Transmissao As New TransmissaoMDFe(ServidorLocal.NomeProjeto, ServidorLocal.Sistema)
+        Dim Codigo As String = ""
+        AddHandler Transmissao.onRespostaSefaz, Sub(C, P, Ch, M, D, Q) Codigo = C & " " & M
+
+        Assert.True(Transmissao.Transmite_MDFe(Manifesto), Codigo & " " & Servidor.Log)
+
+        Assert.StartsWith("100", Codigo)
+        Assert.Equal(Emissao.ToString("yyMM"), Manifesto.ChaveAcesso.Substring(2, 4))
+        ' The authorised MDF-e as stored: one infANTT with the responsible RNTRC, the given CIOT and the contractor.
+        Dim Gravado = New ADO.AdoArquivoXML(ServidorLocal.NomeProjeto, ServidorLocal.Sistema).Recuperar("", "", "", Percistencia.TipoServico.TransmitirMDFe, Manifesto.ChaveAcesso, "")
+        Assert.True(Gravado.Count = 1, "sem xml gravado " & Servidor.Log)
+        Dim Documento = System.Xml.Linq.XDocument.Parse(Gravado(0).Arquivo)
+        Dim Ns As System.Xml.Linq.XNamespace = "http://www.portalfiscal.inf.br/mdfe"
+        Dim Antt = Assert.Single(Documento.Descendants(Ns + "infANTT"))
+        Assert.Equal("12345678", Antt.Element(Ns + "RNTRC")?.Value)
+        Assert.Equal("987654321098", Antt.Element(Ns + "infCIOT")?.Element(Ns + "CIOT")?.Value)
+        Assert.NotNull(Antt.Element(Ns + "infContratante"))
+    End Sub
+
 End Class
