@@ -183,11 +183,7 @@ Partial Friend Class GerarXML
                             Texto += "<vIPI>" & AcertarNumero(LcValorIPI, 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
-                        If LcCST = "01" Or LcCST = "02" Or LcCST = "03" Or LcCST = "04" Or LcCST = "05" Or LcCST = "51" Or LcCST = "52" Or LcCST = "53" Or LcCST = "54" Or LcCST = "55" Then
-                            Texto += "<IPINT>"
-                            Texto += "<CST>" & LcCST & "</CST>"
-                            Texto += "</IPINT>"
-                        End If
+                        Texto += GrupoIPINT(LcCST)
                         Texto += "</IPI>"
                     End If
                 End If

@@ -1834,11 +1834,7 @@ Friend Class GerarXMLCTe
                             Texto += "<vIPI>" & AcertarNumero(CDec(VIpi), 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
-                        If CST = "01" Or CST = "02" Or CST = "03" Or CST = "04" Or CST = "05" Or CST = "51" Or CST = "52" Or CST = "53" Or CST = "54" Or CST = "55" Then
-                            Texto += "<IPINT>"
-                            Texto += "<CST>" & CST & "</CST>"
-                            Texto += "</IPINT>"
-                        End If
+                        Texto += GrupoIPINT(CST)
                         Texto += "</IPI>"
                     End If
                 End If

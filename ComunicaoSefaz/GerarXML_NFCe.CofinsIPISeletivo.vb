@@ -213,11 +213,7 @@ Partial Class GerarXML_NFCe
                             Texto += "<vIPI>" & Utilitarios.AcertarNumero(ColIPIVLR, 2) & "</vIPI>"
                             Texto += "</IPITrib>"
                         End If
-                        If CST = "01" Or CST = "02" Or CST = "03" Or CST = "04" Or CST = "05" Or CST = "51" Or CST = "52" Or CST = "53" Or CST = "54" Or CST = "55" Then
-                            Texto += "<IPINT>"
-                            Texto += "<CST>" & CST & "</CST>"
-                            Texto += "</IPINT>"
-                        End If
+                        Texto += Utilitarios.GrupoIPINT(CST)
                         Texto += "</IPI>"
 
                         '-------------------------------------------------------

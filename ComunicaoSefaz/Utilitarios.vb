@@ -83,6 +83,18 @@ Friend Class Utilitarios
         Return Retorno
     End Function
 
+    ''' <summary>
+    ''' The IPINT group of an item's IPI group for the non-taxed IPI codes 01 to 05 and 51 to 55;
+    ''' "" for any other code.
+    ''' </summary>
+    Public Shared Function GrupoIPINT(ByVal CST As String) As String
+        Select Case CST
+            Case "01", "02", "03", "04", "05", "51", "52", "53", "54", "55"
+                Return "<IPINT><CST>" & CST & "</CST></IPINT>"
+        End Select
+        Return ""
+    End Function
+
     Public Shared Function AcertarNumero(ByVal Valor As Decimal, ByVal tamanho As Integer) As String
         Return FormatNumber(Valor, tamanho).Replace(".", "").Replace(",", ".")
     End Function
