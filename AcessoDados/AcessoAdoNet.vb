@@ -627,13 +627,7 @@ L1:
             End If
             Dim UltimoId As Object = Nothing
             If LcRetornoId And varTipobanco = TipodoBanco.SqlServer AndAlso StrSql.ToUpper.IndexOf("INSERT") > -1 Then
-                ' scope_identity answers only inside the batch of the insert, so it is read there.
-                Comando.CommandText = StrSql & ";SELECT scope_identity() as Id;"
-                Using Leitor As IDataReader = Comando.ExecuteReader()
-                    If Leitor.Read() Then UltimoId = Leitor(0)
-                    Leitor.Close()
-                    Retorno = CShort(Math.Min(Leitor.RecordsAffected, Int16.MaxValue))
-                End Using
+                Retorno = CShort(Math.Min(Utilitarios.ExecutaInsertSqlServer(Comando, StrSql, UltimoId), Int16.MaxValue))
             Else
                 Retorno = CShort(Math.Min(Comando.ExecuteNonQuery(), Int16.MaxValue))
             End If

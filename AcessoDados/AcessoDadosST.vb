@@ -486,27 +486,19 @@ Public Class AcessoDadosST
                 DesativaTriger(comando)
                 Try
                 comando.CommandText = strSql
-                Dim resultadoScalar As Object = Nothing
                 ' SCOPE_IDENTITY answers only inside the batch of the insert, so on SQL Server it
                 ' is read in that same batch; LAST_INSERT_ID needs only the same session. The test
                 ' matches any statement whose upper-cased text contains INSERT anywhere.
                 If LcRetornoId AndAlso Me.TipoBanco = TipodoBanco.SqlServer AndAlso strSql.ToUpperInvariant().Contains("INSERT") Then
-                    comando.CommandText = strSql & ";SELECT SCOPE_IDENTITY();"
-                    Using leitor As IDataReader = comando.ExecuteReader()
-                        If leitor.Read() Then resultadoScalar = leitor(0)
-                        leitor.Close()
-                        LcRetorno = leitor.RecordsAffected
-                    End Using
-                Else
-                    LcRetorno = comando.ExecuteNonQuery()
-                End If
-                If LcRetornoId AndAlso Me.TipoBanco = TipodoBanco.SqlServer AndAlso LcRetorno > 0 _
-                    AndAlso strSql.ToUpperInvariant().Contains("INSERT") Then
-                    If resultadoScalar IsNot Nothing AndAlso Not IsDBNull(resultadoScalar) Then
-                        ' SCOPE_IDENTITY returns a decimal, so it goes through CLng. A NULL
-                        ' result leaves LcUltimoID unchanged.
+                    Dim resultadoScalar As Object = Nothing
+                    LcRetorno = Utilitarios.ExecutaInsertSqlServer(comando, strSql, resultadoScalar)
+                    ' SCOPE_IDENTITY returns a decimal, so it goes through CLng. A NULL
+                    ' result leaves LcUltimoID unchanged.
+                    If LcRetorno > 0 AndAlso resultadoScalar IsNot Nothing AndAlso Not IsDBNull(resultadoScalar) Then
                         LcUltimoID = CLng(resultadoScalar)
                     End If
+                Else
+                    LcRetorno = comando.ExecuteNonQuery()
                 End If
 
                 If LcRetornoId AndAlso Me.TipoBanco = TipodoBanco.MySql AndAlso LcRetorno > 0 _
@@ -564,13 +556,7 @@ Public Class AcessoDadosST
             'FIX 07: Sem desativacao de trigger em 'Transação'
             Dim resultadoScope As Object = Nothing
             If lcRetornoId AndAlso TipoBanco = TipodoBanco.SqlServer AndAlso strSql.ToUpperInvariant().Contains("INSERT") Then
-                ' SCOPE_IDENTITY answers only inside the batch of the insert, so it is read there.
-                _cmdTrans.CommandText = strSql & ";SELECT SCOPE_IDENTITY();"
-                Using leitor As IDataReader = _cmdTrans.ExecuteReader()
-                    If leitor.Read() Then resultadoScope = leitor(0)
-                    leitor.Close()
-                    retorno = leitor.RecordsAffected
-                End Using
+                retorno = Utilitarios.ExecutaInsertSqlServer(_cmdTrans, strSql, resultadoScope)
             Else
                 retorno = _cmdTrans.ExecuteNonQuery()
             End If

@@ -63,6 +63,20 @@ Public Class Utilitarios
     ''' <summary>
     ''' Access statements pass through untouched. A tipoBanco without a case returns Nothing.
     ''' </summary>
+    ''' <summary>
+    ''' Runs an insert on SQL Server with SELECT SCOPE_IDENTITY() in the same batch, the only place
+    ''' where it answers, and returns the rows the insert affected. Id gets the new row's id, or
+    ''' DBNull when the server gives none.
+    ''' </summary>
+    Friend Shared Function ExecutaInsertSqlServer(ByVal Comando As IDbCommand, ByVal Sql As String, ByRef Id As Object) As Integer
+        Comando.CommandText = Sql & ";SELECT SCOPE_IDENTITY();"
+        Using Leitor As IDataReader = Comando.ExecuteReader()
+            If Leitor.Read() Then Id = Leitor(0)
+            Leitor.Close()
+            Return Leitor.RecordsAffected
+        End Using
+    End Function
+
     Public Shared Function AcertaSql(ByVal Sql As String) As String
         Dim sqlAcerta As String = Nothing
         Select Case tipoBanco
