@@ -35,6 +35,7 @@ Public Class AdoImpostos
     Function BuscaAliquotaICMS(Estado As String) As Decimal
         BuscaAliquotaICMS = 0
         Dim SQL As String = ""
+        Dim dr As IDataReader = Nothing
 
         Try
             ' Each call replaces ClAcesso with a new connection object, so one instance cannot
@@ -47,7 +48,7 @@ Public Class AdoImpostos
 
             ' Single quotes in Estado are doubled so the value stays inside the SQL literal.
             SQL = "Select * from ImpostoEstado (nolock) where estado='" & Replace(Estado, "'", "''") & "'"
-            Dim dr As IDataReader = ClAcesso.ObtemDataRead(SQL, False)
+            dr = ClAcesso.ObtemDataRead(SQL, False)
 
             If dr.Read Then
                 BuscaAliquotaICMS = CDec(dr("AliquotaICMS"))
@@ -55,6 +56,7 @@ Public Class AdoImpostos
         Catch ex As Exception
         Finally
             Try
+                If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
                 ' The connection is disposed only when no transaction is active, so a transaction
                 ' that spans several calls keeps it open.
                 If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.Dispose()
@@ -166,26 +168,34 @@ Public Class AdoImpostos
             Dim dr As IDataReader = ClAcesso.ObtemDataRead(SQL, False)
 
             If dr.Read Then
+                Dim vModBC As Integer = CInt(dr("ModalidadeBaseCalculo"))
+                Dim vModBCST As Integer = CInt(dr("ModalidadeBaseCalculoST"))
+                Dim vMotivo As Integer = CInt(dr("MotivoDesoneracao"))
+                Dim vReduzBC As Boolean = CBool(dr("ReduzBC"))
+                Dim vReduzBCST As Boolean = CBool(dr("ReduzBCST"))
+
                 ' A stored -1 means "no value", and the caller's ByRef value is left as it was.
-                If CInt(dr("ModalidadeBaseCalculo")) > -1 Then
-                    ModBC = CInt(dr("ModalidadeBaseCalculo"))
+                If vModBC > -1 Then
+                    ModBC = vModBC
                 End If
 
-                If CInt(dr("ModalidadeBaseCalculoST")) > -1 Then
-                    ModBCST = CInt(dr("ModalidadeBaseCalculoST"))
+                If vModBCST > -1 Then
+                    ModBCST = vModBCST
                 End If
 
-                If CInt(dr("MotivoDesoneracao")) > -1 Then
-                    MotivoDEsoneracao = CInt(dr("MotivoDesoneracao"))
+                If vMotivo > -1 Then
+                    MotivoDEsoneracao = vMotivo
                 End If
 
                 ' Unlike the three modalities above, both flags are always overwritten when the
                 ' CST row exists.
-                REduzBC = CBool(dr("ReduzBC"))
-                ReduzBcST = CBool(dr("ReduzBCST"))
+                REduzBC = vReduzBC
+                ReduzBcST = vReduzBCST
 
             End If
         Catch ex As Exception
+            Dim cErro As New ControleErro
+            cErro.ErroOcorrido("BeltaRex", "AdoImpostos", ex.Message, SQL, "BuscaDadosCST")
         Finally
             Try
                 If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.Dispose()
@@ -286,9 +296,9 @@ Public Class AdoImpostos
     Function Pesquisa_Imposto_Padrao_Produto_NFe(IdProduto As Integer, UF As String, Devolucao As Boolean) As List(Of Percistencia.PProduto_Imposto)
 
         Dim List As New List(Of Percistencia.PProduto_Imposto)
+        Dim dr As IDataReader = Nothing
         Try
 
-            Dim dr As IDataReader
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = IIf(Gl_NomeProjeto IsNot Nothing, Gl_NomeProjeto, NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(Gl_SistemaImplementado IsNot Nothing, Gl_SistemaImplementado, Utilitarios.SistemaImplementado)
@@ -411,9 +421,11 @@ Public Class AdoImpostos
             dr.Close()
 
         Catch ex As Exception
-
+            Dim cErroLeitura As New ControleErro
+            cErroLeitura.ErroOcorrido("BeltaRex", "AdoImpostos", ex.Message, "", "Pesquisa_Imposto_Padrao_Produto_NFe")
         Finally
             Try
+                If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
                 If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.Dispose()
             Catch ex As Exception
                 Dim cErro As New ControleErro
@@ -452,9 +464,9 @@ Public Class AdoImpostos
             ' This looks for an existing row with the same product, state and CFOP set that
             ' Pesquisa_Imposto_Padrao_Produto_NFe reads.
             SQL = "select Codigo FROM PRODUTOIMPOSTO(nolock) WHERE CodigoProduto=" & List.CodMercadoria & " AND Estado='" & Replace(List.Estado, "'", "''") & "'"
-            ' Estado is compared as given, without ToUpper, so "mg" selects the 6xxx CFOP set here
-            ' while the read path would uppercase it to MG.
-            If List.Estado = "MG" Then
+            ' Estado is compared in upper case, as in the read path, so "mg" also selects the 5xxx
+            ' CFOP set here.
+            If UCase(List.Estado) = "MG" Then
                 SQL &= " And CFOP IN(5202,5411,5412,5413,5414,5415,5416,5417,5418,5419,5949)"
             Else
                 SQL &= " And CFOP IN(6202,6411,6412,6413,6414,6415,6416,6417,6418,6419,6949)"
@@ -559,7 +571,8 @@ Public Class AdoImpostos
             End If
 
         Catch ex As Exception
-
+            Dim cErro As New ControleErro
+            cErro.ErroOcorrido("BeltaRex", "AdoImpostos", ex.Message, "", "Grava_Imposto_Produto_NFe")
         End Try
 
         Return IDImposto
