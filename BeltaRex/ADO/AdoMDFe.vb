@@ -42,7 +42,7 @@ Public Class AdoMDFe
     End Function
     ''' <summary>
     ''' Saves a manifest: Id 0 inserts a new row, any other Id updates that row. Returns the
-    ''' manifest id, or 0 when the insert failed, in which case Erro holds the exception text.
+    ''' manifest id, or 0 when the save failed, in which case Erro holds the exception text.
     ''' </summary>
     Public Function Salvar_MDFe(List As NotaFiscal_MDFe) As Integer
         Dim IdMDFe As Integer = 0
@@ -61,6 +61,7 @@ Public Class AdoMDFe
             End If
         Catch ex As Exception
             Erro = ex.ToString
+            IdMDFe = 0
         End Try
         Return IdMDFe
     End Function
@@ -258,10 +259,10 @@ Public Class AdoMDFe
             ClAcesso.ExecutaSql(sql, False, 0, False)
 
         Catch ex As Exception
-
+            Throw
         End Try
-        ' Always returns the incoming Id, even when the update throws, because the exception is
-        ' discarded.
+        ' Returns the incoming Id. When the update throws, the exception is passed on to
+        ' Salvar_MDFe.
         Return List.Id
     End Function
     ''' <summary>
@@ -395,8 +396,8 @@ Public Class AdoMDFe
         Return Retorno
     End Function
     ''' <summary>
-    ''' Returns True once every insert has been issued, whatever each one affected. Returns False
-    ''' only if an exception occurs. Salvar_MDFe ignores the result.
+    ''' Returns True once every insert has been issued, whatever each one affected. An exception
+    ''' is passed on to Salvar_MDFe, which stores it in Erro and returns 0.
     ''' </summary>
     Private Function Salvar_MDFe_NFe_Referenciado(IdMDFE As Integer, Lista As List(Of NFe)) As Boolean
         Dim Retorno As Boolean = False
@@ -428,7 +429,7 @@ Public Class AdoMDFe
             Next
             Retorno = True
         Catch ex As Exception
-
+            Throw
         End Try
         Return Retorno
     End Function
@@ -479,7 +480,7 @@ Public Class AdoMDFe
 
 
             Sql &= SqlFrom & SqlCondicao
-            Dim Reader As IDataReader = ClAcesso.ObtemDataRead(Sql, False)
+            Using Reader As IDataReader = ClAcesso.ObtemDataRead(Sql, False)
             Dim Item As New NotaFiscal_MDFe()
             ' A new object is created for every row. Reusing one instance would fill the list with
             ' references to the same object holding the last row's values.
@@ -499,6 +500,7 @@ Public Class AdoMDFe
 
             End While
             Reader.Close()
+            End Using
             ' Sorted by manifest number in descending order, highest first.
             ListComposite.Sort(Function(P1, P2) (P2.NumeroNF.CompareTo(P1.NumeroNF)))
         Catch ex As Exception
@@ -553,7 +555,7 @@ Public Class AdoMDFe
                 End If
             End If
             Sql &= SqlFrom & SqlCondicao
-            Dim Reader As IDataReader = ClAcesso.ObtemDataRead(Sql, False)
+            Using Reader As IDataReader = ClAcesso.ObtemDataRead(Sql, False)
             Dim Item As New NotaFiscal_MDFe()
             While Reader.Read()
                 Item = New NotaFiscal_MDFe
@@ -634,6 +636,7 @@ Public Class AdoMDFe
 
             End While
             Reader.Close()
+            End Using
 
         Catch ex As Exception
 
