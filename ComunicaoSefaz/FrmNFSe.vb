@@ -964,7 +964,7 @@ Partial Public Class FrmNFSe
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation, "Atenção")
         End Try
     End Sub
 

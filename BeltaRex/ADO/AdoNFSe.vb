@@ -163,9 +163,9 @@ Namespace ADO
                 Ssql += " where Id=" & List.Id
                 ClAcesso.ExecutaSql(Ssql, False)
             Catch ex As Exception
-
+                Throw
             End Try
-            ' The caller's Id is returned whatever the update's outcome.
+            ' The caller's Id is returned when the update completes.
             Return List.Id
         End Function
 
@@ -294,7 +294,7 @@ Namespace ADO
                 ' Results are ordered in memory by DPS number, highest first.
                 Lista.Sort(Function(P1, P2) P2.Numero.CompareTo(P1.Numero))
             Catch ex As Exception
-
+                Throw
             End Try
 
             Return Lista
@@ -395,7 +395,7 @@ Namespace ADO
                 Loop
                 DR.Close()
             Catch ex As Exception
-
+                Throw
             End Try
 
             Return Lista
