@@ -49,6 +49,7 @@ Public Class AdoNSU
                 Retorno = True
             End If
         Catch ex As Exception
+            Call New ControleErro().ErroOcorrido("BeltaRex", "AdoNSU", ex.Message, Sql, "Alterar")
 
         Finally
             Try
@@ -83,6 +84,7 @@ Public Class AdoNSU
                 Retorno = True
             End If
         Catch ex As Exception
+            Call New ControleErro().ErroOcorrido("BeltaRex", "AdoNSU", ex.Message, Sql, "Incluir")
 
         Finally
             Try
@@ -110,12 +112,14 @@ Public Class AdoNSU
             ' nolock reads without waiting on locks, so uncommitted values can be returned.
             Sql = "Select * From NSU (nolock)"
             Dim _Drd As IDataReader = ClAcesso.ObtemDataRead(Sql, False)
-            ' If the query fails, the caller gets an empty NSU.
+            ' If the query fails, the error is logged and passed on to the caller.
             Retorno = CriaLista(_Drd)
             If Not ClAcesso.TransacaoEstaAtiva Then
                 _Drd.Dispose()
             End If
         Catch ex As Exception
+            Call New ControleErro().ErroOcorrido("BeltaRex", "AdoNSU", ex.Message, Sql, "Lista")
+            Throw
 
         Finally
             Try
