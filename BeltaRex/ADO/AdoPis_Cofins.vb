@@ -40,6 +40,7 @@ Public Class AdoPis_Cofins
     Public Function Lista_CST(ByVal CST As String) As List(Of Pis_Cofins)
         Dim retorno As New List(Of Pis_Cofins)
         Dim sSql As String = ""
+        Dim dr As IDataReader = Nothing
         Try
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = IIf(Gl_NomeProjeto IsNot Nothing, Gl_NomeProjeto, Utilitarios.NomeProjeto)
@@ -51,7 +52,7 @@ Public Class AdoPis_Cofins
             If (CST.Length > 0) Then
                 sSql &= " Where CST='" & TrataAspas(CST) & "'"
             End If
-            Dim dr As IDataReader = ClAcesso.ObtemDataRead(sSql, False)
+            dr = ClAcesso.ObtemDataRead(sSql, False)
             Do While dr.Read()
                 Dim List As New Pis_Cofins
 
@@ -66,9 +67,17 @@ Public Class AdoPis_Cofins
 
             Loop
         Catch ex As Exception
-
+            Dim xEx As New LordeRio.ControleErro
+            Call xEx.ErroOcorrido("BeltaRex",
+                                  "AdoPis_Cofins",
+                                  ex.Message,
+                                  sSql,
+                                  "Lista_CST")
         Finally
             Try
+                If dr IsNot Nothing Then
+                    dr.Close()
+                End If
                 If (ClAcesso.TransacaoEstaAtiva = False) Then
                     ClAcesso.Dispose()
                 End If
@@ -106,8 +115,8 @@ Public Class AdoPis_Cofins
             ClAcesso.SistemaImplementado = IIf(Gl_SistemaImplementado IsNot Nothing, Gl_SistemaImplementado, Utilitarios.SistemaImplementado)
 
             Afetados = ClAcesso.ExecutaSql(sSql, False, 0, False)
-            ' The result reflects only this update; the produtoimposto update below never changes
-            ' it.
+            ' The result reflects this update; a failure of the produtoimposto update below makes
+            ' it False.
             If Afetados <> 0 Then
                 retorno = True
             End If
@@ -118,13 +127,19 @@ Public Class AdoPis_Cofins
             sSql &= "AliquotaConfins=" & List.AliquotaCofins.ToString.Replace(",", ".")
             ' Matches products whose tax situation text starts with the code followed by " - ".
             ' For example, CST 01 matches "01 - ..." but not "010 - ...". This runs even when no
-            ' Pis_Cofins row matched. An error here is caught and leaves the True already set.
+            ' Pis_Cofins row matched. An error here is caught, logged and makes the result False.
             sSql &= " Where SituacaoTributariaConfins like '" & TrataAspas(List.CST) & " - %'"
 
             Afetados = ClAcesso.ExecutaSql(sSql, False, 0, False)
 
         Catch ex As Exception
-
+            retorno = False
+            Dim xEx As New LordeRio.ControleErro
+            Call xEx.ErroOcorrido("BeltaRex",
+                                  "AdoPis_Cofins",
+                                  ex.Message,
+                                  sSql,
+                                  "Atualiza_Aliquota_Pis_Cofins")
         Finally
             Try
                 If (ClAcesso.TransacaoEstaAtiva = False) Then
