@@ -74,10 +74,12 @@ Public Class AdoSerie
                 n.NumeroNF = dbr("NumeroNF")
                 RetornoLista.Add(n)
             End While
+            dbr.Close()
         Catch ex As Exception
+            Call New ControleErro().ErroOcorrido("BeltaRex", "AdoSerie", ex.Message, Sql, "RecuperaNumeroNF")
         Finally
             ' The connection is disposed only when no transaction is active, so a transaction
-            ' opened elsewhere keeps it open. Only failures while disposing are logged.
+            ' opened elsewhere keeps it open.
             Try
                 If Not ClAcesso.TransacaoEstaAtiva Then
                     ClAcesso.Dispose()
@@ -121,7 +123,9 @@ Public Class AdoSerie
                 n.NumeroNF = dbr("NumeroNF")
                 RetornoLista.Add(n)
             End While
+            dbr.Close()
         Catch ex As Exception
+            Call New ControleErro().ErroOcorrido("BeltaRex", "AdoSerie", ex.Message, Sql, "Lista")
         Finally
             Try
                 If Not ClAcesso.TransacaoEstaAtiva Then
