@@ -61,9 +61,11 @@ Public Class AdoTEFConfig
                 Excluir = True
             End If
         Catch ex As Exception
+            Dim Controle = New CytanexControleErros.ControleErro
+            Controle.ErroOcorrido(GlNomeProjeto, NameOf(AdoTEFConfig), ex.Message, Sql, NameOf(Excluir))
         Finally
             ' The connection is disposed only when no transaction is active, so a caller's open
-            ' transaction keeps it. Only a failure while disposing reaches the error log. An
+            ' transaction keeps it. Failures in the body and while disposing reach the error log. An
             ' exception in the body leaves the result as it was at that point.
             Try
                 If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.Dispose()
@@ -85,12 +87,6 @@ Public Class AdoTEFConfig
             ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(UtilNFe.Gl_SistemaImplementado IsNot Nothing, UtilNFe.Gl_SistemaImplementado, Utilitarios.SistemaImplementado)
-
-            ' Every row is deleted before the insert, so the table keeps a single configuration
-            ' row, and Pesquisar treats the first row as the terminal's settings.
-            Sql = "Delete FROM TblTEFConfig"
-            Afetados = ClAcesso.ExecutaSql(Sql, False, 0, False)
-
 
             ' Columns and values are positional and must stay in the same order. ImprimirInsumo
             ' takes ImprimirInsumos. ModoAutoComEstoque takes Emitir_Somente_Produto_Com_Estoque.
@@ -147,10 +143,17 @@ Public Class AdoTEFConfig
             Sql &= TEF.Emitir_Somente_Produto_Com_Estoque & ","
             Sql &= TEF.Permitir_Emitir_Com_Estoque_Existente & ","
             Sql &= TEF.UtilizaTEF & ")"
+            Dim SqlInsert As String = Sql
+
+            ' Every row is deleted before the insert, so the table keeps a single configuration
+            ' row, and Pesquisar treats the first row as the terminal's settings.
+            Sql = "Delete FROM TblTEFConfig"
+            Afetados = ClAcesso.ExecutaSql(Sql, False, 0, False)
+            Sql = SqlInsert
             Afetados = ClAcesso.ExecutaSql(Sql, False, 0, False)
 
-            ' The return value reflects only the TblTEFConfig insert. A failure in the
-            ' Configuracao step below still leaves Gravar as True.
+            ' The return value reflects the TblTEFConfig insert. An exception in the
+            ' Configuracao step below returns False.
             If Afetados > 0 Then
 
                 Gravar = True
@@ -217,6 +220,9 @@ Public Class AdoTEFConfig
             Afetados = ClAcesso.ExecutaSql(Sql, False, 0, False)
 
         Catch ex As Exception
+            Dim Controle = New CytanexControleErros.ControleErro
+            Controle.ErroOcorrido(GlNomeProjeto, NameOf(AdoTEFConfig), ex.Message, Sql, NameOf(Gravar))
+            Gravar = False
         Finally
             Try
                 If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.Dispose()
@@ -333,6 +339,8 @@ Public Class AdoTEFConfig
 
 
         Catch ex As Exception
+            Dim Controle = New CytanexControleErros.ControleErro
+            Controle.ErroOcorrido(NameOf(BeltaRex), NameOf(AdoTEFConfig), ex.Message, Sql, NameOf(Pesquisar))
         Finally
             Try
                 If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.Dispose()
@@ -417,18 +425,19 @@ Public Class AdoTEFConfig
                     Dim NumArq As Integer
                     NumArq = FreeFile()
                     FileOpen(NumArq, caminho, OpenMode.Input)
-
-                    Dim itemArray As String()
-                    ' Each line must have the form Terminal|Serie, and every line overwrites the
-                    ' previous one, so the last line wins. A line without "|" throws, which also
-                    ' skips the defaults below.
-                    Do Until EOF(NumArq)
-                        itemArray = LineInput(NumArq).Split("|"c)
-                        Lista(0).Terminal = itemArray(0).Trim
-                        Lista(0).SerieTerminal = itemArray(1).Trim
-                    Loop
-
-                    FileClose(NumArq)
+                    Try
+                        Dim itemArray As String()
+                        ' Each line must have the form Terminal|Serie, and every line overwrites the
+                        ' previous one, so the last line wins. A line without "|" throws, which also
+                        ' skips the defaults below.
+                        Do Until EOF(NumArq)
+                            itemArray = LineInput(NumArq).Split("|"c)
+                            Lista(0).Terminal = itemArray(0).Trim
+                            Lista(0).SerieTerminal = itemArray(1).Trim
+                        Loop
+                    Finally
+                        FileClose(NumArq)
+                    End Try
                 End If
                 With Lista(0)
                     ' Turns Nothing into "" so the Length checks below do not throw when the file
