@@ -142,7 +142,6 @@ Namespace ADO
                         Else
                             atual.Tef_Inicio_Ambiente_Teste = ""
                         End If
-                        atual.Tef_Inicio_Ambiente_Teste = .Item("Inicio_Ambiente_Teste").ToString
                         atual.Tef_CodLoja = .Item("CodLoja").ToString
                         atual.Tef_EmpresaCnpj = .Item("EmpresaCnpj").ToString
                         atual.Tef_SoftwareHouseCnpj = .Item("SoftwareHouseCnpj").ToString
@@ -165,6 +164,7 @@ Namespace ADO
 
                         List.Add(atual)
                     End While
+                    .Close()
 
                 End With
 
