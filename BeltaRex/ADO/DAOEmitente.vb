@@ -16,7 +16,7 @@ Public Class DAOEmitente
         SistemaImplementado = UtilNFe.Gl_SistemaImplementado
     End Sub
     Public Function RecuperaDadosEmitente(Optional CaminhoAplicacao As String = "", Optional _Sigla As String = "") As List(Of Emitente)
-        Return FabricaEmitente.CriaEmitente.RecuperaDadosEmitente("", "")
+        Return FabricaEmitente.CriaEmitente.RecuperaDadosEmitente(CaminhoAplicacao, _Sigla)
     End Function
 
     Public Function Salva_Municipio_Conveniado() As Boolean
