@@ -7,9 +7,9 @@ Imports Dapper
 ''' transaction in the constructor, and every method runs inside that transaction.
 ''' </summary>
 Public Class ADOCSTNovoRegimeRepository
-    Implements IADOCSTNovoRegimeRepository
+    Implements IADOCSTNovoRegimeRepository, IDisposable
     ''' <summary>
-    ''' Failures are logged and raised through the public ErroOcorrido event rather than rethrown.
+    ''' Failures are logged and raised through the public ErroOcorrido event, then rethrown.
     ''' </summary>
     Public Sub InciciaAcessoBase()
         Try
@@ -22,6 +22,7 @@ Public Class ADOCSTNovoRegimeRepository
         Catch ex As Exception
             Call New CytanexControleErros.ControleErro().ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " & ex.Message)
+            Throw
         End Try
 
     End Sub
@@ -189,5 +190,10 @@ Public Class ADOCSTNovoRegimeRepository
         ' Returns True even when no row had this Identificacao.
         Return True
     End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _trans.Dispose()
+        _conn.Dispose()
+    End Sub
 
 End Class
