@@ -89,6 +89,7 @@ Public Class ADODifalPadraoRepository
             Dim CErro As New ControleErro()
             CErro.ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " & ex.Message)
+            If ClAcesso Is Nothing Then Throw
         End Try
     End Sub
 
@@ -122,6 +123,9 @@ Public Class ADODifalPadraoRepository
         For Each Coluna In New String() {"CstPisCofins", "AliquotaPis", "AliquotaCofins"}
 
             If Not ColunaExiste(Coluna) Then
+                If _trans IsNot Nothing AndAlso _trans.Connection IsNot Nothing Then
+                    Throw New InvalidOperationException("Alteracao da tabela DifalPadrao nao pode rodar com uma transacao pendente.")
+                End If
                 Using Comando = NovoComando($"ALTER TABLE DifalPadrao {ComandoSql} {Coluna} {If(Coluna = "CstPisCofins", TipoTexto, TipoValor)}")
                     Comando.ExecuteNonQuery()
                 End Using
@@ -661,6 +665,7 @@ Public Class ADODifalPadraoRepository
             Catch
                 ' ignore
             End Try
+            Throw
         Finally
             ' Only the legacy connection is closed. An injected connection stays open for its
             ' owner.
