@@ -366,7 +366,7 @@ Public Class ADOImpostoGeralRepository
         ' other command may run on _conn between Executa and this call.
         Select Case _tipoBanco
             Case BancoMySql : sqlId = "SELECT LAST_INSERT_ID()"
-            Case BancoSqlServer : sqlId = "SELECT SCOPE_IDENTITY()"
+            Case BancoSqlServer : sqlId = "SELECT @@IDENTITY"
             Case Else : sqlId = "SELECT @@IDENTITY"
         End Select
 
