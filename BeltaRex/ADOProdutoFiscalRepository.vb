@@ -112,7 +112,13 @@ Public Class ADOProdutoFiscalRepository
         ' TabelaDoSistema, and colunaUnidade and unidadePorCodigo are ignored.
         Dim padrao As Boolean = String.IsNullOrWhiteSpace(tabela) OrElse String.IsNullOrWhiteSpace(chave)
         If padrao Then
-            Dim sb = TabelaDoSistema(Nothing)
+            Dim sb As (tabela As String, chave As String, col As String, porCodigo As Boolean)
+            Try
+                sb = TabelaDoSistema(Nothing)
+            Catch
+                If _donoDaConexao Then Dispose()
+                Throw
+            End Try
             _tabela = sb.Item1
             _chave = sb.Item2
             _colunaUnidade = sb.Item3
