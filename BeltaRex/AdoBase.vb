@@ -125,7 +125,7 @@ Public MustInherit Class AdoBase
 	''' </summary>
 	''' <remarks>Método proprietário da Classe AdoBase, então não use nas classes derivadas.</remarks>
 	Public Sub Commit()
-		' Commit does not pass its errors to the caller. Whatever happens, the connection is
+		' Commit passes its errors to the caller after rolling back. Whatever happens, the connection is
 		' closed in Finally.
 		Try
 			If Me.Conexao Is Nothing Then
@@ -147,6 +147,7 @@ Public MustInherit Class AdoBase
 
 			Catch
 			End Try
+			Throw
 		Finally
 
 			' The connection is closed whether the commit succeeded or not.
