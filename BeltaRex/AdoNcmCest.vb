@@ -173,7 +173,13 @@ Public Class AdoNcmCest
         Dim Acesso = Me.Acesso
         ' Read before the Delete below, which wipes every stored CEST; without this map, rows
         ' imported without a CEST would lose the one the NCM already had.
-        Dim CestGuardado = CestGravadoPorNcm()
+        Dim CestGuardado As Dictionary(Of String, String)
+        Try
+            CestGuardado = CestGravadoPorNcm()
+        Catch ex As Exception
+            erro = ex.Message
+            Return 0
+        End Try
         Dim Gravados As Integer = 0
 
         Try
@@ -368,7 +374,8 @@ Public Class AdoNcmCest
                 End If
             End Using
         Catch
-            ' tabela ainda não criada
+            ' a falha na leitura sobe para quem chamou
+            Throw
         End Try
 
         Return Cests
