@@ -15,8 +15,7 @@ Public Class AdoResponsavelTecnico
     Public Property Erro As String
 
     ''' <summary>
-    ''' On any failure the list comes back empty, so an empty result does not prove the table is
-    ''' empty.
+    ''' On any failure the list comes back empty and Erro holds the cause.
     ''' </summary>
     Public Function Lista() As List(Of ResponsavelTecnico)
         Dim ListaRetorno As New List(Of ResponsavelTecnico)
@@ -28,6 +27,7 @@ Public Class AdoResponsavelTecnico
             ListaRetorno = CriaLista(Dr)
 
         Catch ex As Exception
+            Erro = ex.Message
         End Try
         Return ListaRetorno
     End Function
@@ -51,6 +51,7 @@ Public Class AdoResponsavelTecnico
                 Lista.Add(item)
             Next
         Catch ex As Exception
+            Erro = ex.Message
         End Try
         Return Lista
     End Function
@@ -79,6 +80,7 @@ Public Class AdoResponsavelTecnico
             If ClAcesso.ExecutaSql(StrSql) > 0 Then Resp = True
 
         Catch ex As Exception
+            Erro = ex.Message
         End Try
         Return Resp
     End Function
@@ -105,6 +107,7 @@ Public Class AdoResponsavelTecnico
                 If ClAcesso.ExecutaSql(StrSql) > 0 Then Resp = True
 
             Catch ex As Exception
+                Erro = ex.Message
             End Try
         End If
 
