@@ -18,8 +18,7 @@ Public Class AdocClassRepository
 
     ''' <summary>
     ''' The connection opens and one transaction starts on construction; every method of this
-    ''' instance runs inside it. If InciciaAcessoBase failed, ClAcesso is Nothing and the next line
-    ''' throws.
+    ''' instance runs inside it. If InciciaAcessoBase fails, its error is passed on from here.
     ''' </summary>
     Sub New()
         InciciaAcessoBase()
@@ -28,8 +27,8 @@ Public Class AdocClassRepository
     End Sub
 
     ''' <summary>
-    ''' Errors are logged and swallowed here. When run from New no handler can be attached yet, so
-    ''' ErroOcorrido reaches nobody and only ControleErro records the failure.
+    ''' Errors are logged, raised through ErroOcorrido, then rethrown. When run from New no handler
+    ''' can be attached yet, so ErroOcorrido reaches nobody.
     ''' </summary>
     Public Sub InciciaAcessoBase()
         Try
@@ -42,6 +41,7 @@ Public Class AdocClassRepository
             Dim cErr As New ControleErro
             cErr.ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " & ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -103,7 +103,7 @@ Public Class AdocClassRepository
                                 [dFimVig],
                                 DataAtualizacao
                              FROM cClass
-                             WHERE [Identificação] = @Id"
+                             WHERE [Identificacao] = @Id"
         ' Returns Nothing when no row matches the id.
         Return _conn.QueryFirstOrDefault(Of cClass)(sql, New With {.Id = id}, transaction:=_trans)
     End Function
@@ -194,13 +194,13 @@ Public Class AdocClassRepository
                                 [dIniVig] = @dIniVig,
                                 [dFimVig] = @dFimVig,
                                 [DataAtualizacao] = @DataAtualizacao
-                             WHERE [Identificação] = @Identificacao"
+                             WHERE [Identificacao] = @Identificacao"
         Return _conn.Execute(sql, item, transaction:=_trans) <> 0
     End Function
 
     Public Function Excluir(id As Integer) As Boolean Implements IAdocClassRepository.Excluir
         ' Returns False when no row has that id.
-        Dim sql = "DELETE FROM cClass WHERE [Identificação] = @Id"
+        Dim sql = "DELETE FROM cClass WHERE [Identificacao] = @Id"
         Return _conn.Execute(sql, New With {.Id = id}, transaction:=_trans) <> 0
     End Function
 
