@@ -61,6 +61,7 @@ Public Class ArquivoFenravanAccess
                 Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.VarChar, .Value = ArquivoXML.NumeroNF})
                 Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.Integer, .Value = CType(ArquivoXML.Operacao, Integer)})
                 Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.Integer, .Value = ArquivoXML.NumeroEvento})
+                If Transaction IsNot Nothing Then Comando.Transaction = Transaction
 
                 Cont = Comando.ExecuteNonQuery()
             End Using
@@ -164,7 +165,7 @@ Public Class ArquivoFenravanAccess
                         Else
                             Arquivos.Data = ""
                         End If
-                        Arquivos.NumeroNF = If(String.IsNullOrWhiteSpace(dr("NF")), "", dr("NF").ToString)
+                        Arquivos.NumeroNF = If(IsDBNull(dr("NF")) OrElse String.IsNullOrWhiteSpace(dr("NF").ToString), "", dr("NF").ToString)
                         Arquivos.Operacao = If(IsDBNull(dr("Tipo")), 0, Convert.ToInt32(dr("Tipo")))
                         Arquivos.NumeroEvento = If(IsDBNull(dr("evento")), 0, Convert.ToInt32(dr("evento")))
                         Lista.Add(Arquivos)
@@ -203,9 +204,8 @@ Public Class ArquivoFenravanAccess
             Using Comando As New OleDbCommand(SqlExec, ClAcesso.ConexaoBase)
                 Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.LongVarBinary, .Value = bArquivo})
                 Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.Date, .Value = CDate(ArquivoXML.Data)})
-                ' Here NumeroNF is bound as an Integer. A non-numeric value throws, and the method
-                ' then returns False.
-                Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.Integer, .Value = CInt(ArquivoXML.NumeroNF)})
+                ' Here NumeroNF is bound as VarChar, the same way as in Incluir.
+                Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.VarChar, .Value = ArquivoXML.NumeroNF})
                 Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.Integer, .Value = CType(ArquivoXML.Operacao, Integer)})
                 Comando.Parameters.Add(New OleDbParameter() With {.OleDbType = OleDbType.Integer, .Value = ArquivoXML.NumeroEvento})
                 ' The last "?" is the WHERE key and must remain the final parameter.
