@@ -14,6 +14,8 @@ Module Barcode
 
         printPreview.Document = documento
         printPreview.ShowDialog()
+        printPreview.Dispose()
+        documento.Dispose()
     End Sub
 
 End Module
