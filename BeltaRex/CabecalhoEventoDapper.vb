@@ -105,7 +105,7 @@ Public Class CabecalhoEventoDapper
             ' Arquivo is stored as UTF-16 bytes, so readers must decode it with Encoding.Unicode.
             p.Add("@Arquivo", System.Text.Encoding.Unicode.GetBytes(Cabecalho.Arquivo))
             p.Add("@ChaveAcesso", Cabecalho.ChaveAcesso)
-            p.Add("@Emissao", Format(CDate(Cabecalho.Emissao), "yyyy/MM/dd"))
+            p.Add("@Emissao", Format(CDate(Cabecalho.Emissao), "yyyy-MM-dd"))
             p.Add("@cStat", Cabecalho.cStat)
             p.Add("@Protocolo", Cabecalho.Protocolo)
             p.Add("@RespostaSefaz", Cabecalho.RespostaSefaz)
