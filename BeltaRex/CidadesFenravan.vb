@@ -72,6 +72,8 @@ Public Class CidadesFenravan
             Loop
 
         Catch ex As Exception
+            Itens.Clear()
+            RaiseEvent AdoCliente_Erro(ex.Message)
 
 
         Finally
