@@ -20,6 +20,7 @@ Inherits AdoBase
 
     Public Function Pesquisa_Cidades(Id As Integer, Optional Estado As String = "", Optional Cidade As String = "") As List(Of Percistencia.Cidade) Implements ICidades.Pesquisa_Cidades
         Dim Percistencia As New List(Of Percistencia.Cidade)
+        Erro = ""
         Try
             ' WHERE 1=1 lets each optional filter below simply append " AND ...".
             Dim sqlStr As String = "SELECT Cod AS Codigo, Nome, Estado, CodigoIBGEEstado AS IBGEEstado, CodigoIBGEMunicipio AS IBGECidade FROM Alid005 WHERE 1=1"
