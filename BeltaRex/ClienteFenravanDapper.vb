@@ -302,19 +302,18 @@ Public Class ClienteFenravanDapper
 
             For Each municipio In municipios
                 Dim nomeMunicipio = municipio.Municipio.ToString()
-                ' Matching uses the name alone, compared in upper case, and takes the first row in
-                ' cod order. Two municipalities with the same name in different states therefore
-                ' resolve to the same alid005 row.
-                Dim cidadeEncontrada = cidades.FirstOrDefault(Function(c) c.nome.ToString().ToUpper = nomeMunicipio.ToUpper)
+                Dim ufMunicipio = municipio("Unidade Federativa").ToString()
+                ' Matching uses the name and the state (or a city with no state yet), compared in
+                ' upper case, and takes the first row in cod order.
+                Dim cidadeEncontrada = cidades.FirstOrDefault(Function(c) c.nome.ToString().ToUpper = nomeMunicipio.ToUpper AndAlso (Convert.ToString(c.estado).Trim.Length = 0 OrElse Convert.ToString(c.estado).ToUpper = ufMunicipio.ToUpper))
 
                 If cidadeEncontrada IsNot Nothing Then
                     ' Atualiza tbCidade com codigo e estado
                     Dim sqlUpdate As String = "UPDATE alid005 SET ESTADO = @estado, CodigoIBGEMunicipio = @codMun, CodigoIBGEEstado = @codUF WHERE cod = @cod"
-                    ' CodigoIBGEEstado is written as "1" whatever the state.
                     _conn.Execute(sqlUpdate, New With {
                     .estado = municipio("Unidade Federativa").ToString(),
                     .codMun = municipio("Codigo do Municipio").ToString(),
-                    .codUF = "1",
+                    .codUF = Left(municipio("Codigo do Municipio").ToString(), 2),
                     .cod = cidadeEncontrada.cod
                 }, _trans)
                 Else
@@ -329,7 +328,7 @@ Public Class ClienteFenravanDapper
                     _conn.Execute(sqlInsert, New With {
                     .estado = municipio("Unidade Federativa").ToString(),
                     .codMun = municipio("Codigo do Municipio").ToString(),
-                    .codUF = "1",
+                    .codUF = Left(municipio("Codigo do Municipio").ToString(), 2),
                     .cod = novoCod,
                     .nome = nomeMunicipio
                 }, _trans)
