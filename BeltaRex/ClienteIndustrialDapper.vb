@@ -103,19 +103,19 @@ Public Class ClienteIndustrialDapper
 
     ''' <summary>
     ''' Fills state and municipality codes into cidade from the Municipios table, matching on name
-    ''' only. Cities with no matching municipality are left unchanged. CodigoIBGEEstado is always
-    ''' written as "1". An exception stops the loop, but the updates already made remain in the
-    ''' caller's transaction.
+    ''' only. Cities with no matching municipality are left unchanged. CodigoIBGEEstado is written
+    ''' as the first two digits of the municipality code. An exception stops the loop, but the
+    ''' updates already made remain in the caller's transaction.
     ''' </summary>
     Sub AcertaTbCidade_Selvinix() Implements Icliente.AcertaTbCidade_Selvinix
 
         Try
             Cursor.Current = Cursors.WaitCursor
 
-            Dim sql As String = "SELECT cod, nome, estado FROM cidade ORDER BY cod"
+            Dim sql As String = "SELECT CodIGO, nome, estado FROM cidade ORDER BY CodIGO"
 
-            ' Ordered by cod, so when two cities share a name, FirstOrDefault below always picks
-            ' the one with the lowest cod.
+            ' Ordered by CodIGO, so when two cities share a name, FirstOrDefault below always picks
+            ' the one with the lowest CodIGO.
             Dim listaCidades = _conn.Query(Of Cidade)(sql, transaction:=_trans).ToList()
 
 
@@ -132,10 +132,10 @@ Public Class ClienteIndustrialDapper
                 Dim encontrada = listaCidades.FirstOrDefault(Function(c) c.Nome.ToUpper() = nomeMunic.ToUpper)
                 If encontrada IsNot Nothing Then
                     Dim sql_2 = "UPDATE cidade SET ESTADO = @estado, CodigoIBGEMunicipio = @codMun, " &
-                        "CodigoIBGEEstado = @codUF WHERE cod = @cod"
+                        "CodigoIBGEEstado = @codUF WHERE CodIGO = @cod"
                     ' These column names contain spaces, so they are read by key instead of as
                     ' members of the dynamic row.
-                    _conn.Execute(sql_2, New With {.estado = item("Unidade Federativa").ToString(), .codMun = item("Codigo do Municipio").ToString, .codUF = "1", .cod = encontrada.Codigo}, _trans)
+                    _conn.Execute(sql_2, New With {.estado = item("Unidade Federativa").ToString(), .codMun = item("Codigo do Municipio").ToString, .codUF = Left(item("Codigo do Municipio").ToString, 2), .cod = encontrada.Codigo}, _trans)
                 End If
             Next
             ' The cursor is reset on both the success and the exception path. Keep both resets if
