@@ -34,39 +34,39 @@ Public Class ClienteSelvinixDapper
             For Each i As Cliente In dados
 
                 Dim item As New Cliente
-                Dim v As String = i.Codigo.ToString & " - " & i.Nome.ToString
+                Dim v As String = "" & i.Codigo & " - " & i.Nome
 
                 ' Round-trips through Long, so "00042" becomes "42". A non-numeric code throws
                 ' here.
                 item.Codigo = CStr(CLng(i.Codigo))
-                item.Nome = i.Nome.ToString
-                item.CNPJ = i.CNPJ.ToString
-                item.CPF = i.CPF.ToString
-                item.Bairro = i.Bairro.ToString
-                item.CEP = i.CEP.ToString
+                item.Nome = "" & i.Nome
+                item.CNPJ = "" & i.CNPJ
+                item.CPF = "" & i.CPF
+                item.Bairro = "" & i.Bairro
+                item.CEP = "" & i.CEP
                 item.Suframa = ""
-                item.Estado = i.Estado.ToString
-                item.Numero = i.Numero.ToString
-                item.Endereco = i.Endereco.ToString
-                item.Complemento = i.Complemento.ToString
-                item.CEP = i.CEP.ToString
-                item.InscricaoEstaduas = i.InscricaoEstaduas.ToString
-                item.LimiteCredito = If(IsNumeric(i.LimiteCredito.ToString), i.LimiteCredito.ToString, 0)
-                item.LimiteUtilizado = If(IsNumeric(i.LimiteUtilizado.ToString), i.LimiteUtilizado.ToString, 0)
-                item.Telefone = i.Telefone.ToString
-                item.Cidade = If(i.Cidade.ToString, "")
+                item.Estado = "" & i.Estado
+                item.Numero = "" & i.Numero
+                item.Endereco = "" & i.Endereco
+                item.Complemento = "" & i.Complemento
+                item.CEP = "" & i.CEP
+                item.InscricaoEstaduas = "" & i.InscricaoEstaduas
+                item.LimiteCredito = If(IsNumeric("" & i.LimiteCredito), "" & i.LimiteCredito, 0)
+                item.LimiteUtilizado = If(IsNumeric("" & i.LimiteUtilizado), "" & i.LimiteUtilizado, 0)
+                item.Telefone = "" & i.Telefone
+                item.Cidade = "" & i.Cidade
                 item.Pais = "BRASIL"
-                item.Email = i.Email.ToString
+                item.Email = "" & i.Email
                 ' Trimmed, case-insensitive match; only this one value is rewritten, and every
                 ' other contributor type passes through as stored.
-                If i.TipoContribuinte.ToString.Trim.ToUpper = "3 - Não Contribuinte".ToUpper Then
+                If ("" & i.TipoContribuinte).Trim.ToUpper = "3 - Não Contribuinte".ToUpper Then
                     item.TipoContribuinte = "9 - Não Contribuinte"
                 Else
-                    item.TipoContribuinte = i.TipoContribuinte.ToString
+                    item.TipoContribuinte = "" & i.TipoContribuinte
                 End If
-                item.InscricaoSuframa = i.InscricaoSuframa.ToString
-                item.InscricaoMunicipal = i.InscricaoMunicipal.ToString
-                item.EmailFinanceiro = i.EmailFinanceiro.ToString
+                item.InscricaoSuframa = "" & i.InscricaoSuframa
+                item.InscricaoMunicipal = "" & i.InscricaoMunicipal
+                item.EmailFinanceiro = "" & i.EmailFinanceiro
                 item.NaoCobrarBoleto = True
 
                 ' Garantir valores padrão caso estejam vazios ou nulos
@@ -117,8 +117,8 @@ Public Class ClienteSelvinixDapper
             Cursor.Current = Cursors.WaitCursor
 
             ' Carrega todas as cidades do banco Selvinix
-            Dim sqlSelvinix = "SELECT cod, nome, estado FROM alid005 ORDER BY cod"
-            ' Read once before the loop, so rows inserted during the loop are not in this
+            Dim sqlSelvinix = "SELECT cod AS Codigo, nome, estado FROM alid005 ORDER BY cod"
+            ' Read once before the loop; rows inserted during the loop are added to this
             ' list.
             Dim listalidis As List(Of Cidade) = Connection.Query(Of Cidade)(sqlSelvinix, Nothing, Transaction, True).ToList()
 
@@ -141,7 +141,7 @@ Public Class ClienteSelvinixDapper
                     Connection.Execute(updateSql, New With {
                 .estado = municipioRow("Unidade Federativa").ToString(),
                 .codMun = municipioRow("Codigo do Municipio").ToString(),
-                .codUF = "1",
+                .codUF = Left(municipioRow("Codigo do Municipio").ToString(), 2),
                 .cod = cidadeSelvinix.Codigo
             }, Transaction)
                 Else
@@ -154,10 +154,11 @@ Public Class ClienteSelvinixDapper
                     Connection.Execute(insertSql, New With {
                 .estado = municipioRow("Unidade Federativa").ToString(),
                 .codMun = municipioRow("Codigo do Municipio").ToString(),
-                .codUF = "1",
+                .codUF = Left(municipioRow("Codigo do Municipio").ToString(), 2),
                 .cod = novoCod,
                 .nome = nomeMunicipio
             }, Transaction)
+                    listalidis.Add(New Cidade With {.Codigo = novoCod, .Nome = nomeMunicipio})
                 End If
             Next
 
@@ -329,7 +330,7 @@ Public Class ClienteSelvinixDapper
         Try
             ' The cast makes "0009" compare as 9 rather than as text. An empty table yields
             ' Nothing, so the first code is 1.
-            Dim maxCodSql As String = "SELECT MAX(CAST(cod AS INT)) AS MaxCod FROM alid005"
+            Dim maxCodSql As String = "SELECT MAX(CLng(cod)) AS MaxCod FROM alid005"
 
             Dim maxCod As Integer? = Connection.QueryFirstOrDefault(Of Integer?)(maxCodSql, Nothing, Transaction)
             Dim codigo As Integer = If(maxCod.HasValue, maxCod.Value + 1, 1)
