@@ -25,12 +25,12 @@ Public Class ConfiguracaoDapper
                 Dim Configuracao As New Configuracao
                 Configuracao.GravaArquivoXmlLocal = cft.GravaArquivoXmlLocal
                 Configuracao.Homologacao = cft.Homologacao
-                ' A NULL in any of these columns leaves Nothing here. ToString on it then throws,
-                ' which ends the loop through the Catch.
-                Configuracao.LocalArquivoSchema = cft.LocalArquivoSchema.ToString
-                Configuracao.EnderecoSchema = cft.EnderecoSchema.ToString
-                Configuracao.LocalArquivoXML = cft.LocalArquivoXML.ToString
-                Configuracao.LocalArquivoXMLNFe = cft.LocalArquivoXMLNFe.ToString
+                ' A NULL in any of these columns leaves Nothing here. Convert.ToString turns it
+                ' into an empty string, so the row is still read.
+                Configuracao.LocalArquivoSchema = Convert.ToString(cft.LocalArquivoSchema)
+                Configuracao.EnderecoSchema = Convert.ToString(cft.EnderecoSchema)
+                Configuracao.LocalArquivoXML = Convert.ToString(cft.LocalArquivoXML)
+                Configuracao.LocalArquivoXMLNFe = Convert.ToString(cft.LocalArquivoXMLNFe)
 
                 RetConfiguracao.Add(Configuracao)
 
