@@ -52,7 +52,7 @@ Public Class TextBoxCNPJ
         Get
             Try
                 ' Unlike the shared helpers, this property does not trim before normalizing.
-                If String.IsNullOrEmpty(Me.Text) Then Return ""
+                If String.IsNullOrEmpty(Me.Text) OrElse Me.Text = _placeholderText Then Return ""
                 Return ValidadorCNPJAlfanumerico.Normalizar(Me.Text)
             Catch
                 Return ""
@@ -96,7 +96,7 @@ Public Class TextBoxCNPJ
     Public ReadOnly Property IsValid As Boolean
         Get
             Try
-                If String.IsNullOrEmpty(Me.Text) Then Return False
+                If String.IsNullOrEmpty(Me.Text) OrElse Me.Text = _placeholderText Then Return False
                 Return ValidadorCNPJAlfanumerico.AceitarAmbosFormatos(Me.CNPJNormalizado)
             Catch
                 Return False
@@ -118,8 +118,8 @@ Public Class TextBoxCNPJ
     End Property
 
     ''' <summary>
-    ''' The placeholder is written into Text itself, so IsValid and the CNPJ properties read it as
-    ''' content until focus clears it.
+    ''' The placeholder is written into Text itself; IsValid and the CNPJ properties treat it as
+    ''' empty until focus clears it.
     ''' </summary>
     Private Sub AtualizarPlaceholder()
         If String.IsNullOrEmpty(Me.Text) AndAlso Not String.IsNullOrEmpty(_placeholderText) Then
@@ -140,14 +140,15 @@ Public Class TextBoxCNPJ
             End If
 
             ' Converter para maiúsculas (permite letras)
-            If Not String.IsNullOrEmpty(Me.Text) Then
+            If Not String.IsNullOrEmpty(Me.Text) AndAlso Me.Text <> Me.Text.ToUpper() Then
                 ' This assignment raises TextChanged again inside this handler. The nested pass
-                ' finds the text already uppercase, so assigning it once more does not change
-                ' Text.
+                ' finds the text already uppercase and validates it, so this pass stops here.
+                Dim posicao As Integer = Me.SelectionStart
                 Me.Text = Me.Text.ToUpper()
-                ' Reassigning Text moves the caret to the start, so this puts it back at the end
-                ' for typing.
-                Me.SelectionStart = Me.Text.Length
+                ' Reassigning Text moves the caret to the start, so this restores its previous
+                ' position.
+                Me.SelectionStart = posicao
+                Return
             End If
 
             Me.ForeColor = Color.Black
@@ -205,10 +206,11 @@ Public Class TextBoxCNPJ
     Public Sub SetValueAndValidate(pCnpj As String)
         Try
             ' Validation is off during the assignment so the TextChanged pass is skipped, and
-            ' exactly one explicit run follows on the final value.
+            ' one explicit run follows on the final value when validation was enabled.
+            Dim validacaoAnterior As Boolean = _isValidationEnabled
             _isValidationEnabled = False
             Me.Text = pCnpj
-            _isValidationEnabled = True
+            _isValidationEnabled = validacaoAnterior
             ' Nothing is passed for both arguments because the handler reads neither sender nor e.
             ValidarCNPJ_TextChanged(Nothing, Nothing)
         Catch ex As Exception
