@@ -8,7 +8,7 @@ Public Class DAOCfop
     Dim _IdEmpresa As Long
     Private Shared instance As DAOCfop
     Public Shared Function CFOP(idEmpresa As Long) As DAOCfop
-        If instance Is Nothing Then
+        If instance Is Nothing OrElse instance._IdEmpresa <> idEmpresa Then
             instance = New DAOCfop(idEmpresa)
         End If
         Return instance
