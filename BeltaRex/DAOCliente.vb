@@ -148,7 +148,7 @@ Public Class DAOCliente
     End Sub
     Public Sub Abre_Form_Pesquisa_Cliente(ByVal NomeCliente As String, ByVal TxtCodigo As TextBox, ByVal TxtNome As TextBox, ByVal ListCliente As List(Of Percistencia.Cliente), Optional ByVal EFornecedor As Boolean = False)
         Try
-            Dim Frm As New FrmPesquisaCliente
+            Using Frm As New FrmPesquisaCliente
             Frm.Nome_Busca.Text = NomeCliente
             Frm.inicializa(TxtCodigo, TxtNome)
             ' The form receives the supplier choice as the text "SIM" or "NÃO".
@@ -160,6 +160,7 @@ Public Class DAOCliente
             End If
             ' Shown modally, so this returns only after the search form closes.
             Frm.ShowDialog()
+            End Using
         Catch ex As Exception
             Dim ObjError As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim NumeroLinha = Split(ex.ToString.ToUpper, "LINE")
