@@ -6,7 +6,7 @@ Public Class DAOCodigosCFOP
     Dim _IdEmpresa As Long
     Private Shared instance As DAOCodigosCFOP
     Public Shared Function CFOPCod(idEmpresa As Long) As DAOCodigosCFOP
-        If instance Is Nothing Then
+        If instance Is Nothing OrElse instance._IdEmpresa <> idEmpresa Then
             instance = New DAOCodigosCFOP(idEmpresa)
 
         End If
@@ -23,7 +23,7 @@ Public Class DAOCodigosCFOP
         Dim lcParametro As DBParameter
         lcSQL = "Select * From cfop where codigocfop = ?_codigoCFOP  and idempresa = ?_empresa"
         lcParametro = New DBParameter("?_codigoCFOP", System.Data.DbType.String, lcNumeroCFOP)
-        Return SQLConn.Consulta(Of CodigosCFOP)(lcSQL, lcParametro)
+        Return SQLConn.Consulta(Of CodigosCFOP)(lcSQL, lcParametro, New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa))
     End Function
 
 End Class
