@@ -24,8 +24,10 @@ Public Class daocontador
             counter -= 1
             lcContador = counter
             textWriter.Close()
+            Return True
 
         End If
+        Return False
     End Function
 
     Public Function FechaContador(contador As Long, Optional contadorNome As String = Nothing) As Boolean
