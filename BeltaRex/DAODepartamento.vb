@@ -8,7 +8,7 @@ Public Class DAODepartamento
     Dim _IdEmpresa As Long
     Private Shared instance As DAODepartamento
     Public Shared Function Departamento(idEmpresa As Long) As DAODepartamento
-        If instance Is Nothing Then
+        If instance Is Nothing OrElse instance._IdEmpresa <> idEmpresa Then
             instance = New DAODepartamento(idEmpresa)
 
         End If
@@ -33,11 +33,11 @@ Public Class DAODepartamento
         Dim lcParamentro As DBParameter
 
 
-        lcParamentro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
+        Dim lcEmpresa As New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
         lcParamentro = New DBParameter("?_conteudo", DbType.String, "%" & nomeDepartamento & "%")
 
 
-        Return SQLConn.Consulta(Of Departamento)(qryAutoComp, lcParamentro)
+        Return SQLConn.Consulta(Of Departamento)(qryAutoComp, lcEmpresa, lcParamentro)
     End Function
 
 
