@@ -33,7 +33,7 @@ Public Class DAOFornecedor
     End Function
 
     Public Function PesquisaFornecedor_Transportadora(Optional ByVal Codigo As Integer = 0, Optional ByVal Nome As String = "") As List(Of fornecedor)
-        Return fabricafornecedor.Criafornecedor.PesquisaFornecedor_Transportadora(0, "")
+        Return fabricafornecedor.Criafornecedor.PesquisaFornecedor_Transportadora(Codigo, Nome)
     End Function
 
 End Class
