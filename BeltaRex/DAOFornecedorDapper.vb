@@ -306,23 +306,23 @@ Public Class FornecedorIndustrialDapper
             For Each item In dados
                 Dim ObjFor As New fornecedor
                 ObjFor.Codigo = item.Codigo
-                ObjFor.Nome = item.RAZAOSOC.ToString
+                ObjFor.Nome = Convert.ToString(item.RAZAOSOC)
 
-                ObjFor.CNPJ = item.cgc.ToString
-                ObjFor.CPF = item.CPF.ToString
-                ObjFor.Bairro = item.Bairro.ToString
-                ObjFor.CEP = item.CEP.ToString
+                ObjFor.CNPJ = Convert.ToString(item.cgc)
+                ObjFor.CPF = Convert.ToString(item.CPF)
+                ObjFor.Bairro = Convert.ToString(item.Bairro)
+                ObjFor.CEP = Convert.ToString(item.CEP)
 
-                ObjFor.Cidade = item.cidade.ToString
+                ObjFor.Cidade = Convert.ToString(item.cidade)
 
-                ObjFor.Estado = item.estado.ToString
+                ObjFor.Estado = Convert.ToString(item.estado)
 
 
                 ObjFor.Numero = ""
 
 
-                ObjFor.Endereco = item.[END].ToString
-                ObjFor.InscricaoEstaduas = item.INSCEST.ToString
+                ObjFor.Endereco = Convert.ToString(item.[END])
+                ObjFor.InscricaoEstaduas = Convert.ToString(item.INSCEST)
 
 
                 result.Add(ObjFor)
@@ -426,37 +426,37 @@ Public Class FornecedorIndustrialDapper
                 ' Going through CLng drops leading zeros, so "00042" becomes "42". A code that is
                 ' not numeric throws, and the whole list comes back as Nothing.
                 ObjCli.Codigo = CStr(CLng(item.CODIGO.ToString))
-                ObjCli.Nome = item.RAZAOSOC.ToString
+                ObjCli.Nome = Convert.ToString(item.RAZAOSOC)
 
-                ObjCli.CNPJ = item.CGC.ToString
+                ObjCli.CNPJ = Convert.ToString(item.CGC)
                 ' This layout supplies no individual tax number, so CPF is always empty here.
                 ObjCli.CPF = ""
-                ObjCli.Bairro = item.Bairro.ToString
-                ObjCli.CEP = item.CEP.ToString
-                ObjCli.Estado = item.ESTADO.ToString
+                ObjCli.Bairro = Convert.ToString(item.Bairro)
+                ObjCli.CEP = Convert.ToString(item.CEP)
+                ObjCli.Estado = Convert.ToString(item.ESTADO)
 
-                ObjCli.Numero = item.numero.ToString
+                ObjCli.Numero = Convert.ToString(item.numero)
 
-                ObjCli.Complemento = item.Complemento.ToString
-
-
-                ObjCli.Endereco = item.[END].ToString
+                ObjCli.Complemento = Convert.ToString(item.Complemento)
 
 
-                ObjCli.InscricaoEstaduas = item.INSCEST.ToString
+                ObjCli.Endereco = Convert.ToString(item.[END])
+
+
+                ObjCli.InscricaoEstaduas = Convert.ToString(item.INSCEST)
 
                 ObjCli.CodUsuario = ""
                 ObjCli.Pais = "BRASIL"
                 ObjCli.CodigoIBGEPais = "1058"
                 ObjCli.LimiteCredito = 0
                 ObjCli.LimiteUtilizado = 0
-                ObjCli.Telefone = item.FONE1.ToString
-                ObjCli.Email = item.Email.ToString
+                ObjCli.Telefone = Convert.ToString(item.FONE1)
+                ObjCli.Email = Convert.ToString(item.Email)
 
 
                 ' This layout keeps the city code in codcidade. The loop below turns it into a
                 ' name.
-                ObjCli.Cidade = item.codcidade.ToString
+                ObjCli.Cidade = Convert.ToString(item.codcidade)
 
                 result.Add(ObjCli)
             Next
