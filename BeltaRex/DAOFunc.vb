@@ -7,7 +7,7 @@ Public Class DAOFunc
     Dim _IdEmpresa As Long
     Private Shared instance As DAOFunc
     Public Shared Function Func(idEmpresa As Long) As DAOFunc
-        If instance Is Nothing Then
+        If instance Is Nothing OrElse instance._IdEmpresa <> idEmpresa Then
             instance = New DAOFunc(idEmpresa)
 
         End If
@@ -32,11 +32,11 @@ Public Class DAOFunc
         Dim lcParamentro As DBParameter
 
 
-        lcParamentro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
+        Dim lcEmpresa As New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
         lcParamentro = New DBParameter("?_conteudo", DbType.String, "%" & nomeFunc & "%")
 
 
-        Return SQLConn.Consulta(Of Func)(qryAutoComp, lcParamentro)
+        Return SQLConn.Consulta(Of Func)(qryAutoComp, lcEmpresa, lcParamentro)
     End Function
 
 End Class
