@@ -149,8 +149,7 @@ Public Class DAONotaFiscalDapper
 
     Public Function ExcluiItensNfe(ByVal CodigoNfe As String) As Boolean
 
-        FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).ExcluiItensNfe(CodigoNfe)
-        Return Nothing
+        Return FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).ExcluiItensNfe(CodigoNfe)
     End Function
 
     Function Pesquisa_Cliente(ByVal Codigo_Cliente As Long) As List(Of Percistencia.NotaFiscal)
@@ -217,8 +216,10 @@ Public Class DAONotaFiscalDapper
                                  Optional ByVal Rejeitadas As Boolean = False, Optional ByVal SomenteAutorizadas As Boolean = False,
                                  Optional ByVal SomenteInutilizadas As Boolean = False, Optional ByVal SomenteCanceladas As Boolean = False) As List(Of Percistencia.NotaFiscal)
 
-        Me.Erro = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Erro
-        Return FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Pesquisa_Nota_Geral(NumeroNota, CLiente, DataI, dataF, SoNF, Chave, SoNaoCancelada, FalhaComunicacao, Rejeitadas, SomenteAutorizadas, SomenteInutilizadas, SomenteCanceladas)
+        Dim Nota As INotaFiscal = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans)
+        Dim lista As List(Of Percistencia.NotaFiscal) = Nota.Pesquisa_Nota_Geral(NumeroNota, CLiente, DataI, dataF, SoNF, Chave, SoNaoCancelada, FalhaComunicacao, Rejeitadas, SomenteAutorizadas, SomenteInutilizadas, SomenteCanceladas)
+        Me.Erro = Nota.Erro
+        Return lista
     End Function
 
     Public Function Pesquisa_Periodo_Numero_NFe(ByVal NFe_Inicio As Integer, ByVal NFe_Final As Integer) As List(Of Percistencia.NotaFiscal)
