@@ -7,7 +7,7 @@ Public Class DaoIcms
     Dim _IdEmpresa As Long
     Private Shared instance As DaoIcms
     Public Shared Function Icms(idEmpresa As Long) As DaoIcms
-        If instance Is Nothing Then
+        If instance Is Nothing OrElse instance._IdEmpresa <> idEmpresa Then
             instance = New DaoIcms(idEmpresa)
 
         End If
@@ -25,15 +25,15 @@ Public Class DaoIcms
     Private Function BuscaComSQlDireto(ufSelecionada As String) As List(Of Icms)
 
 
-        Dim qryAutoComp = String.Format("SELECT * from icms where uf = ?_uf and IdEmpresa = ?")
+        Dim qryAutoComp = String.Format("SELECT * from icms where uf = ?_uf and IdEmpresa = ?_empresa")
         Dim lcParamentro As DBParameter
 
 
-        lcParamentro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
+        Dim lcEmpresa As New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
         lcParamentro = New DBParameter("?_uf", System.Data.DbType.String, ufSelecionada)
 
 
-        Return SQLConn.Consulta(Of Icms)(qryAutoComp, lcParamentro)
+        Return SQLConn.Consulta(Of Icms)(qryAutoComp, lcEmpresa, lcParamentro)
     End Function
 
 
