@@ -7,7 +7,7 @@ Public Class DaoIcmsUf
     Dim _IdEmpresa As Long
     Private Shared instance As DaoIcmsUf
     Public Shared Function IcmsUF(idEmpresa As Long) As DaoIcmsUf
-        If instance Is Nothing Then
+        If instance Is Nothing OrElse instance._IdEmpresa <> idEmpresa Then
             instance = New DaoIcmsUf(idEmpresa)
 
         End If
@@ -28,15 +28,15 @@ Public Class DaoIcmsUf
     Private Function BuscaComSQlDireto(ufSelecionada As String) As List(Of IcmsUF)
 
 
-        Dim qryAutoComp = String.Format("SELECT * from icmsUF where uf = ?_uf and IdEmpresa =?")
+        Dim qryAutoComp = String.Format("SELECT * from icmsUF where uf = ?_uf and IdEmpresa =?_empresa")
         Dim lcParamentro As DBParameter
 
 
-        lcParamentro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
+        Dim lcEmpresa As New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
         lcParamentro = New DBParameter("?_uf", System.Data.DbType.String, ufSelecionada)
 
 
-        Return SQLConn.Consulta(Of IcmsUF)(qryAutoComp, lcParamentro)
+        Return SQLConn.Consulta(Of IcmsUF)(qryAutoComp, lcEmpresa, lcParamentro)
     End Function
 
 
