@@ -43,16 +43,17 @@ Public Class DAOProduto
         End Get
         Set(value As String)
             ' Assigning a position raises RegistroAtual with the assigned value.
+            _Posicao = value
             RaiseEvent RegistroAtual(value)
         End Set
     End Property
 
     Public Function Estorna_Item_Devolucao(Codigo_Produto As Long, Nf As String, Data As Date, Optional QuantidadeEstornar As Single = 0, Optional Cliente As String = "", Optional Unitario As Decimal = Nothing, Optional item As Integer = 0) As Boolean
-        FabricaProdutos.CriaProdutos.Estorna_Item_Devolucao(Codigo_Produto, Nf, Data, QuantidadeEstornar, Cliente, Unitario, item)
+        Return FabricaProdutos.CriaProdutos.Estorna_Item_Devolucao(Codigo_Produto, Nf, Data, QuantidadeEstornar, Cliente, Unitario, item)
 
     End Function
     Public Function Estorna_ItemFiscal_Devolucao(Codigo_Produto As Long, Nf As String, Data As Date, Optional QuantidadeEstornar As Single = 0, Optional Cliente As String = "", Optional ValorUnitario As Decimal = Nothing) As Boolean
-        FabricaProdutos.CriaProdutos.Estorna_ItemFiscal_Devolucao(Codigo_Produto, Nf, Data, QuantidadeEstornar, Cliente, ValorUnitario)
+        Return FabricaProdutos.CriaProdutos.Estorna_ItemFiscal_Devolucao(Codigo_Produto, Nf, Data, QuantidadeEstornar, Cliente, ValorUnitario)
 
     End Function
 
@@ -110,9 +111,9 @@ Public Class DAOProduto
         Dim LProduto As List(Of Produto)
         LProduto = Nothing
         Try
-            If Cb.ValueMember IsNot Nothing Then
+            If Cb.SelectedValue IsNot Nothing Then
                 TxCodigo.Text = Cb.SelectedValue
-                ' The text is converted implicitly to Long. Empty or non-numeric text throws
+                ' The text is converted implicitly to Long. Non-numeric text throws
                 ' InvalidCastException, which the Catch below logs and shows.
                 LProduto = PesquisaProdutos_Codigo(TxCodigo.Text)
             Else
@@ -184,6 +185,7 @@ Public Class DAOProduto
             Frm.Nome_Busca.Text = NomeProduto
             Frm.inicializa(TxtCodigo, TxtNome)
             Frm.ShowDialog()
+            Frm.Dispose()
         Catch ex As Exception
             Dim ObjError As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim NumeroLinha = Split(ex.ToString.ToUpper, "LINE")
