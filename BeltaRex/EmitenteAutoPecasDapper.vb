@@ -38,23 +38,23 @@ Public Class EmitenteAutoPecasDapper
                 Emi.Codigo = CLng(row.Codigo.ToString())
                 Emi.Nome = row.RAZAO.ToString()
                 Emi.CNPJ = row.CGC.ToString
-                Emi.CPF = "000000000000"
+                Emi.CPF = "00000000000"
                 Emi.Bairro = row.BAIRRO.ToString
                 Emi.CEP = row.CEP.ToString
-                Emi.Complemento = row.Complemento.ToString
-                Emi.Estado = row.ESTADO.ToString
-                Emi.Numero = row.numero.ToString
-                Emi.Endereco = row.ENDERECO.ToString
-                Emi.InscricaoEstaduas = row.InscricaoEstadual.ToString
-                Emi.Fax = row.Fax.ToString
-                Emi.Telefone = row.FONE.ToString
-                Emi.Cidade = row.cidade.ToString
-                Emi.InscricaoMunicipal = row.InscricaoMunicipal.ToString
+                Emi.Complemento = Convert.ToString(row.Complemento)
+                Emi.Estado = Convert.ToString(row.ESTADO)
+                Emi.Numero = Convert.ToString(row.numero)
+                Emi.Endereco = Convert.ToString(row.ENDERECO)
+                Emi.InscricaoEstaduas = Convert.ToString(row.InscricaoEstadual)
+                Emi.Fax = Convert.ToString(row.Fax)
+                Emi.Telefone = Convert.ToString(row.FONE)
+                Emi.Cidade = Convert.ToString(row.cidade)
+                Emi.InscricaoMunicipal = Convert.ToString(row.InscricaoMunicipal)
 
                 Emi.CNAC = ""
-                Emi.Responsavel = row.Responsavel.ToString
-                Emi.CodigoIndentificacaoConvenio = row.CodigoConvenio.ToString
-                Emi.CodigoIdentificacaoNaturezaOpercao = row.CodigoNaturezaInformacao.ToString
+                Emi.Responsavel = Convert.ToString(row.Responsavel)
+                Emi.CodigoIndentificacaoConvenio = Convert.ToString(row.CodigoConvenio)
+                Emi.CodigoIdentificacaoNaturezaOpercao = Convert.ToString(row.CodigoNaturezaInformacao)
                 ' A blank convention code defaults to 3. The same default applies to the nature
                 ' code below.
                 If Emi.CodigoIndentificacaoConvenio.Trim.Length = 0 Then
@@ -65,8 +65,8 @@ Public Class EmitenteAutoPecasDapper
                 End If
 
                 ' A non-numeric or blank CRT is stored as 0 rather than failing the row.
-                If IsNumeric(row.CRT.ToString) Then
-                    Emi.CRT = CInt(row.CRT.ToString)
+                If IsNumeric(Convert.ToString(row.CRT)) Then
+                    Emi.CRT = CInt(Convert.ToString(row.CRT))
                 Else
                     Emi.CRT = 0
                 End If
