@@ -110,10 +110,10 @@ Public Class EmitenteFabrica
 
 
             Dim strSQL As String = "Select * from EMPRESAS"
-            Dim Dr As IDataReader
-            Dr = ClAcesso.ObtemDataRead(strSQL, False)
+            Using Dr As IDataReader = ClAcesso.ObtemDataRead(strSQL, False)
 
-            ListaEmitente = CriaLista(Dr)
+                ListaEmitente = CriaLista(Dr)
+            End Using
         Catch EX As Exception
             ListaEmitente = Nothing
             Dim [ME] As New ControleErro
