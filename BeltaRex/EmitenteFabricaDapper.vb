@@ -43,13 +43,13 @@ Public Class EmitenteFabricaDapper
                 Emi.Estado = row.ESTADO.ToString
                 Emi.Numero = row.numero.ToString
                 Emi.Endereco = row.ENDERECO.ToString
-                Emi.InscricaoEstaduas = row.IE.ToString
+                Emi.InscricaoEstaduas = If(row.IE, "").ToString
                 Emi.Telefone = row.FONE.ToString
                 Emi.Cidade = row.cidade.ToString
                 Emi.InscricaoMunicipal = row.InscricaoMunicipal.ToString
-                Emi.CNAC = row.cnac.ToString
+                Emi.CNAC = If(row.cnac, "").ToString
                 ' A non-numeric or blank CRT becomes 0.
-                If IsNumeric(row.CRT.ToString) Then
+                If IsNumeric(If(row.CRT, "").ToString) Then
                     Emi.CRT = CInt(row.CRT.ToString)
                 Else
                     Emi.CRT = 0
