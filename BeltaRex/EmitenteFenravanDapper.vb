@@ -48,7 +48,7 @@ Public Class EmitenteFenravanDapper
 					 Empresa.Codigo = GetValorInteiro(Linha, "Codigo")
 					 Empresa.Nome = GetValorString(Linha, "RAZAO")
 					 Empresa.CNPJ = GetValorString(Linha, "CGC")
-					 Empresa.CPF = "000000000000"
+					 Empresa.CPF = "00000000000"
 					 Empresa.Bairro = GetValorString(Linha, "BAIRRO")
 					 Empresa.CEP = GetValorString(Linha, "CEP")
 					 Empresa.Complemento = GetValorString(Linha, "Complemento")
