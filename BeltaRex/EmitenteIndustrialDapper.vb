@@ -35,22 +35,22 @@ Inherits AdoBase
                 Empresa.Nome = Linha.RAZAO.ToString()
                 Empresa.CNPJ = Linha.CGC.ToString()
                 Empresa.CPF = "00000000000"
-                Empresa.Bairro = Linha.BAIRRO.ToString()
-                Empresa.CEP = Linha.CEP.ToString()
-                Empresa.Fax = Linha.Fax.ToString()
-                Empresa.Estado = Linha.ESTADO.ToString()
-                Empresa.Numero = Linha.numero.ToString()
-                Empresa.Endereco = Linha.ENDERECO.ToString()
-                Empresa.InscricaoEstaduas = Linha.InscricaoEstadual.ToString()
-                Empresa.CodigoIndentificacaoConvenio = Linha.CodigoConvenio.ToString()
-                Empresa.CodigoIdentificacaoNaturezaOpercao = Linha.CodigoNaturezaInformacao.ToString()
-                Empresa.Complemento = Linha.Complemento.ToString()
-                Empresa.Telefone = Linha.FONE.ToString()
-                Empresa.Cidade = Linha.cidade.ToString()
+                Empresa.Bairro = Convert.ToString(Linha.BAIRRO)
+                Empresa.CEP = Convert.ToString(Linha.CEP)
+                Empresa.Fax = Convert.ToString(Linha.Fax)
+                Empresa.Estado = Convert.ToString(Linha.ESTADO)
+                Empresa.Numero = Convert.ToString(Linha.numero)
+                Empresa.Endereco = Convert.ToString(Linha.ENDERECO)
+                Empresa.InscricaoEstaduas = Convert.ToString(Linha.InscricaoEstadual)
+                Empresa.CodigoIndentificacaoConvenio = Convert.ToString(Linha.CodigoConvenio)
+                Empresa.CodigoIdentificacaoNaturezaOpercao = Convert.ToString(Linha.CodigoNaturezaInformacao)
+                Empresa.Complemento = Convert.ToString(Linha.Complemento)
+                Empresa.Telefone = Convert.ToString(Linha.FONE)
+                Empresa.Cidade = Convert.ToString(Linha.cidade)
                 ' This edition never loads a municipal registration; it is always empty.
                 Empresa.InscricaoMunicipal = ""
-                Empresa.CNAC = Linha.cnac.ToString()
-                Empresa.Responsavel = Linha.Responsavel.ToString()
+                Empresa.CNAC = Convert.ToString(Linha.cnac)
+                Empresa.Responsavel = Convert.ToString(Linha.Responsavel)
                 ' Blank codes default to 3, matching the other editions.
                 If Empresa.CodigoIndentificacaoConvenio.Trim.Length = 0 Then
                     Empresa.CodigoIndentificacaoConvenio = 3
@@ -61,7 +61,7 @@ Inherits AdoBase
                 ' A non-numeric CRT, including an empty one, becomes 0, e.g. "3" gives 3 and
                 ' "" gives 0. The FENRAVAN reader instead defaults to 1 and keeps only the first
                 ' digit.
-                If IsNumeric(Linha.CRT.ToString) Then
+                If IsNumeric(Convert.ToString(Linha.CRT)) Then
                     Empresa.CRT = CInt(Linha.CRT.ToString())
                 Else
                     Empresa.CRT = 0
