@@ -97,9 +97,8 @@ Public Class EmitenteSelvinix
     End Function
 
     ''' <summary>
-    ''' Opens a named Access instance on the path from Variaveis. Any exception is swallowed and the
-    ''' function returns Nothing. RecuperaDadosEmitente then fails on its first use of the instance
-    ''' and logs that error instead of the original one.
+    ''' Opens a named Access instance on the path from Variaveis. Any exception is passed on to the
+    ''' caller, so RecuperaDadosEmitente logs the original error.
     ''' </summary>
     Private Function Inciciar_Acesso_Base() As AcessoDadosST
         Try
@@ -118,6 +117,7 @@ Public Class EmitenteSelvinix
             Return ClAcessoTemp
 
         Catch EX As Exception
+            Throw
         End Try
 
     End Function
