@@ -22,7 +22,7 @@ Public MustInherit Class FabricaArquivoXML
             Case "FENRAVAN"
                 'Verifica se o tipo da conexão passada é Acess
 
-                If conn.ConnectionString.IndexOf("OLEDB", StringComparison.OrdinalIgnoreCase) >= 0 Then
+                If conn IsNot Nothing AndAlso conn.ConnectionString.IndexOf("OLEDB", StringComparison.OrdinalIgnoreCase) >= 0 Then
                     _ArquivoXml = New ArquivoFenravanAccess(CType(conn, OleDbConnection), CType(transaction, OleDbTransaction))
                 Else
                     _ArquivoXml = New ArquivoFenravan(Gl_NomeProjeto, Gl_SistemaImplementado, _Sigla)
