@@ -29,7 +29,7 @@ Public Class FornecedorFenravanDapper
                     Fornec.CEP = GetValorString(row, "CEP")
                     Fornec.Cidade = GetValorString(row, "cidade")
                     Fornec.Estado = GetValorString(row, "UF")
-                    Fornec.Numero = GetValorString(row, "Complemento")
+                    Fornec.Numero = GetValorString(row, "Numero")
                     Fornec.Endereco = GetValorString(row, "Rua")
                     Fornec.InscricaoEstaduas = GetValorString(row, "InscEst")
                     List.Add(Fornec)
