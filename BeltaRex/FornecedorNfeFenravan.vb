@@ -34,8 +34,8 @@ Public Class FornecedorNfeFenravan
         Dim ResultadoCodigoFornecedor As Integer = 0
         Try
             ' nolock reads without shared locks, so uncommitted rows can be seen. Only the first
-            ' matching row is used. A result of 0 means none was found or the query failed, since
-            ' errors are swallowed.
+            ' matching row is used. A result of 0 means none was found or the query failed; a
+            ' failure is logged and raised through AdoCliente_Erro.
             Dim Sql As String = "Select CodFornecedor from tblfornecedor(nolock)"
             Sql = Sql & " where CGC='" & Replace(CNPJ, "'", "''") & "'"
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
@@ -44,13 +44,22 @@ Public Class FornecedorNfeFenravan
             ClAcesso.NomeProjeto = IIf(Gl_NomeProjeto IsNot Nothing, Gl_NomeProjeto, Utilitarios.NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(Gl_SistemaImplementado IsNot Nothing, Gl_SistemaImplementado, Utilitarios.SistemaImplementado)
             Dim dr As IDataReader = ClAcesso.ObtemDataRead(Sql, False)
-            While dr.Read
-                ResultadoCodigoFornecedor = dr("CodFornecedor")
-                Exit While
-            End While
-            dr.Close()
+            Try
+                While dr.Read
+                    ResultadoCodigoFornecedor = dr("CodFornecedor")
+                    Exit While
+                End While
+            Finally
+                dr.Close()
+            End Try
         Catch ex As Exception
-
+            Dim Erro As New DecisaoControleErros.ControleErro
+            Erro.ErroOcorrido("BeltaRex", "ClienteFenravan", ex.Message, "", "Pesquisa_Fornecedor_CNPJ")
+            RaiseEvent AdoCliente_Erro(ex.Message)
+        Finally
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then
+                ClAcesso.Dispose()
+            End If
         End Try
         Return ResultadoCodigoFornecedor
     End Function
@@ -93,9 +102,15 @@ Public Class FornecedorNfeFenravan
 
 
         Catch ex As Exception
-
+            Dim Erro As New DecisaoControleErros.ControleErro
+            Erro.ErroOcorrido("BeltaRex", "ClienteFenravan", ex.Message, "", "Incluir_Fornecedor_NFe")
+            RaiseEvent AdoCliente_Erro(ex.Message)
+        Finally
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then
+                ClAcesso.Dispose()
+            End If
         End Try
-        ' Returns 0 when anything failed. Errors are neither logged nor raised by this method.
+        ' Returns 0 when anything failed. Errors are logged and raised through AdoCliente_Erro.
         Return Codigo
     End Function
 
@@ -108,7 +123,7 @@ Public Class FornecedorNfeFenravan
         Dim Codigo As Integer = 0
         Dim Sql As String = ""
         Try
-            Sql = "Select * from Alid005 where estado='" & Replace(List.Estado, "'", "''") & "' and nome='" & Replace(List.Nome, "'", "''") & "'"
+            Sql = "Select * from Alid005 where estado='" & Mid(List.Estado.Trim.Replace("'", "''"), 1, 2) & "' and nome='" & Mid(List.Nome.Trim.Replace("'", "''"), 1, 30) & "'"
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = IIf(Gl_NomeProjeto IsNot Nothing, Gl_NomeProjeto, Utilitarios.NomeProjeto)
             Dim drCidade As DataSet = ClAcesso.ObtemDataset(Sql, "")
