@@ -32,8 +32,8 @@ Public Class FornecedorNfeFenravanDapper
         Dim retorno As Integer = 0
         Try
             ' Uses the first matching row. Returns 0 when no row matches, when CodFornecedor is
-            ' NULL, or when the query throws, because the exception is swallowed. Callers cannot
-            ' tell these cases apart.
+            ' NULL, or when the query throws. A thrown error is logged and raised through
+            ' AdoCliente_Erro, so callers can tell it apart.
             Dim dados = Me.Query(Of Integer?)("Select CodFornecedor from tblfornecedor(nolock) where CGC=@CNPJ", New With {.CNPJ = CNPJ})
             If dados IsNot Nothing Then
                 Dim Flag = dados.FirstOrDefault()
@@ -42,6 +42,12 @@ Public Class FornecedorNfeFenravanDapper
                 End If
             End If
         Catch ex As Exception
+            'Chama Objeto de Controle de Erro
+            Dim ObjErro As New ControleErro
+            'Envia o Erro Capturado
+            ObjErro.ErroOcorrido("BeltaRex", "FornecedorNfeFenravanDapper", ex.Message, "", "Pesquisa_Fornecedor_CNPJ")
+            'Dispara Evento de Erro Fatal para o Cliente 
+            RaiseEvent AdoCliente_Erro(ex.Message)
         End Try
         Return retorno
     End Function
@@ -79,8 +85,14 @@ Public Class FornecedorNfeFenravanDapper
                 retorno = result.FirstOrDefault
             End If
         Catch ex As Exception
+            'Chama Objeto de Controle de Erro
+            Dim ObjErro As New ControleErro
+            'Envia o Erro Capturado
+            ObjErro.ErroOcorrido("BeltaRex", "FornecedorNfeFenravanDapper", ex.Message, "", "Incluir_Fornecedor_NFe")
+            'Dispara Evento de Erro Fatal para o Cliente 
+            RaiseEvent AdoCliente_Erro(ex.Message)
         End Try
-        ' Returns 0 on any failure, with no log and no event, unlike Incluir_Cidade.
+        ' Returns 0 on any failure, after logging the error and raising AdoCliente_Erro.
         Return retorno
     End Function
     ''' <summary>
@@ -93,7 +105,7 @@ Public Class FornecedorNfeFenravanDapper
         Dim retorno As Integer = 0
         Try
             'Verifica se a Cidade exite
-            Dim dados = Me.Query(Of Integer?)("Select Cod from Alid005 where estado=@Estado and nome=@Nome", New With {.Estado = List.Estado, .Nome = List.Nome})
+            Dim dados = Me.Query(Of Integer?)("Select Cod from Alid005 where estado=@Estado and nome=@Nome", New With {.Estado = Mid(List.Estado.Trim, 1, 2), .Nome = Mid(List.Nome.Trim, 1, 30)})
             If dados IsNot Nothing Then
                 Dim Flag = dados.FirstOrDefault()
                 If Flag.HasValue Then
