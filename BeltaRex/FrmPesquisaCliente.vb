@@ -5,8 +5,8 @@ Public Class FrmPesquisaCliente
     Private NomeTexto As Windows.Forms.TextBox
 
     ''' <summary>
-    ''' Built when the form is constructed, so values set later on NomeProjeto or
-    ''' Sistema_Implementado do not reach this DAO.
+    ''' Rebuilt by filtrar from the current NomeProjeto and
+    ''' Sistema_Implementado values before each client search.
     ''' </summary>
     Private Dao_Cliente As New DAOCliente(NomeProjeto, Sistema_Implementado)
     Private WithEvents FrmSenha As New SenhaLiberacao
@@ -15,6 +15,10 @@ Public Class FrmPesquisaCliente
 
     Public Sub Finaliza()
         Dim linha As Int16
+
+        If Item.CurrentCell Is Nothing Then
+            Exit Sub
+        End If
 
         linha = Item.CurrentCell.RowIndex
 
@@ -32,6 +36,7 @@ Public Class FrmPesquisaCliente
 
             Item.DataSource = Dao_Fornecedor.PesquisaFornecedor_Para_Emissao_Nota(0, Nome_Busca.Text.Trim)
         Else
+            Dao_Cliente = New DAOCliente(NomeProjeto, Sistema_Implementado)
             Item.DataSource = Dao_Cliente.PesquisaCliente_Nome(Nome_Busca.Text.Trim)
         End If
     End Sub
