@@ -8,8 +8,8 @@ Public Class ImpostosAutoPecas
     Public Event ErroOcorrido(ByVal Descricao As String)
 
     ''' <summary>
-    ''' Gets a new ClAcesso on every call. On failure it logs and raises ErroOcorrido but does not
-    ''' rethrow, so the caller carries on.
+    ''' Gets a new ClAcesso on every call. On failure it logs, raises ErroOcorrido and rethrows,
+    ''' so the caller does not carry on.
     ''' </summary>
     Public Sub InciciaAcessoBase()
         Try
@@ -19,6 +19,7 @@ Public Class ImpostosAutoPecas
             Dim CtrlErro As New ControleErro
             CtrlErro.ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " + ex.Message)
+            Throw
         End Try
     End Sub
     Public Function ListaImposto(Estado As String) As List(Of Imposto) Implements IImpostos.ListaImposto
@@ -60,9 +61,10 @@ Public Class ImpostosAutoPecas
         InciciaAcessoBase()
         Dim sql As String = "SELECT 1 " _
                             & "FROM INFORMATION_SCHEMA.TABLES " _
-                            & "WHERE TABLE_NAME = Impostos " _
+                            & "WHERE TABLE_NAME = 'Impostos' " _
                             & "AND TABLE_SCHEMA = 'dbo'"
-        Return ClAcesso.ExecutaSql(sql, False, 0L, False)
+        Dim ds As DataSet = ClAcesso.ObtemDataset(sql, "")
+        Return ds.Tables(0).Rows.Count > 0
     End Function
     Public Function SalvarImposto(Imposto As Imposto) As Boolean Implements IImpostos.SalvarImposto
         Dim sql As String = ""
