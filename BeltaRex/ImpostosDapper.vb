@@ -323,12 +323,13 @@ New Percistencia.PProduto_Imposto With {.Id = 999999990, .CFOP = "6949"}}
             Next
 
         Catch ex As Exception
-
+            Dim ObjControleErro As New DecisaoControleErros.ControleErro
+            ObjControleErro.ErroOcorrido("BeltaRex", "ImpostosDapper", ex.Message, "", "Pesquisa_Imposto_Padrao_Produto_NFe")
         End Try
     End Function
     ''' <summary>
     ''' Upserts the return tax rule for one product and state. It returns the existing Codigo only
-    ''' when an update changed a row. After an insert, or on any error, it returns 0.
+    ''' when an update changed a row. After an insert it returns 0. Errors are logged and rethrown.
     ''' </summary>
     Public Function Grava_Imposto_Produto_NFe(List As Percistencia.DevolucaoItemNFe) As Integer
         Grava_Imposto_Produto_NFe = 0
@@ -410,7 +411,9 @@ New Percistencia.PProduto_Imposto With {.Id = 999999990, .CFOP = "6949"}}
 
 
         Catch ex As Exception
-
+            Dim ObjControleErro As New DecisaoControleErros.ControleErro
+            ObjControleErro.ErroOcorrido("BeltaRex", "ImpostosDapper", ex.Message, "", "Grava_Imposto_Produto_NFe")
+            Throw
         End Try
     End Function
 End Class
