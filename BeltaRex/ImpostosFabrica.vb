@@ -9,8 +9,8 @@ Public Class ImpostosFabrica
     Public Event ErroOcorrido(ByVal Descricao As String)
 
     ''' <summary>
-    ''' Gets a new ClAcesso on every call. On failure it logs and raises ErroOcorrido but does not
-    ''' rethrow, so the caller carries on.
+    ''' Gets a new ClAcesso on every call. On failure it logs, raises ErroOcorrido and rethrows,
+    ''' so the caller does not carry on.
     ''' </summary>
     Public Sub InciciaAcessoBase()
         Try
@@ -20,6 +20,7 @@ Public Class ImpostosFabrica
             Dim CtrlErro As New ControleErro
             CtrlErro.ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " + ex.Message)
+            Throw
         End Try
     End Sub
     Public Function ListaImposto(Estado As String) As List(Of Imposto) Implements IImpostos.ListaImposto
@@ -63,11 +64,12 @@ Public Class ImpostosFabrica
 
         Dim sql As String = "SELECT 1 " _
                         & "FROM information_schema.tables " _
-                        & "WHERE table_schema = DatabaseName " _
-                        & "AND table_name = Impostos " _
+                        & "WHERE table_schema = '" & Replace(db, "'", "''") & "' " _
+                        & "AND table_name = 'Impostos' " _
                         & "LIMIT 1"
 
-        Return ClAcesso.ExecutaSql(sql, False, 0L, False)
+        Dim ds As DataSet = ClAcesso.ObtemDataset(sql, "")
+        Return ds.Tables(0).Rows.Count > 0
 
     End Function
     Public Function CriarTabelaImpostos() As Boolean Implements IImpostos.CriarTabelaImpostos
