@@ -16,10 +16,11 @@ Public Class ImpostosFenravanAccessDapper
     Private ReadOnly _trans As OleDbTransaction
 
     Public Sub New(Optional ByVal conn As OleDbConnection = Nothing, Optional transaction As OleDbTransaction = Nothing)
-        ' A connection is opened when none is given, and BeginTransaction needs it open. Commands
+        ' A connection is opened when none is given. Without a given transaction, commands run
+        ' unenlisted and commit on their own. Commands
         ' below pass _trans because OLE DB rejects commands not enlisted in a pending transaction.
         _conn = If(conn, DirectCast(AcessoDados.AcessoDadosST.GetClasseConexao(False).AbreConexao(False, True), OleDbConnection))
-        _trans = If(transaction, _conn.BeginTransaction())
+        _trans = transaction
     End Sub
 
 
