@@ -29,11 +29,11 @@ Public Class NCMSelvinixDapper
             Dim linhas As IEnumerable(Of Object) = Nothing
             If String.IsNullOrEmpty(NCM) Then
                 Sql = "SELECT aliqNac, NCM, descricao, CEST FROM ncm ORDER BY NCM"
-                linhas = Query(Of Percistencia.NCM)(Sql, Nothing)
+                linhas = Query(Of Object)(Sql, Nothing)
             Else
                 Sql = "SELECT aliqNac, NCM, descricao, CEST FROM ncm WHERE NCM = @NCM ORDER BY NCM"
                 Param = New With {.NCM = NCM}
-                linhas = Query(Of Percistencia.NCM)(Sql, Param)
+                linhas = Query(Of Object)(Sql, Param)
             End If
             ' Only the first row is copied, and a column read as Nothing becomes 0 or an empty
             ' string.
