@@ -26,6 +26,7 @@ Public Class NFEntradaNFeFenravan
 
     Public Function Retorna_ChaveAcesso_NFEntrada(NumeroNF As Integer) As List(Of Percistencia.CabecalhoNFe) Implements INFEntradaNFE.Retorna_ChaveAcesso_NFEntrada
         Dim L As New List(Of Percistencia.CabecalhoNFe)
+        Dim Leitor As IDataReader = Nothing
         Try
             Dim wsqlII As String = "select tblfornecedor.razaosocial,tblNotaFiscalEntrada.ChaveAcesso"
             wsqlII += " From tblNotaFiscalEntrada(nolock) inner join tblfornecedor(nolock) on tblfornecedor.codfornecedor=tblNotaFiscalEntrada.CodFornec"
@@ -34,7 +35,7 @@ Public Class NFEntradaNFeFenravan
             wsqlII += " where tblNotaFiscalEntrada.NumNFe='" & NumeroNF & "'"
             ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto))
-            Dim Leitor As IDataReader = ClAcesso.ObtemDataRead(wsqlII, False)
+            Leitor = ClAcesso.ObtemDataRead(wsqlII, False)
             Dim II As New Percistencia.CabecalhoNFe()
             ' Every matching row is returned, so one number can yield several headers.
             While Leitor.Read()
@@ -49,6 +50,11 @@ Public Class NFEntradaNFeFenravan
                 ClAcesso.FechaConexao()
             End If
         Catch ex As Exception
+            If Leitor IsNot Nothing AndAlso ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then
+                Leitor.Close()
+                ClAcesso.FechaConexao()
+            End If
+            RaiseEvent AdoCliente_Erro(ex.Message)
         End Try
         Return L
     End Function
