@@ -30,8 +30,8 @@ Public Class NFSeDapper
     End Sub
     ''' <summary>
     ''' Returns the new row id on insert, or Lista.Id on update. An insert failure is rethrown by
-    ''' Incluir_NFSe and ends here as 0. An update failure is caught inside Alterar_NFSe, so
-    ''' Lista.Id is still returned.
+    ''' Incluir_NFSe and ends here as 0. An update failure is rethrown by Alterar_NFSe and also
+    ''' ends here as 0.
     ''' </summary>
     Public Function Salvar_NFSe(ByVal Lista As NFSe) As Integer
         Salvar_NFSe = 0
@@ -97,11 +97,10 @@ Public Class NFSeDapper
             p.Add("@TotalNF", Lista.TotalNF)
             p.Add("@QRCode", Mid(Lista.QrCode, 1, 300))
 
-            Execute(SQL, p)
-            ' This must run right after the insert on the same connection and transaction.
+            ' The identity is selected in the same batch as the insert.
             ' SCOPE_IDENTITY returns the identity created in the current scope, which is the id of
             ' this insert.
-            Incluir_NFSe = Query(Of Integer)("select cast(SCOPE_IDENTITY() as int)", Nothing).FirstOrDefault
+            Incluir_NFSe = Query(Of Integer)(SQL & ";select cast(SCOPE_IDENTITY() as int)", p).FirstOrDefault
         Catch ex As Exception
             _Erro = ex.Message
             Dim CE As New ControleErro
@@ -158,9 +157,9 @@ Public Class NFSeDapper
             _Erro = ex.Message
             Dim CE As New ControleErro
             CE.ErroOcorrido("BeltaRex", "NFSeDapper", ex.Message, "", "Alterar_NFSe")
+            Throw
         End Try
-        ' Reached on both success and failure, so the caller cannot tell from the return value
-        ' whether the update happened.
+        ' Reached only on success. A failure is rethrown, so Salvar_NFSe returns 0.
         Return Lista.Id
     End Function
     ''' <summary>
