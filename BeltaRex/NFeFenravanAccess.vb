@@ -84,6 +84,7 @@ Public Class NFeFenravanAccess
             ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto)
 
             Dim drRead As IDataReader = ClAcesso.ObtemDataRead(sSQL, False)
+            Try
             Dim item As New NFe
             While drRead.Read
                 ' Each row gets a new instance so list entries never share one object.
@@ -105,7 +106,9 @@ Public Class NFeFenravanAccess
                 oLista.Add(item)
             End While
 
-            drRead.Close()
+            Finally
+                drRead.Close()
+            End Try
 
         Catch ex As Exception
             Throw
