@@ -84,11 +84,12 @@ Public Class NFeFenravan
             ' global is set.
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto))
             Dim Leitor As IDataReader = ClAcesso.ObtemDataRead(wsqlII, False)
+            Try
             Dim II As New BeltaRex.Percistencia.NFe()
             While Leitor.Read()
                 II = New BeltaRex.Percistencia.NFe()
-                ' A null column makes CInt or CDec throw. The empty Catch then returns the
-                ' rows read so far, without raising the event.
+                ' A null column makes CInt or CDec throw. The Catch then raises the event and
+                ' returns the rows read so far.
                 II.Id = CInt(Leitor("Codigo"))
                 II.NumeroNF = CInt(Leitor("CodNota"))
                 II.Emissao = CDate(Leitor("Emissao"))
@@ -102,9 +103,12 @@ Public Class NFeFenravan
                 II.IBGE_Estado = Leitor("CodigoIBGEEstado").ToString()
                 L.Add(II)
             End While
-            Leitor.Close()
+            Finally
+                Leitor.Close()
+            End Try
 
         Catch ex As Exception
+            RaiseEvent AdoCliente_Erro(ex.Message)
         End Try
         Return L
     End Function
