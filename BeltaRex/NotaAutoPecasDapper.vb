@@ -240,7 +240,7 @@ Public Class NotaAutoPecasDapper
 
             Dim sql As String
             sql = "UPDATE NotaFiscalSaida SET status = @status, protocolonfe = @protocolo, NumeroRecibo = @numerorecibo, ChaveAcesso = @chave WHERE codigo = @codigo"
-            Return conn.Execute(sql, New With {.status = Status.Replace("'", "''"), .protocolo = Protocolo.Replace("'", "''"), .numerorecibo = NumeroRecibo, .chave = ChaveDeAcesso, .codigo = Codigo}, trans) > 0
+            Return conn.Execute(sql, New With {.status = Status, .protocolo = Protocolo, .numerorecibo = NumeroRecibo, .chave = ChaveDeAcesso, .codigo = Codigo}, trans) > 0
         Catch ex As Exception
             Erro = ex.Message
             Throw
@@ -499,7 +499,7 @@ Public Class NotaAutoPecasDapper
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
 
             Dim sql As String
-            sql = "SELECT *, dadosNfSaida.AliquotaIcmsSubst AS AliquotaICMSST, dadosNfSaida.ValorBaseCalculoIcmsSubst AS BaseCalculoICMSST, dadosNfSaida.ValorIcmsSubst AS ValorIcmsST FROM dadosNfSaida LEFT JOIN alid009 ON dadosNfSaida.codproduto = alid009.Codigo WHERE codnota = @codnota"
+            sql = "SELECT *, dadosNfSaida.AliquotaIcmsSubst AS AliquotaICMSST, dadosNfSaida.ValorBaseCalculoIcmsSubst AS BaseCalculoICMSST, dadosNfSaida.ValorIcmsSubst AS ValorIcmsST, dadosNfSaida.Codigo AS Codigo FROM dadosNfSaida LEFT JOIN alid009 ON dadosNfSaida.codproduto = alid009.Codigo WHERE codnota = @codnota"
 
             Return conn.Query(Of NotaFiscalDados)(sql, New With {.codnota = Codigo_Nota}, trans, buffered:=True).ToList()
 
@@ -882,15 +882,15 @@ Public Class NotaAutoPecasDapper
     End Function
 
     ''' <summary>
-    ''' Finds notes by number and series.
+    ''' Finds notes by number, series and model.
     ''' </summary>
     Public Function Pesquisa_Numero_Serie_Model(NumeroNota As String, Serie As String, Modelo As String) As List(Of NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Try
 
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
 
-            Dim sql As String = "SELECT * FROM NotaFiscalSaida WHERE codnota = @codnota AND serie = @serie"
-            Dim linhas As IEnumerable(Of Object) = conn.Query(sql, New With {.codnota = NumeroNota, .Serie = Serie}, transaction:=trans, buffered:=True)
+            Dim sql As String = "SELECT * FROM NotaFiscalSaida WHERE codnota = @codnota AND serie = @serie AND modelo = @modelo"
+            Dim linhas As IEnumerable(Of Object) = conn.Query(sql, New With {.codnota = NumeroNota, .Serie = Serie, .modelo = Modelo}, transaction:=trans, buffered:=True)
 
             Return CriaLista(linhas)
         Catch ex As Exception
@@ -910,10 +910,10 @@ Public Class NotaAutoPecasDapper
             Dim sql As String
             If Codigo = 0 Then
                 sql = "INSERT INTO HistoricoNFE (data, nf, chave, Retorno, Libera, maquina, cliente) OUTPUT INSERTED.Codigo VALUES (@data, @nf, @chave, @retorno, @libera, @maquina, @cliente)"
-                Return conn.QueryFirstOrDefault(Of Integer)(sql, New With {.data = Date.Now, .nf = Nota, .chave = Chave, .retorno = Status.Replace("'", "''"), .libera = confirmado, .maquina = Variaveis.GlMaquina, .cliente = cliente}, trans)
+                Return conn.QueryFirstOrDefault(Of Integer)(sql, New With {.data = Date.Now, .nf = Nota, .chave = Chave, .retorno = Status, .libera = confirmado, .maquina = Variaveis.GlMaquina, .cliente = cliente}, trans)
             Else
                 sql = "UPDATE HistoricoNFE SET Retorno = @retorno, Maquina = @maquina, cliente = @cliente, Libera = @libera WHERE codigo = @codigo"
-                conn.Execute(sql, New With {.retorno = Status.Replace("'", "''"), .maquina = Variaveis.GlMaquina, .cliente = cliente, .libera = confirmado, .codigo = Codigo}, trans)
+                conn.Execute(sql, New With {.retorno = Status, .maquina = Variaveis.GlMaquina, .cliente = cliente, .libera = confirmado, .codigo = Codigo}, trans)
                 Return Codigo
             End If
         Catch ex As Exception
