@@ -51,7 +51,7 @@ Partial Public Class NotaFenravanAccessDapper
                 End If
                 ' Either the total or the unit price is derived, never both. A zero or missing
                 ' total is rebuilt as unit price times quantity, rounded to 2 places, e.g. 3.335 x
-                ' 3 = 10.005 gives 10.01 (10 under the default banker's rounding). Otherwise the
+                ' 3 = 10.005 gives 10.00, as the midpoint goes to the even digit. Otherwise the
                 ' stored total wins and the unit price is recomputed from it.
                 If Item.ValorTotal = 0 Then
                     Item.ValorTotal = Math.Round(Item.ValorUnitario * Item.Quantidade, 2)
