@@ -32,8 +32,8 @@ Partial Public Class NotaFenravanAccessDapper
 
         Try
 
-            ' NomeVendedorImprimir must end up not Nothing, because .Replace is called on it in
-            ' both the insert and the update. When it is unset, it takes NomeVendedor, or a single
+            ' NomeVendedorImprimir must end up not Nothing, so that both the insert and the update
+            ' store a value for it. When it is unset, it takes NomeVendedor, or a single
             ' space if NomeVendedor is also Nothing.
             If Nota.NomeVendedorImprimir Is Nothing Then
                 If Nota.NomeVendedor IsNot Nothing Then
@@ -42,19 +42,18 @@ Partial Public Class NotaFenravanAccessDapper
                     Nota.NomeVendedorImprimir = " "
                 End If
             Else
-                ' When NomeVendedorImprimir is already set, it is replaced: with NomeVendedor when
-                ' that is empty, otherwise with a single space. NomeVendedor must not be Nothing
-                ' on this path, or Length throws.
-                If Nota.NomeVendedor.Length = 0 Then
+                ' When NomeVendedorImprimir is already set and not empty, it is kept. When it is
+                ' empty, it takes NomeVendedor, or a single space if NomeVendedor is Nothing.
+                If Nota.NomeVendedorImprimir.Length = 0 AndAlso Nota.NomeVendedor IsNot Nothing Then
                     Nota.NomeVendedorImprimir = Nota.NomeVendedor
-                Else
+                ElseIf Nota.NomeVendedorImprimir.Length = 0 Then
                     Nota.NomeVendedorImprimir = " "
                 End If
             End If
 
 
-            ' These fields get "" in place of Nothing because the statements below call .ToString
-            ' or .Replace on them, and those calls would throw on Nothing.
+            ' These fields get "" in place of Nothing so that an empty text is stored, and because
+            ' the statements below call .ToString on some of them, which would throw on Nothing.
             If Nota.LocalEntrega Is Nothing Then Nota.LocalEntrega = ""
             If Nota.UFmunic Is Nothing Then Nota.UFmunic = ""
             If Nota.CepTransp Is Nothing Then Nota.CepTransp = ""
@@ -164,7 +163,7 @@ Partial Public Class NotaFenravanAccessDapper
                 Parametro.Add("Acrescimo", CDec(Nota.Acrescimo.ToString.Replace(",", ".").Replace("R", "").Replace("$", "")))
                 Parametro.Add("Baseicmssubstit", CDec(Nota.BaseCalculoIcmsSubst.ToString.Replace(",", ".").Replace("R", "").Replace("$", "")))
                 Parametro.Add("Chaveacesso", Nota.ChaveAcesso)
-                Parametro.Add("Informacoes", Nota.InformacoesComplementares.Replace("'", "''"))
+                Parametro.Add("Informacoes", Nota.InformacoesComplementares)
 
                 Parametro.Add("Valoricmssubst", CDec(Nota.ValorIcmsSubst.ToString.Replace(",", ".").Replace("R", "").Replace("$", "")))
                 ' Maquina comes from global state, not from the invoice, and is written only on
@@ -217,10 +216,10 @@ Partial Public Class NotaFenravanAccessDapper
 
                 Parametro.Add("TipoOperacao", Nota.TipoOperacao)
                 Parametro.Add("ChaveComplementar", Nota.ChaveComplementar)
-                Parametro.Add("ConsumidorFinal", Nota.ConsumidorFinal.Replace("'", "''"))
-                Parametro.Add("DestinoOperacao", Nota.DestinoOperacao.Replace("'", "''"))
-                Parametro.Add("TipoAtendimento", Nota.TipoAtendimento.Replace("'", "''"))
-                Parametro.Add("NomeVendedorImprimir", Nota.NomeVendedorImprimir.Replace("'", "''"))
+                Parametro.Add("ConsumidorFinal", Nota.ConsumidorFinal)
+                Parametro.Add("DestinoOperacao", Nota.DestinoOperacao)
+                Parametro.Add("TipoAtendimento", Nota.TipoAtendimento)
+                Parametro.Add("NomeVendedorImprimir", Nota.NomeVendedorImprimir)
                 ' Unlike the amounts above, these only swap the comma for a dot. A currency prefix
                 ' is not stripped, so it reaches CDec unchanged.
                 Parametro.Add("ValorTotalFCP", CDec(Nota.ValorTotalFCP.ToString.Replace(",", ".")))
@@ -232,19 +231,19 @@ Partial Public Class NotaFenravanAccessDapper
                 Parametro.Add("CalculaDifalPorDentro", Nota.CalculaDifalPorDentro)
                 Parametro.Add("ValorIcmsDesoneracao", CDec(Nota.ValorIcmsDesoneracao.ToString.Replace(",", ".")))
 
-                Parametro.Add("Recebedor", Nota.Recebedor.Replace("'", "''"))
-                Parametro.Add("Recebedor_CNPJ", Nota.Recebedor_CNPJ.Replace("'", "''"))
-                Parametro.Add("Recebedor_IE", Nota.Recebedor_IE.Replace("'", "''"))
-                Parametro.Add("Recebedor_Endereco", Nota.Recebedor_Endereco.Replace("'", "''"))
-                Parametro.Add("Recebedor_Numero", Nota.Recebedor_Numero.Replace("'", "''"))
-                Parametro.Add("Recebedor_Complemento", Nota.Recebedor_Complemento.Replace("'", "''"))
-                Parametro.Add("Recebedor_Municipio", Nota.Recebedor_Municipio.Replace("'", "''"))
-                Parametro.Add("Recebedor_CodMunicipio", Nota.Recebedor_CodMunicipio.Replace("'", "''"))
-                Parametro.Add("Recebedor_UF", Nota.Recebedor_UF.Replace("'", "''"))
-                Parametro.Add("Recebedor_CEP", Nota.Recebedor_CEP.Replace("'", "''"))
-                Parametro.Add("Recebedor_Tel", Nota.Recebedor_Tel.Replace("'", "''"))
-                Parametro.Add("Recebedor_Email", Nota.Recebedor_Email.Replace("'", "''"))
-                Parametro.Add("Recebedor_Bairro", Nota.Recebedor_Bairro.Replace("'", "''"))
+                Parametro.Add("Recebedor", Nota.Recebedor)
+                Parametro.Add("Recebedor_CNPJ", Nota.Recebedor_CNPJ)
+                Parametro.Add("Recebedor_IE", Nota.Recebedor_IE)
+                Parametro.Add("Recebedor_Endereco", Nota.Recebedor_Endereco)
+                Parametro.Add("Recebedor_Numero", Nota.Recebedor_Numero)
+                Parametro.Add("Recebedor_Complemento", Nota.Recebedor_Complemento)
+                Parametro.Add("Recebedor_Municipio", Nota.Recebedor_Municipio)
+                Parametro.Add("Recebedor_CodMunicipio", Nota.Recebedor_CodMunicipio)
+                Parametro.Add("Recebedor_UF", Nota.Recebedor_UF)
+                Parametro.Add("Recebedor_CEP", Nota.Recebedor_CEP)
+                Parametro.Add("Recebedor_Tel", Nota.Recebedor_Tel)
+                Parametro.Add("Recebedor_Email", Nota.Recebedor_Email)
+                Parametro.Add("Recebedor_Bairro", Nota.Recebedor_Bairro)
 
             Else
                 ' The update has its own column order, for example NomeVendedorImprimir is second.
@@ -252,7 +251,7 @@ Partial Public Class NotaFenravanAccessDapper
                 Sql = "Update NotaFiscalSaida set codnota=?,NomeVendedorImprimir=?,emissao=?,natureza=?,codcliente=?,TipoOperacao=?,ChaveComplementar=?,transportadora=?,TIPOTRANS=?,PLACATRANS=?,UFTRANS=?,CGCCPFTRAN=?,ENDTRANS=?,MUNICTRANS=?,UFMUNIC=?,INSCEST=?,valortotalproduto=?,valortotalnota=?,Vendedor=?,fonetransp=?,cep=?,formapag=?,dias=?,CalculaDifalPorDentro=?,"
 
                 Parametro.Add("Codnota", Nota.NumeroNota)
-                Parametro.Add("NomeVendedorImprimir", Nota.NomeVendedorImprimir.Replace("'", "''"))
+                Parametro.Add("NomeVendedorImprimir", Nota.NomeVendedorImprimir)
                 Parametro.Add("Emissao", Nota.Emissao)
                 Parametro.Add("Natureza", Nota.Natureza)
                 Parametro.Add("Codcliente", Nota.Cliente)
@@ -326,11 +325,11 @@ Partial Public Class NotaFenravanAccessDapper
                 Parametro.Add("Acrescimo", CDec(Nota.Acrescimo.ToString.Replace(",", ".").Replace("R", "").Replace("$", "")))
                 Parametro.Add("Baseicmssubstit", CDec(Nota.BaseCalculoIcmsSubst.ToString.Replace(",", ".").Replace("R", "").Replace("$", "")))
                 Parametro.Add("Chaveacesso", Nota.ChaveAcesso)
-                Parametro.Add("Informacoes", Nota.InformacoesComplementares.Replace("'", "''"))
+                Parametro.Add("Informacoes", Nota.InformacoesComplementares)
 
-                Parametro.Add("Nomecliente", Nota.NomeCliente.Replace("'", "''"))
-                Parametro.Add("NumeroRecibo", Nota.NumeroRecibo.Replace("'", "''"))
-                Parametro.Add("Numerolote", Nota.NumeroLote.Replace("'", "''"))
+                Parametro.Add("Nomecliente", Nota.NomeCliente)
+                Parametro.Add("NumeroRecibo", Nota.NumeroRecibo)
+                Parametro.Add("Numerolote", Nota.NumeroLote)
                 Parametro.Add("FomaEmissao", Nota.FomaEmissao)
                 Parametro.Add("FinalidadeEmissao", Nota.FinalidadeEmissao)
 
@@ -356,13 +355,13 @@ Partial Public Class NotaFenravanAccessDapper
                 Parametro.Add("DataContigencia", If(IsDate(Nota.DataContigencia), CObj(CDate(Nota.DataContigencia)), Nothing))
 
                 Sql &= "ConsumidorFinal=?,"
-                Parametro.Add("ConsumidorFinal", Nota.ConsumidorFinal.Replace("'", "''"))
+                Parametro.Add("ConsumidorFinal", Nota.ConsumidorFinal)
 
                 Sql &= "DestinoOperacao=?,"
-                Parametro.Add("DestinoOperacao", Nota.DestinoOperacao.Replace("'", "''"))
+                Parametro.Add("DestinoOperacao", Nota.DestinoOperacao)
 
                 Sql &= "TipoAtendimento=?,"
-                Parametro.Add("TipoAtendimento", Nota.TipoAtendimento.Replace("'", "''"))
+                Parametro.Add("TipoAtendimento", Nota.TipoAtendimento)
 
                 Sql &= "horacontigencia=?,justificativa=?,Especie=?,LiberadaSefaz=?,"
 
@@ -397,43 +396,43 @@ Partial Public Class NotaFenravanAccessDapper
                 Parametro.Add("Modelo", Nota.Modelo)
 
                 Sql &= "Recebedor=?,"
-                Parametro.Add("Recebedor", Nota.Recebedor.Replace("'", "''"))
+                Parametro.Add("Recebedor", Nota.Recebedor)
 
                 Sql &= "Recebedor_CNPJ=?,"
-                Parametro.Add("Recebedor_CNPJ", Nota.Recebedor_CNPJ.Replace("'", "''"))
+                Parametro.Add("Recebedor_CNPJ", Nota.Recebedor_CNPJ)
 
                 Sql &= "Recebedor_IE=?,"
-                Parametro.Add("Recebedor_IE", Nota.Recebedor_IE.Replace("'", "''"))
+                Parametro.Add("Recebedor_IE", Nota.Recebedor_IE)
 
                 Sql &= "Recebedor_Endereco=?,"
-                Parametro.Add("Recebedor_Endereco", Nota.Recebedor_Endereco.Replace("'", "''"))
+                Parametro.Add("Recebedor_Endereco", Nota.Recebedor_Endereco)
 
                 Sql &= "Recebedor_Numero=?,"
-                Parametro.Add("Recebedor_Numero", Nota.Recebedor_Numero.Replace("'", "''"))
+                Parametro.Add("Recebedor_Numero", Nota.Recebedor_Numero)
 
                 Sql &= "Recebedor_Complemento=?,"
-                Parametro.Add("Recebedor_Complemento", Nota.Recebedor_Complemento.Replace("'", "''"))
+                Parametro.Add("Recebedor_Complemento", Nota.Recebedor_Complemento)
 
                 Sql &= "Recebedor_Municipio=?,"
-                Parametro.Add("Recebedor_Municipio", Nota.Recebedor_Municipio.Replace("'", "''"))
+                Parametro.Add("Recebedor_Municipio", Nota.Recebedor_Municipio)
 
                 Sql &= "Recebedor_CodMunicipio=?,"
-                Parametro.Add("Recebedor_CodMunicipio", Nota.Recebedor_CodMunicipio.Replace("'", "''"))
+                Parametro.Add("Recebedor_CodMunicipio", Nota.Recebedor_CodMunicipio)
 
                 Sql &= "Recebedor_UF=?,"
-                Parametro.Add("Recebedor_UF", Nota.Recebedor_UF.Replace("'", "''"))
+                Parametro.Add("Recebedor_UF", Nota.Recebedor_UF)
 
                 Sql &= "Recebedor_CEP=?,"
-                Parametro.Add("Recebedor_CEP", Nota.Recebedor_CEP.Replace("'", "''"))
+                Parametro.Add("Recebedor_CEP", Nota.Recebedor_CEP)
 
                 Sql &= "Recebedor_Tel=?,"
-                Parametro.Add("Recebedor_Tel", Nota.Recebedor_Tel.Replace("'", "''"))
+                Parametro.Add("Recebedor_Tel", Nota.Recebedor_Tel)
 
                 Sql &= "Recebedor_Bairro=?,"
-                Parametro.Add("Recebedor_Bairro", Nota.Recebedor_Bairro.Replace("'", "''"))
+                Parametro.Add("Recebedor_Bairro", Nota.Recebedor_Bairro)
 
                 Sql &= "Recebedor_Email=?,"
-                Parametro.Add("Recebedor_Email", Nota.Recebedor_Email.Replace("'", "''"))
+                Parametro.Add("Recebedor_Email", Nota.Recebedor_Email)
 
                 Sql &= "ValorIcmsDesoneracao=?,"
                 Parametro.Add("ValorIcmsDesoneracao", CDec(Nota.ValorIcmsDesoneracao.ToString.Replace(",", ".")))
@@ -462,11 +461,10 @@ Partial Public Class NotaFenravanAccessDapper
             If Nota.Codigo = 0 Then
 
 
-                ' The new row is found again by its codnota inside the same Transacao, so the row
-                ' just inserted is visible. If several rows share that number, ExecuteScalar
-                ' returns the codigo of the first row the database returns.
-                Sql = "SELECT codigo from NotaFiscalSaida where codnota=?"
-                Dim id As Object = Conexaosql.ExecuteScalar(Of Object)(Sql, New DynamicParameters(New With {.codnota = Nota.NumeroNota}), Transacao)
+                ' The codigo of the row just inserted is read with @@IDENTITY on the same connection
+                ' and inside the same Transacao, so other rows with the same number are not used.
+                Sql = "SELECT @@IDENTITY"
+                Dim id As Object = Conexaosql.ExecuteScalar(Of Object)(Sql, Nothing, Transacao)
 
                 ' 2. Converter para Integer e atribuir ao Código
                 Dim IdentidadeInt As Integer
