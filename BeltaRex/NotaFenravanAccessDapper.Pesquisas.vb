@@ -41,7 +41,7 @@ Partial Public Class NotaFenravanAccessDapper
             End If
 
             ' Only the first row is read, and the update below has no WHERE, so numeronota is
-            ' treated as a single-row counter table.
+            ' treated as a single-row counter table; with no row yet, the row is inserted.
             Dim valores As IDictionary(Of String, Object) = SqlMapper.QueryFirstOrDefault(MyconA, sp, Nothing, MytransA)
             If valores IsNot Nothing Then
                 Dim num As String
@@ -75,7 +75,13 @@ Partial Public Class NotaFenravanAccessDapper
             End If
 
             sp = ""
-            If contigencia = False Then
+            If valores Is Nothing Then
+                If contigencia = False Then
+                    sp = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values(?,'0','0','0')"
+                Else
+                    sp = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0',?)"
+                End If
+            ElseIf contigencia = False Then
                 sp = "Update numeronota set NumeroNFE=?"
             Else
                 sp = "Update numeronota set NumeroNFEScan=?"
@@ -149,7 +155,7 @@ Partial Public Class NotaFenravanAccessDapper
                 item.Add("ValorUnitario", DadosNota(i).ValorUnitario)
                 item.Add("Unidade", DadosNota(i).Unidade.ToString)
                 item.Add("Com", DadosNota(i).Com)
-                item.Add("NomeProduto", DadosNota(i).NomeProduto.Replace("'", "''"))
+                item.Add("NomeProduto", DadosNota(i).NomeProduto)
                 item.Add("CodProduto", DadosNota(i).CodProduto)
                 item.Add("Emissao", Nota.Emissao)
                 item.Add("Cst", CST)
