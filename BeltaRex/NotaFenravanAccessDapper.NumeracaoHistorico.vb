@@ -235,12 +235,13 @@ Partial Public Class NotaFenravanAccessDapper
     Public Function Pesquisa_Numero_Serie_Model(NumeroNota As String, Serie As String, Modelo As String) As List(Of NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Dim ListaNotas = New List(Of NotaFiscal)
         Try
-            Dim LcSql As String = "Select * from NotaFiscalSaida where codnota=? and serie=?"
+            Dim LcSql As String = "Select * from NotaFiscalSaida where codnota=? and serie=? and modelo=?"
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos
             Dim Parametro As New DynamicParameters
-            ' The Add order matches codnota then serie. Modelo is not bound.
+            ' The Add order matches codnota, then serie, then modelo.
             Parametro.Add("NumeroNota", NumeroNota)
             Parametro.Add("Serie", Serie)
+            Parametro.Add("Modelo", Modelo)
             Dim Linhas = Cn.Query(LcSql, Parametro, Tran)
             ListaNotas = CriaLista(Linhas)
         Catch ex As Exception
@@ -271,7 +272,7 @@ Partial Public Class NotaFenravanAccessDapper
                 Parametro.Add("Data", CDate(Format(Date.Now, "dd/MM/yyyy")))
                 Parametro.Add("Nf", Nota)
                 Parametro.Add("Chave", Chave)
-                Parametro.Add("Status", Status.Replace("'", "''"))
+                Parametro.Add("Status", Status)
                 Parametro.Add("Confirmado", confirmado)
                 Parametro.Add("Maquina", glMaquina)
                 Parametro.Add("Cliente", cliente)
@@ -285,7 +286,7 @@ Partial Public Class NotaFenravanAccessDapper
                 LcSql &= "cliente=?,"
                 LcSql &= "Libera=?"
                 LcSql &= " where codigo=?"
-                Parametro.Add("Status", Status.Replace("'", "''"))
+                Parametro.Add("Status", Status)
                 Parametro.Add("Maquina", glMaquina)
                 Parametro.Add("Cliente", cliente)
                 Parametro.Add("Confirmado", confirmado)
