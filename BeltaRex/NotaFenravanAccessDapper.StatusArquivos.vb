@@ -130,7 +130,7 @@ Partial Public Class NotaFenravanAccessDapper
         Try
             Dim sql As String = "Select * from ArquivoXml where nf=? order by codigo"
             ' One file is written per stored row, using its tipo. Any error stops the remaining
-            ' files and is swallowed.
+            ' files and is passed on to the caller.
             Dim Dados = Connection.Query(sql, New DynamicParameters(New With {.nf = NumeroNFE}), Transaction, True)
 
             For Each Item As IDictionary(Of String, Object) In Dados
@@ -139,7 +139,7 @@ Partial Public Class NotaFenravanAccessDapper
 
 
         Catch ex As Exception
-
+            Throw
         End Try
 
 
@@ -176,17 +176,26 @@ Partial Public Class NotaFenravanAccessDapper
             ' tipo 0 is the invoice, 1 its cancellation, 2 a correction letter tagged with Evento.
             ' CDbl throws on a non-numeric tipo.
             If CDbl(tipo) = 0 Then
-                ' #, %, / and \ are stripped from the client name so it cannot alter the path.
-                Pasta = Pasta + NumeroNFE + " - " + vo("NomeCliente").ToString.Replace("#", "").Replace("%", "").Replace("/", "").Replace("\", "") + ".XML"
+                ' #, % and characters not allowed in file names are stripped from the client name so it cannot alter the path.
+                Pasta = Pasta + NumeroNFE + " - " + LimpaNomeArquivo(vo("NomeCliente").ToString.Replace("#", "").Replace("%", "").Replace("/", "").Replace("\", "")) + ".XML"
             ElseIf CDbl(tipo) = 1 Then
-                Pasta = Pasta + NumeroNFE + " - CANCELAMENTO -" + vo("NomeCliente").ToString.Replace("#", "").Replace("%", "").Replace("/", "").Replace("\", "") + ".XML"
+                Pasta = Pasta + NumeroNFE + " - CANCELAMENTO -" + LimpaNomeArquivo(vo("NomeCliente").ToString.Replace("#", "").Replace("%", "").Replace("/", "").Replace("\", "")) + ".XML"
             ElseIf CDbl(tipo) = 2 Then
-                Pasta = Pasta + NumeroNFE + " - CARTA CORRECAO " + Evento + " -" + vo("NomeCliente").ToString.Replace("#", "").Replace("%", "").Replace("/", "").Replace("\", "") + ".XML"
+                Pasta = Pasta + NumeroNFE + " - CARTA CORRECAO " + Evento + " -" + LimpaNomeArquivo(vo("NomeCliente").ToString.Replace("#", "").Replace("%", "").Replace("/", "").Replace("\", "")) + ".XML"
             End If
         End If
-        Call System.IO.File.WriteAllBytes(Pasta, ArquivoBin)
+        If Not (vo Is Nothing) AndAlso Not (ArquivoBin Is Nothing) AndAlso Right(Pasta, 1) <> "\" Then
+            Call System.IO.File.WriteAllBytes(Pasta, ArquivoBin)
+        End If
 
     End Sub
+
+    Private Function LimpaNomeArquivo(Nome As String) As String
+        For Each c As Char In System.IO.Path.GetInvalidFileNameChars()
+            Nome = Nome.Replace(c.ToString, "")
+        Next
+        Return Nome
+    End Function
 
 
     Public Function Pesquisa_Varios_Codigo(Codigos As String) As List(Of NotaFiscal) Implements INotaFiscal.Pesquisa_Varios_Codigo
@@ -202,6 +211,9 @@ Partial Public Class NotaFenravanAccessDapper
                     ListaCodigos.Add(CLng(Str))
                 End If
             Next
+            If ListaCodigos.Count = 0 Then
+                Return retorno
+            End If
 
             Dim param As New DynamicParameters()
             Dim Lista As New List(Of String)
@@ -211,7 +223,7 @@ Partial Public Class NotaFenravanAccessDapper
                 Lista.Add("?")
                 param.Add("Codigo" + CStr(I), ListaCodigos.Item(I))
             Next
-            ' With no valid code this becomes "in ()", which fails and leads to the catch path.
+            ' At least one valid code is present here, so the list is never empty.
             Dim sql As String = "Select * from NotaFiscalSaida where Codigo in (" + String.Join(",", Lista) + ")"
 
             Dim Dados = Connection.Query(sql, param, Transaction, True)
@@ -220,7 +232,6 @@ Partial Public Class NotaFenravanAccessDapper
             retorno = CriaLista(Dados)
 
         Catch ex As Exception
-            MsgBox(ex.ToString)
             retorno = Nothing
 
             Dim controle As TratamentoErro = TratamentoErro.IniciaControleErro
@@ -228,7 +239,7 @@ Partial Public Class NotaFenravanAccessDapper
             controle.DescricaoErro = ex.ToString + vbCr + vbCr
             controle.Metodo = "NotaFenravan.Pesquisa_Codigo" + vbCr
             controle.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro Pesquisando a nota por Codigo:" + vbCr + ex.Message, MsgBoxStyle.Critical, "Erro encontrado!")
+            Throw New Exception("Ocorreu o seguinte erro Pesquisando a nota por Codigo:" + vbCr + "Mesagem: " + ex.Message + vbCr + "Caminho:" + ex.StackTrace)
 
         End Try
         Return retorno
