@@ -5,8 +5,8 @@
 ''' </summary>
 Public Class NotaFiscalDados
     ''' <summary>
-    ''' Until set, text fields are Nothing, numeric fields are zero and flags are False. Erro and
-    ''' ModoCalculo are the only fields given explicit starting values.
+    ''' Until set, text fields are Nothing, numeric fields are zero and flags are False. Erro,
+    ''' ModoCalculo and CreditoIcmsAproveitado ("0") are the only fields given explicit starting values.
     ''' </summary>
     Private _Item As Int16
     Private _CodProduto As Long
@@ -41,7 +41,7 @@ Public Class NotaFiscalDados
     Private _BaseCalculoICMSST As Decimal
     Private _ValorIcmsST As Decimal
     Private _AliquotaICMSST As Decimal
-    Private _CreditoIcmsAproveitado As Decimal
+    Private _CreditoIcmsAproveitado As String = "0"
     Private _ModalidadeBaseICMSSubst As String
     Private _CodigoUsuario As String
     Private _ImpostoGeral As Decimal
