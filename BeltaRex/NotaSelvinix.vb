@@ -87,7 +87,9 @@ Public Class NotaSelvinix
                 sw.WriteLine(LinhaGravaArquivo)
                 sw.Close()
             End Using
+            Return True
         Catch ex As Exception
+            Erro = ex.Message
         End Try
 
     End Function
@@ -114,6 +116,8 @@ Public Class NotaSelvinix
                 aRet = "1"
             End If
         Catch ex As Exception
+            Erro = ex.Message
+            Throw
         End Try
         Return aRet
     End Function
@@ -251,7 +255,7 @@ Public Class NotaSelvinix
                 aItem.Vencimento5 = cr("vencimento5").ToString
                 aItem.Condicao_Pagamento = cr("CondPag").ToString
                 aItem.CodicaoPagamento = cr("CondPag").ToString
-                aItem.LocalEntrega = cr("CondPag").ToString
+                aItem.LocalEntrega = cr("localentrega").ToString
                 aItem.Oc = cr("oc").ToString
                 aItem.NomeCliente = cr("NomeCliente").ToString
 
@@ -339,7 +343,7 @@ Public Class NotaSelvinix
                 If Not IsDBNull(cr("efornecedor")) Then
                     aItem.efornecedor = CBool(cr("efornecedor"))
                 Else
-                    aItem.efornecedor = cr("efornecedor")
+                    aItem.efornecedor = False
                 End If
                 aItem.Recebedor = cr("Recebedor").ToString
                 aItem.Recebedor_CNPJ = cr("Recebedor_CNPJ").ToString
@@ -780,8 +784,8 @@ Public Class NotaSelvinix
                 SqlTitulo += IIf(Nota.Vencimento4 IsNot Nothing, "Vencimento4,", "")
                 SqlTitulo += IIf(Nota.Vencimento5 IsNot Nothing, "Vencimento5,", "")
                 SqlTitulo += "CondPag, status, DESCONTO, BaseIcms, ValorIcms,localentrega,oc,enderecoentrega,Acrescimo,BaseCalculoIcmsSubst,ChaveAcesso,InformacoesComplementares,ValorIcmsSubst,Maquina,NomeCliente,ValorPromissoria1,ValorPromissoria2,ValorPromissoria3,ValorPromissoria4,ValorPromissoria5,VlIcmsdoDesconto,VlSemDesconto, QuantidadeParcela,FomaEmissao,finalidadeEmissao,BasePIS,ValorPIS,BaseCOFINS,ValorCofins,ValorIPI,NumeroPedido,frete,seguro,outrasdespesas,NumeroRecibo,numerolote,ProtocoloNfe,TipoNota,peso,volume,serie,LiberadaSefaz,DataHoraRecibo,UFVeiculo,RNTC,Especie,datasaida,horasaida,DataContigencia,horaContigencia,justificativa,TipoOperacao,ChaveComplementar,ConsumidorFinal,DestinoOperacao,TipoAtendimento,NomeVendedorImprimir,ValorTotalFCP,ValorTotalICMSDestino,ValorTotalICMSEmitente,efornecedor,modelo,ValorTotalIPI_Devolucao,CalculaDifalPorDentro,ValorIcmsDesoneracao,Recebedor,Recebedor_CNPJ,Recebedor_IE,Recebedor_Endereco,Recebedor_Numero,Recebedor_Complemento,Recebedor_Municipio,Recebedor_CodMunicipio,Recebedor_UF,Recebedor_CEP,Recebedor_Tel,Recebedor_Email,Recebedor_Bairro) " &
-                            "values ('" & Nota.NumeroNota & "','" & Format(Nota.Emissao, "yyyy-MM-dd") & "','" & Nota.Natureza & "','" & Microsoft.VisualBasic.Right("00000" & Nota.Cliente, 5) &
-                            "','" & Nota.Transportadora.ToString & "','" & Nota.TipoTrans.ToString & "','" & Nota.PlacaTrans.ToString & "','" & Nota.UFTrans.ToString & "','" & Nota.CNPJTrans & "','" & Nota.EndTrans.ToString & "','" & Nota.MunicipioTrans.ToString & "','" & Nota.UFmunic.ToString & "','" & Nota.InscricaoTransp.ToString & "'," & Nota.ValorProduto.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorNota.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Microsoft.VisualBasic.Right("00000" & Nota.Vendedor, 5) & ",'" & Nota.FoneTransp.ToString & "','" & Nota.CepTransp.ToString & "','" & Nota.FormaPagamanto.ToString & "','" & Nota.dias.ToString & "',"
+                            "values ('" & Nota.NumeroNota & "','" & Format(Nota.Emissao, "yyyy-MM-dd") & "','" & Replace(Nota.Natureza, "'", "''") & "','" & Microsoft.VisualBasic.Right("00000" & Nota.Cliente, 5) &
+                            "','" & Nota.Transportadora.ToString.Replace("'", "''") & "','" & Nota.TipoTrans.ToString & "','" & Nota.PlacaTrans.ToString & "','" & Nota.UFTrans.ToString & "','" & Nota.CNPJTrans & "','" & Nota.EndTrans.ToString.Replace("'", "''") & "','" & Nota.MunicipioTrans.ToString & "','" & Nota.UFmunic.ToString & "','" & Nota.InscricaoTransp.ToString & "'," & Nota.ValorProduto.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.ValorNota.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Microsoft.VisualBasic.Right("00000" & Nota.Vendedor, 5) & ",'" & Nota.FoneTransp.ToString & "','" & Nota.CepTransp.ToString & "','" & Nota.FormaPagamanto.ToString & "','" & Nota.dias.ToString & "',"
                 If Nota.Vencimento1 IsNot Nothing Then
                     SqlTitulo = SqlTitulo & "'" & Format(CDate(Nota.Vencimento1), "yyyy-MM-dd") & "',"
                 End If
@@ -827,8 +831,8 @@ Public Class NotaSelvinix
 
             Else ' Alteração
 
-                SqlTitulo = "Update alid050 set NUMNF='" & Nota.NumeroNota & "',DTEMIS='" & Format(Nota.Emissao, "yyyy-MM-dd") & "',NATUREZA='" & Nota.Natureza & "',NomeVendedorImprimir='" & Nota.NomeVendedorImprimir.Replace("'", "''") &
-                    "',Cliente='" & Microsoft.VisualBasic.Right("00000" & Nota.Cliente, 5) & "',TRANSP='" & Nota.Transportadora.ToString & "',TIPOTRANS='" & Nota.TipoTrans.ToString & "',PLACATRANS='" & Nota.PlacaTrans.ToString & "',UFTRANS='" & Nota.UFTrans.ToString & "',CGCCPFTRAN='" & Nota.CNPJTrans & "',ENDTRANS='" & Nota.EndTrans.ToString & "',MUNICTRANS='" & Nota.MunicipioTrans.ToString & "',UFMUNIC='" & Nota.UFmunic.ToString & "',INSCEST='" & Nota.InscricaoTransp.ToString &
+                SqlTitulo = "Update alid050 set NUMNF='" & Nota.NumeroNota & "',DTEMIS='" & Format(Nota.Emissao, "yyyy-MM-dd") & "',NATUREZA='" & Replace(Nota.Natureza, "'", "''") & "',NomeVendedorImprimir='" & Nota.NomeVendedorImprimir.Replace("'", "''") &
+                    "',Cliente='" & Microsoft.VisualBasic.Right("00000" & Nota.Cliente, 5) & "',TRANSP='" & Nota.Transportadora.ToString.Replace("'", "''") & "',TIPOTRANS='" & Nota.TipoTrans.ToString & "',PLACATRANS='" & Nota.PlacaTrans.ToString & "',UFTRANS='" & Nota.UFTrans.ToString & "',CGCCPFTRAN='" & Nota.CNPJTrans & "',ENDTRANS='" & Nota.EndTrans.ToString.Replace("'", "''") & "',MUNICTRANS='" & Nota.MunicipioTrans.ToString & "',UFMUNIC='" & Nota.UFmunic.ToString & "',INSCEST='" & Nota.InscricaoTransp.ToString &
                     "',valorproduto=" & Nota.ValorProduto.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",ValorNota=" & Nota.ValorNota.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",Vendedor=" & Nota.Vendedor & ",fonetransp='" & Nota.FoneTransp.ToString &
                     "',cep='" & Nota.CepTransp.ToString & "',formapag='" & Nota.FormaPagamanto.ToString & "',DataHoraRecibo='" & Nota.DataHoraRecibo &
                       "',dias='" & Nota.dias.ToString & "',CalculaDifalPorDentro=" & Nota.CalculaDifalPorDentro & ","
@@ -927,9 +931,16 @@ Public Class NotaSelvinix
                 Else
                     ret = 1
                 End If
+                Dim SemLinha As Boolean = (ds.Tables(0).Rows.Count = 0)
                 ds.Dispose()
                 Dim sSqlAtualiza As String = ""
-                If Not contigencia Then
+                If SemLinha Then
+                    If Not contigencia Then
+                        sSqlAtualiza = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('" & ret & "','0','0','0')"
+                    Else
+                        sSqlAtualiza = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0','" & ret & "')"
+                    End If
+                ElseIf Not contigencia Then
                     sSqlAtualiza = "Update numeronota set NumeroNFE='" & ret & "'"
                 Else
                     sSqlAtualiza = "Update numeronota set NumeroNFEScan='" & ret & "'"
@@ -946,6 +957,7 @@ Public Class NotaSelvinix
         Catch ex As Exception
             ret = 0
             Dim temp = ex.Message
+            Throw
         Finally
 
         End Try
@@ -972,7 +984,7 @@ Public Class NotaSelvinix
             End If
             Using commandDados As MySqlClient.MySqlCommand = adoConn.CreateCommand()
                 commandDados.Transaction = adoTrans
-                commandDados.CommandText = "Delete from alid052 where NUMNF='" & Nota.NumeroNota & "'"
+                commandDados.CommandText = "Delete from alid052 where CodigoNota=" & Nota.Codigo
                 commandDados.ExecuteNonQuery()
             End Using
             For cont As Integer = 0 To DadosNota.Count - 1
@@ -1255,7 +1267,7 @@ Public Class NotaSelvinix
 
             If FalhaComunicacao Then
                 Expressao = Expressao & " And "
-                Expressao = Expressao & " (Status = 'Falha de Comunicação' And 'Em Lançamento')"
+                Expressao = Expressao & " (Status = 'Falha de Comunicação' Or Status = 'Em Lançamento')"
             End If
 
             If Rejeitadas Then
@@ -1296,11 +1308,12 @@ Public Class NotaSelvinix
     Public Function Pesquisa_Numero_Serie_Model(ByVal NumeroNota As String, ByVal Serie As String, Modelo As String) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Dim ret As New List(Of Percistencia.NotaFiscal)
         Try
-            Dim sSql As String = "Select * from Alid050 where NUMNF=@NumeroNota and serie=@Serie"
+            Dim sSql As String = "Select * from Alid050 where NUMNF=@NumeroNota and serie=@Serie and Modelo=@Modelo"
             Using ds As New DataSet
                 Using da As New MySqlClient.MySqlDataAdapter(sSql, adoConn)
                     da.SelectCommand.Parameters.AddWithValue("@NumeroNota", NumeroNota)
                     da.SelectCommand.Parameters.AddWithValue("@Serie", Serie)
+                    da.SelectCommand.Parameters.AddWithValue("@Modelo", Modelo)
                     da.Fill(ds)
                 End Using
                 ret = CriaLista(ds)
@@ -1347,7 +1360,7 @@ Public Class NotaSelvinix
             Dim sSql As String
             If Codigo = 0 Then
                 sSql = "insert into HistoricoNFE (data,nf,chave,Retorno,Libera,maquina,cliente) values("
-                sSql = sSql & "'" & Format(Date.Now, "yyyy-MM-dd") & "1" & "',"
+                sSql = sSql & "'" & Format(Date.Now, "yyyy-MM-dd") & "',"
                 sSql = sSql & "@Nota,"
                 sSql = sSql & "@Chave,"
                 sSql = sSql & "@Status,"
@@ -1663,7 +1676,7 @@ Public Class NotaSelvinix
                 Next
             End Using
         Catch ex As Exception
-
+            Throw
         End Try
 
     End Sub
@@ -1671,16 +1684,25 @@ Public Class NotaSelvinix
     Public Sub GeraArquivo(ByVal NumeroNFE As String, ByVal Pasta As String, tipo As String, AgrupaMes As Boolean)
         Dim Arquivo As Byte()
 
-        Using _conn As MySqlClient.MySqlConnection = adoConn
-            _conn.Open()
-            Using sqlCommand As New MySqlClient.MySqlCommand("Select Top 1 Arquivo From ArquivoXml where nf=@NumeroNFE and tipo=@Tipo", _conn)
-                sqlCommand.Parameters.AddWithValue("@NumeroNFE", NumeroNFE)
-                sqlCommand.Parameters.AddWithValue("@Tipo", tipo)
-                Arquivo = CType(sqlCommand.ExecuteScalar(), Byte())
-            End Using
+        Dim _conn As MySqlClient.MySqlConnection = adoConn
+        Dim AbriuConexao As Boolean = (_conn.State <> ConnectionState.Open)
+        If AbriuConexao Then _conn.Open()
+        Using sqlCommand As New MySqlClient.MySqlCommand("Select Arquivo From ArquivoXml where nf=@NumeroNFE and tipo=@Tipo limit 1", _conn)
+            sqlCommand.Parameters.AddWithValue("@NumeroNFE", NumeroNFE)
+            sqlCommand.Parameters.AddWithValue("@Tipo", tipo)
+            Arquivo = CType(sqlCommand.ExecuteScalar(), Byte())
         End Using
+        Dim NomeCliente As String
+        Using sqlCommand As New MySqlClient.MySqlCommand("Select NomeCliente From alid050 where NUMNF=@NumeroNFE limit 1", _conn)
+            sqlCommand.Parameters.AddWithValue("@NumeroNFE", NumeroNFE)
+            NomeCliente = Convert.ToString(sqlCommand.ExecuteScalar()).Replace("#", "").Replace("%", "").Replace("/", "").Replace("\", "")
+        End Using
+        If AbriuConexao Then _conn.Close()
 
-        System.IO.File.WriteAllBytes(Pasta, Arquivo)
+        Dim NomeArquivo As String = NumeroNFE & " - " & NomeCliente & ".XML"
+        If Val(tipo) = 1 Then NomeArquivo = NumeroNFE & " - CANCELAMENTO -" & NomeCliente & ".XML"
+        If Val(tipo) = 2 Then NomeArquivo = NumeroNFE & " - CARTA CORRECAO  -" & NomeCliente & ".XML"
+        System.IO.File.WriteAllBytes(System.IO.Path.Combine(Pasta, NomeArquivo), Arquivo)
 
 
     End Sub
