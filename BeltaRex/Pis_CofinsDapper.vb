@@ -11,7 +11,7 @@ Public Class Pis_CofinsDapper
     End Sub
     ''' <summary>
     ''' An empty CST returns every row. A Nothing CST throws inside the Try, so the error is logged
-    ''' and an empty list comes back.
+    ''' and rethrown.
     ''' </summary>
     Public Function Lista_CST(CST As String) As List(Of Pis_Cofins)
         Dim reslist As New List(Of Pis_Cofins)
@@ -36,12 +36,13 @@ Public Class Pis_CofinsDapper
         Catch ex As Exception
             Dim objControl As New LordeRio.ControleErro
             objControl.ErroOcorrido("BeltaRex", "Pis_CofinsDapper", ex.Message, Sql, "Lista_CST")
+            Throw
         End Try
         Return reslist
     End Function
     ''' <summary>
     ''' The result reflects only the Pis_Cofins update. The product update's row count is ignored.
-    ''' If that second update throws after the first succeeded, True is still returned.
+    ''' If that second update throws after the first succeeded, False is returned.
     ''' </summary>
     Public Function Atualiza_Aliquota_Pis_Cofins(List As Pis_Cofins) As Boolean
         Dim Result As Boolean = False
@@ -60,6 +61,7 @@ Public Class Pis_CofinsDapper
         Catch ex As Exception
             Dim objControl As New LordeRio.ControleErro
             objControl.ErroOcorrido("BeltaRex", "Pis_CofinsDapper", ex.Message, Sql, "Atualiza_Aliquota_Pis_Cofins")
+            Result = False
         End Try
         Return Result
     End Function
