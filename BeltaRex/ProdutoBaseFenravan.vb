@@ -49,7 +49,7 @@ Public Class ProdutoBaseFenravan
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto))
 
-            Dim readerFornecedo = ClAcesso.ObtemDataRead(sSql, False)
+            Using readerFornecedo = ClAcesso.ObtemDataRead(sSql, False)
 
             ' Only the first row is used. If several suppliers share a CNPJ, which one wins
             ' depends on row order.
@@ -57,7 +57,7 @@ Public Class ProdutoBaseFenravan
                 CodFornecedor = readerFornecedo.Item("CodFornecedor")
                 Exit Do
             Loop
-            readerFornecedo.Close()
+            End Using
 
 
             ' CodFornecedor stays 0 when the CNPJ is not found, so the link lookup is skipped.
@@ -66,20 +66,20 @@ Public Class ProdutoBaseFenravan
                 sSql += " where CodFornecedor=" & CodFornecedor
                 sSql += " and CodProdutoFornecedor='" & Replace(CodProdutoFornec, "'", "''") & "'"
 
-                Dim readerProdutoFornecedor = ClAcesso.ObtemDataRead(sSql, False)
+                Using readerProdutoFornecedor = ClAcesso.ObtemDataRead(sSql, False)
 
                 Do Until readerProdutoFornecedor.Read = False
                     CodMercadoria = readerProdutoFornecedor.Item("CodProduto")
                     Exit Do
                 Loop
-                readerProdutoFornecedor.Close()
+                End Using
             End If
 
             If CodMercadoria > 0 Then
 
                 sSql = "select Descricao from  tblmercadoria(nolock) where CodMercadoria=" & CodMercadoria
 
-                Dim readerMercadoria = ClAcesso.ObtemDataRead(sSql, False)
+                Using readerMercadoria = ClAcesso.ObtemDataRead(sSql, False)
 
                 Do Until readerMercadoria.Read = False
                     Dim produto = New PProdutoVinculado()
@@ -88,16 +88,16 @@ Public Class ProdutoBaseFenravan
                     vinculos.Add(produto)
                     Exit Do
                 Loop
-                readerMercadoria.Close()
+                End Using
 
             End If
 
-            ' The connection is closed only when no transaction is active, so a caller's open
-            ' transaction keeps its connection.
-            If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
-
         Catch ex As Exception
 
+        Finally
+            ' The connection is closed only when no transaction is active, so a caller's open
+            ' transaction keeps its connection.
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
         End Try
 
         Return vinculos
@@ -117,7 +117,7 @@ Public Class ProdutoBaseFenravan
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto))
 
-            Dim reader = ClAcesso.ObtemDataRead(sSql, False)
+            Using reader = ClAcesso.ObtemDataRead(sSql, False)
 
             Do Until reader.Read = False
 
@@ -128,12 +128,12 @@ Public Class ProdutoBaseFenravan
                 Exit Do
 
             Loop
-            reader.Close()
-
-            If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
+            End Using
 
         Catch ex As Exception
 
+        Finally
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
         End Try
 
         Return produtos
@@ -154,7 +154,7 @@ Public Class ProdutoBaseFenravan
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto))
 
-            Dim reader = ClAcesso.ObtemDataRead(sSql, False)
+            Using reader = ClAcesso.ObtemDataRead(sSql, False)
 
             Dim produto = New Produto_Predominate
 
@@ -173,12 +173,12 @@ Public Class ProdutoBaseFenravan
             ' Sorting happens in memory by description, not in SQL.
             produtos.Sort(Function(a, b) a.xProd.CompareTo(b.xProd))
 
-            reader.Close()
-
-            If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
+            End Using
 
         Catch ex As Exception
 
+        Finally
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
         End Try
 
         Return produtos
@@ -197,7 +197,7 @@ Public Class ProdutoBaseFenravan
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto))
 
-            Dim reader = ClAcesso.ObtemDataRead(sSql, False)
+            Using reader = ClAcesso.ObtemDataRead(sSql, False)
 
             Dim produto = New Produto_NFSe
 
@@ -231,12 +231,12 @@ Public Class ProdutoBaseFenravan
 
             produtos.Sort(Function(a, b) a.Descricao.CompareTo(b.Descricao))
 
-            reader.Close()
-
-            If Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
+            End Using
 
         Catch ex As Exception
 
+        Finally
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then ClAcesso.FechaConexao()
         End Try
 
         Return produtos
