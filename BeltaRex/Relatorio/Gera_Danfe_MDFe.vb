@@ -51,7 +51,10 @@ Public Class Gera_Danfe_MDFe
             Tela.Crystal.ReportSource = Report
             ' Blocks until the viewer window closes.
             Tela.ShowDialog()
+            Tela.Dispose()
+            Report.Dispose()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
@@ -60,6 +63,12 @@ Public Class Gera_Danfe_MDFe
             printDoc.PrinterSettings.PrinterName = Nothing
             printDoc.Print()
         Catch ex As Exception
+            Try
+                Dim qr As Bitmap = New QRCodeEncoder().Encode(URL_QRCode)
+                qr.Save(CaminhoImagemQRCode, Imaging.ImageFormat.Bmp)
+                qr.Dispose()
+            Catch ex2 As Exception
+            End Try
 
         End Try
 
@@ -82,6 +91,9 @@ Public Class Gera_Danfe_MDFe
 
             Dim m_Rectangle As Rectangle = New Rectangle(100, 0, QRCODImage.Width, QRCODImage.Height) 'Sets X & Y Co-ordinates of the image along with its height and width.
             e.Graphics.DrawImage(QRCODImage.Image, m_Rectangle)
+            QRCODImage.Image = Nothing
+            qrcode.Dispose()
+            QRCODImage.Dispose()
 
         Catch ex As Exception
 
@@ -89,6 +101,7 @@ Public Class Gera_Danfe_MDFe
     End Sub
     Public Sub GeraImagemBarra(codigo As String)
         Try
+            If File.Exists(CaminhoBarCode) Then File.Delete(CaminhoBarCode)
             'https://barcodelib.codeplex.com/documentation
 
             'Create the object
