@@ -69,8 +69,10 @@ Public Class Gera_Danfe_NFSe
             Report.Database.Tables(3).SetDataSource(Lista_Cliente)
             Tela.Crystal.ReportSource = Report
             Tela.ShowDialog()
+            Tela.Dispose()
+            Report.Dispose()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -79,9 +81,23 @@ Public Class Gera_Danfe_NFSe
             printDoc.PrinterSettings.PrinterName = Nothing
             printDoc.Print()
         Catch ex As Exception
-
+            Try
+                If Not File.Exists(CaminhoImagemQRCode) Then GeraImagemQRCode()
+            Catch
+            End Try
         End Try
 
+    End Sub
+
+    Private Sub GeraImagemQRCode()
+        Dim encoder As New QRCodeEncoder()
+        Using qrcode As Bitmap = encoder.Encode(URL_QRCode), newImage As New Bitmap(270, 200)
+            Using gr = Graphics.FromImage(newImage)
+                gr.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
+                gr.DrawImage(qrcode, 0, 0, 270, 200)
+            End Using
+            newImage.Save(CaminhoImagemQRCode, Imaging.ImageFormat.Bmp)
+        End Using
     End Sub
 
     Private Sub PrintImage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles printDoc.PrintPage
@@ -112,11 +128,14 @@ Public Class Gera_Danfe_NFSe
             ' Cancelling after drawing keeps the page from reaching a printer. Only the saved file
             ' is used.
             e.Cancel = True
+            qrcode.Dispose()
+            newImage.Dispose()
         Catch ex As Exception
 
         End Try
     End Sub
     Private Sub GeraImagemBarra(codigo As String)
+        If File.Exists(CaminhoBarCode) Then File.Delete(CaminhoBarCode)
         Try
             'https://barcodelib.codeplex.com/documentation
 
