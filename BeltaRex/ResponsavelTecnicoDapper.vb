@@ -36,13 +36,13 @@ Public Class ResponsavelTecnicoDapper
             For Each res_e In result
                 Dim empresa As New ResponsavelTecnico
                 empresa.Codigo = res_e.Codigo
-                empresa.Empresa = res_e.empresa.ToString
-                empresa.Cnpj = res_e.Cnpj.ToString
-                empresa.Email = res_e.Email.ToString
-                empresa.Responsavel = res_e.Responsavel.ToString
-                empresa.Telefone = res_e.Telefone.ToString
-                empresa.CSRT = res_e.CSRT.ToString
-                empresa.hash_CSRT = res_e.hash_CSRT.ToString
+                empresa.Empresa = Convert.ToString(CObj(res_e.empresa))
+                empresa.Cnpj = Convert.ToString(CObj(res_e.Cnpj))
+                empresa.Email = Convert.ToString(CObj(res_e.Email))
+                empresa.Responsavel = Convert.ToString(CObj(res_e.Responsavel))
+                empresa.Telefone = Convert.ToString(CObj(res_e.Telefone))
+                empresa.CSRT = Convert.ToString(CObj(res_e.CSRT))
+                empresa.hash_CSRT = Convert.ToString(CObj(res_e.hash_CSRT))
 
                 result_1.Add(empresa)
             Next
