@@ -44,7 +44,7 @@ Public Class SerieDapper
                 itemA.ID = r.ID
                 itemA.Tipo = r.Tipo.ToString
                 itemA.Serie = r.Serie.ToString
-                itemA.Usuario = r.Usuario.ToString
+                itemA.Usuario = If(r.Usuario Is Nothing, "", r.Usuario.ToString)
                 itemA.NumeroNF = r.NumeroNF
                 result.Add(itemA)
             Next
@@ -72,7 +72,7 @@ Public Class SerieDapper
                 Dim itemA As New SerieNF
                 itemA.Tipo = r.Tipo.ToString
                 itemA.Serie = r.Serie.ToString
-                itemA.Usuario = r.Usuario.ToString
+                itemA.Usuario = If(r.Usuario Is Nothing, "", r.Usuario.ToString)
                 itemA.NumeroNF = r.NumeroNF
                 result.Add(itemA)
             Next
