@@ -312,10 +312,7 @@ Public Class TratamentoErro
             Dim DadosEmaiX = _DadosEmail
 
             If LcCaminho Is Nothing Then Exit Sub
-            _DadosEmail.UsuarioEmail = "atendimento@sistema.example"
-            _DadosEmail.SenhaEmail = "SENHA_SMTP"
-            Dim lcPorta = "587"
-            _DadosEmail.ServidorSMPT = "smtp.sistema.example"
+            Dim lcPorta = _DadosEmail.Porta
 
             Dim SenhaApp As New Net.NetworkCredential(_DadosEmail.UsuarioEmail, _DadosEmail.SenhaEmail)
 
@@ -336,7 +333,7 @@ Public Class TratamentoErro
             LcCorpo &= "Data erro:" & Now.Date() & "<br>"
             LcCorpo &= "Hora erro:" & Now.TimeOfDay.ToString() & "<br>"
 
-            Dim EmailMSG As New Net.Mail.MailMessage
+            Using EmailMSG As New Net.Mail.MailMessage
             _DadosEmail.EmailEnvio = "atendimento@sistema.example"
 
             EmailMSG.From = New Net.Mail.MailAddress(_DadosEmail.UsuarioEmail)
@@ -345,14 +342,15 @@ Public Class TratamentoErro
             EmailMSG.Body = LcCorpo
             EmailMSG.IsBodyHtml = True
             EmailMSG.Priority = Net.Mail.MailPriority.Normal
-            _DadosEmail.ServidorSMPT = "correio.hospedagem.example"
-            Dim cliente As New Net.Mail.SmtpClient(_DadosEmail.ServidorSMPT, lcPorta)
+            Using cliente As New Net.Mail.SmtpClient(_DadosEmail.ServidorSMPT, lcPorta)
             cliente.UseDefaultCredentials = False
 
             cliente.Credentials = SenhaApp
 
             EmailMSG.Attachments.Add(New Net.Mail.Attachment(LcNome))
             cliente.Send(EmailMSG)
+            End Using
+            End Using
         Catch ex As Exception
             'Aqui não faz nada pq é pra nada mesmo só utilizei o catch
         End Try
