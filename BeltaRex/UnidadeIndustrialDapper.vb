@@ -55,6 +55,8 @@ Public Class UnidadeIndustrialDapper
             Dim registros As List(Of Object) = _conn.Query(strSqls, , _trans).ToList
             ListaUnidade = CriaLista(registros)
         Catch ex As Exception
+            Dim objControl As New ControleErro
+            objControl.ErroOcorrido("BeltaRex", "UnidadeIndustrialDapper", ex.Message, "", "PesquisaUnidade_Todos")
             ListaUnidade = Nothing
         End Try
 
