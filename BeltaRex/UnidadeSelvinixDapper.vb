@@ -57,6 +57,8 @@ Public Class UnidadeSelvinixDapper
             Dim registros As List(Of Object) = conn.Query(LinhaSQL, , trans).ToList
             ListaUnidade = CriaLista(registros)
         Catch ex As Exception
+            Dim objControl As New ControleErro
+            objControl.ErroOcorrido("BeltaRex", "UnidadeSelvinixDapper", ex.Message, "", "PesquisaUnidade_Todos")
             ListaUnidade = Nothing
         End Try
         Return ListaUnidade
@@ -71,7 +73,9 @@ Public Class UnidadeSelvinixDapper
             Dim registros As List(Of Object) = conn.Query(LinhaSQL, New With {.Cod = Codigo}, trans).ToList
             ListaUnidade = CriaLista(registros)
         Catch ex As Exception
-            ' Errors are swallowed without a message or log. Callers only see Nothing.
+            ' Errors are logged through ControleErro. Callers only see Nothing.
+            Dim objControl As New ControleErro
+            objControl.ErroOcorrido("BeltaRex", "UnidadeSelvinixDapper", ex.Message, "", "PesquisaUnidade_Codigo")
             ListaUnidade = Nothing
         End Try
 
