@@ -74,6 +74,7 @@ Public Class Usuarios
 
         Catch ex As Exception
             Console.WriteLine("Erro ao definir permissão: " & ex.Message)
+            Call New ControleErro().ErroOcorrido("BeltaRex", "Usuarios", ex.Message, "", "GarantirPermissaoTodos")
         End Try
     End Sub
 
