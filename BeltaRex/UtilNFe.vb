@@ -722,8 +722,8 @@ Public Class UtilNFe
                     Caminhos.CaminhoAutorizado = Path.Combine(CaminhoNFe, Chave & "_Manif_" & Right("00" & NumeroSequencia, 2) & "-procEventoNFe.xml")
                     Caminhos.CaminhoAutorizadosHistorico = Path.Combine(CaminhoHistorico, NomeArquivoHistorico & "_Manif_" & Right("00" & NumeroSequencia, 2) & "-procEventoNFe.xml")
                 Case Percistencia.TipoServico.InutilizarNumeroNFe
-                    Caminhos.CaminhoAutorizado = Path.Combine(CaminhoNFe, CancCaminhoNFe & Chave & "_Inut_-procInutNFe.xml")
-                    Caminhos.CaminhoAutorizadosHistorico = Path.Combine(CaminhoHistorico, CancCaminhoNFe & Chave & "_Inut_-procInutNFe.xml")
+                    Caminhos.CaminhoAutorizado = Path.Combine(CaminhoNFe, Chave & "_Inut_-procInutNFe.xml")
+                    Caminhos.CaminhoAutorizadosHistorico = Path.Combine(CaminhoHistorico, Chave & "_Inut_-procInutNFe.xml")
 
                 Case Percistencia.TipoServico.CancelarNFCe
                 Case Percistencia.TipoServico.InutilizarNumeroNFCe
@@ -1156,15 +1156,10 @@ Public Class UtilNFe
 
                     Dim Linhas As String = reader.ReadLine()
 
-                    ProcessaLinha(Linhas)
-
-                    ' In VB an empty string compares equal to Nothing, so a blank line ends this
-                    ' loop and the lines after it are not read.
-                    While Linhas <> Nothing
+                    ' Blank lines are passed on and ignored; reading stops only at the end of the file.
+                    While Linhas IsNot Nothing
+                        ProcessaLinha(Linhas)
                         Linhas = reader.ReadLine()
-                        If Linhas IsNot Nothing Then
-                            ProcessaLinha(Linhas)
-                        End If
                     End While
 
                     reader.Close()
