@@ -101,13 +101,13 @@ Public Class VendedorAutoPecasDapper
             ' returns 0.
             Dim Linhas = _conn.Execute(Sql, New With {.nome = Nome}, transaction:=_trans)
             If Linhas <> 0 Then
-                ' The new code is read back by name prefix. If several rows match, the first row
-                ' returned is used.
+                ' The new code is read back by name prefix. If several rows match, the highest code
+                ' is used.
                 Dim ListaVendedor = PesquisaVendedor_Nome(Nome)
                 ' If the lookup failed it returned Nothing. The Count call then throws and is
                 ' caught, so the result is 0 and an error event is raised.
                 If ListaVendedor.Count > 0 Then
-                    Codigo = ListaVendedor(0).Codigo
+                    Codigo = ListaVendedor.Max(Function(v) v.Codigo)
                 End If
             End If
         Catch ex As Exception
