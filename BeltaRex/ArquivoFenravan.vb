@@ -28,6 +28,7 @@ Public Class ArquivoFenravan
 
     Sub New(ByVal NomeProjeto As String, ByVal Sistema_Implementado As String, Optional Sigla As String = "")
         MyBase.New(NomeProjeto, Sistema_Implementado)
+        _Sigla = Sigla
     End Sub
 
 
@@ -108,9 +109,9 @@ Public Class ArquivoFenravan
             ErroLocal = "Select * From ArquivoXML" & _Sigla
 
             ' Applied only when both dates are given. Between includes both ends, and the literals
-            ' use a two-digit year.
+            ' use the yyyyMMdd form.
             If DataI.Length > 0 And DataF.Length > 0 Then
-                Where = " Where (Data between #" & Format(CDate(DataI), "MM\/dd\/yy") & "# and #" & Format(CDate(DataF), "MM\/dd\/yy") & "#)"
+                Where = " Where (Data between '" & Format(CDate(DataI), "yyyyMMdd") & "' and '" & Format(CDate(DataF), "yyyyMMdd") & "')"
             End If
 
             ' A non-numeric NF is ignored. Doubling single quotes keeps the value inside the SQL
