@@ -473,7 +473,7 @@ Public Class ClienteFenravan
                         Dim ValorCMunic As String = DsCid.Tables(0).Rows(i)("Municipio").ToString
                         Dim CodMunic As String = ""
                         For II As Integer = 0 To ListaCidade.Count - 1
-                            If ValorCMunic.ToUpper.Equals(ListaCidade(II).Nome.ToUpper) Then
+                            If SemAcentos(ValorCMunic).Equals(SemAcentos(ListaCidade(II).Nome)) AndAlso (ListaCidade(II).Estado & "" = "" OrElse ListaCidade(II).Estado.ToUpper = DsCid.Tables(0).Rows(i)("Unidade Federativa").ToString.ToUpper) Then
                                 CodMunic = ListaCidade(II).Cod.ToString
                                 Atualiza = True
                                 Exit For
@@ -495,7 +495,7 @@ Public Class ClienteFenravan
                             Sql &= "CodigoIBGEMunicipio='" & DsCid.Tables(0).Rows(i)("Codigo do Municipio").ToString & "',"
                             Sql &= "CodigoIBGEEstado='" & CodIBGE & "' Where cod='" & CodMunic & "'"
                         Else
-                            Dim NovoCod As String = Right("0000" & CStr(CLng(ListaCidade(0).Cod) + 1), 4)
+                            Dim NovoCod As String = Right("0000" & CStr(CLng(ListaCidade(ListaCidade.Count - 1).Cod) + 1), 4)
                             Sql = "Insert into alid005 " & _
                                   "(Estado,CodigoIBGEMunicipio,CodigoIBGEEstado,cod,Nome) values('" & _
                                   DsCid.Tables(0).Rows(i)("Unidade Federativa").ToString & "','" & _
@@ -615,6 +615,9 @@ Public Class ClienteFenravan
         Catch ex As Exception
             Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim Ln() As String = Split(ex.ToString.ToUpper, "LINE")
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFenravan.Alterar" & vbCr
+            Tratamento.ProcessaErro()
         Finally
             If ClAcesso IsNot Nothing Then ClAcesso.Dispose()
             ClAcesso = Nothing
@@ -677,6 +680,9 @@ Public Class ClienteFenravan
         Catch ex As Exception
             Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim Ln() As String = Split(ex.ToString.ToUpper, "LINE")
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteFenravan.Incluir" & vbCr
+            Tratamento.ProcessaErro()
         Finally
             If ClAcesso IsNot Nothing Then ClAcesso.Dispose()
             ClAcesso = Nothing
@@ -798,7 +804,7 @@ Public Class ClienteFenravan
                 Else
                     Aux = " Where "
                 End If
-                Aux &= "NomeCliente like '" & Nome.Replace("'", "''") & "%'"
+                Aux &= "NomeCliente like '" & If(QualquerParte, "%", "") & Nome.Replace("'", "''") & "%'"
             End If
             If Cnpj.Length > 0 Then
                 If Aux.Length > 0 Then
@@ -1017,6 +1023,9 @@ Public Class ClienteFenravan
 
     Private Shared Function TextoSql(ByVal Valor As String) As String
         Return If(Valor, "").Replace("'", "''")
+    End Function
+    Private Shared Function SemAcentos(ByVal Valor As String) As String
+        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
     End Function
 
     Private Structure DadosCidade
