@@ -326,8 +326,9 @@ Public Class ClienteFenroTro
     End Function
 
     ''' <summary>
-    ''' Brings alid005 in line with the Municipios table. A matching city by name gets its state and
-    ''' IBGE codes updated. An unmatched municipality is inserted with the next 4-digit cod.
+    ''' Brings alid005 in line with the Municipios table. A matching city by name and state (or with
+    ''' no state yet) gets its state and IBGE codes updated. An unmatched municipality is inserted
+    ''' with the next 4-digit cod.
     ''' </summary>
     Public Sub AcertaTbCidade_Selvinix() Implements Icliente.AcertaTbCidade_Selvinix
         Try
@@ -365,9 +366,9 @@ Public Class ClienteFenroTro
                         Dim Cod As String = ""
 
                         For C = 0 To ListaCidades.Count - 1
-                            ' Case-insensitive exact comparison; the first match wins. Accents
-                            ' were stripped only on the alid005 side, not from Municipio.
-                            If Nome.ToUpper.Equals(ListaCidades(C).Nome.ToUpper) Then
+                            ' Case-insensitive exact comparison; the first match wins. Upper-case
+                            ' accented vowels are ignored on both sides.
+                            If SemAcentos(Nome).Equals(SemAcentos(ListaCidades(C).Nome)) AndAlso (ListaCidades(C).Estado & "" = "" OrElse ListaCidades(C).Estado.ToUpper = ds.Tables(0).Rows(i).Item("Unidade Federativa").ToString.ToUpper) Then
                                 Cod = ListaCidades(C).Cod.ToString
                                 Encontrou = True
                                 Exit For
@@ -487,7 +488,7 @@ Public Class ClienteFenroTro
             Dim sUSQL As String = ""
             If CodIbgeCidade.Length = 0 Then
                 If Codigo > 0 Then
-                    sUSQL = "Select * from Alid005 where cod='" & Codigo & "' and estado like '" & lcEstado & "%' and nome like '" & lcCidade & "%'"
+                    sUSQL = "Select * from Alid005 where cod='" & Right("0000" & Codigo, 4) & "' and estado like '" & lcEstado & "%' and nome like '" & lcCidade & "%'"
                 Else
                     sUSQL = "Select * from Alid005 where estado like '" & lcEstado & "%' and nome like '" & lcCidade & "%'"
                 End If
@@ -637,17 +638,17 @@ Public Class ClienteFenroTro
         Using AcessoBanco = InciciaAcessoBase()
             Using ds = AcessoBanco.ObtemDataset(sUsql, "")
                 If ds.Tables(0).Rows.Count > 0 Then
-                    ' Next code is the highest existing cod + 1, unpadded: "0125" gives "126". An
-                    ' empty table starts at "1". A non-numeric top cod makes CInt throw.
-                    CodCliente = (CInt(ds.Tables(0).Rows(0).Item("Cod").ToString) + 1).ToString
+                    ' Next code is the highest existing cod + 1, left-padded to 4 digits: "0125"
+                    ' gives "0126". An empty table starts at "1". A non-numeric top cod makes CInt throw.
+                    CodCliente = Right("0000" & (CInt(ds.Tables(0).Rows(0).Item("Cod").ToString) + 1).ToString, 4)
                 Else
                     CodCliente = CStr(1)
                 End If
             End Using
             Campos = "Insert into Alid005 (Cod,Nome,Estado,CodigoIBGEMunicipio,CodigoIBGEEstado) values("
             Dados = ""
-            ' The code is inserted without quotes, unlike the other values.
-            Dados = CodCliente & ","
+            ' The code is quoted like the other values, so its padding is kept.
+            Dados = "'" & CodCliente & "',"
             Dados = Dados & "'" & cidade.Nome.Replace("'", "''") & "',"
             Dados = Dados & "'" & TrataAspas(cidade.Estado) & "',"
             Dados = Dados & "'" & TrataAspas(cidade.IBGECidade) & "',"
@@ -690,7 +691,8 @@ Public Class ClienteFenroTro
     End Function
 
     ''' <summary>
-    ''' Builds an AND of only the non-empty filters. Nome is a prefix match and the rest are exact.
+    ''' Builds an AND of only the non-empty filters. Nome is a prefix match, or matches anywhere
+    ''' when QualquerParte is True, and the rest are exact.
     ''' With no filter, every row is returned. On error, the rows gathered so far are returned after
     ''' the error is logged and raised.
     ''' </summary>
@@ -729,7 +731,11 @@ Public Class ClienteFenroTro
             End If
             If Nome.Length > 0 Then
                 If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
-                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " RAZAOSOC like '" & TrataAspas(Nome) & "%'"
+                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " RAZAOSOC like '" & If(QualquerParte, "%", "") & TrataAspas(Nome) & "%'"
+            End If
+            If Cidade.Length > 0 Then
+                If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
+                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " Cidade='" & TrataAspas(Cidade) & "'"
             End If
             If Cnpj.Length > 0 Then
                 If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
@@ -793,6 +799,9 @@ Public Class ClienteFenroTro
                 End If
             End Using
         Catch ex As Exception
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then
+                ClAcesso.Dispose()
+            End If
             Dim objCE As ControleErro = New ControleErro()
             objCE.ErroOcorrido("BeltaRex", "ClienteFenroTro", ex.Message, "", "Pesquisa")
             RaiseEvent AdoCliente_Erro(ex.Message)
@@ -811,7 +820,7 @@ Public Class ClienteFenroTro
             Dim sUSQL As String
             If Cliente.Codigo = 0 Then
                 sUSQL = "insert into alid001(RAZAOSOC,CGC,CPF,Bairro,End,CEP,ESTADO,Complemento,INSCEST,"
-                sUSQL = sUSQL & "rg,CIDADE,Fone1,Fone2,Fax,email,Contato,fantasia,Pai,mae,LimiteCredito"
+                sUSQL = sUSQL & "rg,codcidade,Fone1,Fone2,Fax,email,Contato,fantasia,Pai,mae,LimiteCredito"
                 sUSQL = sUSQL & ")Values("
                 sUSQL = sUSQL & "'" & Cliente.Nome.Replace("'", "''") & "',"
                 sUSQL = sUSQL & "'" & TrataAspas(Cliente.CNPJ) & "',"
@@ -858,7 +867,7 @@ Public Class ClienteFenroTro
                 sUSQL = sUSQL & "Pai='" & Cliente.Pai.Replace("'", "''") & "',"
                 sUSQL = sUSQL & "mae='" & Cliente.mae.Replace("'", "''") & "',"
                 sUSQL = sUSQL & "LimiteCredito=" & Cliente.LimiteCredito.ToString.Replace(",", ".")
-                sUSQL = sUSQL & " Where CodCliente=" & Cliente.Codigo.ToString
+                sUSQL = sUSQL & " Where Codigo=" & Cliente.Codigo.ToString
             End If
 
             ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
@@ -871,7 +880,7 @@ Public Class ClienteFenroTro
                 ClAcesso.Dispose()
             End If
         Catch ex As Exception
-            If Not ClAcesso.TransacaoEstaAtiva Then
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then
                 ClAcesso.Dispose()
             End If
             Dim objCE As ControleErro = New ControleErro()
@@ -899,7 +908,7 @@ Public Class ClienteFenroTro
                 ClAcesso.Dispose()
             End If
         Catch ex As Exception
-            If Not ClAcesso.TransacaoEstaAtiva Then
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then
                 ClAcesso.Dispose()
             End If
             Dim objCE As ControleErro = New ControleErro()
@@ -921,21 +930,22 @@ Public Class ClienteFenroTro
                 ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
                 ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto)
                 ClAcesso.SistemaImplementado = IIf(UtilNFe.Gl_SistemaImplementado IsNot Nothing, UtilNFe.Gl_SistemaImplementado, AcessoDados.Utilitarios.SistemaImplementado)
-                Dim ADR As IDataReader = ClAcesso.ObtemDataRead(SUSQL, False)
+                Using ADR As IDataReader = ClAcesso.ObtemDataRead(SUSQL, False)
                 While ADR.Read
                     Retorno = ADR.Item("Nome").ToString
                 End While
-                ' The reader is closed only together with the connection, when no transaction is
-                ' active.
+                ' The connection is disposed only when no transaction is active. The reader is
+                ' always closed when the Using block ends.
                 If Not ClAcesso.TransacaoEstaAtiva Then
                     ClAcesso.Dispose()
                     If ADR IsNot Nothing Then
                         ADR.Close()
                     End If
                 End If
+                End Using
             End If
         Catch ex As Exception
-            If Not ClAcesso.TransacaoEstaAtiva Then
+            If ClAcesso IsNot Nothing AndAlso Not ClAcesso.TransacaoEstaAtiva Then
                 ClAcesso.Dispose()
             End If
             Dim objCE As ControleErro = New ControleErro()
@@ -950,5 +960,8 @@ Public Class ClienteFenroTro
     ''' </summary>
     Private Shared Function TrataAspas(ByVal Valor As String) As String
         Return If(Valor, "").Replace("'", "''")
+    End Function
+    Private Shared Function SemAcentos(ByVal Valor As String) As String
+        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
     End Function
 End Class
