@@ -33,6 +33,7 @@ Public Class DAOProdutoDapper
     ''' </summary>
     Public Property Posicao As String
         Set(value As String)
+            _Posicao = value
             RaiseEvent RegistroAtual(value)
         End Set
         Get
@@ -44,13 +45,13 @@ Public Class DAOProdutoDapper
 
         ' The quantity is narrowed from Decimal to Single here, so quantities with more than about
         ' seven significant digits get rounded.
-        Produto.Estorna_Item_Devolucao(Codigo_Produto, Nf, Data, Convert.ToSingle(QuantidadeEstornar), Cliente, Unitario, item)
+        Return Produto.Estorna_Item_Devolucao(Codigo_Produto, Nf, Data, Convert.ToSingle(QuantidadeEstornar), Cliente, Unitario, item)
 
     End Function
     Public Function Estorna_ItemFiscal_Devolucao(Codigo_Produto As Long, Nf As String, Data As Date, Optional QuantidadeEstornar As Single = 0, Optional Cliente As String = "", Optional ValorUnitario As Decimal = 0) As Boolean
         Dim Produto = FabricaProdutosDapper.CriaProdutos(Me._conn, Me._trans)
 
-        Produto.Estorna_ItemFiscal_Devolucao(Codigo_Produto, Nf, Data, QuantidadeEstornar, Cliente, ValorUnitario)
+        Return Produto.Estorna_ItemFiscal_Devolucao(Codigo_Produto, Nf, Data, QuantidadeEstornar, Cliente, ValorUnitario)
 
     End Function
     Public Function Quantidade_Estoque(Codigo As Long, Fiscal As Boolean, Normal As Boolean) As Single
@@ -118,7 +119,7 @@ Public Class DAOProdutoDapper
         Dim ListProduto As List(Of Produto) = Nothing
         Try
 
-            If Cb.ValueMember IsNot Nothing Then
+            If Cb.SelectedValue IsNot Nothing Then
 
 
                 TxCodigo.Text = CStr(Cb.SelectedValue)
@@ -203,6 +204,7 @@ Public Class DAOProdutoDapper
             FirmPesquisa.inicializa(TxtCodigo, TxtNome)
             ' ShowDialog is modal, so this method returns only after the search window is closed.
             FirmPesquisa.ShowDialog()
+            FirmPesquisa.Dispose()
 
         Catch ex As Exception
             Dim objetoerro = TratamentoErro.IniciaControleErro()
