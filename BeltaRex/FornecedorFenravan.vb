@@ -27,8 +27,7 @@ Public Class FornecedorFenravan
 
     ''' <summary>
     ''' Columns other than CodFornecedor go through ToString, so DBNull becomes an empty string.
-    ''' Numero is filled from the Complemento column. Any failure discards the rows read so far and
-    ''' returns Nothing, not a partial list.
+    ''' Any failure discards the rows read so far and returns Nothing, not a partial list.
     ''' </summary>
     Private Function CriaLista(Dr As IDataReader) As List(Of fornecedor)
         Dim Lista As New List(Of fornecedor)
@@ -43,7 +42,7 @@ Public Class FornecedorFenravan
                 ItemFornecedor.CEP = Dr("CEP").ToString
                 ItemFornecedor.Cidade = Dr("cidade").ToString
                 ItemFornecedor.Estado = Dr("UF").ToString
-                ItemFornecedor.Numero = Dr("Complemento").ToString
+                ItemFornecedor.Numero = Dr("Numero").ToString
                 ItemFornecedor.Endereco = Dr("Rua").ToString
                 ItemFornecedor.InscricaoEstaduas = Dr("InscEst").ToString
                 Lista.Add(ItemFornecedor)
@@ -246,8 +245,7 @@ Public Class FornecedorFenravan
                 Forncedor.Codigo = CLng(Dr.Tables(0).Rows(i).Item("CodFornecedor").ToString)
                 Forncedor.Nome = Dr.Tables(0).Rows(i).Item("RazaoSocial").ToString
                 Forncedor.CNPJ = Dr.Tables(0).Rows(i).Item("CGC").ToString
-                ' Unlike CriaLista, CPF is always empty here and Numero comes from the Numero
-                ' column.
+                ' Unlike CriaLista, CPF is always empty here.
                 Forncedor.CPF = ""
                 Forncedor.Bairro = Dr.Tables(0).Rows(i).Item("Bairro").ToString
                 Forncedor.CEP = Dr.Tables(0).Rows(i).Item("CEP").ToString
