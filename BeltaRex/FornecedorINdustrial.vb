@@ -41,19 +41,19 @@ Public Class FornecedorINdustrial
             tabela = DrFornecedor.Tables(0)
             For I As Integer = 0 To tabela.Rows.Count - 1
                 Dim rst As New fornecedor
-                ' CStr throws on a DBNull column, so a single row with an empty field turns the
-                ' whole result into Nothing.
+                ' ToString turns a DBNull column into an empty string, so a row with an empty
+                ' field is still listed.
                 rst.Codigo = CLng(tabela.Rows(I)("Codigo"))
-                rst.Nome = CStr(tabela.Rows(I)("RAZAOSOC"))
-                rst.CNPJ = CStr(tabela.Rows(I)("cgc"))
-                rst.CPF = CStr(tabela.Rows(I)("CPF"))
-                rst.Bairro = CStr(tabela.Rows(I)("Bairro"))
-                rst.CEP = CStr(tabela.Rows(I)("CEP"))
-                rst.Cidade = CStr(tabela.Rows(I)("cidade"))
-                rst.Estado = CStr(tabela.Rows(I)("estado"))
+                rst.Nome = tabela.Rows(I)("RAZAOSOC").ToString
+                rst.CNPJ = tabela.Rows(I)("cgc").ToString
+                rst.CPF = tabela.Rows(I)("CPF").ToString
+                rst.Bairro = tabela.Rows(I)("Bairro").ToString
+                rst.CEP = tabela.Rows(I)("CEP").ToString
+                rst.Cidade = tabela.Rows(I)("cidade").ToString
+                rst.Estado = tabela.Rows(I)("estado").ToString
                 rst.Numero = ""
-                rst.Endereco = CStr(tabela.Rows(I)("END"))
-                rst.InscricaoEstaduas = CStr(tabela.Rows(I)("INSCEST"))
+                rst.Endereco = tabela.Rows(I)("END").ToString
+                rst.InscricaoEstaduas = tabela.Rows(I)("INSCEST").ToString
                 lista.Add(rst)
 
             Next
