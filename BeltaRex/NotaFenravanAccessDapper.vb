@@ -101,7 +101,8 @@ Partial Public Class NotaFenravanAccessDapper
                 Lista.Add(Carta)
             Next
         Catch ex As Exception
-
+            Erro = ex.Message
+            Throw
         End Try
         Return Lista
     End Function
@@ -129,6 +130,7 @@ Partial Public Class NotaFenravanAccessDapper
                 Arq.Close()
 
             End Using
+            Return True
         Catch ex As Exception
             Throw
         End Try
@@ -164,6 +166,7 @@ Partial Public Class NotaFenravanAccessDapper
             End If
         Catch ex As Exception
             MsgBox(ex.ToString)
+            Throw
         End Try
         Return Retorno
     End Function
@@ -347,7 +350,7 @@ Partial Public Class NotaFenravanAccessDapper
                 Nota.Vencimento4 = UtilNFe.GetValorString(d, "vencimento4")
                 Nota.Vencimento5 = UtilNFe.GetValorString(d, "vencimento5")
                 Nota.Condicao_Pagamento = UtilNFe.GetValorString(d, "CondPag")
-                Nota.LocalEntrega = UtilNFe.GetValorString(d, "CondPag")
+                Nota.LocalEntrega = UtilNFe.GetValorString(d, "LocalEntrega")
                 Nota.Oc = UtilNFe.GetValorString(d, "oc")
                 Nota.NomeCliente = UtilNFe.GetValorString(d, "NomeCliente")
                 Nota.ValorPromissoria1 = UtilNFe.GetValorDecimal(d, "ValorDuplicata")
