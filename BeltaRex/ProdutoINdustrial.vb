@@ -387,6 +387,7 @@ Public Class ProdutoINdustrial
                 End If
 
                 Nova.MotivoDesoneracao = dr.Tables(0).Rows(i).Item("MotivoDesoneracao").ToString
+                Nova.ModalidadeBcST = dr.Tables(0).Rows(i).Item("ModalidadeBcST").ToString
                 ListIcmsProduto.Add(Nova)
             Next
         Catch ex As Exception
@@ -497,6 +498,8 @@ Public Class ProdutoINdustrial
                 sql = sql & "AliquotaInternaOrigem=" & ListIcmsProduto.AliquotaInternaOrigem.ToString.Replace(",", ".") & ","
                 sql = sql & "ValorIcmsDesoneracao=" & ListIcmsProduto.ValorIcmsDesoneracao.ToString.Replace(",", ".") & ","
                 sql = sql & "AliquotaInternaDestino=" & ListIcmsProduto.AliquotaInternaDestino.ToString.Replace(",", ".") & ","
+                sql = sql & "OrigemProduto='" & TextoSql(ListIcmsProduto.OrigemProduto) & "',"
+                sql = sql & "MotivoDesoneracao='" & TextoSql(ListIcmsProduto.MotivoDesoneracao) & "',"
                 sql = sql & "CFOP='" & TextoSql(ListIcmsProduto.CFOP.ToString) & "' "
                 sql = sql & " where codigo=" & ListIcmsProduto.Codigo
             End If
@@ -600,6 +603,19 @@ Public Class ProdutoINdustrial
                         tribut.AliquotaInternaOrigem = LRecib.Item(ii).AliquotaInternaOrigem
                         tribut.ValorIcmsDesoneracao = LRecib.Item(ii).ValorIcmsDesoneracao
                         tribut.MotivoDesoneracao = LRecib.Item(ii).MotivoDesoneracao
+                        tribut.PercentualReducaoBaseCalculo = LRecib.Item(ii).PercentualReducaoBaseCalculo
+                        tribut.SituacaoTributariaIPI = LRecib.Item(ii).SituacaoTributariaIPI
+                        tribut.ClasseEnquadramentoIPI = LRecib.Item(ii).ClasseEnquadramentoIPI
+                        tribut.CodigoEnquadramentoIPI = LRecib.Item(ii).CodigoEnquadramentoIPI
+                        tribut.CNPJProdutorIPI = LRecib.Item(ii).CNPJProdutorIPI
+                        tribut.CodigoSeloControloIPI = LRecib.Item(ii).CodigoSeloControloIPI
+                        tribut.QuantidadeSeloControle = LRecib.Item(ii).QuantidadeSeloControle
+                        tribut.TipoCalculoIPI = LRecib.Item(ii).TipoCalculoIPI
+                        tribut.AliquotaIPI = LRecib.Item(ii).AliquotaIPI
+                        tribut.ValorPorUnidade = LRecib.Item(ii).ValorPorUnidade
+                        tribut.Padrao = LRecib.Item(ii).Padrao
+                        tribut.OrigemProduto = LRecib.Item(ii).OrigemProduto
+                        tribut.ModalidadeBcST = LRecib.Item(ii).ModalidadeBcST
                         ' The match key is Estado, Origem and CFOP only. A target rule with a
                         ' different DescricaoCFOP still counts as the same rule.
                         Dim Lrecib2 As List(Of IcmsProduto) = IcmsProduto(ListProduto.Item(i).Codigo, LRecib.Item(ii).Estado, 0, LRecib.Item(ii).Origem, LRecib.Item(ii).CFOP)
@@ -759,7 +775,7 @@ Public Class ProdutoINdustrial
             sql = sql & Codigo_Produto & "," & quantidade.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,"
             sql = sql & "'Estorno NF-e Nº: " & Nf.Replace("'", "''") & "','" & Cliente1.Replace("'", "''") & "',"
             sql = sql & Quantidade1.ToString.Replace(",", ".") & ",'E')"
-            ClAcesso.ExecutaSql(sql, False, 0, False)
+            Return ClAcesso.ExecutaSql(sql, False, 0, False)
         End If
 
     End Function
@@ -830,7 +846,7 @@ Public Class ProdutoINdustrial
             sql = sql & Codigo_Produto & "," & quantidade.ToString.Replace(",", ".") & ",#" & Format(Date.Today, "MM\/dd\/yy") & "#,"
             sql = sql & "'Estorno NF-e Nº: " & Nf.Replace("'", "''") & "','" & Cliente1.Replace("'", "''") & "',"
             sql = sql & Quantidade1.ToString.Replace(",", ".") & ",'E')"
-            ClAcesso.ExecutaSql(sql, False, 0, False)
+            Return ClAcesso.ExecutaSql(sql, False, 0, False)
         End If
     End Function
     Public Function Estorna_ItemFiscal_Devolucao(ByVal Codigo_Produto As Long, ByVal Nf As String, ByVal Data As Date, Optional ByVal QuantidadeEstornar As Single = 0, Optional ByVal Cliente As String = "", Optional ByVal ValorUnitario As Decimal = 0) As Boolean Implements IProduto.Estorna_ItemFiscal_Devolucao
@@ -862,7 +878,7 @@ Public Class ProdutoINdustrial
     End Function
 
     Public Function Estorna_Entrada(ByVal Dadosnota As Percistencia.NotaFiscal, ByVal DadosItemNota As List(Of NotaFiscalDados)) As Boolean Implements IProduto.Estorna_Entrada
-        Return AlteraEstoqueProduto(Dadosnota, DadosItemNota, 1)
+        Return AlteraEstoqueProduto(Dadosnota, DadosItemNota, 0)
     End Function
 
     ''' <summary>
