@@ -611,6 +611,7 @@ Public Class ProdutoSelvinix
                 F = F & "AliquotaInternaOrigem=" & ListIcmsProduto.AliquotaInternaOrigem.ToString.Replace(",", ".") & ","
                 F = F & "ValorIcmsDesoneracao=" & ListIcmsProduto.ValorIcmsDesoneracao.ToString.Replace(",", ".") & ","
                 F = F & "AliquotaInternaDestino=" & ListIcmsProduto.AliquotaInternaDestino.ToString.Replace(",", ".") & ","
+                F = F & "MotivoDesoneracao='" & TextoSql(ListIcmsProduto.MotivoDesoneracao) & "',"
 
                 F = F & "CFOP='" & TextoSql(ListIcmsProduto.CFOP) & "' "
                 F = F & " where codigo=" & ListIcmsProduto.Codigo
@@ -697,6 +698,10 @@ Public Class ProdutoSelvinix
                         ICMSPROD.Origem = ListIcmdProduto.Item(I2).Origem
                         ICMSPROD.PercentualMargemvalorAgregadoIcmsSubstituicao = ListIcmdProduto.Item(I2).PercentualMargemvalorAgregadoIcmsSubstituicao
                         ICMSPROD.PercentualReducaoBaseCalculoSubstituicao = ListIcmdProduto.Item(I2).PercentualReducaoBaseCalculoSubstituicao
+                        ICMSPROD.PercentualReducaoBaseCalculo = ListIcmdProduto.Item(I2).PercentualReducaoBaseCalculo
+                        ICMSPROD.ModalidadeBcST = ListIcmdProduto.Item(I2).ModalidadeBcST
+                        ICMSPROD.AliquotaCreditoICMS = ListIcmdProduto.Item(I2).AliquotaCreditoICMS
+                        ICMSPROD.Padrao = ListIcmdProduto.Item(I2).Padrao
                         ICMSPROD.AliquotaIcmsConsumidor = ListIcmdProduto.Item(I2).AliquotaIcmsConsumidor
                         ICMSPROD.InformacaoComplementar = ListIcmdProduto.Item(I2).InformacaoComplementar
                         ICMSPROD.AliquotaConfins = ListIcmdProduto.Item(I2).AliquotaConfins
@@ -804,6 +809,10 @@ Public Class ProdutoSelvinix
                 If IsNumeric(Dr.Tables(0).Rows(0)("Santa2")) Then
                     Santa2 = Dr.Tables(0).Rows(0)("Santa2").ToString
                 End If
+                If IsNumeric(Dr.Tables(0).Rows(0)("Santa1")) Then
+                    santa1 = Dr.Tables(0).Rows(0)("Santa1").ToString
+                End If
+                Santa2 += santa1
                 If IsNumeric(Dr.Tables(0).Rows(0)("California")) Then
                     California = Dr.Tables(0).Rows(0)("California").ToString
                 End If
@@ -844,7 +853,7 @@ Public Class ProdutoSelvinix
                 EstoqueTotal = California + Santa2
 
 
-                ' Santa1 is always written as 0 here, so a sale clears whatever Santa1 held.
+                ' Santa1 is written as 0 here, as its stock was moved into Santa2 above.
                 ' QuantEstoque becomes California plus Santa2.
                 Sql = "UPDATE Produtos SET santa1=0, santa2=" & Santa2.ToString.Replace(",", ".") & ", california=" & California.ToString.Replace(",", ".")
                 Sql = Sql & ", QuantEstoque=" & EstoqueTotal.ToString.Replace(",", ".")
@@ -964,14 +973,17 @@ Public Class ProdutoSelvinix
             End If
             Drnota.Dispose()
 
-            ' com comes from the first item of the first model 55 note with this number. It stays
-            ' 1 when no note is found.
+            ' com comes from this product's item on the first model 55 note with this number. It
+            ' stays 1 when none is found.
             Dim lista = dao.Pesquisa_NumeroNF(Nf, "", "", "55")
             If lista.Count > 0 Then
                 Dim ListItem = dao.Busca_Dados_Nota(lista.Item(0).Codigo, "")
-                If ListItem.Count > 0 Then
-                    com = ListItem.Item(0).Com
-                End If
+                For I As Integer = 0 To ListItem.Count - 1
+                    If ListItem.Item(I).CodProduto = Codigo_Produto Then
+                        com = ListItem.Item(I).Com
+                        Exit For
+                    End If
+                Next
             End If
 
             ' The date is compared by day only, in the MM/dd/yy form LancaFichaEstoque writes.
@@ -1015,10 +1027,10 @@ Public Class ProdutoSelvinix
             Sql = Sql & " Where codigo=" & Codigo_Produto
             If ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0 Then
                 Sql = "insert into HistoricoProduto (produto,descricao,santa,santa2,california,nf,data,tipo,unidade,codunid,ClienteForn,Anterior,Saldo) values ('"
-                Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1 & "," & santa2 & "," & california
+                Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1.ToString.Replace(",", ".") & "," & santa2.ToString.Replace(",", ".") & "," & california.ToString.Replace(",", ".")
                 Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM\/dd\/yy") & "#,'" & "CS" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
                 Sql = Sql & saldo.ToString.Replace(",", ".") & "," & ServEstoq.ToString.Replace(",", ".") & ")"
-                ClAcesso.ExecutaSql(Sql, False, 0, False)
+                retorno = ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0
             End If
         Catch ex As Exception
 
@@ -1138,10 +1150,10 @@ Public Class ProdutoSelvinix
             Sql = Sql & " Where codigo=" & Codigo_Produto
             If ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0 Then
                 Sql = "insert into HistoricoProduto (produto,descricao,santa,santa2,california,nf,data,tipo,unidade,codunid,ClienteForn,Anterior,Saldo) values ('"
-                Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1 & "," & santa2 & "," & california
+                Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1.ToString.Replace(",", ".") & "," & santa2.ToString.Replace(",", ".") & "," & california.ToString.Replace(",", ".")
                 Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM\/dd\/yy") & "#,'" & "CS" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
                 Sql = Sql & saldo.ToString.Replace(",", ".") & "," & ServEstoq.ToString.Replace(",", ".") & ")"
-                ClAcesso.ExecutaSql(Sql, False, 0, False)
+                retorno = ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0
             End If
 
         Catch ex As Exception
@@ -1179,23 +1191,22 @@ Public Class ProdutoSelvinix
 
         Call LeConfiguracaoSomaNFE()
         For j = 0 To DadosItemNota.Count - 1
-            ' Now is passed as Data, so the sale's history row is matched only when the reversal
-            ' runs on the day the sale was recorded. On a later day the plain quantity goes back
-            ' to Santa1 instead.
-            Estorna_Item(DadosItemNota.Item(j).CodProduto, Dadosnota.NumeroNota, Now, DadosItemNota.Item(j).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(j).ValorUnitario, 0)
+            ' The note's issue date is passed as Data, the date the sale's history row records.
+            Estorna_Item(DadosItemNota.Item(j).CodProduto, Dadosnota.NumeroNota, Dadosnota.Emissao, DadosItemNota.Item(j).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(j).ValorUnitario, 0)
         Next
         Return True
     End Function
 
     Public Function Entrada_Estoque(Dadosnota As Percistencia.NotaFiscal, DadosItemNota As List(Of NotaFiscalDados)) As Boolean Implements IProduto.Entrada_Estoque
         Dim j As Integer = 0
+        Dim Retorno As Boolean = True
 
         Call LeConfiguracaoSomaNFE()
         For j = 0 To DadosItemNota.Count - 1
-            Entra_Item(DadosItemNota.Item(j).CodProduto, Dadosnota.NumeroNota, Now, DadosItemNota.Item(j).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(j).ValorUnitario, DadosItemNota.Item(j).Item, DadosItemNota.Item(j).Com)
+            If Not Entra_Item(DadosItemNota.Item(j).CodProduto, Dadosnota.NumeroNota, Now, DadosItemNota.Item(j).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(j).ValorUnitario, DadosItemNota.Item(j).Item, DadosItemNota.Item(j).Com) Then Retorno = False
             Threading.Thread.Sleep(100)
         Next
-        Return True
+        Return Retorno
     End Function
 
     ''' <summary>
@@ -1233,6 +1244,12 @@ Public Class ProdutoSelvinix
                 If IsNumeric(Drnota.Tables(0).Rows(0)("Santa2").ToString) Then
                     Serv2 = Drnota.Tables(0).Rows(0)("Santa2").ToString
                 End If
+                If IsNumeric(Drnota.Tables(0).Rows(0)("Santa1").ToString) Then
+                    Srv = CDec(Drnota.Tables(0).Rows(0)("Santa1").ToString)
+                End If
+                If IsNumeric(Drnota.Tables(0).Rows(0)("California").ToString) Then
+                    ServCali = CDec(Drnota.Tables(0).Rows(0)("California").ToString)
+                End If
                 Nome = CStr(Drnota.Tables(0).Rows(0)("nome"))
             End If
             Drnota.Dispose()
@@ -1261,7 +1278,7 @@ Public Class ProdutoSelvinix
             ServCali = ServCali + california
             ServEstoq = ServCali + Srv + Serv2
 
-            Sql = "UPDATE Produtos SET santa1=" & santa2.ToString.Replace(",", ".") & ", santa2=" & Serv2.ToString.Replace(",", ".") & ", california=" & ServCali.ToString.Replace(",", ".")
+            Sql = "UPDATE Produtos SET santa1=" & Srv.ToString.Replace(",", ".") & ", santa2=" & Serv2.ToString.Replace(",", ".") & ", california=" & ServCali.ToString.Replace(",", ".")
             Sql = Sql & ", QuantEstoque=" & ServEstoq.ToString.Replace(",", ".")
             Sql = Sql & " Where codigo=" & Codigo_Produto
             If ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0 Then
@@ -1271,14 +1288,15 @@ Public Class ProdutoSelvinix
                     Srv = QuantidadeEstornar * com
                 ElseIf ServCali <> 0 Then
                     california = QuantidadeEstornar * com
+                    Srv = 0
                 Else
                     Srv = QuantidadeEstornar * com
                 End If
                 Sql = "insert into HistoricoProduto (produto,descricao,santa,santa2,california,nf,data,tipo,unidade,codunid,ClienteForn,Anterior,Saldo) values ('"
-                Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1 & "," & Srv & "," & california
+                Sql = Sql & Codigo_Produto & "','" & Nome.Replace("'", "''") & "'," & santa1.ToString.Replace(",", ".") & "," & Srv.ToString.Replace(",", ".") & "," & california.ToString.Replace(",", ".")
                 Sql = Sql & ",'" & TextoSql(Nf) & "',#" & Format(Now, "MM\/dd\/yy") & "#,'" & "NE" & "','" & TextoSql(Unidade) & "','" & "0" & "','" & TextoSql(Codforn) & "',"
                 Sql = Sql & saldo.ToString.Replace(",", ".") & "," & ServEstoq.ToString.Replace(",", ".") & ")"
-                ClAcesso.ExecutaSql(Sql, False, 0, False)
+                retorno = ClAcesso.ExecutaSql(Sql, False, 0, False) <> 0
             End If
 
         Catch ex As Exception
