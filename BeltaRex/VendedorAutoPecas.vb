@@ -175,11 +175,12 @@ Public Class VendedorAutoPecas
             QtdRegistrosAfetados = ClAcesso.ExecutaSql(SqlInsert)
         End Using
         If QtdRegistrosAfetados <> 0 Then
-            ' The returned code is the one from the first row this prefix search yields, in the
-            ' order the query returns rows.
+            ' The returned code is the highest code among the rows this prefix search yields.
             Dim ListaVendedor As List(Of Vendedor) = PesquisaVendedor_Nome(Nome)
             If ListaVendedor.Count > 0 Then
-                CodigoRetorno = ListaVendedor(0).Codigo
+                For Each Item As Vendedor In ListaVendedor
+                    If Item.Codigo > CodigoRetorno Then CodigoRetorno = Item.Codigo
+                Next
             End If
         Else
             CodigoRetorno = 0
