@@ -149,7 +149,7 @@ Public Class DAONotaFiscal
     End Function
 
     Public Function ExcluiItensNfe(ByVal CodigoNfe As String) As Boolean
-        FabricaNota.CriaNotaFiscal(_conn, _trans).ExcluiItensNfe(CodigoNfe)
+        Return FabricaNota.CriaNotaFiscal(_conn, _trans).ExcluiItensNfe(CodigoNfe)
     End Function
 
     Public Function Pesquisa_Cliente(ByVal Codigo_Cliente As Long) As List(Of NotaFiscal)

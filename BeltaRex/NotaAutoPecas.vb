@@ -254,7 +254,7 @@ Public Class NotaAutoPecas
                 NotaFiscal.Vencimento4 = row.Item("vencimento4").ToString
                 NotaFiscal.Vencimento5 = row.Item("vencimento5").ToString
                 NotaFiscal.Condicao_Pagamento = row.Item("CondPag").ToString
-                NotaFiscal.LocalEntrega = row.Item("CondPag").ToString
+                NotaFiscal.LocalEntrega = row.Item("localentrega").ToString
                 NotaFiscal.Oc = row.Item("oc").ToString
                 NotaFiscal.NomeCliente = row.Item("NomeCliente").ToString
                 If IsNumeric(row.Item("ValorPromissoria1").ToString) Then
@@ -812,7 +812,14 @@ Public Class NotaAutoPecas
 
                     Dim sql1 As String = ""
 
-                    If contigencia = False Then
+                    If ds.Tables(0).Rows.Count = 0 Then
+                        ' With an empty numeronota table, the counter row is inserted.
+                        If contigencia = False Then
+                            sql1 = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('" & Retorno & "','0','0','0')"
+                        Else
+                            sql1 = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0','" & Retorno & "')"
+                        End If
+                    ElseIf contigencia = False Then
                         sql1 = "Update numeronota set NumeroNFE='" & Retorno & "'"
                     Else
                         sql1 = "Update numeronota set NumeroNFEScan='" & Retorno & "'"
@@ -1319,12 +1326,13 @@ Public Class NotaAutoPecas
     Public Function Pesquisa_Numero_Serie_Model(NumeroNota As String, Serie As String, Modelo As String) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Dim Lista As New List(Of Percistencia.NotaFiscal)
         Try
-            Dim sql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie"
+            Dim sql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie and Modelo=@Modelo"
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos
             Using ds As New DataSet
                 Using da As New SqlClient.SqlDataAdapter(sql, conn)
                     da.SelectCommand.Parameters.AddWithValue("@NumeroNota", If(NumeroNota, ""))
                     da.SelectCommand.Parameters.AddWithValue("@Serie", If(Serie, ""))
+                    da.SelectCommand.Parameters.AddWithValue("@Modelo", If(Modelo, ""))
                     If trans IsNot Nothing Then da.SelectCommand.Transaction = trans
                     da.Fill(ds)
                 End Using

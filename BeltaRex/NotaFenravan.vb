@@ -376,7 +376,7 @@ Public Class NotaFenravan
                 Nfs.Vencimento4 = row.Item("vencimento4").ToString
                 Nfs.Vencimento5 = row.Item("vencimento5").ToString
                 Nfs.Condicao_Pagamento = row.Item("CondPag").ToString
-                Nfs.LocalEntrega = row.Item("CondPag").ToString
+                Nfs.LocalEntrega = row.Item("localentrega").ToString
                 Nfs.Oc = row.Item("oc").ToString
                 Nfs.NomeCliente = row.Item("NomeCliente").ToString
 
@@ -831,8 +831,8 @@ Public Class NotaFenravan
         Try
             If Nota.NomeVendedorImprimir Is Nothing Then
                 If Not Nota.NomeVendedor Is Nothing Then Nota.NomeVendedorImprimir = Nota.NomeVendedor Else Nota.NomeVendedorImprimir = " "
-            Else
-                If Nota.NomeVendedor.Length = 0 Then Nota.NomeVendedorImprimir = Nota.NomeVendedor Else Nota.NomeVendedorImprimir = " "
+            ElseIf Nota.NomeVendedorImprimir.Length = 0 Then
+                If Not Nota.NomeVendedor Is Nothing Then Nota.NomeVendedorImprimir = Nota.NomeVendedor Else Nota.NomeVendedorImprimir = " "
             End If
             ' Later statements call Replace and ToString on these properties, and a Nothing
             ' value there throws a NullReferenceException. Each one is therefore set to an
@@ -1263,10 +1263,16 @@ Public Class NotaFenravan
                 End If
                 sqlupd = ""
 
-                If contigencia = False Then
+                If ds.Tables(0).Rows.Count = 0 Then
+                    ' With no row yet, the row is inserted as Salva_Numero_Atual_Nfe does.
+                    If contigencia = False Then
+                        sqlupd = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('" & NumeroGerado & "','0','0','0')"
+                    Else
+                        sqlupd = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0','" & NumeroGerado & "')"
+                    End If
+                ElseIf contigencia = False Then
                     ' The UPDATE has no WHERE clause, so every row of numeronota receives the
-                    ' value. With no row at all nothing is stored, and the next call again
-                    ' starts from 1. Salva_Numero_Atual_Nfe creates the row.
+                    ' value.
                     sqlupd = "Update numeronota set NumeroNFE='" & NumeroGerado & "'"
                 Else
                     sqlupd = "Update numeronota set NumeroNFEScan='" & NumeroGerado & "'"
@@ -1879,7 +1885,7 @@ Public Class NotaFenravan
         Dim DrNotas As List(Of Percistencia.NotaFiscal) = New List(Of Percistencia.NotaFiscal)
         Try
 
-            Dim LcSql As String = "Select * from NotaFiscalSaida where codnota='" & Replace(NumeroNota, "'", "''") & "' and serie='" & Replace(Serie, "'", "''") & "'"
+            Dim LcSql As String = "Select * from NotaFiscalSaida where codnota='" & Replace(NumeroNota, "'", "''") & "' and serie='" & Replace(Serie, "'", "''") & "'" & " and Modelo='" & Replace(Modelo, "'", "''") & "'"
             Using dr As New DataSet
                 Using da As DbDataAdapter = New SqlClient.SqlDataAdapter(LcSql, _conexao)
                     If _transacao IsNot Nothing Then
@@ -1889,8 +1895,7 @@ Public Class NotaFenravan
                 End Using
 
                 ' List_Vendedor is not reloaded here either, so seller names depend on an
-                ' earlier search on this instance. Modelo is accepted but not part of the
-                ' filter.
+                ' earlier search on this instance.
                 DrNotas = CriaLista(dr)
 
 

@@ -863,10 +863,13 @@ Public Class NotaFenravanAccess
                 Else
                     Nota.NomeVendedorImprimir = " "
                 End If
-            ElseIf Nota.NomeVendedor.Length = 0 Then
-                Nota.NomeVendedorImprimir = Nota.NomeVendedor
-            Else
-                Nota.NomeVendedorImprimir = " "
+            ElseIf Nota.NomeVendedorImprimir.Length = 0 Then
+                ' An empty print name is filled the same way; a given one is kept.
+                If Nota.NomeVendedor IsNot Nothing Then
+                    Nota.NomeVendedorImprimir = Nota.NomeVendedor
+                Else
+                    Nota.NomeVendedorImprimir = " "
+                End If
             End If
 
             ' Nothing is replaced with empty strings because the SQL below calls String.Replace on
@@ -1078,10 +1081,9 @@ Public Class NotaFenravanAccess
                     End If
                     ' Se era um INSERT (Codigo = 0), obter o ID
                     If Nota.Codigo = 0 Then
-                        ' The new key is found by note number. This relies on codnota matching
-                        ' only the row just inserted, since ExecuteScalar returns the codigo of
-                        ' the first row the query yields.
-                        Using getIdCmd As New OleDbCommand("SELECT codigo from NotaFiscalSaida where codnota='" & Replace(Nota.NumeroNota, "'", "''") & "'", ConexaoBase, Transacao)
+                        ' The new key is read with @@IDENTITY on the same connection and inside the
+                        ' same Transacao, so other rows with the same note number are not used.
+                        Using getIdCmd As New OleDbCommand("SELECT @@IDENTITY", ConexaoBase, Transacao)
                             getIdCmd.CommandType = CommandType.Text
                             Dim result = getIdCmd.ExecuteScalar()
                             If result Is Nothing OrElse IsDBNull(result) Then
@@ -1179,9 +1181,16 @@ Public Class NotaFenravanAccess
                     LcRetorno = 1
                 End If
                 Dim LcSql = ""
-                If contigencia = False Then
+                If Ds.Tables(0).Rows.Count = 0 Then
+                    ' With no row yet, the row is inserted as Salva_Numero_Atual_Nfe does.
+                    If contigencia = False Then
+                        LcSql = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('" & LcRetorno & "','0','0','0')"
+                    Else
+                        LcSql = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0','" & LcRetorno & "')"
+                    End If
+                ElseIf contigencia = False Then
                     ' The update has no Where clause, so it treats numeronota as a single-row
-                    ' table. With no row at all it changes nothing, and 1 is still returned.
+                    ' table.
                     LcSql = "Update numeronota set NumeroNFE='" & LcRetorno & "'"
                 Else
                     LcSql = "Update numeronota set NumeroNFEScan='" & LcRetorno & "'"
@@ -1698,7 +1707,7 @@ Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False,
     Public Function Pesquisa_Numero_Serie_Model(NumeroNota As String, Serie As String, Modelo As String) As List(Of NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Dim Lista As New List(Of NotaFiscal)
         Try
-            Dim Sql = "Select * from NotaFiscalSaida where codnota='" & Replace(NumeroNota, "'", "''") & "' and serie=" & NumeroSql(Serie)
+            Dim Sql = "Select * from NotaFiscalSaida where codnota='" & Replace(NumeroNota, "'", "''") & "' and serie=" & NumeroSql(Serie) & " and modelo='" & Replace(Modelo, "'", "''") & "'"
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             Using Ds = New DataSet
                 Using DataAdapter As System.Data.Common.DbDataAdapter = CreateAdapter(Sql, ConexaoBase)

@@ -356,7 +356,7 @@ Partial Public Class NotaFenravanDapper
                 item.Vencimento4 = GetValorString(lin, "vencimento4")
                 item.Vencimento5 = GetValorString(lin, "vencimento5")
                 item.Condicao_Pagamento = GetValorString(lin, "CondPag")
-                item.LocalEntrega = GetValorString(lin, "CondPag")
+                item.LocalEntrega = GetValorString(lin, "localentrega")
                 item.Oc = GetValorString(lin, "oc")
 
                 item.NomeCliente = GetValorString(lin, "NomeCliente")
@@ -867,8 +867,8 @@ Partial Public Class NotaFenravanDapper
                 Else
                     Nota.NomeVendedorImprimir = " "
                 End If
-            Else
-                If Nota.NomeVendedor.Length = 0 Then
+            ElseIf Nota.NomeVendedorImprimir.Length = 0 Then
+                If Nota.NomeVendedor IsNot Nothing Then
                     Nota.NomeVendedorImprimir = Nota.NomeVendedor
                 Else
                     Nota.NomeVendedorImprimir = " "
@@ -1213,7 +1213,14 @@ Partial Public Class NotaFenravanDapper
             End If
 
             Dim sqlUpdate As String = ""
-            If Not contigencia Then
+            If dic Is Nothing Then
+                ' With no row yet, the row is inserted as Salva_Numero_Atual_Nfe does.
+                If Not contigencia Then
+                    sqlUpdate = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values(@Numero,'0','0','0')"
+                Else
+                    sqlUpdate = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0',@Numero)"
+                End If
+            ElseIf Not contigencia Then
                 ' This UPDATE has no WHERE, so every numeronota row gets the new value.
                 sqlUpdate = "Update numeronota set NumeroNFE=@Numero"
             Else
@@ -1704,8 +1711,7 @@ Partial Public Class NotaFenravanDapper
     End Function
 
     ''' <summary>
-    ''' Modelo is not part of this query, and List_Vendedor is not reloaded, so vendor names come
-    ''' from the last load.
+    ''' List_Vendedor is not reloaded, so vendor names come from the last load.
     ''' </summary>
     Public Function Pesquisa_Numero_Serie_Model(NumeroNota As String, Serie As String, Modelo As String) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Dim L As List(Of Percistencia.NotaFiscal) = New List(Of Percistencia.NotaFiscal)
@@ -1713,9 +1719,9 @@ Partial Public Class NotaFenravanDapper
         Try
 
 
-            Dim Sql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie"
+            Dim Sql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie and Modelo=@Modelo"
             Sql = AcertaSql(Sql, TipoBase)
-            Dim Linhas = _conn.Query(Sql, New With {.NumeroNota = NumeroNota, .Serie = Serie}, transaction:=_trans, buffered:=True)
+            Dim Linhas = _conn.Query(Sql, New With {.NumeroNota = NumeroNota, .Serie = Serie, .Modelo = Modelo}, transaction:=_trans, buffered:=True)
 
             L = CriaLista(Linhas)
 

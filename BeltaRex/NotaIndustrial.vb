@@ -450,7 +450,7 @@ Public Class NotaIndustrial
                 nota.Vencimento4 = Dr.Tables(0).Rows(i)("vencimento4").ToString
                 nota.Vencimento5 = Dr.Tables(0).Rows(i)("vencimento5").ToString
                 nota.Condicao_Pagamento = Dr.Tables(0).Rows(i)("CondPag").ToString
-                nota.LocalEntrega = Dr.Tables(0).Rows(i)("CondPag").ToString
+                nota.LocalEntrega = Dr.Tables(0).Rows(i)("localentrega").ToString
                 nota.Oc = Dr.Tables(0).Rows(i)("oc").ToString
                 nota.NomeCliente = Dr.Tables(0).Rows(i)("NomeCliente").ToString
                 If IsNumeric(Dr.Tables(0).Rows(i)("ValorPromissoria1").ToString) Then
@@ -1181,12 +1181,18 @@ Public Class NotaIndustrial
                         Numero = 1
                     End If
                 Else
-                    ' With an empty numeronota table, 1 is returned, but the UPDATE below changes
-                    ' no row. The counter row is created only by Salva_Numero_Atual_Nfe.
+                    ' With an empty numeronota table, 1 is returned and the counter row is
+                    ' inserted below.
                     Numero = 1
                 End If
                 Dim StrSql As String = ""
-                If contigencia = False Then
+                If Ds.Tables(0).Rows.Count = 0 Then
+                    If contigencia = False Then
+                        StrSql = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values(@Numero,'0','0','0')"
+                    Else
+                        StrSql = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0',@Numero)"
+                    End If
+                ElseIf contigencia = False Then
                     ' The UPDATE has no WHERE clause, so every row of numeronota receives the new
                     ' number.
                     StrSql = "Update numeronota set NumeroNFE='" & Numero & "'"
@@ -1196,6 +1202,7 @@ Public Class NotaIndustrial
                 Using comm As MySqlCommand = conn.CreateCommand
                     comm.Transaction = trans
                     comm.CommandText = StrSql
+                    comm.Parameters.AddWithValue("@Numero", Numero.ToString)
                     valor_retorno = comm.ExecuteNonQuery
                 End Using
             End Using
@@ -1581,18 +1588,19 @@ Public Class NotaIndustrial
         Return Retorno
     End Function
     ''' <summary>
-    ''' Filters by number and series.
+    ''' Filters by number, series and model.
     ''' </summary>
     Public Function Pesquisa_Numero_Serie_Model(ByVal NumeroNota As String, ByVal Serie As String, ByVal Modelo As String) As List(Of BeltaRex.Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Dim List_Nota As List(Of BeltaRex.Percistencia.NotaFiscal)
         List_Nota = New List(Of BeltaRex.Percistencia.NotaFiscal)
         Try
-            Dim lSql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie"
+            Dim lSql As String = "Select * from NotaFiscalSaida where codnota=@NumeroNota and serie=@Serie and Modelo=@Modelo"
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
             Using ds As New DataSet
                 Using da As New MySqlDataAdapter(lSql, conn)
                     da.SelectCommand.Parameters.AddWithValue("@NumeroNota", NumeroNota)
                     da.SelectCommand.Parameters.AddWithValue("@Serie", Serie)
+                    da.SelectCommand.Parameters.AddWithValue("@Modelo", Modelo)
                     da.Fill(ds)
                 End Using
                 List_Nota = CriaLista(ds)

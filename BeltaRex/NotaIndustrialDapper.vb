@@ -729,9 +729,9 @@ Partial Public Class NotaIndustrialDapper
         Try
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
 
-            ' Matches number and series only.
-            Dim sql As String = "SELECT * FROM NotaFiscalSaida WHERE codnota = @codnota AND serie = @serie"
-            Dim data = Dbc.Query(Of Percistencia.NotaFiscal)(sql, New With {.codnota = NumeroNota, .serie = Serie}, Dbt)
+            ' Matches number, series and model.
+            Dim sql As String = "SELECT * FROM NotaFiscalSaida WHERE codnota = @codnota AND serie = @serie AND modelo = @modelo"
+            Dim data = Dbc.Query(Of Percistencia.NotaFiscal)(sql, New With {.codnota = NumeroNota, .serie = Serie, .modelo = Modelo}, Dbt)
             res = data.ToList
 
         Catch ex As Exception
@@ -872,7 +872,7 @@ Partial Public Class NotaIndustrialDapper
             Dim sql As String = "UPDATE NotaFiscalSaida SET status = @status, protocoloNfe = @protocolo, NumeroRecibo = @numerorecibo, " &
             "ChaveAcesso = @chave WHERE codigo = @codigo"
 
-            Dim qtd = Dbc.Execute(sql, New With {.status = Status.Replace("'", "''"), .protocolo = Protocolo.Replace("'", "''"),
+            Dim qtd = Dbc.Execute(sql, New With {.status = Status, .protocolo = Protocolo,
                                               .numerorecibo = NumeroRecibo, .chave = ChaveDeAcesso, .codigo = Codigo}, Dbt) > 0
             Return qtd
         Catch ex As Exception

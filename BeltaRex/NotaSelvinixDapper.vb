@@ -294,7 +294,7 @@ Public Class NotaSelvinixDapper
                 NotaFiscal.Vencimento5 = GetValorString(Dados, "vencimento5")
                 NotaFiscal.Condicao_Pagamento = GetValorString(Dados, "CondPag")
                 NotaFiscal.CodicaoPagamento = GetValorString(Dados, "CondPag")
-                NotaFiscal.LocalEntrega = GetValorString(Dados, "CondPag")
+                NotaFiscal.LocalEntrega = GetValorString(Dados, "localentrega")
                 NotaFiscal.Oc = GetValorString(Dados, "oc")
                 NotaFiscal.NomeCliente = GetValorString(Dados, "NomeCliente")
                 NotaFiscal.ValorPromissoria1 = GetValorString(Dados, "ValorPromissoria1")
@@ -1231,9 +1231,8 @@ Public Class NotaSelvinixDapper
             Dim ComandoSQL As String = "Select * from numeronota"
             Dim Dados As IDictionary(Of String, Object)
             Dados = CType(conn.QueryFirstOrDefault(Of Object)(ComandoSQL, Nothing, transaction), IDictionary(Of String, Object))
-            ' A missing row or an empty column starts numbering at 1. The UPDATE below touches
-            ' existing rows only, so with no row the counter itself is not created here;
-            ' Salva_Numero_Atual_Nfe is what inserts it.
+            ' A missing row or an empty column starts numbering at 1. With no row, the counter
+            ' row is inserted below.
             If Dados IsNot Nothing Then
                 If Not contigencia Then
                     Retorno = Dados.Item("NumeroNFE").ToString
@@ -1251,7 +1250,13 @@ Public Class NotaSelvinixDapper
                 Numero = 1
             End If
             Dim ComandoUPDATE As String = ""
-            If Not contigencia Then
+            If Dados Is Nothing Then
+                If Not contigencia Then
+                    ComandoUPDATE = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values(@Numero,'0','0','0')"
+                Else
+                    ComandoUPDATE = "insert into numeronota (numeronfe,numeronota,numerosd,NumeroNFEScan) values('0','0','0',@Numero)"
+                End If
+            ElseIf Not contigencia Then
                 ComandoUPDATE = "Update numeronota set NumeroNFE=@Numero"
 
             Else
@@ -1604,9 +1609,9 @@ Public Class NotaSelvinixDapper
     Public Function Pesquisa_Numero_Serie_Model(NumeroNota As String, Serie As String, Modelo As String) As List(Of Percistencia.NotaFiscal) Implements INotaFiscal.Pesquisa_Numero_Serie_Model
         Dim Retorno As New List(Of Percistencia.NotaFiscal)
         Try
-            Dim ComandoSQL = "Select * from Alid050 where NUMNF=@NumeroNota and serie=@Serie"
+            Dim ComandoSQL = "Select * from Alid050 where NUMNF=@NumeroNota and serie=@Serie and Modelo=@Modelo"
 
-            Dim Notas = conn.Query(ComandoSQL, New With {.NumeroNota = NumeroNota, .Serie = Serie}, transaction)
+            Dim Notas = conn.Query(ComandoSQL, New With {.NumeroNota = NumeroNota, .Serie = Serie, .Modelo = Modelo}, transaction)
 
             Retorno = CriaLista(Notas)
 
