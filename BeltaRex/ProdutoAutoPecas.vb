@@ -1319,6 +1319,17 @@ Public Class ProdutoAutoPecas : Implements IProduto
                     NovoIcms.AliquotaInternaOrigem = Listicms(Contador).AliquotaInternaOrigem
                     NovoIcms.ValorIcmsDesoneracao = Listicms(Contador).ValorIcmsDesoneracao
                     NovoIcms.MotivoDesoneracao = Listicms(Contador).MotivoDesoneracao
+                    NovoIcms.PercentualReducaoBaseCalculo = Listicms(Contador).PercentualReducaoBaseCalculo
+                    NovoIcms.SituacaoTributariaIPI = Listicms(Contador).SituacaoTributariaIPI
+                    NovoIcms.ClasseEnquadramentoIPI = Listicms(Contador).ClasseEnquadramentoIPI
+                    NovoIcms.CodigoEnquadramentoIPI = Listicms(Contador).CodigoEnquadramentoIPI
+                    NovoIcms.CNPJProdutorIPI = Listicms(Contador).CNPJProdutorIPI
+                    NovoIcms.CodigoSeloControloIPI = Listicms(Contador).CodigoSeloControloIPI
+                    NovoIcms.QuantidadeSeloControle = Listicms(Contador).QuantidadeSeloControle
+                    NovoIcms.TipoCalculoIPI = Listicms(Contador).TipoCalculoIPI
+                    NovoIcms.AliquotaIPI = Listicms(Contador).AliquotaIPI
+                    NovoIcms.ValorPorUnidade = Listicms(Contador).ValorPorUnidade
+                    NovoIcms.Padrao = Listicms(Contador).Padrao
 
                     Dim ListExis As List(Of IcmsProduto) = IcmsProduto(ListProduto(I).Codigo, Listicms(Contador).Estado, 0, Listicms(Contador).Origem, Listicms(Contador).CFOP)
                     If ListExis.Count > 0 Then

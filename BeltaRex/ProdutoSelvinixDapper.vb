@@ -701,6 +701,7 @@ Public Class ProdutoSelvinixDapper
             If dadosProduto IsNot Nothing Then
                 Dim icali As Decimal = If(IsNumeric(dadosProduto.California.ToString()), dadosProduto.California, 0)
                 Dim isant2 As Decimal = If(IsNumeric(dadosProduto.Santa2.ToString()), dadosProduto.Santa2, 0)
+                isant2 += If(IsNumeric(dadosProduto.Santa1.ToString()), dadosProduto.Santa1, 0)
                 Dim fisico As Decimal = icali + isant2
                 Dim Nome As String = dadosProduto.Nome
                 Dim CodigoUnidade As String = dadosProduto.UnidMedida
@@ -743,8 +744,8 @@ Public Class ProdutoSelvinixDapper
                     isant2 -= QuanTemp
                 End If
 
-                ' The new balance is california + santa2. Santa1 is not counted because the
-                ' update below sets it to 0.
+                ' The new balance is california + santa2. Santa1 was moved into santa2 above,
+                ' so the update below sets it to 0.
                 fisico = icali + isant2
                 ' Atualizar estoque
                 Dim sqlupdate As String = "UPDATE Produtos SET santa1 = 0, santa2 = @santa2, california = @california, QuantEstoque = @saldo WHERE codigo = @codigo"
@@ -851,9 +852,9 @@ Public Class ProdutoSelvinixDapper
             ' Obter histórico para o NF específico
             Dim sql2 As String = "SELECT * FROM Historicoproduto WHERE produto = @produto AND tipo = 'S' AND Nf = @nf AND data = @data"
             ' A sale row matches only if its MM/dd/yy text equals the formatted Data.
-            ' Estorna_Venda passes the current time, so only a sale logged on the same day is
-            ' found. Only the first matching row is read, so two items of the same product on
-            ' one invoice both reverse that first row's amounts.
+            ' Estorna_Venda passes the note's issue date, which the sale row records. Only the
+            ' first matching row is read, so two items of the same product on one invoice both
+            ' reverse that first row's amounts.
             Dim produto_hs As Object = _conn.QueryFirstOrDefault(Of Object)(sql2, New With {.produto = Codigo_Produto, .nf = Nf, .data = Format(Data, "MM\/dd\/yy")}, _trans)
 
             If produto_hs IsNot Nothing Then
@@ -1026,23 +1027,22 @@ Public Class ProdutoSelvinixDapper
     Public Function Estorna_Venda(Dadosnota As NotaFiscal, DadosItemNota As List(Of NotaFiscalDados)) As Boolean Implements IProduto.Estorna_Venda
         UtilNFe.LeConfiguracaoSomaNFE()
         Dim retorno As Boolean = True
-        ' Each item is reversed with today's date. Estorna_Item searches for the sale history
-        ' on that date.
+        ' Each item is reversed with the note's issue date, the date the sale history row records.
         For i As Integer = 0 To DadosItemNota.Count - 1
-            Estorna_Item(DadosItemNota.Item(i).CodProduto, Dadosnota.NumeroNota, DateTime.Now, DadosItemNota.Item(i).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(i).ValorUnitario, 0)
+            Estorna_Item(DadosItemNota.Item(i).CodProduto, Dadosnota.NumeroNota, Dadosnota.Emissao, DadosItemNota.Item(i).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(i).ValorUnitario, 0)
         Next
 
         Return retorno
     End Function
 
     ''' <summary>
-    ''' Always returns True. Per-item failures appear only in Erro.
+    ''' Returns False if any item fails. Per-item failures appear in Erro.
     ''' </summary>
     Public Function Entrada_Estoque(Dadosnota As NotaFiscal, DadosItemNota As List(Of NotaFiscalDados)) As Boolean Implements IProduto.Entrada_Estoque
         UtilNFe.LeConfiguracaoSomaNFE()
         Dim retorno As Boolean = True
         For i As Integer = 0 To DadosItemNota.Count - 1
-            Entra_Item(DadosItemNota.Item(i).CodProduto, Dadosnota.NumeroNota, DateTime.Now, DadosItemNota.Item(i).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(i).ValorUnitario, DadosItemNota(i).Item, DadosItemNota(i).Com)
+            If Not Entra_Item(DadosItemNota.Item(i).CodProduto, Dadosnota.NumeroNota, DateTime.Now, DadosItemNota.Item(i).Quantidade, Dadosnota.NomeCliente, DadosItemNota.Item(i).ValorUnitario, DadosItemNota(i).Item, DadosItemNota(i).Com) Then retorno = False
         Next
         Return retorno
     End Function
@@ -1056,6 +1056,7 @@ Public Class ProdutoSelvinixDapper
         Dim saida As Decimal = 0
         Dim saidaCali As Decimal = 0
         Dim Santa1 As Decimal = 0
+        Dim isant1 As Decimal = 0
         Dim Santa2 As String = 0
         Dim cali As Decimal = 0
         Dim ianterior As Decimal = 0
@@ -1077,6 +1078,16 @@ Public Class ProdutoSelvinixDapper
                     Santa2 = dadosProduto.Santa2.ToString()
                 End If
 
+                ' Santa1 and California keep their stock. isant1 is kept apart from Santa1, which
+                ' only picks the history column below.
+                If IsNumeric(dadosProduto.Santa1.ToString()) Then
+                    isant1 = dadosProduto.Santa1
+                End If
+
+                If IsNumeric(dadosProduto.California.ToString()) Then
+                    cali = dadosProduto.California
+                End If
+
                 Nome = dadosProduto.nome
             End If
 
@@ -1085,11 +1096,11 @@ Public Class ProdutoSelvinixDapper
             ' as "7".
             Santa2 += (QuantidadeEstornar * Lc_Com2)
             Dim sqlupdate As String = "UPDATE Produtos SET santa1 = @santa1, santa2 = @santa2, california = @california, QuantEstoque = @saldo WHERE codigo = @codigo"
-            Dim Saldo As Decimal = cali + Santa1 + Santa2
-            If _conn.Execute(sqlupdate, New With {.santa1 = Santa1, .santa2 = Santa2, .california = cali, .saldo = Saldo, .codigo = Codigo_Produto}, _trans) <> 0 Then
-                ' The history row puts the quantity under the first location whose new value
-                ' is nonzero, in the order santa1, santa2, california. If all are zero it goes
-                ' under santa2.
+            Dim Saldo As Decimal = cali + isant1 + Santa2
+            If _conn.Execute(sqlupdate, New With {.santa1 = isant1, .santa2 = Santa2, .california = cali, .saldo = Saldo, .codigo = Codigo_Produto}, _trans) <> 0 Then
+                ' The history row puts the quantity under santa2 when its new value is nonzero,
+                ' else under california when that is nonzero, else under santa2. Santa1 is 0
+                ' here, so its branch is never taken.
                 If Santa1 <> 0 Then
                     saida = (QuantidadeEstornar * Lc_Com2)
                 ElseIf Santa2 <> 0 Then

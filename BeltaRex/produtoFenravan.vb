@@ -889,9 +889,8 @@ Public Class produtoFenravan
     Public Function Replica_Icms(ByVal Codigo_Produto As Long, ByVal CodigoTributo As Long) As Boolean Implements IProduto.Replica_Icms
         Dim Lista_Produto As List(Of Produto) = Me.Pesquisaprodutos_Todos(True)
 
-        ' One instance is reused for every save. Fields not assigned below, such as the IPI
-        ' fields, ModalidadeBcST, ModalidadeST, Padrao, OrigemProduto and
-        ' PercentualReducaoBaseCalculo, keep the values this new instance starts with.
+        ' One instance is reused for every save. Fields not assigned below, such as
+        ' ModalidadeST, keep the values this new instance starts with.
         Dim ProdutoICMS As New IcmsProduto
         Dim Retorno As Boolean = False
         Try
@@ -930,6 +929,19 @@ Public Class produtoFenravan
                         ProdutoICMS.AliquotaInternaOrigem = TribImposto(item).AliquotaInternaOrigem
                         ProdutoICMS.ValorIcmsDesoneracao = TribImposto(item).ValorIcmsDesoneracao
                         ProdutoICMS.MotivoDesoneracao = TribImposto(item).MotivoDesoneracao
+                        ProdutoICMS.PercentualReducaoBaseCalculo = TribImposto(item).PercentualReducaoBaseCalculo
+                        ProdutoICMS.SituacaoTributariaIPI = TribImposto(item).SituacaoTributariaIPI
+                        ProdutoICMS.ClasseEnquadramentoIPI = TribImposto(item).ClasseEnquadramentoIPI
+                        ProdutoICMS.CodigoEnquadramentoIPI = TribImposto(item).CodigoEnquadramentoIPI
+                        ProdutoICMS.CNPJProdutorIPI = TribImposto(item).CNPJProdutorIPI
+                        ProdutoICMS.CodigoSeloControloIPI = TribImposto(item).CodigoSeloControloIPI
+                        ProdutoICMS.QuantidadeSeloControle = TribImposto(item).QuantidadeSeloControle
+                        ProdutoICMS.TipoCalculoIPI = TribImposto(item).TipoCalculoIPI
+                        ProdutoICMS.AliquotaIPI = TribImposto(item).AliquotaIPI
+                        ProdutoICMS.ValorPorUnidade = TribImposto(item).ValorPorUnidade
+                        ProdutoICMS.Padrao = TribImposto(item).Padrao
+                        ProdutoICMS.ModalidadeBcST = TribImposto(item).ModalidadeBcST
+                        ProdutoICMS.OrigemProduto = TribImposto(item).OrigemProduto
 
                         ' Looks up the target product's rule by Estado, Origem and CFOP. Codigo 0
                         ' makes Grava_Icms_Produto insert, and any other value updates that row.

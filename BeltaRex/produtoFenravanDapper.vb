@@ -512,6 +512,19 @@ Public Class produtoFenravanDapper
                         NewIcmsProduto.AliquotaInternaOrigem = ListIcms(loja).AliquotaInternaOrigem
                         NewIcmsProduto.ValorIcmsDesoneracao = ListIcms(loja).ValorIcmsDesoneracao
                         NewIcmsProduto.MotivoDesoneracao = ListIcms(loja).MotivoDesoneracao
+                        NewIcmsProduto.PercentualReducaoBaseCalculo = ListIcms(loja).PercentualReducaoBaseCalculo
+                        NewIcmsProduto.SituacaoTributariaIPI = ListIcms(loja).SituacaoTributariaIPI
+                        NewIcmsProduto.ClasseEnquadramentoIPI = ListIcms(loja).ClasseEnquadramentoIPI
+                        NewIcmsProduto.CodigoEnquadramentoIPI = ListIcms(loja).CodigoEnquadramentoIPI
+                        NewIcmsProduto.CNPJProdutorIPI = ListIcms(loja).CNPJProdutorIPI
+                        NewIcmsProduto.CodigoSeloControloIPI = ListIcms(loja).CodigoSeloControloIPI
+                        NewIcmsProduto.QuantidadeSeloControle = ListIcms(loja).QuantidadeSeloControle
+                        NewIcmsProduto.TipoCalculoIPI = ListIcms(loja).TipoCalculoIPI
+                        NewIcmsProduto.AliquotaIPI = ListIcms(loja).AliquotaIPI
+                        NewIcmsProduto.ValorPorUnidade = ListIcms(loja).ValorPorUnidade
+                        NewIcmsProduto.Padrao = ListIcms(loja).Padrao
+                        NewIcmsProduto.ModalidadeBcST = ListIcms(loja).ModalidadeBcST
+                        NewIcmsProduto.OrigemProduto = ListIcms(loja).OrigemProduto
 
                         Dim ExisteIcms As List(Of IcmsProduto) = IcmsProduto(Produtos(i).Codigo, ListIcms(loja).Estado, , ListIcms(loja).Origem, ListIcms(loja).CFOP, "")
                         If ExisteIcms.Count > 0 Then
