@@ -324,14 +324,13 @@ Public Class ClienteFenroTroDapper
             Dim lcCod As String
             For Each o In lcResult2
                 lcAchou = False
-                ' The Municipio name is compared as read, without the accent removal applied
-                ' to the local names.
                 lcNome = o.Municipio.ToString
                 lcCod = ""
-                ' Matching is by name only, ignoring case; the state is not compared. The
-                ' first alid005 row in cod order with that name is the one updated.
+                ' Matching is by name, ignoring case and upper-case accented vowels on both sides,
+                ' and by state (or a row with no state yet). The first alid005 row in cod order
+                ' that matches is the one updated.
                 For X As Integer = 0 To lista.Count - 1
-                    If lcNome.ToUpper.Equals(lista(X).Nome.ToUpper) Then
+                    If SemAcentos(lcNome).Equals(SemAcentos(lista(X).Nome)) AndAlso (lista(X).Estado & "" = "" OrElse lista(X).Estado.ToUpper = o.UnidadeFederativa.ToString.ToUpper) Then
                         lcCod = lista(X).Cod.ToString
                         lcAchou = True
                         Exit For
@@ -807,5 +806,9 @@ Public Class ClienteFenroTroDapper
             RaiseEvent AdoCliente_Erro(ex.Message)
         End Try
         Return lcRetorno
+    End Function
+
+    Private Shared Function SemAcentos(ByVal Valor As String) As String
+        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
     End Function
 End Class

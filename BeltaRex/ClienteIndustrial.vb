@@ -78,9 +78,8 @@ Partial Public Class ClienteIndustrial
             DrCidade = ClAcesso.ObtemDataset(StSql, "")
             For ix = 0 To DrCidade.Tables(0).Rows.Count - 1
                 StCidade.Cod = DrCidade.Tables(0).Rows(ix)("Cod")
-                ' Only upper-case accented letters are replaced, and only on the cidade side. The
-                ' município name used in the comparison keeps its accents, so it can only match
-                ' names without those letters.
+                ' Only upper-case accented letters are replaced here. The comparison below
+                ' ignores them on both sides.
                 StCidade.Nome = DrCidade.Tables(0).Rows(ix)("nome").ToString.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
                 StCidade.Nome = StCidade.Nome.ToString.Replace("É", "E").Replace("Ê", "E")
                 StCidade.Nome = StCidade.Nome.ToString.Replace("Í", "I").Replace("Î", "I")
@@ -105,10 +104,9 @@ Partial Public Class ClienteIndustrial
 
                 'Percorre Lista de Cidade do Selvinix
                 For InUltimo = 0 To ListaStCidade.Count - 1
-                    ' Cities are matched on name alone, and the estado is not compared. The first
-                    ' cidade with that name takes the IBGE codes, so equal names in different
-                    ' states all map to one code.
-                    If StCidadeMunicipio.ToUpper.Equals(ListaStCidade(InUltimo).Nome.ToUpper) Then
+                    ' Cities are matched on name and estado (or a cidade with no estado yet). The
+                    ' first cidade that matches takes the IBGE codes.
+                    If SemAcentos(StCidadeMunicipio).Equals(SemAcentos(ListaStCidade(InUltimo).Nome)) AndAlso (ListaStCidade(InUltimo).Estado & "" = "" OrElse ListaStCidade(InUltimo).Estado.ToUpper = DrMunicipio.Tables(0).Rows(ix)("Unidade Federativa").ToString.ToUpper) Then
                         StCidadeCod = ListaStCidade(InUltimo).Cod.ToString
                         BlEncontrou = True
                         Exit For
@@ -615,5 +613,9 @@ Partial Public Class ClienteIndustrial
 
     Public Function PesquisaCliente_CodigoUsuario(Codigo As String) As List(Of Percistencia.Cliente) Implements Icliente.PesquisaCliente_CodigoUsuario
         Return Nothing
+    End Function
+
+    Private Shared Function SemAcentos(ByVal Valor As String) As String
+        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
     End Function
 End Class

@@ -91,12 +91,11 @@ Partial Public Class ClienteSelvinix
                         Dim MunicipioIgual = False
                         Dim Nome = DrMunicipios.Tables(0).Rows(I)("Municipio").ToString()
                         Dim Codigo = ""
-                        ' Matching ignores the state and stops at the first hit, so a name shared
-                        ' by two states resolves to the entry loaded first.
+                        ' Matching compares the name and the state (or an entry with no state yet)
+                        ' and stops at the first hit.
                         For y = 0 To lsCidade.Count - 1
-                            ' Only the alid005 side had its accents replaced, so a Municipios name
-                            ' that still has accents never matches here.
-                            If Nome.ToUpper.Equals((lsCidade.Item(y).Nome.ToUpper)) Then
+                            ' Upper-case accented vowels are ignored on both sides.
+                            If SemAcentos(Nome).Equals(SemAcentos(lsCidade.Item(y).Nome)) AndAlso (lsCidade.Item(y).Estado & "" = "" OrElse lsCidade.Item(y).Estado.ToUpper = DrMunicipios.Tables(0).Rows(I)("Unidade Federativa").ToString.ToUpper) Then
                                 Codigo = lsCidade.Item(y).Cod.ToString()
                                 MunicipioIgual = True
                                 Exit For
@@ -563,5 +562,9 @@ Partial Public Class ClienteSelvinix
 
     Public Function PesquisaCliente_CodigoUsuario(Codigo As String) As List(Of Cliente) Implements Icliente.PesquisaCliente_CodigoUsuario
         Return Nothing
+    End Function
+
+    Private Shared Function SemAcentos(ByVal Valor As String) As String
+        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
     End Function
 End Class
