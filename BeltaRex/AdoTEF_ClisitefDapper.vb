@@ -54,9 +54,7 @@ Public Class AdoTEF_ClisitefDapper
                 With ObjTef
                     .Tef_Terminal = Linha("Terminal").ToString
                     .Tef_Ambiente_Teste = CBool(Linha("Ambiente_Teste"))
-                    ' Holds the database value's text, not the "yyyy-MM-dd" form written by
-                    ' Incluir_Terminal.
-                    .Tef_Inicio_Ambiente_Teste = Linha("Inicio_Ambiente_Teste").ToString
+                    .Tef_Inicio_Ambiente_Teste = If(.Tef_Ambiente_Teste AndAlso Linha("Inicio_Ambiente_Teste") IsNot Nothing, Format(CDate(Linha("Inicio_Ambiente_Teste")), "dd/MM/yyyy"), "")
                     .Tef_CodLoja = Linha("CodLoja").ToString
                     .Tef_EmpresaCnpj = Linha("EmpresaCnpj").ToString
                     .Tef_SoftwareHouseCnpj = Linha("SoftwareHouseCnpj").ToString

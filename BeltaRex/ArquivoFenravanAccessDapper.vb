@@ -149,8 +149,8 @@ Public Class ArquivoFenravanAccessDapper
             Dim args = New DynamicParameters()
             args.Add("Arquivo", B)
             args.Add("Data", CDate(ArquivoXML.Data))
-            ' NF must be numeric here; otherwise CInt throws and False is returned.
-            args.Add("NF", CInt(ArquivoXML.NumeroNF))
+            ' NF is passed as text, the same way as in Incluir.
+            args.Add("NF", ArquivoXML.NumeroNF)
             args.Add("tipo", CInt(ArquivoXML.Operacao))
             args.Add("evento", CInt(ArquivoXML.NumeroEvento))
             ' Added last to match the WHERE placeholder, which comes last.

@@ -41,9 +41,7 @@ Public Class FornecedorAutoPecas
                 Fnc.CEP = Dr.Item("CEP").ToString
                 Fnc.Cidade = Dr.Item("cidade").ToString
                 Fnc.Estado = Dr.Item("ESTADO").ToString
-                ' Numero takes the Complemento column here, while CriaListaCliente reads numero
-                ' and Complemento separately.
-                Fnc.Numero = Dr.Item("Complemento").ToString
+                Fnc.Numero = Dr.Item("numero").ToString
                 Fnc.Endereco = Dr.Item("END").ToString
                 Fnc.InscricaoEstaduas = Dr.Item("INSCEST").ToString
                 Lista.Add(Fnc)

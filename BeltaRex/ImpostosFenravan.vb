@@ -18,6 +18,7 @@ Public Class ImpostosFenravan
             Dim CL As New DecisaoControleErros.ControleErro
             CL.ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " & ex.Message)
+            Throw
         End Try
     End Sub
 

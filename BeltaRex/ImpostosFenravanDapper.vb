@@ -14,10 +14,11 @@ Public Class ImpostosFenravanDapper
     Private ReadOnly _trans As IDbTransaction
 
     Public Sub New(Optional conn As IDbConnection = Nothing, Optional transaction As System.Data.Common.DbTransaction = Nothing)
-        ' Without a connection, one is opened here. Without a transaction, one is begun. This
-        ' class never commits, rolls back or disposes them, so the caller must.
+        ' Without a connection, one is opened here. Without a transaction, commands run
+        ' unenlisted and commit on their own. This class never commits, rolls back or disposes
+        ' them, so the caller must.
         _conn = If(conn, AcessoDadosST.GetClasseConexao(False).AbreConexao(False, True))
-        _trans = If(transaction, _conn.BeginTransaction())
+        _trans = transaction
     End Sub
 
     Public Function VerificaSeTemTabelaCadastrada() As Boolean Implements IImpostos.VerificaSeTemTabelaCadastrada

@@ -8,7 +8,7 @@ Public Class ImpostosSelvinix
     Public Event ErroOcorrido(Descricao As String)
     ''' <summary>
     ''' Called before every query to fetch the connection class again. On failure it logs, raises
-    ''' ErroOcorrido and leaves ClAcesso as it was.
+    ''' ErroOcorrido and rethrows, so the caller does not carry on.
     ''' </summary>
     Public Sub InciciaAcessoBase()
         Try
@@ -18,6 +18,7 @@ Public Class ImpostosSelvinix
             Dim CL As New DecisaoControleErros.ControleErro
             CL.ErroOcorrido("BeltaRex", "emitenteFenravan", ex.Message, "", "InciciaAcessoBase")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro iniciando o banco de dados: " & ex.Message)
+            Throw
         End Try
     End Sub
     Public Function ListaImposto(Estado As String) As List(Of Imposto) Implements IImpostos.ListaImposto
@@ -66,10 +67,8 @@ Public Class ImpostosSelvinix
                      "AND table_name = 'Impostos' " &
                    "LIMIT 1"
 
-        Dim R As Integer
-        R = ClAcesso.ExecutaSql(sql, False, 0, False)
-
-        Return R <> 0
+        Dim ds As DataSet = ClAcesso.ObtemDataset(sql, "")
+        Return ds.Tables(0).Rows.Count > 0
     End Function
 
     Public Function CriarTabelaImpostos() As Boolean Implements IImpostos.CriarTabelaImpostos

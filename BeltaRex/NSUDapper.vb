@@ -5,7 +5,8 @@ Imports BeltaRex.Percistencia
 
 ''' <summary>
 ''' Reads and writes NSU rows through the caller's connection and transaction. This class never
-''' opens, commits or closes them. Failures are logged and reported as False or a blank NSU.
+''' opens, commits or closes them. Failures are logged and reported as False, except in Lista,
+''' which rethrows them.
 ''' </summary>
 Public Class NSUDapper
     Private ReadOnly _conn As IDbConnection
@@ -56,8 +57,8 @@ Public Class NSUDapper
         Try
             Dim Sql As String
             Sql = "Select * From NSU (nolock)"
-            ' Only the first row is read. With no row, or on any error, the blank NSU created
-            ' above is returned.
+            ' Only the first row is read. With no row, the blank NSU created above is returned.
+            ' An error is logged and passed on to the caller.
             Dim result_ As Object = _conn.Query(Sql, Nothing, Me._trans).FirstOrDefault
             If result_ IsNot Nothing Then
                 result.MaxNSU = result_.MaxNSU.ToString
@@ -73,6 +74,7 @@ Public Class NSUDapper
         Catch ex As Exception
             Dim objControl As New LordeRio.ControleErro
             objControl.ErroOcorrido("BeltaRex", "NSUDapper", ex.Message, "", "Lista")
+            Throw
         End Try
         Return result
     End Function

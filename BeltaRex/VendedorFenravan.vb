@@ -162,11 +162,13 @@ Public Class VendedorFenravan
         ' A nonzero result from ExecutaSql is taken as a successful insert; 0 means no code is
         ' returned.
         If CShort(ClAcesso.ExecutaSql(Str, False, 0, False)) <> 0 Then
-            ' The code is found by a name-prefix search, so when several names match, the first
-            ' row's code is returned.
+            ' The code is found by a name-prefix search, so when several names match, the highest
+            ' code among the matching rows is returned.
             Dim Lst As List(Of Vendedor) = PesquisaVendedor_Nome(Nome)
             If Lst.Count > 0 Then
-                N = Lst(0).Codigo
+                For Each Item As Vendedor In Lst
+                    If Item.Codigo > N Then N = Item.Codigo
+                Next
             End If
         Else
             N = 0

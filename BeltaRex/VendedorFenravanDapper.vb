@@ -96,9 +96,9 @@ Public Class VendedorFenravanDapper
             If Linhas <> 0 Then
                 Dim ListaVendedor = PesquisaVendedor_Nome(Nome)
                 ' The name lookup may return Nothing on error, so that is tested before Count. If
-                ' several names match, the first returned row gives the code.
+                ' several names match, the highest code is used.
                 If ListaVendedor IsNot Nothing AndAlso ListaVendedor.Count > 0 Then
-                    Codigo = ListaVendedor(0).Codigo
+                    Codigo = ListaVendedor.Max(Function(v) v.Codigo)
                 End If
             End If
         Catch ex As Exception

@@ -140,8 +140,8 @@ Public Class AdoCabecalhoEvento
                 ' must decode it with Encoding.Unicode.
                 cmd.Parameters.AddWithValue("@Arquivo", Text.Encoding.Unicode.GetBytes(Cabecalho.Arquivo))
                 cmd.Parameters.AddWithValue("@ChaveAcesso", Cabecalho.ChaveAcesso)
-                ' Emissao is sent as yyyy/MM/dd text.
-                cmd.Parameters.AddWithValue("@Emissao", Format(CDate(Cabecalho.Emissao), "yyyy/MM/dd"))
+                ' Emissao is sent as yyyy-MM-dd text.
+                cmd.Parameters.AddWithValue("@Emissao", Format(CDate(Cabecalho.Emissao), "yyyy-MM-dd"))
                 cmd.Parameters.AddWithValue("@cStat", Cabecalho.cStat)
                 cmd.Parameters.AddWithValue("@Protocolo", Cabecalho.Protocolo)
                 cmd.Parameters.AddWithValue("@RespostaSefaz", Cabecalho.RespostaSefaz)
