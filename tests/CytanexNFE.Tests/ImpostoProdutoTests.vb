@@ -13,17 +13,12 @@ Public Class ImpostoProdutoTests
 
     <Fact>
     Public Sub ProdutoDigitadoPeloMenuRecebeORegraLancada()
-        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
-        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
-        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
-            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
-            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
+        Prepara()
         Dim Acima = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While Not File.Exists(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"))
             Acima = Acima.Parent
         End While
         File.Copy(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         ' The fiscal check's findings are launched anyway; a message box is answered.
         Dim Guarda As New Timer With {.Interval = 200}
         AddHandler Guarda.Tick, Sub()
@@ -79,6 +74,84 @@ Public Class ImpostoProdutoTests
                 End Using
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Replicar (CmdReplica): the selected rule of one product, with its product origin, base reduction and
+    ''' IPI CST, copied to another product as the window hands it on (the product's code and the rule's code).
+    ''' </summary>
+    <Fact>
+    Public Sub RegraReplicadaChegaAoOutroProdutoComOrigemReducaoEIpi()
+        Prepara()
+        ' An error box of a save is answered, so that the test fails instead of waiting.
+        Dim Guarda As New Timer With {.Interval = 200}
+        AddHandler Guarda.Tick, Sub()
+                                    For Each Janela As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
+                                        Janela.DialogResult = DialogResult.OK
+                                    Next
+                                End Sub
+        Guarda.Start()
+
+        Dim Marca As String = "Replica " & (Now.Ticks Mod 10000000)
+        Dim Origem, Destino, Regra As Long
+        Using Conexao As New MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso)
+            Conexao.Open()
+            Using Comando As New MySqlCommand("INSERT INTO tblmercadoria (CodFabricante, Descricao) VALUES ('R1', 'Porca do teste')", Conexao)
+                Comando.ExecuteNonQuery()
+                Origem = Comando.LastInsertedId
+            End Using
+            Using Comando As New MySqlCommand("INSERT INTO tblmercadoria (CodFabricante, Descricao) VALUES ('R2', 'Arruela do teste')", Conexao)
+                Comando.ExecuteNonQuery()
+                Destino = Comando.LastInsertedId
+            End Using
+            ' The rule as the window saves it (CmdLancar): the origin combo's text up to its first comma.
+            Using Comando As New MySqlCommand("INSERT INTO produtoimposto (CodigoProduto, Origem, TipoTributacao, AliquotaIcms, PercentualReducaoBaseCalculo, Estado, CFOP, " &
+                                              "InformacaoComplementar, SituacaoTributariaPIS, SituacaoTributariaConfins, SituacaoTributariaIPI, origemProduto, ModalidadeBcST, DescricaoCFOP) " &
+                                              "VALUES (@Produto, 'Saida', 'ICMS 20 - Com redução de base de cálculo', 18, 33.33, 'MG', '5102', @Marca, " &
+                                              "'01 - Operação Tributável', '01 - Operação Tributável', 'IPI 50 - Saída Tributada', '2 - Estrangeira - Adquirida no mercado interno', '3', '')", Conexao)
+                Comando.Parameters.AddWithValue("@Produto", Origem)
+                Comando.Parameters.AddWithValue("@Marca", Marca)
+                Comando.ExecuteNonQuery()
+                Regra = Comando.LastInsertedId
+            End Using
+            Try
+                ' What CmdReplica hands on for the ticked rule, after its confirmation box.
+                Dim Dao As New BeltaRex.DAOProduto
+                Dao.Replica_Icms(Origem, Regra)
+                Using Comando As New MySqlCommand("SELECT Estado, CFOP, origemProduto, PercentualReducaoBaseCalculo, SituacaoTributariaIPI FROM produtoimposto WHERE CodigoProduto = @Produto", Conexao)
+                    Comando.Parameters.AddWithValue("@Produto", Destino)
+                    Using Linhas = Comando.ExecuteReader()
+                        Assert.True(Linhas.Read(), "the other product got no rule")
+                        Assert.Equal("MG", Linhas.GetString(0))
+                        Assert.Equal("5102", Linhas.GetString(1))
+                        Assert.Equal("2 - Estrangeira - Adquirida no mercado interno", Linhas.GetString(2))
+                        Assert.Equal(33.33, Linhas.GetDouble(3), 2)
+                        Assert.Equal("IPI 50 - Saída Tributada", Linhas.GetString(4))
+                        Assert.False(Linhas.Read())
+                    End Using
+                End Using
+            Finally
+                Guarda.Dispose()
+                ' Replica_Icms copies the rule to every product in the table: all the copies carry the mark.
+                Using Comando As New MySqlCommand("DELETE FROM produtoimposto WHERE InformacaoComplementar = @Marca; DELETE FROM tblmercadoria WHERE CodMercadoria IN (@Origem, @Destino)", Conexao)
+                    Comando.Parameters.AddWithValue("@Marca", Marca)
+                    Comando.Parameters.AddWithValue("@Origem", Origem)
+                    Comando.Parameters.AddWithValue("@Destino", Destino)
+                    Comando.ExecuteNonQuery()
+                End Using
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>The FENRAVAN edition, the ini beside the test host pointing the MYSQL engine at the local MariaDB,
+    ''' and the pt-BR culture.</summary>
+    Private Shared Sub Prepara()
+        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
+        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
+            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
+            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
     End Sub
 
     Private Shared Function Todos(Pai As Control) As IEnumerable(Of Control)

@@ -104,6 +104,56 @@ Public Class ComplementoNotaTests
         Assert.Equal(CnpjEmpresa, Assinado.SelectSingleNode("//n:infNFe/n:emit/n:CNPJ", Ns).InnerText)
     End Sub
 
+    ''' <summary>
+    ''' A responsible party registered without the optional CSRT and its hash (NULL in the table)
+    ''' is still the one GerarNFe writes as infRespTec. The row is added and read on the generator's
+    ''' connection and transaction, which are rolled back.
+    ''' </summary>
+    <Fact>
+    Public Sub ResponsavelTecnicoSemCsrtVaiAoXml()
+        Dim Nota As New Percistencia.NotaFiscal With {
+            .NumeroNota = "9019", .Modelo = "55", .Natureza = "VENDA NO ESTADO", .Emissao = Date.Now, .Cliente = Servidor.CodigoCliente(),
+            .TipoOperacao = "1 - Saida", .FomaEmissao = "1- Normal", .FinalidadeEmissao = "1- NF-e normal", .ConsumidorFinal = "0",
+            .DestinoOperacao = "1 - Operação Interna", .TipoAtendimento = "1", .ValorProduto = 100D, .ValorNota = 100D,
+            .BaseCalculoIcms = 100D, .ValorIcms = 18D}
+        Dim Itens As New List(Of NotaFiscalDados) From {New NotaFiscalDados With {
+            .CodProduto = 1, .NomeProduto = "TECLADO", .ClassificacaoFiscal = "84713012", .CFOP = "5102", .CST = "00", .Unidade = "UN",
+            .Quantidade = 1D, .ValorUnitario = 100D, .ValorTotal = 100D, .Com = 1, .BaseIcms = 100D, .Icms = 18D, .ValorIcms = 18D,
+            .CstPis = "07", .CstCofins = "07"}}
+
+        Dim Conexoes = Cytanex.NFE.Variaveis.GetConexao()
+        Dim Gerador As Gera_Arquivo_NFe_XML
+        Dim Gerou As Boolean
+        Try
+            Using Limpa = Conexoes.Item1.CreateCommand()
+                Limpa.Transaction = Conexoes.Item2
+                Limpa.CommandText = "DELETE FROM ResponsavelTecnico"
+                Limpa.ExecuteNonQuery()
+            End Using
+            Dim Responsaveis As New ResponsavelTecnicoDapper(Conexoes.Item1, Conexoes.Item2)
+            Assert.True(Responsaveis.Incluir(New ResponsavelTecnico With {
+                .Empresa = "SOFTWARE HOUSE LTDA", .Cnpj = "11.444.777/0001-61", .Telefone = "(31) 3222-0000",
+                .Responsavel = "FULANO DE TAL", .Email = "suporte@localhost"}), Responsaveis.Erro)
+            Gerador = New Gera_Arquivo_NFe_XML(Conexoes.Item1, Conexoes.Item2)
+            Variaveis.ConfigSoma.ResponsavelTecnico = True
+            Gerou = Gerador.GerarNFe(Nota, Itens)
+        Finally
+            Variaveis.ConfigSoma.ResponsavelTecnico = False
+            Conexoes.Item2.Rollback()
+            Conexoes.Item1.Close()
+        End Try
+        Assert.True(Gerou, Servidor.Log)
+        Dim Arquivo = Path.Combine(Application.StartupPath, Gerador.NomeArquivoXML)
+        Dim Documento As New XmlDocument
+        Documento.Load(Arquivo)
+        File.Delete(Arquivo)
+
+        Dim Ns As New XmlNamespaceManager(Documento.NameTable)
+        Ns.AddNamespace("n", "http://www.portalfiscal.inf.br/nfe")
+        Assert.Equal("11444777000161", Documento.SelectSingleNode("//n:infRespTec/n:CNPJ", Ns)?.InnerText)
+        Assert.Equal("FULANO DE TAL", Documento.SelectSingleNode("//n:infRespTec/n:xContato", Ns)?.InnerText)
+    End Sub
+
     Private Shared Sub TrocaCnpjEmpresa(Atual As String, Novo As String)
         Using Banco = ServidorLocal.Banco(), Comando As New MySqlCommand("UPDATE Empresa SET CGC = @Novo WHERE CGC = @Atual", Banco)
             Comando.Parameters.AddWithValue("@Novo", Novo)

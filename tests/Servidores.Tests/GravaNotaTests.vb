@@ -83,4 +83,37 @@ Public Class GravaNotaTests
             ServidorLocal.Executa("DELETE FROM tblMercadoria WHERE CodMercadoria = @Valor", Produto)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' "Só gravar" of a note with a delivery place, a payment condition and a print seller name of its
+    ''' own; loaded back as the invoice window loads a note to edit it (Pesquisa_Codigo), each keeps its
+    ''' value, so saving it again writes back what the user gave.
+    ''' </summary>
+    <Fact>
+    Public Sub GravarMantemLocalEntregaENomeVendedorImprimir()
+        Dim Itens As New List(Of NotaFiscalDados) From {New NotaFiscalDados With {
+            .CodProduto = 1, .NomeProduto = "MOUSE DE GRAVAR", .ClassificacaoFiscal = "84716053", .CFOP = "5102",
+            .CST = "00", .Unidade = "UN", .Quantidade = 1D, .ValorUnitario = 40D, .ValorTotal = 40D, .Com = 1,
+            .BaseIcms = 40D, .Icms = 18D, .ValorIcms = 7.2D, .CstPis = "07", .CstCofins = "07"}}
+        Dim Nota As New Percistencia.NotaFiscal With {
+            .NumeroNota = "", .Modelo = "55", .Natureza = "VENDA NO ESTADO", .Emissao = Date.Now, .Cliente = Servidor.CodigoCliente(),
+            .NomeCliente = "CLIENTE DOS SERVIDORES LTDA", .TipoOperacao = "1 - Saida", .FomaEmissao = "1- Normal",
+            .FinalidadeEmissao = "1- NF-e normal", .ConsumidorFinal = "0", .DestinoOperacao = "1 - Operação Interna",
+            .TipoAtendimento = "1", .Status = "Em Lançamento", .ChaveAcesso = "", .Protocolo = "", .NumeroRecibo = "",
+            .NumeroPedido = "", .ExibeNumeroPedido = "", .CodicaoPagamento = "30/60 DIAS", .LocalEntrega = "RUA DOS TUPIS, 100 - DEPOSITO",
+            .NomeVendedor = "JOSE", .NomeVendedorImprimir = "JOSE DA SILVA", .CepTransp = "", .FoneTransp = "",
+            .ValorProduto = 40D, .ValorNota = 40D, .BaseCalculoIcms = 40D, .ValorIcms = 7.2D}
+        UtilNFe.LeConfiguracaoSomaNFE()
+        Using Janela As New FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
+            Janela.Controls.Find("Fornecedor", True)(0).Text = "NÃO"
+            Janela.Valor_Total_Nota = Nota.ValorNota
+            Janela.Show()
+            Janela.Controls.Find("CondPag", True)(0).Text = "0 - A Vista"
+            Gravar(Janela, False)
+        End Using
+
+        Dim Salvas = New DAONotaFiscal(Nothing, Nothing).Pesquisa_Codigo(Nota.Codigo)
+        Assert.True(Salvas IsNot Nothing AndAlso Salvas.Count = 1, Servidor.Log)
+        Assert.Equal({"RUA DOS TUPIS, 100 - DEPOSITO", "JOSE DA SILVA"}, {Salvas(0).LocalEntrega, Salvas(0).NomeVendedorImprimir})
+    End Sub
 End Class
