@@ -309,13 +309,7 @@ Partial Public Class FrmCadastroIcmsProduto
                 ModalidadeBcST.Visible = True
 
                 Label32.Visible = True
-                ModalidadeBcST.Items.Clear()
-                ModalidadeBcST.Items.Add("0 - Preco Tabelado ou Maximo Sugerido")
-                ModalidadeBcST.Items.Add("1 - Lista(Negativa(Valor)")
-                ModalidadeBcST.Items.Add("2 - Lista(Positiva(Valor)")
-                ModalidadeBcST.Items.Add("3 - Lista(Neutra(Valor)")
-                ModalidadeBcST.Items.Add("4 - Margem Valor Agregado %")
-                ModalidadeBcST.Items.Add("5 - Pauta(Valor)")
+                CarregaModBC()
                 ' The Label32 caption set here is replaced by the baseline on the next call.
                 Label32.Text = "Modalidade ICMS"
                 ModalidadeST.Visible = True
@@ -663,13 +657,7 @@ Partial Public Class FrmCadastroIcmsProduto
             Case "ICMS 900 - outros"
                 ' This branch never touches Label32, which keeps its previous visibility. The list
                 ' stays visible from the baseline and is refilled here.
-                ModalidadeBcST.Items.Clear()
-                ModalidadeBcST.Items.Add("0 - Preco Tabelado ou Maximo Sugerido")
-                ModalidadeBcST.Items.Add("1 - Lista(Negativa(Valor)")
-                ModalidadeBcST.Items.Add("2 - Lista(Positiva(Valor)")
-                ModalidadeBcST.Items.Add("3 - Lista(Neutra(Valor)")
-                ModalidadeBcST.Items.Add("4 - Margem Valor Agregado %")
-                ModalidadeBcST.Items.Add("5 - Pauta(Valor)")
+                CarregaModBC()
                 ModalidadeST.Visible = True
                 Label33.Visible = True
                 ModalidadeST.Items.Clear()
