@@ -473,7 +473,7 @@ Public Class ClienteFenravan
                         Dim ValorCMunic As String = DsCid.Tables(0).Rows(i)("Municipio").ToString
                         Dim CodMunic As String = ""
                         For II As Integer = 0 To ListaCidade.Count - 1
-                            If SemAcentos(ValorCMunic).Equals(SemAcentos(ListaCidade(II).Nome)) AndAlso (ListaCidade(II).Estado & "" = "" OrElse ListaCidade(II).Estado.ToUpper = DsCid.Tables(0).Rows(i)("Unidade Federativa").ToString.ToUpper) Then
+                            If Util.SemAcentos(ValorCMunic).Equals(Util.SemAcentos(ListaCidade(II).Nome)) AndAlso (ListaCidade(II).Estado & "" = "" OrElse ListaCidade(II).Estado.ToUpper = DsCid.Tables(0).Rows(i)("Unidade Federativa").ToString.ToUpper) Then
                                 CodMunic = ListaCidade(II).Cod.ToString
                                 Atualiza = True
                                 Exit For
@@ -1023,9 +1023,6 @@ Public Class ClienteFenravan
 
     Private Shared Function TextoSql(ByVal Valor As String) As String
         Return If(Valor, "").Replace("'", "''")
-    End Function
-    Private Shared Function SemAcentos(ByVal Valor As String) As String
-        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
     End Function
 
     Private Structure DadosCidade

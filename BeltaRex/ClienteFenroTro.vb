@@ -368,7 +368,7 @@ Public Class ClienteFenroTro
                         For C = 0 To ListaCidades.Count - 1
                             ' Case-insensitive exact comparison; the first match wins. Upper-case
                             ' accented vowels are ignored on both sides.
-                            If SemAcentos(Nome).Equals(SemAcentos(ListaCidades(C).Nome)) AndAlso (ListaCidades(C).Estado & "" = "" OrElse ListaCidades(C).Estado.ToUpper = ds.Tables(0).Rows(i).Item("Unidade Federativa").ToString.ToUpper) Then
+                            If Util.SemAcentos(Nome).Equals(Util.SemAcentos(ListaCidades(C).Nome)) AndAlso (ListaCidades(C).Estado & "" = "" OrElse ListaCidades(C).Estado.ToUpper = ds.Tables(0).Rows(i).Item("Unidade Federativa").ToString.ToUpper) Then
                                 Cod = ListaCidades(C).Cod.ToString
                                 Encontrou = True
                                 Exit For
@@ -960,8 +960,5 @@ Public Class ClienteFenroTro
     ''' </summary>
     Private Shared Function TrataAspas(ByVal Valor As String) As String
         Return If(Valor, "").Replace("'", "''")
-    End Function
-    Private Shared Function SemAcentos(ByVal Valor As String) As String
-        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
     End Function
 End Class

@@ -330,7 +330,7 @@ Public Class ClienteFenroTroDapper
                 ' and by state (or a row with no state yet). The first alid005 row in cod order
                 ' that matches is the one updated.
                 For X As Integer = 0 To lista.Count - 1
-                    If SemAcentos(lcNome).Equals(SemAcentos(lista(X).Nome)) AndAlso (lista(X).Estado & "" = "" OrElse lista(X).Estado.ToUpper = o.UnidadeFederativa.ToString.ToUpper) Then
+                    If Util.SemAcentos(lcNome).Equals(Util.SemAcentos(lista(X).Nome)) AndAlso (lista(X).Estado & "" = "" OrElse lista(X).Estado.ToUpper = o.UnidadeFederativa.ToString.ToUpper) Then
                         lcCod = lista(X).Cod.ToString
                         lcAchou = True
                         Exit For
@@ -808,7 +808,4 @@ Public Class ClienteFenroTroDapper
         Return lcRetorno
     End Function
 
-    Private Shared Function SemAcentos(ByVal Valor As String) As String
-        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
-    End Function
 End Class

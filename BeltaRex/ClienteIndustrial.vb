@@ -106,7 +106,7 @@ Partial Public Class ClienteIndustrial
                 For InUltimo = 0 To ListaStCidade.Count - 1
                     ' Cities are matched on name and estado (or a cidade with no estado yet). The
                     ' first cidade that matches takes the IBGE codes.
-                    If SemAcentos(StCidadeMunicipio).Equals(SemAcentos(ListaStCidade(InUltimo).Nome)) AndAlso (ListaStCidade(InUltimo).Estado & "" = "" OrElse ListaStCidade(InUltimo).Estado.ToUpper = DrMunicipio.Tables(0).Rows(ix)("Unidade Federativa").ToString.ToUpper) Then
+                    If Util.SemAcentos(StCidadeMunicipio).Equals(Util.SemAcentos(ListaStCidade(InUltimo).Nome)) AndAlso (ListaStCidade(InUltimo).Estado & "" = "" OrElse ListaStCidade(InUltimo).Estado.ToUpper = DrMunicipio.Tables(0).Rows(ix)("Unidade Federativa").ToString.ToUpper) Then
                         StCidadeCod = ListaStCidade(InUltimo).Cod.ToString
                         BlEncontrou = True
                         Exit For
@@ -615,7 +615,4 @@ Partial Public Class ClienteIndustrial
         Return Nothing
     End Function
 
-    Private Shared Function SemAcentos(ByVal Valor As String) As String
-        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
-    End Function
 End Class

@@ -95,7 +95,7 @@ Partial Public Class ClienteSelvinix
                         ' and stops at the first hit.
                         For y = 0 To lsCidade.Count - 1
                             ' Upper-case accented vowels are ignored on both sides.
-                            If SemAcentos(Nome).Equals(SemAcentos(lsCidade.Item(y).Nome)) AndAlso (lsCidade.Item(y).Estado & "" = "" OrElse lsCidade.Item(y).Estado.ToUpper = DrMunicipios.Tables(0).Rows(I)("Unidade Federativa").ToString.ToUpper) Then
+                            If Util.SemAcentos(Nome).Equals(Util.SemAcentos(lsCidade.Item(y).Nome)) AndAlso (lsCidade.Item(y).Estado & "" = "" OrElse lsCidade.Item(y).Estado.ToUpper = DrMunicipios.Tables(0).Rows(I)("Unidade Federativa").ToString.ToUpper) Then
                                 Codigo = lsCidade.Item(y).Cod.ToString()
                                 MunicipioIgual = True
                                 Exit For
@@ -564,7 +564,4 @@ Partial Public Class ClienteSelvinix
         Return Nothing
     End Function
 
-    Private Shared Function SemAcentos(ByVal Valor As String) As String
-        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
-    End Function
 End Class

@@ -88,6 +88,13 @@ Public Class Util
         resultado = DataMaior.Subtract(DataMenor).Days
         Return resultado
     End Function
+    ''' <summary>
+    ''' Upper case with the accented vowels a city name can carry (Ã Á Â É Ê Í Î Õ Ó Ô Ú Û) as plain
+    ''' letters; Nothing gives "". The customer classes compare city names with it.
+    ''' </summary>
+    Public Shared Function SemAcentos(ByVal Valor As String) As String
+        Return If(Valor, "").ToUpper.Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A").Replace("É", "E").Replace("Ê", "E").Replace("Í", "I").Replace("Î", "I").Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O").Replace("Ú", "U").Replace("Û", "U")
+    End Function
     Public Shared Function Get_Nome_Situacao_NFe(ByVal Codigo As Integer) As String
         ' Codes other than 1 to 3 give an empty string.
         Dim Retorno As String = ""
