@@ -1,4 +1,3 @@
-Imports System.IO
 Imports System.Reflection
 Imports MySql.Data.MySqlClient
 Imports Xunit
@@ -13,12 +12,9 @@ Public Class ImpostoProdutoTests
 
     <Fact>
     Public Sub ProdutoDigitadoPeloMenuRecebeORegraLancada()
-        Prepara()
-        Dim Acima = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not File.Exists(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"))
-            Acima = Acima.Parent
-        End While
-        File.Copy(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
+        BancoLocal.Prepara("FENRAVAN")
+        BancoLocal.CopiaConfiguracaoSoma()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         ' The fiscal check's findings are launched anyway; a message box is answered.
         Dim Guarda As New Timer With {.Interval = 200}
         AddHandler Guarda.Tick, Sub()
@@ -82,7 +78,8 @@ Public Class ImpostoProdutoTests
     ''' </summary>
     <Fact>
     Public Sub RegraReplicadaChegaAoOutroProdutoComOrigemReducaoEIpi()
-        Prepara()
+        BancoLocal.Prepara("FENRAVAN")
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         ' An error box of a save is answered, so that the test fails instead of waiting.
         Dim Guarda As New Timer With {.Interval = 200}
         AddHandler Guarda.Tick, Sub()
@@ -141,17 +138,6 @@ Public Class ImpostoProdutoTests
                 End Using
             End Try
         End Using
-    End Sub
-
-    ''' <summary>The FENRAVAN edition, the ini beside the test host pointing the MYSQL engine at the local MariaDB,
-    ''' and the pt-BR culture.</summary>
-    Private Shared Sub Prepara()
-        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
-        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
-        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
-            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
-            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
     End Sub
 
     Private Shared Function Todos(Pai As Control) As IEnumerable(Of Control)

@@ -17,18 +17,8 @@ Public Class JanelasFiscaisTests
     ''' answers the windows' message boxes (Yes) and keeps their text.
     ''' </summary>
     Public Sub New()
-        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
-        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
-        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
-        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
-            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
-            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
-        ' The program's ConfiguracaoSoma.txt, read beside the exe (Nfe_Net, above the test's bin).
-        Dim Acima = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not File.Exists(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"))
-            Acima = Acima.Parent
-        End While
-        File.Copy(Path.Combine(Acima.FullName, "Nfe_Net", "ConfiguracaoSoma.txt"), Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt"), True)
+        BancoLocal.Prepara("FENRAVAN")
+        BancoLocal.CopiaConfiguracaoSoma()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         While Avisos.TryDequeue(Nothing)
         End While

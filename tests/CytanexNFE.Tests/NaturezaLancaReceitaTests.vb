@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Xunit
 Imports Cytanex.NFE
 
@@ -13,14 +12,7 @@ Public Class NaturezaLancaReceitaTests
 
     <Fact>
     Public Sub LancaReceitaVoltaComoFoiSalvo()
-        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
-        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
-        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
-        ' The ini the other tests of this project write too (beside the test host): written only when it differs.
-        Dim Ini = Path.Combine(Application.StartupPath, "CytanexNFETestes.ini")
-        Dim Texto = "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
-            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf
-        If Not File.Exists(Ini) OrElse File.ReadAllText(Ini) <> Texto Then File.WriteAllText(Ini, Texto)
+        BancoLocal.Prepara("FENRAVAN")
         Dim Dao As New DAONatureza
         Dim Nome = "TesteLancaReceita " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Try

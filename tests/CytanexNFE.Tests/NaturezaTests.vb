@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Xunit
 Imports Cytanex.NFE
 
@@ -9,26 +8,13 @@ Imports Cytanex.NFE
 Public Class NaturezaTests
 
     ''' <summary>
-    ''' The ini named after the project (here its own name, apart from the program's) beside the
-    ''' test host, pointing at the local MariaDB.
-    ''' </summary>
-    Private Shared Sub PreparaBase()
-        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
-        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
-        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
-        File.WriteAllText(Path.Combine(Application.StartupPath, "CytanexNFETestes.ini"),
-            "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
-            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
-    End Sub
-
-    ''' <summary>
     ''' A sale nature with a CFOP per destination (5102 inside, 6102 outside) serves both an internal
     ''' and an interstate sale; a plain inside-state sale (5102) only the internal one; a purchase
     ''' (1102) neither.
     ''' </summary>
     <Fact>
     Public Sub Naturezas_compativeis_com_o_destino_da_nota()
-        PreparaBase()
+        BancoLocal.Prepara("FENRAVAN")
         Dim Dao As New DAONatureza
         Dim Marca As String = "TesteNat" & Guid.NewGuid().ToString("N").Substring(0, 8) & " "
         Dim Novas = {

@@ -1,4 +1,3 @@
-Imports System.IO
 Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Cytanex.NFE
@@ -12,14 +11,7 @@ Public Class ValesSelvinixTests
     ''' <summary>Of two vouchers asked for by number, the settled one (baixado=1) is not listed.</summary>
     <Fact>
     Public Sub ListaPorNumeroDeixaForaOsBaixados()
-        BeltaRex.UtilNFe.Gl_SistemaImplementado = "SELVINIX"
-        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
-        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
-        ' The ini the other tests of this project write too (beside the test host): written only when it differs.
-        Dim Ini = Path.Combine(Application.StartupPath, "CytanexNFETestes.ini")
-        Dim Texto = "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
-            "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf
-        If Not File.Exists(Ini) OrElse File.ReadAllText(Ini) <> Texto Then File.WriteAllText(Ini, Texto)
+        BancoLocal.Prepara("SELVINIX")
         ' An error shows a message box; it is answered so that the test fails instead of waiting.
         Dim Guarda As New Timer With {.Interval = 200}
         AddHandler Guarda.Tick, Sub()

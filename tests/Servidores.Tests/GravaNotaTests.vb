@@ -41,6 +41,18 @@ Public Class GravaNotaTests
         End Try
     End Sub
 
+    ''' <summary>FRMDadosTransp as FrmNotaFiscalSaida opens it, a cash sale ("0 - A Vista"), saved with "Gravar".</summary>
+    Private Shared Sub GravarAVista(Nota As Percistencia.NotaFiscal, Itens As List(Of NotaFiscalDados), Finalizar As Boolean)
+        UtilNFe.LeConfiguracaoSomaNFE()
+        Using Janela As New FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
+            Janela.Controls.Find("Fornecedor", True)(0).Text = "NÃO"
+            Janela.Valor_Total_Nota = Nota.ValorNota
+            Janela.Show()
+            Janela.Controls.Find("CondPag", True)(0).Text = "0 - A Vista"
+            Gravar(Janela, Finalizar)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub GravarEFinalizarMarcaTransmitidaEBaixaOEstoque()
         Dim Produto = CLng(ServidorLocal.Executa("INSERT INTO tblMercadoria (Descricao, Quantidade, QuantFiscal, Unidade, PrecoVenda) VALUES (@Valor, 10, 10, 'UN', 50); SELECT LAST_INSERT_ID()", "TECLADO DE GRAVAR E FINALIZAR"))
@@ -58,14 +70,7 @@ Public Class GravaNotaTests
                 .TipoAtendimento = "1", .Status = "Em Lançamento", .ChaveAcesso = "", .Protocolo = "", .NumeroRecibo = "",
                 .NumeroPedido = "", .ExibeNumeroPedido = "", .CodicaoPagamento = "", .LocalEntrega = "", .CepTransp = "", .FoneTransp = "",
                 .ValorProduto = 150D, .ValorNota = 150D, .BaseCalculoIcms = 150D, .ValorIcms = 27D}
-            UtilNFe.LeConfiguracaoSomaNFE()
-            Using Janela As New FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
-                Janela.Controls.Find("Fornecedor", True)(0).Text = "NÃO"
-                Janela.Valor_Total_Nota = Nota.ValorNota
-                Janela.Show()
-                Janela.Controls.Find("CondPag", True)(0).Text = "0 - A Vista"
-                Gravar(Janela, True)
-            End Using
+            GravarAVista(Nota, Itens, True)
 
             ' Read back as the invoice windows do, through the program's shared connection.
             Dim Salvas = New DAONotaFiscal(Nothing, Nothing).Pesquisa_Numero_Serie_Model(Nota.NumeroNota, BeltaRex.Variaveis.ConfigSoma.SerieNfe, "55")
@@ -103,14 +108,7 @@ Public Class GravaNotaTests
             .NumeroPedido = "", .ExibeNumeroPedido = "", .CodicaoPagamento = "30/60 DIAS", .LocalEntrega = "RUA DOS TUPIS, 100 - DEPOSITO",
             .NomeVendedor = "JOSE", .NomeVendedorImprimir = "JOSE DA SILVA", .CepTransp = "", .FoneTransp = "",
             .ValorProduto = 40D, .ValorNota = 40D, .BaseCalculoIcms = 40D, .ValorIcms = 7.2D}
-        UtilNFe.LeConfiguracaoSomaNFE()
-        Using Janela As New FRMDadosTransp With {.Lista_nota = Nota, .Lista_nota_Dados = Itens, .Lista_Ref = New List(Of NotaReferencia)}
-            Janela.Controls.Find("Fornecedor", True)(0).Text = "NÃO"
-            Janela.Valor_Total_Nota = Nota.ValorNota
-            Janela.Show()
-            Janela.Controls.Find("CondPag", True)(0).Text = "0 - A Vista"
-            Gravar(Janela, False)
-        End Using
+        GravarAVista(Nota, Itens, False)
 
         Dim Salvas = New DAONotaFiscal(Nothing, Nothing).Pesquisa_Codigo(Nota.Codigo)
         Assert.True(Salvas IsNot Nothing AndAlso Salvas.Count = 1, Servidor.Log)
