@@ -22,10 +22,10 @@ Public Class VendedorIndustrialDapper
             For Each Item In dados
                 Dim VendedorTemp As New Vendedor
                 VendedorTemp.Codigo = CLng(Item.CODIGO.ToString)
-                VendedorTemp.Nome = Item.Nome.ToString
+                VendedorTemp.Nome = Convert.ToString(Item.Nome)
                 ' An empty commission text is replaced with zero before CSng. Any other
                 ' non-numeric text makes CSng throw, and the whole list becomes Nothing.
-                Dim Comissao As String = Item.COMISSAO.ToString
+                Dim Comissao As String = Convert.ToString(Item.COMISSAO)
                 If Comissao.Length = 0 Then Comissao = 0
                 VendedorTemp.Comissao = CSng(Comissao)
                 Lista.Add(VendedorTemp)
