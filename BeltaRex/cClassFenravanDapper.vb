@@ -14,15 +14,16 @@ Public Class cClassFenravanDapper
     Public Event ErroOcorrido(Mensagem As String)
     Private ReadOnly _conn As IDbConnection
     Private ReadOnly _trans As IDbTransaction
+    Private ReadOnly _conexaoPropria As Boolean
 
     ''' <summary>
-    ''' Without a connection, it opens its own and starts a transaction on it. Without a
-    ''' transaction, one is always begun on the connection, so the connection must already be
-    ''' open.
+    ''' Without a connection, it opens its own. Without a transaction, commands run on the
+    ''' connection without one, so each write is committed as it runs.
     ''' </summary>
     Public Sub New(Optional conn As IDbConnection = Nothing, Optional transaction As Common.DbTransaction = Nothing)
+        _conexaoPropria = conn Is Nothing
         _conn = If(conn, AcessoDadosST.GetClasseConexao(False).AbreConexao(False, True))
-        _trans = If(transaction, _conn.BeginTransaction())
+        _trans = transaction
     End Sub
 
     Public Function ObterTodos() As IEnumerable(Of cClass) Implements IAdocClassRepository.ObterTodos
@@ -66,10 +67,12 @@ Public Class cClassFenravanDapper
             RaiseEvent ErroOcorrido("Erro ao obter por CST: " & ex.Message)
             Throw
         Finally
-            ' This disposes the instance's transaction and connection, so no other method of
-            ' this instance can run after ObterPorCST.
-            _trans?.Dispose()
-            _conn?.Dispose()
+            ' When the instance opened its own connection, this disposes it and the transaction,
+            ' so no other method of this instance can run after ObterPorCST.
+            If _conexaoPropria Then
+                _trans?.Dispose()
+                _conn?.Dispose()
+            End If
         End Try
     End Function
 
