@@ -63,10 +63,6 @@ Public Class cClassSelvinixDapper
             RaiseEvent ErroOcorrido("Erro ao obter por CST: " & ex.Message)
             'Repassa o erro
             Throw
-        Finally
-            ' Libera recursos não gerenciados explicitamente
-            If _trans IsNot Nothing Then _trans.Dispose()
-            If _conn IsNot Nothing Then _conn.Dispose()
         End Try
     End Function
 
