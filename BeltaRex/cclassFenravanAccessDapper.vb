@@ -11,7 +11,8 @@ Public Class cClassFenravanAccessDapper
     Implements IAdocClassRepository
 
     Private ReadOnly _conn As OleDbConnection
-    Private ReadOnly _trans As OleDbTransaction
+    Private _trans As OleDbTransaction
+    Private ReadOnly _ownsTrans As Boolean
 
     Public Event ErroOcorrido(ByVal Mensagem As String)
 
@@ -24,6 +25,15 @@ Public Class cClassFenravanAccessDapper
         ' A transaction passed in must come from this same connection, because every command
         ' here is bound to it.
         _trans = If(transaction, _conn.BeginTransaction())
+        _ownsTrans = transaction Is Nothing
+    End Sub
+
+    Private Sub ConfirmarSeProprio()
+        If _ownsTrans Then
+            _trans.Commit()
+            _trans.Dispose()
+            _trans = _conn.BeginTransaction()
+        End If
     End Sub
 
     ' Obter todos os registros
@@ -60,19 +70,17 @@ Public Class cClassFenravanAccessDapper
             RaiseEvent ErroOcorrido("Erro ao obter por CST: " & ex.Message)
             'Repassa o erro
             Throw
-        Finally
-            ' Libera recursos não gerenciados explicitamente
-            If _trans IsNot Nothing Then _trans.Dispose()
-            If _conn IsNot Nothing Then _conn.Dispose()
         End Try
     End Function
 
     ' Inserir
     Public Function Inserir(item As cClass) As Integer Implements IAdocClassRepository.Inserir
         Try
-            Dim id = _conn.ExecuteScalar(Of Integer)(
-                "INSERT INTO cClass (CSTIBSCBS, DescricaoCSTIBSCBS, cClassTrib, NomecClassTrib, DescricaocClassTrib, LcRedacao, LC21425, TipodeAliquota, pRedIBS, pRedCBS, ind_RedutorBC, ind_gTribRegular, ind_CredPres, indMono, indMonoReten, indMonoRet, indMonoDif, Creditopara, dIniVig, dFimVig, DataAtualizacao) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)", item, transaction:=_trans)
+            _conn.Execute(
+                "INSERT INTO cClass (CSTIBSCBS, DescricaoCSTIBSCBS, cClassTrib, NomecClassTrib, DescricaocClassTrib, LcRedacao, LC21425, TipodeAliquota, pRedIBS, pRedCBS, ind_RedutorBC, ind_gTribRegular, ind_CredPres, indMono, indMonoReten, indMonoRet, indMonoDif, Creditopara, dIniVig, dFimVig, DataAtualizacao) VALUES (?CSTIBSCBS?, ?DescricaoCSTIBSCBS?, ?cClassTrib?, ?NomecClassTrib?, ?DescricaocClassTrib?, ?LcRedacao?, ?LC21425?, ?TipodeAliquota?, ?pRedIBS?, ?pRedCBS?, ?ind_RedutorBC?, ?ind_gTribRegular?, ?ind_CredPres?, ?indMono?, ?indMonoReten?, ?indMonoRet?, ?indMonoDif?, ?Creditopara?, ?dIniVig?, ?dFimVig?, ?DataAtualizacao?)", item, transaction:=_trans)
+            Dim id = _conn.ExecuteScalar(Of Integer)("SELECT @@IDENTITY", transaction:=_trans)
             item.Identificacao = id
+            ConfirmarSeProprio()
             Return id
         Catch ex As Exception
             RaiseEvent ErroOcorrido("Erro ao inserir: " & ex.Message)
@@ -86,6 +94,7 @@ Public Class cClassFenravanAccessDapper
         Try
             Dim rows = _conn.Execute(
                 "UPDATE cClass SET CSTIBSCBS = ?, DescricaoCSTIBSCBS = ?, cClassTrib = ?, NomecClassTrib = ?, DescricaocClassTrib = ?, LcRedacao = ?, LC21425 = ?, TipodeAliquota = ?, pRedIBS = ?, pRedCBS = ?, ind_RedutorBC = ?, ind_gTribRegular = ?, ind_CredPres = ?, indMono = ?, indMonoReten = ?, indMonoRet = ?, indMonoDif = ?, Creditopara = ?, dIniVig = ?, dFimVig = ?, DataAtualizacao = ? WHERE Identificacao = ?", item, transaction:=_trans)
+            ConfirmarSeProprio()
             Return rows > 0  ' Retorna True se uma ou mais linhas foram afetadas
         Catch ex As Exception
             RaiseEvent ErroOcorrido("Erro ao atualizar: " & ex.Message)
@@ -103,6 +112,7 @@ Public Class cClassFenravanAccessDapper
                 "DELETE FROM cClass WHERE Identificacao = @Id",
                 New With {.ID = id}, transaction:=_trans
             )
+            ConfirmarSeProprio()
             ' An id that is not found gives False, not an exception.
             Return rows > 0 ' Retorna True se pelo menos uma linha foi afetada
         Catch ex As Exception
