@@ -49,8 +49,8 @@ Public Class configuracoesSelvinixDapper
                 Email.UsuarioEmail = GetValorString(u, "UsuarioEmail")
                 Email.SenhaEmail = GetValorString(u, "Senha")
                 Email.PortaSMTP = GetValorString(u, "PortaSMTP")
-                ' A blank SSl makes CBool throw, which skips the port default, and the empty Catch
-                ' returns Email partly filled.
+                ' A blank SSl makes CBool throw, which skips the port default; the Catch passes
+                ' the error on to the caller.
                 Email.SSl = CBool(GetValorString(u, "SSl"))
                 If Email.PortaSMTP.Length = 0 Then
                     Email.PortaSMTP = "587"
@@ -59,7 +59,7 @@ Public Class configuracoesSelvinixDapper
             End If
 
         Catch ex As Exception
-
+            Throw
         End Try
         Return Email
     End Function
