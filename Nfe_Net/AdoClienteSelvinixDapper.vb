@@ -182,13 +182,13 @@ Public Class AdoClienteSelvinixDapper
                 Cliente.Complemento = UtilNFe.GetValorString(col, "Complemento")
                 Cliente.Endereco = UtilNFe.GetValorString(col, "Rua")
                 Cliente.TipoCliente = UtilNFe.GetValorString(col, "TipoCliente")
-                ' CPF is read twice on purpose: only when TipoCliente is exactly "Físico" does it
-                ' hold the cpf column, and for any other type, including empty, it is overwritten
-                ' with the CGC column, so callers get one tax ID field either way.
+                ' CPF always holds the cpf column. When TipoCliente is not exactly "Físico",
+                ' including empty, CNPJ is filled from the CGC column, so a save writes each value
+                ' back to its own column.
                 If Cliente.TipoCliente = "Físico" Then
                     Cliente.CPF = UtilNFe.GetValorString(col, "cpf")
                 Else
-                    Cliente.CPF = UtilNFe.GetValorString(col, "CGC")
+                    Cliente.CNPJ = UtilNFe.GetValorString(col, "CGC")
                 End If
                 Cliente.InscricaoEstadual = UtilNFe.GetValorString(col, "IE")
                 Cliente.Cidade = UtilNFe.GetValorString(col, "Cidade")
