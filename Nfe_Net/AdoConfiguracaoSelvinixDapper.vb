@@ -150,11 +150,15 @@ Public Class AdoConfiguracaoSelvinixDapper
                                       Environment.MachineName, Lc.Maquina))
         ' Any text IsDate accepts is sent as a DateTime; anything else, including empty or
         ' "25:00", becomes 18:00:00.
+        ' Text with only a time is given today's date.
+        Dim hora As Date
         If IsDate(Lc.HoraProgramada) Then
-            p.Add("HoraProgramada", CDate(Lc.HoraProgramada))
+            hora = CDate(Lc.HoraProgramada)
         Else
-            p.Add("HoraProgramada", CDate("18:00:00"))
+            hora = CDate("18:00:00")
         End If
+        If hora.Date = Date.MinValue Then hora = Date.Today.Add(hora.TimeOfDay)
+        p.Add("HoraProgramada", hora)
         p.Add("PortaSMTP", Lc.PortaSMTP)
             ' Uses the numeric value of VB True (-1), which CriaLista turns back into a Boolean.
             p.Add("SSL", If(Lc.SSL = True,-1,0))
