@@ -156,7 +156,8 @@ Public Class AdoFornecedor
                 StrSql &= "Fone1='" & Aspas(Lc.Fone1) & "',"
                 StrSql &= "Fone2='" & Aspas(Lc.Fone2) & "',"
                 StrSql &= "Fax='" & Aspas(Lc.Fax) & "',"
-                StrSql &= "Email='" & Aspas(Lc.Email) & "'"
+                StrSql &= "Email='" & Aspas(Lc.Email) & "',"
+                StrSql &= "Obs='" & Aspas(Lc.Obs) & "'"
 
 
                 StrSql &= " Where CodFornecedor=" & Lc.CodFornecedor
