@@ -11,7 +11,7 @@ Public Class AdoNFEProduto
     '############################### Váriaveis 
     Dim Dr As DataSet
     ''' <summary>
-    ''' Only CriaLista writes this. Nothing clears it, so it still holds the last message after a
+    ''' Each method writes this when it fails. Nothing clears it, so it still holds the last message after a
     ''' later successful call.
     ''' </summary>
     Private _Erro As String
@@ -67,7 +67,7 @@ Public Class AdoNFEProduto
             Dr = ClAcesso.ObtemDataset(StrSql, "")
             ListaRetorno = CriaLista(Dr)
         Catch ex As Exception
-
+            Erro = ex.Message
         End Try
         Return ListaRetorno
     End Function
@@ -147,6 +147,7 @@ Public Class AdoNFEProduto
         Catch ex As Exception
             Dim MsgErr As String
             MsgErr = ex.Message
+            Erro = MsgErr
         End Try
         '4.retorna incluiu
         Return Incluiu
@@ -185,6 +186,7 @@ Public Class AdoNFEProduto
             Catch ex As Exception
                 Dim MsgErr As String
                 MsgErr = ex.Message
+                Erro = MsgErr
             End Try
         End If
         Return Alterou
@@ -192,7 +194,7 @@ Public Class AdoNFEProduto
     'Excluir
     Public Function Excluir(Optional CodCompra As Long = 0, Optional CodNFE As Long = 0) As Boolean
         Dim Excluiu As Boolean = False
-        If CodCompra <> 0 AndAlso CodNFE <> 0 Then
+        If CodCompra > 0 OrElse CodNFE > 0 Then
             Try
                 StrWhere = ""
                 StrSql = "Delete from tblNFEProduto"
@@ -223,6 +225,7 @@ Public Class AdoNFEProduto
             Catch ex As Exception
                 Dim MsgErr As String
                 MsgErr = ex.Message
+                Erro = MsgErr
             End Try
         End If
         Return Excluiu
