@@ -121,6 +121,12 @@ Public Class AdoProduto
             If CodMercadoria > 0 Then
                 StrWhere = " CodMercadoria=" & CodMercadoria
             End If
+            If Grupo > 0 Then
+                If StrWhere.Length > 0 Then
+                    StrWhere &= " And "
+                End If
+                StrWhere &= " Grupo=" & Grupo
+            End If
             If Nome.Length > 0 Then
                 If StrWhere.Length > 0 Then
                     StrWhere &= " And "
@@ -466,7 +472,7 @@ Public Class AdoProduto
         Return resultado
     End Function
     ''' <summary>
-    ''' This returns False whatever happens, even when the update runs. A failure shows only through
+    ''' This returns True when the update affects at least one row. A failure shows through
     ''' Erro.
     ''' </summary>
     Public Function Alterar_Preco(ByVal ProdutoID As Integer, ByVal Preco As Decimal, ByVal Nome_Produto As String) As Boolean
@@ -476,7 +482,9 @@ Public Class AdoProduto
             StrSql &= " Where CodMercadoria=" & ProdutoID
 
             ClUtil.IniciaBase()
-            ClAcesso.ExecutaSql(StrSql)
+            If ClAcesso.ExecutaSql(StrSql) > 0 Then
+                Return True
+            End If
         Catch ex As Exception
             Erro = ex.Message
 
@@ -586,9 +594,9 @@ Public Class AdoProduto
     ''' até a próxima partida da aplicação.
     ''' </summary>
     Public Function AdicionarColunasSeNaoExistirem() As Boolean
-        ' The flag is set before the work, so a check that fails or throws is not retried. The
-        ' cached False stays in these Shared fields for the rest of the process and for every
-        ' instance.
+        ' The flag is set before the work and kept only when the columns are found, so a check
+        ' that fails or throws is retried on the next call. A True result stays in these Shared
+        ' fields for the rest of the process and for every instance.
         If _colunasConferidas Then Return _colunasDisponiveis
         _colunasConferidas = True
         Try
@@ -623,6 +631,7 @@ Public Class AdoProduto
             Erro = ex.Message
             _colunasDisponiveis = False
         End Try
+        _colunasConferidas = _colunasDisponiveis
         Return _colunasDisponiveis
     End Function
 
