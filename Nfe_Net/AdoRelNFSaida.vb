@@ -120,7 +120,7 @@ Public Class AdoRelNFSaida
 
 
             If StrWhere.Length > 0 Then
-                StrSql &= " where" & StrWhere
+                StrSql &= " where " & StrWhere
             End If
             ClUtil.IniciaBase()
             Dr = ClAcesso.ObtemDataset(StrSql, "")
@@ -248,8 +248,7 @@ Public Class AdoRelNFSaida
 
     End Function
     ''' <summary>
-    ''' Unlike CriaLista, errors here are not recorded: a failing row ends the loop, Erro keeps its
-    ''' previous value and the rows read so far are returned.
+    ''' Like CriaLista, a failing row ends the loop, sets Erro and returns the rows read so far.
     ''' </summary>
     Private Function CriaListaProdutos(ByVal Dr As DataSet) As List(Of RelNFSaidaProdutos)
         Dim ListaGenerica As New List(Of RelNFSaidaProdutos)
@@ -267,7 +266,7 @@ Public Class AdoRelNFSaida
                 ListaGenerica.Add(lc)
             Next
         Catch ex As Exception
-
+            Erro = ex.Message
         End Try
 
         Return ListaGenerica
