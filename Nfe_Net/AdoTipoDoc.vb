@@ -11,7 +11,7 @@ Public Class AdoTipoDoc
     '############################### Váriaveis 
     Dim Dr As DataSet
     ''' <summary>
-    ''' Only Lista and CriaLista write this, and nothing clears it.
+    ''' Each method writes this when it catches an exception, and nothing clears it.
     ''' </summary>
     Private _Erro As String
     '############################### Propriedades
@@ -126,6 +126,7 @@ Public Class AdoTipoDoc
         Catch ex As Exception
             Dim MsgErr As String
             MsgErr = ex.Message
+            Erro = MsgErr
         End Try
         '4.retorna incluiu
         Return Incluiu
@@ -155,6 +156,7 @@ Public Class AdoTipoDoc
             Catch ex As Exception
                 Dim MsgErr As String
                 MsgErr = ex.Message
+                Erro = MsgErr
             End Try
         End If
         Return Alterou
@@ -175,6 +177,7 @@ Public Class AdoTipoDoc
             Catch ex As Exception
                 Dim MsgErr As String
                 MsgErr = ex.Message
+                Erro = MsgErr
             End Try
         End If
         Return Excluiu
