@@ -79,7 +79,7 @@ Public Class AdoTipoMonetario
             Next
 
         Catch ex As Exception
-
+            Erro = ex.Message
         End Try
 
         Return ListaRetorno
@@ -110,7 +110,7 @@ Public Class AdoTipoMonetario
             End If
 
         Catch ex As Exception
-
+            Erro = ex.Message
         End Try
 
         Return Retorno
@@ -142,7 +142,7 @@ Public Class AdoTipoMonetario
                 End If
 
             Catch ex As Exception
-
+                Erro = ex.Message
             End Try
 
         End If
@@ -169,7 +169,7 @@ Public Class AdoTipoMonetario
                 End If
 
             Catch ex As Exception
-
+                Erro = ex.Message
             End Try
 
         End If
