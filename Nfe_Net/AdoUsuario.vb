@@ -99,9 +99,9 @@ Public Class AdoUsuario
 
         Try
 
-            StrSql = "Insert into Usuario(Nome)values("
+            StrSql = "Insert into Usuario(Nome,Grupo,Senha)values("
 
-            StrSql &= "'" & Replace(Lc.Nome, "'", "''") & "')"
+            StrSql &= "'" & Replace(Lc.Nome, "'", "''") & "','" & Replace(Lc.Grupo, "'", "''") & "','" & Replace(Lc.Senha, "'", "''") & "')"
 
             ClUtil.IniciaBase()
 
