@@ -32,7 +32,7 @@ Public Class DAOEmpresa
             If StrWhere.Length > 0 Then
                 StrSql = StrSql & " where " & StrWhere
             End If
-            StrClassificacao = "order by Razao"
+            StrClassificacao = " order by Razao"
             StrSql = StrSql & StrClassificacao
             ClUtil.IniciaBase()
             Dr = ClAcesso.ObtemDataset(StrSql, "")
