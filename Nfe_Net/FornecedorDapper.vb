@@ -156,8 +156,8 @@ Public Class FornecedorDapper
         ' A zero key returns False without setting Erro.
         If Lc.CodFornecedor = 0 Then Return False
         Try
-            ' Obs is not in the SET list, so an update leaves the stored Obs unchanged.
-            Dim Sql = "UPDATE tblFornecedor SET RazaoSocial=@RazaoSocial,Contato=@Contato,CGC=@CGC,InscEst=@InscEst,Atividade=@Atividade,Rua=@Rua,Bairro=@Bairro,Complemento=@Complemento,Cidade=@Cidade,UF=@UF,CEP=@CEP,Fone1=@Fone1,Fone2=@Fone2,Fax=@Fax,Email=@Email WHERE CodFornecedor=@CodFornecedor"
+            ' Obs is in the SET list too, and a Nothing Obs is stored as an empty string, as in Incluir.
+            Dim Sql = "UPDATE tblFornecedor SET RazaoSocial=@RazaoSocial,Contato=@Contato,CGC=@CGC,InscEst=@InscEst,Atividade=@Atividade,Rua=@Rua,Bairro=@Bairro,Complemento=@Complemento,Cidade=@Cidade,UF=@UF,CEP=@CEP,Fone1=@Fone1,Fone2=@Fone2,Fax=@Fax,Email=@Email,Obs=@Obs WHERE CodFornecedor=@CodFornecedor"
             Dim Parametros As New DynamicParameters
             Parametros.Add("RazaoSocial", Lc.RazaoSocial)
             Parametros.Add("Contato", Lc.Contato)
@@ -174,6 +174,7 @@ Public Class FornecedorDapper
             Parametros.Add("Fone2", Lc.Fone2)
             Parametros.Add("Fax", Lc.Fax)
             Parametros.Add("Email", Lc.Email)
+            Parametros.Add("Obs", If(Lc.Obs, ""))
             Parametros.Add("CodFornecedor", Lc.CodFornecedor)
             If Me.Conexao.Execute(Sql, Parametros, Me.Transacao) > 0 Then Result = True
         Catch ex As Exception
