@@ -289,12 +289,11 @@ Public Class FrmEmpresa
         Dim NomeArquivoEmpresa As String = PastaEmpresa & "\UniNfeConfig.xml"
         Try
             ' This may run the installer and block until it exits. The process is stopped before
-            ' its files are rewritten and restarted at the end. An empty path still lets ParaUnife
-            ' kill a running UniNFe, but VerificaSeUnifeRodando then fails to start it and the
-            ' error is swallowed.
+            ' its files are rewritten and restarted at the end. With an empty path a running
+            ' UniNFe is left as it is and none is started.
             Dim Arquivo As String = VerificaUNIFEInstalado()
             Try
-                ParaUnife(Arquivo)
+                If Arquivo.Length > 0 Then ParaUnife(Arquivo)
             Catch ex As Exception
 
             End Try
@@ -307,15 +306,17 @@ Public Class FrmEmpresa
             ' no config is produced at all.
             If Not IO.File.Exists(NomeArquivoEmpresa) Then
                 If IO.File.Exists(ArquivoModelo) Then
-                    AlteraArquivo(ArquivoModelo, "CNPJ", CnpjEmpresa)
-                    AlteraArquivo(ArquivoModelo, "Nome", Nome)
-                    AlteraArquivo(ArquivoModelo, "UnidadeFederativaCodigo", CodigoUF)
-                    IO.File.Copy(ArquivoModelo, NomeArquivoEmpresa)
+                    Dim ArquivoTemporario As String = IO.Path.GetTempFileName()
+                    IO.File.Copy(ArquivoModelo, ArquivoTemporario, True)
+                    AlteraArquivo(ArquivoTemporario, "CNPJ", CnpjEmpresa)
+                    AlteraArquivo(ArquivoTemporario, "Nome", Nome)
+                    AlteraArquivo(ArquivoTemporario, "UnidadeFederativaCodigo", CodigoUF)
+                    IO.File.Move(ArquivoTemporario, NomeArquivoEmpresa)
                 End If
             End If
-            VerificaSeUnifeRodando(Arquivo)
+            If Arquivo.Length > 0 Then VerificaSeUnifeRodando(Arquivo)
         Catch ex As Exception
-
+            MsgBox("Ocorreu o seguinte erro ao configurar a Unife: " & ex.Message, MsgBoxStyle.Critical, "Erro")
         End Try
     End Sub
     Public Function VerificaUNIFEInstalado() As String
@@ -395,9 +396,8 @@ Public Class FrmEmpresa
         Dim Xml As New System.Xml.XmlDocument
         Xml.Load(NomeArquivo)
         ' Only the first element with this tag name changes. The file is saved back to the same
-        ' path, so the template itself ends up holding the last company's values. A missing tag
-        ' makes Item(0) Nothing and this line throws; in GeraUnife that Catch swallows it and the
-        ' copy never runs.
+        ' path. A missing tag makes Item(0) Nothing and this line throws; in GeraUnife that Catch
+        ' reports it and the config is never written.
         Xml.GetElementsByTagName(Chave).Item(0).InnerText = Valor
         Xml.Save(NomeArquivo)
     End Sub
