@@ -185,6 +185,7 @@ Public Class FrmInformacoesComplementares
                     MessageBox.Show("Informação complementar deletada com sucesso!", "Sucesso", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     CarregaDados()
                     LimparCampos()
+                    InfoEditando = Nothing
                 Else
                     MessageBox.Show("Erro ao deletar a informação complementar.", "Erro", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
