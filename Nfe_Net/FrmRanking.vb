@@ -65,7 +65,7 @@ Public Class FrmRanking
             frmRel.Show(Me)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
     End Sub
