@@ -62,7 +62,7 @@ Public Class FrmRelCliente
             Rel.Show(Me)
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Relatório de Clientes")
         End Try
     End Sub
 
