@@ -35,6 +35,7 @@ Public Class FrmRelFornecedor
             vExibeRel.Show(Me)
 
         Catch ex As Exception
+            MessageBox.Show(Me, ex.Message, "Relatório de Fornecedores", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         End Try
     End Sub
