@@ -55,6 +55,7 @@ Public Class FrmRelNFSaida
                 ' two buttons in the Status group. Dates go as the pickers' Short-format text.
                 ListaNota = DaoNota.ListaNotas(NumNFE.Text, DataI.Text, DataF.Text, CLng(CboCliente.SelectedValue), CInt(IIf(Transmitida.Checked, AdoRelNFSaida.Status.Transmitida, AdoRelNFSaida.Status.Cancelada)))
 
+                CrysResumo.Dispose()
                 Tela.ReportViewer1.ReportSource = Crys
                 Crys.SetDataSource(ListaNota)
                 '*********************************************
@@ -80,6 +81,7 @@ Public Class FrmRelNFSaida
                 '   Resumo dos produtos 'Variavel 'Lista' Usada
                 Lista = DaoNota.ListaProdutosResumo(NumNFE.Text, DataI.Text, DataF.Text, CLng(CboCliente.SelectedValue), CInt(IIf(Transmitida.Checked, AdoRelNFSaida.Status.Transmitida, AdoRelNFSaida.Status.Cancelada)))
 
+                Crys.Dispose()
                 Tela.ReportViewer1.ReportSource = CrysResumo
                 CrysResumo.SetDataSource(Lista)
                 '*********************************************
@@ -96,6 +98,7 @@ Public Class FrmRelNFSaida
             ' opens.
             Tela.Show(Me)
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -119,6 +122,7 @@ Public Class FrmRelNFSaida
             ListaCliente = DaoCliente.Lista(0, "", "", "", False, False, "", "")
             CarregaCombos()
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
 
         End Try
     End Sub
