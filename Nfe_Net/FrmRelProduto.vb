@@ -42,7 +42,7 @@ Public Class FrmRelProduto
             vExibeRel.Show(Me)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Relatório de Produtos", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
