@@ -76,20 +76,27 @@ Public Class FrmSubGrupo
 
     Private Sub CmdIncluir_Click(sender As Object, e As EventArgs) Handles CmdIncluir.Click
         Try
+            If SubGrupo.TextLength = 0 OrElse Not IsNumeric(CboGrupo.SelectedValue) OrElse CLng(CboGrupo.SelectedValue) <= 0 Then
+                MsgBox("Escolha um grupo e informe a descrição.", vbInformation, "Aviso")
+                Exit Sub
+            End If
             Dim ItemSub As New SubGrupo
             ' A blank or non-numeric hidden code gives Contagem 0, which inserts a new subgroup;
             ' any numeric code updates that record instead.
             ItemSub.Contagem = IIf(IsNumeric(CodSubGrupo.Text) = True, CodSubGrupo.Text, 0)
             ItemSub.Descricao = SubGrupo.Text
             ItemSub.Grupo = CLng(CboGrupo.SelectedValue)
+            Dim Gravou As Boolean
             If ItemSub.Contagem = 0 Then
-                Dao.Incluir(ItemSub)
+                Gravou = Dao.Incluir(ItemSub)
             Else
-                Dao.Alterar(ItemSub)
+                Gravou = Dao.Alterar(ItemSub)
             End If
+            ' The DAO keeps its errors and returns False; they are shown here.
+            If Not Gravou Then MsgBox(FrmCliente.MensagemErroSalvar(Dao.Erro, If(Geral.ClAcesso Is Nothing, "", Geral.ClAcesso.ErroOcorrido)), MsgBoxStyle.Critical, "Aviso")
             CarregaGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbCritical, "Erro")
         End Try
 
     End Sub
@@ -109,7 +116,12 @@ Public Class FrmSubGrupo
             ' A numeric code exists only after a row was double-clicked.
             If IsNumeric(CodSubGrupo.Text) = True Then
                 If MsgBox("Deseja excluir o subgrupo " + SubGrupo.Text + " ?", vbYesNo, "Atenção") = MsgBoxResult.Yes Then
-                    Dao.Excluir(CodSubGrupo.Text)
+                    If Dao.Excluir(CodSubGrupo.Text) Then
+                        CodSubGrupo.Text = ""
+                        SubGrupo.Text = ""
+                    Else
+                        MsgBox("Não foi possível excluir o subgrupo." & vbCrLf & vbCrLf & If(Geral.ClAcesso Is Nothing OrElse Geral.ClAcesso.ErroOcorrido = "", Dao.Erro, Geral.ClAcesso.ErroOcorrido), MsgBoxStyle.Critical, "Aviso")
+                    End If
                 End If
             Else
                 MsgBox("Escolha um subgrupo para excluir.", vbInformation, "Aviso")
@@ -117,7 +129,7 @@ Public Class FrmSubGrupo
             ' The grid reloads whether or not the deletion was confirmed.
             CarregaGrid()
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbCritical, "Erro")
         End Try
 
     End Sub
