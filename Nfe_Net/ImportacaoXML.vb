@@ -181,7 +181,7 @@ Public Class ImportacaoXML
                 inicio = 0
                 inicio = InStr(Arq, "<cStat>")
                 Fim = 0
-                If inicio > -1 Then
+                If inicio > 0 Then
                     ' The 6 is the length of "<cStat>" minus one.
                     inicio = inicio + 6
                     Fim = InStr(Arq, "</cStat>")
@@ -192,7 +192,7 @@ Public Class ImportacaoXML
                 inicio = 0
                 inicio = InStr(Arq, "<xMotivo>")
                 Fim = 0
-                If inicio > -1 Then
+                If inicio > 0 Then
                     ' The 8 is the length of "<xMotivo>" minus one.
                     inicio = inicio + 8
                     Fim = InStr(Arq, "</xMotivo>")
@@ -413,16 +413,28 @@ Public Class ImportacaoXML
         End If
     End Sub
     ''' <summary>
-    ''' This method has no error handling. If UFEmbarq or xLocEmbarq is missing, the exception
-    ''' reaches ImportaXML, which skips the signature step and the property assignments.
+    ''' This method has no error handling. Each field is read from the older or the current tag
+    ''' name, and is left empty when neither column is present.
     ''' </summary>
     Private Sub ImportaDadosExportacao(ByVal Ds As DataSet)
 
         If Ds.Tables.Contains("exporta") Then
             Dim exporta As DataRow
             exporta = Ds.Tables("exporta").Rows(0)
-            _Nota_Fiscal.UFEmbarq = exporta("UFEmbarq").ToString()
-            _Nota_Fiscal.LocEmbarq = exporta("xLocEmbarq").ToString().Replace("#", "")
+            If Ds.Tables("exporta").Columns.Contains("UFEmbarq") Then
+                _Nota_Fiscal.UFEmbarq = exporta("UFEmbarq").ToString()
+            ElseIf Ds.Tables("exporta").Columns.Contains("UFSaidaPais") Then
+                _Nota_Fiscal.UFEmbarq = exporta("UFSaidaPais").ToString()
+            Else
+                _Nota_Fiscal.UFEmbarq = ""
+            End If
+            If Ds.Tables("exporta").Columns.Contains("xLocEmbarq") Then
+                _Nota_Fiscal.LocEmbarq = exporta("xLocEmbarq").ToString().Replace("#", "")
+            ElseIf Ds.Tables("exporta").Columns.Contains("xLocExporta") Then
+                _Nota_Fiscal.LocEmbarq = exporta("xLocExporta").ToString().Replace("#", "")
+            Else
+                _Nota_Fiscal.LocEmbarq = ""
+            End If
             exporta = Nothing
 
         End If
@@ -621,7 +633,7 @@ Public Class ImportacaoXML
                         _Nota_Fiscal.DestinoOperacao = "3 - Operação com exterior"
                     End If
                 Else
-                    _Nota_Fiscal.ConsumidorFinal = "0 - Normal"
+                    _Nota_Fiscal.DestinoOperacao = ""
 
                 End If
 
@@ -838,12 +850,12 @@ Public Class ImportacaoXML
                 _Nota_Fiscal.Volumes_Transp = ""
             End If
             If DS.Tables("vol").Columns.Contains("pesoL") Then
-                _Nota_Fiscal.Peso_Liq_Transp = CDec(linha("pesoL").ToString())
+                _Nota_Fiscal.Peso_Liq_Transp = CDec(linha("pesoL").ToString().Replace(".", ","))
             Else
                 _Nota_Fiscal.Peso_Liq_Transp = 0
             End If
             If DS.Tables("vol").Columns.Contains("pesoB") Then
-                _Nota_Fiscal.Peso_Bruto_Transp = CDec(linha("pesoB").ToString())
+                _Nota_Fiscal.Peso_Bruto_Transp = CDec(linha("pesoB").ToString().Replace(".", ","))
             Else
                 _Nota_Fiscal.Peso_Bruto_Transp = 0
             End If
@@ -1468,7 +1480,7 @@ Public Class ImportacaoXML
             If InStr(sICMS, ";", CompareMethod.Text) > 0 Then
                 Dim aICMS() As String = sICMS.Split(";")
 
-                For i = 0 To UBound(aICMS) - 1
+                For i = 0 To UBound(aICMS)
                     Call ProcessaICMS(aICMS(i), cont, xml, ProdutoNota)
                 Next
             Else
@@ -2874,7 +2886,7 @@ Public Class ImportacaoXML
                 _navNode = _nav.SelectSingleNode("//nfe:infNFe/nfe:det[" & sItem & "]/nfe:imposto/nfe:PIS/nfe:PISOutr/nfe:vAliqProd", _xmlNsManage)
                 If Not _navNode Is Nothing Then
                     ProdutoNota.Aliquota_PIS = _navNode.InnerXml.Replace(".", ",")
-                Else
+                ElseIf _nav.SelectSingleNode("//nfe:infNFe/nfe:det[" & sItem & "]/nfe:imposto/nfe:PIS/nfe:PISOutr/nfe:pPIS", _xmlNsManage) Is Nothing Then
                     ProdutoNota.Aliquota_PIS = 0
                 End If
                 _navNode = _nav.SelectSingleNode("//nfe:infNFe/nfe:det[" & sItem & "]/nfe:imposto/nfe:PIS/nfe:PISOutr/nfe:vPIS", _xmlNsManage)
@@ -2906,7 +2918,7 @@ Public Class ImportacaoXML
                 _navNode = _nav.SelectSingleNode("//nfe:infNFe/nfe:det[" & sItem & "]/nfe:imposto/nfe:PIS/nfe:PISST/nfe:vAliqProd", _xmlNsManage)
                 If Not _navNode Is Nothing Then
                     ProdutoNota.Aliquota_PIS = _navNode.InnerXml.Replace(".", ",")
-                Else
+                ElseIf _nav.SelectSingleNode("//nfe:infNFe/nfe:det[" & sItem & "]/nfe:imposto/nfe:PIS/nfe:PISST/nfe:pPIS", _xmlNsManage) Is Nothing Then
                     ProdutoNota.Aliquota_PIS = 0
                 End If
                 _navNode = _nav.SelectSingleNode("//nfe:infNFe/nfe:det[" & sItem & "]/nfe:imposto/nfe:PIS/nfe:PISST/nfe:vPIS", _xmlNsManage)
