@@ -21,6 +21,7 @@ Public Class AdoRelNFE
                           Optional CFOP As String = "", Optional StatusNota As Status = Status.Todos) As List(Of RelNFE)
         Dim listaNFE As New List(Of RelNFE)
         Try
+            Erro = ""
             ' StrWhere and StrSql are not declared here, so both are reset on every call. Each
             ' condition starts with a space, and " and" is added only when one is already present.
             StrWhere = ""
@@ -83,6 +84,7 @@ Public Class AdoRelNFE
                                     Optional Especie As String = "", Optional CFOP As String = "") As List(Of RelNFE)
         Dim lista As New List(Of RelNFE)
         Try
+            Erro = ""
             StrWhere = ""
             StrSql = "SELECT tblNotaFiscalEntrada.NumNFE, tblNotaFiscalEntrada.Emissao, tblNotaFiscalEntrada.CodFornec,tblNFEProduto.CodMercadoria, tblmercadoria.Descricao, "
             StrSql &= " tblNFEProduto.Quantidade, tblNFEProduto.ValorUnitario, tblNFEProduto.ValorTotal, tblNFEProduto.CustoMedio, "
@@ -136,7 +138,7 @@ Public Class AdoRelNFE
                     NFE.CodFiscal = Dr.Tables(0).Rows(i)("CodFiscal")
                     NFE.TotalMerc = Dr.Tables(0).Rows(i)("TotalMerc")
                     NFE.TotalNFE = Dr.Tables(0).Rows(i)("TotalNFE")
-                    NFE.Frete = If(IsDBNull(Dr.Tables(0).Rows(i)("Frete")), 0, CLng(Dr.Tables(0).Rows(i)("Frete")))
+                    NFE.Frete = If(IsDBNull(Dr.Tables(0).Rows(i)("Frete")), 0, CDec(Dr.Tables(0).Rows(i)("Frete")))
                     NFE.OutrasDesp = Dr.Tables(0).Rows(i)("OutrasDesp")
                     NFE.BaseCalcIcms = Dr.Tables(0).Rows(i)("BaseCalcIcms")
                     NFE.IcmsNota = IIf(IsDBNull(Dr.Tables(0).Rows(i)("IcmsNota")), 0, Dr.Tables(0).Rows(i)("IcmsNota"))
