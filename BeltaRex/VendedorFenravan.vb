@@ -156,7 +156,7 @@ Public Class VendedorFenravan
     Public Function IncluirVendedor(Nome As String) As Integer Implements IVendedor.IncluirVendedor
         'criação de um usuario Generico
         Dim N As Integer = 0
-        Dim Str As String = "Insert into TblFuncionario (Nome,Ativo) values("
+        Dim Str As String = "Insert into TblFuncionario (NomeFunc,Ativo) values("
         Str = Str & "'" & Nome.Replace("'", "''") & "',-1)"
         InciciaAcessoBase()
         ' A nonzero result from ExecutaSql is taken as a successful insert; 0 means no code is
@@ -165,7 +165,7 @@ Public Class VendedorFenravan
             ' The code is found by a name-prefix search, so when several names match, the highest
             ' code among the matching rows is returned.
             Dim Lst As List(Of Vendedor) = PesquisaVendedor_Nome(Nome)
-            If Lst.Count > 0 Then
+            If Lst IsNot Nothing AndAlso Lst.Count > 0 Then
                 For Each Item As Vendedor In Lst
                     If Item.Codigo > N Then N = Item.Codigo
                 Next
