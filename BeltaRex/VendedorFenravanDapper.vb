@@ -92,7 +92,7 @@ Public Class VendedorFenravanDapper
         Try
             ' Linhas is the affected-row count; if it is 0, no read-back happens and the method
             ' returns 0.
-            Dim Linhas = Execute("Insert into TblFuncionario (Nome,Ativo) values(@Nome,-1)", New With {.nome = Nome})
+            Dim Linhas = Execute("Insert into TblFuncionario (NomeFunc,Ativo) values(@Nome,-1)", New With {.nome = Nome})
             If Linhas <> 0 Then
                 Dim ListaVendedor = PesquisaVendedor_Nome(Nome)
                 ' The name lookup may return Nothing on error, so that is tested before Count. If
