@@ -177,7 +177,7 @@ Public Class VendedorAutoPecas
         If QtdRegistrosAfetados <> 0 Then
             ' The returned code is the highest code among the rows this prefix search yields.
             Dim ListaVendedor As List(Of Vendedor) = PesquisaVendedor_Nome(Nome)
-            If ListaVendedor.Count > 0 Then
+            If ListaVendedor IsNot Nothing AndAlso ListaVendedor.Count > 0 Then
                 For Each Item As Vendedor In ListaVendedor
                     If Item.Codigo > CodigoRetorno Then CodigoRetorno = Item.Codigo
                 Next

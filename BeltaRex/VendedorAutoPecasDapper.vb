@@ -38,7 +38,7 @@ Public Class VendedorAutoPecasDapper
             For Each Item In dados
                 Dim VendedorTemp As New Vendedor
                 VendedorTemp.Codigo = CLng(Item.CODIGO.ToString)
-                VendedorTemp.Nome = Item.NOME.ToString
+                VendedorTemp.Nome = Convert.ToString(Item.NOME)
                 ' This table carries no commission, so every salesperson read here gets 0.
                 VendedorTemp.Comissao = 0
                 Lista.Add(VendedorTemp)

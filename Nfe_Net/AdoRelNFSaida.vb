@@ -18,6 +18,7 @@ Public Class AdoRelNFSaida
         Dim obj As New List(Of RelNFSaidaProdutos)
 
         Try
+            Erro = ""
 
             Dim strAuxSql As String = " GROUP BY dadosNfSaida.codproduto, dadosNfSaida.nomeproduto"
 
@@ -84,6 +85,7 @@ Public Class AdoRelNFSaida
                                Optional StatusNota As Status = Status.Transmitida) As List(Of RelNFSaidaCabecalho)
         Dim obj As New List(Of RelNFSaidaCabecalho)
         Try
+            Erro = ""
             StrWhere = ""
             StrSql = "SELECT * FROM NotaFiscalSaida"
 
@@ -175,6 +177,7 @@ Public Class AdoRelNFSaida
                                     Optional StatusNota As Status = Status.Transmitida) As List(Of RelNFSaidaProdutos)
         Dim obj As New List(Of RelNFSaidaProdutos)
         Try
+            Erro = ""
 
 
             StrSql = "SELECT dadosNfSaida.*, NotaFiscalSaida.emissao, NotaFiscalSaida.codnota, NotaFiscalSaida.status, NotaFiscalSaida.NUMNF, NotaFiscalSaida.CLIENTE"
@@ -225,6 +228,7 @@ Public Class AdoRelNFSaida
     Function ListaProdutos(Optional ByVal CodNota As String = "") As List(Of RelNFSaidaProdutos)
         Dim obj As New List(Of RelNFSaidaProdutos)
         Try
+            Erro = ""
 
             StrWhere = ""
             StrSql = "SELECT * FROM dadosNfSaida"

@@ -49,13 +49,13 @@ Public Class ClienteDapper
                 Item.Complemento = UtilNFe.GetValorString(Reg, "Complemento")
                 Item.Endereco = UtilNFe.GetValorString(Reg, "Rua")
                 Item.TipoCliente = UtilNFe.GetValorString(Reg, "TipoCliente")
-                ' CPF ends up holding the CPF only when TipoCliente is exactly "Físico"; any other
-                ' value, empty included, replaces it with the CGC column, so for companies CPF
-                ' carries the CNPJ.
+                ' CPF always holds the cpf column. When TipoCliente is not exactly "Físico",
+                ' including empty, CNPJ is filled from the CGC column, so a save writes each value
+                ' back to its own column.
                 If Item.TipoCliente = "Físico" Then
                     Item.CPF = UtilNFe.GetValorString(Reg, "cpf")
                 Else
-                    Item.CPF = UtilNFe.GetValorString(Reg, "CGC")
+                    Item.CNPJ = UtilNFe.GetValorString(Reg, "CGC")
                 End If
                 Item.InscricaoEstadual = UtilNFe.GetValorString(Reg, "IE")
                 Item.Cidade = UtilNFe.GetValorString(Reg, "Cidade")

@@ -76,10 +76,12 @@ Public Class FrmRelNFE
             ' parameter.
             If Detalhe.Checked = True Then
 
+                Rel2.Dispose()
                 Tela.ReportViewer1.ReportSource = Rel
                 Rel.SetDataSource(ListaRel)
                 Rel.ParameterFields("Titulo").CurrentValues.AddValue(NomeEmpresa)
             Else
+                Rel.Dispose()
                 Tela.ReportViewer1.ReportSource = Rel2
                 Rel2.SetDataSource(ListaRel)
                 Rel2.ParameterFields("Titulo").CurrentValues.AddValue(NomeEmpresa)
@@ -87,7 +89,7 @@ Public Class FrmRelNFE
             Tela.Text = "Relatório de Notas Fiscais de Entrada"
             Tela.Show(Me)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 
@@ -117,7 +119,7 @@ Public Class FrmRelNFE
             ListaProd = DaoProd.Lista(0, "", AdoProduto.Classificacao.CodMercadoria, False, False, 0, "")
             CarregaCombos()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
         End Try
     End Sub
 End Class

@@ -9,7 +9,7 @@ Public Class RelNFE
     Private _Especie As String
     Private _Serie As String
     Private _CodFiscal As String
-    Private _Frete As Long = 0
+    Private _Frete As Decimal = 0
     Private _OutrasDesp As String
     Private _Seguro As String
     Private _BaseCalcIcms As Long
@@ -158,11 +158,11 @@ Public Class RelNFE
             Me._CodFiscal = value
         End Set
     End Property
-    Public Property Frete() As Long
+    Public Property Frete() As Decimal
         Get
             Return Me._Frete
         End Get
-        Set(ByVal value As Long)
+        Set(ByVal value As Decimal)
             Me._Frete = value
         End Set
     End Property
