@@ -3,8 +3,8 @@ Imports System.Data
 Imports System.Data.SqlClient
 Imports Dapper
 ''' <summary>
-''' Repository for the CSTNovoRegime table. Each instance opens its own connection and begins a
-''' transaction in the constructor, and every method runs inside that transaction.
+''' Repository for the CSTNovoRegime table. Each instance opens its own connection in the
+''' constructor and begins no transaction, so each write is committed as it runs.
 ''' </summary>
 Public Class ADOCSTNovoRegimeRepository
     Implements IADOCSTNovoRegimeRepository, IDisposable
@@ -40,10 +40,8 @@ Public Class ADOCSTNovoRegimeRepository
 
     Public Sub New()
         InciciaAcessoBase()
-        ' Order matters: the access class must exist before the connection is opened, and
-        ' BeginTransaction needs the open connection.
+        ' Order matters: the access class must exist before the connection is opened.
         _conn = ClAcesso.AbreConexao(False, True)
-        _trans = _conn.BeginTransaction()
     End Sub
 
     Public Function ObterTodos() As IEnumerable(Of CSTNovoRegime) Implements IADOCSTNovoRegimeRepository.ObterTodos
@@ -131,9 +129,8 @@ Public Class ADOCSTNovoRegimeRepository
             ' After an exception the message is shown and the function returns Nothing.
             MsgBox(ex.Message)
         Finally
-            ' The connection and transaction are disposed even after a successful lookup. This
-            ' instance cannot run further queries after ObterPorCST.
-            _trans.Dispose()
+            ' The connection is disposed even after a successful lookup. This instance cannot
+            ' run further queries after ObterPorCST.
             _conn.Dispose()
         End Try
 
@@ -192,7 +189,6 @@ Public Class ADOCSTNovoRegimeRepository
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        _trans.Dispose()
         _conn.Dispose()
     End Sub
 

@@ -17,13 +17,12 @@ Public Class AdocClassRepository
     Dim ClAcesso As AcessoDadosST
 
     ''' <summary>
-    ''' The connection opens and one transaction starts on construction; every method of this
-    ''' instance runs inside it. If InciciaAcessoBase fails, its error is passed on from here.
+    ''' The connection opens on construction; no transaction is begun, so each write is committed
+    ''' as it runs. If InciciaAcessoBase fails, its error is passed on from here.
     ''' </summary>
     Sub New()
         InciciaAcessoBase()
         _conn = ClAcesso.AbreConexao(False, True)
-        _trans = _conn.BeginTransaction()
     End Sub
 
     ''' <summary>
@@ -109,9 +108,8 @@ Public Class AdocClassRepository
     End Function
 
     Public Function ObterPorCST(CST As String) As cClass Implements IAdocClassRepository.ObterPorCST
-        ' This call ends the instance: Finally disposes the transaction and connection on success
-        ' or failure, so no other method may run after it, and uncommitted writes made through
-        ' this transaction are rolled back. If several rows share the CST, only the first is
+        ' This call ends the instance: Finally disposes the connection on success or failure, so
+        ' no other method may run after it. If several rows share the CST, only the first is
         ' returned, in no defined order.
         Try
             Dim sql = "SELECT 
@@ -143,7 +141,6 @@ Public Class AdocClassRepository
         Catch ex As Exception
             Throw
         Finally
-            _trans.Dispose()
             _conn.Dispose()
         End Try
     End Function
@@ -218,14 +215,17 @@ Public Class cClassAutoPecasDapper
     Public Event ErroOcorrido(Mensagem As String)
     Private ReadOnly _conn As IDbConnection
     Private ReadOnly _trans As IDbTransaction
+    Private ReadOnly _conexaoPropria As Boolean
 
     ''' <summary>
-    ''' Without conn a new connection is opened. A supplied conn with no transaction must already be
-    ''' open, since BeginTransaction runs on it; a supplied transaction must belong to conn.
+    ''' Without conn a new connection is opened. Without a transaction, commands run on the
+    ''' connection without one, so each write is committed as it runs; a supplied transaction must
+    ''' belong to conn.
     ''' </summary>
     Sub New(Optional conn As IDbConnection = Nothing, Optional transaction As DbTransaction = Nothing)
+        _conexaoPropria = conn Is Nothing
         _conn = If(conn, AcessoDadosST.GetClasseConexao(False).AbreConexao(False, True))
-        _trans = If(transaction, _conn.BeginTransaction())
+        _trans = transaction
     End Sub
 
     Public Function ObterTodos() As IEnumerable(Of cClass) Implements IAdocClassRepository.ObterTodos
@@ -261,11 +261,9 @@ Public Class cClassAutoPecasDapper
             RaiseEvent ErroOcorrido("Erro ao obter por CST: " & ex.Message)
             Throw
         Finally
-            ' Disposes even a conn or transaction supplied by the caller, so after this call both
-            ' are unusable for the caller too, and uncommitted writes on the transaction are
-            ' rolled back.
-            _trans?.Dispose()
-            _conn?.Dispose()
+            ' When the instance opened its own connection, this disposes it, so no other method
+            ' of this instance can run after ObterPorCST.
+            If _conexaoPropria Then _conn?.Dispose()
         End Try
     End Function
 

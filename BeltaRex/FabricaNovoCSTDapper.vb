@@ -1,6 +1,6 @@
 Public Class FabricaNovoCSTDapper
     ''' <summary>
-    ''' Each call opens a new connection with its own transaction.
+    ''' Each call opens a new connection.
     ''' </summary>
     Public Shared Function CriaNovoCST() As IADOCSTNovoRegimeRepository
         Return New ADOCSTNovoRegimeRepository()

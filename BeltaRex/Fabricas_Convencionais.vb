@@ -3,7 +3,7 @@ Imports System.Data
 Public Class FabricaNovoCST
     Public Shared Function CriaNovoCST() As IADOCSTNovoRegimeRepository
         ' Same as FabricaNovoCSTDapper: every call builds a repository that opens its own
-        ' connection and transaction.
+        ' connection.
         Return New ADOCSTNovoRegimeRepository()
 
     End Function

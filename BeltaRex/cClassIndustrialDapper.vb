@@ -6,8 +6,9 @@ Imports System.Linq
 Imports Dapper
 Imports MySql.Data.MySqlClient
 ''' <summary>
-''' SQL Server repository for the cClass table. Every command carries _trans, so all reads and
-''' writes on one instance share a single transaction.
+''' SQL Server repository for the cClass table. Every command carries _trans, so with a caller's
+''' transaction all reads and writes on one instance share it; without one, each write is
+''' committed as it runs.
 ''' </summary>
 Public Class cClassIndustrialDapper
     Implements IAdocClassRepository
@@ -19,14 +20,13 @@ Public Class cClassIndustrialDapper
 
     ' Construtor que recebe a conexão
     Public Sub New(Optional conn As IDbConnection = Nothing, Optional transaction As DbTransaction = Nothing)
-        ' When a connection is passed in, it must already be open, because BeginTransaction on
-        ' a closed connection throws.
+        ' When a connection is passed in, it must already be open.
         _conn = If(conn, AcessoDados.AcessoDadosST.GetClasseConexao(False).AbreConexao(False, True))
 
         ' A transaction passed in must belong to the same connection. SqlClient rejects a
         ' command without this transaction while the connection has one pending, which is why
         ' each call passes transaction:=_trans.
-        _trans = If(transaction, _conn.BeginTransaction())
+        _trans = transaction
     End Sub
 
     ' Obter todos os registros

@@ -18,13 +18,12 @@ Public Class cClassSelvinixDapper
 
     ' Construtor que recebe a conexão
     Public Sub New(Optional conn As MySqlConnection = Nothing, Optional transaction As MySqlTransaction = Nothing)
-        ' When a connection is passed in, it must already be open, since BeginTransaction
-        ' needs an open connection.
+        ' When a connection is passed in, it must already be open.
         _conn = If(conn, AcessoDados.AcessoDadosST.GetClasseConexao(False).AbreConexao(False, True))
 
         ' A transaction passed in must belong to this connection, because every command below
-        ' runs inside it.
-        _trans = If(transaction, _conn.BeginTransaction())
+        ' runs inside it. Without one, each write is committed as it runs.
+        _trans = transaction
     End Sub
 
     ' Obter todos os registros

@@ -93,7 +93,7 @@ Public Class cClassFenravanAccessDapper
     Public Function Atualizar(item As cClass) As Boolean Implements IAdocClassRepository.Atualizar
         Try
             Dim rows = _conn.Execute(
-                "UPDATE cClass SET CSTIBSCBS = ?, DescricaoCSTIBSCBS = ?, cClassTrib = ?, NomecClassTrib = ?, DescricaocClassTrib = ?, LcRedacao = ?, LC21425 = ?, TipodeAliquota = ?, pRedIBS = ?, pRedCBS = ?, ind_RedutorBC = ?, ind_gTribRegular = ?, ind_CredPres = ?, indMono = ?, indMonoReten = ?, indMonoRet = ?, indMonoDif = ?, Creditopara = ?, dIniVig = ?, dFimVig = ?, DataAtualizacao = ? WHERE Identificacao = ?", item, transaction:=_trans)
+                "UPDATE cClass SET CSTIBSCBS = ?CSTIBSCBS?, DescricaoCSTIBSCBS = ?DescricaoCSTIBSCBS?, cClassTrib = ?cClassTrib?, NomecClassTrib = ?NomecClassTrib?, DescricaocClassTrib = ?DescricaocClassTrib?, LcRedacao = ?LcRedacao?, LC21425 = ?LC21425?, TipodeAliquota = ?TipodeAliquota?, pRedIBS = ?pRedIBS?, pRedCBS = ?pRedCBS?, ind_RedutorBC = ?ind_RedutorBC?, ind_gTribRegular = ?ind_gTribRegular?, ind_CredPres = ?ind_CredPres?, indMono = ?indMono?, indMonoReten = ?indMonoReten?, indMonoRet = ?indMonoRet?, indMonoDif = ?indMonoDif?, Creditopara = ?Creditopara?, dIniVig = ?dIniVig?, dFimVig = ?dFimVig?, DataAtualizacao = ?DataAtualizacao? WHERE Identificacao = ?Identificacao?", item, transaction:=_trans)
             ConfirmarSeProprio()
             Return rows > 0  ' Retorna True se uma ou mais linhas foram afetadas
         Catch ex As Exception
