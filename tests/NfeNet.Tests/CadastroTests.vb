@@ -75,4 +75,49 @@ Public Class CadastroTests
         End Using
         Dao.Excluir(CInt(Codigo))
     End Sub
+
+    <Fact>
+    Public Sub FornecedorAlteradoGuardaAObservacao()
+        Prepara()
+        Dim Nome = "Fornecedor com nota " & Now.Ticks
+        Using Janela As New FrmFornecedor
+            Janela.Show()
+            Controle(Of Control)(Janela, "RazaoSocial").Text = Nome
+            Controle(Of Control)(Janela, "Obs").Text = "nota antiga"
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+            Chama(Controle(Of DataGridView)(Janela, "Grid"), "OnCellDoubleClick", New DataGridViewCellEventArgs(1, Linha(Janela, "RazaoSocial", Nome)))
+            Controle(Of Control)(Janela, "Obs").Text = "nota nova"
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+            Chama(Controle(Of DataGridView)(Janela, "Grid"), "OnCellDoubleClick", New DataGridViewCellEventArgs(1, Linha(Janela, "RazaoSocial", Nome)))
+            Dim Nota = Controle(Of Control)(Janela, "Obs").Text
+            Controle(Of Button)(Janela, "CmdExcluir").PerformClick()
+            Assert.Equal("nota nova", Nota)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SubGrupoLancadoDepoisDeExcluirOutro()
+        Prepara()
+        Dim Nome = "Subgrupo " & Now.Ticks
+        Dim DaoGrupo As New AdoGrupo
+        Assert.True(DaoGrupo.Incluir(New Grupo With {.RazaoSocial = "Grupo do " & Nome}), DaoGrupo.Erro)
+        Dim Codigo = DaoGrupo.Lista(0, "Grupo do " & Nome)(0).Contagem
+        Using Janela As New FrmSubGrupo
+            Janela.Show()
+            Dim Grid = Controle(Of DataGridView)(Janela, "GridSubGrupo")
+            Controle(Of ComboBox)(Janela, "CboGrupo").SelectedValue = Codigo
+            Controle(Of TextBox)(Janela, "SubGrupo").Text = Nome
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+            Assert.Equal(1, Grid.Rows.Count)
+            Grid.CurrentCell = Grid.Rows(0).Cells("Descricao")
+            Chama(Grid, "OnCellDoubleClick", New DataGridViewCellEventArgs(1, 0))
+            Controle(Of Button)(Janela, "CmdExcluir").PerformClick()
+            Controle(Of TextBox)(Janela, "SubGrupo").Text = Nome & " novo"
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+        End Using
+        Dim Lancados = New AdoSubGrupo().Lista(0, "", Codigo)
+        Linhas("DELETE FROM tblSubGrupo WHERE Grupo = @Valor", Codigo)
+        DaoGrupo.Excluir(Codigo)
+        Assert.Equal(Nome & " novo", Assert.Single(Lancados).Descricao)
+    End Sub
 End Class

@@ -10,7 +10,7 @@ Imports Xunit
 ''' </summary>
 Public Class ImportacaoXmlNotasTests
 
-    Private Shared Function NotaXml(Numero As String, Chave As String, Cnpj As String) As XElement
+    Private Shared Function NotaXml(Numero As String, Chave As String, Cnpj As String, Optional Transporte As XElement() = Nothing) As XElement
         Dim Nfe = <nfeProc versao="4.00">
                       <NFe>
                           <infNFe Id=<%= "NFe" & Chave %> versao="4.00">
@@ -37,7 +37,7 @@ Public Class ImportacaoXmlNotasTests
                                   <vST>0.00</vST><vFCPST>0.00</vFCPST><vFCPSTRet>0.00</vFCPSTRet><vProd>30.00</vProd><vFrete>0.00</vFrete><vSeg>0.00</vSeg>
                                   <vDesc>0.00</vDesc><vII>0.00</vII><vIPI>0.00</vIPI><vIPIDevol>0.00</vIPIDevol><vPIS>0.20</vPIS><vCOFINS>0.90</vCOFINS>
                                   <vOutro>0.00</vOutro><vNF>30.00</vNF></ICMSTot></total>
-                              <transp><modFrete>9</modFrete></transp>
+                              <%= If(Transporte, {<transp><modFrete>9</modFrete></transp>}) %>
                           </infNFe>
                       </NFe>
                       <protNFe versao="4.00"><infProt><tpAmb>2</tpAmb><verAplic>SVRS</verAplic><chNFe><%= Chave %></chNFe>
@@ -87,9 +87,12 @@ Public Class ImportacaoXmlNotasTests
         Directory.CreateDirectory(Pasta)
         Dim Base = CStr(Now.Ticks Mod 10000000)
         Dim Chaves As New List(Of String)
+        ' The second note is an export note of the 4.00 layout, with weights written with the XML's decimal point.
+        Dim Exportacao = {<transp><modFrete>0</modFrete><vol><qVol>1</qVol><pesoL>12.500</pesoL><pesoB>13.250</pesoB></vol></transp>,
+                          <exporta><UFSaidaPais>SP</UFSaidaPais><xLocExporta>SANTOS</xLocExporta></exporta>}
         For Each Numero In {Base & "1", Base & "2"}
             Dim Chave = "3124039988877700016655001" & Numero.PadLeft(9, "0"c) & "123456789"
-            NotaXml(Numero, Chave, "22333" & Numero.PadLeft(9, "0"c)).Save(Path.Combine(Pasta, Chave & "-procNFe.xml"))
+            NotaXml(Numero, Chave, "22333" & Numero.PadLeft(9, "0"c), If(Numero = Base & "2", Exportacao, Nothing)).Save(Path.Combine(Pasta, Chave & "-procNFe.xml"))
             Chaves.Add(Chave)
         Next
         EventoXml(Chaves(0), "110111", "Cancelamento", <xJust>Teste de cancelamento importado</xJust>).Save(Path.Combine(Pasta, Chaves(0) & "_110111_01-procEventoNFe.xml"))
@@ -115,6 +118,7 @@ Public Class ImportacaoXmlNotasTests
             ' One note XML each: the event files that follow the notes are not saved as a note.
             Assert.Equal(1, CInt(Valor("SELECT COUNT(*) FROM ArquivoXML WHERE Tipo = 0 AND NF = (SELECT CodNota FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave)", Chave)))
         Next
+        Assert.Equal(12.5D, CDec(Valor("SELECT peso FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave", Chaves(1))))
         ' The second pass: the cancellation and the correction letter of the folder reach their notes.
         Assert.Equal("CANCELADA", CStr(Valor("SELECT Status FROM NotaFiscalSaida WHERE ChaveAcesso = @Chave", Chaves(0))))
         Assert.True(File.Exists(Path.Combine(Mes, Chaves(0) & "- Cancelamento-procNFe.xml")))

@@ -57,6 +57,8 @@ Public Class RelatorioTests
         Dim Grupo = DaoGrupo.Lista(0, Nome)(0)
         Dim DaoProduto As New AdoProduto
         Assert.True(DaoProduto.Incluir(New Produto With {.Descricao = Nome, .Grupo = Grupo.Contagem, .Icms = "0"}), DaoProduto.Erro)
+        ' One more product of the same name, in no group: the chosen group leaves it out.
+        Assert.True(DaoProduto.Incluir(New Produto With {.Descricao = Nome & " sem grupo", .Grupo = 0, .Icms = "0"}), DaoProduto.Erro)
         Using Janela As New FrmRelProduto
             Janela.Show()
             Controle(Of TextBox)(Janela, "TxtNome").Text = Nome
@@ -65,8 +67,10 @@ Public Class RelatorioTests
             Dim Linhas = DirectCast(Relatorio(Janela).Database.Tables(0).DataSource, List(Of Produto))
             Assert.Equal({Nome}, Linhas.Select(Function(P) P.Descricao).ToArray())
             Assert.Equal(Nome, Linhas(0).NomeGrupo)
-            DaoProduto.Excluir(Linhas(0).CodMercadoria)
         End Using
+        For Each P In DaoProduto.Lista(0, Nome)
+            DaoProduto.Excluir(P.CodMercadoria)
+        Next
         DaoGrupo.Excluir(Grupo.Contagem)
     End Sub
 End Class
