@@ -67,12 +67,9 @@ Public Class cClassFenravanDapper
             RaiseEvent ErroOcorrido("Erro ao obter por CST: " & ex.Message)
             Throw
         Finally
-            ' When the instance opened its own connection, this disposes it and the transaction,
-            ' so no other method of this instance can run after ObterPorCST.
-            If _conexaoPropria Then
-                _trans?.Dispose()
-                _conn?.Dispose()
-            End If
+            ' When the instance opened its own connection, this disposes it, so no other method
+            ' of this instance can run after ObterPorCST.
+            If _conexaoPropria Then _conn?.Dispose()
         End Try
     End Function
 

@@ -5,35 +5,25 @@ Imports System.Linq
 Imports Dapper
 Imports MySql.Data.MySqlClient
 ''' <summary>
-''' Access repository for the cClass table through OleDb. Every command runs inside _trans.
+''' Access repository for the cClass table through OleDb. Every command carries _trans, so with a
+''' caller's transaction all commands share it; without one, each write is committed as it runs.
 ''' </summary>
 Public Class cClassFenravanAccessDapper
     Implements IAdocClassRepository
 
     Private ReadOnly _conn As OleDbConnection
-    Private _trans As OleDbTransaction
-    Private ReadOnly _ownsTrans As Boolean
+    Private ReadOnly _trans As OleDbTransaction
 
     Public Event ErroOcorrido(ByVal Mensagem As String)
 
     ' Construtor que recebe a conexão
     Public Sub New(Optional conn As OleDbConnection = Nothing, Optional transaction As OleDbTransaction = Nothing)
-        ' When a connection is passed in, it must already be open, since BeginTransaction is
-        ' called on it right away.
+        ' When a connection is passed in, it must already be open.
         _conn = If(conn, AcessoDados.AcessoDadosST.GetClasseConexao(False).AbreConexao(False, True))
 
         ' A transaction passed in must come from this same connection, because every command
         ' here is bound to it.
-        _trans = If(transaction, _conn.BeginTransaction())
-        _ownsTrans = transaction Is Nothing
-    End Sub
-
-    Private Sub ConfirmarSeProprio()
-        If _ownsTrans Then
-            _trans.Commit()
-            _trans.Dispose()
-            _trans = _conn.BeginTransaction()
-        End If
+        _trans = transaction
     End Sub
 
     ' Obter todos os registros
@@ -80,7 +70,6 @@ Public Class cClassFenravanAccessDapper
                 "INSERT INTO cClass (CSTIBSCBS, DescricaoCSTIBSCBS, cClassTrib, NomecClassTrib, DescricaocClassTrib, LcRedacao, LC21425, TipodeAliquota, pRedIBS, pRedCBS, ind_RedutorBC, ind_gTribRegular, ind_CredPres, indMono, indMonoReten, indMonoRet, indMonoDif, Creditopara, dIniVig, dFimVig, DataAtualizacao) VALUES (?CSTIBSCBS?, ?DescricaoCSTIBSCBS?, ?cClassTrib?, ?NomecClassTrib?, ?DescricaocClassTrib?, ?LcRedacao?, ?LC21425?, ?TipodeAliquota?, ?pRedIBS?, ?pRedCBS?, ?ind_RedutorBC?, ?ind_gTribRegular?, ?ind_CredPres?, ?indMono?, ?indMonoReten?, ?indMonoRet?, ?indMonoDif?, ?Creditopara?, ?dIniVig?, ?dFimVig?, ?DataAtualizacao?)", item, transaction:=_trans)
             Dim id = _conn.ExecuteScalar(Of Integer)("SELECT @@IDENTITY", transaction:=_trans)
             item.Identificacao = id
-            ConfirmarSeProprio()
             Return id
         Catch ex As Exception
             RaiseEvent ErroOcorrido("Erro ao inserir: " & ex.Message)
@@ -94,7 +83,6 @@ Public Class cClassFenravanAccessDapper
         Try
             Dim rows = _conn.Execute(
                 "UPDATE cClass SET CSTIBSCBS = ?CSTIBSCBS?, DescricaoCSTIBSCBS = ?DescricaoCSTIBSCBS?, cClassTrib = ?cClassTrib?, NomecClassTrib = ?NomecClassTrib?, DescricaocClassTrib = ?DescricaocClassTrib?, LcRedacao = ?LcRedacao?, LC21425 = ?LC21425?, TipodeAliquota = ?TipodeAliquota?, pRedIBS = ?pRedIBS?, pRedCBS = ?pRedCBS?, ind_RedutorBC = ?ind_RedutorBC?, ind_gTribRegular = ?ind_gTribRegular?, ind_CredPres = ?ind_CredPres?, indMono = ?indMono?, indMonoReten = ?indMonoReten?, indMonoRet = ?indMonoRet?, indMonoDif = ?indMonoDif?, Creditopara = ?Creditopara?, dIniVig = ?dIniVig?, dFimVig = ?dFimVig?, DataAtualizacao = ?DataAtualizacao? WHERE Identificacao = ?Identificacao?", item, transaction:=_trans)
-            ConfirmarSeProprio()
             Return rows > 0  ' Retorna True se uma ou mais linhas foram afetadas
         Catch ex As Exception
             RaiseEvent ErroOcorrido("Erro ao atualizar: " & ex.Message)
@@ -112,7 +100,6 @@ Public Class cClassFenravanAccessDapper
                 "DELETE FROM cClass WHERE Identificacao = @Id",
                 New With {.ID = id}, transaction:=_trans
             )
-            ConfirmarSeProprio()
             ' An id that is not found gives False, not an exception.
             Return rows > 0 ' Retorna True se pelo menos uma linha foi afetada
         Catch ex As Exception
