@@ -145,9 +145,7 @@ Public Class AdoNFEProduto
                 Incluiu = True
             End If
         Catch ex As Exception
-            Dim MsgErr As String
-            MsgErr = ex.Message
-            Erro = MsgErr
+            Erro = ex.Message
         End Try
         '4.retorna incluiu
         Return Incluiu
@@ -184,9 +182,7 @@ Public Class AdoNFEProduto
                     Alterou = True
                 End If
             Catch ex As Exception
-                Dim MsgErr As String
-                MsgErr = ex.Message
-                Erro = MsgErr
+                Erro = ex.Message
             End Try
         End If
         Return Alterou
@@ -223,9 +219,7 @@ Public Class AdoNFEProduto
                     Excluiu = True
                 End If
             Catch ex As Exception
-                Dim MsgErr As String
-                MsgErr = ex.Message
-                Erro = MsgErr
+                Erro = ex.Message
             End Try
         End If
         Return Excluiu

@@ -124,9 +124,7 @@ Public Class AdoTipoDoc
                 Incluiu = True
             End If
         Catch ex As Exception
-            Dim MsgErr As String
-            MsgErr = ex.Message
-            Erro = MsgErr
+            Erro = ex.Message
         End Try
         '4.retorna incluiu
         Return Incluiu
@@ -154,9 +152,7 @@ Public Class AdoTipoDoc
                     Alterou = True
                 End If
             Catch ex As Exception
-                Dim MsgErr As String
-                MsgErr = ex.Message
-                Erro = MsgErr
+                Erro = ex.Message
             End Try
         End If
         Return Alterou
@@ -175,9 +171,7 @@ Public Class AdoTipoDoc
                     Excluiu = True
                 End If
             Catch ex As Exception
-                Dim MsgErr As String
-                MsgErr = ex.Message
-                Erro = MsgErr
+                Erro = ex.Message
             End Try
         End If
         Return Excluiu
