@@ -74,6 +74,13 @@ Public Class FrmSubGrupo
 
     End Sub
 
+    ''' <summary>
+    ''' The message FrmCadastro shows for a save or delete its DAO refused.
+    ''' </summary>
+    Private Sub MostraErro()
+        MsgBox(FrmCliente.MensagemErroSalvar(Dao.Erro, If(Geral.ClAcesso Is Nothing, "", Geral.ClAcesso.ErroOcorrido)), MsgBoxStyle.Critical, "Aviso")
+    End Sub
+
     Private Sub CmdIncluir_Click(sender As Object, e As EventArgs) Handles CmdIncluir.Click
         Try
             If SubGrupo.TextLength = 0 OrElse Not IsNumeric(CboGrupo.SelectedValue) OrElse CLng(CboGrupo.SelectedValue) <= 0 Then
@@ -93,7 +100,7 @@ Public Class FrmSubGrupo
                 Gravou = Dao.Alterar(ItemSub)
             End If
             ' The DAO keeps its errors and returns False; they are shown here.
-            If Not Gravou Then MsgBox(FrmCliente.MensagemErroSalvar(Dao.Erro, If(Geral.ClAcesso Is Nothing, "", Geral.ClAcesso.ErroOcorrido)), MsgBoxStyle.Critical, "Aviso")
+            If Not Gravou Then MostraErro()
             CarregaGrid()
         Catch ex As Exception
             MsgBox(ex.Message, vbCritical, "Erro")
@@ -120,7 +127,7 @@ Public Class FrmSubGrupo
                         CodSubGrupo.Text = ""
                         SubGrupo.Text = ""
                     Else
-                        MsgBox("Não foi possível excluir o subgrupo." & vbCrLf & vbCrLf & If(Geral.ClAcesso Is Nothing OrElse Geral.ClAcesso.ErroOcorrido = "", Dao.Erro, Geral.ClAcesso.ErroOcorrido), MsgBoxStyle.Critical, "Aviso")
+                        MostraErro()
                     End If
                 End If
             Else
