@@ -467,7 +467,7 @@ Public Class AcessoDadosST
         ' padrão, ou seja, capturar erro leitura necessária dos dados do ini e abertura da conexão
 
         If _transacaoAtiva Then
-            'FIX 2: uso do método 'ExecutaSQLTrans'
+            'Uso do método 'ExecutaSQLTrans'
             LcRetorno = ExecutaSQLTrans(strSql, LcRetornoId, LcUltimoID)
         Else
 
@@ -517,7 +517,7 @@ Public Class AcessoDadosST
             Catch ex As Exception
                 ErroOcorrido = ex.Message
                 GeraLog("ExecutaSql", ex.ToString(), strSql)
-                ' FIX 3: Caso haja erro, e NÃO haja transação, não dá rollback (não há o que dar...)
+                ' Caso haja erro, e NÃO haja transação, não dá rollback (não há o que dar...)
                 Throw
             End Try
             ' fim passo 1 'teste de transacao 'em aberto'
@@ -525,16 +525,16 @@ Public Class AcessoDadosST
         Return LcRetorno
     End Function
 
-    ''' ORIGINAL: Executar o SQL com 'transação'
-    ' FIX 4: não inicializar a conexão, já está tudo dentro da Conexão aberta do atributo 'cmdTrans'
-    ' FIX 5: não realizar leitura da configuração via arquivo INI
+    ''' Executar o SQL com 'transação'
+    ' Não inicializar a conexão, já está tudo dentro da Conexão aberta do atributo 'cmdTrans'
+    ' Não realizar leitura da configuração via arquivo INI
     Private Function ExecutaSQLTrans(ByVal strSql As String, Optional ByVal lcRetornoId As Boolean = False,
           Optional ByRef lcUltimoID As Long = 0) As Integer
 
         Dim retorno As Integer = 0
 
         Try
-            'FIX 06: não realizar a conexão, pois já está aberta dentro da transação (atributo cmd)
+            'Não realizar a conexão, pois já está aberta dentro da transação (atributo cmd)
             ErroOcorrido = ""
             strSql = Utilitarios.AcertaSql(strSql)
 
@@ -553,7 +553,7 @@ Public Class AcessoDadosST
                 _cmdTrans.Transaction = _transacao
             End If
 
-            'FIX 07: Sem desativacao de trigger em 'Transação'
+            'Sem desativacao de trigger em 'Transação'
             Dim resultadoScope As Object = Nothing
             If lcRetornoId AndAlso TipoBanco = TipodoBanco.SqlServer AndAlso strSql.ToUpperInvariant().Contains("INSERT") Then
                 retorno = Utilitarios.ExecutaInsertSqlServer(_cmdTrans, strSql, resultadoScope)
@@ -778,7 +778,7 @@ Public Class AcessoDadosST
 #Region "Triggers"
 
     Public Sub AbrirFormConfig()
-        ' Melhoria #5: instancia e exibe o form de configuração de banco.
+        ' Instancia e exibe o form de configuração de banco.
         Try
 
             Dim formConfig As New Config With {
