@@ -52,7 +52,7 @@ Public Class Criptografia
 
         Select Case Action
 
-            Case 1 'encryption
+            Case ENCRYPT 'encryption
 
                 For C = 1 To Len(Text_Renamed)
                     KeyShift = CShort(IIf(KeyShift + 1 >= KeyLen, 1, KeyShift + 1))
@@ -63,7 +63,7 @@ Public Class Criptografia
                     RetVal = RetVal & Chr(A)
                 Next C
 
-            Case 2 'decryption
+            Case DECRYPT 'decryption
 
                 For C = 1 To Len(Text_Renamed)
                     KeyShift = CShort(IIf(KeyShift + 1 >= KeyLen, 1, KeyShift + 1))
