@@ -56,7 +56,7 @@ Public Class Criptografia
 
                 For C = 1 To Len(Text_Renamed)
                     KeyShift = CShort(IIf(KeyShift + 1 >= KeyLen, 1, KeyShift + 1))
-                    A = CShort(TextChar(C) + Key(KeyShift))
+                    A = TextChar(C) + Key(KeyShift)
                     If A > 255 Then
                         A = A - 255
                     End If
@@ -67,7 +67,7 @@ Public Class Criptografia
 
                 For C = 1 To Len(Text_Renamed)
                     KeyShift = CShort(IIf(KeyShift + 1 >= KeyLen, 1, KeyShift + 1))
-                    A = CShort(TextChar(C) - Key(KeyShift))
+                    A = TextChar(C) - Key(KeyShift)
                     If A < 0 Then
                         A = A + 255
                     End If
