@@ -27,7 +27,7 @@ Public Class Criptografia
 
     End Function
 
-    Private Function EncryptString(ByRef UserKey As String, ByRef Text_Renamed As String, ByRef Action As Single) As String
+    Private Function EncryptString(ByRef UserKey As String, ByRef Text As String, ByRef Action As Single) As String
         Dim A As Short
         Dim C As Short
         Dim KeyChar, TextChar(), Key() As Short
@@ -43,18 +43,18 @@ Public Class Criptografia
             Key(C) = Asc(Mid(UserKey, C, 1))
         Next C
 
-        ReDim TextChar(Len(Text_Renamed))
+        ReDim TextChar(Len(Text))
 
 
-        For C = 1 To Len(Text_Renamed)
-            TextChar(C) = Asc(Mid(Text_Renamed, C, 1))
+        For C = 1 To Len(Text)
+            TextChar(C) = Asc(Mid(Text, C, 1))
         Next C
 
         Select Case Action
 
             Case ENCRYPT 'encryption
 
-                For C = 1 To Len(Text_Renamed)
+                For C = 1 To Len(Text)
                     KeyShift = CShort(IIf(KeyShift + 1 >= KeyLen, 1, KeyShift + 1))
                     A = TextChar(C) + Key(KeyShift)
                     If A > 255 Then
@@ -65,7 +65,7 @@ Public Class Criptografia
 
             Case DECRYPT 'decryption
 
-                For C = 1 To Len(Text_Renamed)
+                For C = 1 To Len(Text)
                     KeyShift = CShort(IIf(KeyShift + 1 >= KeyLen, 1, KeyShift + 1))
                     A = TextChar(C) - Key(KeyShift)
                     If A < 0 Then
