@@ -418,7 +418,6 @@ Public Class Utilitarios
         End If
         ' The Double is converted back to text using the current culture's decimal separator.
         LcNumero = CDbl(LcNumero)
-        LcNumero = LcNumero
         If LcTamaDecimal = 0 Then
             LcTamaDecimal = 2
         End If
