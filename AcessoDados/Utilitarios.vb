@@ -61,9 +61,6 @@ Public Class Utilitarios
     End Property
 
     ''' <summary>
-    ''' Access statements pass through untouched. A tipoBanco without a case returns Nothing.
-    ''' </summary>
-    ''' <summary>
     ''' Runs an insert on SQL Server with SELECT SCOPE_IDENTITY() in the same batch, the only place
     ''' where it answers, and returns the rows the insert affected. Id gets the new row's id, or
     ''' DBNull when the server gives none.
@@ -77,6 +74,9 @@ Public Class Utilitarios
         End Using
     End Function
 
+    ''' <summary>
+    ''' Access statements pass through untouched. A tipoBanco without a case returns Nothing.
+    ''' </summary>
     Public Shared Function AcertaSql(ByVal Sql As String) As String
         Dim sqlAcerta As String = Nothing
         Select Case tipoBanco
