@@ -18,7 +18,6 @@ Public Class AcessoAdoNet
     Dim cmdTrans As IDbCommand
     Private LcComentario As String = ""
     Private varTipobanco As TipodoBanco
-    Dim StrStr As String
     Private StrConexao As String = Nothing
     Private varBancoDados, varSenha, varServidor, varPorta, varUsuario As String
     Private varNomeProjeto As String
@@ -60,8 +59,7 @@ Public Class AcessoAdoNet
     Public ReadOnly Property StringAcesso() As String
         Get
             LerConfiguracao()
-            StrStr = obtemStringConexao()
-            Return StrStr
+            Return obtemStringConexao()
         End Get
     End Property
     Public Property Servidor() As String
