@@ -172,15 +172,15 @@ Public Class AcessoAdoNet
                 Exit Select
         End Select
         If varTipobanco = TipodoBanco.MySql Then
-            Dim TransacaoOle As MySql.Data.MySqlClient.MySqlTransaction
-            TransacaoOle = ConexaoBase.BeginTransaction(IsolationLevel.ReadCommitted)
-            Trans = TransacaoOle
+            Dim TransacaoMySql As MySql.Data.MySqlClient.MySqlTransaction
+            TransacaoMySql = ConexaoBase.BeginTransaction(IsolationLevel.ReadCommitted)
+            Trans = TransacaoMySql
             retorno = True
         End If
         If varTipobanco = TipodoBanco.SqlServer Then
-            Dim TransacaoOle As SqlClient.SqlTransaction
-            TransacaoOle = ConexaoBase.BeginTransaction(IsolationLevel.ReadCommitted)
-            Trans = TransacaoOle
+            Dim TransacaoSql As SqlClient.SqlTransaction
+            TransacaoSql = ConexaoBase.BeginTransaction(IsolationLevel.ReadCommitted)
+            Trans = TransacaoSql
             retorno = True
         End If
         Return retorno
