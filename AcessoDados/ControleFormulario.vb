@@ -183,7 +183,6 @@ Public Class ControleFormulario
             ' Every top-level TextBox, CheckBox, RadioButton, MaskedTextBox, ComboBox and ListBox
             ' is written under its Name, so each of those names must be a column of the table.
             For LcInd = 0 To Formulario.Controls.Count - 1
-                Dim TipoControle As String = Formulario.Controls(LcInd).GetType.ToString
                 LcCampo = Formulario.Controls(LcInd).Name
                 LcTipo = ObtemTipoCampo(LcCampo)
                 ' The key column is left out of the insert. It is checked before any separator is
@@ -318,7 +317,6 @@ Public Class ControleFormulario
         Try
             Dim LcInd As Int16 = 0
             For LcInd = 0 To Formulario.Controls.Count - 1
-                Dim TipoControle As String = Formulario.Controls(LcInd).GetType.ToString
                 LcCampo = Formulario.Controls(LcInd).Name
                 LcTipo = ObtemTipoCampo(LcCampo)
                 If LcCampo.ToUpper = "CODIGO" Then
