@@ -274,7 +274,7 @@ Public Class BoletoItau
 
             DatValor = FatorVencimento(CDate(L.Vencimento))
 
-            DatValor = DatValor & Util.AcertaNumero(L.ValorDocumento, 10, 2).ToString()
+            DatValor = DatValor & Util.AcertaNumero(L.ValorDocumento, 10, 2)
             Dim Barra4 As String = DatValor
 
 

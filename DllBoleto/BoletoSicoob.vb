@@ -204,7 +204,7 @@ Public Class BoletoSicoob
             LcBarra &= FatorVencimento(L.Vencimento)
 
             '/* VALOR DOCUMENTO (10 POSIÇÕES) */
-            LcBarra &= AcertaNumero(L.ValorDocumento, 10, 2).ToString()
+            LcBarra &= AcertaNumero(L.ValorDocumento, 10, 2)
 
             '/* CAMPO LIVRE (25 posições)
             '/* Sicoob - Núm. Carteira (1 posição) */
@@ -333,7 +333,7 @@ Public Class BoletoSicoob
             Dim LcCampo5 As String = FatorVencimento(L.Vencimento)
 
             '/* VALOR
-            LcCampo5 &= AcertaNumero(L.ValorDocumento, 10, 2).ToString()
+            LcCampo5 &= AcertaNumero(L.ValorDocumento, 10, 2)
 
             'FIM Campo 4 e 5 */
 
@@ -402,7 +402,7 @@ Public Class BoletoSicoob
             sb.Append(lcSequencia)
 
             For LcNumSeq = 1 To 21
-                LcTot = LcTot + (Int(Mid(sb.ToString, LcNumSeq, 1)) * Int(Mid(lcPeso.ToString, LcNumSeq, 1)))
+                LcTot = LcTot + (Int(Mid(sb.ToString, LcNumSeq, 1)) * Int(Mid(lcPeso, LcNumSeq, 1)))
             Next
 
             LcRes = LcTot Mod 11    'Resto da Divisão

@@ -513,7 +513,7 @@ Public Class RemessaSicoob
             NumeroCalculo.Append(lcSequencia)
             'Para cada posição no numero, multiplico pela mesma posição do multiplicador
             For y = 1 To 21
-                total = total + (Int(Mid(NumeroCalculo.ToString, y, 1)) * Int(Mid(LcMultiplicador.ToString, y, 1)))
+                total = total + (Int(Mid(NumeroCalculo.ToString, y, 1)) * Int(Mid(LcMultiplicador, y, 1)))
             Next
 
             Resto = total Mod 11
