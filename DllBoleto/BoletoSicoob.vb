@@ -337,9 +337,6 @@ Public Class BoletoSicoob
 
             'FIM Campo 4 e 5 */
 
-            Dim LcAux As String = ""
-            LcAux = LcCampo5
-
             ' Field 1 is 10 characters split 5.5; fields 2 and 3 are 11 characters split 5.6.
             LcDado = Mid(LcCampo, 1, 5) & "." & Mid(LcCampo, 6, 5) & " "
             LcDado &= Mid(LcCampo2, 1, 5) & "." & Mid(LcCampo2, 6, 6) & " "
@@ -421,14 +418,9 @@ Public Class BoletoSicoob
 
         End Try
 
-        Dim Retorno As String = LcDac
-
         ' Str puts a leading space before non-negative numbers; removing spaces leaves e.g.
         ' "00001234-5".
-        Retorno = Retorno.Replace(" ", "").Trim
-
-
-        Return Retorno
+        Return LcDac.Replace(" ", "").Trim
     End Function
     ''' <summary>
     ''' Strips punctuation. 11 digits get the CPF mask 000.000.000-00; any other length gets the

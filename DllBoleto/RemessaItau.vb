@@ -634,8 +634,6 @@ Public Class RemessaItau
     ''' comma is fixed regardless of culture.
     ''' </summary>
     Public Function AcertaNumeroRetorno(ByVal Valor As String, ByVal LcDecimal As Integer) As String
-        Dim result As String = ""
-
         Dim Parte1, Parte2 As String
 
         Parte1 = Left(Valor, Valor.Length - LcDecimal)
@@ -644,9 +642,7 @@ Public Class RemessaItau
         ' Throws when Valor is shorter than LcDecimal (Left gets a negative length), when the
         ' integer part is empty or non-numeric, or when it exceeds 2147483647, which an 11-digit
         ' integer part can.
-        result = CInt(Parte1) & "," & Parte2
-
-        Return result
+        Return CInt(Parte1) & "," & Parte2
     End Function
 
     ''' <summary>

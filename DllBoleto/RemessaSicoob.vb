@@ -640,14 +640,12 @@ Public Class RemessaSicoob
     End Function
 
     Function AcertaNumeroRetorno(Valor As String, LcDecimal As Integer) As String
-        Dim LcValor As String = ""
         ' Valor must be longer than LcDecimal, or Left or CInt throws; the integer part must fit
         ' in Int32, up to 2,147,483,647.
         Dim LcNumero As String = Left(Valor, Valor.Length - LcDecimal)
         Dim LcValore As String = Right(Valor, LcDecimal)
         ' The comma is always the decimal separator, whatever the culture.
-        LcValor = CInt(LcNumero) & "," & LcValore
-        Return LcValor
+        Return CInt(LcNumero) & "," & LcValore
     End Function
     ''' <summary>
     ''' Codes are compared as exact two-character text, so "2" does not match "02"; an unknown code
