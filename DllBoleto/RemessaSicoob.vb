@@ -157,10 +157,6 @@ Public Class RemessaSicoob
     Private Function GeraDetalhes() As Boolean
         Dim Retorno As Boolean = False
         Try
-            Dim ValorTotal As Integer = 0
-            Dim Item As String = ""
-            Dim NumSeq As Integer = 1
-            Dim ValrTest As Integer = 0
             Dim LoteLtr As Integer = 1
             ' A boleto with an empty NossoNumero gets no segments, yet GeraRemessa has already
             ' added its value to the batch total. A Nothing NossoNumero throws, and the exception
@@ -273,10 +269,8 @@ Public Class RemessaSicoob
     Private Function GeraDetalhesQ(Lote As Integer) As Boolean
         Dim Retorno As Boolean = False
         Try
-            Dim ValorTotal As Integer = 0
             Dim Item As String = ""
             Dim NumSeq As Integer = 1
-            Dim ValrTest As Integer = 0
             Dim CpfCnpjPagador As String = ""
             RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
             Item = "756"
@@ -318,10 +312,8 @@ Public Class RemessaSicoob
     Private Function GeraDetalhesR(Lote As Integer) As Boolean
         Dim Retorno As Boolean = False
         Try
-            Dim ValorTotal As Integer = 0
             Dim Item As String = ""
             Dim NumSeq As Integer = 1
-            Dim ValrTest As Integer = 0
             Dim CpfCnpjPagador As String = ""
             RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
             Item = "756"
