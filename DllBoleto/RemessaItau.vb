@@ -514,16 +514,16 @@ Public Class RemessaItau
         Dim bolAberto As Boolean = False
 
         Try
-            Dim StringReader As StreamReader
+            Dim LeitorArquivo As StreamReader
 
             Dim intX As Integer
 
             Try
                 If IO.File.Exists(Me._NomeArquivo) Then
-                    StringReader = New StreamReader(Me._NomeArquivo)
+                    LeitorArquivo = New StreamReader(Me._NomeArquivo)
                     bolAberto = True
-                    strDados = StringReader.ReadToEnd
-                    StringReader.Close()
+                    strDados = LeitorArquivo.ReadToEnd
+                    LeitorArquivo.Close()
                     bolAberto = False
 
                     ' Splitting on vbCrLf can leave stray line-break characters or empty entries;
