@@ -2,7 +2,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Builds the bank's 400-column remittance lines in memory, writes them to Remessa.txt and parses
-''' the bank's return file. The generation methods share ListaBoleto and _Lista instead of passing
+''' the bank's return file. The generation methods share BoletoAtual and _Lista instead of passing
 ''' values, so they only work in the order GeraRemessa calls them. A new GeraRemessa on the same
 ''' instance discards the previous lines.
 ''' </summary>
@@ -11,7 +11,7 @@ Public Class RemessaItau
     ''' The slip currently being formatted. After GeraRemessa it still holds the last slip of the
     ''' list.
     ''' </summary>
-    Private ListaBoleto As New PBoleto
+    Private BoletoAtual As New PBoleto
 
     ''' <summary>
     ''' Full path of the return file read by ProcessaRetorno.
@@ -54,17 +54,17 @@ Public Class RemessaItau
                     ListaBoletoGerar(intX).Lista_Emitente.Conta = ListaBoletoGerar(intX).Lista_Emitente.Conta.Replace(".", "").Trim
                 Next
                 'Header
-                ListaBoleto = New PBoleto
+                BoletoAtual = New PBoleto
                 ' Header agency, account and company name come from the first slip only; issuer
                 ' fields of the other slips never reach the header.
-                ListaBoleto = ListaBoletoGerar(0)
+                BoletoAtual = ListaBoletoGerar(0)
                 Me.GeraHeader()
             End If
 
             'Detalhe
             For intX = 0 To ListaBoletoGerar.Count - 1
-                ListaBoleto = New PBoleto
-                ListaBoleto = ListaBoletoGerar(intX)
+                BoletoAtual = New PBoleto
+                BoletoAtual = ListaBoletoGerar(intX)
                 ' A slip that fails validation or formatting raises its exception, which stops the
                 ' run and reaches the caller.
                 Me.GeraDetalhes()
@@ -109,22 +109,22 @@ Public Class RemessaItau
 
 
             'Código da Agência de Débito
-            Registro = Registro & Util.AcertaNumero(ListaBoleto.Lista_Emitente.Agencia, 4, 0)
+            Registro = Registro & Util.AcertaNumero(BoletoAtual.Lista_Emitente.Agencia, 4, 0)
 
             'Complemento
             Registro = Registro & "00"
 
             'Código da Conta Débito
-            Registro = Registro & Util.AcertaNumero(ListaBoleto.Lista_Emitente.Conta, 5, 0)
+            Registro = Registro & Util.AcertaNumero(BoletoAtual.Lista_Emitente.Conta, 5, 0)
 
             'Digito verificador da conta
-            Registro = Registro & Util.AcertaNumero(ListaBoleto.Lista_Emitente.DigitoConta, 1, 0)
+            Registro = Registro & Util.AcertaNumero(BoletoAtual.Lista_Emitente.DigitoConta, 1, 0)
 
             'Brancos
             Registro = Registro & "        "
 
             'Nome do Emitente
-            Registro = Registro & Util.AcertaString(ListaBoleto.Lista_Emitente.Nome_Emitente.ToUpper, 30)
+            Registro = Registro & Util.AcertaString(BoletoAtual.Lista_Emitente.Nome_Emitente.ToUpper, 30)
 
             'Codigo do Banco na Cãmara de Comp.
             Registro = Registro & "341"
@@ -172,8 +172,8 @@ Public Class RemessaItau
 
             ' A slip with an empty nosso número produces no line, raises no progress event and
             ' takes no sequence number.
-            If ListaBoleto.NossoNumero.Length > 0 Then
-                RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
+            If BoletoAtual.NossoNumero.Length > 0 Then
+                RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & BoletoAtual.NumeroDoc)
                 intContador = _Lista.Count + 1
 
                 Registro = ""
@@ -183,33 +183,33 @@ Public Class RemessaItau
 
                 ' Only dots, dashes and slashes are removed; the digit count that remains decides
                 ' the inscription type below.
-                CPF_CNPJ = ListaBoleto.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", "")
-                CNPJ_CPFPagador = ListaBoleto.Lista_Pagador.CPF_CNPJ_Pagador.Replace(".", "").Replace("-", "").Replace("/", "")
+                CPF_CNPJ = BoletoAtual.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", "")
+                CNPJ_CPFPagador = BoletoAtual.Lista_Pagador.CPF_CNPJ_Pagador.Replace(".", "").Replace("-", "").Replace("/", "")
                 ' These checks throw to stop the run. A payer missing any of document, address,
                 ' district, city, postal code or state stops generation, and the message names
                 ' the client.
                 If CNPJ_CPFPagador.Trim.Length = 0 Then
-                    Throw New System.Exception("CPF/CNPJ do cliente: " & ListaBoleto.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
+                    Throw New System.Exception("CPF/CNPJ do cliente: " & BoletoAtual.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
                 End If
 
-                If ListaBoleto.Lista_Pagador.Endereco_Pagador.Trim.Length = 0 Then
-                    Throw New System.Exception("O Endereço do cliente: " & ListaBoleto.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
+                If BoletoAtual.Lista_Pagador.Endereco_Pagador.Trim.Length = 0 Then
+                    Throw New System.Exception("O Endereço do cliente: " & BoletoAtual.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
                 End If
 
-                If ListaBoleto.Lista_Pagador.Bairro_Pagador.Trim.Length = 0 Then
-                    Throw New System.Exception("O Bairro do cliente: " & ListaBoleto.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
+                If BoletoAtual.Lista_Pagador.Bairro_Pagador.Trim.Length = 0 Then
+                    Throw New System.Exception("O Bairro do cliente: " & BoletoAtual.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
                 End If
 
-                If ListaBoleto.Lista_Pagador.Cidade_Pagador.Trim.Length = 0 Then
-                    Throw New System.Exception("A Cidade do cliente: " & ListaBoleto.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
+                If BoletoAtual.Lista_Pagador.Cidade_Pagador.Trim.Length = 0 Then
+                    Throw New System.Exception("A Cidade do cliente: " & BoletoAtual.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
                 End If
 
-                If ListaBoleto.Lista_Pagador.CEP_Pagador.Trim.Length = 0 Then
-                    Throw New System.Exception("O CEP do cliente: " & ListaBoleto.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
+                If BoletoAtual.Lista_Pagador.CEP_Pagador.Trim.Length = 0 Then
+                    Throw New System.Exception("O CEP do cliente: " & BoletoAtual.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
                 End If
 
-                If ListaBoleto.Lista_Pagador.Estado_Pagador.Trim.Length = 0 Then
-                    Throw New System.Exception("O Estado do cliente: " & ListaBoleto.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
+                If BoletoAtual.Lista_Pagador.Estado_Pagador.Trim.Length = 0 Then
+                    Throw New System.Exception("O Estado do cliente: " & BoletoAtual.Lista_Pagador.Nome_Pagador & " Não foi Cadastrado.")
                 End If
 
                 ' Issuer type by digit count: "12.345.678/0001-90" leaves 14 digits and gives
@@ -228,19 +228,19 @@ Public Class RemessaItau
                 Registro += strTipoPessoa
 
                 'Nº de Inscrição 
-                Registro += Util.AcertaNumero(ListaBoleto.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", ""), 14, 0)
+                Registro += Util.AcertaNumero(BoletoAtual.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", ""), 14, 0)
 
                 'Códido da Agência de Débito
-                Registro += Util.AcertaNumero(ListaBoleto.Lista_Emitente.Agencia, 4, 0)
+                Registro += Util.AcertaNumero(BoletoAtual.Lista_Emitente.Agencia, 4, 0)
 
                 'Complemento
                 Registro += "00"
 
                 'Código da Conta Débito
-                Registro += Util.AcertaNumero(ListaBoleto.Lista_Emitente.Conta, 5, 0)
+                Registro += Util.AcertaNumero(BoletoAtual.Lista_Emitente.Conta, 5, 0)
 
                 'Digito verificador da conta
-                Registro += Util.AcertaNumero(ListaBoleto.Lista_Emitente.DigitoConta, 1, 0)
+                Registro += Util.AcertaNumero(BoletoAtual.Lista_Emitente.DigitoConta, 1, 0)
 
                 'Brancos 
                 Registro += Util.AcertaString(" ", 4)
@@ -249,16 +249,16 @@ Public Class RemessaItau
                 Registro += Util.AcertaNumero(0, 4, 0)
 
                 'Identificação do Título na Empresa
-                Registro += Util.AcertaString(ListaBoleto.IdContasReceber, 25)
+                Registro += Util.AcertaString(BoletoAtual.IdContasReceber, 25)
 
                 'Nosso Numero
-                Registro += Util.AcertaNumero(ListaBoleto.NossoNumero, 8, 0)
+                Registro += Util.AcertaNumero(BoletoAtual.NossoNumero, 8, 0)
 
                 'Qtde de Moeda
                 Registro += Util.AcertaNumero(0, 13, 0)
 
                 'Código da Carteira 
-                Registro += Util.AcertaNumero(ListaBoleto.Lista_Emitente.Carteira, 3, 0)
+                Registro += Util.AcertaNumero(BoletoAtual.Lista_Emitente.Carteira, 3, 0)
 
                 'Brancos 
                 Registro += Util.AcertaString(" ", 21)
@@ -270,13 +270,13 @@ Public Class RemessaItau
                 Registro += "01"
 
                 'Número de Documento 
-                Registro += Util.AcertaString(ListaBoleto.NumeroDoc, 10)
+                Registro += Util.AcertaString(BoletoAtual.NumeroDoc, 10)
 
                 'Data de vencimento 
-                Registro += Format(CDate(ListaBoleto.Vencimento), "ddMMyy")
+                Registro += Format(CDate(BoletoAtual.Vencimento), "ddMMyy")
 
                 'Valor do Título 
-                Registro += Util.AcertaNumero(ListaBoleto.ValorDocumento, 13, 2)
+                Registro += Util.AcertaNumero(BoletoAtual.ValorDocumento, 13, 2)
 
                 'Código do Banco 
                 Registro += "341"
@@ -286,23 +286,23 @@ Public Class RemessaItau
 
                 ' Maps "DM" to "01" and then forces every other value to "01", so the species
                 ' column is always "01". This writes back to the caller's slip.
-                ListaBoleto.Especie = ListaBoleto.Especie.Replace("DM", "01")
-                If ListaBoleto.Especie <> "01" Then
-                    ListaBoleto.Especie = "01"
+                BoletoAtual.Especie = BoletoAtual.Especie.Replace("DM", "01")
+                If BoletoAtual.Especie <> "01" Then
+                    BoletoAtual.Especie = "01"
                 End If
 
                 'Espécie de Documento 
-                Registro += Util.AcertaString(ListaBoleto.Especie, 2)
+                Registro += Util.AcertaString(BoletoAtual.Especie, 2)
 
 
                 'Aceite 
-                Registro += ListaBoleto.Aceite
+                Registro += BoletoAtual.Aceite
 
                 'Data do Documento 
-                Registro += Format(CDate(ListaBoleto.DataDoc), "ddMMyy")
+                Registro += Format(CDate(BoletoAtual.DataDoc), "ddMMyy")
 
                 'Código da instruçao 
-                Select Case ListaBoleto.CodInstrucao1
+                Select Case BoletoAtual.CodInstrucao1
                     ' Both interest modes send instruction "44"; exempt and any unrecognised text
                     ' send "00". The labels must match these strings exactly, including the digit
                     ' and hyphen.
@@ -317,10 +317,10 @@ Public Class RemessaItau
                 End Select
 
                 'Instruções 1 de Cobrança 
-                If ListaBoleto.Instrucao2.Length > 0 Then
+                If BoletoAtual.Instrucao2.Length > 0 Then
                     ' Only the first two characters are used. A one-character value would shorten
                     ' the line to 399 columns and shift every later field.
-                    Registro += Mid(ListaBoleto.Instrucao2, 1, 2)
+                    Registro += Mid(BoletoAtual.Instrucao2, 1, 2)
                 Else
                     Registro += "00"
                 End If
@@ -330,19 +330,19 @@ Public Class RemessaItau
                 ' "1-Valor por dia" takes MoraMulta as a ready daily amount. "2-Taxa Mensal"
                 ' treats it as a monthly percentage and converts it to a daily amount over a
                 ' 30-day month. Any other label sends zero.
-                Select Case ListaBoleto.CodInstrucao1
+                Select Case BoletoAtual.CodInstrucao1
                     Case "1-Valor por dia"
-                        vlrMora = ListaBoleto.MoraMulta
+                        vlrMora = BoletoAtual.MoraMulta
                     Case "2-Taxa Mensal"
                         ' Example: a 1500.00 slip at 2 % a month gives 1500 × 2 / 100 = 30.00,
                         ' then / 30 = 1.00 per day. Math.Round uses banker's rounding here, so
                         ' 0.125 becomes 0.12.
-                        vlrMora = Math.Round(((CDec(ListaBoleto.ValorDocumento) * CDec(ListaBoleto.MoraMulta)) / 100) / 30, 2)
+                        vlrMora = Math.Round(((CDec(BoletoAtual.ValorDocumento) * CDec(BoletoAtual.MoraMulta)) / 100) / 30, 2)
                 End Select
                 Registro += Util.AcertaNumero(vlrMora, 13, 2)
 
                 'Data de Juros 
-                Registro += Format(CDate(ListaBoleto.Vencimento), "ddMMyy")
+                Registro += Format(CDate(BoletoAtual.Vencimento), "ddMMyy")
 
                 'Valor do Desconto 
                 Registro += Util.AcertaNumero(0, 13, 2)
@@ -366,25 +366,25 @@ Public Class RemessaItau
                 Registro += Util.AcertaNumero(CNPJ_CPFPagador, 14, 0)
 
                 'Nome do Pagador
-                Registro += Util.AcertaString(ListaBoleto.Lista_Pagador.Nome_Pagador, 30)
+                Registro += Util.AcertaString(BoletoAtual.Lista_Pagador.Nome_Pagador, 30)
 
                 'Brancos 
                 Registro += Util.AcertaString(" ", 10)
 
                 'Endereço completo do logradouro 
-                Registro += Util.AcertaString(ListaBoleto.Lista_Pagador.Endereco_Pagador, 40)
+                Registro += Util.AcertaString(BoletoAtual.Lista_Pagador.Endereco_Pagador, 40)
 
                 'Bairro
-                Registro += Util.AcertaString(ListaBoleto.Lista_Pagador.Bairro_Pagador, 12)
+                Registro += Util.AcertaString(BoletoAtual.Lista_Pagador.Bairro_Pagador, 12)
 
                 'CEP
-                Registro += Util.AcertaNumero(ListaBoleto.Lista_Pagador.CEP_Pagador.Replace(".", "").Replace("-", "").Replace("/", ""), 8, 0)
+                Registro += Util.AcertaNumero(BoletoAtual.Lista_Pagador.CEP_Pagador.Replace(".", "").Replace("-", "").Replace("/", ""), 8, 0)
 
                 'Cidade
-                Registro += Util.AcertaString(ListaBoleto.Lista_Pagador.Cidade_Pagador, 15)
+                Registro += Util.AcertaString(BoletoAtual.Lista_Pagador.Cidade_Pagador, 15)
 
                 'Estado UF
-                Registro += Util.AcertaString(ListaBoleto.Lista_Pagador.Estado_Pagador, 2)
+                Registro += Util.AcertaString(BoletoAtual.Lista_Pagador.Estado_Pagador, 2)
 
                 'Nome do Sacador Avalista
                 Registro += Util.AcertaString(" ", 30)
@@ -393,7 +393,7 @@ Public Class RemessaItau
                 Registro += Util.AcertaString(" ", 4)
 
                 'Data de Mora
-                Registro += Format(CDate(ListaBoleto.Vencimento), "ddMMyy")
+                Registro += Format(CDate(BoletoAtual.Vencimento), "ddMMyy")
 
                 'Prazo
                 Registro += Util.AcertaNumero(0, 2, 0)
@@ -469,9 +469,9 @@ Public Class RemessaItau
         Try
             RaiseEvent DescricaoProcessamento("Escrevendo Registro no Arquivo")
 
-            ' When called from GeraRemessa, ListaBoleto is the last slip of the list, so the
+            ' When called from GeraRemessa, BoletoAtual is the last slip of the list, so the
             ' folder comes from that slip, not from the first one used for the header.
-            oEscrevendo = New StreamWriter(Path.Combine(ListaBoleto.Lista_Emitente.ArquivoRemessa, "Remessa.txt"), False)
+            oEscrevendo = New StreamWriter(Path.Combine(BoletoAtual.Lista_Emitente.ArquivoRemessa, "Remessa.txt"), False)
             bolAberto = True
 
             intX = 0

@@ -1,11 +1,11 @@
 Imports System.IO
 
 ''' <summary>
-''' Every record is built as one line whose pieces add up to 240 characters. ListaBoleto, _Lista and
+''' Every record is built as one line whose pieces add up to 240 characters. BoletoAtual, _Lista and
 ''' SeqLote are shared by all calls on an instance, so calls must not overlap.
 ''' </summary>
 Public Class RemessaSicoob
-    Dim ListaBoleto As New PBoleto
+    Dim BoletoAtual As New PBoleto
     ''' <summary>
     ''' Raised before each stage with a progress text; RaiseEvent runs the handlers on the calling
     ''' thread before generation continues.
@@ -32,8 +32,8 @@ Public Class RemessaSicoob
                     ListaBoletoGerar(i).Lista_Emitente.Agencia = ListaBoletoGerar(i).Lista_Emitente.Agencia.Replace(".", "").Trim
                     ListaBoletoGerar(i).Lista_Emitente.Conta = ListaBoletoGerar(i).Lista_Emitente.Conta.Replace(".", "").Trim
                 Next
-                ListaBoleto = New PBoleto
-                ListaBoleto = ListaBoletoGerar(0)
+                BoletoAtual = New PBoleto
+                BoletoAtual = ListaBoletoGerar(0)
                 GeraHeader()
                 GeraHeaderLote()
             End If
@@ -43,8 +43,8 @@ Public Class RemessaSicoob
             ' instance.
             SeqLote = 1
             For i As Integer = 0 To ListaBoletoGerar.Count - 1
-                ListaBoleto = New PBoleto
-                ListaBoleto = ListaBoletoGerar(i)
+                BoletoAtual = New PBoleto
+                BoletoAtual = ListaBoletoGerar(i)
                 ' CDec throws on non-numeric text; the exception stops the run and reaches the
                 ' caller.
                 TotalValor = TotalValor + CDec(ListaBoletoGerar(i).ValorDocumento)
@@ -66,7 +66,7 @@ Public Class RemessaSicoob
     Private Function GeraHeader() As Boolean
         Dim Retorno As Boolean = False
         Try
-            Dim CpfCnpj As String = ListaBoleto.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Trim
+            Dim CpfCnpj As String = BoletoAtual.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Trim
 
             RaiseEvent DescricaoProcessamento("Gerando Header")
             ' _Lista was just reset by GeraRemessa, so this is always 1 when called from there.
@@ -84,14 +84,14 @@ Public Class RemessaSicoob
             Item = Item + IIf(CpfCnpj.Length > 11, "2", "1") ' Tipo de Inscrição (1-CPF | 2-CNPJ)
             Item = Item + AcertaNumero(CpfCnpj, 14, 0)
             Item = Item + AcertaString(" ", 20)
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.Agencia, 5, 0)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.Agencia, 5, 0)
             ' Mod10 returns 0 to 9, so the agency digit is always a single character.
-            Dim dgitoagencia As String = Mod10(ListaBoleto.Lista_Emitente.Agencia)
+            Dim dgitoagencia As String = Mod10(BoletoAtual.Lista_Emitente.Agencia)
             Item = Item + dgitoagencia
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.Conta, 12, 0)
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.DigitoConta, 1, 0)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.Conta, 12, 0)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.DigitoConta, 1, 0)
             Item = Item + "0" '"DAC"
-            Item = Item + AcertaString(ListaBoleto.Lista_Emitente.Nome_Emitente, 30)
+            Item = Item + AcertaString(BoletoAtual.Lista_Emitente.Nome_Emitente, 30)
             Item = Item + AcertaString("SICOOB", 30)
             Item = Item + AcertaString(" ", 10)
             Item = Item + "1" ' Cod Remesse
@@ -115,7 +115,7 @@ Public Class RemessaSicoob
     Private Function GeraHeaderLote() As Boolean
         Dim Retorno As Boolean = False
         Try
-            Dim CpfCnpj As String = ListaBoleto.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Trim
+            Dim CpfCnpj As String = BoletoAtual.Lista_Emitente.CPF_CNPJ.Replace(".", "").Replace("-", "").Replace("/", "").Trim
             RaiseEvent DescricaoProcessamento("Gerando Header")
             Dim NumeroSeq As Integer = _Lista.Count + 1
             Dim Item As String
@@ -133,16 +133,16 @@ Public Class RemessaSicoob
             Item = Item + IIf(CpfCnpj.Length > 11, "2", "1") ' Tipo de Inscrição (1-CPF | 2-CNPJ)
             Item = Item + AcertaNumero(CpfCnpj, 15, 0)
             Item = Item + AcertaString(" ", 20)
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.Agencia, 5, 0)
-            Dim dgitoagencia As String = Mod10(ListaBoleto.Lista_Emitente.Agencia)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.Agencia, 5, 0)
+            Dim dgitoagencia As String = Mod10(BoletoAtual.Lista_Emitente.Agencia)
             Item = Item + dgitoagencia
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.Conta, 12, 0)
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.DigitoConta, 1, 0)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.Conta, 12, 0)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.DigitoConta, 1, 0)
             Item = Item + " "
-            Item = Item + AcertaString(ListaBoleto.Lista_Emitente.Nome_Emitente, 30)
+            Item = Item + AcertaString(BoletoAtual.Lista_Emitente.Nome_Emitente, 30)
             Item = Item + AcertaString(" ", 40)
             Item = Item + AcertaString(" ", 40)
-            Item = Item + AcertaNumero(ListaBoleto.IdContasReceber, 8, 0)
+            Item = Item + AcertaNumero(BoletoAtual.IdContasReceber, 8, 0)
             Item = Item + Format(Date.Today, "ddMMyyyy")
             Item = Item + "00000000"
             Item = Item + AcertaString(" ", 33)
@@ -161,7 +161,7 @@ Public Class RemessaSicoob
             ' A boleto with an empty NossoNumero gets no segments, yet GeraRemessa has already
             ' added its value to the batch total. A Nothing NossoNumero throws, and the exception
             ' is passed on.
-            If ListaBoleto.NossoNumero.Length > 0 Then
+            If BoletoAtual.NossoNumero.Length > 0 Then
                 GeraDetalhesP(LoteLtr)
                 GeraDetalhesQ(LoteLtr)
                 GeraDetalhesR(LoteLtr)
@@ -177,7 +177,7 @@ Public Class RemessaSicoob
         Try
             Dim Item As String = ""
             Dim nseq As Integer = 1
-            RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
+            RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & BoletoAtual.NumeroDoc)
             Item = "756"
             ' Lote is always 1 here, matching the fixed "0001" in the batch header and batch
             ' trailer; all three must agree.
@@ -190,16 +190,16 @@ Public Class RemessaSicoob
             Item = Item + "P"
             Item = Item + " "
             Item = Item + "01"
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.Agencia, 5, 0)
-            Dim dgitoagencia As String = Mod10(ListaBoleto.Lista_Emitente.Agencia)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.Agencia, 5, 0)
+            Dim dgitoagencia As String = Mod10(BoletoAtual.Lista_Emitente.Agencia)
             Item = Item + dgitoagencia
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.Conta, 12, 0)
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Emitente.DigitoConta, 1, 0)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.Conta, 12, 0)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Emitente.DigitoConta, 1, 0)
             Item = Item + " "
             Dim Carteira As String
             ' The nosso número fills the first 10 characters of this 20-character block, and the
             ' fixed 10-character tail follows it.
-            Carteira = AcertaNumero("0000000000" & ListaBoleto.NossoNumero, 10, 0)
+            Carteira = AcertaNumero("0000000000" & BoletoAtual.NossoNumero, 10, 0)
             Carteira = Carteira & "01014     "
             Item = Item & Carteira
             Item = Item + "1" ' Cod Emissao
@@ -207,21 +207,21 @@ Public Class RemessaSicoob
             Item = Item + " "
             Item = Item + "2"
             Item = Item + "2"
-            Item = Item + AcertaString(ListaBoleto.NumeroDoc, 15)
+            Item = Item + AcertaString(BoletoAtual.NumeroDoc, 15)
             ' CType throws if Vencimento cannot be converted to a date, and the exception is
             ' passed on.
-            Item = Item & Format(CType(ListaBoleto.Vencimento, Date), "ddMMyyyy")
-            Item = Item & AcertaNumero(CDbl(CDec(ListaBoleto.ValorDocumento)), 15, 2)
+            Item = Item & Format(CType(BoletoAtual.Vencimento, Date), "ddMMyyyy")
+            Item = Item & AcertaNumero(CDbl(CDec(BoletoAtual.ValorDocumento)), 15, 2)
             Item = Item & "00000"
             Item = Item & " "
-            Item = Item & AcertaNumero(ListaBoleto.Especie, 2, 0)
+            Item = Item & AcertaNumero(BoletoAtual.Especie, 2, 0)
             ' Aceite is written as it stands and must be exactly one character, because only then
             ' do the pieces of this line add up to 240.
-            Item = Item & ListaBoleto.Aceite 'aceitar 
+            Item = Item & BoletoAtual.Aceite 'aceitar 
             Item = Item & Format(System.DateTime.Now, "ddMMyyyy")
 
             'Codigo da Multa
-            Select Case ListaBoleto.CodInstrucao1
+            Select Case BoletoAtual.CodInstrucao1
                 Case "0-Isento"
                     Item = Item & "0" 'Int juros
                     Item = Item & "00000000"
@@ -230,12 +230,12 @@ Public Class RemessaSicoob
                     Item = Item & "1" 'Int juros
                     ' Interest starts the day after the due date; AddDays rolls over at month and
                     ' year ends.
-                    Item = Item & Format(CType(ListaBoleto.Vencimento, Date).AddDays(1), "ddMMyyyy")
-                    Item = Item & AcertaNumero(CDbl(CDec(ListaBoleto.MoraMulta)), 15, 2)
+                    Item = Item & Format(CType(BoletoAtual.Vencimento, Date).AddDays(1), "ddMMyyyy")
+                    Item = Item & AcertaNumero(CDbl(CDec(BoletoAtual.MoraMulta)), 15, 2)
                 Case "2-Taxa Mensal"
                     Item = Item & "2" 'Int juros
-                    Item = Item & Format(CType(ListaBoleto.Vencimento, Date).AddDays(1), "ddMMyyyy")
-                    Item = Item & AcertaNumero(CDbl(CDec(ListaBoleto.MoraMulta)), 15, 2)
+                    Item = Item & Format(CType(BoletoAtual.Vencimento, Date).AddDays(1), "ddMMyyyy")
+                    Item = Item & AcertaNumero(CDbl(CDec(BoletoAtual.MoraMulta)), 15, 2)
                 Case Else
                     Item = Item & "0" 'Int juros
                     Item = Item & "00000000"
@@ -248,7 +248,7 @@ Public Class RemessaSicoob
             Item = Item & AcertaNumero(CDbl(0), 15, 2)
             Item = Item & AcertaNumero(CDbl(0), 15, 2)
 
-            Item = Item & AcertaString(ListaBoleto.NumeroDoc, 25)
+            Item = Item & AcertaString(BoletoAtual.NumeroDoc, 25)
             Item = Item & "3"
             Item = Item & "00"
             Item = Item & "0"
@@ -272,7 +272,7 @@ Public Class RemessaSicoob
             Dim Item As String = ""
             Dim NumSeq As Integer = 1
             Dim CpfCnpjPagador As String = ""
-            RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
+            RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & BoletoAtual.NumeroDoc)
             Item = "756"
             Item = Item + AcertaNumero(Lote, 4, 0)
             Item = Item + "3"
@@ -282,16 +282,16 @@ Public Class RemessaSicoob
             Item = Item + " "
             Item = Item + "01"
             ' The same rule as for the emitter: digits only, and more than 11 means CNPJ.
-            CpfCnpjPagador = ListaBoleto.Lista_Pagador.CPF_CNPJ_Pagador.Replace(".", "").Replace("-", "").Replace("/", "").Trim
+            CpfCnpjPagador = BoletoAtual.Lista_Pagador.CPF_CNPJ_Pagador.Replace(".", "").Replace("-", "").Replace("/", "").Trim
             Item = Item + IIf(CpfCnpjPagador.Length > 11, "2", "1") ' tpinc do pagador
             Item = Item + AcertaNumero(CpfCnpjPagador, 15, 0)
-            Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Nome_Pagador, 40)
-            Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Endereco_Pagador, 40)
-            Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Bairro_Pagador, 15)
+            Item = Item + AcertaString(BoletoAtual.Lista_Pagador.Nome_Pagador, 40)
+            Item = Item + AcertaString(BoletoAtual.Lista_Pagador.Endereco_Pagador, 40)
+            Item = Item + AcertaString(BoletoAtual.Lista_Pagador.Bairro_Pagador, 15)
             ' Hyphen and dot are removed so the CEP fits the 8-digit field.
-            Item = Item + AcertaNumero(ListaBoleto.Lista_Pagador.CEP_Pagador.Replace("-", "").Replace(".", ""), 8, 0)
-            Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Cidade_Pagador, 15)
-            Item = Item + AcertaString(ListaBoleto.Lista_Pagador.Estado_Pagador, 2)
+            Item = Item + AcertaNumero(BoletoAtual.Lista_Pagador.CEP_Pagador.Replace("-", "").Replace(".", ""), 8, 0)
+            Item = Item + AcertaString(BoletoAtual.Lista_Pagador.Cidade_Pagador, 15)
+            Item = Item + AcertaString(BoletoAtual.Lista_Pagador.Estado_Pagador, 2)
             Item = Item + "0" 'Int avalista
             Item = Item + AcertaNumero(CDbl(0), 15, 0)
             Item = Item + AcertaString("", 40)
@@ -315,7 +315,7 @@ Public Class RemessaSicoob
             Dim Item As String = ""
             Dim NumSeq As Integer = 1
             Dim CpfCnpjPagador As String = ""
-            RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & ListaBoleto.NumeroDoc)
+            RaiseEvent DescricaoProcessamento("Gerando Detalhe do documento:" & BoletoAtual.NumeroDoc)
             Item = "756"
             Item = Item + AcertaNumero(Lote, 4, 0)
             Item = Item + "3"
@@ -331,19 +331,19 @@ Public Class RemessaSicoob
             Item = Item + "00000000"
             Item = Item + "000000000000000"
             'Codigo da Multa
-            Select Case ListaBoleto.CodInstrucao1
+            Select Case BoletoAtual.CodInstrucao1
                 Case "0-Isento"
                     Item = Item & "0" 'Int juros
                     Item = Item & "00000000"
                     Item = Item & AcertaNumero("0", 15, 2)
                 Case "1-Valor por dia"
                     Item = Item & "1" 'Int juros
-                    Item = Item & Format(CType(ListaBoleto.Vencimento, Date).AddDays(1), "ddMMyyyy")
-                    Item = Item & AcertaNumero(CDbl(CDec(ListaBoleto.MoraMulta)), 15, 2)
+                    Item = Item & Format(CType(BoletoAtual.Vencimento, Date).AddDays(1), "ddMMyyyy")
+                    Item = Item & AcertaNumero(CDbl(CDec(BoletoAtual.MoraMulta)), 15, 2)
                 Case "2-Taxa Mensal"
                     Item = Item & "2" 'Int juros
-                    Item = Item & Format(CType(ListaBoleto.Vencimento, Date).AddDays(1), "ddMMyyyy")
-                    Item = Item & AcertaNumero(CDbl(CDec(ListaBoleto.MoraMulta)), 15, 2)
+                    Item = Item & Format(CType(BoletoAtual.Vencimento, Date).AddDays(1), "ddMMyyyy")
+                    Item = Item & AcertaNumero(CDbl(CDec(BoletoAtual.MoraMulta)), 15, 2)
                 Case Else
                     Item = Item & "0" 'Int juros
                     Item = Item & "00000000"
@@ -438,10 +438,10 @@ Public Class RemessaSicoob
         Try
 
             RaiseEvent DescricaoProcessamento("Escrevendo Registro no Arquivo")
-            ' The folder comes from ListaBoleto, which after the loop holds the last boleto in the
+            ' The folder comes from BoletoAtual, which after the loop holds the last boleto in the
             ' list; False truncates any existing Remessa.txt, and StreamWriter writes UTF-8
             ' without a byte-order mark.
-            oArquivo = New StreamWriter(Path.Combine(ListaBoleto.Lista_Emitente.ArquivoRemessa, "Remessa.txt"), False)
+            oArquivo = New StreamWriter(Path.Combine(BoletoAtual.Lista_Emitente.ArquivoRemessa, "Remessa.txt"), False)
             LcArquivo = True
             Dim i As Integer = 0
             For i = 0 To _Lista.Count - 1
@@ -537,10 +537,10 @@ Public Class RemessaSicoob
             Dim LcArquivo As Boolean = False
             Dim LcData As String = ""
             Try
-                ' This is the path in ArquivoRemessa of the boleto last held in ListaBoleto,
+                ' This is the path in ArquivoRemessa of the boleto last held in BoletoAtual,
                 ' opened here as the file itself, whereas EscreveArquivo treats it as a folder.
-                If File.Exists(ListaBoleto.Lista_Emitente.ArquivoRemessa) Then
-                    Dim R = New StreamReader(ListaBoleto.Lista_Emitente.ArquivoRemessa)
+                If File.Exists(BoletoAtual.Lista_Emitente.ArquivoRemessa) Then
+                    Dim R = New StreamReader(BoletoAtual.Lista_Emitente.ArquivoRemessa)
                     LcArquivo = True
                     LcData = R.ReadToEnd
                     R.Close()
