@@ -275,7 +275,6 @@ Public Class BoletoItau
             DatValor = FatorVencimento(CDate(L.Vencimento))
 
             DatValor = DatValor & Util.AcertaNumero(L.ValorDocumento, 10, 2)
-            Dim Barra4 As String = DatValor
 
 
             ' Field 1 is split 5+5; fields 2 and 3 are split 5+6.
