@@ -47,7 +47,6 @@ Public Class DapperContext
 
     Private Function ObtemStringConexao() As String
 
-        Dim ip As String
 
         Try
 

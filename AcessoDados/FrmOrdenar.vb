@@ -47,7 +47,6 @@ Public Class FrmOrdenar
                 Copia = ClControle.DataSete.Copy()
                 ClControle.DataSete.Clear()
 
-                Dim Sql As String = "Select * from " + ClControle.FormAtual.Name + " order by " & aux
                 ClControle.NomeIndice = aux
                 ClControle.Inicializa("")
                 DataSet = ClControle.DataSete

@@ -117,7 +117,6 @@ Public Class FrmPesquisa   ' Esta rotina efetua a pesquisa do registro
         ' Esta rotuna efetua a pesquisa
         Dim I As Integer = 0          ' Esta variável tem a função de controle do laco da pesquisa
         Dim CampoPesquisar As String = ClControle.RetornaCampoPesquisa(CampoPesquisa.Text)
-        Dim ValorPesquisar As String = Valor.Text
         Dim AchouRegistro As Boolean = False
         Try
             If Direcao > 0 Then ' Efetua a pesquisa para frente 
