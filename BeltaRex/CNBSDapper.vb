@@ -11,7 +11,7 @@ Public Class CNBSDapper
     ''' error occurs.
     ''' </summary>
     Public Function Retorna_Descricao(_Codigo As String) As String
-        Dim arret As String = ""
+        Dim Descricao As String = ""
         Try
 
             Dim Sql As String = "Select * From tblNBS where cNBS=@Codigo"
@@ -19,7 +19,7 @@ Public Class CNBSDapper
             Dim nbs = Query(Of Object)(Sql, New With {.Codigo = _Codigo}).FirstOrDefault
 
             If nbs IsNot Nothing Then
-                arret = Convert.ToString(nbs.xNBS)
+                Descricao = Convert.ToString(nbs.xNBS)
             End If
 
 
@@ -28,6 +28,6 @@ Public Class CNBSDapper
             cerro.ErroOcorrido("BeltaRex", "CNBSDapper", ex.Message, "", "Retorna_Descricao")
         End Try
 
-        Return arret
+        Return Descricao
     End Function
 End Class
