@@ -84,12 +84,12 @@ Inherits AdoBase
         Try
             Dim query = "Select * from EMPRESA"
 
-            Dim sourceBLL As IEnumerable(Of Object)
+            Dim Registros As IEnumerable(Of Object)
             ' Running under _trans lets the read see changes still uncommitted in that
             ' transaction. buffered:=True loads every row before mapping starts.
-            sourceBLL = Dapper.SqlMapper.Query(Of Object)(_conn, query, transaction:=_trans, buffered:=True)
+            Registros = Dapper.SqlMapper.Query(Of Object)(_conn, query, transaction:=_trans, buffered:=True)
 
-            Dim sqlQueryResult As List(Of Object) = sourceBLL.ToList()
+            Dim sqlQueryResult As List(Of Object) = Registros.ToList()
             Lista = CriaLista(sqlQueryResult)
         Catch ex As Exception
             ' Failure returns Nothing rather than an empty list.

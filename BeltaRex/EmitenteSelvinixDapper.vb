@@ -88,13 +88,13 @@ Public Class EmitenteSelvinixDapper
 		Try
 				Dim query As String = "Select * from empresa"
 
-				Dim sourceBLL As IEnumerable(Of Object)
+				Dim Registros As IEnumerable(Of Object)
 
 				' buffered:=True reads the whole result before mapping. The query runs
 				' inside trans, so it sees that transaction's uncommitted changes.
-				sourceBLL = Dapper.SqlMapper.Query(Of Object)(cnn, query, Nothing, trans, buffered:=True)
+				Registros = Dapper.SqlMapper.Query(Of Object)(cnn, query, Nothing, trans, buffered:=True)
 
-				Dim sqlQueryResult As List(Of Object) = sourceBLL.ToList()
+				Dim sqlQueryResult As List(Of Object) = Registros.ToList()
 				Lista = CriaLista(sqlQueryResult)
 		Catch ex As Exception
 			 ' Callers must handle Nothing on failure.
