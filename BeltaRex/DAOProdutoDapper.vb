@@ -161,12 +161,12 @@ Public Class DAOProdutoDapper
 
             ' The full product list is loaded on every call, so the cost grows with the product
             ' table.
-            Dim Listrodutos As List(Of Produto) = PesquisaProdutos_Todos()
+            Dim ListaProdutos As List(Of Produto) = PesquisaProdutos_Todos()
             Dim i As Integer
 
-            For i = 0 To Listrodutos.Count - 1
+            For i = 0 To ListaProdutos.Count - 1
 
-                If Listrodutos(i).Codigo = CLng(TxCodigo.Text) Then
+                If ListaProdutos(i).Codigo = CLng(TxCodigo.Text) Then
 
                     ' SelectedValue is only set for a code found in the list, so the combo is
                     ' never asked to select a value it does not hold.
@@ -198,13 +198,13 @@ Public Class DAOProdutoDapper
     Public Sub Abre_Form_Pesquisa_Produto(NomeProduto As String, TxtCodigo As TextBox, TxtNome As TextBox, ListProduto As List(Of Produto))
         Try
 
-            Dim FirmPesquisa As New FRMPesquisaProduto()
-            FirmPesquisa.Nome_Busca.Text = NomeProduto
+            Dim FrmPesquisa As New FRMPesquisaProduto()
+            FrmPesquisa.Nome_Busca.Text = NomeProduto
 
-            FirmPesquisa.inicializa(TxtCodigo, TxtNome)
+            FrmPesquisa.inicializa(TxtCodigo, TxtNome)
             ' ShowDialog is modal, so this method returns only after the search window is closed.
-            FirmPesquisa.ShowDialog()
-            FirmPesquisa.Dispose()
+            FrmPesquisa.ShowDialog()
+            FrmPesquisa.Dispose()
 
         Catch ex As Exception
             Dim objetoerro = TratamentoErro.IniciaControleErro()
