@@ -162,9 +162,7 @@ Public Class DAONotaFiscalDapper
 
     Public Function Pesquisa_Periodo_Emissao(ByVal DataI As Date, ByVal DataF As Date) As List(Of Percistencia.NotaFiscal)
 
-        Dim Lista As List(Of Percistencia.NotaFiscal) = FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Pesquisa_Periodo_Emissao(DataI, DataF)
-
-        Return Lista
+        Return FabricaNotaFiscalDapper.CriaNotaFiscal(Me._conn, _trans).Pesquisa_Periodo_Emissao(DataI, DataF)
     End Function
     Public Function Busca_Dados_Nota(ByVal Codigo_Nota As Long, Optional ByVal NumeroNF As String = "") As List(Of NotaFiscalDados)
         Dim Vitens As New List(Of NotaFiscalDados)

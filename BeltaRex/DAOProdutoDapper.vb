@@ -95,9 +95,7 @@ Public Class DAOProdutoDapper
     Public Function PesquisaProdutos_Codigo(Codigo As Long) As List(Of Produto)
 
         Dim Produtos = FabricaProdutosDapper.CriaProdutos(Me._conn, Me._trans)
-        Dim Listaproduto = Produtos.PesquisaProduto_Codigo(Codigo)
-
-        Return Listaproduto
+        Return Produtos.PesquisaProduto_Codigo(Codigo)
 
     End Function
     Public Sub CarregaComboProduto(ByRef Cb As ComboBox)
