@@ -724,36 +724,36 @@ Public Class ClienteFenroTro
                 sUsql = sUsql & " From alid001(nolock)"
             End If
 
-            Dim ComplemnetoDaPesquisa As String = ""
+            Dim ComplementoDaPesquisa As String = ""
             ' A non-numeric IdCliente makes CLng throw, so the method returns an empty list.
             If IdCliente.Length > 0 AndAlso CLng(IdCliente) > 0 Then
-                ComplemnetoDaPesquisa = "CODIGO=" & IdCliente.ToString
+                ComplementoDaPesquisa = "CODIGO=" & IdCliente.ToString
             End If
             If Nome.Length > 0 Then
-                If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
-                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " RAZAOSOC like '" & If(QualquerParte, "%", "") & TrataAspas(Nome) & "%'"
+                If ComplementoDaPesquisa.Length > 0 Then ComplementoDaPesquisa = ComplementoDaPesquisa & " and "
+                ComplementoDaPesquisa = ComplementoDaPesquisa & " RAZAOSOC like '" & If(QualquerParte, "%", "") & TrataAspas(Nome) & "%'"
             End If
             If Cidade.Length > 0 Then
-                If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
-                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " Cidade='" & TrataAspas(Cidade) & "'"
+                If ComplementoDaPesquisa.Length > 0 Then ComplementoDaPesquisa = ComplementoDaPesquisa & " and "
+                ComplementoDaPesquisa = ComplementoDaPesquisa & " Cidade='" & TrataAspas(Cidade) & "'"
             End If
             If Cnpj.Length > 0 Then
-                If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
-                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " CGC='" & TrataAspas(Cnpj) & "'"
+                If ComplementoDaPesquisa.Length > 0 Then ComplementoDaPesquisa = ComplementoDaPesquisa & " and "
+                ComplementoDaPesquisa = ComplementoDaPesquisa & " CGC='" & TrataAspas(Cnpj) & "'"
             End If
             If CPF.Length > 0 Then
-                If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
-                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " cpf='" & TrataAspas(CPF) & "'"
+                If ComplementoDaPesquisa.Length > 0 Then ComplementoDaPesquisa = ComplementoDaPesquisa & " and "
+                ComplementoDaPesquisa = ComplementoDaPesquisa & " cpf='" & TrataAspas(CPF) & "'"
             End If
             If Bairro.Length > 0 Then
-                If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
-                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " Bairro='" & TrataAspas(Bairro) & "'"
+                If ComplementoDaPesquisa.Length > 0 Then ComplementoDaPesquisa = ComplementoDaPesquisa & " and "
+                ComplementoDaPesquisa = ComplementoDaPesquisa & " Bairro='" & TrataAspas(Bairro) & "'"
             End If
             If Fantasia.Length > 0 Then
-                If ComplemnetoDaPesquisa.Length > 0 Then ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " and "
-                ComplemnetoDaPesquisa = ComplemnetoDaPesquisa & " Fantasia='" & TrataAspas(Fantasia) & "'"
+                If ComplementoDaPesquisa.Length > 0 Then ComplementoDaPesquisa = ComplementoDaPesquisa & " and "
+                ComplementoDaPesquisa = ComplementoDaPesquisa & " Fantasia='" & TrataAspas(Fantasia) & "'"
             End If
-            If (ComplemnetoDaPesquisa.Length > 0) Then sUsql = sUsql & " where " & ComplemnetoDaPesquisa
+            If (ComplementoDaPesquisa.Length > 0) Then sUsql = sUsql & " where " & ComplementoDaPesquisa
             ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto)
             ClAcesso.SistemaImplementado = IIf(UtilNFe.Gl_SistemaImplementado IsNot Nothing, UtilNFe.Gl_SistemaImplementado, AcessoDados.Utilitarios.SistemaImplementado)
