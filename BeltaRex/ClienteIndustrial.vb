@@ -238,7 +238,7 @@ Partial Public Class ClienteIndustrial
             InciciaAcessoBase()
 
             If Codigo > 0 Then
-                stSql = "Select * from cidade where codigo=" & CStr(Codigo)
+                stSql = "Select * from cidade where codigo=" & Codigo
             Else
                 stSql = "Select * from cidade "
             End If
