@@ -35,7 +35,7 @@ Public Class ArquivoFenravan
 
     Public Function Incluir(ByVal ArquivoXML As Percistencia.ArquivoXML) As Boolean Implements IArquivoXml.Incluir
         Dim Retorno As Boolean = False
-        Dim ErroLocal As String = ""
+        Dim Sql As String = ""
         Dim strS As String
         Dim qtdregAfetado As Integer = 0
         Dim ByteArquivo() As Byte
@@ -83,8 +83,8 @@ Public Class ArquivoFenravan
                 End If
             Catch ex As Exception
                 ' Only a failure while disposing the connection is logged here.
-                Dim controleErrof As New ControleErro
-                controleErrof.ErroOcorrido("BeltaRex", "ArquivoFenravan", ex.Message, ErroLocal, "Incluir")
+                Dim cErro As New ControleErro
+                cErro.ErroOcorrido("BeltaRex", "ArquivoFenravan", ex.Message, Sql, "Incluir")
                 Retorno = False
             End Try
         End Try
@@ -98,7 +98,7 @@ Public Class ArquivoFenravan
     Public Function Recuperar(ByVal DataI As String, ByVal DataF As String, ByVal NumeroNF As String, ByVal Operacao As Percistencia.TipoServico, ByVal Chave As String, ByVal InOperacao As String) As List(Of Percistencia.ArquivoXML) Implements IArquivoXml.Recuperar
         Dim ArquivoXMLs As New List(Of Percistencia.ArquivoXML)
         Dim ArquivoXML As Percistencia.ArquivoXML
-        Dim ErroLocal As String = ""
+        Dim Sql As String = ""
         Dim Where As String
 
         Try
@@ -106,7 +106,7 @@ Public Class ArquivoFenravan
             ClAcesso = AcessoDadosST.GetClasseConexao()
             ClAcesso.NomeProjeto = UtilNFe.Gl_NomeProjeto
 
-            ErroLocal = "Select * From ArquivoXML" & _Sigla
+            Sql = "Select * From ArquivoXML" & _Sigla
 
             ' Applied only when both dates are given. Between includes both ends, and the literals
             ' use the yyyyMMdd form.
@@ -159,11 +159,11 @@ Public Class ArquivoFenravan
             End If
 
             If Where.Length > 0 Then
-                ErroLocal += Where
+                Sql += Where
             End If
 
-            ' ErroLocal holds the full query, so a logged disposal error shows the SQL that ran.
-            Using dr As IDataReader = ClAcesso.ObtemDataRead(ErroLocal)
+            ' Sql holds the full query, so a logged disposal error shows the SQL that ran.
+            Using dr As IDataReader = ClAcesso.ObtemDataRead(Sql)
                 ArquivoXML = New Percistencia.ArquivoXML
                 Dim Codificacao As Encoding = Encoding.UTF8
                 While dr.Read
@@ -188,8 +188,8 @@ Public Class ArquivoFenravan
                     ClAcesso.Dispose()
                 End If
             Catch ex As Exception
-                Dim controleErrof As New ControleErro
-                controleErrof.ErroOcorrido("BeltaRex", "AdoArquivoXML", ex.Message, ErroLocal, "Recuperar")
+                Dim cErro As New ControleErro
+                cErro.ErroOcorrido("BeltaRex", "AdoArquivoXML", ex.Message, Sql, "Recuperar")
             End Try
         End Try
         Return ArquivoXMLs
@@ -201,7 +201,7 @@ Public Class ArquivoFenravan
     ''' </summary>
     Public Function Alterar(ByVal ArquivoXML As Percistencia.ArquivoXML) As Boolean Implements IArquivoXml.Alterar
         Dim Retorno As Boolean = False
-        Dim ErroLocal As String = ""
+        Dim Sql As String = ""
         Dim strS As String
         Dim qtdregAfetado As Integer = 0
 
@@ -252,8 +252,8 @@ Public Class ArquivoFenravan
                     ClAcesso.Dispose()
                 End If
             Catch ex As Exception
-                Dim controleErrof As New ControleErro
-                controleErrof.ErroOcorrido("BeltaRex", "ArquivoFenravan", ex.Message, ErroLocal, "Incluir")
+                Dim cErro As New ControleErro
+                cErro.ErroOcorrido("BeltaRex", "ArquivoFenravan", ex.Message, Sql, "Incluir")
                 Retorno = False
             End Try
 
@@ -266,23 +266,23 @@ Public Class ArquivoFenravan
     ''' text. Every text value has its single quotes doubled before being put into the SQL.
     ''' </summary>
     Public Function Salva_Historico(ByVal ArquivoXML As Percistencia.ArquivoXML) As Boolean Implements IArquivoXml.Salva_Historico
-        Dim retornof As Boolean = False
-        Dim ErroLocal As String = ""
+        Dim Retorno As Boolean = False
+        Dim Sql As String = ""
         Try
             ClAcesso = AcessoDadosST.GetClasseConexao()
             ClAcesso.NomeProjeto = UtilNFe.Gl_NomeProjeto
-            ErroLocal = "Insert Into HistoricoNFE(data,nf,chave,Retorno,Cliente,TipoNota"
-            ErroLocal += ")values("
+            Sql = "Insert Into HistoricoNFE(data,nf,chave,Retorno,Cliente,TipoNota"
+            Sql += ")values("
             ' Date written as yyyy-MM-dd text.
-            ErroLocal += "'" & Format(CDate(ArquivoXML.Data), "yyyy-MM-dd") & "',"  'data,
-            ErroLocal += "'" & ArquivoXML.NumeroNF.Replace("'", "''") & "',"
-            ErroLocal += "'" & ArquivoXML.ChaveAcesso.Replace("'", "''") & "',"
-            ErroLocal += "'" & ArquivoXML.Arquivo.Replace("'", "''") & "',"
-            ErroLocal += "'" & "NFC-e" & "',"
-            ErroLocal += "'" & ArquivoXML.TipoNota.Replace("'", "''") & "')"
+            Sql += "'" & Format(CDate(ArquivoXML.Data), "yyyy-MM-dd") & "',"  'data,
+            Sql += "'" & ArquivoXML.NumeroNF.Replace("'", "''") & "',"
+            Sql += "'" & ArquivoXML.ChaveAcesso.Replace("'", "''") & "',"
+            Sql += "'" & ArquivoXML.Arquivo.Replace("'", "''") & "',"
+            Sql += "'" & "NFC-e" & "',"
+            Sql += "'" & ArquivoXML.TipoNota.Replace("'", "''") & "')"
 
-            If ClAcesso.ExecutaSql(ErroLocal) > 0 Then
-                retornof = True
+            If ClAcesso.ExecutaSql(Sql) > 0 Then
+                Retorno = True
             End If
 
         Catch EX As Exception
@@ -292,13 +292,13 @@ Public Class ArquivoFenravan
                     ClAcesso.Dispose()
                 End If
             Catch ex As Exception
-                Dim controleErrof As New ControleErro
-                controleErrof.ErroOcorrido("BeltaRex", "ArquivoFenravan", ex.Message, ErroLocal, "Salva_Historico")
-                retornof = False
+                Dim cErro As New ControleErro
+                cErro.ErroOcorrido("BeltaRex", "ArquivoFenravan", ex.Message, Sql, "Salva_Historico")
+                Retorno = False
             End Try
 
         End Try
-        Return retornof
+        Return Retorno
     End Function
 
     ''' <summary>
