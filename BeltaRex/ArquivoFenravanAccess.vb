@@ -148,13 +148,13 @@ Public Class ArquivoFenravanAccess
                     Comando.Parameters.Add(itparam)
                 Next
                 Using dr As OleDbDataReader = Comando.ExecuteReader()
-                    Dim _Encodig As System.Text.Encoding = System.Text.Encoding.UTF8
+                    Dim Codificacao As System.Text.Encoding = System.Text.Encoding.UTF8
                     Do While dr.Read
                         Dim Arquivos As New Percistencia.ArquivoXML
                         Arquivos.ID = If(IsDBNull(dr("codigo")), 0, Convert.ToInt32(dr("codigo")))
                         If IsDBNull(dr("Arquivo")) = False Then
                             Dim bData() As Byte = CType(dr("Arquivo"), Byte())
-                            Arquivos.Arquivo = _Encodig.GetString(bData)
+                            Arquivos.Arquivo = Codificacao.GetString(bData)
                         Else
                             Arquivos.Arquivo = ""
                         End If
