@@ -59,7 +59,7 @@ Partial Public Class ClienteIndustrial
         Dim StEstadoUf As String
         Dim StEstadoCodIBGE As String
         Dim ix As Integer
-        Dim InUltimo As Integer
+        Dim InCidade As Integer
         Dim StNovoCod As String
         Dim BlEncontrou As Boolean
         Try
@@ -103,11 +103,11 @@ Partial Public Class ClienteIndustrial
                 StCidadeCod = ""
 
                 'Percorre Lista de Cidade do Selvinix
-                For InUltimo = 0 To ListaStCidade.Count - 1
+                For InCidade = 0 To ListaStCidade.Count - 1
                     ' Cities are matched on name and estado (or a cidade with no estado yet). The
                     ' first cidade that matches takes the IBGE codes.
-                    If Util.SemAcentos(StCidadeMunicipio).Equals(Util.SemAcentos(ListaStCidade(InUltimo).Nome)) AndAlso (ListaStCidade(InUltimo).Estado & "" = "" OrElse ListaStCidade(InUltimo).Estado.ToUpper = DrMunicipio.Tables(0).Rows(ix)("Unidade Federativa").ToString.ToUpper) Then
-                        StCidadeCod = ListaStCidade(InUltimo).Cod.ToString
+                    If Util.SemAcentos(StCidadeMunicipio).Equals(Util.SemAcentos(ListaStCidade(InCidade).Nome)) AndAlso (ListaStCidade(InCidade).Estado & "" = "" OrElse ListaStCidade(InCidade).Estado.ToUpper = DrMunicipio.Tables(0).Rows(ix)("Unidade Federativa").ToString.ToUpper) Then
+                        StCidadeCod = ListaStCidade(InCidade).Cod.ToString
                         BlEncontrou = True
                         Exit For
                     End If
