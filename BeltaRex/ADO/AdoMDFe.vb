@@ -438,7 +438,7 @@ Public Class AdoMDFe
     ''' no filters every manifest is returned.
     ''' </summary>
     Public Function Pesquisar_Cabecalho_MDFe(NumeroNF As Integer, EmissaoI As String, EmissaoF As String) As List(Of NotaFiscal_MDFe)
-        Dim ListComposite As New List(Of NotaFiscal_MDFe)
+        Dim Lista As New List(Of NotaFiscal_MDFe)
         Try
             Dim Sql As String = ""
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
@@ -496,24 +496,24 @@ Public Class AdoMDFe
                 Item.ValorTotal = CDec(Reader("ValorTotal"))
                 Item.CidadeDestino = Reader("CidadeDestino").ToString
 
-                ListComposite.Add(Item)
+                Lista.Add(Item)
 
             End While
             Reader.Close()
             End Using
             ' Sorted by manifest number in descending order, highest first.
-            ListComposite.Sort(Function(P1, P2) (P2.NumeroNF.CompareTo(P1.NumeroNF)))
+            Lista.Sort(Function(P1, P2) (P2.NumeroNF.CompareTo(P1.NumeroNF)))
         Catch ex As Exception
 
         End Try
-        Return ListComposite
+        Return Lista
     End Function
     ''' <summary>
     ''' Loads every column. Id and NumeroNF filter only when greater than zero, and all given
     ''' filters are combined with AND.
     ''' </summary>
     Public Function Pesquisar_MDFe_Completo(Id As Integer, NumeroNF As Integer, EmissaoI As String, EmissaoF As String) As List(Of NotaFiscal_MDFe)
-        Dim ListComposite As New List(Of NotaFiscal_MDFe)
+        Dim Lista As New List(Of NotaFiscal_MDFe)
         Try
             Dim Sql As String = ""
             ClAcesso = AcessoDadosST.GetClasseConexao(False)
@@ -632,7 +632,7 @@ Public Class AdoMDFe
                 Item.Informacao_Pagamento.indPag = If(Reader("indPag").ToString, "")
                 Item.Informacao_Pagamento.vContrato = CDec(Reader("vContrato"))
 
-                ListComposite.Add(Item)
+                Lista.Add(Item)
 
             End While
             Reader.Close()
@@ -641,10 +641,10 @@ Public Class AdoMDFe
         Catch ex As Exception
 
         End Try
-        Return ListComposite
+        Return Lista
     End Function
     Public Function Pesquisar_MDFe_Referenciado(IdMDFe As Integer) As List(Of NFe)
-        Dim ListComposite As New List(Of NFe)
+        Dim Lista As New List(Of NFe)
         Try
             Dim Sql As String = ""
             Sql = "select * From tblMDFe_NFeReferencia where IdMDFE=" & IdMDFe
@@ -663,17 +663,17 @@ Public Class AdoMDFe
                 Item.Cidade = Reader("Cidade").ToString
                 Item.UF = (Reader("UF").ToString)
                 Item.ValorTotal = CDec(Reader("Valor"))
-                ListComposite.Add(Item)
+                Lista.Add(Item)
             End While
             Reader.Close()
             ' Sorted by Id in ascending order, which matches the order in which the references
             ' were inserted.
-            ListComposite.Sort(Function(P1, P2) (P1.Id.CompareTo(P2.Id)))
+            Lista.Sort(Function(P1, P2) (P1.Id.CompareTo(P2.Id)))
 
         Catch ex As Exception
 
         End Try
-        Return ListComposite
+        Return Lista
     End Function
     Public Function Atualiza_Encerramento_MDFe(Id As Integer, Protocolo As String, DataAutorizacao As String) As Boolean
         Dim Retorno As Boolean = False
@@ -729,7 +729,7 @@ Public Class AdoMDFe
     End Function
 
     Public Function Lista_Propritario() As List(Of ProprietarioMDFe)
-        Dim ListComposite As New List(Of ProprietarioMDFe)
+        Dim Lista As New List(Of ProprietarioMDFe)
         Try
 
             ' This blank entry is added before the rows are read. It stays first after the sort
@@ -741,7 +741,7 @@ Public Class AdoMDFe
             Item.IE = ""
             Item.RNTRC = ""
 
-            ListComposite.Add(Item)
+            Lista.Add(Item)
 
             Dim sql As String = ""
             sql = "Select Nome_Proprietario_Veiculo,CNPJ_CPF_Propietario_Veiculo,IE_Propietario_Veiculo,RNTRC_propietario_Veiculo"
@@ -763,18 +763,18 @@ Public Class AdoMDFe
                 Item.CPF = Reader("CNPJ_CPF_Propietario_Veiculo").ToString
                 Item.IE = Reader("IE_Propietario_Veiculo").ToString
                 Item.RNTRC = Reader("RNTRC_propietario_Veiculo").ToString
-                ListComposite.Add(Item)
+                Lista.Add(Item)
             End While
             Reader.Close()
-            ListComposite.Sort(Function(P1, P2) (P1.Nome.CompareTo(P2.Nome)))
+            Lista.Sort(Function(P1, P2) (P1.Nome.CompareTo(P2.Nome)))
 
         Catch ex As Exception
 
         End Try
-        Return ListComposite
+        Return Lista
     End Function
     Public Function Lista_Funcionario() As List(Of FuncionarioMDFe)
-        Dim ListComposite As New List(Of FuncionarioMDFe)
+        Dim Lista As New List(Of FuncionarioMDFe)
         Try
 
             ' A blank driver entry is added first. It stays first after the sort because the query
@@ -782,7 +782,7 @@ Public Class AdoMDFe
             Dim Item As New FuncionarioMDFe
             Item.Nome = ""
             Item.CPF = ""
-            ListComposite.Add(Item)
+            Lista.Add(Item)
 
             Dim sql As String = ""
             sql = "Select Motorista_Veiculo,CPF_Motorista_Veiculo"
@@ -800,15 +800,15 @@ Public Class AdoMDFe
                 Item = New FuncionarioMDFe
                 Item.Nome = Reader("Motorista_Veiculo").ToString
                 Item.CPF = Reader("CPF_Motorista_Veiculo").ToString
-                ListComposite.Add(Item)
+                Lista.Add(Item)
             End While
             Reader.Close()
-            ListComposite.Sort(Function(P1, P2) (P1.Nome.CompareTo(P2.Nome)))
+            Lista.Sort(Function(P1, P2) (P1.Nome.CompareTo(P2.Nome)))
 
         Catch ex As Exception
 
         End Try
-        Return ListComposite
+        Return Lista
     End Function
 End Class
 End Namespace
