@@ -263,7 +263,6 @@ Public Class CabecalhoNFeDapper
     ''' are.
     ''' </summary>
     Public Function Atualiza_Cabecalho_Evento(Id As Integer, Arquivo As String, NumeroNF As String) As Boolean
-        Dim Linhas As Integer
         Dim Sql As String
         Dim Parametros As Object
 
@@ -272,9 +271,7 @@ Public Class CabecalhoNFeDapper
         Sql = "Update CabecalhoNFe set NumeroNF=@NumeroNF,Arquivo=@Arquivo where Id=@Id"
         Parametros = New With {.NumeroNF = NumeroNF, .Arquivo = arquivobyte, .Id = Id}
 
-        Linhas = Execute(Sql, Parametros)
-
-        Return Linhas
+        Return Execute(Sql, Parametros)
 
     End Function
 

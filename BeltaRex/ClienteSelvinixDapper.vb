@@ -202,8 +202,7 @@ Public Class ClienteSelvinixDapper
     ''' Always returns an empty list, whatever Codigo is.
     ''' </summary>
     Public Function PesquisaCliente_CodigoUsuario(Codigo As String) As List(Of Percistencia.Cliente) Implements Icliente.PesquisaCliente_CodigoUsuario
-        Dim saida As New List(Of Cliente)
-        Return saida
+        Return New List(Of Cliente)
     End Function
     Public Function PesquisaCliente_Nome(Nome As String) As List(Of Percistencia.Cliente) Implements Icliente.PesquisaCliente_Nome
         Dim lista As New List(Of Cliente)

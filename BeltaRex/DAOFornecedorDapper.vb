@@ -268,8 +268,7 @@ Public Class FornecedorlidisDapper
     End Function
 
     Public Function PesquisaFornecedor_Transportadora(Optional Codigo As Integer = 0, Optional Nome As String = "") As List(Of fornecedor) Implements IFornecedor.PesquisaFornecedor_Transportadora
-        Dim result As New List(Of fornecedor)
-        Return result
+        Return New List(Of fornecedor)
 
 
     End Function
@@ -518,8 +517,7 @@ Public Class FornecedorIndustrialDapper
         Return result
     End Function
     Public Function PesquisaFornecedor_Transportadora(Optional Codigo As Integer = 0, Optional Nome As String = "") As List(Of fornecedor) Implements IFornecedor.PesquisaFornecedor_Transportadora
-        Dim result As New List(Of fornecedor)
-        Return result
+        Return New List(Of fornecedor)
     End Function
 
 End Class
