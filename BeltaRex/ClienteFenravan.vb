@@ -556,7 +556,7 @@ Public Class ClienteFenravan
         End Using
     End Function
     Public Function Alterar(ByVal cliente As Cliente) As Boolean Implements Icliente.Alterar
-        Dim AlteraTitulos As Boolean
+        Dim AlterarClientes As Boolean
         Try
             Dim Sql As String = ""
             Dim Retorno As Boolean = False
@@ -611,7 +611,7 @@ Public Class ClienteFenravan
                     Retorno = True
                 End If
             End Using
-            AlteraTitulos = Retorno
+            AlterarClientes = Retorno
         Catch ex As Exception
             Dim Tratamento As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim Ln() As String = Split(ex.ToString.ToUpper, "LINE")
@@ -622,7 +622,7 @@ Public Class ClienteFenravan
             If ClAcesso IsNot Nothing Then ClAcesso.Dispose()
             ClAcesso = Nothing
         End Try
-        Return AlteraTitulos
+        Return AlterarClientes
     End Function
     Public Function Incluir(ByVal cliente As Cliente) As Boolean Implements Icliente.Incluir
         Dim IncluirClientes As Boolean
