@@ -546,7 +546,7 @@ Public Class ADOCabecalhoNFe
     ''' row, the column is DBNull, or the query fails.
     ''' </summary>
     Function Retorna_XML(Id As Integer, Optional _Sigla As String = "") As String
-        Dim ByteDados As String = ""
+        Dim TextoXml As String = ""
         Try
             Me.ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
             Me.ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, Utilitarios.NomeProjeto))
@@ -559,7 +559,7 @@ Public Class ADOCabecalhoNFe
             Using dr As IDataReader = Me.ClAcesso.ObtemDataRead(StrSql, False)
                 Dim Enc As Text.Encoding = Text.Encoding.UTF8
                 While dr.Read
-                    ByteDados = Enc.GetString(CType(dr.Item("Arquivo"), Byte()))
+                    TextoXml = Enc.GetString(CType(dr.Item("Arquivo"), Byte()))
                 End While
             End Using
 
@@ -574,7 +574,7 @@ Public Class ADOCabecalhoNFe
                 obj.ErroOcorrido("BeltaRex", "ADOCabecalhoNFe", ex.Message, StrSql, "Retorna_XML")
             End Try
         End Try
-        Return ByteDados
+        Return TextoXml
     End Function
 
 End Class
