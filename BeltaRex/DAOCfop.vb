@@ -33,13 +33,13 @@ Public Class DAOCfop
         Dim qryAutoComp = String.Format(" SELECT CF.id idCFOP,CD.ID IdCodigo,CF.CodigoCFOP CodigoCFOP,CD.nome Natureza , CF.NOME  FROM cfop CF " &
                                         " INNER JOIN cstcsosn CD ON CD.id = CF.idCSTCSOSN" &
                                         " WHERE CF.qtdBase=1 AND CD.Idempresa = (?_empresa) ORDER BY CD.convencao,CF.NOME")
-        Dim lcParamentro As DBParameter
+        Dim lcParametro As DBParameter
 
 
-        lcParamentro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
+        lcParametro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
 
 
-        Return SQLConn.Consulta(Of Cfop)(qryAutoComp, lcParamentro)
+        Return SQLConn.Consulta(Of Cfop)(qryAutoComp, lcParametro)
 
     End Function
 

@@ -30,14 +30,14 @@ Public Class DAODepartamento
 
 
         Dim qryAutoComp = String.Format("SELECT * FROM departamento WHERE Idempresa =(?_empresa) AND nome LIKE ?_conteudo ORDER BY nome")
-        Dim lcParamentro As DBParameter
+        Dim lcParametro As DBParameter
 
 
         Dim lcEmpresa As New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
-        lcParamentro = New DBParameter("?_conteudo", DbType.String, "%" & nomeDepartamento & "%")
+        lcParametro = New DBParameter("?_conteudo", DbType.String, "%" & nomeDepartamento & "%")
 
 
-        Return SQLConn.Consulta(Of Departamento)(qryAutoComp, lcEmpresa, lcParamentro)
+        Return SQLConn.Consulta(Of Departamento)(qryAutoComp, lcEmpresa, lcParametro)
     End Function
 
 

@@ -29,14 +29,14 @@ Public Class DAOFunc
 
 
         Dim qryAutoComp = String.Format("SELECT * FROM func WHERE Idempresa =(?_empresa) AND nome LIKE ?_conteudo ORDER BY nome")
-        Dim lcParamentro As DBParameter
+        Dim lcParametro As DBParameter
 
 
         Dim lcEmpresa As New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
-        lcParamentro = New DBParameter("?_conteudo", DbType.String, "%" & nomeFunc & "%")
+        lcParametro = New DBParameter("?_conteudo", DbType.String, "%" & nomeFunc & "%")
 
 
-        Return SQLConn.Consulta(Of Func)(qryAutoComp, lcEmpresa, lcParamentro)
+        Return SQLConn.Consulta(Of Func)(qryAutoComp, lcEmpresa, lcParametro)
     End Function
 
 End Class

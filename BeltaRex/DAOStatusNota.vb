@@ -25,9 +25,9 @@ Public Class DAOStatusNota
 
     Private Function BuscaComSQlDireto() As List(Of StatusNota)
         Dim qryAutoComp = String.Format("SELECT * from statusnota")
-        Dim lcParamentro As DBParameter
-        lcParamentro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
-        Return SQLConn.Consulta(Of StatusNota)(qryAutoComp, lcParamentro)
+        Dim lcParametro As DBParameter
+        lcParametro = New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
+        Return SQLConn.Consulta(Of StatusNota)(qryAutoComp, lcParametro)
     End Function
 
 End Class

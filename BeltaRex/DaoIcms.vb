@@ -26,14 +26,14 @@ Public Class DaoIcms
 
 
         Dim qryAutoComp = String.Format("SELECT * from icms where uf = ?_uf and IdEmpresa = ?_empresa")
-        Dim lcParamentro As DBParameter
+        Dim lcParametro As DBParameter
 
 
         Dim lcEmpresa As New DBParameter("?_empresa", System.Data.DbType.Int64, _IdEmpresa)
-        lcParamentro = New DBParameter("?_uf", System.Data.DbType.String, ufSelecionada)
+        lcParametro = New DBParameter("?_uf", System.Data.DbType.String, ufSelecionada)
 
 
-        Return SQLConn.Consulta(Of Icms)(qryAutoComp, lcEmpresa, lcParamentro)
+        Return SQLConn.Consulta(Of Icms)(qryAutoComp, lcEmpresa, lcParametro)
     End Function
 
 
