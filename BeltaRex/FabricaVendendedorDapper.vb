@@ -2,10 +2,10 @@ Imports System.Data
 
 Public Class FabricaVendendedorDapper
     ''' <summary>
-    ''' No branch assigns venddor, so every system name, listed or unknown, gets Nothing.
+    ''' No branch assigns Vendedor, so every system name, listed or unknown, gets Nothing.
     ''' </summary>
     Public Shared Function CriaVendedor(Optional conn As IDbConnection = Nothing, Optional transaction As IDbTransaction = Nothing) As IVendedor
-        Dim venddor As IVendedor = Nothing
+        Dim Vendedor As IVendedor = Nothing
         Select Case Gl_SistemaImplementado.ToUpper
             Case "SELVINIX"
             Case "FENRAVAN"
@@ -14,7 +14,7 @@ Public Class FabricaVendendedorDapper
             Case "AUTOPECAS"
             Case "FENROTRO"
         End Select
-        Return venddor
+        Return Vendedor
     End Function
 
 End Class

@@ -51,9 +51,9 @@ Public Class ImpostosFenravan
         Using conn As New OleDbConnection(StrConnection)
             conn.Open()
             ' Use the GetSchema method to get the schema information for the table.
-            Dim Infoes As DataTable = conn.GetSchema("Tables")
+            Dim Tabelas As DataTable = conn.GetSchema("Tables")
 
-            For Each row As DataRow In Infoes.Rows
+            For Each row As DataRow In Tabelas.Rows
                 Dim tableName As String = row("TABLE_NAME").ToString
                 Dim tableType As String = row("TABLE_TYPE").ToString
 

@@ -445,7 +445,7 @@ Public Class MDFeDapper
     Public Function Pesquisar_Cabecalho_MDFe(NumeroNF As Integer, EmissaoI As String, EmissaoF As String) As List(Of BeltaRex.Percistencia.NotaFiscal_MDFe)
         Dim Lista As New List(Of NotaFiscal_MDFe)
         Try
-            Dim Slq As String = "select Id,MDFe,Emissao,Status,ChaveAcesso,CidadeDestino,ValorTotal From tblMDFe"
+            Dim Sql As String = "select Id,MDFe,Emissao,Status,ChaveAcesso,CidadeDestino,ValorTotal From tblMDFe"
             Dim where As String = ""
 
             Dim Parametros As New DynamicParameters
@@ -473,9 +473,9 @@ Public Class MDFeDapper
                 Parametros.Add("EmissaoF", Format(CDate(EmissaoF), "yyyy-MM-dd"))
             End If
 
-            Slq &= where
+            Sql &= where
 
-            Dim Dados = Query(Of Object)(Slq, Parametros)
+            Dim Dados = Query(Of Object)(Sql, Parametros)
 
             ' Dapper returns untyped rows as objects that implement IDictionary(Of String,
             ' Object), so columns are read by name.
@@ -510,7 +510,7 @@ Public Class MDFeDapper
     Public Function Pesquisar_MDFe_Completo(Id As Integer, NumeroNF As Integer, EmissaoI As String, EmissaoF As String) As List(Of BeltaRex.Percistencia.NotaFiscal_MDFe)
         Dim Lista As New List(Of NotaFiscal_MDFe)
         Try
-            Dim Slq As String = "select * From tblMDFe "
+            Dim Sql As String = "select * From tblMDFe "
             Dim where As String = ""
 
             Dim Parametros As New DynamicParameters
@@ -546,9 +546,9 @@ Public Class MDFeDapper
                 Parametros.Add("EmissaoF", Format(CDate(EmissaoF), "yyyy-MM-dd"))
             End If
 
-            Slq &= where
+            Sql &= where
 
-            Dim Dados = Query(Of Object)(Slq, Parametros)
+            Dim Dados = Query(Of Object)(Sql, Parametros)
 
             For Each row As IDictionary(Of String, Object) In Dados
 
@@ -630,8 +630,8 @@ Public Class MDFeDapper
 
         Dim Lista As New List(Of BeltaRex.Percistencia.NFe)
         Try
-            Dim Slq As String = "select * From tblMDFe_NFeReferencia where IdMDFE=@IdMDFe"
-            Dim Dados = Query(Of Object)(Slq, New With {.IdMDFe = IdMDFe})
+            Dim Sql As String = "select * From tblMDFe_NFeReferencia where IdMDFE=@IdMDFe"
+            Dim Dados = Query(Of Object)(Sql, New With {.IdMDFe = IdMDFe})
 
             For Each row As IDictionary(Of String, Object) In Dados
 

@@ -32,14 +32,14 @@ Public Class NCMAutoPecasDapper
             End If
         Catch ex As Exception
             Dim Err As TratamentoErro = TratamentoErro.IniciaControleErro()
-            Dim Erroo() As String = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String = Split(ex.ToString.ToUpper, "LINE")
             Err.DescricaoErro = ex.ToString & vbCr & vbCr
             Err.Metodo = "NCMAutoPecasDapper.PesquisaNCM" & vbCr
-            If Erroo.Length > 1 Then
+            If PartesErro.Length > 1 Then
                 Try
                     ' Works only when the text after the first "LINE" is a whole number; otherwise
                     ' the empty Catch leaves LinhaErro unset.
-                    Err.LinhaErro = CInt(Erroo(1))
+                    Err.LinhaErro = CInt(PartesErro(1))
                 Catch
                 End Try
             End If

@@ -67,15 +67,15 @@ Public Class NotaAutoPecas
         Return Lista
     End Function
     Public Function GravaProtocolo(Protocolo As String) As Boolean Implements INotaFiscal.GravaProtocolo
-        Dim aqruivo As String = Application.StartupPath
-        If Right(aqruivo, 1) <> "\" Then
-            aqruivo += "\"
+        Dim Caminho As String = Application.StartupPath
+        If Right(Caminho, 1) <> "\" Then
+            Caminho += "\"
         End If
-        aqruivo += "protocolo.txt"
+        Caminho += "protocolo.txt"
         Dim texto As String = ""
         Try
 
-            Using wr As New System.IO.StreamWriter(aqruivo, False)
+            Using wr As New System.IO.StreamWriter(Caminho, False)
                 texto = "Protocolo=" & Protocolo
                 wr.WriteLine(texto)
                 wr.Close()

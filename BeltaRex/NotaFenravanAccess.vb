@@ -111,7 +111,7 @@ Public Class NotaFenravanAccess
     ''' and any error reaches the caller.
     ''' </summary>
     Public Function GravaProtocolo(Protocolo As String) As Boolean Implements INotaFiscal.GravaProtocolo
-        Dim LcEtorno As Boolean
+        Dim LcRetorno As Boolean
         Dim LcPasta As String = Application.StartupPath
         If Right(LcPasta, 1) <> "\" Then
             LcPasta += "\"
@@ -131,7 +131,7 @@ Public Class NotaFenravanAccess
 
         End Try
 
-        Return LcEtorno
+        Return LcRetorno
     End Function
 
 
@@ -250,7 +250,7 @@ Public Class NotaFenravanAccess
     ''' series that is not numeric makes NumeroSql throw; the error is logged and rethrown.
     ''' </summary>
     Public Function NumeroNF_Ja_Utilizado(NumeroNota As Long, Serie As String, Modelo As String) As Boolean Implements INotaFiscal.NumeroNF_Ja_Utilizado
-        Dim LcRetono As Boolean = False
+        Dim LcRetorno As Boolean = False
         Try
             Dim Sql As String
             Sql = "Select codnota from NotaFiscalSaida where codnota='" & NumeroNota & "' and tiponota='Nfe' and Serie=" & NumeroSql(Serie) & " and Modelo='" & Replace(Modelo, "'", "''") & "'"
@@ -262,7 +262,7 @@ Public Class NotaFenravanAccess
                     End If
                     Try
                         DataAdapter.Fill(Ds)
-                        LcRetono = Ds.Tables(0).Rows.Count > 0
+                        LcRetorno = Ds.Tables(0).Rows.Count > 0
                     Catch Ex As Exception
 
                         Throw
@@ -281,7 +281,7 @@ Public Class NotaFenravanAccess
         Finally
 
         End Try
-        Return LcRetono
+        Return LcRetorno
 
     End Function
 

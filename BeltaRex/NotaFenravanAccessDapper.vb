@@ -115,7 +115,7 @@ Partial Public Class NotaFenravanAccessDapper
             CaminhoArquivoProtocolo += "\"
         End If
         CaminhoArquivoProtocolo += "protocolo.txt"
-        Dim StringWirte As String = ""
+        Dim Linha As String = ""
         Try
             ' Append is False, so each call replaces the whole file and keeps only the latest
             ' protocol.
@@ -124,9 +124,9 @@ Partial Public Class NotaFenravanAccessDapper
 
                 ' BuscaProtocolo splits this line on "=" and adds one to the number, so the
                 ' "Protocolo=" prefix and the single-line format must stay in step with it.
-                StringWirte = "Protocolo=" & Protocolo
+                Linha = "Protocolo=" & Protocolo
 
-                Arq.WriteLine(StringWirte)
+                Arq.WriteLine(Linha)
                 Arq.Close()
 
             End Using

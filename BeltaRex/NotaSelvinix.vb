@@ -266,11 +266,11 @@ Public Class NotaSelvinix
                 aItem.ValorPromissoria5 = CDec(cr("ValorPromissoria5").ToString)
                 aItem.QuantidadeParcela = CDec(cr("QuantidadePArcela").ToString)
 
-                Dim Lslibera As String = cr("LiberadaSefaz").ToString
-                If Lslibera.Length = 0 Then
-                    Lslibera = 0
+                Dim Liberada As String = cr("LiberadaSefaz").ToString
+                If Liberada.Length = 0 Then
+                    Liberada = 0
                 End If
-                aItem.LiberadaSefaz = CBool(Lslibera)
+                aItem.LiberadaSefaz = CBool(Liberada)
                 aItem.NumeroLote = cr("NumeroLote").ToString
                 aItem.Protocolo = cr("ProtocoloNfe").ToString
                 aItem.Peso = cr("Peso").ToString
@@ -971,12 +971,12 @@ Public Class NotaSelvinix
         Dim ret As Boolean = False
         Try
 
-            Dim sSQlTirulo As String = ""
+            Dim sSql As String = ""
 
             If Nota.Codigo = 0 Then
-                sSQlTirulo = "Select codigo from alid050 where NUMNF='" & Nota.NumeroNota & "' order by codigo desc limit 1"
+                sSql = "Select codigo from alid050 where NUMNF='" & Nota.NumeroNota & "' order by codigo desc limit 1"
                 Using ds As New DataSet
-                    Using da As New MySqlClient.MySqlDataAdapter(sSQlTirulo, adoConn)
+                    Using da As New MySqlClient.MySqlDataAdapter(sSql, adoConn)
                         da.Fill(ds)
                     End Using
                     If ds.Tables(0).Rows.Count > 0 Then Nota.Codigo = CLng(ds.Tables(0).Rows(0)("Codigo").ToString)
@@ -996,14 +996,14 @@ Public Class NotaSelvinix
                     If DadosNota(cont).CEST Is Nothing Then DadosNota(cont).CEST = ""
                     If DadosNota(cont).ModalidadeBaseCalculo Is Nothing Then DadosNota(cont).ModalidadeBaseCalculo = ""
                     If Not IsNumeric(DadosNota(cont).BaseIbsCbs) Then DadosNota(cont).BaseIbsCbs = 0
-                    sSQlTirulo = "Insert into alid052 (ITEM,QTDE,VALUNIT,UNIMED,QTDUM,descricao,codProd,emissao,CST,icms,CodigoNota,CFOP,ClassificacaoFiscal," &
+                    sSql = "Insert into alid052 (ITEM,QTDE,VALUNIT,UNIMED,QTDUM,descricao,codProd,emissao,CST,icms,CodigoNota,CFOP,ClassificacaoFiscal," &
                                 "PercentualValorAgregado,ReducaoBaseIcms,NUMNF,Pis,confins,AliquotaIPI,BaseCalculoIPI,ValorIPi,CstIPI,BaseCalculoIcmsSTRetido,IcmsSTRetido,ModalidadeBaseCalculo,BaseCalculoICMSST,AliquotaICMSST,CreditoIcmsAproveitado,ImpostoGeral,OrdemCompra,NumeroOrdemCompra,desconto,frete,despAcessorias,basePis,ValorPis,BaseCofins,ValorCofins,BaseIcms,ValorIcms,cstpis,cstcofins,Seguro,pFCPUFDest,pICMSInter,PerPartilhaInterestadual,VIcmsFCPDestino,VIcmsDestino,VIcmsRemetente,CodigoImposto,CEST,AliquotaInternaDestino,AliquotaInternaOrigem,IPI_Devolucao,
                               vBCSTRet,pST,vICMSSubstituto,vICMSSTRet,ValorIcmsDesoneracao,MotivoDesoneracao,BaseIbsCbs,ModoCalculo)" &
                                 "Values('" & DadosNota(cont).Item.ToString & "'," & DadosNota(cont).Quantidade.ToString.Replace(",", ".") & "," & DadosNota(cont).ValorUnitario.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" & DadosNota(cont).Unidade.ToString & "'," & DadosNota(cont).Com.ToString.Replace(",", ".") & ",'" & DadosNota(cont).NomeProduto.Replace("'", "''") & "'," & DadosNota(cont).CodProduto & ",'" & Format(Nota.Emissao, "yyyy-MM-dd") & "','" & DadosNota(cont).CST & "'," & DadosNota(cont).Icms.ToString.Replace(",", ".") & "," & Nota.Codigo & ",'" & DadosNota(cont).CFOP & "','" & DadosNota(cont).ClassificacaoFiscal & "'," & DadosNota(cont).PercentualValorAgregado.ToString.Replace(",", ".") & "," & DadosNota(cont).ReducaoBase.ToString.Replace(",", ".") & ",'" & Nota.NumeroNota & "'," & DadosNota(cont).Pis.ToString.Replace(",", ".") & "," & DadosNota(cont).confins.ToString.Replace(",", ".") & "," & DadosNota(cont).AliquotaIPI.ToString.Replace(",", ".") & "," & DadosNota(cont).BaseCalculoIPI.ToString.Replace(",", ".") & "," & DadosNota(cont).ValorIPi.ToString.Replace(",", ".") & ",'" & DadosNota(cont).CstIPI & "'," & DadosNota(cont).BaseCalculoIcmsSTRetido.ToString.Replace(",", ".") & "," & DadosNota(cont).IcmsSTRetido.ToString.Replace(",", ".") & ",'" & DadosNota(cont).ModalidadeBaseCalculo.ToString & "'," & DadosNota(cont).BaseCalculoICMSST.ToString.Replace(",", ".") & "," & DadosNota(cont).AliquotaICMSST.ToString.Replace(",", ".") & "," & DadosNota(cont).CreditoIcmsAproveitado.ToString.Replace(",", ".") & "," & DadosNota(cont).ImpostoGeral.ToString.Replace(",", ".") & ",'" & DadosNota(cont).OrdemCompra.ToString.Replace(",", ".") & "','" & DadosNota(cont).NumeroOrdemCompra.ToString.Replace(",", ".") & "'," & DadosNota(cont).Desconto.ToString.Replace(",", ".") & "," & DadosNota(cont).Frete.ToString.Replace(",", ".") & "," & DadosNota(cont).Outras.ToString.Replace(",", ".") & "," & DadosNota(cont).BasePis.ToString.Replace(",", ".") & "," & DadosNota(cont).ValorPis.ToString.Replace(",", ".") & "," & DadosNota(cont).BaseCofins.ToString.Replace(",", ".") & "," & DadosNota(cont).ValorCofins.ToString.Replace(",", ".") & "," & DadosNota(cont).BaseIcms.ToString.Replace(",", ".") & "," & DadosNota(cont).ValorIcms.ToString.Replace(",", ".") & ",'" & DadosNota(cont).CstPis & "','" & DadosNota(cont).CstCofins & "'," & DadosNota(cont).Seguro.ToString.Replace(",", ".") & "," & DadosNota(cont).pFCPUFDest.ToString.Replace(",", ".") & ",'" & DadosNota(cont).pICMSInter.ToString & "'," & DadosNota(cont).PerPartilhaInterestadual.ToString.Replace(",", ".") & "," & DadosNota(cont).VIcmsFCPDestino.ToString.Replace(",", ".") & "," & DadosNota(cont).VIcmsDestino.ToString.Replace(",", ".") & "," & DadosNota(cont).VIcmsRemetente.ToString.Replace(",", ".") & "," & DadosNota(cont).CodigoImposto.ToString.Replace(",", ".") & ",'" & DadosNota(cont).CEST & "'," & DadosNota(cont).AliquotaInternaDestino.ToString.Replace(",", ".") & "," & DadosNota(cont).AliquotaInternaOrigem.ToString.Replace(",", ".") & "," & DadosNota(cont).IPI_Devolucao.ToString.Replace(",", ".") & "," &
                               DadosNota(cont).vBCSTRet.ToString.Replace(",", ".") & "," & DadosNota(cont).pST.ToString.Replace(",", ".") & "," & DadosNota(cont).vICMSSubstituto.ToString.Replace(",", ".") & "," & DadosNota(cont).vICMSSTRet.ToString.Replace(",", ".") & "," & DadosNota(cont).ValorIcmsDesoneracao.ToString.Replace(",", ".") & ",'" & DadosNota(cont).MotivoDesoneracao & "'," & DadosNota(cont).BaseIbsCbs.ToString.Replace(",", ".") & "," & CInt(DadosNota(cont).ModoCalculo).ToString() & ")"
 
                 Else
-                    sSQlTirulo = "Update alid052 set ITEM='" & DadosNota(cont).Item.ToString &
+                    sSql = "Update alid052 set ITEM='" & DadosNota(cont).Item.ToString &
                         "',QTDE=" & DadosNota(cont).Quantidade.ToString.Replace(",", ".") &
                         ",VALUNIT=" & DadosNota(cont).ValorUnitario.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") &
                         ",UNIMED='" & DadosNota(cont).Unidade.ToString &
@@ -1053,7 +1053,7 @@ Public Class NotaSelvinix
                 End If
                 Using commandDados As MySqlClient.MySqlCommand = adoConn.CreateCommand()
                     commandDados.Transaction = adoTrans
-                    commandDados.CommandText = sSQlTirulo
+                    commandDados.CommandText = sSql
                     commandDados.ExecuteNonQuery()
 
                     If DadosNota(cont).Codigo = 0 Then

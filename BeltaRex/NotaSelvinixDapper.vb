@@ -452,13 +452,13 @@ Public Class NotaSelvinixDapper
     ''' are rethrown after logging, never reported as False.
     ''' </summary>
     Public Function NumeroNF_Ja_Utilizado(NumeroNota As Long, Serie As String, Modelo As String) As Boolean Implements INotaFiscal.NumeroNF_Ja_Utilizado
-        Dim Rertorno As Boolean = False
+        Dim Retorno As Boolean = False
 
         Try
             Dim sqlPesquisaCliente = "Select NUMNF from alid050 where NUMNF=@NumeroNota and tiponota='Nfe' and Serie=@Serie and Modelo=@Modelo"
             Dim Nota = conn.Query(sqlPesquisaCliente, New With {.NumeroNota = NumeroNota.ToString, .Serie = Serie, .Modelo = Modelo}, transaction)
             Dim Lista = Nota.ToList
-            Rertorno = (Lista.Count > 0)
+            Retorno = (Lista.Count > 0)
         Catch ex As Exception
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim PartesErro() = Split(ex.ToString.ToUpper, "LINE")
@@ -468,7 +468,7 @@ Public Class NotaSelvinixDapper
             Throw
         End Try
 
-        Return Rertorno
+        Return Retorno
     End Function
 
     ''' <summary>
@@ -1866,10 +1866,10 @@ Public Class NotaSelvinixDapper
             Dim Parameters = New With {.Status = Status, .Protocolo = Protocolo, .NumeroRecibo = NumeroRecibo, .ChaveAcesso = ChaveDeAcesso, .Codigo = Codigo}
 
 
-            Dim Linahs = conn.Execute(Sqlcomand, Parameters, transaction)
+            Dim Linhas = conn.Execute(Sqlcomand, Parameters, transaction)
 
 
-            Retorno = Linahs > 0
+            Retorno = Linhas > 0
 
         Catch ex As Exception
             Erro = ex.Message

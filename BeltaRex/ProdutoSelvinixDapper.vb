@@ -641,10 +641,10 @@ Public Class ProdutoSelvinixDapper
                         ' the first match is overwritten. An empty origin or CFOP drops that
                         ' filter and widens the match. Two source rules with the same key
                         ' overwrite the same target rule in turn.
-                        Dim icmsduto As List(Of IcmsProduto) = IcmsProduto(LimpaIcmsLista(index).Codigo, itens.Item(ii).Estado, 0, itens.Item(ii).Origem, itens.Item(ii).CFOP)
+                        Dim IcmsExistente As List(Of IcmsProduto) = IcmsProduto(LimpaIcmsLista(index).Codigo, itens.Item(ii).Estado, 0, itens.Item(ii).Origem, itens.Item(ii).CFOP)
 
-                        If icmsduto.Count > 0 Then
-                            ListIcmsProduto.Codigo = icmsduto.Item(0).Codigo
+                        If IcmsExistente.Count > 0 Then
+                            ListIcmsProduto.Codigo = IcmsExistente.Item(0).Codigo
                         Else
                             ListIcmsProduto.Codigo = 0
                         End If
