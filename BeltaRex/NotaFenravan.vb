@@ -277,9 +277,7 @@ Public Class NotaFenravan
             ' to its owner. The error text goes to Erro, and False is returned instead of
             ' throwing.
             If Tran IsNot Nothing Then Tran.Rollback()
-            Dim x As String
             Erro = ex.Message
-            x = Erro
         End Try
         Return Ok
     End Function
@@ -1199,9 +1197,7 @@ Public Class NotaFenravan
             ' On failure of a new note, Codigo is put back to 0 so a retry takes the insert
             ' path again. NumeroNota keeps any number generated during this attempt.
             If GeraNumero Then Nota.Codigo = 0
-            Dim x As String
             Erro = ex.Message
-            x = Erro
             Dim trat As TratamentoErro = TratamentoErro.IniciaControleErro()
 
             Dim Linha() As String = Split(ex.ToString.ToUpper, "LINE")
@@ -1409,7 +1405,6 @@ Public Class NotaFenravan
             End Using
         Catch ex As Exception
             Erro = ex.Message
-            Dim x As String = Erro
             Dim trat As TratamentoErro = TratamentoErro.IniciaControleErro()
 
             Dim Linha() As String = Split(ex.ToString.ToUpper, "LINE")

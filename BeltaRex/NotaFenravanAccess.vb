@@ -305,7 +305,6 @@ Public Class NotaFenravanAccess
             End Using
         Catch Ex As Exception
             Me.Erro = Ex.Message
-            Dim LcErro = Erro
         End Try
         Return LcRetorno
     End Function
@@ -1204,7 +1203,6 @@ Public Class NotaFenravanAccess
 
             End Using
         Catch ex As Exception
-            Dim LcMsg = ex.Message
             ' Any failure returns 0, and nothing is logged.
             LcRetorno = 0
 
@@ -1295,7 +1293,6 @@ Public Class NotaFenravanAccess
             LcRetorno = True
         Catch Ex As Exception
             Erro = Ex.Message
-            Dim LcMsg As String = Erro
             Dim objErro As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim Linhas() As String
             Linhas = Split(Ex.ToString.ToUpper, "LINE")

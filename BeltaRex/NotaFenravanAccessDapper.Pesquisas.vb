@@ -90,7 +90,6 @@ Partial Public Class NotaFenravanAccessDapper
             SqlMapper.Execute(MyconA, sp, New DynamicParameters(New With {.numero = Numero.ToString}), MytransA)
 
         Catch ex As Exception
-            Dim _Erro As String = ex.Message
             MsgBox(ex.ToString)
             Numero = 0
 
@@ -229,7 +228,6 @@ Partial Public Class NotaFenravanAccessDapper
         Catch ex As Exception
             ' Erro keeps the message for the caller before the failure is logged and rethrown.
             Erro = ex.Message
-            Dim sErro As String = Erro
             Dim Trata_Erro As TratamentoErro
             Dim Linhas() As String
 

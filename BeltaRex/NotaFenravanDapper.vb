@@ -247,7 +247,6 @@ Partial Public Class NotaFenravanDapper
                 transacao.Rollback()
             End If
             Erro = ex.Message
-            Dim t As String = Erro
         End Try
 
 
@@ -1165,7 +1164,6 @@ Partial Public Class NotaFenravanDapper
                 Nota.Codigo = Nothing
             End If
             Erro = ex.Message
-            Dim MensagemErro As String = Erro
             Dim Controle As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim PartesLinha() As String = Split(ex.ToString.ToUpper, "LINE")
             Controle.DescricaoErro = ex.ToString & vbCr & vbCr
@@ -1230,7 +1228,6 @@ Partial Public Class NotaFenravanDapper
             _conn.Execute(sqlUpdate, New With {.numero = NewNota.ToString}, transaction:=_trans)
 
         Catch ex As Exception
-            Dim mensagem As String = ex.Message
             MsgBox(ex.ToString)
             NewNota = 0
         End Try
@@ -1304,7 +1301,6 @@ Partial Public Class NotaFenravanDapper
 
         Catch ex As Exception
             Erro = ex.Message
-            Dim Erroo As String = Erro
 
             Dim Controle As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim PartesLinha() As String = Split(ex.ToString.ToUpper, "LINE")

@@ -654,7 +654,6 @@ Public Class NotaSelvinix
             End Using
         Catch ex As Exception
             Erro = ex.Message
-            Dim Teste = Erro
             Itens = Nothing
             Dim Err As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim Resp() As String = Split(ex.ToString.ToUpper, "LINE")
@@ -699,7 +698,6 @@ Public Class NotaSelvinix
                 End If
             End Using
         Catch ex As Exception
-            Dim Teste = ex.Message
             Throw
         End Try
 
@@ -956,7 +954,6 @@ Public Class NotaSelvinix
 
         Catch ex As Exception
             ret = 0
-            Dim temp = ex.Message
             Throw
         Finally
 
@@ -1400,7 +1397,6 @@ Public Class NotaSelvinix
                 ret = CInt(Codigo)
             End Using
         Catch ex As Exception
-            Dim Teste = ex.Message
             Throw
         End Try
         Return (ret)
@@ -1570,7 +1566,6 @@ Public Class NotaSelvinix
             End Using
         Catch ex As Exception
             Erro = ex.Message
-            Dim Teste = Erro
         End Try
         Return (ret)
     End Function

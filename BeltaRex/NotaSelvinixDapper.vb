@@ -745,7 +745,6 @@ Public Class NotaSelvinixDapper
             ' Erro keeps the last message for callers that check the property after a Nothing
             ' result.
             Erro = ex.Message
-            Dim Erro2 = Erro
             retorno = Nothing
 
             Dim Cl As TratamentoErro = TratamentoErro.IniciaControleErro
@@ -790,7 +789,6 @@ Public Class NotaSelvinixDapper
             End If
 
         Catch ex As Exception
-            Dim Erro = ex.Message
             ' Rethrown unchanged so that Grava_Nota's catch logs it and wraps it.
             Throw
         End Try
@@ -1270,7 +1268,6 @@ Public Class NotaSelvinixDapper
             ' On any failure the number becomes 0, and the caller receives "0" as the invoice
             ' number.
             Numero = 0
-            Dim Erro = ex.Message
         End Try
 
         Return Numero
@@ -1698,7 +1695,6 @@ Public Class NotaSelvinixDapper
                 ret = Codigo
             End If
         Catch ex As Exception
-            Dim Erro = ex.Message
             Throw
         End Try
         Return ret
@@ -1873,7 +1869,6 @@ Public Class NotaSelvinixDapper
 
         Catch ex As Exception
             Erro = ex.Message
-            Dim Erro2 = Erro
 
         End Try
 
