@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 ''' <summary>
 ''' Classe para validação e normalização de CNPJs alfanuméricos
 ''' Suporta formato tradicional numérico (14 dígitos) e novo formato alfanumérico (até 14 caracteres)
-''' Conforme IN RFB 2229/2024 - Compatível com Passo 1
+''' Conforme IN RFB 2229/2024
 ''' </summary>
 Public Class ValidadorCNPJAlfanumerico
 
