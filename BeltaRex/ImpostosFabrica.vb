@@ -37,16 +37,16 @@ Public Class ImpostosFabrica
             Dim ds As DataSet = ClAcesso.ObtemDataset(sql, "")
 
             For Each dw As DataRow In ds.Tables(0).Rows
-                Dim Clemp As New Imposto
+                Dim Imp As New Imposto
                 ' Columns are read by name and converted implicitly. A DBNull or missing column
                 ' throws and ends in the Catch.
-                Clemp.ID = dw.Item("ID")
-                Clemp.IBS = dw.Item("IBS")
-                Clemp.CBS = dw.Item("CBS")
-                Clemp.IS_ = dw.Item("IS_")
-                Clemp.UF = dw.Item("UF").ToString()
+                Imp.ID = dw.Item("ID")
+                Imp.IBS = dw.Item("IBS")
+                Imp.CBS = dw.Item("CBS")
+                Imp.IS_ = dw.Item("IS_")
+                Imp.UF = dw.Item("UF").ToString()
 
-                Lista.Add(Clemp)
+                Lista.Add(Imp)
             Next
 
         Catch ex As Exception
@@ -107,7 +107,7 @@ Public Class ImpostosFabrica
     End Function
 
     Public Function ObtemImposto() As Imposto Implements IImpostos.ObtemImposto
-        Dim Clemp As New Imposto
+        Dim Retorno As New Imposto
         Try
             ' Without WHERE or ORDER BY, the first row returned is used. With no rows, an unfilled
             ' Imposto comes back.
@@ -115,17 +115,17 @@ Public Class ImpostosFabrica
             InciciaAcessoBase()
             Dim ds As DataSet = ClAcesso.ObtemDataset(sql, "")
             If ds.Tables(0).Rows.Count > 0 Then
-                Clemp.ID = ds.Tables(0).Rows(0).Item("ID")
-                Clemp.IBS = ds.Tables(0).Rows(0).Item("IBS")
-                Clemp.CBS = ds.Tables(0).Rows(0).Item("CBS")
-                Clemp.IS_ = ds.Tables(0).Rows(0).Item("IS_")
-                Clemp.UF = ds.Tables(0).Rows(0).Item("UF").ToString()
+                Retorno.ID = ds.Tables(0).Rows(0).Item("ID")
+                Retorno.IBS = ds.Tables(0).Rows(0).Item("IBS")
+                Retorno.CBS = ds.Tables(0).Rows(0).Item("CBS")
+                Retorno.IS_ = ds.Tables(0).Rows(0).Item("IS_")
+                Retorno.UF = ds.Tables(0).Rows(0).Item("UF").ToString()
             End If
         Catch ex As Exception
             Dim CtrlErro As New ControleErro
             CtrlErro.ErroOcorrido("BeltaRex", "EmitenteSelvinix", ex.Message, "", "CriaLista")
             RaiseEvent ErroOcorrido("Ocorreu o seguinte erro Criando a lista de Emitente:" + ex.Message)
         End Try
-        Return Clemp
+        Return Retorno
     End Function
 End Class
