@@ -241,32 +241,32 @@ Public Class FornecedorFenravan
         Try
 
             For i As Integer = 0 To Dr.Tables(0).Rows.Count - 1
-                Dim Forncedor As New BeltaRex.Percistencia.Cliente
-                Forncedor.Codigo = CLng(Dr.Tables(0).Rows(i).Item("CodFornecedor").ToString)
-                Forncedor.Nome = Dr.Tables(0).Rows(i).Item("RazaoSocial").ToString
-                Forncedor.CNPJ = Dr.Tables(0).Rows(i).Item("CGC").ToString
+                Dim ItemFornecedor As New BeltaRex.Percistencia.Cliente
+                ItemFornecedor.Codigo = CLng(Dr.Tables(0).Rows(i).Item("CodFornecedor").ToString)
+                ItemFornecedor.Nome = Dr.Tables(0).Rows(i).Item("RazaoSocial").ToString
+                ItemFornecedor.CNPJ = Dr.Tables(0).Rows(i).Item("CGC").ToString
                 ' Unlike CriaLista, CPF is always empty here.
-                Forncedor.CPF = ""
-                Forncedor.Bairro = Dr.Tables(0).Rows(i).Item("Bairro").ToString
-                Forncedor.CEP = Dr.Tables(0).Rows(i).Item("CEP").ToString
-                Forncedor.Estado = Dr.Tables(0).Rows(i).Item("UF").ToString
-                Forncedor.Numero = Dr.Tables(0).Rows(i).Item("Numero").ToString
-                Forncedor.Complemento = Dr.Tables(0).Rows(i).Item("Complemento").ToString
-                Forncedor.Endereco = Dr.Tables(0).Rows(i).Item("Rua").ToString
-                Forncedor.InscricaoEstaduas = If(Dr.Tables(0).Rows(i).Item("InscEst").ToString, "")
+                ItemFornecedor.CPF = ""
+                ItemFornecedor.Bairro = Dr.Tables(0).Rows(i).Item("Bairro").ToString
+                ItemFornecedor.CEP = Dr.Tables(0).Rows(i).Item("CEP").ToString
+                ItemFornecedor.Estado = Dr.Tables(0).Rows(i).Item("UF").ToString
+                ItemFornecedor.Numero = Dr.Tables(0).Rows(i).Item("Numero").ToString
+                ItemFornecedor.Complemento = Dr.Tables(0).Rows(i).Item("Complemento").ToString
+                ItemFornecedor.Endereco = Dr.Tables(0).Rows(i).Item("Rua").ToString
+                ItemFornecedor.InscricaoEstaduas = If(Dr.Tables(0).Rows(i).Item("InscEst").ToString, "")
 
                 ' A non-empty InscEst makes the supplier an ICMS taxpayer (code 1). An empty one
                 ' gives code 9.
-                If Forncedor.InscricaoEstaduas.Length > 0 Then
-                    Forncedor.TipoContribuinte = "1 - Contribuinte de ICMS"
+                If ItemFornecedor.InscricaoEstaduas.Length > 0 Then
+                    ItemFornecedor.TipoContribuinte = "1 - Contribuinte de ICMS"
                 Else
-                    Forncedor.TipoContribuinte = "9 - Não Contribuinte"
+                    ItemFornecedor.TipoContribuinte = "9 - Não Contribuinte"
                 End If
 
-                Forncedor.CodUsuario = ""
+                ItemFornecedor.CodUsuario = ""
 
-                Forncedor.Pais = "BRASIL"
-                Forncedor.CodigoIBGEPais = "1058"
+                ItemFornecedor.Pais = "BRASIL"
+                ItemFornecedor.CodigoIBGEPais = "1058"
 
                 ' The String variables receive the number 0 as "0". Length is 1 and the value is
                 ' numeric, so CSng gives both limits as 0.
@@ -274,34 +274,34 @@ Public Class FornecedorFenravan
                 Dim LimiteUtilizado As String = 0
 
                 If LimiteCredito.Length = 0 Then
-                    Forncedor.LimiteCredito = 0
+                    ItemFornecedor.LimiteCredito = 0
                 Else
                     If IsNumeric(LimiteCredito) Then
-                        Forncedor.LimiteCredito = CSng(LimiteCredito)
+                        ItemFornecedor.LimiteCredito = CSng(LimiteCredito)
                     Else
-                        Forncedor.LimiteCredito = 0
+                        ItemFornecedor.LimiteCredito = 0
                     End If
                 End If
 
 
                 If LimiteUtilizado.Length = 0 Then
-                    Forncedor.LimiteUtilizado = 0
+                    ItemFornecedor.LimiteUtilizado = 0
                 Else
                     If IsNumeric(LimiteUtilizado) Then
-                        Forncedor.LimiteUtilizado = CSng(LimiteUtilizado)
+                        ItemFornecedor.LimiteUtilizado = CSng(LimiteUtilizado)
                     Else
-                        Forncedor.LimiteUtilizado = 0
+                        ItemFornecedor.LimiteUtilizado = 0
                     End If
                 End If
 
-                Forncedor.Telefone = Dr.Tables(0).Rows(i).Item("Fone1").ToString
-                Forncedor.Email = Dr.Tables(0).Rows(i).Item("Email").ToString
+                ItemFornecedor.Telefone = Dr.Tables(0).Rows(i).Item("Fone1").ToString
+                ItemFornecedor.Email = Dr.Tables(0).Rows(i).Item("Email").ToString
 
                 ' The city code is preferred. The city name is used only when codcidade is empty.
-                Forncedor.Cidade = Dr.Tables(0).Rows(i).Item("codcidade").ToString
-                If Forncedor.Cidade.Length = 0 Then Forncedor.Cidade = Dr.Tables(0).Rows(i).Item("cidade").ToString
+                ItemFornecedor.Cidade = Dr.Tables(0).Rows(i).Item("codcidade").ToString
+                If ItemFornecedor.Cidade.Length = 0 Then ItemFornecedor.Cidade = Dr.Tables(0).Rows(i).Item("cidade").ToString
 
-                Lista.Add(Forncedor)
+                Lista.Add(ItemFornecedor)
             Next
             'obtem todas as cidades
             Dim ClCidade As New List(Of BeltaRex.Percistencia.Cidade)
