@@ -957,7 +957,7 @@ Public Class ProdutoSelvinixDapper
     ''' returns False.
     ''' </summary>
     Public Function Estorna_Item_Devolucao(Codigo_Produto As Long, Nf As String, Data As Date, Optional QuantidadeEstornar As Single = 0, Optional Cliente As String = "", Optional Unitario As Decimal = 0, Optional item As Integer = 0) As Boolean Implements IProduto.Estorna_Item_Devolucao
-        Dim retrono As Boolean = False
+        Dim retorno As Boolean = False
         Dim Santa1 As Single = 0
         Dim Santa2 As String = 0
         Dim cali As Single = 0
@@ -995,12 +995,12 @@ Public Class ProdutoSelvinixDapper
                 ' Lançar inventário de saida
                 _conn.Execute(sql3, New With {.produto = Codigo_Produto, .descricao = Nome, .santa = saida, .santa2 = saida2, .california = saidaCali, .nf = Nf, .data = Format(DateTime.Now, "MM\/dd\/yy"),
                 .tipo = "DS", .unidade = Unid, .codunid = "0", .cliente = ClienteFornecedor, .anterior = ianterior, .saldo = Saldo}, _trans)
-                retrono = True
+                retorno = True
             End If
         Catch ex As Exception
             Erro = ex.Message
         End Try
-        Return retrono
+        Return retorno
     End Function
 
     ''' <summary>

@@ -65,13 +65,13 @@ Public Class UtilNFe
     Public Shared Function AcertaCamposNumero(LcValor As String) As String
 
         Dim lvValor As String = ""
-        Dim Lvvariavel As String = ""
+        Dim Caractere As String = ""
 
         For index = 0 To LcValor.Length - 1
-            Lvvariavel = LcValor.Substring(index, 1)
+            Caractere = LcValor.Substring(index, 1)
 
-            If IsNumeric(Lvvariavel) Then
-                lvValor = lvValor + Lvvariavel
+            If IsNumeric(Caractere) Then
+                lvValor = lvValor + Caractere
             End If
         Next
 
