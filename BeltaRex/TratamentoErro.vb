@@ -234,7 +234,6 @@ Public Class TratamentoErro
 
 
         Try
-            Dim DadosEmaiX = _DadosEmail
             Dim lcDado As String = ""
             If LcCaminho.Length = 0 Then LcCaminho = "c:\erros\"
 
@@ -280,7 +279,6 @@ Public Class TratamentoErro
             Dim LcCaminho As String
 
             LcCaminho = _DadosEmail.LocalIMagemServidor
-            Dim DadosEmaiX = _DadosEmail
             If LcCaminho Is Nothing Then LcCaminho = ""
 
             If LcCaminho.Length = 0 Then LcCaminho = "c:\erros\"
@@ -309,7 +307,6 @@ Public Class TratamentoErro
             Dim LcCaminho As String
 
             LcCaminho = _DadosEmail.LocalIMagemServidor
-            Dim DadosEmaiX = _DadosEmail
 
             If LcCaminho Is Nothing Then Exit Sub
             Dim lcPorta = _DadosEmail.Porta
