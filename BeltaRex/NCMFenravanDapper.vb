@@ -36,8 +36,8 @@ Public Class NCMFenravanDapper
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMFenravanDapper.PesquisaNCM" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMFenravanDapper.PesquisaNCM" & vbCr
             If CodErro.Length > 1 Then
                 Try
                     TrataErro.LinhaErro = CInt(CodErro(1))
@@ -45,7 +45,7 @@ Public Class NCMFenravanDapper
                 End Try
             End If
             TrataErro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro ao pesquisar NCM:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro ao Pesquisar NCM")
+            MsgBox("Ocorreu o seguinte erro ao pesquisar NCM:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro ao Pesquisar NCM")
         End Try
         Return res
     End Function

@@ -49,8 +49,8 @@ Public Class NCMSelvinixDapper
             ' The error line is the text after the first "LINE" in the upper-cased exception
             ' text. LinhaErro is set only when that piece converts to an integer.
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMSelvinixDapper.PesquisaNCM" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMSelvinixDapper.PesquisaNCM" & vbCr
             If CodErro.Length > 1 Then
                 Try
                     TrataErro.LinhaErro = CInt(CodErro(1))
@@ -59,7 +59,7 @@ Public Class NCMSelvinixDapper
             End If
             TrataErro.ProcessaErro()
             ' Shown after ProcessaErro, and the method still returns the default object.
-            MsgBox("Ocorreu o seguinte erro ao pesquisar NCM:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro ao Pesquisar NCM")
+            MsgBox("Ocorreu o seguinte erro ao pesquisar NCM:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro ao Pesquisar NCM")
         End Try
         Return res
     End Function

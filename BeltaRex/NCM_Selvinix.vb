@@ -19,8 +19,8 @@ Public Class NCMAutoPecas
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & vbCr
             If CodErro.Length > 1 Then
                 Try
                     TrataErro.LinhaErro = CInt(CodErro(1))
@@ -65,10 +65,10 @@ Public Class NCMAutoPecas
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMFenravan.PesquisaNCM" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMFenravan.PesquisaNCM" & vbCr
             TrataErro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro Criando lista de NCM:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
+            MsgBox("Ocorreu o seguinte erro Criando lista de NCM:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         Finally
             ' Ds is Nothing when the failure comes before ObtemDataset. That error, and any
             ' error from disposing a second time, is ignored here.
@@ -95,8 +95,8 @@ Public Class NcmIndustral
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & vbCr
             If CodErro.Length > 1 Then
                 Try
                     TrataErro.LinhaErro = CInt(CodErro(1))
@@ -135,10 +135,10 @@ Public Class NcmIndustral
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMIndustral.PesquisaNCM" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMIndustral.PesquisaNCM" & vbCr
             TrataErro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro Criando lista de NCM:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
+            MsgBox("Ocorreu o seguinte erro Criando lista de NCM:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         Finally
             ' Ds is Nothing when the failure comes before ObtemDataset. That error is ignored
             ' here.
@@ -165,8 +165,8 @@ Public Class NcmSelvinix
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & vbCr
             If CodErro.Length > 1 Then
                 Try
                     TrataErro.LinhaErro = CInt(CodErro(1))
@@ -204,10 +204,10 @@ Public Class NcmSelvinix
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMSelvinix.PesquisaNCM" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMSelvinix.PesquisaNCM" & vbCr
             TrataErro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro Criando lista de Unidades:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
+            MsgBox("Ocorreu o seguinte erro Criando lista de Unidades:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         Finally
             ' Ds is Nothing when the failure comes before ObtemDataset. That error is ignored
             ' here.
@@ -235,8 +235,8 @@ Public Class NcmFenravan
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMSelvinix.InciciaAcessoBase" & vbCr
             If CodErro.Length > 1 Then
                 Try
                     TrataErro.LinhaErro = CInt(CodErro(1))
@@ -274,10 +274,10 @@ Public Class NcmFenravan
         Catch ex As Exception
             Dim TrataErro As TratamentoErro = TratamentoErro.IniciaControleErro
             Dim CodErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            TrataErro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            TrataErro.Metodo = "NCMFenravan.PesquisaNCM" & Chr(13)
+            TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
+            TrataErro.Metodo = "NCMFenravan.PesquisaNCM" & vbCr
             TrataErro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro Criando lista de NCM:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
+            MsgBox("Ocorreu o seguinte erro Criando lista de NCM:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de unidades")
         Finally
             ' Ds is Nothing when the failure comes before ObtemDataset. That error is ignored
             ' here.
