@@ -177,10 +177,9 @@ Partial Public Class NotaIndustrialDapper
             Dim sql As String
             ' Motivo is stored in the Evento column and Chave in ChaveAcesso.
             sql = "INSERT INTO cartacorrecao (NotaFiscal, ChaveAcesso, CodigoRecibo, DescricaoRecibo, Sequencia, Data, Hora, Evento) VALUES (@notafiscal, @chave, @codrecibo, @descrecibo, @sequencia, @data, @hora, @motivo)"
-            Dim li = Dbc.Execute(sql, New With {.notafiscal = NotaFiscal, .chave = Chave, .codrecibo = CodRecibo, .descrecibo = DescricaoRecibo, .sequencia = Sequencia, .data = data, .hora = hora, .motivo = Motivo}, Dbt) > 0
 
 
-            Return li
+            Return Dbc.Execute(sql, New With {.notafiscal = NotaFiscal, .chave = Chave, .codrecibo = CodRecibo, .descrecibo = DescricaoRecibo, .sequencia = Sequencia, .data = data, .hora = hora, .motivo = Motivo}, Dbt) > 0
         Catch ex As Exception
             Erro = ex.Message
             Return False
@@ -289,9 +288,7 @@ Partial Public Class NotaIndustrialDapper
             ' one row changed.
             Dim sql As String = "UPDATE NotaFiscalSaida SET ProtocoloNfe = @protocolo WHERE codigo = @codigo OR ChaveAcesso = @chave"
 
-            Dim qtd = Dbc.Execute(sql, New With {.protocolo = Protocolo, .codigo = Codigo, .chave = Chave}, Dbt) > 0
-
-            Return qtd
+            Return Dbc.Execute(sql, New With {.protocolo = Protocolo, .codigo = Codigo, .chave = Chave}, Dbt) > 0
         Catch ex As Exception
             Erro = ex.Message
             Return False
@@ -304,9 +301,7 @@ Partial Public Class NotaIndustrialDapper
 
             Dim sql As String = "UPDATE NotaFiscalSaida SET status = @status WHERE codigo = @codigo OR ChaveAcesso = @chave"
 
-            Dim qtd = Dbc.Execute(sql, New With {.status = Status, .codigo = Codigo, .chave = Chave}, Dbt) > 0
-
-            Return qtd
+            Return Dbc.Execute(sql, New With {.status = Status, .codigo = Codigo, .chave = Chave}, Dbt) > 0
         Catch ex As Exception
             Erro = ex.Message
             Return False
@@ -715,9 +710,7 @@ Partial Public Class NotaIndustrialDapper
             Dim sql As String = "UPDATE NotaFiscalSaida SET status = 'CANCELADA', valorproduto = 0, valornota = 0, " &
             "MotivoCancelamento = @motivo, ProtocoloCancelamento = @protocolo, DataCancelamento = @data WHERE codigo = @codigo"
 
-            Dim qtd = Dbc.Execute(sql, New With {.motivo = LcMotivo, .protocolo = LcPRotocolo, .data = Now, .codigo = Codigo}, Dbt) > 0
-
-            Return qtd
+            Return Dbc.Execute(sql, New With {.motivo = LcMotivo, .protocolo = LcPRotocolo, .data = Now, .codigo = Codigo}, Dbt) > 0
 
         Catch ex As Exception
             Erro = ex.Message
@@ -892,9 +885,7 @@ Partial Public Class NotaIndustrialDapper
             chave = ValidadorChaveAcesso.Normalizar(chave)
             Dim sql As String = "UPDATE NotaFiscalSaida SET NumeroEvento = @numeroevento WHERE codigo = @codigo OR ChaveAcesso = @chave"
 
-            Dim qtd = Dbc.Execute(sql, New With {.numeroevento = NumeroEvento, .codigo = Codigo, .chave = chave}, Dbt) > 0
-
-            Return qtd
+            Return Dbc.Execute(sql, New With {.numeroevento = NumeroEvento, .codigo = Codigo, .chave = chave}, Dbt) > 0
         Catch ex As Exception
             Erro = ex.Message
             Return False

@@ -476,9 +476,8 @@ Public Class NotaSelvinixDapper
     ''' </summary>
     Public Function TotalNotaEmitida() As Integer Implements INotaFiscal.TotalNotaEmitida
         Dim sqlPesquisanumeroNota = "SELECT Count(alid050.codigo) AS ContarDecodigo FROM alid050;"
-        Dim Cont = conn.ExecuteScalar(Of Integer)(sqlPesquisanumeroNota, Nothing, transaction)
 
-        Return Cont
+        Return conn.ExecuteScalar(Of Integer)(sqlPesquisanumeroNota, Nothing, transaction)
 
     End Function
     ''' <summary>
