@@ -28,21 +28,21 @@ Public Class NFEntradaNFeFenravan
         Dim L As New List(Of Percistencia.CabecalhoNFe)
         Dim Leitor As IDataReader = Nothing
         Try
-            Dim wsqlII As String = "select tblfornecedor.razaosocial,tblNotaFiscalEntrada.ChaveAcesso"
-            wsqlII += " From tblNotaFiscalEntrada(nolock) inner join tblfornecedor(nolock) on tblfornecedor.codfornecedor=tblNotaFiscalEntrada.CodFornec"
+            Dim Sql As String = "select tblfornecedor.razaosocial,tblNotaFiscalEntrada.ChaveAcesso"
+            Sql += " From tblNotaFiscalEntrada(nolock) inner join tblfornecedor(nolock) on tblfornecedor.codfornecedor=tblNotaFiscalEntrada.CodFornec"
             ' NumNFe is compared as text. The number is written without padding, so 123
             ' compares as '123'.
-            wsqlII += " where tblNotaFiscalEntrada.NumNFe='" & NumeroNF & "'"
+            Sql += " where tblNotaFiscalEntrada.NumNFe='" & NumeroNF & "'"
             ClAcesso = AcessoDados.AcessoDadosST.GetClasseConexao(False)
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto))
-            Leitor = ClAcesso.ObtemDataRead(wsqlII, False)
-            Dim II As New Percistencia.CabecalhoNFe()
+            Leitor = ClAcesso.ObtemDataRead(Sql, False)
+            Dim Cabecalho As New Percistencia.CabecalhoNFe()
             ' Every matching row is returned, so one number can yield several headers.
             While Leitor.Read()
-                II = New Percistencia.CabecalhoNFe()
-                II.RazaoSocial = Leitor("razaosocial").ToString
-                II.ChaveAcesso = Leitor("ChaveAcesso").ToString
-                L.Add(II)
+                Cabecalho = New Percistencia.CabecalhoNFe()
+                Cabecalho.RazaoSocial = Leitor("razaosocial").ToString
+                Cabecalho.ChaveAcesso = Leitor("ChaveAcesso").ToString
+                L.Add(Cabecalho)
             End While
             ' While a transaction is active, the reader and the connection are left open.
             If Not ClAcesso.TransacaoEstaAtiva Then

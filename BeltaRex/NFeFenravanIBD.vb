@@ -53,29 +53,29 @@ Public Class NFeFenravan
         Dim L As New List(Of BeltaRex.Percistencia.NFe)()
 
         Try
-            Dim wsqlII As String = ""
-            wsqlII = "select Codigo,CodNota,Emissao,notafiscalsaida.CodCliente,ChaveAcesso,ValorTotalNota,"
-            wsqlII += "notafiscalsaida.NomeCliente,tblcliente.Cidade,tblcliente.UF,TblCidade.CodigoIBGEMunicipio,"
-            wsqlII += "TblCidade.CodigoIBGEEstado"
-            wsqlII += " From notafiscalsaida(nolock) inner join tblcliente(nolock) on tblcliente.CodCliente=notafiscalsaida.CodCliente"
-            wsqlII += " outer apply "
-            wsqlII += "(Select * from alid005 where Cod=ISNULL(CAST(tblcliente.CodCidade AS INT), 0)) as TblCidade"
-            wsqlII += " where modelo='55' and notafiscalsaida.status like 'Autoriza%'"
+            Dim Sql As String = ""
+            Sql = "select Codigo,CodNota,Emissao,notafiscalsaida.CodCliente,ChaveAcesso,ValorTotalNota,"
+            Sql += "notafiscalsaida.NomeCliente,tblcliente.Cidade,tblcliente.UF,TblCidade.CodigoIBGEMunicipio,"
+            Sql += "TblCidade.CodigoIBGEEstado"
+            Sql += " From notafiscalsaida(nolock) inner join tblcliente(nolock) on tblcliente.CodCliente=notafiscalsaida.CodCliente"
+            Sql += " outer apply "
+            Sql += "(Select * from alid005 where Cod=ISNULL(CAST(tblcliente.CodCidade AS INT), 0)) as TblCidade"
+            Sql += " where modelo='55' and notafiscalsaida.status like 'Autoriza%'"
             If NumeroNF > 0 Then
                 ' NumeroNF is an Integer, so only digits and a sign can enter the text.
-                wsqlII += " and CodNota=" & NumeroNF
+                Sql += " and CodNota=" & NumeroNF
             Else
                 If DataI.Length > 0 And DataF.Length > 0 Then
                     ' Dates are written as yyyy-MM-dd text, so any time part in DataI or DataF
                     ' is dropped.
-                    wsqlII += " and (Emissao between '" &
+                    Sql += " and (Emissao between '" &
                         Format(CDate(DataI), "yyyy-MM-dd") & "' and '" &
                         Format(CDate(DataF), "yyyy-MM-dd") & "')"
                 End If
                 If Cliente.Length > 0 Then
                     ' Single quotes are doubled, so a name containing an apostrophe stays
                     ' inside the literal.
-                    wsqlII += " and notafiscalsaida.NomeCliente like '%" & Cliente.Replace("'", "''") & "%'"
+                    Sql += " and notafiscalsaida.NomeCliente like '%" & Cliente.Replace("'", "''") & "%'"
                 End If
 
             End If
@@ -83,25 +83,25 @@ Public Class NFeFenravan
             ' IIf evaluates both arguments, so Utilitarios.NomeProjeto is read even when the
             ' global is set.
             ClAcesso.NomeProjeto = CStr(IIf(UtilNFe.Gl_NomeProjeto IsNot Nothing, UtilNFe.Gl_NomeProjeto, AcessoDados.Utilitarios.NomeProjeto))
-            Dim Leitor As IDataReader = ClAcesso.ObtemDataRead(wsqlII, False)
+            Dim Leitor As IDataReader = ClAcesso.ObtemDataRead(Sql, False)
             Try
-            Dim II As New BeltaRex.Percistencia.NFe()
+            Dim Nota As New BeltaRex.Percistencia.NFe()
             While Leitor.Read()
-                II = New BeltaRex.Percistencia.NFe()
+                Nota = New BeltaRex.Percistencia.NFe()
                 ' A null column makes CInt or CDec throw. The Catch then raises the event and
                 ' returns the rows read so far.
-                II.Id = CInt(Leitor("Codigo"))
-                II.NumeroNF = CInt(Leitor("CodNota"))
-                II.Emissao = CDate(Leitor("Emissao"))
-                II.CodCliente = CInt(Leitor("CodCliente"))
-                II.ChaveAcesso = Leitor("ChaveAcesso").ToString()
-                II.ValorTotal = CDec(Leitor("ValorTotalNota"))
-                II.NomeCliente = Leitor("NomeCliente").ToString()
-                II.Cidade = Leitor("Cidade").ToString()
-                II.UF = Leitor("UF").ToString()
-                II.IBGE_Cidade = Leitor("CodigoIBGEMunicipio").ToString()
-                II.IBGE_Estado = Leitor("CodigoIBGEEstado").ToString()
-                L.Add(II)
+                Nota.Id = CInt(Leitor("Codigo"))
+                Nota.NumeroNF = CInt(Leitor("CodNota"))
+                Nota.Emissao = CDate(Leitor("Emissao"))
+                Nota.CodCliente = CInt(Leitor("CodCliente"))
+                Nota.ChaveAcesso = Leitor("ChaveAcesso").ToString()
+                Nota.ValorTotal = CDec(Leitor("ValorTotalNota"))
+                Nota.NomeCliente = Leitor("NomeCliente").ToString()
+                Nota.Cidade = Leitor("Cidade").ToString()
+                Nota.UF = Leitor("UF").ToString()
+                Nota.IBGE_Cidade = Leitor("CodigoIBGEMunicipio").ToString()
+                Nota.IBGE_Estado = Leitor("CodigoIBGEEstado").ToString()
+                L.Add(Nota)
             End While
             Finally
                 Leitor.Close()
