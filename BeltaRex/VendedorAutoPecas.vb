@@ -51,17 +51,17 @@ Public Class VendedorAutoPecas
         Try
             For i As Integer = 0 To Dr.Tables(0).Rows.Count - 1
                 Dim tabela As DataRow = Dr.Tables(0).Rows(i)
-                Dim NClie As New Vendedor
-                NClie.Codigo = CLng(tabela("CODIGO").ToString())
-                NClie.Nome = tabela("NOME").ToString
+                Dim ItemVendedor As New Vendedor
+                ItemVendedor.Codigo = CLng(tabela("CODIGO").ToString())
+                ItemVendedor.Nome = tabela("NOME").ToString
                 ' Saldo starts as "0" and no column is read, so Comissao is always 0 in this
                 ' variant.
                 Dim Saldo As String = 0
                 If Saldo.Length = 0 Then
                     Saldo = 0
                 End If
-                NClie.Comissao = CSng(Saldo)
-                LsRetorno.Add(NClie)
+                ItemVendedor.Comissao = CSng(Saldo)
+                LsRetorno.Add(ItemVendedor)
                 tabela = Nothing
             Next
 

@@ -36,17 +36,17 @@ Public Class VendedorIndustrial
         Dim LsRetorno As New List(Of Vendedor)
         Try
             For i As Integer = 0 To DrVendedor.Tables(0).Rows.Count - 1
-                Dim NClie As New Vendedor
-                NClie.Codigo = CLng(DrVendedor.Tables(0).Rows(i)("CODIGO").ToString())
-                NClie.Nome = DrVendedor.Tables(0).Rows(i)("Nome").ToString
+                Dim ItemVendedor As New Vendedor
+                ItemVendedor.Codigo = CLng(DrVendedor.Tables(0).Rows(i)("CODIGO").ToString())
+                ItemVendedor.Nome = DrVendedor.Tables(0).Rows(i)("Nome").ToString
                 ' A null COMISSAO gives an empty string, which is stored as 0. Non-numeric text
                 ' makes CSng throw.
                 Dim Saldo As String = DrVendedor.Tables(0).Rows(i)("COMISSAO").ToString
                 If Saldo.Length = 0 Then
                     Saldo = 0
                 End If
-                NClie.Comissao = CSng(Saldo)
-                LsRetorno.Add(NClie)
+                ItemVendedor.Comissao = CSng(Saldo)
+                LsRetorno.Add(ItemVendedor)
             Next
 
         Catch ex As Exception

@@ -45,15 +45,15 @@ Public Class VendedorSelvinix
         Try
             For i As Integer = 0 To DrVendedor.Tables(0).Rows.Count - 1
                 Dim tabela As DataRow = DrVendedor.Tables(0).Rows(i)
-                Dim NClie As New Vendedor
-                NClie.Codigo = CLng(tabela("Codigo").ToString())
-                NClie.Nome = tabela("Nome").ToString
+                Dim ItemVendedor As New Vendedor
+                ItemVendedor.Codigo = CLng(tabela("Codigo").ToString())
+                ItemVendedor.Nome = tabela("Nome").ToString
                 Dim Saldo As String = tabela("COMISSAO").ToString
                 If Saldo.Length = 0 Then
                     Saldo = 0
                 End If
-                NClie.Comissao = CSng(Saldo)
-                LsRetorno.Add(NClie)
+                ItemVendedor.Comissao = CSng(Saldo)
+                LsRetorno.Add(ItemVendedor)
                 tabela = Nothing
             Next
 
