@@ -575,54 +575,54 @@ Public Class ProdutoINdustrial
         Try
             For i As Integer = 0 To ListProduto.Count - 1
                 If ListProduto.Item(i).Codigo <> Codigo_Produto Then
-                    Dim LRecib As List(Of IcmsProduto) = IcmsProduto(Codigo_Produto, "", CodigoTributo, "", "", "")
-                    For ii As Integer = 0 To LRecib.Count - 1
-                        tribut.AliquotaICMS = LRecib.Item(ii).AliquotaICMS
-                        tribut.AliquotaIcmsSubstituicao = LRecib.Item(ii).AliquotaIcmsSubstituicao
-                        tribut.CFOP = LRecib.Item(ii).CFOP
+                    Dim ListaIcms As List(Of IcmsProduto) = IcmsProduto(Codigo_Produto, "", CodigoTributo, "", "", "")
+                    For ii As Integer = 0 To ListaIcms.Count - 1
+                        tribut.AliquotaICMS = ListaIcms.Item(ii).AliquotaICMS
+                        tribut.AliquotaIcmsSubstituicao = ListaIcms.Item(ii).AliquotaIcmsSubstituicao
+                        tribut.CFOP = ListaIcms.Item(ii).CFOP
                         ' The same tribut object is reused for every save. Only the fields
                         ' assigned here and Codigo change between saves.
                         tribut.CodigoProduto = ListProduto.Item(i).Codigo
-                        tribut.CST = LRecib.Item(ii).CST
-                        tribut.Estado = LRecib.Item(ii).Estado
-                        tribut.Origem = LRecib.Item(ii).Origem
-                        tribut.PercentualMargemvalorAgregadoIcmsSubstituicao = LRecib.Item(ii).PercentualMargemvalorAgregadoIcmsSubstituicao
-                        tribut.PercentualReducaoBaseCalculoSubstituicao = LRecib.Item(ii).PercentualReducaoBaseCalculoSubstituicao
-                        tribut.AliquotaIcmsConsumidor = LRecib.Item(ii).AliquotaIcmsConsumidor
-                        tribut.InformacaoComplementar = LRecib.Item(ii).InformacaoComplementar
-                        tribut.AliquotaConfins = LRecib.Item(ii).AliquotaConfins
-                        tribut.AliquotaConfinsSt = LRecib.Item(ii).AliquotaConfinsSt
-                        tribut.AliquotaPis = LRecib.Item(ii).AliquotaPis
-                        tribut.AliquotaPisST = LRecib.Item(ii).AliquotaPisST
-                        tribut.SituacaoTributariaConfins = LRecib.Item(ii).SituacaoTributariaConfins
-                        tribut.SituacaoTributariaPIS = LRecib.Item(ii).SituacaoTributariaPIS
-                        tribut.pICMSInter = LRecib.Item(ii).pICMSInter
-                        tribut.pFCPUFDest = LRecib.Item(ii).pFCPUFDest
-                        tribut.DescricaoCFOP = LRecib.Item(ii).DescricaoCFOP
-                        tribut.AliquotaInternaDestino = LRecib.Item(ii).AliquotaInternaDestino
-                        tribut.AliquotaInternaOrigem = LRecib.Item(ii).AliquotaInternaOrigem
-                        tribut.ValorIcmsDesoneracao = LRecib.Item(ii).ValorIcmsDesoneracao
-                        tribut.MotivoDesoneracao = LRecib.Item(ii).MotivoDesoneracao
-                        tribut.PercentualReducaoBaseCalculo = LRecib.Item(ii).PercentualReducaoBaseCalculo
-                        tribut.SituacaoTributariaIPI = LRecib.Item(ii).SituacaoTributariaIPI
-                        tribut.ClasseEnquadramentoIPI = LRecib.Item(ii).ClasseEnquadramentoIPI
-                        tribut.CodigoEnquadramentoIPI = LRecib.Item(ii).CodigoEnquadramentoIPI
-                        tribut.CNPJProdutorIPI = LRecib.Item(ii).CNPJProdutorIPI
-                        tribut.CodigoSeloControloIPI = LRecib.Item(ii).CodigoSeloControloIPI
-                        tribut.QuantidadeSeloControle = LRecib.Item(ii).QuantidadeSeloControle
-                        tribut.TipoCalculoIPI = LRecib.Item(ii).TipoCalculoIPI
-                        tribut.AliquotaIPI = LRecib.Item(ii).AliquotaIPI
-                        tribut.ValorPorUnidade = LRecib.Item(ii).ValorPorUnidade
-                        tribut.Padrao = LRecib.Item(ii).Padrao
-                        tribut.OrigemProduto = LRecib.Item(ii).OrigemProduto
-                        tribut.ModalidadeBcST = LRecib.Item(ii).ModalidadeBcST
+                        tribut.CST = ListaIcms.Item(ii).CST
+                        tribut.Estado = ListaIcms.Item(ii).Estado
+                        tribut.Origem = ListaIcms.Item(ii).Origem
+                        tribut.PercentualMargemvalorAgregadoIcmsSubstituicao = ListaIcms.Item(ii).PercentualMargemvalorAgregadoIcmsSubstituicao
+                        tribut.PercentualReducaoBaseCalculoSubstituicao = ListaIcms.Item(ii).PercentualReducaoBaseCalculoSubstituicao
+                        tribut.AliquotaIcmsConsumidor = ListaIcms.Item(ii).AliquotaIcmsConsumidor
+                        tribut.InformacaoComplementar = ListaIcms.Item(ii).InformacaoComplementar
+                        tribut.AliquotaConfins = ListaIcms.Item(ii).AliquotaConfins
+                        tribut.AliquotaConfinsSt = ListaIcms.Item(ii).AliquotaConfinsSt
+                        tribut.AliquotaPis = ListaIcms.Item(ii).AliquotaPis
+                        tribut.AliquotaPisST = ListaIcms.Item(ii).AliquotaPisST
+                        tribut.SituacaoTributariaConfins = ListaIcms.Item(ii).SituacaoTributariaConfins
+                        tribut.SituacaoTributariaPIS = ListaIcms.Item(ii).SituacaoTributariaPIS
+                        tribut.pICMSInter = ListaIcms.Item(ii).pICMSInter
+                        tribut.pFCPUFDest = ListaIcms.Item(ii).pFCPUFDest
+                        tribut.DescricaoCFOP = ListaIcms.Item(ii).DescricaoCFOP
+                        tribut.AliquotaInternaDestino = ListaIcms.Item(ii).AliquotaInternaDestino
+                        tribut.AliquotaInternaOrigem = ListaIcms.Item(ii).AliquotaInternaOrigem
+                        tribut.ValorIcmsDesoneracao = ListaIcms.Item(ii).ValorIcmsDesoneracao
+                        tribut.MotivoDesoneracao = ListaIcms.Item(ii).MotivoDesoneracao
+                        tribut.PercentualReducaoBaseCalculo = ListaIcms.Item(ii).PercentualReducaoBaseCalculo
+                        tribut.SituacaoTributariaIPI = ListaIcms.Item(ii).SituacaoTributariaIPI
+                        tribut.ClasseEnquadramentoIPI = ListaIcms.Item(ii).ClasseEnquadramentoIPI
+                        tribut.CodigoEnquadramentoIPI = ListaIcms.Item(ii).CodigoEnquadramentoIPI
+                        tribut.CNPJProdutorIPI = ListaIcms.Item(ii).CNPJProdutorIPI
+                        tribut.CodigoSeloControloIPI = ListaIcms.Item(ii).CodigoSeloControloIPI
+                        tribut.QuantidadeSeloControle = ListaIcms.Item(ii).QuantidadeSeloControle
+                        tribut.TipoCalculoIPI = ListaIcms.Item(ii).TipoCalculoIPI
+                        tribut.AliquotaIPI = ListaIcms.Item(ii).AliquotaIPI
+                        tribut.ValorPorUnidade = ListaIcms.Item(ii).ValorPorUnidade
+                        tribut.Padrao = ListaIcms.Item(ii).Padrao
+                        tribut.OrigemProduto = ListaIcms.Item(ii).OrigemProduto
+                        tribut.ModalidadeBcST = ListaIcms.Item(ii).ModalidadeBcST
                         ' The match key is Estado, Origem and CFOP only. A target rule with a
                         ' different DescricaoCFOP still counts as the same rule.
-                        Dim Lrecib2 As List(Of IcmsProduto) = IcmsProduto(ListProduto.Item(i).Codigo, LRecib.Item(ii).Estado, 0, LRecib.Item(ii).Origem, LRecib.Item(ii).CFOP)
-                        If Lrecib2.Count > 0 Then
+                        Dim IcmsExistente As List(Of IcmsProduto) = IcmsProduto(ListProduto.Item(i).Codigo, ListaIcms.Item(ii).Estado, 0, ListaIcms.Item(ii).Origem, ListaIcms.Item(ii).CFOP)
+                        If IcmsExistente.Count > 0 Then
                             ' Reusing the found Codigo turns the save into an UPDATE of that row.
                             ' Codigo 0 makes it an INSERT.
-                            tribut.Codigo = Lrecib2.Item(0).Codigo
+                            tribut.Codigo = IcmsExistente.Item(0).Codigo
                         Else
                             tribut.Codigo = 0
                         End If

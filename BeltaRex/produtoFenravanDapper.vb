@@ -350,8 +350,8 @@ Public Class produtoFenravanDapper
         Try
             ' Only the text before the first comma is stored as origemProduto: "0,1" stores
             ' "0".
-            Dim oris() As String = ListIcmsProduto.OrigemProduto.Split(",")
-            Dim ORIGEM_PRODUTO As String = If(oris.Length > 0, oris(0), ListIcmsProduto.Origem)
+            Dim Origens() As String = ListIcmsProduto.OrigemProduto.Split(",")
+            Dim ORIGEM_PRODUTO As String = If(Origens.Length > 0, Origens(0), ListIcmsProduto.Origem)
             ' Missing texts become empty so the Replace calls below do not fail.
             If ListIcmsProduto.MotivoDesoneracao Is Nothing Then ListIcmsProduto.MotivoDesoneracao = ""
             If ListIcmsProduto.pICMSInter Is Nothing Then ListIcmsProduto.pICMSInter = ""
@@ -743,18 +743,18 @@ Public Class produtoFenravanDapper
     ''' Match needs both the group key and the exact description. Returns Contagem or 0.
     ''' </summary>
     Public Function BuscaSubGrupo(GrupoID As Integer, NomeSubGrupo As String) As Integer Implements IProduto.BuscaSubGrupo
-        Dim Contagen As Integer = 0
+        Dim Contagem As Integer = 0
         Try
             Dim Sql As String = "SELECT * FROM TblSubGrupo WHERE Grupo = @grupo AND Descricao = @descricao"
             Dim subgrupo As Object = _conn.QueryFirstOrDefault(Of Object)(Sql, New With {.grupo = GrupoID, .descricao = NomeSubGrupo}, _trans)
             If subgrupo IsNot Nothing Then
-                Contagen = subgrupo.Contagem
+                Contagem = subgrupo.Contagem
             End If
         Catch ex As Exception
             Erro = ex.Message
-            Contagen = 0
+            Contagem = 0
         End Try
-        Return Contagen
+        Return Contagem
     End Function
     ''' <summary>
     ''' The name is cut to 50 characters after apostrophes are doubled. The key is then found by
