@@ -187,10 +187,7 @@ Partial Public Class NotaFenravanDapper
     ''' the upper-cased exception text.
     ''' </summary>
     Public Sub InciciaAcessoBase()
-        Dim Montagem As String = ""
-        Dim resp = ""
 
-        Dim Caminho As String
         Try
 
             IniciaBase(Nothing)

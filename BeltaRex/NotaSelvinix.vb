@@ -706,7 +706,6 @@ Public Class NotaSelvinix
     Public Function Grava_Nota(ByVal Nota As Percistencia.NotaFiscal, ByVal DadosNota As List(Of NotaFiscalDados)) As Boolean Implements INotaFiscal.Grava_Nota
         Dim ret As Boolean = False
         Dim TipoGravacao As Boolean = True
-        Dim ListaTeste As New List(Of Percistencia.NotaFiscal)
         Dim Contigencia As Boolean = False
 
         Dim RetornoErro As String = ""
@@ -1353,7 +1352,6 @@ Public Class NotaSelvinix
                      Implements INotaFiscal.GravaHistorico
         Dim ret As Integer = 0
         Try
-            Dim TipoSql As String = ""
             Dim sSql As String
             If Codigo = 0 Then
                 sSql = "insert into HistoricoNFE (data,nf,chave,Retorno,Libera,maquina,cliente) values("

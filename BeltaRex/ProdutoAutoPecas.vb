@@ -1282,7 +1282,6 @@ Public Class ProdutoAutoPecas : Implements IProduto
         Try
             Dim QtdeRegistros As Integer = ListProduto.Count - 1
             For I = 0 To ListProduto.Count - 1
-                Dim Mensagem As String = "Processando produto " & I + 1 & " de " & QtdeRegistros
                 If ListProduto(I).Codigo = Codigo_Produto Then
                     'Não prcessa esta posição ela que será replicada.
                     Continue For

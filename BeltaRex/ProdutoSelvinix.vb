@@ -804,7 +804,6 @@ Public Class ProdutoSelvinix
                 ' item.
                 Dim Unidade2 As String = Dr.Tables(0).Rows(0)("UnidMedida")
                 Dim Novasanta1 As Decimal = 0
-                Dim NovaSanta2 As Decimal = 0
                 Dim NovaCalifornia As Decimal = 0
                 If IsNumeric(Dr.Tables(0).Rows(0)("Santa2")) Then
                     Santa2 = Dr.Tables(0).Rows(0)("Santa2").ToString

@@ -688,7 +688,6 @@ Public Class UtilNFe
             If Not Directory.Exists(CaminhoNFe) Then Directory.CreateDirectory(CaminhoNFe)
             If Not Directory.Exists(CaminhoHistorico) Then Directory.CreateDirectory(CaminhoHistorico)
 
-            Dim CancCaminhoNFe As String = CaminhoNFe
             Dim NomeArquivoHistorico As String = NumeroNota
 
             ' Acrescenta o nome do cliente ao nome do arquivo do histórico
