@@ -33,18 +33,15 @@ Friend Class Utilitarios
     End Function
 
     Public Shared Function VerificaAmbiente(ByRef Descricao As String) As Boolean
-        Dim retorno As Boolean = False
-        Return retorno
+        Return False
     End Function
 
     Private Function VerificaFrameworks(ByRef Descricao As String) As Boolean
-        Dim retorno As Boolean = False
-        Return retorno
+        Return False
     End Function
 
     Private Function VerificaWindows(ByRef Descricao As String) As Boolean
-        Dim retorno As Boolean = False
-        Return retorno
+        Return False
     End Function
 
     Public Shared Function RecuperaCodigoEstado(ByVal Estado As String) As Integer
