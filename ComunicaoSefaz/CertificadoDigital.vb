@@ -83,7 +83,7 @@ Public Class CertificadoDigital
             xmlDigitalSignature = SignedXml.GetXml()
             ' The signature is appended as the last child of the root. ImportNode is needed
             ' because GetXml builds the element in another document.
-            DocXML.DocumentElement.AppendChild(DocXML.ImportNode(CType(xmlDigitalSignature, XmlNode), True))
+            DocXML.DocumentElement.AppendChild(DocXML.ImportNode(xmlDigitalSignature, True))
             ' The declaration is removed after signing. It is outside every element, so the digest
             ' of the referenced element is unaffected.
             If TypeOf DocXML.FirstChild Is XmlDeclaration Then

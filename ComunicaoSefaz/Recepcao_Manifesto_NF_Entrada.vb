@@ -537,11 +537,11 @@ Public Class Recepcao_Manifesto_NF_Entrada
             End If
 
             If Not xn("dhRecbto") Is Nothing Then
-                _CabecalhoNFe.DataAutorizacao = CStr(xn("dhRecbto").InnerText)
+                _CabecalhoNFe.DataAutorizacao = xn("dhRecbto").InnerText
             End If
 
             If Not xn("nProt") Is Nothing Then
-                _CabecalhoNFe.Protocolo = CStr(xn("nProt").InnerText)
+                _CabecalhoNFe.Protocolo = xn("nProt").InnerText
             End If
 
             ' Full invoices are always stored with Situacao 1 and the whole document as Arquivo.

@@ -1442,7 +1442,7 @@ Public Class TransmissaoNFe
                 RaiseEvent onProtocolo_TransmissaoNFe(LcProt)
 
 
-                RaiseEvent onResposta_TransmissaoNFe(CStr(LcCstart), LcProt, LcChave, LcMotivo, _QrCode, LcDhRecbto)
+                RaiseEvent onResposta_TransmissaoNFe(LcCstart, LcProt, LcChave, LcMotivo, _QrCode, LcDhRecbto)
                 Retorno_Emissao = True
             Else
                 'Falhou a Transmissao 
@@ -1457,7 +1457,7 @@ Public Class TransmissaoNFe
                 End If
                 Utilitarios.Grava_Log_Resposta(LcMotivo, NFe, LcChave, "NFe")
                 LcProt = CStr(IIf(String.IsNullOrEmpty(LcProt), "", LcProt))
-                RaiseEvent onResposta_TransmissaoNFe(CStr(LcCstart), LcProt, LcChave, LcMotivo, _QrCode, LcDhRecbto)
+                RaiseEvent onResposta_TransmissaoNFe(LcCstart, LcProt, LcChave, LcMotivo, _QrCode, LcDhRecbto)
             End If
 
         End If
