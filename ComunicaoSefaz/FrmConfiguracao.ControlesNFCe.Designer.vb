@@ -44,7 +44,7 @@ Partial Class FrmConfiguracao
     Friend WithEvents Grid As DataGridView
 
     Friend WithEvents TabPage16 As TabPage
-    Friend WithEvents Bla12 As GroupBox
+    Friend WithEvents GroupBoxBalanca As GroupBox
     Friend WithEvents Label41 As Label
     Friend WithEvents QuantCaracteresCodProdutoBalanca As TextBox
     Friend WithEvents Toledo As RadioButton

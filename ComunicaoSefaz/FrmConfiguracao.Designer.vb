@@ -231,7 +231,7 @@ Partial Class FrmConfiguracao
         Me.PortaG = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Colunas = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.TabPage16 = New System.Windows.Forms.TabPage()
-        Me.Bla12 = New System.Windows.Forms.GroupBox()
+        Me.GroupBoxBalanca = New System.Windows.Forms.GroupBox()
         Me.Label41 = New System.Windows.Forms.Label()
         Me.QuantCaracteresCodProdutoBalanca = New System.Windows.Forms.TextBox()
         Me.Toledo = New System.Windows.Forms.RadioButton()
@@ -358,7 +358,7 @@ Partial Class FrmConfiguracao
         Me.TabPage15.SuspendLayout()
         CType(Me.Grid, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.TabPage16.SuspendLayout()
-        Me.Bla12.SuspendLayout()
+        Me.GroupBoxBalanca.SuspendLayout()
         Me.GroupBox7.SuspendLayout()
         Me.TabPage17.SuspendLayout()
         Me.TabPage21.SuspendLayout()
@@ -2697,7 +2697,7 @@ Partial Class FrmConfiguracao
         '
         'TabPage16
         '
-        Me.TabPage16.Controls.Add(Me.Bla12)
+        Me.TabPage16.Controls.Add(Me.GroupBoxBalanca)
         Me.TabPage16.Controls.Add(Me.GroupBox7)
         Me.TabPage16.Location = New System.Drawing.Point(4, 22)
         Me.TabPage16.Name = "TabPage16"
@@ -2706,26 +2706,26 @@ Partial Class FrmConfiguracao
         Me.TabPage16.Text = "Balança / Gaveta"
         Me.TabPage16.UseVisualStyleBackColor = True
         '
-        'Bla12
+        'GroupBoxBalanca
         '
-        Me.Bla12.Controls.Add(Me.Label41)
-        Me.Bla12.Controls.Add(Me.QuantCaracteresCodProdutoBalanca)
-        Me.Bla12.Controls.Add(Me.Toledo)
-        Me.Bla12.Controls.Add(Me.Filizola)
-        Me.Bla12.Controls.Add(Me.Label42)
-        Me.Bla12.Controls.Add(Me.BitP)
-        Me.Bla12.Controls.Add(Me.BaudRate)
-        Me.Bla12.Controls.Add(Me.Label43)
-        Me.Bla12.Controls.Add(Me.PortaBalanca)
-        Me.Bla12.Controls.Add(Me.Label44)
-        Me.Bla12.Controls.Add(Me.Balanca)
-        Me.Bla12.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Bla12.Location = New System.Drawing.Point(15, 107)
-        Me.Bla12.Name = "Bla12"
-        Me.Bla12.Size = New System.Drawing.Size(397, 93)
-        Me.Bla12.TabIndex = 108
-        Me.Bla12.TabStop = False
-        Me.Bla12.Text = "Balança"
+        Me.GroupBoxBalanca.Controls.Add(Me.Label41)
+        Me.GroupBoxBalanca.Controls.Add(Me.QuantCaracteresCodProdutoBalanca)
+        Me.GroupBoxBalanca.Controls.Add(Me.Toledo)
+        Me.GroupBoxBalanca.Controls.Add(Me.Filizola)
+        Me.GroupBoxBalanca.Controls.Add(Me.Label42)
+        Me.GroupBoxBalanca.Controls.Add(Me.BitP)
+        Me.GroupBoxBalanca.Controls.Add(Me.BaudRate)
+        Me.GroupBoxBalanca.Controls.Add(Me.Label43)
+        Me.GroupBoxBalanca.Controls.Add(Me.PortaBalanca)
+        Me.GroupBoxBalanca.Controls.Add(Me.Label44)
+        Me.GroupBoxBalanca.Controls.Add(Me.Balanca)
+        Me.GroupBoxBalanca.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.GroupBoxBalanca.Location = New System.Drawing.Point(15, 107)
+        Me.GroupBoxBalanca.Name = "GroupBoxBalanca"
+        Me.GroupBoxBalanca.Size = New System.Drawing.Size(397, 93)
+        Me.GroupBoxBalanca.TabIndex = 108
+        Me.GroupBoxBalanca.TabStop = False
+        Me.GroupBoxBalanca.Text = "Balança"
         '
         'Label41
         '
@@ -3735,8 +3735,8 @@ Partial Class FrmConfiguracao
         Me.TabPage15.PerformLayout()
         CType(Me.Grid, System.ComponentModel.ISupportInitialize).EndInit()
         Me.TabPage16.ResumeLayout(False)
-        Me.Bla12.ResumeLayout(False)
-        Me.Bla12.PerformLayout()
+        Me.GroupBoxBalanca.ResumeLayout(False)
+        Me.GroupBoxBalanca.PerformLayout()
         Me.GroupBox7.ResumeLayout(False)
         Me.GroupBox7.PerformLayout()
         Me.TabPage17.ResumeLayout(False)
