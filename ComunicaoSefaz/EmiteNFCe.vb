@@ -779,59 +779,59 @@ Public Class EmiteNFCe
         ' Removes characters that would break the XML text: quotes, &, <, >, #, |, CR, LF and the
         ' standalone marks ~ ^ ¨ º ª °. Accented letters such as ã or ç are kept. A Nothing input
         ' throws inside and comes back as '' through the catch, with a log entry.
-        Dim teste As String = ""
+        Dim Resultado As String = ""
         Try
-            teste = Texto.Replace("""", "").Replace("'", "").Replace("&", "") 'Limpa caracteres do lixo
-            teste = teste.Replace("~", "").Replace("º", "").Replace("°", "").Replace("^", "").Replace("¨", "")
-            teste = Trim(teste).ToString  'limpa epacos em branco
-            teste = teste.Replace("'", "") 'Chraecter invalidos do XML
-            teste = teste.Replace("""", "") 'Chraecter invalidos do XML
-            teste = teste.Replace(vbCr, "") 'Chraecter invalidos do XML
-            teste = teste.Replace(vbLf, "") 'Chraecter invalidos do XML
-            teste = teste.Replace("#", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace("¨", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace("&", "e") 'Caracteres inválidos para o XML
-            teste = teste.Replace("<", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace(">", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace("~", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace("º", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace("ª", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace("°", "") 'Caracteres inválidos para o XML
-            teste = teste.Replace("|", "") 'Caracteres inválidos para o XML
+            Resultado = Texto.Replace("""", "").Replace("'", "").Replace("&", "") 'Limpa caracteres do lixo
+            Resultado = Resultado.Replace("~", "").Replace("º", "").Replace("°", "").Replace("^", "").Replace("¨", "")
+            Resultado = Trim(Resultado).ToString  'limpa epacos em branco
+            Resultado = Resultado.Replace("'", "") 'Chraecter invalidos do XML
+            Resultado = Resultado.Replace("""", "") 'Chraecter invalidos do XML
+            Resultado = Resultado.Replace(vbCr, "") 'Chraecter invalidos do XML
+            Resultado = Resultado.Replace(vbLf, "") 'Chraecter invalidos do XML
+            Resultado = Resultado.Replace("#", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("¨", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("&", "e") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("<", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace(">", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("~", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("º", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("ª", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("°", "") 'Caracteres inválidos para o XML
+            Resultado = Resultado.Replace("|", "") 'Caracteres inválidos para o XML
         Catch ex As Exception
             Util.GeraLog("LimpaTexto", Err.Number & "-" & ex.ToString, Dados_NFCe.NumeroNota)
         End Try
-        Return teste
+        Return Resultado
     End Function
 
     'Retira pontos vigulas traços etc 
     Private Function LimpaCPFCNPJCEP(ByVal Texto As String) As String
         ' Strips punctuation only. Spaces, letters and other characters stay, which is why callers
         ' still check the length afterwards. A Nothing input comes back as ''.
-        Dim teste As String = ""
+        Dim Resultado As String = ""
         Try
-            teste = Texto.Replace(".", "").Replace(",", "").Replace("/", "").Replace("-", "").Replace("(", "").Replace(")", "").Replace("\", "").Replace("""", "").Replace("'", "").Replace("&", "")
-            teste = teste.Replace("~", "").Replace("º", "").Replace("°", "").Replace("^", "").Replace("¨", "")
+            Resultado = Texto.Replace(".", "").Replace(",", "").Replace("/", "").Replace("-", "").Replace("(", "").Replace(")", "").Replace("\", "").Replace("""", "").Replace("'", "").Replace("&", "")
+            Resultado = Resultado.Replace("~", "").Replace("º", "").Replace("°", "").Replace("^", "").Replace("¨", "")
 
         Catch ex As Exception
             Util.GeraLog("LimpaCPFCNPJCEP", Err.Number & "-" & ex.ToString, Dados_NFCe.NumeroNota)
         End Try
 
-        Return teste
+        Return Resultado
     End Function
 
     'Trunca Texto para o tamanho parametrizado
     Private Function TruncaTexto(ByVal Texto As String, ByVal Tamanho As Integer) As String
-        Dim teste As String = ""
+        Dim Resultado As String = ""
         Try
             ' Left does not throw when the size is beyond the string, so 'ABC' cut to 60 stays
             ' 'ABC', and Nothing becomes ''. A negative size throws and, through the catch,
             ' returns ''.
-            teste = Left(Texto, Tamanho)
+            Resultado = Left(Texto, Tamanho)
         Catch ex As Exception
             Util.GeraLog("TruncaTexto", Err.Number & "-" & ex.ToString, Dados_NFCe.NumeroNota)
         End Try
-        Return teste
+        Return Resultado
     End Function
 
     'Acumula erros
