@@ -783,7 +783,7 @@ Public Class EmiteNFCe
         Try
             Resultado = Texto.Replace("""", "").Replace("'", "").Replace("&", "") 'Limpa caracteres do lixo
             Resultado = Resultado.Replace("~", "").Replace("º", "").Replace("°", "").Replace("^", "").Replace("¨", "")
-            Resultado = Trim(Resultado).ToString  'limpa epacos em branco
+            Resultado = Trim(Resultado)  'limpa epacos em branco
             Resultado = Resultado.Replace("'", "") 'Chraecter invalidos do XML
             Resultado = Resultado.Replace("""", "") 'Chraecter invalidos do XML
             Resultado = Resultado.Replace(vbCr, "") 'Chraecter invalidos do XML

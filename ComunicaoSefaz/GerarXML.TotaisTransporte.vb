@@ -82,7 +82,7 @@ Partial Friend Class GerarXML
                 LcTotalTributo = CalculaTotalTributos()
                 LcTotalTributoString = LcTotalTributo.ToString
                 LcTotalTributoString = FormatNumber(LcTotalTributoString, 2)
-                LcTotalTributoString = LcTotalTributoString.ToString.Replace(".", "").Replace(",", ".")
+                LcTotalTributoString = LcTotalTributoString.Replace(".", "").Replace(",", ".")
                 Texto += "<vTotTrib>" & LcTotalTributoString & "</vTotTrib>"
                 Texto += "</ICMSTot>"
             End If

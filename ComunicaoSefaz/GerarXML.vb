@@ -543,7 +543,7 @@ Partial Friend Class GerarXML
                     ' separator with no thousands separator, the same way as the contingency
                     ' total.
                     Lc_ValorTributoJ_R = FormatNumber(Lc_ValorTributoJ_R, 2)
-                    Lc_ValorTributoJ_R = Lc_ValorTributoJ_R.ToString.Replace(".", "").Replace(",", ".")
+                    Lc_ValorTributoJ_R = Lc_ValorTributoJ_R.Replace(".", "").Replace(",", ".")
                     Texto += "<vTotTrib>" & Lc_ValorTributoJ_R & "</vTotTrib>"
                 End If
 

@@ -480,7 +480,7 @@ Friend Class GerarXMLCTe
                         ' Assumes pt-BR formatting. Example: 1234.5 becomes "1.234,50" and then
                         ' "1234.50".
                         Linha = FormatNumber(Linha, 2)
-                        Linha = Linha.ToString.Replace(".", "").Replace(",", ".")
+                        Linha = Linha.Replace(".", "").Replace(",", ".")
                         Texto += "<vTotTrib>" & Linha & "</vTotTrib>"
                     End If
                     Gera_Imposto_Item(Cont)

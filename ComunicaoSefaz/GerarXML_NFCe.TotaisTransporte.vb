@@ -88,7 +88,7 @@ Partial Friend Class GerarXML_NFCe
                 ' grouping and a comma for decimals: "1.234,56" loses its dots and becomes
                 ' "1234.56". Under any other culture the value sent in vTotTrib comes out
                 ' different.
-                Lc_TotalTributos_String = Lc_TotalTributos_String.ToString().Replace(".", "").Replace(",", ".")
+                Lc_TotalTributos_String = Lc_TotalTributos_String.Replace(".", "").Replace(",", ".")
                 Texto += "<vTotTrib>" & Lc_TotalTributos_String & "</vTotTrib>"
                 Texto += "</ICMSTot>"
             End If

@@ -409,7 +409,7 @@ Partial Friend Class GerarXML_NFCe
                         ' for grouping. For example, 1234.5 becomes "1.234,50" and then "1234.50".
                         Imposto = .Produtos(CtrProduto).TotalTributo
                         Imposto = FormatNumber(Imposto, 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
-                        Imposto = Imposto.ToString.Replace(".", "").Replace(",", ".")
+                        Imposto = Imposto.Replace(".", "").Replace(",", ".")
                         Texto = Texto + "<vTotTrib>" & Imposto & "</vTotTrib>"
 
                     End If

@@ -300,7 +300,7 @@ Public Class Recepcao_Manifesto_NF_Entrada
 
                 dadosStr = xnList(i).InnerXml
                 ' Leaves only the Base64 text of the entry.
-                dadosStr = dadosStr.ToString.Replace("</docZip></loteDistDFeInt>", "")
+                dadosStr = dadosStr.Replace("</docZip></loteDistDFeInt>", "")
 
                 ' The NSU comes from the docZip attributes. For example, <docZip
                 ' NSU="000000000000123" schema=... gives "000000000000123". This relies on NSU

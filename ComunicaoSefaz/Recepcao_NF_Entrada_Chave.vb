@@ -262,7 +262,7 @@ NovaTentativa:
             Dim MyRetDados As XmlNodeList = Arquivo.GetElementsByTagName("docZip")
             If MyRetDados.Count > 0 Then
                 Dim ArquivoRetorno As String = MyRetDados(0).InnerXml
-                ArquivoRetorno = ArquivoRetorno.ToString.Replace("</docZip></loteDistDFeInt>", "")
+                ArquivoRetorno = ArquivoRetorno.Replace("</docZip></loteDistDFeInt>", "")
                 ' docZip holds base64-encoded GZip data, and the decompressed bytes are
                 ' decoded as UTF-8.
                 Using StreamMy As New MemoryStream(Convert.FromBase64String(ArquivoRetorno)), StreamOut As New MemoryStream(), MyZipControl As New GZipStream(StreamMy, CompressionMode.Decompress)

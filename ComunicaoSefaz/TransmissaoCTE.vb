@@ -365,14 +365,14 @@ Public Class TransmissaoCTE
 
             xmlAssinado = ControlaArquivoXML.AdicionaPRotocolo_XML(xmlAssinado, Resposta)
 
-            If (chNFe.ToString.Length > 0) Then ChaveAcesso = chNFe
+            If (chNFe.Length > 0) Then ChaveAcesso = chNFe
             RaiseEvent onChaveAcesso(ChaveAcesso)
             RaiseEvent onProtocolo(nProt)
 
 
             Funcionou = True
         Else
-            If (chNFe.ToString.Length > 0) Then ChaveAcesso = chNFe
+            If (chNFe.Length > 0) Then ChaveAcesso = chNFe
 
             Grava_Log_Resposta(xMotivo, NFe)
             Throw New Exception(xMotivo)

@@ -167,7 +167,7 @@ Public Class TransmissaoNFe
             'transmite o Xml Selecionado
             Dim Retorno As XmlDocument = Transmite_SEFAZ(xmlStr, EnderecoWebService, "https://nfe.fazenda.mg.gov.br/nfe2/services/NFeStatusServico4", Cert)
 
-            If Retorno.InnerText.ToString.ToUpper.Contains("em opera".ToUpper) Then
+            If Retorno.InnerText.ToUpper.Contains("em opera".ToUpper) Then
                 Status_Sefaz = True
             End If
 
@@ -1434,7 +1434,7 @@ Public Class TransmissaoNFe
                 xmlAssinado = ControlaArquivoXML.MontarNfeProc(xmlAssinado, XRes.InnerXml)
 
                 'Armazena a chave para Gerar Danfe MSG
-                If LcChave.ToString.Length > 0 Then
+                If LcChave.Length > 0 Then
                     ChaveAcesso = LcChave
                 End If
                 RaiseEvent onChaveAcesso_TransmissaoNFe(ChaveAcesso)
@@ -1452,7 +1452,7 @@ Public Class TransmissaoNFe
                     RaiseEvent onChaveAcesso_TransmissaoNFe(LcChave)
                 End If
                 'armazena Chave Acesso
-                If Not LcChave Is Nothing AndAlso LcChave.ToString.Length > 0 Then
+                If Not LcChave Is Nothing AndAlso LcChave.Length > 0 Then
                     ChaveAcesso = LcChave
                 End If
                 Utilitarios.Grava_Log_Resposta(LcMotivo, NFe, LcChave, "NFe")
@@ -1687,7 +1687,7 @@ Public Class TransmissaoNFe
         If CInt(LcCstart) = 135 OrElse CInt(LcCstart) = 136 OrElse CInt(LcCstart) = 102 OrElse CInt(LcCstart) = 101 OrElse
             CInt(LcCstart) = 155 Then
 
-            If LcChave.ToString.Length > 0 Then
+            If LcChave.Length > 0 Then
                 ChaveAcesso = LcChave
             End If
 
@@ -1804,7 +1804,7 @@ Public Class TransmissaoNFe
         'Vamos Verifica o Retorno
         If CInt(LcCstart) = 135 Or CInt(LcCstart) = 136 Or CInt(LcCstart) = 102 Then
 
-            If LcChave.ToString.Length > 0 Then
+            If LcChave.Length > 0 Then
                 ChaveAcesso = LcChave
             End If
 
@@ -1865,7 +1865,7 @@ Public Class TransmissaoNFe
         'Vamos Verifica o Retorno
         If CInt(LcCstart) = 135 Or CInt(LcCstart) = 136 Or CInt(LcCstart) = 102 Then
 
-            If LcChave.ToString.Length > 0 Then
+            If LcChave.Length > 0 Then
                 ChaveAcesso = LcChave
             End If
 

@@ -380,7 +380,7 @@ Public Class Transmissao_BaixarNFe
                 Dim conteudo As String = XmlNota.Item(i).InnerXml
 
 
-                conteudo = conteudo.ToString.Replace("</docZip></loteDistDFeInt>", "")
+                conteudo = conteudo.Replace("</docZip></loteDistDFeInt>", "")
 
                 NSU = RecuperaNSU_Cabecalho(XmlNota(i).OuterXml)
 
