@@ -211,10 +211,10 @@ Partial Friend Class GerarXML_NFCe
             RaiseEvent onAcao_GerarXML_NFCe("Inicio Gerando cabecalho 4.00")
             ' This assigns Texto rather than appending to it. It must therefore run before every
             ' other group, or their output is lost.
-            Texto = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "UTF-8" & Chr(34) & "?>"
-            Texto += "<NFe xmlns=" & Chr(34) & "http://www.portalfiscal.inf.br/nfe" & Chr(34) & ">"
+            Texto = "<?xml version=" & Aspas & "1.0" & Aspas & " encoding=" & Aspas & "UTF-8" & Aspas & "?>"
+            Texto += "<NFe xmlns=" & Aspas & "http://www.portalfiscal.inf.br/nfe" & Aspas & ">"
             ' The Id attribute is "NFe" followed by the access key.
-            Texto += "<infNFe Id=" & Chr(34) & "NFe" & Dados_Nfe.ChaveAcesso & Chr(34) & " versao=" & Chr(34) & "4.00" & Chr(34) & ">"
+            Texto += "<infNFe Id=" & Aspas & "NFe" & Dados_Nfe.ChaveAcesso & Aspas & " versao=" & Aspas & "4.00" & Aspas & ">"
             RaiseEvent onAcao_GerarXML_NFCe("Fim Gerando cabecalho 4.00")
         Catch ex As Exception
             Call New DecisaoControleErros.ControleErro().ErroOcorrido("ComunicacaoSefaz", "GerarXML_NFCe", ex.Message, "", "Cabecalho_NFe_400")

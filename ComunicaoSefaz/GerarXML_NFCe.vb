@@ -381,7 +381,7 @@ Partial Friend Class GerarXML_NFCe
                 Lc_ValorTotal_CBS = 0
                 For CtrProduto As Integer = 0 To .Produtos.Count - 1
 
-                    Texto = Texto + "<det nItem=" & Chr(34) & (.Produtos(CtrProduto).Item) & Chr(34) & ">"
+                    Texto = Texto + "<det nItem=" & Aspas & (.Produtos(CtrProduto).Item) & Aspas & ">"
                     Texto = Texto + "<prod>"
                     Grupo_I(CtrProduto, LcTotal_Produto, LcTotal_Servicos)
                     Texto = Texto + "</prod>"
