@@ -878,8 +878,8 @@ Public Class EmiteNFCe
             For Numero = Len(chave) To 1 Step -1
                 ' A character that is not a digit makes CInt throw. The catch then adds the
                 ' message to Erros, and ChaveAcesso keeps its previous value.
-                Dim Varia As Integer = CInt(Mid(chave, Numero, 1)) * Peso
-                Total = Total + Varia
+                Dim Parcela As Integer = CInt(Mid(chave, Numero, 1)) * Peso
+                Total = Total + Parcela
                 If Peso = 9 Then
                     Peso = 2
                 Else
