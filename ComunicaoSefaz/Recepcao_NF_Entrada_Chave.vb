@@ -96,7 +96,6 @@ Public Class Recepcao_NF_Entrada_Chave
             '' FIM DA CRIACAO DE PARAMETROS PARA A TRANSMISSAO, INICIA A TRANSMISSAO DA NOTAFISCAL
             Dim MycTe = New WsManifesto.NFeRecepcaoEvento4
             ' SETA TEMPO DE ESPERA
-            Dim Cte = New Object
             MycTe.Timeout = SetaTempoWebService()
             AtivaCertificado(MyCertificado)
             MycTe.ClientCertificates.Add(ClCertificado)
@@ -244,7 +243,6 @@ NovaTentativa:
             SetaSegurancaNet()
             '' FIM DA CRIACAO DE PARAMETROS PARA A TRANSMISSAO, INICIA A TRANSMISSAO DA NOTAFISCAL
             Dim MycTe = New WsDistribuicao.NFeDistribuicaoDFe()
-            Dim Cte = New Object
             Dim MyCertificado As New CertificadoDigital(Gl_NomeProjeto, Gl_SistemaImplementado)
             Dim ClCertificado As X509Certificate2 = MyCertificado.RecuperaCertificado(ListaEmitente(0).CNPJ, GlSigla)
 

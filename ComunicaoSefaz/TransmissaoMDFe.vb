@@ -57,8 +57,6 @@ Public Class TransmissaoMDFe
         Dim Retorno As Boolean = False
         Try
 
-            Dim token As New Object()
-
             Dim AdoWebService As New BeltaRex.ADO.AdoWebService(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado, "")
             Dim Producao As Boolean = False
             Dim endereco As String = ""
