@@ -144,34 +144,34 @@ Public Class ContasReceberAutoPecas
                     Select Case i
                         Case 1
                             VtVencimento = CDate(DadosNota.Vencimento1)
-                            VtValor = CDec(DadosNota.ValorPromissoria1)
+                            VtValor = DadosNota.ValorPromissoria1
                         Case 2
                             VtVencimento = CDate(DadosNota.Vencimento2)
-                            VtValor = CDec(DadosNota.ValorPromissoria2)
+                            VtValor = DadosNota.ValorPromissoria2
                         Case 3
                             VtVencimento = CDate(DadosNota.Vencimento3)
-                            VtValor = CDec(DadosNota.ValorPromissoria3)
+                            VtValor = DadosNota.ValorPromissoria3
                         Case 4
                             VtVencimento = CDate(DadosNota.Vencimento4)
-                            VtValor = CDec(DadosNota.ValorPromissoria4)
+                            VtValor = DadosNota.ValorPromissoria4
                         Case 5
                             VtVencimento = CDate(DadosNota.Vencimento5)
-                            VtValor = CDec(DadosNota.ValorPromissoria5)
+                            VtValor = DadosNota.ValorPromissoria5
                         Case 6
                             VtVencimento = CDate(DadosNota.Vencimento6)
-                            VtValor = CDec(DadosNota.ValorPromissoria6)
+                            VtValor = DadosNota.ValorPromissoria6
                         Case 7
                             VtVencimento = CDate(DadosNota.Vencimento7)
-                            VtValor = CDec(DadosNota.ValorPromissoria7)
+                            VtValor = DadosNota.ValorPromissoria7
                         Case 8
                             VtVencimento = CDate(DadosNota.Vencimento8)
-                            VtValor = CDec(DadosNota.ValorPromissoria8)
+                            VtValor = DadosNota.ValorPromissoria8
                         Case 9
                             VtVencimento = CDate(DadosNota.Vencimento9)
-                            VtValor = CDec(DadosNota.ValorPromissoria9)
+                            VtValor = DadosNota.ValorPromissoria9
                         Case 10
                             VtVencimento = CDate(DadosNota.Vencimento10)
-                            VtValor = CDec(DadosNota.ValorPromissoria10)
+                            VtValor = DadosNota.ValorPromissoria10
                     End Select
                     ' CPF, CNPJ and phone come from the first customer returned, so the lookup
                     ' must find at least one customer.

@@ -195,22 +195,22 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                 Select Case Nx
                     Case 1
                         Dtx = CDate(DadosNota.Vencimento1)
-                        ValorParc = CDec(DadosNota.ValorPromissoria1)
+                        ValorParc = DadosNota.ValorPromissoria1
                     Case 2
                         Dtx = CDate(DadosNota.Vencimento2)
-                        ValorParc = CDec(DadosNota.ValorPromissoria2)
+                        ValorParc = DadosNota.ValorPromissoria2
 
                     Case 3
                         Dtx = CDate(DadosNota.Vencimento3)
-                        ValorParc = CDec(DadosNota.ValorPromissoria3)
+                        ValorParc = DadosNota.ValorPromissoria3
 
                     Case 4
                         Dtx = CDate(DadosNota.Vencimento4)
-                        ValorParc = CDec(DadosNota.ValorPromissoria4)
+                        ValorParc = DadosNota.ValorPromissoria4
 
                     Case 5
                         Dtx = CDate(DadosNota.Vencimento5)
-                        ValorParc = CDec(DadosNota.ValorPromissoria5)
+                        ValorParc = DadosNota.ValorPromissoria5
 
                 End Select
                 ' The document key is the note number, a slash and the two-digit instalment
@@ -245,10 +245,10 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                     ' Dates inserted and updated here use the #MM/dd/yy# literal, while the
                     ' ListaReceita filters compare against 'yyyy-MM-dd' strings.
                     Variaveis.StrSql &= "#" & Format(DadosNota.Emissao, "MM\/dd\/yy") & "#,"
-                    Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM\/dd\/yy") & "#,"
+                    Variaveis.StrSql &= "#" & Format(Dtx, "MM\/dd\/yy") & "#,"
                     ' This must match the earlier test that added DTPAGTO to the column list.
                     If Dtx.Date = Date.Today Then
-                        Variaveis.StrSql &= "#" & Format(CDate(Dtx), "MM\/dd\/yy") & "#,"
+                        Variaveis.StrSql &= "#" & Format(Dtx, "MM\/dd\/yy") & "#,"
                     End If
 
                     Variaveis.StrSql &= Vlmora.ToString.Replace(",", ".") & ","
