@@ -162,34 +162,34 @@ Public Class ContasReceberAutoPecasDapper
                     Select Case wx
                         Case 1
                             Lc_Vencimento = DadosNota.Vencimento1
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria1)
+                            Lc_Valor = DadosNota.ValorPromissoria1
                         Case 2
                             Lc_Vencimento = DadosNota.Vencimento2
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria2)
+                            Lc_Valor = DadosNota.ValorPromissoria2
                         Case 3
                             Lc_Vencimento = DadosNota.Vencimento3
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria3)
+                            Lc_Valor = DadosNota.ValorPromissoria3
                         Case 4
                             Lc_Vencimento = DadosNota.Vencimento4
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria4)
+                            Lc_Valor = DadosNota.ValorPromissoria4
                         Case 5
                             Lc_Vencimento = DadosNota.Vencimento5
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria5)
+                            Lc_Valor = DadosNota.ValorPromissoria5
                         Case 6
                             Lc_Vencimento = DadosNota.Vencimento6
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria6)
+                            Lc_Valor = DadosNota.ValorPromissoria6
                         Case 7
                             Lc_Vencimento = DadosNota.Vencimento7
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria7)
+                            Lc_Valor = DadosNota.ValorPromissoria7
                         Case 8
                             Lc_Vencimento = DadosNota.Vencimento8
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria8)
+                            Lc_Valor = DadosNota.ValorPromissoria8
                         Case 9
                             Lc_Vencimento = DadosNota.Vencimento9
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria9)
+                            Lc_Valor = DadosNota.ValorPromissoria9
                         Case 10
                             Lc_Vencimento = DadosNota.Vencimento10
-                            Lc_Valor = CDec(DadosNota.ValorPromissoria10)
+                            Lc_Valor = DadosNota.ValorPromissoria10
                     End Select
 
                     ' The client is read again for every installment. When it is not found,

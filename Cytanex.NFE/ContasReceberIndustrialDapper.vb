@@ -146,19 +146,19 @@ Public Class ContasReceberIndustrialDapper
                 Select Case wx
                     Case 1
                         Lc_Vencimento = DadosNota.Vencimento1
-                        Lc_Valor = CDec(DadosNota.ValorPromissoria1)
+                        Lc_Valor = DadosNota.ValorPromissoria1
                     Case 2
                         Lc_Vencimento = DadosNota.Vencimento2
-                        Lc_Valor = CDec(DadosNota.ValorPromissoria2)
+                        Lc_Valor = DadosNota.ValorPromissoria2
                     Case 3
                         Lc_Vencimento = DadosNota.Vencimento3
-                        Lc_Valor = CDec(DadosNota.ValorPromissoria3)
+                        Lc_Valor = DadosNota.ValorPromissoria3
                     Case 4
                         Lc_Vencimento = DadosNota.Vencimento4
-                        Lc_Valor = CDec(DadosNota.ValorPromissoria4)
+                        Lc_Valor = DadosNota.ValorPromissoria4
                     Case 5
                         Lc_Vencimento = DadosNota.Vencimento5
-                        Lc_Valor = CDec(DadosNota.ValorPromissoria5)
+                        Lc_Valor = DadosNota.ValorPromissoria5
                     ' Installments past the fifth fall due on the emission date with value 0.
                     Case Else
                         Lc_Vencimento = DadosNota.Emissao
