@@ -130,7 +130,7 @@ Public Class ContasReceberAutoPecasDapper
 
         Sucesso = True
 
-        Dim wx As Integer = 0
+        Dim NumeroParcela As Integer = 0
         Dim Lc_Vencimento As Date
         Dim Lc_Valor As Decimal = 0
         Dim Alterou As Integer = 0
@@ -144,13 +144,13 @@ Public Class ContasReceberAutoPecasDapper
 
                 Dim nParcelas As Integer = CInt(DadosNota.QuantidadeParcela)
 
-                wx = 1
-                Do While wx <= nParcelas
+                NumeroParcela = 1
+                Do While NumeroParcela <= nParcelas
 
                     ' The installment key is the note number, a slash and a two-digit
                     ' installment number. For example, note 1234, installment 3 gives
                     ' "1234/03".
-                    Dim fatura As String = DadosNota.NumeroNota & "/" & Right("00" & wx, 2)
+                    Dim fatura As String = DadosNota.NumeroNota & "/" & Right("00" & NumeroParcela, 2)
 
                     ' Looking up the key first makes reposting the same note update existing
                     ' rows instead of duplicating them. The row updated is the first match's
@@ -159,7 +159,7 @@ Public Class ContasReceberAutoPecasDapper
                     Dim lista As List(Of ContasReceber) = Me.ListaReceita(0, fatura, "", "", "", "", "", "")
                     If Not String.IsNullOrEmpty(Me.Erro) Then Throw New Exception(Me.Erro)
 
-                    Select Case wx
+                    Select Case NumeroParcela
                         Case 1
                             Lc_Vencimento = DadosNota.Vencimento1
                             Lc_Valor = DadosNota.ValorPromissoria1
@@ -199,14 +199,14 @@ Public Class ContasReceberAutoPecasDapper
                     If lista.Count = 0 Then
 
                         Dim sql As String = "INSERT INTO faturacliente (nota, codcliente, nome, valor, emissao, vencimento, cpf, cnpj, fone, fatura) VALUES (@nota, @codcliente, @nome, @valor, @emissao, @vencimento, @cpf, @cnpj, @fone, @fatura)"
-                        Alterou = _conn.Execute(sql, New With {.nota = DadosNota.NumeroNota, .codcliente = DadosNota.Cliente, .nome = DadosNota.NomeCliente, .valor = Lc_Valor, .emissao = DadosNota.Emissao, .vencimento = Lc_Vencimento, .cpf = If(ListaCliente.Count > 0, ListaCliente(0).CPF, ""), .cnpj = If(ListaCliente.Count > 0, ListaCliente(0).CNPJ, ""), .fone = If(ListaCliente.Count > 0, ListaCliente(0).Telefone, ""), .fatura = DadosNota.NumeroNota & "/" & Right("00" & wx, 2)},
+                        Alterou = _conn.Execute(sql, New With {.nota = DadosNota.NumeroNota, .codcliente = DadosNota.Cliente, .nome = DadosNota.NomeCliente, .valor = Lc_Valor, .emissao = DadosNota.Emissao, .vencimento = Lc_Vencimento, .cpf = If(ListaCliente.Count > 0, ListaCliente(0).CPF, ""), .cnpj = If(ListaCliente.Count > 0, ListaCliente(0).CNPJ, ""), .fone = If(ListaCliente.Count > 0, ListaCliente(0).Telefone, ""), .fatura = DadosNota.NumeroNota & "/" & Right("00" & NumeroParcela, 2)},
                                             transaction:=_trans, commandType:=Nothing)
 
                     Else
 
 
                         Dim sql As String = "UPDATE faturacliente SET nota = @nota, codcliente = @codcliente, nome = @nome, valor = @valor, emissao = @emissao, vencimento = @vencimento, cpf = @cpf, cnpj = @cnpj, fone = @fone, fatura = @fatura WHERE auton = @auton"
-                        Alterou = _conn.Execute(sql, New With {.nota = DadosNota.NumeroNota, .codcliente = DadosNota.Cliente, .nome = DadosNota.NomeCliente, .valor = Lc_Valor, .emissao = DadosNota.Emissao, .vencimento = Lc_Vencimento, .cpf = If(ListaCliente.Count > 0, ListaCliente(0).CPF, ""), .cnpj = If(ListaCliente.Count > 0, ListaCliente(0).CNPJ, ""), .fone = If(ListaCliente.Count > 0, ListaCliente(0).Telefone, ""), .fatura = DadosNota.NumeroNota & "/" & Right("00" & wx, 2), .auton = lista(0).Codigo},
+                        Alterou = _conn.Execute(sql, New With {.nota = DadosNota.NumeroNota, .codcliente = DadosNota.Cliente, .nome = DadosNota.NomeCliente, .valor = Lc_Valor, .emissao = DadosNota.Emissao, .vencimento = Lc_Vencimento, .cpf = If(ListaCliente.Count > 0, ListaCliente(0).CPF, ""), .cnpj = If(ListaCliente.Count > 0, ListaCliente(0).CNPJ, ""), .fone = If(ListaCliente.Count > 0, ListaCliente(0).Telefone, ""), .fatura = DadosNota.NumeroNota & "/" & Right("00" & NumeroParcela, 2), .auton = lista(0).Codigo},
                                                 transaction:=_trans, commandType:=Nothing)
 
                     End If
@@ -219,7 +219,7 @@ Public Class ContasReceberAutoPecasDapper
 
                     End If
 
-                    wx += 1
+                    NumeroParcela += 1
 
                 Loop
 

@@ -134,16 +134,16 @@ Public Class ContasReceberIndustrialDapper
             Dim nParcelas As Decimal = DadosNota.QuantidadeParcela
             ' The count is a Decimal, so a fractional value such as 2.5 posts installments 1
             ' and 2.
-            Dim wx As Decimal = 1
+            Dim NumeroParcela As Decimal = 1
 
-            While wx <= nParcelas
+            While NumeroParcela <= nParcelas
 
                 Dim Lc_Vencimento As Date
                 Dim Lc_Valor As Decimal = 0
                 Dim Lc_ValorPago As Decimal = 0
 
 
-                Select Case wx
+                Select Case NumeroParcela
                     Case 1
                         Lc_Vencimento = DadosNota.Vencimento1
                         Lc_Valor = DadosNota.ValorPromissoria1
@@ -181,7 +181,7 @@ Public Class ContasReceberIndustrialDapper
                     Sucesso = True
                 End If
 
-                wx += 1
+                NumeroParcela += 1
 
             End While
 
