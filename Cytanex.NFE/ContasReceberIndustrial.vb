@@ -131,7 +131,7 @@ Public Class ContasReceberIndustrial
     ''' <param name="DadosNota">Informações sobre a notal, que irá gerar o contas a receber</param>
     ''' <returns>retorna True se o Contas a receber foi gerado</returns>
     Public Function LancaReceita(DadosNota As Percistencia.NotaFiscal) As Boolean Implements IContasReceber.LancaReceita
-        Dim RetaternoOK As Boolean = False
+        Dim RetornoOK As Boolean = False
         Dim Contador As Integer = 0
         Dim DataVenc As Date
         Dim ValorPago As Decimal = 0, ValorParcela As Decimal = 0
@@ -235,7 +235,7 @@ Public Class ContasReceberIndustrial
                 ' A failed insert throws, which ends the loop. Instalments inserted before it are
                 ' not undone here.
                 If BeltaRex.Variaveis.ClAcesso.ExecutaSql(BeltaRex.Variaveis.StrSql, False, 0, False) Then
-                    RetaternoOK = True
+                    RetornoOK = True
                 Else
 
                     Throw New Exception(BeltaRex.Variaveis.ClAcesso.ErroOcorrido)
@@ -244,12 +244,12 @@ Public Class ContasReceberIndustrial
 
         Catch ex As Exception
 
-            RetaternoOK = False
+            RetornoOK = False
             Erro = ex.Message
 
         End Try
 
-        Return RetaternoOK
+        Return RetornoOK
 
     End Function
 
