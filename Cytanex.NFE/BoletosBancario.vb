@@ -493,11 +493,9 @@ Public Class BoletosBancario
                 objBoleto.NumeroDocumento = NumeroBoleto
                 Dim TextoLinha1 As String = ""
                 Dim ValorParcela As Decimal = 0
-                Dim Data24 As String = ""
                 Dim DataEmissao As String = ""
                 Dim VlParcela As Decimal = 0
 
-                Data24 = _NotaFiscal.Emissao
                 Dim VlDespesaBanco As Decimal = 0
 
                 ValorParcela = 0
@@ -595,7 +593,7 @@ Public Class BoletosBancario
                     If IsNumeric(VlParcela) Then
                         ' The daily interest is 4/1000 of the installment, so 1500.00 gives 6.00
                         ' per day.
-                        ValorJuros = CDec(VlParcela * 4 / 1000)
+                        ValorJuros = VlParcela * 4 / 1000
                     Else
                         ValorJuros = 0
                     End If
@@ -957,12 +955,10 @@ Public Class BoletosBancario
             objBoleto.NumeroDocumento = NumeroBoleto
             Dim TextoLinha1 As String = ""
             Dim ValorParcela As Decimal = 0
-            Dim Data24 As String = ""
             Dim DataEmissao As String = ""
             Dim VlParcela As Decimal = 0
             Dim Vencimento As String = ""
 
-            Data24 = Receita.DataLançamento
             Dim VlDespesaBanco As Decimal = 0
 
             ValorParcela = 0
@@ -997,7 +993,7 @@ Public Class BoletosBancario
                     Carteira = LeArquivoINI(caminhoArquivo, "Cobranca", "Carteira", "")
                 End If
                 If IsNumeric(VlParcela) Then
-                    ValorJuros = CDec(VlParcela * 4 / 1000)
+                    ValorJuros = VlParcela * 4 / 1000
                 Else
                     ValorJuros = 0
                 End If
