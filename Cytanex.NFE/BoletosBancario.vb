@@ -122,11 +122,11 @@ Public Class BoletosBancario
 
         Catch ex As Exception
             BeltaRex.Variaveis.TrataErro = TratamentoErro.IniciaControleErro
-            Dim rR() As String
-            rR = Split(ex.ToString.ToUpper, "LINE")
+            Dim PartesErro() As String
+            PartesErro = Split(ex.ToString.ToUpper, "LINE")
             BeltaRex.Variaveis.TrataErro.DescricaoErro = ex.ToString & vbCr & vbCr
             BeltaRex.Variaveis.TrataErro.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
-            BeltaRex.Variaveis.TrataErro.LinhaErro = If(rR.Length > 1, CInt(Val(rR(1))), 0)
+            BeltaRex.Variaveis.TrataErro.LinhaErro = If(PartesErro.Length > 1, CInt(Val(PartesErro(1))), 0)
             BeltaRex.Variaveis.TrataErro.ProcessaErro()
         End Try
     End Sub
@@ -752,15 +752,15 @@ Public Class BoletosBancario
                 End If
 
                 If lcGeraBoleto Then
-                    Dim Fstring As String = ""
+                    Dim DocumentoSacado As String = ""
 
                     ' The CNPJ counts as present when anything remains after removing spaces,
                     ' slashes, dots, dashes and commas. Otherwise the CPF is printed. For example,
                     ' " . / - " falls back to the CPF.
                     If ListaCliente(0).CNPJ.Replace(" ", "").Replace("\", "").Replace("/", "").Replace(".", "").Replace("-", "").Replace(",", "").Length > 0 Then
-                        Fstring = ListaCliente(0).CNPJ
+                        DocumentoSacado = ListaCliente(0).CNPJ
                     Else
-                        Fstring = ListaCliente(0).CPF
+                        DocumentoSacado = ListaCliente(0).CPF
                     End If
 
                     objBoleto.Agencia = ContaAgencia
@@ -771,7 +771,7 @@ Public Class BoletosBancario
                     objBoleto.BairroSacado = ListaCliente(0).Bairro
                     objBoleto.CepSacado = ListaCliente(0).CEP
                     objBoleto.CidadeSacado = If(ListaCliente(0).Cidade Is Nothing, "", ListaCliente(0).Cidade)
-                    objBoleto.CnpjSacado = "CNPJ/CPF:" & Fstring
+                    objBoleto.CnpjSacado = "CNPJ/CPF:" & DocumentoSacado
                     objBoleto.DataDocumento = Format(Date.Now, "dd/MM/yy")
                     objBoleto.EnderecoSacado = ListaCliente(0).Endereco & "," & ListaCliente(0).Numero
                     objBoleto.EspecieDoc = "DP"
@@ -1131,12 +1131,12 @@ Public Class BoletosBancario
             End If
 
             If lcGeraBoleto Then
-                Dim Fstring As String = ""
+                Dim DocumentoSacado As String = ""
 
                 If ListaCliente(0).CNPJ.Replace(" ", "").Replace("\", "").Replace("/", "").Replace(".", "").Replace("-", "").Replace(",", "").Length > 0 Then
-                    Fstring = ListaCliente(0).CNPJ
+                    DocumentoSacado = ListaCliente(0).CNPJ
                 Else
-                    Fstring = ListaCliente(0).CPF
+                    DocumentoSacado = ListaCliente(0).CPF
                 End If
 
                 objBoleto.Agencia = ContaAgencia
@@ -1147,7 +1147,7 @@ Public Class BoletosBancario
                 objBoleto.BairroSacado = ListaCliente(0).Bairro
                 objBoleto.CepSacado = ListaCliente(0).CEP
                 objBoleto.CidadeSacado = If(ListaCliente(0).Cidade Is Nothing, "", ListaCliente(0).Cidade)
-                objBoleto.CnpjSacado = "CNPJ/CPF:" & Fstring
+                objBoleto.CnpjSacado = "CNPJ/CPF:" & DocumentoSacado
                 objBoleto.DataDocumento = Format(Date.Now, "dd/MM/yy")
                 objBoleto.EnderecoSacado = ListaCliente(0).Endereco & "," & ListaCliente(0).Numero
                 objBoleto.EspecieDoc = "DP"
