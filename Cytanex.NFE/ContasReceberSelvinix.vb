@@ -108,9 +108,9 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                             LcReceber.Vencimento = lcData
                         End If
                     End If
-                    Dim Listax As List(Of TipoMonetario) = ListaTipoMonetario.FindAll(Function(p) p.CodigoUsuario = LcReceber.CodigoTipoMonetario)
-                    If Listax.Count > 0 Then
-                        LcReceber.TipoMonetario = Listax(0).Nome
+                    Dim TiposEncontrados As List(Of TipoMonetario) = ListaTipoMonetario.FindAll(Function(p) p.CodigoUsuario = LcReceber.CodigoTipoMonetario)
+                    If TiposEncontrados.Count > 0 Then
+                        LcReceber.TipoMonetario = TiposEncontrados(0).Nome
                     Else
                         LcReceber.TipoMonetario = ""
                     End If
@@ -119,9 +119,9 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                     Else
                         LcReceber.BoletoCaixa = False
                     End If
-                    Dim ListaY As List(Of BeltaRex.Percistencia.Cliente) = ListaclienteTodos.FindAll(Function(p) p.Codigo = LcReceber.Cliente)
-                    If ListaY.Count > 0 Then
-                        LcReceber.Nome_CLiente = ListaY(0).Nome
+                    Dim ClientesEncontrados As List(Of BeltaRex.Percistencia.Cliente) = ListaclienteTodos.FindAll(Function(p) p.Codigo = LcReceber.Cliente)
+                    If ClientesEncontrados.Count > 0 Then
+                        LcReceber.Nome_CLiente = ClientesEncontrados(0).Nome
                     Else
                         LcReceber.Nome_CLiente = ""
                     End If
@@ -220,8 +220,8 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
 
                 ' This ListaReceita overload always adds TPMONET='03' to its filter, so only rows
                 ' of that type count as already existing here.
-                Dim ListaL As List(Of ContasReceber) = ListaReceita(0, LcDoc, "", "", "", "", "", "")
-                If ListaL.Count = 0 Then
+                Dim ReceitasExistentes As List(Of ContasReceber) = ListaReceita(0, LcDoc, "", "", "", "", "", "")
+                If ReceitasExistentes.Count = 0 Then
                     Variaveis.StrSql = "Insert alid015 (nf,cliente,TPMONET,valor,data,DTVENC,"
                     ' DTPAGTO is added to the column list only under this condition. The same test
                     ' further down adds its value, so the two tests must stay identical or the
@@ -259,7 +259,7 @@ Public Class ContasReceberSelvinix : Implements IContasReceber
                     Variaveis.StrSql &= "TPMONET='" & TextoSql(BuscaTpmonet) & "',"
                     Variaveis.StrSql &= "valor=" & ValorParc.ToString.Replace(",", ".") & ","
                     Variaveis.StrSql &= "DTVENC=#" & Format(Dtx, "MM\/dd\/yy") & "#"
-                    Variaveis.StrSql &= " Where Codigo=" & ListaL(0).Codigo
+                    Variaveis.StrSql &= " Where Codigo=" & ReceitasExistentes(0).Codigo
 
                 End If
                 itx = 0
