@@ -56,7 +56,7 @@ Public Class ContasReceberSelvinixDapper
     Private Function CriaLista(dados As IEnumerable(Of ContasReceber), Optional ByVal NaoConcideraUnidade As Boolean = False) As List(Of ContasReceber)
         Dim lista As New List(Of ContasReceber)
         Dim it As ContasReceber
-        Dim Conv As ContasReceber
+        Dim Conta As ContasReceber
         Dim Tipo As TipoMonetario
         Dim Dao As New DaoTipoMonetario
         Dim ListaTipoMoneta As List(Of TipoMonetario) = Dao.PesquisaTipo_Todos()
@@ -67,18 +67,18 @@ Public Class ContasReceberSelvinixDapper
         Try
             'Converte de um valor decimal para um text
             For Each it In dados
-                Conv = New ContasReceber
+                Conta = New ContasReceber
                 Dim Valor As String
                 ' Rows whose Codigo converts to empty text are dropped from the result.
                 Valor = it.Codigo.ToString()
                 If Valor.Length > 0 Then
-                    Conv.Codigo = CLng(Valor)
-                    Conv.Acrescimo = CSng(it.Acrescimo.ToString())
-                    Conv.Cliente = it.Cliente
+                    Conta.Codigo = CLng(Valor)
+                    Conta.Acrescimo = CSng(it.Acrescimo.ToString())
+                    Conta.Cliente = it.Cliente
                     If Not it.CodigoTipoMonetario Is Nothing Then
-                        Conv.CodigoTipoMonetario = it.CodigoTipoMonetario.ToString()
+                        Conta.CodigoTipoMonetario = it.CodigoTipoMonetario.ToString()
                     Else
-                        Conv.CodigoTipoMonetario = ""
+                        Conta.CodigoTipoMonetario = ""
                     End If
 
                     Dim DataHora As String
@@ -86,63 +86,63 @@ Public Class ContasReceberSelvinixDapper
                     ' The zero date produced by CDate("0:00") means no date, so the field is left
                     ' unset.
                     If DataHora.Length > 0 AndAlso IsDate(DataHora) AndAlso DataHora <> CDate("0:00") Then
-                        Conv.DataPagamento = CDate(DataHora)
+                        Conta.DataPagamento = CDate(DataHora)
                     End If
                     DataHora = it.Emissao.ToString()
                     If DataHora.Length > 0 AndAlso IsDate(DataHora) AndAlso DataHora <> CDate("0:00") Then
-                        Conv.Emissao = CDate(DataHora)
+                        Conta.Emissao = CDate(DataHora)
                     End If
 
-                    Conv.NF = it.NF.ToString()
-                    Conv.Valor = CSng(it.Valor.ToString())
-                    Conv.ValorPago = CSng(it.ValorPago.ToString())
+                    Conta.NF = it.NF.ToString()
+                    Conta.Valor = CSng(it.Valor.ToString())
+                    Conta.ValorPago = CSng(it.ValorPago.ToString())
 
-                    Conv.NossoNumero = If(it.NossoNumero IsNot Nothing, it.NossoNumero.ToString(), "")
+                    Conta.NossoNumero = If(it.NossoNumero IsNot Nothing, it.NossoNumero.ToString(), "")
 
                     DataHora = it.DataPagamento.ToString()
                     If IsDate(DataHora) AndAlso DataHora <> CDate("0:00") Then
                         ' DataLançamento holds the payment date as dd/MM/yyyy, or is empty when
                         ' unpaid.
-                        Conv.DataLançamento = Format(CDate(DataHora), "dd/MM/yyyy")
+                        Conta.DataLançamento = Format(CDate(DataHora), "dd/MM/yyyy")
                     Else
-                        Conv.DataLançamento = ""
+                        Conta.DataLançamento = ""
                     End If
                     ' Null or 0 shows as "Não". Any other value, including the -1 stored by
                     ' MarcaBoletoGerado, shows as "Sim".
                     If Not IsDBNull(it.Gerado) AndAlso Not it.Gerado Is Nothing Then
                         If CDbl(it.Gerado.ToString) = 0 Then
-                            Conv.Gerado = "Não"
+                            Conta.Gerado = "Não"
                         Else
-                            Conv.Gerado = "Sim"
+                            Conta.Gerado = "Sim"
                         End If
                     Else
-                            Conv.Gerado = "Não"
+                            Conta.Gerado = "Não"
                     End If
 
 
                     Dim Vencimento As String
                     Vencimento = it.Vencimento.ToString()
                     If Vencimento.Length > 0 AndAlso IsDate(Vencimento) AndAlso Vencimento <> CDate("0:00") Then
-                        Conv.Vencimento = CDate(Vencimento)
+                        Conta.Vencimento = CDate(Vencimento)
                     End If
 
                     ' The first matching payment type or customer supplies the name. The name is
                     ' blank when none matches.
-                    Dim Filtra = ListaTipoMoneta.FindAll(Function(p) p.CodigoUsuario = Conv.CodigoTipoMonetario)
+                    Dim Filtra = ListaTipoMoneta.FindAll(Function(p) p.CodigoUsuario = Conta.CodigoTipoMonetario)
                     If Filtra.Count > 0 Then
-                        Conv.TipoMonetario = Filtra.Item(0).Nome
+                        Conta.TipoMonetario = Filtra.Item(0).Nome
                     Else
-                        Conv.TipoMonetario = ""
+                        Conta.TipoMonetario = ""
                     End If
 
-                    Dim Filtro = ListaCliente.FindAll(Function(p) p.Codigo = Conv.Cliente)
+                    Dim Filtro = ListaCliente.FindAll(Function(p) p.Codigo = Conta.Cliente)
                     If Filtro.Count > 0 Then
-                        Conv.Nome_CLiente = Filtro.Item(0).Nome
+                        Conta.Nome_CLiente = Filtro.Item(0).Nome
                     Else
-                        Conv.Nome_CLiente = ""
+                        Conta.Nome_CLiente = ""
                     End If
 
-                    lista.Add(Conv)
+                    lista.Add(Conta)
                 End If
             Next
         Catch ex As Exception
@@ -155,38 +155,37 @@ Public Class ContasReceberSelvinixDapper
     Public Function LancaReceita(DadosNota As BeltaRex.Percistencia.NotaFiscal) As Boolean Implements IContasReceber.LancaReceita
         Dim ret As Boolean = False
         Dim sql As String
-        Dim Conv As ContasReceber
         Dim Dao As New DaoTipoMonetario
-        Dim TipoMonerario As New List(Of TipoMonetario)
+        Dim TiposMonetarios As New List(Of TipoMonetario)
         Dim CodTipoMoeda As String = ""
         Dim lista As List(Of ContasReceber)
 
         Try
-            TipoMonerario = Dao.PesquisaTipo_Todos()
+            TiposMonetarios = Dao.PesquisaTipo_Todos()
 
             If IsNumeric(DadosNota.CodFormaPag) Then
                 If DadosNota.CodFormaPag > 0 Then
                     ' A positive numeric payment code is matched against Codigo, otherwise the
                     ' payment name is matched ignoring case. With no match the entry is saved with
                     ' an empty payment type.
-                    For i As Integer = 0 To TipoMonerario.Count - 1
-                        If TipoMonerario.Item(i).Codigo.ToUpper = DadosNota.CodFormaPag Then
-                            CodTipoMoeda = TipoMonerario.Item(i).CodigoUsuario
+                    For i As Integer = 0 To TiposMonetarios.Count - 1
+                        If TiposMonetarios.Item(i).Codigo.ToUpper = DadosNota.CodFormaPag Then
+                            CodTipoMoeda = TiposMonetarios.Item(i).CodigoUsuario
                             Exit For
                         End If
                     Next
                 Else
-                    For i As Integer = 0 To TipoMonerario.Count - 1
-                        If TipoMonerario.Item(i).Nome.ToUpper = DadosNota.FormaPagamanto.ToUpper Then
-                            CodTipoMoeda = TipoMonerario.Item(i).CodigoUsuario
+                    For i As Integer = 0 To TiposMonetarios.Count - 1
+                        If TiposMonetarios.Item(i).Nome.ToUpper = DadosNota.FormaPagamanto.ToUpper Then
+                            CodTipoMoeda = TiposMonetarios.Item(i).CodigoUsuario
                             Exit For
                         End If
                     Next
                 End If
             Else
-                For i As Integer = 0 To TipoMonerario.Count - 1
-                    If TipoMonerario.Item(i).Nome.ToUpper = DadosNota.FormaPagamanto.ToUpper Then
-                        CodTipoMoeda = TipoMonerario.Item(i).CodigoUsuario
+                For i As Integer = 0 To TiposMonetarios.Count - 1
+                    If TiposMonetarios.Item(i).Nome.ToUpper = DadosNota.FormaPagamanto.ToUpper Then
+                        CodTipoMoeda = TiposMonetarios.Item(i).CodigoUsuario
                         Exit For
                     End If
                 Next
