@@ -69,10 +69,10 @@ Public Class EmitenteAutoPecas : Implements IEmitente
             Lista = Nothing
             Dim Erro As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim artErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Erro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            Erro.Metodo = "ClienteSelvinix.PCrialista" & Chr(13)
+            Erro.DescricaoErro = ex.ToString & vbCr & vbCr
+            Erro.Metodo = "ClienteSelvinix.PCrialista" & vbCr
             Erro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
+            MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         End Try
         Return Lista
     End Function
@@ -101,10 +101,10 @@ Public Class EmitenteAutoPecas : Implements IEmitente
             Lista = Nothing
             Dim Erro As TratamentoErro = TratamentoErro.IniciaControleErro()
             Dim artErro() As String = Split(ex.ToString.ToUpper, "LINE")
-            Erro.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            Erro.Metodo = "EmitenteSelvinix.RecuperaDadosEmitente" & Chr(13)
+            Erro.DescricaoErro = ex.ToString & vbCr & vbCr
+            Erro.Metodo = "EmitenteSelvinix.RecuperaDadosEmitente" & vbCr
             Erro.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro buscando os dados do Emitente")
+            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro buscando os dados do Emitente")
         End Try
         Return Lista
     End Function

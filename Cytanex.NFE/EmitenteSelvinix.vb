@@ -58,7 +58,7 @@ Public Class EmitenteSelvinix
             ' A failure on any row discards the rows already built. The caller gets Nothing, never
             ' a partial list.
             Lista = Nothing
-            MsgBox("Ocorreu o seguinte erro criando a Lista de Emitente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro PEsquisando o emitente")
+            MsgBox("Ocorreu o seguinte erro criando a Lista de Emitente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro PEsquisando o emitente")
         End Try
         Return Lista
     End Function
@@ -79,8 +79,8 @@ Public Class EmitenteSelvinix
             Dim Tratamento As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             ' LinhaErro takes the text after the first "LINE" in the upper-cased exception text.
             Dim Vetor() As String = Strings.Split(ex.ToString.ToUpper, "LINE")
-            Tratamento.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            Tratamento.Metodo = "ClienteSelvinix.InciciaAcessoBase" & Chr(13)
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "ClienteSelvinix.InciciaAcessoBase" & vbCr
             If Vetor.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Vetor(1)))
             Tratamento.ProcessaErro()
         End Try
@@ -111,10 +111,10 @@ Public Class EmitenteSelvinix
             LstEmitente = Nothing
             Dim Tratamento As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim Vetor() As String = Strings.Split(ex.ToString.ToUpper, "LINE")
-            Tratamento.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            Tratamento.Metodo = "EmitenteSelvinix.RecuperaDadosEmitente" & Chr(13)
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "EmitenteSelvinix.RecuperaDadosEmitente" & vbCr
             Tratamento.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro buscando os dados do Emitente")
+            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro buscando os dados do Emitente")
         End Try
         Return LstEmitente
     End Function
@@ -333,10 +333,10 @@ Public Class EmitenteDralevel
             Lista = Nothing
             Dim Tratamento As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim Vetor() As String = Strings.Split(ex.ToString.ToUpper, "LINE")
-            Tratamento.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            Tratamento.Metodo = "EmitenteDraleVel.PCrialista" & Chr(13)
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "EmitenteDraleVel.PCrialista" & vbCr
             Tratamento.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
+            MsgBox("Ocorreu o seguinte erro criando a Lista de Cliente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro alterando o Credito do Cliente")
         End Try
         Return Lista
     End Function
@@ -348,8 +348,8 @@ Public Class EmitenteDralevel
         Catch ex As Exception
             Dim Tratamento As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim Vetor() As String = Strings.Split(ex.ToString.ToUpper, "LINE")
-            Tratamento.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            Tratamento.Metodo = "EmitenteDraleVel.InciciaAcessoBase" & Chr(13)
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "EmitenteDraleVel.InciciaAcessoBase" & vbCr
             If Vetor.Length > 1 Then Tratamento.LinhaErro = CInt(Val(Vetor(1)))
             Tratamento.ProcessaErro()
         End Try
@@ -369,10 +369,10 @@ Public Class EmitenteDralevel
             LstEmitente = Nothing
             Dim Tratamento As BeltaRex.TratamentoErro = BeltaRex.TratamentoErro.IniciaControleErro
             Dim Vetor() As String = Strings.Split(ex.ToString.ToUpper, "LINE")
-            Tratamento.DescricaoErro = ex.ToString & Chr(13) & Chr(13)
-            Tratamento.Metodo = "EmitenteDraleVel.RecuperaDadosEmitente" & Chr(13)
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "EmitenteDraleVel.RecuperaDadosEmitente" & vbCr
             Tratamento.ProcessaErro()
-            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & Chr(13) & ex.Message, MsgBoxStyle.Critical, "Erro buscando os dados do Emitente")
+            MsgBox("Ocorreu o seguinte erro buscando os dados do Emitente:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro buscando os dados do Emitente")
         End Try
         Return LstEmitente
     End Function
