@@ -97,7 +97,7 @@ Public Class ComissaoSelvinix
                     .ValorUnitario = CSng(Dr("VALUNIT").ToString())
                     .ValorTotal = .ValorUnitario * .Quantidade
                     ' Example: 10 units at 3.20 give 32.00 and a commission of 0.48.
-                    .ValorComissao = CDbl(.ValorTotal * 0.015)
+                    .ValorComissao = .ValorTotal * 0.015
                     .ValorComissao = acertaNumero(.ValorComissao, 2)
                     .VENDEDOR = Dr("Vendedor").ToString
                     .Percentual = CSng("1.5")
