@@ -164,21 +164,21 @@ Public Class BoletosBancario
 
         Dim RsNossoBoleto As IDataReader
         Dim NossoNumero As String
-        Dim NumeroEncontato As Boolean = False
+        Dim NumeroEncontrado As Boolean = False
         BeltaRex.Variaveis.StrSql = "Select * from nossonumero"
         RsNossoBoleto = BeltaRex.Variaveis.ClAcesso.ObtemDataRead(BeltaRex.Variaveis.StrSql)
         If RsNossoBoleto.Read = True Then
             NossoNumero = (RsNossoBoleto("Numero")).ToString
-            NumeroEncontato = True
+            NumeroEncontrado = True
         Else
             NossoNumero = "0"
-            NumeroEncontato = False
+            NumeroEncontrado = False
         End If
         RsNossoBoleto.Close()
         ' For example, a stored "41" returns and saves "42".
         NossoNumero = CStr(CLng(NossoNumero) + 1)
 
-        If NumeroEncontato Then
+        If NumeroEncontrado Then
             BeltaRex.Variaveis.StrSql = "Update nossonumero set Numero='" & NossoNumero.Replace("'", "''") & "'"
         Else
             BeltaRex.Variaveis.StrSql = "insert into nossonumero (Numero) values('" & NossoNumero.Replace("'", "''") & "')"
