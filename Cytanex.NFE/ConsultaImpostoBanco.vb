@@ -119,12 +119,12 @@ Public Class ConsultaImpostoBanco
             .Uf = If(i.Estado, uf),
             .Cfop = If(i.CFOP, ""),
             .Cst = If(i.CST, ""),
-            .AliquotaIcms = CDec(i.AliquotaICMS),
-            .ReducaoBase = CDec(i.PercentualReducaoBaseCalculo),
+            .AliquotaIcms = i.AliquotaICMS,
+            .ReducaoBase = i.PercentualReducaoBaseCalculo,
             .SituacaoPis = If(i.SituacaoTributariaPIS, ""),
             .SituacaoCofins = If(i.SituacaoTributariaConfins, ""),
-            .AliquotaPis = CDec(i.AliquotaPis),
-            .AliquotaCofins = CDec(i.AliquotaConfins),
+            .AliquotaPis = i.AliquotaPis,
+            .AliquotaCofins = i.AliquotaConfins,
             .VeioDoDifalPadrao = doPadrao
         }
     End Function
