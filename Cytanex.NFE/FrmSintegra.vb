@@ -108,7 +108,7 @@ Public Class FrmSintegra
             BeltaRex.Variaveis.GlBaseDBF = BaseTerceiro.Text
         End If
 
-        GerarSin.kt(CDate(DataI.Text), CDate(DataF.Text), Finalidade.Text, SistemaTerceiro.Checked)
+        GerarSin.GeraSintegra(CDate(DataI.Text), CDate(DataF.Text), Finalidade.Text, SistemaTerceiro.Checked)
 
         Registro50 = GerarSin.ListaRegistro50
 

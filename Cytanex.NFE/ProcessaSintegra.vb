@@ -2,7 +2,7 @@ Imports Cytanex.Cupom
 
 ''' <summary>
 ''' Builds each Sintegra record type into in-memory lists, then writes them all to the file in one
-''' pass. The lists and counters are never cleared, so a second call to kt on the same instance adds
+''' pass. The lists and counters are never cleared, so a second call to GeraSintegra on the same instance adds
 ''' to the first run's records.
 ''' </summary>
 Public Class ProcessaSintegra
@@ -37,7 +37,7 @@ Public Class ProcessaSintegra
     Public Property GerarInventario As Boolean
     Public Property ListaRegistro50 As New List(Of Registro50)
     ''' <summary>
-    ''' Each Gera60 flag decides whether kt loads the matching cupom list.
+    ''' Each Gera60 flag decides whether GeraSintegra loads the matching cupom list.
     ''' </summary>
     Public Property Gera60M As Boolean
     Public Property Gera60A As Boolean
@@ -353,7 +353,7 @@ Public Class ProcessaSintegra
             Registro.AliquotaIcms = AcertaNumeroSIntegra(DadosNota.Icms, 2, 4)
             Registro.SituacaoNota = "N"
             ' ValorIcmsST and ValorNFTotal are kept as plain text and Escreve50 does not write
-            ' them; kt shows ValorNFTotal as the invoice total.
+            ' them; GeraSintegra shows ValorNFTotal as the invoice total.
             Registro.ValorIcmsST = CStr(Dados.ICMSSub)
             Registro.ValorNFTotal = CStr(Dados.Total)
             Me.Lista50.Add(Registro)
@@ -1448,7 +1448,7 @@ Public Class ProcessaSintegra
 
         End Try
     End Sub
-    Public Function kt(ByVal DataInicio As Date, ByVal DataFinal As Date, ByVal FinalidadedoSintegra As String, Optional ByVal SistemaDBF As Boolean = False) As Boolean
+    Public Function GeraSintegra(ByVal DataInicio As Date, ByVal DataFinal As Date, ByVal FinalidadedoSintegra As String, Optional ByVal SistemaDBF As Boolean = False) As Boolean
         'Este função controla a geração do Sintegra
         'Neste metodo serão tratadas as Exceções de erros de cada etapa da geração do Sintegra
         'As etapas são Processar movimento de entrada e saída.
