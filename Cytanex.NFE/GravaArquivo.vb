@@ -34,7 +34,6 @@ Public Class GravaArquivo : Implements IGravaArquivo
     ''' ORDER BY, which record wins for a repeated NF is not fixed.
     ''' </summary>
     Public Function Grava_Em_Disco(NF As String, Tipo As Integer, Data As String, LocalArquivo As String) As String Implements IGravaArquivo.Grava_Em_Disco
-        Dim RL As String
         Variaveis.IniciaBase()
         StrSql = "Select Arquivo from ArquivoXml where Nf=@NF"
         Dim Arquivo() As Byte
@@ -73,8 +72,7 @@ Public Class GravaArquivo : Implements IGravaArquivo
         ' Any existing file at LocalArquivo is overwritten. When no record matches, Arquivo is
         ' Nothing and WriteAllBytes throws.
         IO.File.WriteAllBytes(LocalArquivo, Arquivo)
-        RL = LocalArquivo
-        Return RL
+        Return LocalArquivo
     End Function
 
 
