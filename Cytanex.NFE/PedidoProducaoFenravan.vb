@@ -39,17 +39,17 @@ Public Class PedidoProducaoFenravan
         Try
             Variaveis.IniciaBase()
         Catch ex As Exception
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Fornecedor.InciciaAcessoBase" & vbCr
             If Pos.Length > 1 Then
-                MinhaCol.LinhaErro = CInt(Val(Pos(1)))
+                Tratamento.LinhaErro = CInt(Val(Pos(1)))
             Else
-                MinhaCol.LinhaErro = 0
+                Tratamento.LinhaErro = 0
             End If
-            MinhaCol.ProcessaErro()
+            Tratamento.ProcessaErro()
         End Try
     End Sub
     ''' <summary>
@@ -108,13 +108,13 @@ Public Class PedidoProducaoFenravan
         Catch ex As Exception
             MsgBox(ex.ToString)
             lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.Crialista" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.Crialista" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro criando a Lista de Pedido:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de Pedido")
         End Try
         Return lista
@@ -133,13 +133,13 @@ Public Class PedidoProducaoFenravan
             Dr.Close()
         Catch ex As Exception
             Lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.Lista_Dados_Produto" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.Lista_Dados_Produto" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando daodos dos produtos:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando dados dos produtos")
         Finally
             Try
@@ -214,13 +214,13 @@ Public Class PedidoProducaoFenravan
             End While
         Catch ex As Exception
             lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.Crialista" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.Crialista" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro criando a Lista de dados do Pedido:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Criando lista de dados do Pedido")
         End Try
         Return lista
@@ -243,13 +243,13 @@ Public Class PedidoProducaoFenravan
             Dr.Close()
         Catch ex As Exception
             Lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.Lista_todos_Bloqueado" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.Lista_todos_Bloqueado" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Pedidos Bloqueados:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Pedidos Bloqueados")
         Finally
             Try
@@ -270,13 +270,13 @@ Public Class PedidoProducaoFenravan
             Dr.Close()
         Catch ex As Exception
             Lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.ListaPedido_Todos_Faturado" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.ListaPedido_Todos_Faturado" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Pedidos Faturados:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Pedidos Faturados")
         Finally
             Try
@@ -298,13 +298,13 @@ Public Class PedidoProducaoFenravan
             Dr.Close()
         Catch ex As Exception
             Lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.PesquisaOrcamento_Codigo" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.PesquisaOrcamento_Codigo" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Pedidos por codigo:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Pedidos  por codigo")
         Finally
             Try
@@ -326,13 +326,13 @@ Public Class PedidoProducaoFenravan
             Dr.Close()
         Catch ex As Exception
             Lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.PesquisaOrcamento_Codigo" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.PesquisaOrcamento_Codigo" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Pedidos por codigo:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Pedidos  por codigo")
         Finally
             Try
@@ -354,13 +354,13 @@ Public Class PedidoProducaoFenravan
             Dr.Close()
         Catch ex As Exception
             Lista = Nothing
-            Dim MinhaCol As TratamentoErro, Pos() As String
+            Dim Tratamento As TratamentoErro, Pos() As String
             Pos = Split(ex.ToString.ToUpper, "LINE")
-            MinhaCol = TratamentoErro.IniciaControleErro
-            MinhaCol.DescricaoErro = ex.ToString & vbCr & vbCr
-            MinhaCol.Metodo = "Pedido.PesquisaOrcamento_Periodo_Vencimento" & vbCr
-            MinhaCol.LinhaErro = 0
-            MinhaCol.ProcessaErro()
+            Tratamento = TratamentoErro.IniciaControleErro
+            Tratamento.DescricaoErro = ex.ToString & vbCr & vbCr
+            Tratamento.Metodo = "Pedido.PesquisaOrcamento_Periodo_Vencimento" & vbCr
+            Tratamento.LinhaErro = 0
+            Tratamento.ProcessaErro()
             MsgBox("Ocorreu o seguinte erro Pesquisando Pedidos por Periodo :" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro Pesquisando Pedidos  por Periodo")
         Finally
             Try
