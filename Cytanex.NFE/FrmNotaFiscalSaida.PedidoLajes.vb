@@ -310,16 +310,16 @@ pulaicms:
         Dim Kj As Integer
         Kj = 0
         For Kj = 0 To ListaProdutoSub.Count - 1
-            Dim Auxx() As String
+            Dim Campos() As String
             ' Each entry is "code|quantity|unit value|total". Fewer than four fields throws
             ' IndexOutOfRangeException, and the fields are converted implicitly.
-            Auxx = ListaProdutoSub.Item(Kj).ToString.Split("|")
+            Campos = ListaProdutoSub.Item(Kj).ToString.Split("|")
 
 
             Dim ItemNota As New NotaFiscalDados
             j += 1
-            List_Produto = Dao_PRoduto.PesquisaProdutos_Codigo(Auxx(0))
-            List_Cfop = Dao_PRoduto.Lista_IcmsProduto(Auxx(0), List_Cliente(0).Estado, 0, "", "", "")
+            List_Produto = Dao_PRoduto.PesquisaProdutos_Codigo(Campos(0))
+            List_Cfop = Dao_PRoduto.Lista_IcmsProduto(Campos(0), List_Cliente(0).Estado, 0, "", "", "")
             If List_Cfop.Count = 0 Then
                 MsgBox("Imposto não cadastrado para o Produto:" & List_Produto(0).Nome & vbCr & "Operação Cancelada.", MsgBoxStyle.Exclamation, "Aviso")
                 Call limpanota()
@@ -327,7 +327,7 @@ pulaicms:
             End If
             ItemNota.Item = j
             ItemNota.ClassificacaoFiscal = List_Produto(0).ClassificacaoFiscal
-            ItemNota.CodProduto = CType(Auxx(0), Long)
+            ItemNota.CodProduto = CType(Campos(0), Long)
             ' Substitute lines get tax rates only. Tax bases, tax values, CST codes for PIS and
             ' COFINS, and DIFAL fields are not computed here.
             ItemNota.Com = 1
@@ -335,11 +335,11 @@ pulaicms:
             ItemNota.Icms = List_Cfop(0).AliquotaICMS
             ItemNota.NomeProduto = List_Produto(0).Nome
             ItemNota.PercentualValorAgregado = List_Cfop(0).PercentualMargemvalorAgregadoIcmsSubstituicao
-            ItemNota.Quantidade = Auxx(1)
+            ItemNota.Quantidade = Campos(1)
             ItemNota.ReducaoBase = List_Cfop(0).PercentualReducaoBaseCalculo
             ItemNota.Unidade = List_Produto(0).Unidade
-            ItemNota.ValorUnitario = Auxx(2)
-            ItemNota.ValorTotal = Auxx(3)
+            ItemNota.ValorUnitario = Campos(2)
+            ItemNota.ValorTotal = Campos(3)
 
             Dim contador = 0
             ItemNota.CFOP = List_Cfop(contador).CFOP

@@ -109,7 +109,7 @@ Partial Public Class FrmNotaFiscalSaida
 
         End If
 
-        Dim TudoERP As Boolean = True
+        Dim TodosSelecionados As Boolean = True
         Dim i = 0
         'Preenche Produtos do Pedido
         For ir As Integer = 0 To TotalProdutos.Count - 1
@@ -341,13 +341,13 @@ Partial Public Class FrmNotaFiscalSaida
 
                 List_NotaDados.Add(DadosNota)
             Else
-                TudoERP = False
+                TodosSelecionados = False
             End If
         Next
 
 
         ' Product total, note total and discount are replaced by the sums of the selected items.
-        If TudoERP = False Then
+        If TodosSelecionados = False Then
             TxtTotalProdutos.Text = BeltaRex.Variaveis.acertaNumero(CStr(totalProduto), 2)
             TxtTotalNota.Text = BeltaRex.Variaveis.acertaNumero(CStr(ValorNota), 2)
             TxtDescontos.Text = Math.Round(ValorDesconto, 2)
@@ -362,7 +362,7 @@ Partial Public Class FrmNotaFiscalSaida
         ' When every order item was selected and the summed subtotals differ from the order's
         ' product value, the last item absorbs the gap. Its unit price is then recomputed from the
         ' new total.
-        If Diferenca_nota <> 0 And TudoERP Then
+        If Diferenca_nota <> 0 And TodosSelecionados Then
 
             Dim Item_nt As Integer = List_NotaDados.Count - 1
 

@@ -7,11 +7,11 @@ Public Class FrmSelecionaNotaMDF
     Event SelecionadoNFE As SelecionadoNFEEventHandler
 
     Public Sub Filtrar()
-        Dim taccon As New BeltaRex.DAONotaFiscal(ClAcesso.ConexaoBase, Nothing)
+        Dim DaoNota As New BeltaRex.DAONotaFiscal(ClAcesso.ConexaoBase, Nothing)
         Itens.AutoGenerateColumns = False
         Itens.SelectionMode = DataGridViewSelectionMode.FullRowSelect
 
-        Dim Lst = taccon.Pesquisa_Nota_Geral(TxtNumeroNota.Text, TxtCliente.Text, TxtDatai.Text, txtDataF.Text, True, "", True, False, False, False, False, False)
+        Dim Lst = DaoNota.Pesquisa_Nota_Geral(TxtNumeroNota.Text, TxtCliente.Text, TxtDatai.Text, txtDataF.Text, True, "", True, False, False, False, False, False)
 
         For I = 0 To Lst.Count - 1
             ' CInt gives a numeric sort key, so "9" sorts before "10". A non-numeric invoice

@@ -428,10 +428,10 @@ Public Module Variaveis
         ' This only lists the files and subfolders of c:\Pasta to the console. It throws when the
         ' folder is missing.
         Dim di As New IO.DirectoryInfo("c:\Pasta")
-        Dim diar1 As IO.FileInfo() = di.GetFiles
+        Dim ArquivosDaPasta As IO.FileInfo() = di.GetFiles
         Dim contador As Integer
-        For contador = 0 To diar1.Length - 1
-            System.Console.WriteLine(diar1(contador).FullName)
+        For contador = 0 To ArquivosDaPasta.Length - 1
+            System.Console.WriteLine(ArquivosDaPasta(contador).FullName)
         Next
 
         Dim dir As IO.DirectoryInfo() = di.GetDirectories
