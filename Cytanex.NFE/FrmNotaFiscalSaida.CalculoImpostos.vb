@@ -358,10 +358,10 @@ Partial Public Class FrmNotaFiscalSaida
             Aliquota_Icms = List_NotaDados(Linha).Icms
         End If
         If List_Cfop(0).AliquotaICMS > 0 AndAlso Aliquota_Icms = 0 Then
-            Aliquota_Icms = CDec(List_Cfop(0).AliquotaICMS)
+            Aliquota_Icms = List_Cfop(0).AliquotaICMS
         End If
 
-        List_NotaDados(Linha).ReducaoBase = CDec(Imposto.PercentualReducaoBaseCalculo)
+        List_NotaDados(Linha).ReducaoBase = Imposto.PercentualReducaoBaseCalculo
         ' The base is zero unless the first CFOP entry carries a positive ICMS rate. List_Cfop
         ' must hold at least one entry, or this throws.
         Base_Icms = CDec(IIf(List_Cfop(0).AliquotaICMS > 0, CalculaBaseIcms(List_NotaDados, Linha), 0))

@@ -179,19 +179,19 @@ Partial Public Class FrmNotaFiscalSaida
                 ' row marked Padrao.
                 If List_Cfop.Count > 0 Then
                     cst = List_Cfop(0).CST
-                    percmva = CDec(List_Cfop(0).PercentualMargemvalorAgregadoIcmsSubstituicao)
-                    reducaobase = CDec(List_Cfop(0).PercentualReducaoBaseCalculo)
+                    percmva = List_Cfop(0).PercentualMargemvalorAgregadoIcmsSubstituicao
+                    reducaobase = List_Cfop(0).PercentualReducaoBaseCalculo
                     vcfop = List_Cfop(0).CFOP
-                    vicms = CDec(List_Cfop(0).AliquotaICMS)
+                    vicms = List_Cfop(0).AliquotaICMS
                 End If
                 Dim j As Integer = 0
                 For j = 0 To List_Cfop.Count - 1
                     If List_Cfop(j).Padrao = True Then
                         cst = List_Cfop(j).CST
-                        percmva = CDec(List_Cfop(j).PercentualMargemvalorAgregadoIcmsSubstituicao)
-                        reducaobase = CDec(List_Cfop(j).PercentualReducaoBaseCalculo)
+                        percmva = List_Cfop(j).PercentualMargemvalorAgregadoIcmsSubstituicao
+                        reducaobase = List_Cfop(j).PercentualReducaoBaseCalculo
                         vcfop = List_Cfop(j).CFOP
-                        vicms = CDec(List_Cfop(j).AliquotaICMS)
+                        vicms = List_Cfop(j).AliquotaICMS
                         Exit For
                     End If
                 Next
@@ -258,27 +258,27 @@ Partial Public Class FrmNotaFiscalSaida
                 If List_Cfop.Count = 0 Then Throw New Exception("Imposto não cadastrado para o Produto:" & List_Produto(0).Nome)
                 If cpf.Length > 0 Then
                     If List_Cfop.Count > 0 Then
-                        nota.Icms = CDec(List_Cfop(posc).AliquotaICMS)
+                        nota.Icms = List_Cfop(posc).AliquotaICMS
                     End If
                 Else
                     If cnpj.Length > 0 Then
-                        nota.Icms = CDec(List_Cfop(posc).AliquotaICMS)
+                        nota.Icms = List_Cfop(posc).AliquotaICMS
                     Else
                         nota.Icms = List_Cfop(posc).AliquotaICMS
                     End If
                 End If
                 If List_Cfop.Count > 0 Then
-                    nota.Pis = IIf(List_Cfop.Count > 0, CDec(List_Cfop(posc).AliquotaPis), 0)
-                    nota.confins = IIf(List_Cfop.Count > 0, CDec(List_Cfop(posc).AliquotaConfins), 0)
-                    nota.PercentualValorAgregado = IIf(List_Cfop.Count > 0, CDec(List_Cfop(posc).PercentualMargemvalorAgregadoIcmsSubstituicao), 0)
-                    nota.ReducaoBase = IIf(List_Cfop.Count > 0, CDec(List_Cfop(posc).PercentualReducaoBaseCalculo), 0)
+                    nota.Pis = IIf(List_Cfop.Count > 0, List_Cfop(posc).AliquotaPis, 0)
+                    nota.confins = IIf(List_Cfop.Count > 0, List_Cfop(posc).AliquotaConfins, 0)
+                    nota.PercentualValorAgregado = IIf(List_Cfop.Count > 0, List_Cfop(posc).PercentualMargemvalorAgregadoIcmsSubstituicao, 0)
+                    nota.ReducaoBase = IIf(List_Cfop.Count > 0, List_Cfop(posc).PercentualReducaoBaseCalculo, 0)
                 Else
                     nota.Pis = 0
                     nota.confins = 0
                     nota.PercentualValorAgregado = 0
                     nota.ReducaoBase = 0
                 End If
-                nota.AliquotaICMSST = CDec(List_Cfop(posc).AliquotaIcmsSubstituicao)
+                nota.AliquotaICMSST = List_Cfop(posc).AliquotaIcmsSubstituicao
 
                 If List_Cfop(posc).AliquotaIcmsSubstituicao > 0 Then
                     ' The substitution base is the item total plus the MVA percentage. Example:
@@ -388,14 +388,14 @@ Partial Public Class FrmNotaFiscalSaida
                     ' expenses grossed up by the destination internal rate. Example: total 100,
                     ' discount share 0.01, expense share 0.02, internal rate 18 gives 100 - 1 + 2
                     ' / 0.82 = 101.44.
-                    Dim dd As Decimal = (100 - CDec(List_Cfop(posc).AliquotaInternaDestino)) / 100
+                    Dim dd As Decimal = (100 - List_Cfop(posc).AliquotaInternaDestino) / 100
                     ValorBaseCalculoIcms = (nota.ValorTotal - (nota.ValorTotal * Math.Round(PercentualDescontoTotal, 5))) + ((nota.ValorTotal * Math.Round(PercentualDesoneracao, 5)) / dd)
                     ValorBaseCalculoIcms = Math.Round(ValorBaseCalculoIcms, 2)
 
-                    Dim vicmsorigem As Decimal = Variaveis.acertaNumero(CStr((ValorBaseCalculoIcms * (CDec(icmsorigem) / 100))), 2)
+                    Dim vicmsorigem As Decimal = Variaveis.acertaNumero(CStr((ValorBaseCalculoIcms * (icmsorigem / 100))), 2)
                     ' This is the rate difference between the destination and origin states.
                     ' Example: base 100, destination 18 and origin 12 give 18.00 - 12.00 = 6.00.
-                    Dim ValorCalculoIcmsDestino As Decimal = Variaveis.acertaNumero(CStr((ValorBaseCalculoIcms * (CDec(List_Cfop(posc).AliquotaInternaDestino) / 100))), 2) - vicmsorigem
+                    Dim ValorCalculoIcmsDestino As Decimal = Variaveis.acertaNumero(CStr((ValorBaseCalculoIcms * (List_Cfop(posc).AliquotaInternaDestino / 100))), 2) - vicmsorigem
 
                     nota.AliquotaInternaDestino = List_Cfop(posc).AliquotaInternaDestino
                     nota.AliquotaInternaOrigem = icmsorigem

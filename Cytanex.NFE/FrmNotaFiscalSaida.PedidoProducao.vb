@@ -139,7 +139,7 @@ Partial Public Class FrmNotaFiscalSaida
                 DadosNota.CodProduto = TotalProdutos(ir).CodigoProduto
                 DadosNota.Com = TotalProdutos(ir).QuantidadeUnidade
                 DadosNota.CST = List_Cfop(0).CST
-                DadosNota.Icms = CDec(List_Cfop(0).AliquotaICMS)
+                DadosNota.Icms = List_Cfop(0).AliquotaICMS
                 DadosNota.NomeProduto = TotalProdutos(ir).NomeProduto
                 DadosNota.PercentualValorAgregado = List_Cfop(0).PercentualMargemvalorAgregadoIcmsSubstituicao
                 DadosNota.Quantidade = TotalProdutos(ir).Quantidade
@@ -188,10 +188,10 @@ Partial Public Class FrmNotaFiscalSaida
                     End If
                 End If
 
-                DadosNota.Pis = CDec(List_Cfop(pCFOP).AliquotaPis)
-                DadosNota.confins = CDec(List_Cfop(pCFOP).AliquotaConfins)
-                DadosNota.PercentualValorAgregado = CDec(List_Cfop(pCFOP).PercentualMargemvalorAgregadoIcmsSubstituicao)
-                DadosNota.ReducaoBase = CDec(List_Cfop(pCFOP).PercentualReducaoBaseCalculo)
+                DadosNota.Pis = List_Cfop(pCFOP).AliquotaPis
+                DadosNota.confins = List_Cfop(pCFOP).AliquotaConfins
+                DadosNota.PercentualValorAgregado = List_Cfop(pCFOP).PercentualMargemvalorAgregadoIcmsSubstituicao
+                DadosNota.ReducaoBase = List_Cfop(pCFOP).PercentualReducaoBaseCalculo
                 DadosNota.CodigoImposto = CStr(List_Cfop(pCFOP).Codigo)
 
 
