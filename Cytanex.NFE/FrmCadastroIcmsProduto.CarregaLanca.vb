@@ -526,14 +526,14 @@ Partial Public Class FrmCadastroIcmsProduto
         ' Reduces the combo text to the bare code, e.g. "ICMS 101 - Tributada COM..." becomes
         ' "101" and "ICMS 00 - Tributada..." becomes "00". An empty CST yields "".
         dados.Cst = Icms.CST.Replace("ICMS", "").Trim.Split("-"c)(0).Trim
-        dados.AliquotaIcms = CDec(Icms.AliquotaICMS)
-        dados.ReducaoBase = CDec(Icms.PercentualReducaoBaseCalculo)
-        dados.Mva = CDec(Icms.PercentualMargemvalorAgregadoIcmsSubstituicao)
-        dados.AliquotaIcmsSt = CDec(Icms.AliquotaIcmsSubstituicao)
+        dados.AliquotaIcms = Icms.AliquotaICMS
+        dados.ReducaoBase = Icms.PercentualReducaoBaseCalculo
+        dados.Mva = Icms.PercentualMargemvalorAgregadoIcmsSubstituicao
+        dados.AliquotaIcmsSt = Icms.AliquotaIcmsSubstituicao
         ' Takes the code prefix of the PIS combo text, e.g. "01 - ..." gives "01".
         dados.CstPisCofins = Strings.Left(Me.CbPIS.Text.Trim, 2)
-        dados.AliquotaPis = CDec(Icms.AliquotaPis)
-        dados.AliquotaCofins = CDec(Icms.AliquotaConfins)
+        dados.AliquotaPis = Icms.AliquotaPis
+        dados.AliquotaCofins = Icms.AliquotaConfins
         dados.CfopExisteNoBanco = Global.Cytanex.NFE.DescricaoCfop.Existe(Me.TxtCFOP.Text)
         Dim achados = ComunicaoSefaz.ValidacaoCadastroImposto.Validar(dados)
 
