@@ -129,7 +129,7 @@ Public Class FrmValidacaoFiscal
 
         ' With any error, Enter triggers "Voltar e corrigir", so the keyboard can never confirm
         ' issuing while errors remain.
-        AcceptButton = If(erros = 0, CType(btnOk, IButtonControl), btnVoltar)
+        AcceptButton = If(erros = 0, btnOk, btnVoltar)
         ' Esc and the close box also end as Cancel, so Perguntar returns False.
         CancelButton = btnVoltar
     End Sub

@@ -171,7 +171,7 @@ Public Class PedidoProducaoFenravan
                 Else
                     Quantidade = 0
                 End If
-                Produto.Quantidade = CSng(Quantidade)
+                Produto.Quantidade = Quantidade
                 Produto.QuantidadeUnidade = 1
                 Produto.SubTotal = CDec(Dr("SubTotal").ToString)
                 If IsNumeric(Dr("ValorUnit").ToString) Then
