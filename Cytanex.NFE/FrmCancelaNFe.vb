@@ -219,7 +219,7 @@ Public Class FrmCancelaNFe
             Dim DaoEmitente As New DAOEmitente
             Dim ListaProdutos As New List(Of NotaFiscalDados)
             Dim LcCaption = Me.Text
-            Dim ListaResposta As New respostaSefaz()
+            Dim Resposta As New respostaSefaz()
             Dim LcCancelamentoSucesso As Boolean = False
             Dim ListaEmitente As List(Of Emitente) = DaoEmitente.RecuperaDadosEmitente()
             Dim LcArquivo As String = Application.ExecutablePath
@@ -408,7 +408,7 @@ Public Class FrmCancelaNFe
                     NumeroNotaNFE = Chave.Substring(25, 9)
                 End If
                 If TransmissaoDireta = False Then
-                    ListaResposta = ClGeraXml.ProcessaCancelamento(NumeroNotaNFE, Chave, LcProtocolo, Justificativa.Text, Evento.Text)
+                    Resposta = ClGeraXml.ProcessaCancelamento(NumeroNotaNFE, Chave, LcProtocolo, Justificativa.Text, Evento.Text)
                 Else
                     Dim CNPJ As String = ""
                     Dim IBGE As String = ""
@@ -417,7 +417,7 @@ Public Class FrmCancelaNFe
                     End If
                     Using Con = TransacaoAdo.Conexao
 
-                        Dim DaoNota As DAOClienteDapper
+                        Dim DaoCliente As DAOClienteDapper
                         ' SELVINIX reads cities from the Access base through its own connection and
                         ' transaction.
                         If UtilNFe.Gl_SistemaImplementado.ToUpper = "SELVINIX" Then
@@ -427,12 +427,12 @@ Public Class FrmCancelaNFe
                             ClAcesso.AbreConexao(False, True)
                             Dim LcConexao = ClAcesso.ConexaoBase
                             Dim LcTransacao = LcConexao.BeginTransaction
-                            DaoNota = New DAOClienteDapper(LcConexao, LcTransacao)
+                            DaoCliente = New DAOClienteDapper(LcConexao, LcTransacao)
                         Else
-                            DaoNota = New DAOClienteDapper(Con, TransacaoAdo.Trans)
+                            DaoCliente = New DAOClienteDapper(Con, TransacaoAdo.Trans)
                         End If
                         Dim Lista As New List(Of Cidade)
-                        Lista = DaoNota.Busca_Cidade(0, ListaEmitente(0).Estado, ListaEmitente(0).Cidade, "")
+                        Lista = DaoCliente.Busca_Cidade(0, ListaEmitente(0).Estado, ListaEmitente(0).Cidade, "")
                         If Lista.Count > 0 Then
                             IBGE = Lista(0).IBGEEstado
                             ' Separators are stripped from the CNPJ, so "12.345.678/0001-90"
@@ -442,12 +442,12 @@ Public Class FrmCancelaNFe
                         End If
                     End Using
 
-                    ListaResposta = CancelamentoDireto(NumeroNotaNFE, Chave, LcProtocolo, Justificativa.Text, IBGE, CNPJ, Evento.Text)
+                    Resposta = CancelamentoDireto(NumeroNotaNFE, Chave, LcProtocolo, Justificativa.Text, IBGE, CNPJ, Evento.Text)
                 End If
 
                 ' Only Tipo 1 counts as success. Any other value shows the SEFAZ code and
                 ' description and changes no local data.
-                Select Case ListaResposta.Tipo
+                Select Case Resposta.Tipo
                     Case 1
                         Me.Text = "Marcando nota como cancelada..."
                         ' The calling screen shows CANCELADA before the local transaction commits.
@@ -525,7 +525,7 @@ Public Class FrmCancelaNFe
                                         End If
 
 
-                                        DaoNota.GravaHistorico(0, NumeroNotaNFE, Chave, "Gerando Cancelamento da NFe Resposta Sefaz:" & ListaResposta.Codigo & " - " & ListaResposta.Descricao, True, "")
+                                        DaoNota.GravaHistorico(0, NumeroNotaNFE, Chave, "Gerando Cancelamento da NFe Resposta Sefaz:" & Resposta.Codigo & " - " & Resposta.Descricao, True, "")
                                         TransacaoAdo.Trans.Commit()
 
                                     Catch ex As Exception
@@ -548,7 +548,7 @@ Public Class FrmCancelaNFe
                                 End Using
                             End While
                         End If
-                        If ListaResposta.Tipo = 1 Then
+                        If Resposta.Tipo = 1 Then
                             If Codigo IsNot Nothing Then
                                 ' The event carries the internal code, not the note number.
                                 RaiseEvent Nota_Fiscal_Selecionada(Codigo, False)
@@ -561,14 +561,14 @@ Public Class FrmCancelaNFe
                             End If
                         End If
                         Cursor = Cursors.Default
-                        MsgBox(ListaResposta.Codigo & " - " & ListaResposta.Descricao & vbNewLine & vbNewLine & " Lançamentos Efetuados com Sucesso.", MsgBoxStyle.Information, "Aviso")
+                        MsgBox(Resposta.Codigo & " - " & Resposta.Descricao & vbNewLine & vbNewLine & " Lançamentos Efetuados com Sucesso.", MsgBoxStyle.Information, "Aviso")
                         Dim LcNomeDoArquivoXml As String
-                        If ListaResposta.NomeArquivoXml Is Nothing Then
-                            ListaResposta.NomeArquivoXml = ""
+                        If Resposta.NomeArquivoXml Is Nothing Then
+                            Resposta.NomeArquivoXml = ""
                         End If
-                        If ListaResposta.NomeArquivoXml IsNot Nothing AndAlso
-                           ListaResposta.NomeArquivoXml.Length > 0 Then
-                            LcNomeDoArquivoXml = ListaResposta.NomeArquivoXml
+                        If Resposta.NomeArquivoXml IsNot Nothing AndAlso
+                           Resposta.NomeArquivoXml.Length > 0 Then
+                            LcNomeDoArquivoXml = Resposta.NomeArquivoXml
                         End If
                         'Imprime o DANFE de Cancelamento
                         If ListaCanc.Count > 0 Then
@@ -576,7 +576,7 @@ Public Class FrmCancelaNFe
                         End If
                         LcCancelamentoSucesso = True
                     Case Else
-                        MsgBox(ListaResposta.Codigo & " - " & ListaResposta.Descricao & vbNewLine & vbNewLine & " Os lançamentos não foram processados.", MsgBoxStyle.Information, "Aviso")
+                        MsgBox(Resposta.Codigo & " - " & Resposta.Descricao & vbNewLine & vbNewLine & " Os lançamentos não foram processados.", MsgBoxStyle.Information, "Aviso")
                 End Select
                 Cursor = Cursors.Default
                 Me.Text = LcCaption
@@ -636,12 +636,12 @@ Public Class FrmCancelaNFe
     ''' the freshly created response is returned untouched and nothing is sent.
     ''' </summary>
     Public Function CancelamentoDireto(ByVal NumeroNota As String, ByVal Chave As String, ByVal Protocolo As String, ByVal Motivo As String, ByVal CodigoEstado As String, ByVal CNPJ As String, ByVal NumeroEvento As String) As respostaSefaz
-        Dim ListaResposta = New respostaSefaz
+        Dim Resposta = New respostaSefaz
         If BeltaRex.Variaveis.ClAcesso Is Nothing OrElse BeltaRex.Variaveis.ClAcesso.ConexaoBase Is Nothing Then
             BeltaRex.Variaveis.ClAcesso = IniciaBase(BeltaRex.Variaveis.ClAcesso, False)
         End If
         If Not AtualizacaoBanco.GarantirAtualizado(BeltaRex.Variaveis.ClAcesso, Me) Then
-            Return ListaResposta
+            Return Resposta
         End If
         Dim ClXml = New Gera_Arquivo_NFe_XML(BeltaRex.Variaveis.ClAcesso.ConexaoBase, Nothing)
         Dim lcvalor As String = ""
@@ -664,12 +664,12 @@ Public Class FrmCancelaNFe
             ClTransmite.Local_Armazenamento = BeltaRex.Variaveis.ConfigSoma.LocalArmazenamento
             ' An exception during transmission returns the response created at the start, with the
             ' error message as its description.
-            ListaResposta = ClTransmite.Cancelar(NumeroNota, lcvalor, tipoEmissao)
+            Resposta = ClTransmite.Cancelar(NumeroNota, lcvalor, tipoEmissao)
         Catch ex As Exception
-            ListaResposta.Descricao = ex.Message
+            Resposta.Descricao = ex.Message
         End Try
 
-        Return ListaResposta
+        Return Resposta
     End Function
     Public Sub SalvaArquivoCancelamento(Nfe As String, LcChave As String)
         Dim Dao As New AdoGravaArquivo
@@ -776,7 +776,7 @@ Public Class FrmCancelaNFe
         Dim DaoCR As New DAOContasReceber
         Dim DaoCliente As New DAOCliente(UtilNFe.Gl_NomeProjeto, UtilNFe.Gl_SistemaImplementado)
         Dim DaoProduto As New DAOProduto
-        Dim ListaResposta = New respostaSefaz
+        Dim Resposta = New respostaSefaz
         Dim LcCaption = Me.Text
         If MsgBox("Esta operação irá somente efetuar a baixa no sistema, tenha certeza que a nota JÁ FOI CANCELADA NA SEFAZ." & Chr(13) & "Continua a operação?", MsgBoxStyle.YesNo, "Aviso") = MsgBoxResult.No Then
             Exit Sub
@@ -1010,9 +1010,9 @@ Public Class FrmCancelaNFe
             If ListaNota.Count > 0 Then
                 FormaEmissao = Microsoft.VisualBasic.Left(ListaNota(0).FomaEmissao, 1)
             End If
-            Dim ListaResposta As NotaFiscalEletronica.RespostaProcessamento = ClGeraXml.EfetuaConsultaNFE(TxtChave.Text, FormaEmissao)
-            If ListaResposta.Cstart.Length > 0 Then
-                If ListaResposta.Cstart.LastIndexOf("135") >= 0 OrElse ListaResposta.Cstart.LastIndexOf("101") >= 0 OrElse ListaResposta.Cstart.LastIndexOf("155") >= 0 Then 'Cancelamento de NFe homologado 
+            Dim Resposta As NotaFiscalEletronica.RespostaProcessamento = ClGeraXml.EfetuaConsultaNFE(TxtChave.Text, FormaEmissao)
+            If Resposta.Cstart.Length > 0 Then
+                If Resposta.Cstart.LastIndexOf("135") >= 0 OrElse Resposta.Cstart.LastIndexOf("101") >= 0 OrElse Resposta.Cstart.LastIndexOf("155") >= 0 Then 'Cancelamento de NFe homologado 
 
                     Dim CON = GetConexao()
                     Try
@@ -1093,11 +1093,11 @@ Public Class FrmCancelaNFe
                         Throw
                     End Try
                     Cursor = Cursors.Default
-                    MsgBox(ListaResposta.RespostaSEFAZ.Replace("|", " ") & " e lançamentos Confirmados.", MsgBoxStyle.Information, "Aviso")
+                    MsgBox(Resposta.RespostaSEFAZ.Replace("|", " ") & " e lançamentos Confirmados.", MsgBoxStyle.Information, "Aviso")
                     ImprimeDAnfe(TxtChave.Text, False, Nothing, Nothing, False)
                 End If
             Else
-                MsgBox(ListaResposta.Cstart & " - " & ListaResposta.RespostaSEFAZ, MsgBoxStyle.Information)
+                MsgBox(Resposta.Cstart & " - " & Resposta.RespostaSEFAZ, MsgBoxStyle.Information)
             End If
 
         Catch ex As Exception
