@@ -802,7 +802,7 @@ Public Class FrmConsultaNFE
                             If BeltaRex.UtilNFe.Gl_SistemaImplementado.ToUpper = "SELVINIX" Then
                                 'Criando uma conexao com a base do Access...
                                 Dim LcCaminho As String = BeltaRex.Variaveis.RecuperaLocalBaseAccess()
-                                Dim Acess As AcessoDadosST = AcessoDadosST.CriaInstancia("Acess97", 0, "", LcCaminho, "", "", "")
+                                Dim Acess As AcessoDadosST = AcessoDadosST.CriaInstancia("Acess97", AcessoDadosST.TipodoBanco.Access, "", LcCaminho, "", "", "")
                                 AcessoDados.Utilitarios.tipoBanco = Acess.TipoBanco
 
                                 Acess.AbreConexao(False, True)
