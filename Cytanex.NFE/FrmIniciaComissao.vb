@@ -33,9 +33,9 @@ Public Class FrmIniciaComissao
     End Property
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
 
-        Dim FrmReldtVenci As New FrmRelComissao() With {.Nome_do_Projeto = GlNomeProjeto, .Sistema_Implementado = SistemaImplementado}
+        Dim FrmRelatorioComissao As New FrmRelComissao() With {.Nome_do_Projeto = GlNomeProjeto, .Sistema_Implementado = SistemaImplementado}
 
-        FrmReldtVenci.Show()
+        FrmRelatorioComissao.Show()
 
     End Sub
 End Class

@@ -491,9 +491,9 @@ Partial Public Class FrmNotaFiscalSaida
 
     Private Sub InutilizaçãoDeNúmerosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InutilizaçãoDeNúmerosToolStripMenuItem.Click
         Try
-            Dim FrmNatOprc As New FrmInutilizacao()
+            Dim FrmInutiliza As New FrmInutilizacao()
 
-            FrmNatOprc.Show(Me)
+            FrmInutiliza.Show(Me)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Aviso")
         End Try
