@@ -215,16 +215,16 @@ Public Class ImportaXML
                 & Nota.valor_Produtos.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.Valor_Total_NF.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
                 & Nota.Valor_Total_NF.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",00000,'','','" & Replace(Nota.ind_Forma_Pag.ToString, "'", "''") & "','0'," _
                 & "'','" & Replace(Nota.Status.ToString, "'", "''") & "'," & Nota.valor_Desconto.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.valor_BC_ICMS.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
-                & Nota.Valor_ICMS.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'','',''," & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
+                & Nota.Valor_ICMS.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'','',''," & "0" & "," _
                  & Nota.valor_BC_ICMS_ST.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.valor_BC_ICMS_ST.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" & Replace(Nota.ChaveAcesso, "'", "''") & "','" & Nota.Informacoes_Compl.Replace("'", "''") & "'," _
                  & Nota.valor_ICMS_ST.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'','" & Nota.Nome_Destinatario.Replace("'", "''") & "'," _
-                  & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
-                  & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.valor_Produtos.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
-                  & "1".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'" & IIf(Nota.Tipo_Emissao = "1", "1- Normal", "6 - Contingência SVC-AN") & "',"
+                  & "0" & "," & "0" & "," & "0" & "," & "0" & "," _
+                  & "0" & "," & "0" & "," & Nota.valor_Produtos.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
+                  & "1" & ",'" & IIf(Nota.Tipo_Emissao = "1", "1- Normal", "6 - Contingência SVC-AN") & "',"
             ' Starts at finalidadeEmissao: the purpose is fixed as normal, and the PIS and COFINS
             ' bases are 0 while their values come from the note. NumeroPedido ends the line as ''.
-            StrSql += "'1- NF-e normal'," & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," _
-             & Nota.Valor_PIS.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & "0".ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.Valor_Cofins.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.Valor_IPI.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.Valor_IPI.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'',"
+            StrSql += "'1- NF-e normal'," & "0" & "," _
+             & Nota.Valor_PIS.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & "0" & "," & Nota.Valor_Cofins.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.Valor_IPI.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & "," & Nota.Valor_IPI.ToString.Replace(",", ".").Replace("R", "").Replace("$", "") & ",'',"
             ' Runs from valorfrete through Especie. Insurance and other expenses each fill two
             ' columns. TipoNota is Nfe, serie is 1, and LiberadaSefaz is -1, the value stored for
             ' True.
