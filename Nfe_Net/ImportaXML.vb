@@ -696,7 +696,7 @@ Public Class ImportaXML
             ' This flag is computed before the delete below, so it reflects the item rows as they
             ' were when the import started. The loop uses it to choose between inserting items and
             ' only updating prices.
-            Dim LcNotaCadastrada As Boolean = IIf(obj_dataset.Tables(0).Rows.Count > 0, True, False)
+            Dim LcNotaCadastrada As Boolean = obj_dataset.Tables(0).Rows.Count > 0
 
             If ExcluirNotaExistente.Checked Then
                 ClAcesso.ExecutaSql("Delete from dadosNfSaida where codnota=" & Nota.Codigo)
@@ -934,7 +934,7 @@ Public Class ImportaXML
 
                     ' Cancellation rows are entries (E) with nature "Canc NFe", using the number
                     ' and customer name from the stored header.
-                    LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
+                    LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, ValorUnitario, "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
 
                     System.Threading.Thread.Sleep(500)
                     Dim ok2 As Boolean = False
@@ -962,7 +962,7 @@ Public Class ImportaXML
                     Do
                         ok2 = ConfereFichaEstoque(CodProduto, CStr(Dadosnota.Tables(0).Rows(0).Item("codnota")), "E", item)
                         If ok2 Then Exit Do
-                        LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
+                        LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, ValorUnitario, "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
                         System.Threading.Thread.Sleep(500)
                         TenteDnv = TenteDnv + 1
                         If TenteDnv > 5 Then Exit Do
@@ -1053,7 +1053,7 @@ Public Class ImportaXML
                 StrSql = "Update Alid009 set QuantEstoque=" & LcSaldoAtual.ToString.Replace(".", "").Replace(",", ".") & " where codigo=" & CodProduto
                 ClAcesso.ExecutaSql(StrSql)
                 System.Threading.Thread.Sleep(50)
-                LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), LcTipo, "", "NFe", LcSaldoAnteriorFicha, Item)
+                LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDescricao, LcCodigoPesquisa, ValorUnitario, LcTipo, "", "NFe", LcSaldoAnteriorFicha, Item)
                 System.Threading.Thread.Sleep(50)
 
                 ' Grava_Dados_Nota passes an empty order number, so this orcamento update only
@@ -1096,7 +1096,7 @@ Public Class ImportaXML
                 Do
                     ok2 = ConfereFichaEstoque(CodProduto, Dadosnota.NumeroNota, LcTipo, Item)
                     If ok2 Then Exit Do
-                    LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDescricao, LcCodigoPesquisa, CDec(ValorUnitario), LcTipo, "", "NFe", LcSaldoAnteriorFicha, Item)
+                    LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDescricao, LcCodigoPesquisa, ValorUnitario, LcTipo, "", "NFe", LcSaldoAnteriorFicha, Item)
                     System.Threading.Thread.Sleep(50)
                     Tente = Tente + 1
                     If Tente > 5 Then Exit Do
