@@ -937,13 +937,13 @@ Public Class ImportaXML
                     LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, ValorUnitario, "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
 
                     System.Threading.Thread.Sleep(500)
-                    Dim ok2 As Boolean = False
+                    Dim Conferido As Boolean = False
                     Dim TenteDnv As Integer = 0
                     ' At most six checks and six rewrites are made. The loop exits after the sixth
-                    ' rewrite without checking it again, so ok2 reflects the sixth check.
+                    ' rewrite without checking it again, so Conferido reflects the sixth check.
                     Do
-                        ok2 = ConfereEstoque(CodProduto, LcSaldoAtual)
-                        If ok2 Then Exit Do
+                        Conferido = ConfereEstoque(CodProduto, LcSaldoAtual)
+                        If Conferido Then Exit Do
                         StrSql = "Update Alid009 set QuantEstoque=" & LcSaldoAtual.ToString.Replace(".", "").Replace(",", ".") & " where codigo=" & CodProduto
                         ClAcesso.ExecutaSql(StrSql)
                         System.Threading.Thread.Sleep(500)
@@ -952,23 +952,23 @@ Public Class ImportaXML
                         If TenteDnv > 5 Then Exit Do
                     Loop
 
-                    If Not ok2 Then
+                    If Not Conferido Then
                         EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                         EscreveLogGeral(LcCodigoPesquisa, "Falha na conferencia do Estoque Deveria ter:QuantidadeLancar")
                         EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                     End If
-                    ok2 = False
+                    Conferido = False
                     TenteDnv = 0
                     Do
-                        ok2 = ConfereFichaEstoque(CodProduto, CStr(Dadosnota.Tables(0).Rows(0).Item("codnota")), "E", item)
-                        If ok2 Then Exit Do
+                        Conferido = ConfereFichaEstoque(CodProduto, CStr(Dadosnota.Tables(0).Rows(0).Item("codnota")), "E", item)
+                        If Conferido Then Exit Do
                         LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.Tables(0).Rows(0).Item("codnota"), Dadosnota.Tables(0).Rows(0).Item("NomeCliente"), LcDescricao, LcCodigoPesquisa, ValorUnitario, "E", "", "Canc NFe", LcSaldoAnteriorFicha, item)
                         System.Threading.Thread.Sleep(500)
                         TenteDnv = TenteDnv + 1
                         If TenteDnv > 5 Then Exit Do
                     Loop
 
-                    If Not ok2 Then
+                    If Not Conferido Then
                         EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                         EscreveLogGeral(LcCodigoPesquisa, "Falha na conferencia da ficha de Estoque")
                         EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
@@ -1065,15 +1065,15 @@ Public Class ImportaXML
                 End If
                 System.Threading.Thread.Sleep(50)
 
-                Dim ok2 As Boolean = False
+                Dim Conferido As Boolean = False
                 Dim TenteDnv As Integer = 0
 
                 ' Same bounded verification as in EstornaVenda: up to six checks and rewrites of
                 ' QuantEstoque. A final mismatch is only written to the log.
                 Do
-                    ok2 = ConfereEstoque(CodProduto, LcSaldoAtual)
+                    Conferido = ConfereEstoque(CodProduto, LcSaldoAtual)
 
-                    If ok2 Then Exit Do
+                    If Conferido Then Exit Do
 
                     StrSql = "Update Alid009 set QuantEstoque=" & LcSaldoAtual.ToString.Replace(".", "").Replace(",", ".") & " where codigo=" & CodProduto
                     ClAcesso.ExecutaSql(StrSql)
@@ -1083,26 +1083,26 @@ Public Class ImportaXML
                     If TenteDnv > 5 Then Exit Do
                 Loop
 
-                If Not ok2 Then
+                If Not Conferido Then
                     EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                     EscreveLogGeral(LcCodigoPesquisa, "Falha na conferencia do Estoque Deveria ter:QuantidadeLancar")
                     EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                 End If
 
-                ok2 = False
+                Conferido = False
                 Dim Tente As Integer = 0
                 ' Relies on ConfereFichaEstoque matching only rows dated today; each failed check
                 ' writes one more ficha row, up to six.
                 Do
-                    ok2 = ConfereFichaEstoque(CodProduto, Dadosnota.NumeroNota, LcTipo, Item)
-                    If ok2 Then Exit Do
+                    Conferido = ConfereFichaEstoque(CodProduto, Dadosnota.NumeroNota, LcTipo, Item)
+                    If Conferido Then Exit Do
                     LcStatus = LancaFichaEstoque(CodProduto, LcDescricao, CSng(Quantidade), CSng(LcSaldoAtual), Dadosnota.NumeroNota, Dadosnota.Nome_Destinatario, LcDescricao, LcCodigoPesquisa, ValorUnitario, LcTipo, "", "NFe", LcSaldoAnteriorFicha, Item)
                     System.Threading.Thread.Sleep(50)
                     Tente = Tente + 1
                     If Tente > 5 Then Exit Do
                 Loop
 
-                If Not ok2 Then
+                If Not Conferido Then
                     EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
                     EscreveLogGeral(LcCodigoPesquisa, "Falha na conferencia da ficha de Estoque Deveria ter:QuantidadeLancar")
                     EscreveLogGeral(LcCodigoPesquisa, "==================================================================================================================")
