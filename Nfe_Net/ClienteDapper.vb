@@ -86,7 +86,7 @@ Public Class ClienteDapper
                 Item.Telefone = UtilNFe.GetValorString(Reg, "Fone1")
                 Item.Email = UtilNFe.GetValorString(Reg, "email")
 
-                Item.RetemICMS = If(UtilNFe.GetValorBool(Reg, "RetemImposto"), True, False)
+                Item.RetemICMS = UtilNFe.GetValorBool(Reg, "RetemImposto")
                 ' Property and column names differ: INSS is read from Icms, and Incluir and
                 ' Alterar write it back there, so the round trip is consistent.
                 Item.INSS = CSng(UtilNFe.GetValorDecimal(Reg, "ICMS"))

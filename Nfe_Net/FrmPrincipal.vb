@@ -405,7 +405,7 @@ Public Class FrmPrincipal
     Sub VerificaSeUnifeRodando(ByVal Caminho As String)
         Dim VersaoOK As Boolean
 
-        VersaoOK = If(Process.GetProcessesByName("UNINFE").Length > 0, True, False)
+        VersaoOK = Process.GetProcessesByName("UNINFE").Length > 0
         If Not VersaoOK Then
             Dim Processo As New Process
             Processo.StartInfo.FileName = Caminho
@@ -417,7 +417,7 @@ Public Class FrmPrincipal
     Sub ParaUnife(ByVal Caminho As String)
         Dim VersaoOK As Boolean
 
-        VersaoOK = If(Process.GetProcessesByName("UNINFE").Length > 0, True, False)
+        VersaoOK = Process.GetProcessesByName("UNINFE").Length > 0
         If VersaoOK Then
             For Each Processo As Process In Process.GetProcessesByName("UNINFE")
                 Processo.Kill()
