@@ -403,10 +403,10 @@ Public Class FrmPrincipal
     End Sub
 
     Sub VerificaSeUnifeRodando(ByVal Caminho As String)
-        Dim VersaoOK As Boolean
+        Dim Rodando As Boolean
 
-        VersaoOK = Process.GetProcessesByName("UNINFE").Length > 0
-        If Not VersaoOK Then
+        Rodando = Process.GetProcessesByName("UNINFE").Length > 0
+        If Not Rodando Then
             Dim Processo As New Process
             Processo.StartInfo.FileName = Caminho
             Processo.StartInfo.Arguments = ""
@@ -415,10 +415,10 @@ Public Class FrmPrincipal
     End Sub
 
     Sub ParaUnife(ByVal Caminho As String)
-        Dim VersaoOK As Boolean
+        Dim Rodando As Boolean
 
-        VersaoOK = Process.GetProcessesByName("UNINFE").Length > 0
-        If VersaoOK Then
+        Rodando = Process.GetProcessesByName("UNINFE").Length > 0
+        If Rodando Then
             For Each Processo As Process In Process.GetProcessesByName("UNINFE")
                 Processo.Kill()
             Next
