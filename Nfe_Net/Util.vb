@@ -129,7 +129,7 @@ Public Class Util
         Dim LcTamaString As Integer
         Dim LcExtenso As String
         Dim LcTextoExtenso As String
-        Dim LcTeste As String = ""
+        Dim LcResultado As String = ""
 
         On Error GoTo LcErro
         LcExtenso = Space(512)
@@ -144,10 +144,10 @@ Public Class Util
             If Len(Trim(LcLetra)) = 0 Then
                 LcTamaString = 1
             End If
-            LcTeste = LcTeste + LcLetra
+            LcResultado = LcResultado + LcLetra
         Next
-        LcTeste = UCase(Mid(LcTeste, 1, 1)) + Mid(LcTeste, 2)
-        Return (LcTeste)
+        LcResultado = UCase(Mid(LcResultado, 1, 1)) + Mid(LcResultado, 2)
+        Return (LcResultado)
 LcErro:
         Return Nothing
 
