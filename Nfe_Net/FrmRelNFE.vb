@@ -37,7 +37,7 @@ Public Class FrmRelNFE
             Dim DaoRel As AdoRelNFE = New AdoRelNFE
             Dim Tela As ExibeRel = New ExibeRel
             Dim Rel As CrysRelNFE = New CrysRelNFE
-            Dim Rel2 As CrysRelNfeResumoProduto = New CrysRelNfeResumoProduto
+            Dim RelResumo As CrysRelNfeResumoProduto = New CrysRelNfeResumoProduto
             If Detalhe.Checked = True Then
 
                 ListaRel = DaoRel.Lista(NumNFE.Text, DataI.Text,
@@ -76,15 +76,15 @@ Public Class FrmRelNFE
             ' parameter.
             If Detalhe.Checked = True Then
 
-                Rel2.Dispose()
+                RelResumo.Dispose()
                 Tela.ReportViewer1.ReportSource = Rel
                 Rel.SetDataSource(ListaRel)
                 Rel.ParameterFields("Titulo").CurrentValues.AddValue(NomeEmpresa)
             Else
                 Rel.Dispose()
-                Tela.ReportViewer1.ReportSource = Rel2
-                Rel2.SetDataSource(ListaRel)
-                Rel2.ParameterFields("Titulo").CurrentValues.AddValue(NomeEmpresa)
+                Tela.ReportViewer1.ReportSource = RelResumo
+                RelResumo.SetDataSource(ListaRel)
+                RelResumo.ParameterFields("Titulo").CurrentValues.AddValue(NomeEmpresa)
             End If
             Tela.Text = "Relatório de Notas Fiscais de Entrada"
             Tela.Show(Me)
