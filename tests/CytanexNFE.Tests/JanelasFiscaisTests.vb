@@ -111,7 +111,7 @@ Public Class JanelasFiscaisTests
             Dim Listados = CType(Controle(Of DataGridView)(Janela, "GridImpostos").DataSource, List(Of BeltaRex.Imposto))
             Dim Salvo = Listados.Where(Function(I) I.UF = "EX").ToList()
             Assert.True(Salvo.Count = 1, String.Join(" | ", Avisos))
-            Assert.Equal(0.9D, CDec(Salvo(0).CBS))
+            Assert.Equal(0.9D, Salvo(0).CBS)
         End Using
     End Sub
 

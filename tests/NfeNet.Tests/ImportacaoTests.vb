@@ -79,11 +79,11 @@ Public Class ImportacaoTests
         Assert.Equal(Chave, Nota.ChaveAcesso)
         Assert.Equal("131240000000001", Nota.Protocolo)
         Assert.Equal("15/03/24", Nota.Emissao)
-        Assert.Equal(150.5D, CDec(Nota.Valor_Total_NF))
+        Assert.Equal(150.5D, Nota.Valor_Total_NF)
         Assert.Equal(CnpjFormatado, Nota.CNPJ_Destinatario)
         Assert.Equal({"Teclado", "Mouse"}, Leitor.NFe_Lista_Dados.Select(Function(D) D.NomeProduto).ToArray())
-        Assert.Equal({2D, 1D}, Leitor.NFe_Lista_Dados.Select(Function(D) CDec(D.Quantidade)).ToArray())
-        Assert.Equal({100.5D, 50D}, Leitor.NFe_Lista_Dados.Select(Function(D) CDec(D.ValorTotal)).ToArray())
+        Assert.Equal({2D, 1D}, Leitor.NFe_Lista_Dados.Select(Function(D) D.Quantidade).ToArray())
+        Assert.Equal({100.5D, 50D}, Leitor.NFe_Lista_Dados.Select(Function(D) D.ValorTotal).ToArray())
 
         Using Janela As New ImportaXML
             Dim Codigo As Integer

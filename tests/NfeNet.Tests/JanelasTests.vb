@@ -29,7 +29,7 @@ Public Class JanelasTests
             Dim Salva = Dao.Lista(CLng(Codigo))
             Dim Nota = Salva.Single()
             Assert.Equal(Numero, Nota.NumNFE)
-            Assert.Equal(CLng(Fornecedor.CodFornecedor), Nota.CodFornec)
+            Assert.Equal(Fornecedor.CodFornecedor, Nota.CodFornec)
             Assert.Equal(Today, Nota.Emissao.Date)
             Dao.Excluir(CLng(Codigo))
         End Using
