@@ -4,7 +4,7 @@ Imports Xunit
 Imports Cytanex.NFE
 
 ''' <summary>
-''' The Cytanex.NFE windows NFe's menu (or FenravanSintegra.exe) now opens, each doing its job for the
+''' The Cytanex.NFE windows NFe's menu (or FenravanSintegra.exe) opens, each doing its job for the
 ''' FENRAVAN edition against the MariaDB base named in the ini beside the test host.
 ''' </summary>
 <Collection("Janelas")>
