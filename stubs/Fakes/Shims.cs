@@ -92,7 +92,7 @@ namespace Microsoft.QualityTools.Testing.Fakes.Shims
         }
 
         public ShimMethodAttribute(string name, ShimFlags flags)
-            : this(name, (BindingFlags)(int)flags)
+            : this(name, (BindingFlags)flags)
         {
         }
 
