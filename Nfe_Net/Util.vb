@@ -80,7 +80,6 @@ Public Class Util
         If Len(LcNumero) = 0 Then
             LcNumero = 0
         End If
-        LcNumero = LcNumero
         If LcTamaDecimal = 0 Then
             LcTamaDecimal = 2
         End If
