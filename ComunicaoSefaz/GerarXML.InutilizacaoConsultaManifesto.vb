@@ -17,9 +17,9 @@ Partial Class GerarXML
         If ChaveInutilizacao.Length = 44 Then ChaveInutilizacao = GeraChaveInutilizacao(Inicio, Final, Modelo, Serie)
 
 
-        Cabec = "<?xml version=" + Chr(34) + "1.0" + Chr(34) + "?>"
-        Cabec += "<inutNFe xmlns=" + Chr(34) + "http://www.portalfiscal.inf.br/nfe" + Chr(34) + " versao=" + Chr(34) + "4.00" + Chr(34) + ">"
-        Cabec += "<infInut Id=" + Chr(34) + "ID" + ChaveInutilizacao + Chr(34) + ">"
+        Cabec = "<?xml version=" + Aspas + "1.0" + Aspas + "?>"
+        Cabec += "<inutNFe xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "4.00" + Aspas + ">"
+        Cabec += "<infInut Id=" + Aspas + "ID" + ChaveInutilizacao + Aspas + ">"
         Cabec += "<tpAmb>" & Ambiente & "</tpAmb>"
         Cabec += "<xServ>INUTILIZAR</xServ>"
         Cabec += "<cUF>" & CodEstadoEmitente & "</cUF>"
@@ -55,8 +55,8 @@ Partial Class GerarXML
         P_Homologacao_Producao = Chave.Substring(34, 1)
 
 
-        Return "<?xml version=" + Chr(34) + "1.0" + Chr(34) + " encoding=" + Chr(34) + "UTF-8" + Chr(34) + "?>" & _
-                "<consSitNFe xmlns=" + Chr(34) + "http://www.portalfiscal.inf.br/nfe" + Chr(34) + " versao=" + Chr(34) + "4.00" + Chr(34) + ">" & _
+        Return "<?xml version=" + Aspas + "1.0" + Aspas + " encoding=" + Aspas + "UTF-8" + Aspas + "?>" & _
+                "<consSitNFe xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "4.00" + Aspas + ">" & _
                      "<tpAmb>" & Ambiente & "</tpAmb>" & _
                      "<xServ>CONSULTAR</xServ>" & _
                      "<chNFe>" + Chave + "</chNFe>" & _

@@ -236,9 +236,9 @@ Partial Friend Class GerarXML
         Try
             RaiseEvent Acao("Inicio Gerando cabecalho 4.00")
 
-            Texto = "<?xml version=" & Chr(34) & "1.0" & Chr(34) & " encoding=" & Chr(34) & "UTF-8" & Chr(34) & "?>"
-            Texto += "<NFe xmlns=" & Chr(34) & "http://www.portalfiscal.inf.br/nfe" & Chr(34) & ">"
-            Texto += "<infNFe Id=" & Chr(34) & "NFe" & Dados_Nfe.ChaveAcesso & Chr(34) & " versao=" & Chr(34) & "4.00" & Chr(34) & ">"
+            Texto = "<?xml version=" & Aspas & "1.0" & Aspas & " encoding=" & Aspas & "UTF-8" & Aspas & "?>"
+            Texto += "<NFe xmlns=" & Aspas & "http://www.portalfiscal.inf.br/nfe" & Aspas & ">"
+            Texto += "<infNFe Id=" & Aspas & "NFe" & Dados_Nfe.ChaveAcesso & Aspas & " versao=" & Aspas & "4.00" & Aspas & ">"
             RaiseEvent Acao("Fim Gerando cabecalho 4.00")
         Catch ex As Exception
             Dim Controle As New DecisaoControleErros.ControleErro

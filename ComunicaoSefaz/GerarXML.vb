@@ -244,8 +244,8 @@ Partial Friend Class GerarXML
             If LcAmbiente > -1 Then
                 Ambiente = LcAmbiente
             End If
-            xml = "<?xml version=" + Chr(34) + "1.0" + Chr(34) + " encoding=" + Chr(34) + "UTF-8" + Chr(34) + "?>" &
-                  "<consStatServ versao=" + Chr(34) + "4.00" + Chr(34) + " xmlns=" + Chr(34) & "http://www.portalfiscal.inf.br/nfe" + Chr(34) & ">"
+            xml = "<?xml version=" + Aspas + "1.0" + Aspas + " encoding=" + Aspas + "UTF-8" + Aspas + "?>" &
+                  "<consStatServ versao=" + Aspas + "4.00" + Aspas + " xmlns=" + Aspas & "http://www.portalfiscal.inf.br/nfe" + Aspas & ">"
             xml = xml & "<tpAmb>" & Ambiente & "</tpAmb>"
             xml = xml & "<cUF>" & CodEstadoEmitente.ToString() & "</cUF>"
             xml = xml & "<xServ>STATUS</xServ>"

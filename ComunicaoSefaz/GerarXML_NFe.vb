@@ -40,8 +40,8 @@ Class GerarXML_NFe
             ' and it stays changed for later calls.
             If LcAmbiente > -1 Then Declaracoes.Ambiente = LcAmbiente
 
-            Gerar_XML_Status_Servico = "<?xml version=" + Chr(34) + "1.0" + Chr(34) + " encoding=" + Chr(34) + "UTF-8" + Chr(34) + "?>" +
-            "<consStatServ versao=" + Chr(34) + "4.00" + Chr(34) + " xmlns=" + Chr(34) + "http://www.portalfiscal.inf.br/nfe" + Chr(34) + ">" +
+            Gerar_XML_Status_Servico = "<?xml version=" + Aspas + "1.0" + Aspas + " encoding=" + Aspas + "UTF-8" + Aspas + "?>" +
+            "<consStatServ versao=" + Aspas + "4.00" + Aspas + " xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + ">" +
             "<tpAmb>" + Declaracoes.Ambiente.ToString + "</tpAmb>" +
             "<cUF>" + Fed_Cod_Desc(0).ToString + "</cUF>" +
             "<xServ>STATUS</xServ>" +
@@ -88,9 +88,9 @@ Class GerarXML_NFe
                 File.Delete(Pasta_Envio)
             End If
 
-            Gera_Xml_Consulta = "<?xml version=" + Chr(34) + "1.0" + Chr(34) + " encoding=" + Chr(34) + "UTF-8" + Chr(34) + "?>"
+            Gera_Xml_Consulta = "<?xml version=" + Aspas + "1.0" + Aspas + " encoding=" + Aspas + "UTF-8" + Aspas + "?>"
 
-            Gera_Xml_Consulta += "<consSitNFe xmlns=" + Chr(34) + "http://www.portalfiscal.inf.br/nfe" + Chr(34) + " versao=" + Chr(34) + "4.00" + Chr(34) + ">"
+            Gera_Xml_Consulta += "<consSitNFe xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "4.00" + Aspas + ">"
             ' The test-environment flag gives 2, otherwise 1. The Ambiente setting read above does
             ' not affect this.
             Gera_Xml_Consulta += "<tpAmb>" & IIf(ConfigSoma.AmientedeTeste = True, "2", "1") & "</tpAmb>"
@@ -123,13 +123,13 @@ Class GerarXML_NFe
             Dim Fed_Cod_Desc() As String = ConfigSoma.FerderacaoEmitente.Split(Carac_Separador)
             LeConfiguracaoSomaNFE()
             Dim NomeArquivo As String = "manif" + ChaveAcesso
-            Gera_XML_Manifesto_Destinatario = "<?xml version=" + Chr(34) + "1.0" + Chr(34) + " encoding=" + Chr(34) + "UTF-8" + Chr(34) + "?>"
+            Gera_XML_Manifesto_Destinatario = "<?xml version=" + Aspas + "1.0" + Aspas + " encoding=" + Aspas + "UTF-8" + Aspas + "?>"
 
-            Gera_XML_Manifesto_Destinatario += "<envEvento xmlns=" + Chr(34) + "http://www.portalfiscal.inf.br/nfe" + Chr(34) + " versao=" + Chr(34) + "1.00" + Chr(34) + ">"
+            Gera_XML_Manifesto_Destinatario += "<envEvento xmlns=" + Aspas + "http://www.portalfiscal.inf.br/nfe" + Aspas + " versao=" + Aspas + "1.00" + Aspas + ">"
             Gera_XML_Manifesto_Destinatario += "<idLote>000000000000001</idLote>"
-            Gera_XML_Manifesto_Destinatario += "<evento versao=" + Chr(34) + "1.00" + Chr(34) + ">"
+            Gera_XML_Manifesto_Destinatario += "<evento versao=" + Aspas + "1.00" + Aspas + ">"
             ' "01" at the end of the Id must agree with nSeqEvento below.
-            Gera_XML_Manifesto_Destinatario += "<infEvento Id=" + Chr(34) + "ID" + CodigoManifesto + ChaveAcesso + "01" + Chr(34) + ">"
+            Gera_XML_Manifesto_Destinatario += "<infEvento Id=" + Aspas + "ID" + CodigoManifesto + ChaveAcesso + "01" + Aspas + ">"
             Gera_XML_Manifesto_Destinatario += "<cOrgao>91</cOrgao>"
             Gera_XML_Manifesto_Destinatario += "<tpAmb>" & IIf(ConfigSoma.AmientedeTeste = True, "2", "1") & "</tpAmb>"
             Gera_XML_Manifesto_Destinatario += "<CNPJ>" + Cnpj_Certificado + "</CNPJ>"
@@ -148,7 +148,7 @@ Class GerarXML_NFe
             Gera_XML_Manifesto_Destinatario += "<tpEvento>" + CodigoManifesto + "</tpEvento>"
             Gera_XML_Manifesto_Destinatario += "<nSeqEvento>1</nSeqEvento>"
             Gera_XML_Manifesto_Destinatario += "<verEvento>1.00</verEvento>"
-            Gera_XML_Manifesto_Destinatario += "<detEvento versao=" + Chr(34) + "1.00" + Chr(34) + ">"
+            Gera_XML_Manifesto_Destinatario += "<detEvento versao=" + Aspas + "1.00" + Aspas + ">"
             Gera_XML_Manifesto_Destinatario += "<descEvento>" + DescricaoEvento + "</descEvento>"
 
             ' The justification is neither escaped nor length-checked here, so the caller must
