@@ -25,10 +25,9 @@ Partial Public Class FrmNotaFiscalSaida
                 linha = linha.Replace("'", "''")
 
 
-                ' In Visual Basic, comparing a String to Nothing with <> treats Nothing as an
-                ' empty string. A blank line therefore ends reading just as end of file does, and
-                ' any blocks after it are never read.
-                While linha <> Nothing
+                ' Only end of file (Nothing) ends reading. A blank line goes to the current
+                ' block, where it matches no key, and the blocks after it are still read.
+                While linha IsNot Nothing
                     If linha IsNot Nothing Then
                         Select Case linha
                             Case "Cliente"
