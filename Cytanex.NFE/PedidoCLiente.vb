@@ -1,10 +1,10 @@
 ''' <summary>
-''' Customer order. The three amount properties expose Decimal but are stored as Single.
+''' Customer order.
 ''' </summary>
 Public Class PedidoCliente
-    Private _ValorProduto As Single
-    Private _ValorNota As Single
-    Private _Desconto As Single
+    Private _ValorProduto As Decimal
+    Private _ValorNota As Decimal
+    Private _Desconto As Decimal
 
     ''' <summary>
     ''' Gerado carcaterisiticas a tabela pedidocliente
@@ -16,28 +16,21 @@ Public Class PedidoCliente
     Public Property Natureza As String
     Public Property Cliente As Long
 
-    ''' <summary>
-    ''' The Decimal-to-Single round trip keeps only about 7 significant digits. For example, setting
-    ''' 1234567.89 stores 1234567.875, which reads back as 1234568.
-    ''' </summary>
     Public Property ValorProduto As Decimal
         Get
-            Return CDec(_ValorProduto)
+            Return _ValorProduto
         End Get
         Set(ByVal Value As Decimal)
-            _ValorProduto = CSng(Value)
+            _ValorProduto = Value
         End Set
     End Property
 
-    ''' <summary>
-    ''' Same Single storage and rounding as ValorProduto.
-    ''' </summary>
     Public Property ValorNota As Decimal
         Get
-            Return CDec(_ValorNota)
+            Return _ValorNota
         End Get
         Set(ByVal Value As Decimal)
-            _ValorNota = CSng(Value)
+            _ValorNota = Value
         End Set
     End Property
 
@@ -45,15 +38,12 @@ Public Class PedidoCliente
     Public Property FormaPagamanto As String
     Public Property Status As String
 
-    ''' <summary>
-    ''' Same Single storage and rounding as ValorProduto.
-    ''' </summary>
     Public Property Desconto As Decimal
         Get
-            Return CDec(_Desconto)
+            Return _Desconto
         End Get
         Set(ByVal Value As Decimal)
-            _Desconto = CSng(Value)
+            _Desconto = Value
         End Set
     End Property
 

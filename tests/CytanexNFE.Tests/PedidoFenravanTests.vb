@@ -4,8 +4,8 @@ Imports Xunit
 Imports Cytanex.NFE
 
 ''' <summary>
-''' The products of a FENRAVAN sale (tblVendasProduto) as PedidoFenravan.Lista_Dados_Produto lists them
-''' for a note, read through the local SQL Server stand-in as the FENRAVAN edition reads them.
+''' A FENRAVAN sale as PedidoFenravan lists it for a note (the order in tblVendas, its products in
+''' tblVendasProduto), read through the local SQL Server stand-in as the FENRAVAN edition reads them.
 ''' </summary>
 Public Class PedidoFenravanTests
 
@@ -15,6 +15,41 @@ Public Class PedidoFenravanTests
     ''' </summary>
     <Fact>
     Public Sub ProdutoSemMetroNaoHerdaValoresDoAnterior()
+        NaVenda("insert into tblVendasProduto (CodMercadoria, CodVenda, Descricao, Metro, Quantidade, Unidade, VUnitario) values " &
+                "(101, @venda, 'TECIDO', '2.5', 1, 'M', '60'), (102, @venda, 'BOTAO', NULL, 3, 'UN', '10')",
+                "delete from tblVendasProduto where CodVenda = @venda",
+                Sub(Venda)
+                    Dim Itens = New PedidoFenravan().Lista_Dados_Produto(CStr(Venda))
+                    Assert.NotNull(Itens)
+                    Dim Metro = Itens.Single(Function(i) i.CodigoProduto = 101)
+                    Dim Unidade = Itens.Single(Function(i) i.CodigoProduto = 102)
+                    Assert.Equal({2.5D, 150D, 60D}, {Metro.Quantidade, Metro.ValorTotal, Metro.ValorUnitario})
+                    Assert.Equal({3D, 30D, 10D}, {Unidade.Quantidade, Unidade.ValorTotal, Unidade.ValorUnitario})
+                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A sale of 123456.78 (products 124691.34, discount 1234.56) found by its code: the order
+    ''' carries those amounts to the cent.
+    ''' </summary>
+    <Fact>
+    Public Sub ValoresDoPedidoMantemOsCentavos()
+        NaVenda("insert into tblFuncionario (NomeFunc) values (concat('VENDEDOR ', @venda)); " &
+                "insert into tblVendas (CodVenda, CodCliente, CodVendedor, Cliente, DataVenda, Desconto, Faturado, TipoVenda, TotalProduto, TotalVendas, VendaConfirmada) " &
+                "values (@venda, 1, last_insert_id(), 'CLIENTE', '2026-03-02', 1234.56, 0, 'VENDA', 124691.34, 123456.78, 'SIM')",
+                "delete from tblFuncionario where NomeFunc = concat('VENDEDOR ', @venda); delete from tblVendas where CodVenda = @venda",
+                Sub(Venda)
+                    Dim Pedido = Assert.Single(New PedidoFenravan().PesquisaOrcamento_Codigo(CStr(Venda)))
+                    Assert.Equal({123456.78D, 124691.34D, 1234.56D}, {Pedido.ValorNota, Pedido.ValorProduto, Pedido.Desconto})
+                End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Runs Verifica on a sale numbered for this run, with Preparo before it and Limpeza after it
+    ''' (SQL with @venda) run on MariaDB. Meanwhile the FENRAVAN edition reads through the local SQL
+    ''' Server stand-in, as the program runs it.
+    ''' </summary>
+    Private Shared Sub NaVenda(Preparo As String, Limpeza As String, Verifica As Action(Of Long))
         BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
         BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
         AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
@@ -40,20 +75,14 @@ Public Class PedidoFenravanTests
                                   Cmd.ExecuteNonQuery()
                               End Using
                           End Sub
-            Executa("insert into tblVendasProduto (CodMercadoria, CodVenda, Descricao, Metro, Quantidade, Unidade, VUnitario) values " &
-                    "(101, @venda, 'TECIDO', '2.5', 1, 'M', '60'), (102, @venda, 'BOTAO', NULL, 3, 'UN', '10')")
+            Executa(Preparo)
             ' The totals come back in the Brazilian form ("150,00"), as on the machines the program runs on.
             Dim Cultura = Threading.Thread.CurrentThread.CurrentCulture
             Dim Anterior = (BeltaRex.Variaveis.ClAcesso, AcessoDados.Utilitarios.tipoBanco)
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
             Try
                 File.WriteAllText(Ini, Banco("SQLSERVER", "1433"))
-                Dim Itens = New PedidoFenravan().Lista_Dados_Produto(CStr(Venda))
-                Assert.NotNull(Itens)
-                Dim Metro = Itens.Single(Function(i) i.CodigoProduto = 101)
-                Dim Unidade = Itens.Single(Function(i) i.CodigoProduto = 102)
-                Assert.Equal({2.5D, 150D, 60D}, {Metro.Quantidade, Metro.ValorTotal, Metro.ValorUnitario})
-                Assert.Equal({3D, 30D, 10D}, {Unidade.Quantidade, Unidade.ValorTotal, Unidade.ValorUnitario})
+                Verifica(Venda)
             Finally
                 File.WriteAllText(Ini, Banco("MYSQL", "3306"))
                 If BeltaRex.Variaveis.ClAcesso IsNot Anterior.Item1 Then BeltaRex.Variaveis.ClAcesso.Dispose()
@@ -61,7 +90,7 @@ Public Class PedidoFenravanTests
                 AcessoDados.Utilitarios.tipoBanco = Anterior.Item2
                 Guarda.Dispose()
                 Threading.Thread.CurrentThread.CurrentCulture = Cultura
-                Executa("delete from tblVendasProduto where CodVenda = @venda")
+                Executa(Limpeza)
             End Try
         End Using
     End Sub
