@@ -55,7 +55,7 @@ Public Class MDFFenravan_Refatorado
     Try
 
       Using classeConexao As AcessoDadosST = AcessoDadosST.GetClasseConexao(False)
-        Dim conn As IDbConnection = classeConexao.ConexaoBase
+        Dim conn As IDbConnection = classeConexao.AbreConexao(False, True)
 
         If conn.State <> ConnectionState.Open Then
           conn.Open()
@@ -97,7 +97,7 @@ Public Class MDFFenravan_Refatorado
     Try
 
       Using classeConexao As AcessoDadosST = AcessoDadosST.GetClasseConexao(False)
-        Dim conn As IDbConnection = classeConexao.ConexaoBase
+        Dim conn As IDbConnection = classeConexao.AbreConexao(False, True)
 
         If conn.State <> ConnectionState.Open Then
           conn.Open()

@@ -5,7 +5,8 @@ Imports Xunit
 ''' <summary>
 ''' The jobs of TransmissaoMDFe against the local SEFAZ replacement: the taxpayer register
 ''' consulta (address from WebServiceSefaz, CadastroContribuinte) and the MDF-e transmission (fixed
-''' https host of the homologation environment, pointed here by the run's hosts file).
+''' https host of the homologation environment, pointed here by the run's hosts file); and the MDF
+''' record of the MDF window (MDFFenravan_Refatorado) through the SQL Server stand-in.
 ''' </summary>
 <Collection("Servidores")>
 Public Class TransmissaoMDFeTests
@@ -124,6 +125,29 @@ Public Class TransmissaoMDFeTests
         Assert.Equal("12345678", Antt.Element(Ns + "RNTRC")?.Value)
         Assert.Equal("987654321098", Antt.Element(Ns + "infCIOT")?.Element(Ns + "CIOT")?.Value)
         Assert.NotNull(Antt.Element(Ns + "infContratante"))
+    End Sub
+
+    ''' <summary>
+    ''' A manifest with one note saved by MDFFenravan_Refatorado.GravaMDF, as the MDF window saves it,
+    ''' and the note read back by ListaDados.
+    ''' </summary>
+    <Fact>
+    Public Sub MDFSalvoComANotaLidaDeVolta()
+        Dim Registro As New Cytanex.NFE.MDFFenravan_Refatorado()
+        Dim Codigo As Integer
+        Dim Nota As New Cytanex.NFE.MDFDados With {.NumeroNfe = "501", .ChaveAcesso = "31250111222333000181550010000005011000005014",
+                                                   .Cliente = "CLIENTE DOS SERVIDORES LTDA", .Valor = 250.35D}
+        Assert.True(Registro.GravaMDF(New Cytanex.NFE.MDF With {.NumeroMDF = "702", .Modelo = "58", .Serie = "1", .UFCarregamento = "MG",
+                                                               .UFDesCarregamento = "MG", .Placa = "ABC1D23", .Status = "MDF salva"},
+                                      New List(Of Cytanex.NFE.MDFDados) From {Nota}, Codigo), String.Join(" | ", ServidorLocal.Avisos))
+        Try
+            Dim Lida = Assert.Single(Registro.ListaDados(IDNota:=Codigo))
+            Assert.Equal({"501", Nota.ChaveAcesso, Nota.Cliente}, {Lida.NumeroNfe, Lida.ChaveAcesso, Lida.Cliente})
+            Assert.Equal(250.35D, Lida.Valor)
+        Finally
+            ServidorLocal.Executa("DELETE FROM MDFDados WHERE CodigoMDF = @Valor", Codigo)
+            ServidorLocal.Executa("DELETE FROM MDF WHERE codigo = @Valor", Codigo)
+        End Try
     End Sub
 
 End Class
