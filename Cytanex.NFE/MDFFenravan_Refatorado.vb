@@ -3,8 +3,8 @@ Imports BeltaRex
 
 ''' <summary>
 ''' Keeps MDF headers and their invoice rows. ListaDados and GravaMDF open their own connection on
-''' each call. The other public methods reuse mdfDao, creating it from GlNomeProjeto and
-''' SistemaImplementado only when it is Nothing.
+''' each call. The other public methods create mdfDao from GlNomeProjeto and SistemaImplementado
+''' on each call, and those that write commit its transaction.
 ''' </summary>
 Public Class MDFFenravan_Refatorado
   Implements IMDF
@@ -191,9 +191,10 @@ Public Class MDFFenravan_Refatorado
   ''' </summary>
   Public Function GravaChaveAcesso(ByVal ID_MDF As Integer, ByVal Chave As String) As Boolean Implements IMDF.GravaChaveAcesso
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaChaveAcesso = mdfDao.GravaChaveAcesso(ID_MDF, Chave)
+      mdfDao.Commit()
 
     Catch ex As Exception
       LogarErro("GravaChaveAcesso", ex)
@@ -204,7 +205,7 @@ Public Class MDFFenravan_Refatorado
     Lista = New List(Of MDF)
 
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Lista = mdfDao.Lista(IDNota, Chave, EmissaoI, EmissaoF, Cliente)
 
@@ -215,9 +216,10 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function GravaProtocoloAutorizacao(ByVal ID_MDF As Integer, ByVal Protocolo As String) As Boolean Implements IMDF.GravaProtocoloAutorizacao
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaProtocoloAutorizacao = mdfDao.GravaProtocoloAutorizacao(ID_MDF, Protocolo)
+      mdfDao.Commit()
 
     Catch ex As Exception
       LogarErro("GravaProtocoloAutorizacao", ex)
@@ -226,9 +228,10 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function GravaStatus(ByVal ID_MDF As Integer, ByVal Status As String) As Boolean Implements IMDF.GravaStatus
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaStatus = mdfDao.GravaStatus(ID_MDF, Status)
+      mdfDao.Commit()
 
     Catch ex As Exception
       LogarErro("GravaStatus", ex)
@@ -240,7 +243,7 @@ Public Class MDFFenravan_Refatorado
   ''' </summary>
   Public Function Busca_Numero_MDF() As Integer Implements IMDF.Busca_Numero_MDF
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Busca_Numero_MDF = mdfDao.BuscaNumeroMDF()
 
@@ -251,9 +254,10 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function Grava_Numero_MDF(ByVal Numero As Integer) As Boolean Implements IMDF.Grava_Numero_MDF
     Try
-      If IsNothing(mdfDao) Then mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Grava_Numero_MDF = mdfDao.GravaNumeroMDF(Numero)
+      mdfDao.Commit()
 
     Catch ex As Exception
       LogarErro("Grava_Numero_MDF", ex)

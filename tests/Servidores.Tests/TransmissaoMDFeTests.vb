@@ -150,4 +150,26 @@ Public Class TransmissaoMDFeTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A manifest saved by GravaMDF, then given its access key and status through the same object:
+    ''' both are in the table afterwards.
+    ''' </summary>
+    <Fact>
+    Public Sub ChaveEStatusGravadosDepoisDeSalvarOMDF()
+        Dim Registro As New Cytanex.NFE.MDFFenravan_Refatorado()
+        Dim Codigo As Integer
+        Assert.True(Registro.GravaMDF(New Cytanex.NFE.MDF With {.NumeroMDF = "703", .Modelo = "58", .Serie = "1", .UFCarregamento = "MG",
+                                                               .UFDesCarregamento = "MG", .Placa = "ABC1D23", .Status = "MDF salva"},
+                                      New List(Of Cytanex.NFE.MDFDados), Codigo), String.Join(" | ", ServidorLocal.Avisos))
+        Try
+            Const Chave As String = "31250111222333000181580010000007031000007030"
+            Assert.True(Registro.GravaChaveAcesso(Codigo, Chave))
+            Assert.True(Registro.GravaStatus(Codigo, "Autorizado o uso do MDF-e"))
+            Assert.Equal(Chave, ServidorLocal.Executa("SELECT ChaveAcesso FROM MDF WHERE codigo = @Valor", Codigo))
+            Assert.Equal("Autorizado o uso do MDF-e", ServidorLocal.Executa("SELECT Status FROM MDF WHERE codigo = @Valor", Codigo))
+        Finally
+            ServidorLocal.Executa("DELETE FROM MDF WHERE codigo = @Valor", Codigo)
+        End Try
+    End Sub
+
 End Class
