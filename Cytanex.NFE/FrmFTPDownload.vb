@@ -53,10 +53,14 @@ Public Class FrmFTPDownload
 
             Dim requisicao As FtpWebRequest
             Dim respostaResquest As FtpWebResponse
+            'usuario e senha do FTP vem do ini do sistema, secao [AtualizacaoFTP]
+            Dim Ini As New AcessoDados.ProcessaArquivosIni
+            Dim Credencial As New NetworkCredential(Ini.Leini(AcessoDados.Utilitarios.NomeArquivoIni, "AtualizacaoFTP", "Usuario", True),
+                                                   Ini.Leini(AcessoDados.Utilitarios.NomeArquivoIni, "AtualizacaoFTP", "Senha", True))
 
             requisicao = CType(WebRequest.Create(URLFTP), FtpWebRequest)
             Application.DoEvents()
-            requisicao.Credentials = New NetworkCredential("suporte@atualizacao.example", "<FTP_PASSWORD>")
+            requisicao.Credentials = Credencial
             requisicao.KeepAlive = False
             requisicao.UseBinary = True 'usando imagem
             requisicao.Method = "SIZE"  'obtendo tamanho
@@ -67,7 +71,7 @@ Public Class FrmFTPDownload
             Dim requisicao2 As FtpWebRequest
             requisicao2 = CType(WebRequest.Create(URLFTP), FtpWebRequest)
             Application.DoEvents()
-            requisicao2.Credentials = New NetworkCredential("suporte@atualizacao.example", "<FTP_PASSWORD>")
+            requisicao2.Credentials = Credencial
             requisicao2.KeepAlive = False
             requisicao2.UseBinary = True 'usando imagem
             requisicao2.Method = "RETR" 'obtendo o arquivo

@@ -1,8 +1,9 @@
 #!/bin/sh
 # Stand-in set-up, not part of the program: the FTP side of the local update service replacement,
-# for runs and tests on this machine only. Cytanex.NFE FrmFTPDownload.vb:28,50,59,70 downloads
-# ftp://ftp.atualizacao.example:21/Atualizacao/<version>.zip (SIZE, then RETR) with the fixed
-# credentials below. This script serves the versions folder (the one SefazLocal --versions reads)
+# for runs and tests on this machine only. Cytanex.NFE FrmFTPDownload.vb:28,50,58-59 downloads
+# ftp://ftp.atualizacao.example:21/Atualizacao/<version>.zip (SIZE, then RETR) with the user and
+# password of the program's ini ([AtualizacaoFTP] in Nfe_Net/Nfe_Net.ini), the same as below.
+# This script serves the versions folder (the one SefazLocal --versions reads)
 # as /Atualizacao with Debian's vsftpd on 127.0.0.1:21, read only, to that one user, a virtual user
 # of this server only (a password file read by pam_pwdfile, mapped to the "ftp" account; no system
 # login is made), and points ftp.atualizacao.example at 127.0.0.1 in /etc/hosts.
