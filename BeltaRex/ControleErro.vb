@@ -9,7 +9,8 @@ Public Class ControleErro
     Private _Modulo As String = ""
     Private _Operacao As String = ""
     Private _Porta As String = "587"
-    Private _Senha As String = "SENHA_SMTP"
+    ' The SMTP password is the [EmailErro] Senha setting of the program's ini.
+    Private _Senha As String = New ProcessaArquivosIni().Leini(Utilitarios.NomeArquivoIni, "EmailErro", "Senha", True)
     Private _ServidorSMPT As String = "mail.suporte.example"
     Private _Sistema As String = ""
     Private _Sql As String = ""
