@@ -117,7 +117,7 @@ Public Class CedenteFenravan
             StrSql = StrSql & "'" & LcCedente.CodigoBanco.Replace("'", "''") & "',"
             StrSql = StrSql & "'" & LcCedente.Banco.Replace("'", "''") & "',"
             StrSql = StrSql & "'" & Replace(LcCedente.Agencia, "'", "''") & "',"
-            StrSql = StrSql & LcCedente.DVAgencia & ","
+            StrSql = StrSql & "'" & (LcCedente.DVAgencia & "").Replace("'", "''") & "',"
             StrSql = StrSql & "'" & LcCedente.Conta.Replace("'", "''") & "',"
             StrSql = StrSql & "'" & LcCedente.DigitoConta.Replace("'", "''") & "',"
 
@@ -164,7 +164,7 @@ Public Class CedenteFenravan
             StrSql = StrSql & "CodigoBanco='" & LcCedente.CodigoBanco.Replace("'", "''") & "',"
             StrSql = StrSql & "Banco='" & LcCedente.Banco.Replace("'", "''") & "',"
             StrSql = StrSql & "Agencia='" & Replace(LcCedente.Agencia, "'", "''") & "',"
-            StrSql = StrSql & "DVAgencia=" & LcCedente.DVAgencia & ","
+            StrSql = StrSql & "DVAgencia='" & (LcCedente.DVAgencia & "").Replace("'", "''") & "',"
             StrSql = StrSql & "Conta='" & LcCedente.Conta.Replace("'", "''") & "',"
             StrSql = StrSql & "DigitoConta='" & LcCedente.DigitoConta.Replace("'", "''") & "',"
             StrSql = StrSql & "Carteira='" & LcCedente.Carteira.Replace("'", "''") & "',"

@@ -40,7 +40,7 @@ Public Class FrmCedente
     End Sub
 
     ''' <summary>
-    ''' DVAgencia goes into the SQL as a bare number, so a new account starts at 0.
+    ''' A new account starts with the agency check digit 0.
     ''' </summary>
     Protected Overrides Function NovoRegistro() As PCedente
         Dim Registro = MyBase.NovoRegistro()

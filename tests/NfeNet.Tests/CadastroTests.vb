@@ -57,6 +57,31 @@ Public Class CadastroTests
     End Sub
 
     <Fact>
+    Public Sub CedenteGuardaODigitoDaAgenciaComLetra()
+        Prepara()
+        ' Banco do Brasil writes the agency check digit 10 as X.
+        Dim Nome = "Cedente BB " & Now.Ticks
+        Dim Lido As String
+        Using Janela As New FrmCedente
+            Janela.Show()
+            Controle(Of Control)(Janela, "Nome_Emitente").Text = Nome
+            Controle(Of Control)(Janela, "DVAgencia").Text = "X"
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+            Dim I = Linha(Janela, "Nome_Emitente", Nome)
+            Assert.True(I >= 0, "incluído e listado " & String.Join(" | ", Avisos))
+            Chama(Controle(Of DataGridView)(Janela, "Grid"), "OnCellDoubleClick", New DataGridViewCellEventArgs(1, I))
+            Lido = Controle(Of Control)(Janela, "DVAgencia").Text
+            Controle(Of Control)(Janela, "Nome_Emitente").Text = Nome & " alterado"
+            Controle(Of Button)(Janela, "CmdIncluir").PerformClick()
+        End Using
+        ' The grid shows the edited record even when the change was not saved: the row is read back from the table.
+        Dim Alterados = Linhas("SELECT DVAgencia FROM contabancaria WHERE NOME = @Valor", Nome & " alterado")
+        Linhas("DELETE FROM contabancaria WHERE NOME LIKE @Valor", Nome & "%")
+        Assert.Equal("X", Lido)
+        Assert.Equal({"X"}, Alterados)
+    End Sub
+
+    <Fact>
     Public Sub ClienteAbertoPeloCodigoVemNaTela()
         Prepara()
         Dim Dao As New AdoCliente
