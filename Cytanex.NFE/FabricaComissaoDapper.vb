@@ -20,6 +20,8 @@ Public Class FabricaComissaoDapper
                 result = New ComissaoIndustrialDapper(conn, transaction)
             Case "AUTOPECAS"
                 result = New ComissaoAutoPecasDapper(conn, transaction)
+            Case "FENROTRO"
+                result = New ComissaoAutoPecasDapper(conn, transaction)
             Case "DRALEVEL"
                 result = New ComissaoDralevelDapper(conn, transaction)
         End Select

@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports Xunit
 Imports BeltaRex
 Imports Cytanex.NFE
@@ -25,6 +26,25 @@ Public Class FabricasTests
         Assert.IsType(Of FenravanSintegra.Entrada)(FabricaEntradaSintegra.CriaSintegra())
         Assert.IsType(Of FenravanSintegra.Saida)(FabricaSaidaintegra.CriaSintegra())
         Assert.IsType(Of FenravanSintegra.CupomFiscal)(FabricaCupomFiscal.CriaCupom())
+    End Sub
+
+    ''' <summary>Gl_SistemaImplementado keeps its first value, so its field is set here.</summary>
+    Private Shared Sub Edicao(nome As String)
+        GetType(UtilNFe).GetField("varSistemaImplementado", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, nome)
+    End Sub
+
+    ''' <summary>The auto-parts editions get the class that the sibling factories give them; the
+    ''' edition the other cases run under is put back after.</summary>
+    <Fact>
+    Public Sub Edicoes_de_autopecas_tem_classe_em_cada_fabrica()
+        Dim Anterior = UtilNFe.Gl_SistemaImplementado
+        Try
+            Edicao("FENROTRO")
+            Assert.IsType(Of ComissaoAutoPecas)(FabricaComissao.CriaComissao())
+            Assert.IsType(Of ComissaoAutoPecasDapper)(FabricaComissaoDapper.CriaComissao())
+        Finally
+            Edicao(Anterior)
+        End Try
     End Sub
 
 End Class
