@@ -8,6 +8,7 @@ Public MustInherit Class FabricaPedidoProducaoCliente
             Case "FENRAVAN" : Return New PedidoProducaoFenravan
             Case "FABRICA" : Return New PedidoProducaoFenravan
             Case "DRALEVEL" : Return New PedidoProducaoFenravan
+            Case "AUTOPECAS" : Return New PedidoProducaoFenravan
             Case Else : Return Nothing
         End Select
     End Function

@@ -42,6 +42,10 @@ Public Class FabricasTests
             Edicao("FENROTRO")
             Assert.IsType(Of ComissaoAutoPecas)(FabricaComissao.CriaComissao())
             Assert.IsType(Of ComissaoAutoPecasDapper)(FabricaComissaoDapper.CriaComissao())
+
+            Edicao("AUTOPECAS")
+            Assert.IsType(Of PedidoProducaoFenravan)(FabricaPedidoProducaoDapper.CriaPedidoProducaoDapper())
+            Assert.IsType(Of PedidoProducaoFenravan)(FabricaPedidoProducaoCliente.CriaPedidoCliente())
         Finally
             Edicao(Anterior)
         End Try
