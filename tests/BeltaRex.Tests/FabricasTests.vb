@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports BeltaRex
 
@@ -31,6 +32,43 @@ Public Class FabricasTests
         Else
             Assert.IsType(operadora, FabricaOperadora.CriaOperadora())
         End If
+    End Sub
+
+    ''' <summary>The AUTOPECAS note class saves an existing note whose carrier address, carrier town and
+    ''' justification hold an apostrophe, and the row keeps the text as typed.</summary>
+    <Fact>
+    Public Sub Nota_AUTOPECAS_grava_texto_com_apostrofo()
+        BancoLocal.Prepara("AUTOPECAS")
+        Dim Serie = Variaveis.ConfigSoma.SerieNfe
+        Variaveis.ConfigSoma.SerieNfe = "1"
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Dim Executa = Function(Sql As String, Codigo As Long) As Object
+                              Using Cmd As New MySqlCommand(Sql, Cn)
+                                  Cmd.Parameters.AddWithValue("@cod", Codigo)
+                                  Return Cmd.ExecuteScalar()
+                              End Using
+                          End Function
+            Dim Id = CLng(Executa("insert into NotaFiscalSaida (codnota) values (0); select LAST_INSERT_ID()", 0))
+            Try
+                Dim Nota As New Percistencia.NotaFiscal With {.Codigo = Id, .NumeroNota = "1", .Emissao = Date.Today, .Natureza = "VENDA",
+                    .Cliente = 1, .FomaEmissao = "1- Normal", .EndTrans = "Rua Joana D'Arc, 10", .MunicipioTrans = "Santa Barbara d'Oeste",
+                    .Justificativa = "Falta de energia na filial d'Oeste"}
+                For Each P In GetType(Percistencia.NotaFiscal).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite AndAlso Not X.Name.StartsWith("Vencimento"))
+                    If P.GetValue(Nota) Is Nothing Then P.SetValue(Nota, "")
+                Next
+                Dim Dao = FabricaNota.CriaNotaFiscal()
+                Assert.IsType(Of NotaAutoPecas)(Dao)
+
+                Assert.True(Dao.Grava_Nota(Nota, New List(Of NotaFiscalDados)), Dao.Erro)
+                Assert.Equal(Nota.EndTrans, Executa("select ENDTRANS from NotaFiscalSaida where codigo=@cod", Id))
+                Assert.Equal(Nota.MunicipioTrans, Executa("select MUNICTRANS from NotaFiscalSaida where codigo=@cod", Id))
+                Assert.Equal(Nota.Justificativa, Executa("select justificativa from NotaFiscalSaida where codigo=@cod", Id))
+            Finally
+                Executa("delete from NotaFiscalSaida where codigo=@cod", Id)
+                Variaveis.ConfigSoma.SerieNfe = Serie
+            End Try
+        End Using
     End Sub
 
 End Class
