@@ -749,8 +749,9 @@ Public Class NotaAutoPecas
             End If
             Using lAcesso = Variaveis.IniciaBase(Nothing)
                 If Nota.Codigo = 0 Then
-                    Dim Codigo As Object = lAcesso.ExecutaSql(SqlCommand, False, 0, False)
-                    If Codigo IsNot Nothing AndAlso IsNumeric(Codigo) Then
+                    Dim Codigo As Long = 0
+                    lAcesso.ExecutaSql(SqlCommand, True, Codigo, False)
+                    If Codigo > 0 Then
                         Nota.Codigo = CInt(Codigo)
                         Retorno = True
                     End If
@@ -981,7 +982,7 @@ Public Class NotaAutoPecas
                                         DadosNota.Item(Linha).BaseIbsCbs.ToString.Replace(",", ".") &
                                         "," &
                                         CInt(DadosNota.Item(Linha).ModoCalculo).ToString &
-                                        "); SELECT Codigo FROM @Temp;"
+                                        "); SELECT Codigo FROM @Temp"
                 Else
                     comando = "UPDATE dadosNfSaida SET ITEM='" & DadosNota.Item(Linha).Item.ToString &
                                         "',quantidade=" & DadosNota.Item(Linha).Quantidade.ToString.Replace(",", ".") &
@@ -1049,8 +1050,9 @@ Public Class NotaAutoPecas
                 Dim CodigoInsert = 0
                 Using lAcesso = Variaveis.IniciaBase(Nothing)
                     If Inserir Then
-                        Dim Codigo As Object = lAcesso.ExecutaSql(comando, False, 0, False)
-                        If Codigo IsNot Nothing AndAlso IsNumeric(Codigo) Then
+                        Dim Codigo As Long = 0
+                        lAcesso.ExecutaSql(comando, True, Codigo, False)
+                        If Codigo > 0 Then
                             CodigoInsert = Codigo
                         End If
                         DadosNota.Item(Linha).Codigo = CodigoInsert
@@ -1377,8 +1379,9 @@ Public Class NotaAutoPecas
             End If
             Using lAcesso = Variaveis.IniciaBase(Nothing)
                 If Codigo = 0 Then
-                    Dim codigoRetorno As Object = lAcesso.ExecutaSql(Sql, False, 0, False)
-                    If codigoRetorno IsNot Nothing AndAlso IsNumeric(codigoRetorno) Then
+                    Dim codigoRetorno As Long = 0
+                    lAcesso.ExecutaSql(Sql, True, codigoRetorno, False)
+                    If codigoRetorno > 0 Then
                         Retorno = codigoRetorno
                     End If
                 Else

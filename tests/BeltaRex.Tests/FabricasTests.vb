@@ -71,4 +71,50 @@ Public Class FabricasTests
         End Using
     End Sub
 
+    ''' <summary>The AUTOPECAS note class, on SQL Server (the local stand-in on 127.0.0.1:1433), saves a new note
+    ''' and a new history line, past rows already there, and each takes the code of the row it inserted.</summary>
+    <Fact>
+    Public Sub Nota_AUTOPECAS_nova_toma_o_codigo_da_linha_inserida()
+        BancoLocal.Prepara("AUTOPECAS")
+        Dim Serie = Variaveis.ConfigSoma.SerieNfe
+        Variaveis.ConfigSoma.SerieNfe = "1"
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Dim Executa = Function(Sql As String, Valor As Object) As Object
+                              Using Cmd As New MySqlCommand(Sql, Cn)
+                                  Cmd.Parameters.AddWithValue("@valor", Valor)
+                                  Return Cmd.ExecuteScalar()
+                              End Using
+                          End Function
+            Dim Id = CLng(Executa("insert into NotaFiscalSaida (codnota) values (@valor); select LAST_INSERT_ID()", "0"))
+            Dim IdHistorico = CLng(Executa("insert into HistoricoNFE (nf) values (@valor); select LAST_INSERT_ID()", 0))
+            Dim Nota As New Percistencia.NotaFiscal With {.NumeroNota = "998877", .Emissao = Date.Today, .Natureza = "VENDA",
+                .Cliente = 1, .FomaEmissao = "1- Normal", .Modelo = "55"}
+            For Each P In GetType(Percistencia.NotaFiscal).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite AndAlso Not X.Name.StartsWith("Vencimento"))
+                If P.GetValue(Nota) Is Nothing Then P.SetValue(Nota, "")
+            Next
+            Variaveis.IniciaBase(AcessoDados.AcessoDadosST.CriaInstancia("SqlServer", AcessoDados.AcessoDadosST.TipodoBanco.SqlServer, "127.0.0.1", "nfe", "nfe", "nfe"))
+            Try
+                Dim Dao = FabricaNota.CriaNotaFiscal()
+                Assert.IsType(Of NotaAutoPecas)(Dao)
+
+                Assert.True(Dao.Grava_Nota(Nota, New List(Of NotaFiscalDados)), Dao.Erro)
+                Assert.True(Nota.Codigo > Id)
+                Assert.Equal(Nota.NumeroNota, Executa("select codnota from NotaFiscalSaida where codigo=@valor", Nota.Codigo))
+
+                Dim Historico = Dao.GravaHistorico(0, Nota.NumeroNota, "", "Nota gravada", True, "1")
+                Assert.True(Historico > IdHistorico)
+                Assert.Equal("Nota gravada", Executa("select Retorno from HistoricoNFE where codigo=@valor", Historico))
+            Finally
+                ' The next cases read the ini's MYSQL engine again.
+                Variaveis.ClAcesso = Nothing
+                Executa("delete from HistoricoNFE where codigo=@valor", IdHistorico)
+                Executa("delete from HistoricoNFE where nf=@valor", Nota.NumeroNota)
+                Executa("delete from NotaFiscalSaida where codigo=@valor", Id)
+                Executa("delete from NotaFiscalSaida where codnota=@valor", Nota.NumeroNota)
+                Variaveis.ConfigSoma.SerieNfe = Serie
+            End Try
+        End Using
+    End Sub
+
 End Class
