@@ -855,7 +855,7 @@ Public Class NotaAutoPecas
                 ' Verifica Se Não foi excluido um item da Tabela temporaria
                 If ListaDadosNota IsNot Nothing Then
                     For Pos = 0 To ListaDadosNota.Count - 1
-                        If DadosNota.FindAll(Function(p) p.CodProduto = ListaDadosNota(Linha).CodProduto).Count = 0 Then
+                        If DadosNota.FindAll(Function(p) p.CodProduto = ListaDadosNota(Pos).CodProduto).Count = 0 Then
                             Dim SqlDeleta = "Delete From dadosNfSaida where codigo=" & ListaDadosNota(Pos).Codigo
                         End If
                     Next
