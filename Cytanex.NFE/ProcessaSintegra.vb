@@ -825,7 +825,7 @@ Public Class ProcessaSintegra
                 Produto54.Valor = ProdutoEstoque.Item(0).PrecoVenda
                 Produto54.ValorIPI = 0
 
-                ' This item only feeds Registro 75; the resumo rows themselves stay in lista60RD.
+                ' This item only feeds Registro 75; the resumo rows themselves are written from lista60RD.
                 Me.GeraRegistro75(Produto54)
 
             Next
@@ -878,7 +878,7 @@ Public Class ProcessaSintegra
                 Produto54.Valor = ProdutoEstoque.Item(0).PrecoVenda
                 Produto54.ValorIPI = 0
 
-                ' This item only feeds Registro 75; the item rows themselves stay in lista60I.
+                ' This item only feeds Registro 75; the item rows themselves are written from lista60I.
                 Me.GeraRegistro75(Produto54)
 
             Next
@@ -1067,6 +1067,9 @@ Public Class ProcessaSintegra
             Escreve50()
             Escreve54()
             Escreve60M()
+            Escreve60D()
+            Escreve60I()
+            Escreve60R()
             If GerarInventario = True Then
                 Escreve74()
             End If
@@ -1273,7 +1276,7 @@ Public Class ProcessaSintegra
                 Saida = Saida & lista60I.Item(c).Emissao
                 Saida = Saida & lista60I.Item(c).NSerieEquipamento
                 Saida = Saida & lista60I.Item(c).Modelo
-                Saida = Saida & lista60I.Item(c).NumeroOrdemEquipamento
+                Saida = Saida & lista60I.Item(c).NumeroOrdemOperacao_NumeroCupom
                 Saida = Saida & lista60I.Item(c).NumeroItem
                 Saida = Saida & lista60I.Item(c).Codigo_Produto_Servico
                 Saida = Saida & lista60I.Item(c).Quantidade
@@ -1409,7 +1412,7 @@ Public Class ProcessaSintegra
             If lista60M.Count > 0 Then totaldereg60 = totaldereg60 + lista60M.Count
             If lista60A.Count > 0 Then totaldereg60 = totaldereg60 + lista60A.Count
             If lista60I.Count > 0 Then totaldereg60 = totaldereg60 + lista60I.Count
-            If lista60RD.Count > 0 Then totaldereg60 = totaldereg60 + lista60I.Count
+            If lista60RD.Count > 0 Then totaldereg60 = totaldereg60 + lista60RD.Count
             If lista60RM.Count > 0 Then totaldereg60 = totaldereg60 + lista60RM.Count
             If totaldereg60 > 0 Then
                 Saida = "90"

@@ -3,12 +3,14 @@ Imports System.IO
 Imports System.Reflection
 Imports System.Text
 Imports System.Threading
+Imports MySql.Data.MySqlClient
 Imports Xunit
 Imports Cytanex.NFE
 
 ''' <summary>
 ''' The SINTEGRA register 50 of an outgoing note as ProcessaSintegra builds it
-''' (GeraSaidaRegistro50) and writes it (Escreve50), under the pt-BR culture the program runs on.
+''' (GeraSaidaRegistro50) and writes it (Escreve50), under the pt-BR culture the program runs on;
+''' and the type 60 lines of the fiscal printer as EscreveSintegra writes and counts them.
 ''' </summary>
 Public Class SintegraTests
 
@@ -50,6 +52,61 @@ Public Class SintegraTests
         Finally
             Thread.CurrentThread.CurrentCulture = Cultura
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The 60D, 60I and 60R lines of the cupons (filled as FenravanSintegra.CupomFiscal fills them: two
+    ''' daily sums, one coupon item, one monthly sum) are written to the file, 126 characters each, and
+    ''' the type 90 line of type 60 counts the four of them. The emitter is a row of Empresa (MariaDB).
+    ''' </summary>
+    <Fact>
+    Public Sub Registros60_escritos_e_contados_no_90()
+        BancoLocal.Prepara("FENRAVAN")
+        ' An error shows a message box; it is answered so that the test fails instead of waiting.
+        Dim Guarda As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Guarda.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList().ForEach(Sub(F) F.DialogResult = DialogResult.OK)
+        Guarda.Start()
+        Dim Serie = "ECF0001             ", Produto = "17            "
+        Dim Sintegra As New ProcessaSintegra
+        Dim Campo = Function(Nome As String) GetType(ProcessaSintegra).GetField(Nome, BindingFlags.NonPublic Or BindingFlags.Instance)
+        Campo("lista60RD").SetValue(Sintegra, New List(Of Registro60RD) From {
+            New Registro60RD With {.Emissao = "20050110", .NSerieEquipamento = Serie, .Codigo_Produto_Servico = Produto, .Quantidade = "0000000002000",
+                .ValorLiquido = "0000000000001000", .BaseCalculoIcms = "0000000000001000", .SituacaoTributaria_Aliquota = "1800", .ValorIcms = "0000000000180", .Brancos = Space(19)},
+            New Registro60RD With {.Emissao = "20050111", .NSerieEquipamento = Serie, .Codigo_Produto_Servico = Produto, .Quantidade = "0000000001000",
+                .ValorLiquido = "0000000000000500", .BaseCalculoIcms = "0000000000000500", .SituacaoTributaria_Aliquota = "1800", .ValorIcms = "0000000000090", .Brancos = Space(19)}})
+        Campo("lista60I").SetValue(Sintegra, New List(Of Registro60I) From {
+            New Registro60I With {.Emissao = "20050110", .NSerieEquipamento = Serie, .Modelo = "2D", .NumeroOrdemOperacao_NumeroCupom = "000123", .NumeroItem = "001",
+                .Codigo_Produto_Servico = Produto, .Quantidade = "0000000002000", .Valor_Liquido = "0000000001000", .BaseCalculoICMS = "000000001000",
+                .SituacaoTributaria_Aliquota = "1800", .ValorIcms = "000000000180", .Brancos = Space(16)}})
+        Campo("lista60RM").SetValue(Sintegra, New List(Of Registro60RM) From {
+            New Registro60RM With {.Mes_Ano = "012005", .Codigo_Produto_Servico = Produto, .Quantidade_Total_Mes = "0000000003000",
+                .Valor_Liquido_Total_Mes = "0000000000001500", .BaseCalculoIcms_Total_Mes = "0000000000001500", .SituacaoTributaria_Aliquota = "1800", .Brancos = Space(54)}})
+        Campo("DataI").SetValue(Sintegra, #1/10/2005#)
+        Dim Pasta = BeltaRex.Variaveis.GlLocalSintegra
+        BeltaRex.Variaveis.GlLocalSintegra = Path.Combine(Path.GetTempPath(), "SintegraTestes" & Now.Ticks)
+        Using Cn As New MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso),
+              Cmd As New MySqlCommand("insert into Empresa (Razao, CGC, InscricaoEstadual) values ('EMITENTE SINTEGRA', '11222333000181', '123456789')", Cn)
+            Cn.Open()
+            Cmd.ExecuteNonQuery()
+            Try
+                Assert.True(CBool(Chama(Sintegra, "EscreveSintegra")))
+            Finally
+                Guarda.Stop()
+                Cmd.CommandText = "delete from Empresa where codigo = " & Cmd.LastInsertedId
+                Cmd.ExecuteNonQuery()
+                BeltaRex.Variaveis.GlLocalSintegra = Pasta
+            End Try
+        End Using
+        Dim Linhas = File.ReadAllLines(CStr(Campo("NomeArquivo").GetValue(Sintegra)))
+
+        Dim Linhas60 = Linhas.Where(Function(L) L.StartsWith("60")).ToArray()
+        Assert.Equal({"60D20050110" & Serie & Produto & "0000000002000" & "0000000000001000" & "0000000000001000" & "1800" & "0000000000180" & Space(19),
+                      "60D20050111" & Serie & Produto & "0000000001000" & "0000000000000500" & "0000000000000500" & "1800" & "0000000000090" & Space(19),
+                      "60I20050110" & Serie & "2D" & "000123" & "001" & Produto & "0000000002000" & "0000000001000" & "000000001000" & "1800" & "000000000180" & Space(16),
+                      "60R012005" & Produto & "0000000003000" & "0000000000001500" & "0000000000001500" & "1800" & Space(54)}, Linhas60)
+        Assert.All(Linhas60, Sub(L) Assert.Equal(126, L.Length))
+        ' The type 90 line of type 60: 90, CNPJ, IE (14), 60 and the count in 8 digits, up to column 125.
+        Assert.Contains(Linhas, Function(L) L.StartsWith("90") AndAlso L.Substring(0, 125).TrimEnd().EndsWith("60" & "00000004"))
     End Sub
 
 End Class
