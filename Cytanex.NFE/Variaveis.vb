@@ -621,8 +621,8 @@ Public Module Variaveis
                 Caminhosematributo = CaminhoArq
 
                 CaminhoArq &= ListNotas.ChaveAcesso & "-nfe.xml"
-                ' In this branch the XML is regenerated without a Commit. The Finally only
-                ' disposes the transaction.
+                ' A missing XML is regenerated and committed before printing, as in the branch
+                ' without a key below.
                 If Not File.Exists(CaminhoArq) Then
 
                     GerarArquivos.Lista_nota = ListNotas
@@ -634,6 +634,7 @@ Public Module Variaveis
                     Caminhosematributo = CaminhoArq
 
                     CaminhoArq &= ListNotas.ChaveAcesso & "-nfe.xml"
+                    If Conexoes.Item2 IsNot Nothing Then Conexoes.Item2.Commit()
                 End If
 
                 ' Gerar o arquivo auxiliar para a nota, para que a mesma fique armazenada no pc do cliente para vesões posteriores.
