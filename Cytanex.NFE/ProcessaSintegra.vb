@@ -66,7 +66,7 @@ Public Class ProcessaSintegra
     ''' Formats a number as a field of TamnhoCampo digits whose last decimais digits are the implied
     ''' fraction, with no separator and with zero padding on the left.
     ''' </summary>
-    Private Function AcertaNumeroSIntegra(ByVal Valor As Single, ByVal decimais As Integer, ByVal TamnhoCampo As Integer) As String
+    Private Function AcertaNumeroSIntegra(ByVal Valor As Decimal, ByVal decimais As Integer, ByVal TamnhoCampo As Integer) As String
         Dim Retorno As String = ""
         Dim SDecimais As String = ""
         Dim SInteira As String
@@ -409,7 +409,7 @@ Public Class ProcessaSintegra
 
         ' Share of the note discount spread over each item and CFOP group. Example: Desconto 10 on
         ' Total 200 gives 0.05, so an item worth 80 carries 4.00.
-        Dim PercentDesconto As Single = NotaFiscal.Desconto / NotaFiscal.Total
+        Dim PercentDesconto As Single = CSng(NotaFiscal.Desconto) / NotaFiscal.Total
         Dim Cnpj As String = ""
         Dim SomaPisCofins As Single
         Dim Espacos As String = ""

@@ -1,6 +1,5 @@
 ''' <summary>
-''' Invoice header for the Sintegra file. All amounts are Single, which holds about 7 significant
-''' digits, so large totals are rounded when stored.
+''' Invoice header for the Sintegra file. All amounts are Decimal, so totals keep their cents.
 ''' </summary>
 Public Class notaFiscalParaSintegra
 
@@ -19,14 +18,14 @@ Public Class notaFiscalParaSintegra
   Public Property Serie As String
   Public Property Modelo As String
   Public Property Cancelada As Boolean
-  Public Property Desconto As Single
-  Public Property Pis As Single
-  Public Property Cofins As Single
-  Public Property Frete As Single
-  Public Property Seguro As Single
-  Public Property Outras As Single
-  Public Property Total As Single
-  Public Property IPI As Single
-  Public Property ICMSSub As Single
-  Public Property Despesas As Single
+  Public Property Desconto As Decimal
+  Public Property Pis As Decimal
+  Public Property Cofins As Decimal
+  Public Property Frete As Decimal
+  Public Property Seguro As Decimal
+  Public Property Outras As Decimal
+  Public Property Total As Decimal
+  Public Property IPI As Decimal
+  Public Property ICMSSub As Decimal
+  Public Property Despesas As Decimal
 End Class

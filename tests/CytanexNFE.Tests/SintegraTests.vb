@@ -9,8 +9,9 @@ Imports Cytanex.NFE
 
 ''' <summary>
 ''' The SINTEGRA register 50 of an outgoing note as ProcessaSintegra builds it
-''' (GeraSaidaRegistro50) and writes it (Escreve50), under the pt-BR culture the program runs on;
-''' and the type 60 lines of the fiscal printer as EscreveSintegra writes and counts them.
+''' (GeraSaidaRegistro50) and writes it (Escreve50), under the pt-BR culture the program runs on; the
+''' note's amounts above 100,000 with cents; and the type 60 lines of the fiscal printer as
+''' EscreveSintegra writes and counts them.
 ''' </summary>
 Public Class SintegraTests
 
@@ -49,6 +50,40 @@ Public Class SintegraTests
                          "5102" & "P" & "0000000075037" & "0000000100050" & "0000000012506" & "0000000000000" &
                          "0000000000000" & "1250" & "N", Linha)
             Assert.Equal(126, Linha.Length)
+        Finally
+            Thread.CurrentThread.CurrentCulture = Cultura
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' A note of 123456.78 with freight of 123456.78: the freight item (record 54, item 991) carries
+    ''' "000012345678" in its expense field, and the record 50 keeps the invoice total "123456,78" that
+    ''' the window sums as the Valor Contabil. Kept in Single, both came out as 123456.8.
+    ''' </summary>
+    <Fact>
+    Public Sub Valores_da_nota_acima_de_cem_mil_mantem_os_centavos()
+        Dim Cultura As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        Try
+            Dim Sintegra As New ProcessaSintegra
+            Dim Nota As New notaFiscalParaSintegra With {
+                .Cnpj = "12.345.678/0001-90", .Inscricao = "123.456.789", .Data = New Date(2024, 3, 5),
+                .Estado = "SP", .Modelo = "55", .Serie = "1", .NumeroNF = "123", .Total = 123456.78D, .Frete = 123456.78D}
+
+            Sintegra.GeraRegistroFrete("5102", Nota)
+            Assert.True(CBool(Chama(Sintegra, "GeraSaidaRegistro50", Nota, New NotaFiscalDadosParaSintegraCFOP With {.CFOP = "5102", .Valor = 1000, .Icms = 18}, 0F)))
+
+            Dim Memoria As New MemoryStream()
+            Dim Escritor As New StreamWriter(Memoria)
+            GetType(ProcessaSintegra).GetField("FileSintegra", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Sintegra, Escritor)
+            Chama(Sintegra, "Escreve54")
+            Escritor.Flush()
+            Dim Linha As String = Encoding.UTF8.GetString(Memoria.ToArray()).TrimEnd(ChrW(13), ChrW(10))
+
+            Assert.Equal("54" & "12345678000190" & "55" & "001" & "000123" & "5102" & "   " & "991" & Space(14) & "00000000000" &
+                         "000000000000" & "000012345678" & "000000000000" & "000000000000" & "000000000000" & "0000", Linha)
+            Dim Lista50 = CType(GetType(ProcessaSintegra).GetField("Lista50", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Sintegra), List(Of Registro50))
+            Assert.Equal("123456,78", Lista50.Single().ValorNFTotal)
         Finally
             Thread.CurrentThread.CurrentCulture = Cultura
         End Try
