@@ -216,7 +216,7 @@ Public Class ProcessaSintegra
         Dim Retorno As Boolean = False
         Dim CFOP As String = ""
         Dim Cnpj As String
-        Dim SomaPisCofins As Single = 0
+        Dim SomaPisCofins As Decimal = 0
 
         Try
             ' Processa dados para o Registro 50
@@ -280,7 +280,7 @@ Public Class ProcessaSintegra
                     DadoRegistro54.BaseCalculoIcmsST = AcertaNumeroSIntegra(Produto.Valor, 2, 12)
                 End If
                 ' Example: Valor 200 with AliquotaIPI 10 gives 20.00, written as "000000002000".
-                DadoRegistro54.ValorIPI = AcertaNumeroSIntegra(Produto.Valor * (Produto.AliquotaIPI / 100), 2, 12)
+                DadoRegistro54.ValorIPI = AcertaNumeroSIntegra(Produto.Valor * (CDec(Produto.AliquotaIPI) / 100), 2, 12)
                 DadoRegistro54.AliquotaIcms = AcertaNumeroSIntegra(Produto.AliquotaICms, 2, 4)
                 ' PIS and COFINS of all items are summed into one extra item for the note.
                 SomaPisCofins += Produto.Pis + Produto.Cofins
@@ -343,7 +343,7 @@ Public Class ProcessaSintegra
                 Registro.BaseCalculoIcms = AcertaNumeroSIntegra(0, 2, 13)
             End If
             If DadosNota.Icms > 0 Then
-                Dim ValorImposto As Single = DadosNota.Icms / 100 * DadosNota.Valor
+                Dim ValorImposto As Decimal = CDec(DadosNota.Icms) / 100 * DadosNota.Valor
                 Registro.ValorIcms = AcertaNumeroSIntegra(ValorImposto, 2, 13)
             Else
                 Registro.ValorIcms = AcertaNumeroSIntegra(0, 2, 13)
@@ -408,10 +408,11 @@ Public Class ProcessaSintegra
         Dim CFOP As String = ""
 
         ' Share of the note discount spread over each item and CFOP group. Example: Desconto 10 on
-        ' Total 200 gives 0.05, so an item worth 80 carries 4.00.
-        Dim PercentDesconto As Single = CSng(NotaFiscal.Desconto) / NotaFiscal.Total
+        ' Total 200 gives 0.05, so an item worth 80 carries 4.00. A note whose Total is 0 spreads no
+        ' discount.
+        Dim PercentDesconto As Double = If(NotaFiscal.Total = 0, 0, CDbl(NotaFiscal.Desconto) / NotaFiscal.Total)
         Dim Cnpj As String = ""
-        Dim SomaPisCofins As Single
+        Dim SomaPisCofins As Decimal
         Dim Espacos As String = ""
         For C As Integer = 1 To 53
             Espacos = Espacos & " "
@@ -469,7 +470,7 @@ Public Class ProcessaSintegra
                     DadoRegistro54.BaseCalculoIcms = AcertaNumeroSIntegra(0, 2, 12)
                     DadoRegistro54.BaseCalculoIcmsST = AcertaNumeroSIntegra(0, 2, 12)
                 End If
-                DadoRegistro54.ValorIPI = AcertaNumeroSIntegra(Produto.Valor * (Produto.AliquotaIPI / 100), 2, 12)
+                DadoRegistro54.ValorIPI = AcertaNumeroSIntegra(Produto.Valor * (CDec(Produto.AliquotaIPI) / 100), 2, 12)
                 DadoRegistro54.AliquotaIcms = AcertaNumeroSIntegra(Produto.AliquotaICms, 2, 4)
 
                 Me.Lista54.Add(DadoRegistro54)
@@ -586,7 +587,7 @@ Public Class ProcessaSintegra
         Catch ex As Exception
         End Try
     End Sub
-    Public Sub GeraRegistroPisConfis(ByVal CFOP As String, ByVal NotaFiscal As notaFiscalParaSintegra, ByVal ValorPisConfis As Single)
+    Public Sub GeraRegistroPisConfis(ByVal CFOP As String, ByVal NotaFiscal As notaFiscalParaSintegra, ByVal ValorPisConfis As Decimal)
         'O PIS/COFINS será lançado como um item
         Try
 
@@ -676,9 +677,9 @@ Public Class ProcessaSintegra
     ''' Builds the Registro 50 of one CFOP group of an outgoing note, net of its share of the note
     ''' discount.
     ''' </summary>
-    Private Function GeraSaidaRegistro50(ByVal Dados As notaFiscalParaSintegra, ByVal DadosNota As NotaFiscalDadosParaSintegraCFOP, ByVal PerDesconto As Single) As Boolean
+    Private Function GeraSaidaRegistro50(ByVal Dados As notaFiscalParaSintegra, ByVal DadosNota As NotaFiscalDadosParaSintegraCFOP, ByVal PerDesconto As Double) As Boolean
         Dim Retorno As Boolean = False
-        Dim ValorDesconto As Single = 0
+        Dim ValorDesconto As Decimal = 0
         Dim Espacos As String = ""
         For C As Integer = 1 To 53
             Espacos = Espacos & " "
@@ -726,7 +727,7 @@ Public Class ProcessaSintegra
             If DadosNota.Icms > 0 Then
                 ' Example: Icms 18 on Valor 1000 gives 180, written as "0000000018000"; the rate
                 ' itself is written as "1800".
-                Dim ValorImposto As Single = DadosNota.Icms / 100 * DadosNota.Valor
+                Dim ValorImposto As Decimal = CDec(DadosNota.Icms) / 100 * DadosNota.Valor
                 Registro.ValorIcms = AcertaNumeroSIntegra(ValorImposto, 2, 13)
             Else
                 Registro.ValorIcms = AcertaNumeroSIntegra(0, 2, 13)

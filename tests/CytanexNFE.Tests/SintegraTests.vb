@@ -56,9 +56,12 @@ Public Class SintegraTests
     End Sub
 
     ''' <summary>
-    ''' A note of 123456.78 with freight of 123456.78: the freight item (record 54, item 991) carries
-    ''' "000012345678" in its expense field, and the record 50 keeps the invoice total "123456,78" that
-    ''' the window sums as the Valor Contabil. Kept in Single, both came out as 123456.8.
+    ''' A note of 123456.78 with freight of 123456.78, PIS/COFINS of 123456.78 and a CFOP group of
+    ''' 123456.78 at ICMS 18%: the record 50 carries the group total and ICMS base "0000012345678" and
+    ''' the ICMS 22222.2204 cut to "0000002222222"; the freight and PIS/COFINS items (record 54, items
+    ''' 991 and 993) carry "000012345678" in their expense field; and the record 50 keeps the invoice
+    ''' total "123456,78" that the window sums as the Valor Contabil. Kept in Single, all came out as
+    ''' 123456.8.
     ''' </summary>
     <Fact>
     Public Sub Valores_da_nota_acima_de_cem_mil_mantem_os_centavos()
@@ -71,17 +74,22 @@ Public Class SintegraTests
                 .Estado = "SP", .Modelo = "55", .Serie = "1", .NumeroNF = "123", .Total = 123456.78D, .Frete = 123456.78D}
 
             Sintegra.GeraRegistroFrete("5102", Nota)
-            Assert.True(CBool(Chama(Sintegra, "GeraSaidaRegistro50", Nota, New NotaFiscalDadosParaSintegraCFOP With {.CFOP = "5102", .Valor = 1000, .Icms = 18}, 0F)))
+            Sintegra.GeraRegistroPisConfis("5102", Nota, 123456.78D)
+            Assert.True(CBool(Chama(Sintegra, "GeraSaidaRegistro50", Nota, New NotaFiscalDadosParaSintegraCFOP With {.CFOP = "5102", .Valor = 123456.78D, .Icms = 18}, 0F)))
 
             Dim Memoria As New MemoryStream()
             Dim Escritor As New StreamWriter(Memoria)
             GetType(ProcessaSintegra).GetField("FileSintegra", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Sintegra, Escritor)
+            Chama(Sintegra, "Escreve50")
             Chama(Sintegra, "Escreve54")
             Escritor.Flush()
-            Dim Linha As String = Encoding.UTF8.GetString(Memoria.ToArray()).TrimEnd(ChrW(13), ChrW(10))
+            Dim Linhas As String() = Encoding.UTF8.GetString(Memoria.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
 
-            Assert.Equal("54" & "12345678000190" & "55" & "001" & "000123" & "5102" & "   " & "991" & Space(14) & "00000000000" &
-                         "000000000000" & "000012345678" & "000000000000" & "000000000000" & "000000000000" & "0000", Linha)
+            Dim Item54 = Function(Numero As String) "54" & "12345678000190" & "55" & "001" & "000123" & "5102" & "   " & Numero & Space(14) &
+                "00000000000" & "000000000000" & "000012345678" & "000000000000" & "000000000000" & "000000000000" & "0000"
+            Assert.Equal({"50" & "12345678000190" & "123456789     " & "20240305" & "SP" & "55" & "001" & "000123" & "5102" & "P" &
+                          "0000012345678" & "0000012345678" & "0000002222222" & "0000000000000" & "0000000000000" & "1800" & "N",
+                          Item54("991"), Item54("993")}, Linhas)
             Dim Lista50 = CType(GetType(ProcessaSintegra).GetField("Lista50", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Sintegra), List(Of Registro50))
             Assert.Equal("123456,78", Lista50.Single().ValorNFTotal)
         Finally
