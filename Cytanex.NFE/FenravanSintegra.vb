@@ -154,12 +154,12 @@ Public Class FenravanSintegra
                         auxitem.Modelo = DT1.Rows(auxcont).Item("Modelo").ToString
                         auxitem.NumeroNF = DT1.Rows(auxcont).Item("NUMERONF").ToString
                         auxitem.Serie = DT1.Rows(auxcont).Item("Serie").ToString
-                        ' A null amount becomes an empty string, which CSng cannot convert, so it
-                        ' ends the whole list through the Catch.
+                        ' A null amount becomes an empty string, which CSng and CDec cannot convert,
+                        ' so it ends the whole list through the Catch.
                         auxitem.Despesas = CSng(DT1.Rows(auxcont).Item("DESPESAS").ToString)
-                        auxitem.ICMSSub = CSng(DT1.Rows(auxcont).Item("ICMSSUBSTI").ToString)
+                        auxitem.ICMSSub = CDec(DT1.Rows(auxcont).Item("ICMSSUBSTI").ToString)
                         auxitem.IPI = CSng(DT1.Rows(auxcont).Item("ipi").ToString)
-                        auxitem.Total = CSng(DT1.Rows(auxcont).Item("total").ToString)
+                        auxitem.Total = CDec(DT1.Rows(auxcont).Item("total").ToString)
                     Else
                         auxitem.Cnpj = DT1.Rows(auxcont).Item("Cgc").ToString
                         auxitem.CPF = ""
@@ -209,7 +209,7 @@ Public Class FenravanSintegra
                             ' the Base percentage, and a non-numeric Base counts as 100: a line of
                             ' 200 with Base 40 gives 80. With a zero rate the whole line value
                             ' goes to the ST base instead.
-                            auxitem.BaseCalculoIcms = CDbl(DT1.Rows(auxcont).Item("SubTotal").ToString) * (CSng(IIf(IsNumeric(DT1.Rows(auxcont).Item("Base").ToString), DT1.Rows(auxcont).Item("Base").ToString, 100)) / 100)
+                            auxitem.BaseCalculoIcms = CDec(DT1.Rows(auxcont).Item("SubTotal").ToString) * (CDec(IIf(IsNumeric(DT1.Rows(auxcont).Item("Base").ToString), DT1.Rows(auxcont).Item("Base").ToString, 100)) / 100)
                             auxitem.BaseCalculoIcmsST = 0
                         Else
                             auxitem.BaseCalculoIcms = 0
@@ -236,7 +236,7 @@ Public Class FenravanSintegra
                         auxitem.NumeroItem = auxcont + 1
                         auxitem.Quantidade = CSng(DT1.Rows(auxcont).Item("Quantidade").ToString)
                         auxitem.ReducaoBaseCalculo = 0
-                        auxitem.Valor = CSng(DT1.Rows(auxcont).Item("SubTotal"))
+                        auxitem.Valor = CDec(DT1.Rows(auxcont).Item("SubTotal"))
                         auxitem.ValorIPI = (auxitem.AliquotaIPI / 100) * auxitem.Valor
 
                     Else
@@ -245,7 +245,7 @@ Public Class FenravanSintegra
                         auxitem.AliquotaIPI = CSng(DT1.Rows(auxcont).Item("Ipi").ToString)
 
                         If auxitem.AliquotaICms > 0 Then
-                            auxitem.BaseCalculoIcms = CDbl(DT1.Rows(auxcont).Item("ValorTotal").ToString) * (CSng(If(DT1.Columns.Contains("Base") AndAlso IsNumeric(DT1.Rows(auxcont).Item("Base").ToString), DT1.Rows(auxcont).Item("Base").ToString, "100")) / 100)
+                            auxitem.BaseCalculoIcms = CDec(DT1.Rows(auxcont).Item("ValorTotal").ToString) * (CDec(If(DT1.Columns.Contains("Base") AndAlso IsNumeric(DT1.Rows(auxcont).Item("Base").ToString), DT1.Rows(auxcont).Item("Base").ToString, "100")) / 100)
                             auxitem.BaseCalculoIcmsST = 0
                         Else
                             auxitem.BaseCalculoIcms = 0
@@ -262,7 +262,7 @@ Public Class FenravanSintegra
                         auxitem.Quantidade = CSng(DT1.Rows(auxcont).Item("Quantidade").ToString)
                         auxitem.ReducaoBaseCalculo = 0
                         auxitem.Unidade = DT1.Rows(auxcont).Item("Unidade").ToString
-                        auxitem.Valor = CSng(DT1.Rows(auxcont).Item("ValorTotal"))
+                        auxitem.Valor = CDec(DT1.Rows(auxcont).Item("ValorTotal"))
                         auxitem.ValorIPI = (auxitem.AliquotaIPI / 100) * auxitem.Valor
 
                     End If
@@ -454,7 +454,7 @@ Public Class FenravanSintegra
                     auxitem.Quantidade = CSng(DT1.Rows(auxcont).Item("Quantidade").ToString)
                     auxitem.ReducaoBaseCalculo = 0
                     auxitem.Unidade = DT1.Rows(auxcont).Item("Unidade").ToString
-                    auxitem.Valor = CSng(DT1.Rows(auxcont).Item("ValorTotal"))
+                    auxitem.Valor = CDec(DT1.Rows(auxcont).Item("ValorTotal"))
                     If IsNumeric(DT1.Rows(auxcont).Item("AliquotaIpi").ToString) Then
                         auxitem.AliquotaIPI = CSng(DT1.Rows(auxcont).Item("AliquotaIpi").ToString)
                         ' IPI is derived from its rate: 10% of 37.50 gives 3.75. A non-numeric
@@ -465,13 +465,13 @@ Public Class FenravanSintegra
                         auxitem.ValorIPI = 0
                     End If
                     If IsNumeric(DT1.Rows(auxcont).Item("pis").ToString) Then
-                        auxitem.Pis = CSng(DT1.Rows(auxcont).Item("pis").ToString)
+                        auxitem.Pis = CDec(DT1.Rows(auxcont).Item("pis").ToString)
                     Else
                         auxitem.Pis = 0
                     End If
                     ' The column is spelled Confins in dadosNfSaida.
                     If IsNumeric(DT1.Rows(auxcont).Item("Confins").ToString) Then
-                        auxitem.Cofins = CSng(DT1.Rows(auxcont).Item("Confins").ToString)
+                        auxitem.Cofins = CDec(DT1.Rows(auxcont).Item("Confins").ToString)
                     Else
                         auxitem.Cofins = 0
                     End If

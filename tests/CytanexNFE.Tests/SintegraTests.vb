@@ -10,8 +10,8 @@ Imports Cytanex.NFE
 ''' <summary>
 ''' The SINTEGRA register 50 of an outgoing note as ProcessaSintegra builds it
 ''' (GeraSaidaRegistro50) and writes it (Escreve50), under the pt-BR culture the program runs on; the
-''' note's amounts above 100,000 with cents; and the type 60 lines of the fiscal printer as
-''' EscreveSintegra writes and counts them.
+''' amounts of a note, its items and CFOP groups above 100,000 with cents; and the type 60 lines of the
+''' fiscal printer as EscreveSintegra writes and counts them.
 ''' </summary>
 Public Class SintegraTests
 
@@ -95,6 +95,66 @@ Public Class SintegraTests
         Finally
             Thread.CurrentThread.CurrentCulture = Cultura
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' One item of 123456.78 at ICMS 18% and IPI 10% in an outgoing note (dadosNfSaida) and in an
+    ''' entry note (tblNFEProduto, MariaDB), read by the FENRAVAN readers. Outgoing, with a discount of
+    ''' 1234.56 and PIS/COFINS of 100000.50 + 23456.28: record 50 total 122222.22, ICMS base 123456.78
+    ''' and ICMS 22222.2204 cut to 22222.22; record 54 value 123456.78, discount 1234.56, IPI 12345.678
+    ''' cut to 12345.67, and the PIS/COFINS item 123456.78. The entry note's records 50 and 54 carry the
+    ''' same value, ICMS base, ICMS and IPI. Kept in Single, they came out as 123456.8. A note whose
+    ''' total is 0 still gives its records, with no discount share.
+    ''' </summary>
+    <Fact>
+    Public Sub Itens_e_CFOP_acima_de_cem_mil_mantem_os_centavos()
+        BancoLocal.Prepara("FENRAVAN")
+        Dim Cultura As CultureInfo = Thread.CurrentThread.CurrentCulture
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("pt-BR")
+        ' An error shows a message box; it is answered so that the test fails instead of waiting.
+        Dim Guarda As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Guarda.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList().ForEach(Sub(F) F.DialogResult = DialogResult.OK)
+        Guarda.Start()
+        Dim Sintegra As New ProcessaSintegra
+        Dim Nota = Function(Codigo As Long, Total As Decimal, Desconto As Decimal) New notaFiscalParaSintegra With {
+            .CodNF = Codigo, .Cnpj = "12.345.678/0001-90", .Inscricao = "123.456.789", .Data = New Date(2024, 3, 5),
+            .Estado = "SP", .Modelo = "55", .Serie = "1", .NumeroNF = "123", .Total = Total, .Desconto = Desconto}
+        Using Cn As New MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso),
+              Cmd As New MySqlCommand("insert into dadosNfSaida (codnota, codproduto, quantidade, valorunitario, pis, confins, icms, AliquotaIPI, cst, CFOP) values " &
+                                      "(43025, 43025, 1, 123456.78, 100000.50, 23456.28, 18, 10, '000', '5102'), (43026, 43025, 1, 0, 0, 0, 0, 0, '000', '5949');" &
+                                      "insert into tblNFEProduto (CodNFE, CodMercadoria, Quantidade, ValorTotal, Icms, Ipi, Cst, CFOP) values (43025, 43025, 1, 123456.78, 18, 10, '000', '1102')", Cn)
+            Cn.Open()
+            Cmd.ExecuteNonQuery()
+            Try
+                Assert.True(CBool(Chama(Sintegra, "GeraSaidaRegistro54", Nota(43025, 123456.78D, 1234.56D))))
+                Assert.True(CBool(Chama(Sintegra, "GeraEntradaRegistro54", Nota(43025, 123456.78D, 0), False)))
+                Assert.True(CBool(Chama(New ProcessaSintegra, "GeraSaidaRegistro54", Nota(43026, 0, 0))))
+            Finally
+                Guarda.Stop()
+                Cmd.CommandText = "delete from dadosNfSaida where codnota in (43025, 43026); delete from tblNFEProduto where CodNFE = 43025"
+                Cmd.ExecuteNonQuery()
+                Thread.CurrentThread.CurrentCulture = Cultura
+            End Try
+        End Using
+
+        Dim Memoria As New MemoryStream()
+        Dim Escritor As New StreamWriter(Memoria)
+        GetType(ProcessaSintegra).GetField("FileSintegra", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Sintegra, Escritor)
+        Chama(Sintegra, "Escreve50")
+        Chama(Sintegra, "Escreve54")
+        Escritor.Flush()
+        Dim Linhas As String() = Encoding.UTF8.GetString(Memoria.ToArray()).Split({vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+
+        Dim Inicio50 = "50" & "12345678000190" & "123456789     " & "20240305" & "SP" & "55" & "001" & "000123"
+        Dim Inicio54 = "54" & "12345678000190" & "55" & "001" & "000123"
+        Assert.Equal({Inicio50 & "5102" & "P" & "0000012222222" & "0000012345678" & "0000002222222" & "0000000000000" & "0000000000000" & "1800" & "N",
+                      Inicio50 & "1102" & "T" & "0000012345678" & "0000012345678" & "0000002222222" & "0000000000000" & "0000000000000" & "1800" & "N",
+                      Inicio54 & "5102" & "000" & "001" & "43025         " & "00000001000" & "000012345678" & "000000123456" & "000012345678" & "000000000000" & "000001234567" & "1800",
+                      Inicio54 & "5102" & "   " & "993" & Space(14) & "00000000000" & "000000000000" & "000012345678" & "000000000000" & "000000000000" & "000000000000" & "0000"},
+                     Linhas.Take(4))
+        ' The entry item: quantity, value, expense, ICMS base, ST base, IPI and rate.
+        Assert.StartsWith(Inicio54 & "1102", Linhas(4))
+        Assert.EndsWith("43025         " & "00000001000" & "000012345678" & "000000000000" & "000012345678" & "000000000000" & "000001234567" & "1800", Linhas(4))
     End Sub
 
     ''' <summary>
