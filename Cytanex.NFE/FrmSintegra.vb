@@ -97,7 +97,7 @@ Public Class FrmSintegra
             GerarSin.Gera60D = RegitroD.Checked
             GerarSin.Gera60I = RegistroI.Checked
             GerarSin.Gera60M = Registro60M.Checked
-            GerarSin.Gera60R = RegitroD.Checked
+            GerarSin.Gera60R = RegistroR.Checked
             BeltaRex.Variaveis.GlBaseDBF = BaseTerceiro.Text
         Else
             GerarSin.Gera60A = False
