@@ -284,6 +284,7 @@ Partial Public Class FrmCadastroIcmsProduto
                     If CDec(TxtAliquotaICMS.Text) = 0 Then
                         MsgBox("Para o CST 00 deve ser informado a aliquota de ICMS deve ser informada", MsgBoxStyle.Information, "Aviso")
                         TxtAliquotaICMS.Focus()
+                        Exit Sub
                     End If
                 Else
                     ' A non-numeric ICMS rate for CST 00 stops the save here.

@@ -73,6 +73,65 @@ Public Class ImpostoProdutoTests
     End Sub
 
     ''' <summary>
+    ''' A rule with CST 00 (tributada integralmente) and an ICMS rate of 0: the launch stops at the
+    ''' warning, as at a non-numeric rate, without going on to the fiscal check, and nothing is saved.
+    ''' </summary>
+    <Fact>
+    Public Sub RegraCst00ComAliquotaZeroParaNoAviso()
+        BancoLocal.Prepara("FENRAVAN")
+        BancoLocal.CopiaConfiguracaoSoma()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        ' Every box is closed; the fiscal check's window, if it opens, is noted.
+        Dim ConferenciaAberta As Boolean = False
+        Dim Guarda As New Timer With {.Interval = 200}
+        AddHandler Guarda.Tick, Sub()
+                                    For Each Janela As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
+                                        If TypeOf Janela Is FrmValidacaoFiscal Then ConferenciaAberta = True
+                                        Janela.DialogResult = DialogResult.Cancel
+                                    Next
+                                End Sub
+        Guarda.Start()
+
+        Dim Manual As String = "ICMS" & (Now.Ticks Mod 10000000)
+        Dim Produto As Long
+        Using Conexao As New MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso)
+            Conexao.Open()
+            Using Comando As New MySqlCommand("INSERT INTO Cfop (cfop, descricao) SELECT '5102', 'Venda de mercadoria adquirida ou recebida de terceiros' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Cfop WHERE cfop = '5102'); INSERT INTO tblmercadoria (CodFabricante, Descricao) VALUES (@Manual, 'Parafuso do teste')", Conexao)
+                Comando.Parameters.AddWithValue("@Manual", Manual)
+                Comando.ExecuteNonQuery()
+                Produto = Comando.LastInsertedId
+            End Using
+            Try
+                Using Janela As New FrmCadastroIcmsProduto
+                    Janela.Nome_do_Projeto = "CytanexNFETestes"
+                    Janela.Sistema_Implementado = "FENRAVAN"
+                    Janela.Show()
+                    Dim CaixaProduto = Janela.Controls.Find("Manual", True)(0)
+                    CaixaProduto.Text = Manual
+                    GetType(Control).GetMethod("OnLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(CaixaProduto, {EventArgs.Empty})
+                    Janela.Controls.Find("TxtEstado", True)(0).Text = "MG"
+                    Janela.Controls.Find("TxtCFOP", True)(0).Text = "5102"
+                    Janela.Controls.Find("TxtCST", True)(0).Text = "ICMS 00 - Tributada integralmente"
+                    Janela.Controls.Find("TxtAliquotaICMS", True)(0).Text = "0"
+                    Janela.Controls.Find("CbPIS", True)(0).Text = "07 - Operação isenta de contribuição"
+                    DirectCast(Janela.Controls.Find("CmdLancar", True)(0), Button).PerformClick()
+                End Using
+                Assert.False(ConferenciaAberta, "the launch went on past the warning")
+                Using Comando As New MySqlCommand("SELECT COUNT(*) FROM produtoimposto WHERE CodigoProduto = @Produto", Conexao)
+                    Comando.Parameters.AddWithValue("@Produto", Produto)
+                    Assert.Equal(0L, CLng(Comando.ExecuteScalar()))
+                End Using
+            Finally
+                Guarda.Dispose()
+                Using Comando As New MySqlCommand("DELETE FROM produtoimposto WHERE CodigoProduto = @Produto; DELETE FROM tblmercadoria WHERE CodMercadoria = @Produto", Conexao)
+                    Comando.Parameters.AddWithValue("@Produto", Produto)
+                    Comando.ExecuteNonQuery()
+                End Using
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Replicar (CmdReplica): the selected rule of one product, with its product origin, base reduction and
     ''' IPI CST, copied to another product as the window hands it on (the product's code and the rule's code).
     ''' </summary>
