@@ -81,9 +81,9 @@ Partial Public Class FrmNotaFiscalSaida
                     Exit Sub
                 End If
             Else
-                ' An empty quantity-per-unit field is filled with 1, but Quantidade_Informada
-                ' keeps its value of 0 for this call.
+                ' An empty quantity-per-unit field is filled with 1, and this call uses that 1.
                 TxtCom.Text = 1
+                Quantidade_Informada = 1
             End If
             '-------------
             'Carrega o total comprado do produto da nota de entrada

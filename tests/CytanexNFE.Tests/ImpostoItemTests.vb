@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports Xunit
 Imports BeltaRex
 Imports Cytanex.NFE
@@ -6,6 +7,7 @@ Imports Cytanex.NFE
 ''' Tax and total of an invoice item as FrmNotaFiscalSaida recalculates it (CalculoItemNota with
 ''' the company's switches) and adds it up (NotaFiscalDados.TotalItem).
 ''' </summary>
+<Collection("Janelas")>
 Public Class ImpostoItemTests
 
     ''' <summary>
@@ -54,6 +56,27 @@ Public Class ImpostoItemTests
         Assert.Equal(100.8D, ComReducao.ValorIcms)
         Assert.Equal(0D, SemAliquota.BaseIcms)
         Assert.Equal(0D, SemAliquota.ValorIcms)
+    End Sub
+
+    ''' <summary>
+    ''' The unit price taken from the loaded product (RecalculaValorUnitario) with the box of the
+    ''' quantity the unit holds left empty: the box takes 1, and the price is that of 1 of the
+    ''' product's package of 12 at 24.00: 24 / 12 x 1 = 2.00.
+    ''' </summary>
+    <Fact>
+    Public Sub Valor_unitario_com_a_quantidade_da_unidade_vazia()
+        BancoLocal.Prepara("FENRAVAN")
+        BancoLocal.CopiaConfiguracaoSoma()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Using Janela As New FrmNotaFiscalSaida("FENRAVAN")
+            GetType(FrmNotaFiscalSaida).GetField("List_Produto", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Janela, New List(Of Produto) From {New Produto With {.PrecoVenda = 24, .Com = 12}})
+            Janela.Controls.Find("TxtCom", True)(0).Text = ""
+
+            Janela.RecalculaValorUnitario()
+
+            Assert.Equal("1", Janela.Controls.Find("TxtCom", True)(0).Text)
+            Assert.Equal(2D, CDec(Janela.Controls.Find("TxtValorUnitario", True)(0).Text))
+        End Using
     End Sub
 
 End Class
