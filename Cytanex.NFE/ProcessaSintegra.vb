@@ -263,7 +263,7 @@ Public Class ProcessaSintegra
                 DadoRegistro54.Numero = Microsoft.VisualBasic.Right("000000" & AcertaString(NotaFiscal.NumeroNF), 6)
                 DadoRegistro54.CFOP = Microsoft.VisualBasic.Right("0000" & AcertaString(Produto.CFOP), 4)
                 DadoRegistro54.CST = Microsoft.VisualBasic.Right("000" & AcertaString(Produto.CST), 3)
-                DadoRegistro54.NumeroDoItem = AcertaNumeroSIntegra(ItemNota, 1, 2)
+                DadoRegistro54.NumeroDoItem = AcertaNumeroSIntegra(ItemNota, 0, 3)
                 ' The product code is left-aligned and space-padded to 14, the same key
                 ' GeraRegistro75 uses to find repeats.
                 DadoRegistro54.CodigoProduto = Microsoft.VisualBasic.Left(Produto.CodProduto & "               ", 14)
@@ -284,6 +284,7 @@ Public Class ProcessaSintegra
                 DadoRegistro54.AliquotaIcms = AcertaNumeroSIntegra(Produto.AliquotaICms, 2, 4)
                 ' PIS and COFINS of all items are summed into one extra item for the note.
                 SomaPisCofins += Produto.Pis + Produto.Cofins
+                ItemNota += 1
                 Lista54.Add(DadoRegistro54)
                 Me.GeraRegistro75(Produto)
             Next

@@ -152,9 +152,8 @@ Public Class SintegraTests
                       Inicio54 & "5102" & "000" & "001" & "43025         " & "00000001000" & "000012345678" & "000000123456" & "000012345678" & "000000000000" & "000001234567" & "1800",
                       Inicio54 & "5102" & "   " & "993" & Space(14) & "00000000000" & "000000000000" & "000012345678" & "000000000000" & "000000000000" & "000000000000" & "0000"},
                      Linhas.Take(4))
-        ' The entry item: quantity, value, expense, ICMS base, ST base, IPI and rate.
-        Assert.StartsWith(Inicio54 & "1102", Linhas(4))
-        Assert.EndsWith("43025         " & "00000001000" & "000012345678" & "000000000000" & "000012345678" & "000000000000" & "000001234567" & "1800", Linhas(4))
+        ' The entry item: item number 001, quantity, value, expense, ICMS base, ST base, IPI and rate.
+        Assert.Equal(Inicio54 & "1102" & "000" & "001" & "43025         " & "00000001000" & "000012345678" & "000000000000" & "000012345678" & "000000000000" & "000001234567" & "1800", Linhas(4))
     End Sub
 
     ''' <summary>
