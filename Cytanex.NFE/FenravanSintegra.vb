@@ -556,10 +556,10 @@ Public Class FenravanSintegra
         Public Property SistemaDBF As Boolean = (GlBaseDBF.Length > 0)
         ''' <summary>
         ''' Set by GeraRegistro60M from the reductions it reads and used by
-        ''' GeraRegistro60_Resumo_diario, so 60M must run first on the same instance or every 60D
-        ''' record carries an empty series.
+        ''' GeraRegistro60_Resumo_diario. It is shared because each DAOSintegra.CupomFiscal call makes a
+        ''' new instance; 60M must run first or every 60D record carries an empty series.
         ''' </summary>
-        Private SerieEquipamento As String = ""
+        Private Shared SerieEquipamento As String = ""
         Public Event ErroEncontrado(GlErro As Object)
         ''' <summary>
         ''' Builds one 60M record per Z reduction dated within the range, both ends inclusive. All
