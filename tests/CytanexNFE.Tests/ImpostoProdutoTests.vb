@@ -15,10 +15,18 @@ Public Class ImpostoProdutoTests
         BancoLocal.Prepara("FENRAVAN")
         BancoLocal.CopiaConfiguracaoSoma()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
-        ' The fiscal check's findings are launched anyway; a message box is answered.
+        ' The fiscal check's findings are launched anyway; a message box is answered. While the rate
+        ' is 0, every box is closed and the fiscal check's window, if it opens, is noted.
+        Dim AliquotaZero As Boolean = True
+        Dim ConferenciaAberta As Boolean = False
         Dim Guarda As New Timer With {.Interval = 200}
         AddHandler Guarda.Tick, Sub()
                                     For Each Janela As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
+                                        If AliquotaZero Then
+                                            If TypeOf Janela Is FrmValidacaoFiscal Then ConferenciaAberta = True
+                                            Janela.DialogResult = DialogResult.Cancel
+                                            Continue For
+                                        End If
                                         Dim Botao = Todos(Janela).OfType(Of Button)().FirstOrDefault(Function(B) B.Text = "Lançar assim mesmo")
                                         If Botao IsNot Nothing Then Botao.PerformClick() Else Janela.DialogResult = DialogResult.Yes
                                     Next
@@ -48,8 +56,13 @@ Public Class ImpostoProdutoTests
                     Janela.Controls.Find("TxtEstado", True)(0).Text = "MG"
                     Janela.Controls.Find("TxtCFOP", True)(0).Text = "5102"
                     Janela.Controls.Find("TxtCST", True)(0).Text = "ICMS 00 - Tributada integralmente"
-                    Janela.Controls.Find("TxtAliquotaICMS", True)(0).Text = "18"
                     Janela.Controls.Find("CbPIS", True)(0).Text = "07 - Operação isenta de contribuição"
+                    ' CST 00 with a rate of 0 stops at its warning, before the fiscal check, and saves nothing.
+                    Janela.Controls.Find("TxtAliquotaICMS", True)(0).Text = "0"
+                    DirectCast(Janela.Controls.Find("CmdLancar", True)(0), Button).PerformClick()
+                    Assert.False(ConferenciaAberta, "the launch went on past the warning")
+                    AliquotaZero = False
+                    Janela.Controls.Find("TxtAliquotaICMS", True)(0).Text = "18"
                     DirectCast(Janela.Controls.Find("CmdLancar", True)(0), Button).PerformClick()
                 End Using
                 Using Comando As New MySqlCommand("SELECT Estado, CFOP, SituacaoTributariaPIS FROM produtoimposto WHERE CodigoProduto = @Produto", Conexao)
@@ -61,65 +74,6 @@ Public Class ImpostoProdutoTests
                         Assert.Equal("07 - Operação isenta de contribuição", Linhas.GetString(2))
                         Assert.False(Linhas.Read())
                     End Using
-                End Using
-            Finally
-                Guarda.Dispose()
-                Using Comando As New MySqlCommand("DELETE FROM produtoimposto WHERE CodigoProduto = @Produto; DELETE FROM tblmercadoria WHERE CodMercadoria = @Produto", Conexao)
-                    Comando.Parameters.AddWithValue("@Produto", Produto)
-                    Comando.ExecuteNonQuery()
-                End Using
-            End Try
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' A rule with CST 00 (tributada integralmente) and an ICMS rate of 0: the launch stops at the
-    ''' warning, as at a non-numeric rate, without going on to the fiscal check, and nothing is saved.
-    ''' </summary>
-    <Fact>
-    Public Sub RegraCst00ComAliquotaZeroParaNoAviso()
-        BancoLocal.Prepara("FENRAVAN")
-        BancoLocal.CopiaConfiguracaoSoma()
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
-        ' Every box is closed; the fiscal check's window, if it opens, is noted.
-        Dim ConferenciaAberta As Boolean = False
-        Dim Guarda As New Timer With {.Interval = 200}
-        AddHandler Guarda.Tick, Sub()
-                                    For Each Janela As Form In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
-                                        If TypeOf Janela Is FrmValidacaoFiscal Then ConferenciaAberta = True
-                                        Janela.DialogResult = DialogResult.Cancel
-                                    Next
-                                End Sub
-        Guarda.Start()
-
-        Dim Manual As String = "ICMS" & (Now.Ticks Mod 10000000)
-        Dim Produto As Long
-        Using Conexao As New MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso)
-            Conexao.Open()
-            Using Comando As New MySqlCommand("INSERT INTO Cfop (cfop, descricao) SELECT '5102', 'Venda de mercadoria adquirida ou recebida de terceiros' FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM Cfop WHERE cfop = '5102'); INSERT INTO tblmercadoria (CodFabricante, Descricao) VALUES (@Manual, 'Parafuso do teste')", Conexao)
-                Comando.Parameters.AddWithValue("@Manual", Manual)
-                Comando.ExecuteNonQuery()
-                Produto = Comando.LastInsertedId
-            End Using
-            Try
-                Using Janela As New FrmCadastroIcmsProduto
-                    Janela.Nome_do_Projeto = "CytanexNFETestes"
-                    Janela.Sistema_Implementado = "FENRAVAN"
-                    Janela.Show()
-                    Dim CaixaProduto = Janela.Controls.Find("Manual", True)(0)
-                    CaixaProduto.Text = Manual
-                    GetType(Control).GetMethod("OnLeave", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(CaixaProduto, {EventArgs.Empty})
-                    Janela.Controls.Find("TxtEstado", True)(0).Text = "MG"
-                    Janela.Controls.Find("TxtCFOP", True)(0).Text = "5102"
-                    Janela.Controls.Find("TxtCST", True)(0).Text = "ICMS 00 - Tributada integralmente"
-                    Janela.Controls.Find("TxtAliquotaICMS", True)(0).Text = "0"
-                    Janela.Controls.Find("CbPIS", True)(0).Text = "07 - Operação isenta de contribuição"
-                    DirectCast(Janela.Controls.Find("CmdLancar", True)(0), Button).PerformClick()
-                End Using
-                Assert.False(ConferenciaAberta, "the launch went on past the warning")
-                Using Comando As New MySqlCommand("SELECT COUNT(*) FROM produtoimposto WHERE CodigoProduto = @Produto", Conexao)
-                    Comando.Parameters.AddWithValue("@Produto", Produto)
-                    Assert.Equal(0L, CLng(Comando.ExecuteScalar()))
                 End Using
             Finally
                 Guarda.Dispose()
