@@ -9,8 +9,7 @@ Public Class ControleErro
     Private _Modulo As String = ""
     Private _Operacao As String = ""
     Private _Porta As String = "587"
-    ' The SMTP password is the [EmailErro] Senha setting of the program's ini.
-    Private _Senha As String = New ProcessaArquivosIni().Leini(Utilitarios.NomeArquivoIni, "EmailErro", "Senha", True)
+    Private _Senha As String = ""
     Private _ServidorSMPT As String = "mail.suporte.example"
     Private _Sistema As String = ""
     Private _Sql As String = ""
@@ -29,6 +28,9 @@ Public Class ControleErro
             If fileAnexo.Count = 0 Then
                 Return
             End If
+            ' The SMTP password is the [EmailErro] Senha setting of the program's ini, read only when a
+            ' message is sent.
+            _Senha = New ProcessaArquivosIni().Leini(Utilitarios.NomeArquivoIni, "EmailErro", "Senha", True)
             Dim credenciais As New System.Net.NetworkCredential(_EmailEnviar, _Senha)
             Dim mensagemMail As New System.Net.Mail.MailMessage()
             mensagemMail.From = New System.Net.Mail.MailAddress(_EmailEnviar)
