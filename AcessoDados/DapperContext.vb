@@ -12,6 +12,7 @@ Public Class DapperContext
     Public Sub New(Nome_Ini As String)
         _Nome_Ini = Nome_Ini
         LerConfiguracao("ConfigBanco")
+        _connection = CreateConnection()
     End Sub
 
     Public Function Recuperar_String_Conexao_Base() As String
@@ -80,6 +81,7 @@ Public Class DapperContext
 
     Public Sub BeginTransaction()
         If _transaction Is Nothing Then
+            If _connection.State <> ConnectionState.Open Then _connection.Open()
             _transaction = _connection.BeginTransaction()
         End If
     End Sub

@@ -9,7 +9,8 @@ Imports Xunit
 ''' <summary>
 ''' The Config window opened on a plain ini (DESCRIPTOGRAFADO=S, SQL Server, as NFe ships it) shows
 ''' the box ticked, the option and the fields as written, and saving it unchanged keeps the ini plain;
-''' SQL Server's defaults fill in only when the user picks that option.
+''' SQL Server's defaults fill in only when the user picks that option. A DapperContext made on that ini
+''' begins a transaction on its own connection (the SQL Server stand-in, 127.0.0.1:1433).
 ''' </summary>
 Public Class ConfigIniTests
 
@@ -34,5 +35,21 @@ Public Class ConfigIniTests
         Assert.Equal({"127.0.0.1", "nfe"}, {Acesso.Servidor, Acesso.BancoDados})
         Assert.Contains("DESCRIPTOGRAFADO=S", File.ReadAllText(Utilitarios.NomeArquivoIni()))
         File.Delete(Utilitarios.NomeArquivoIni())
+    End Sub
+
+    <Fact>
+    Public Sub ContextoDapperComecaTransacao()
+        Utilitarios.NomeProjeto = "TesteAcessoDados"
+        File.WriteAllText(Utilitarios.NomeArquivoIni(), "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=SQLSERVER" & vbCrLf &
+            "Servidor=127.0.0.1" & vbCrLf & "Porta=1433" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf)
+        Try
+            Using Contexto As New DapperContext("TesteAcessoDados")
+                Contexto.BeginTransaction()
+                Assert.Same(Contexto.Connection, Contexto.Transaction.Connection)
+                Contexto.Commit()
+            End Using
+        Finally
+            File.Delete(Utilitarios.NomeArquivoIni())
+        End Try
     End Sub
 End Class
