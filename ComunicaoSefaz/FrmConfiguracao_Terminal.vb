@@ -60,62 +60,61 @@ Public Class FrmConfiguracao_Terminal
     Private Function Salva_Config() As Boolean
         Dim _Result As Boolean = False
         Try
-            ' Both configuration files are deleted before anything is validated or saved.
-            ' CONFITLS.INI is not written again here.
-            Dim CaminhoArquivo As String = AppDomain.CurrentDomain.BaseDirectory & "CONFITLS.INI"
-            If File.Exists(CaminhoArquivo) Then
-                File.Delete(CaminhoArquivo)
-            End If
-            CaminhoArquivo = AppDomain.CurrentDomain.BaseDirectory & "CliSiTef.ini"
-            If File.Exists(CaminhoArquivo) Then
-                File.Delete(CaminhoArquivo)
-            End If
-            If Not File.Exists(CaminhoArquivo) Then
-                ' The same defaults as in Busca_Config_Terminal. They are written back into the
-                ' controls so the screen shows what gets saved, so keep both lists in sync.
-                If CboTipoPinpad.Text.Length = 0 Then CboTipoPinpad.Text = "Compartilhado"
-                If PortaPinPad.Text.Length = 0 Then PortaPinPad.Text = "AUTO_USB"
-                If TimeOutConexao.Text.Length = 0 Then TimeOutConexao.Text = "10"
-                If TransacoesHabilitadas.Text.Length = 0 Then TransacoesHabilitadas.Text = "7;8;16;26;27;"
-                If CboRecargaCelular.Text.Length = 0 Then CboRecargaCelular.Text = "0-Nao Solicita"
-                If TipoComunicacaoExterna.Text.Length = 0 Then TipoComunicacaoExterna.Text = "TLSGWP"
-                If URLTLS.Text.Length = 0 Then URLTLS.Text = "tls-prod.fiservapp.com"
-                Dim _TEF_Config As New PTef_Config
-                _TEF_Config.Tef_Terminal = Terminal.Text
-                _TEF_Config.Tef_CodLoja = TxtCodLoja.Text
-                _TEF_Config.Tef_EmpresaCnpj = CNPJEmpresa.Text
-                _TEF_Config.Tef_SoftwareHouseCnpj = CNPJSoftwareHouse.Text
-                _TEF_Config.Tef_PinPadMensagem = MensagemPinPad.Text
-                _TEF_Config.Tef_PinPadTipo = CboTipoPinpad.Text
-                _TEF_Config.Tef_PinPadPorta = PortaPinPad.Text
-                _TEF_Config.Tef_QRCodeColetarPeloPinPad = OptCDColetarPeloPinPad.Checked
-                _TEF_Config.Tef_MantemConexaoAtiva = OptConexaoAtiva.Checked
-                ' A non-numeric timeout makes CInt throw. The catch then shows the error and returns
-                ' False, and both files have already been deleted by that point.
-                _TEF_Config.Tef_TimeOutConexao = CInt(TimeOutConexao.Text)
-                _TEF_Config.Tef_Ambiente_Teste = OptAmbienteTeste.Checked
-                _TEF_Config.Tef_Inicio_Ambiente_Teste = DataInicioTeste.Text
-                _TEF_Config.Tef_TransacoesHabilitadas = TransacoesHabilitadas.Text
-                _TEF_Config.Tef_HabilitarCodBarra = OptHabilitarCodBarra.Checked
-                _TEF_Config.Tef_DescontoSemAlterarPDV = OptDescontoSemAlterarPDV.Checked
-                _TEF_Config.Tef_Recarga_TipoConfirmacao = CboRecargaCelular.Text
-                _TEF_Config.Tef_RecargaMulticoncessionaria = OptRecargaMulti.Checked
-                _TEF_Config.Tef_TipoComunicacaoExterna = TipoComunicacaoExterna.Text
-                _TEF_Config.Tef_TipoProxy = TipoProxy.Text
-                _TEF_Config.Tef_EnderecoProxy = EnderecoProxy.Text
-                _TEF_Config.Tef_Token = Token.Text
-                _TEF_Config.Tef_URLTLS = URLTLS.Text
+            ' The same defaults as in Busca_Config_Terminal. They are written back into the
+            ' controls so the screen shows what gets saved, so keep both lists in sync.
+            If CboTipoPinpad.Text.Length = 0 Then CboTipoPinpad.Text = "Compartilhado"
+            If PortaPinPad.Text.Length = 0 Then PortaPinPad.Text = "AUTO_USB"
+            If TimeOutConexao.Text.Length = 0 Then TimeOutConexao.Text = "10"
+            If TransacoesHabilitadas.Text.Length = 0 Then TransacoesHabilitadas.Text = "7;8;16;26;27;"
+            If CboRecargaCelular.Text.Length = 0 Then CboRecargaCelular.Text = "0-Nao Solicita"
+            If TipoComunicacaoExterna.Text.Length = 0 Then TipoComunicacaoExterna.Text = "TLSGWP"
+            If URLTLS.Text.Length = 0 Then URLTLS.Text = "tls-prod.fiservapp.com"
+            Dim _TEF_Config As New PTef_Config
+            _TEF_Config.Tef_Terminal = Terminal.Text
+            _TEF_Config.Tef_CodLoja = TxtCodLoja.Text
+            _TEF_Config.Tef_EmpresaCnpj = CNPJEmpresa.Text
+            _TEF_Config.Tef_SoftwareHouseCnpj = CNPJSoftwareHouse.Text
+            _TEF_Config.Tef_PinPadMensagem = MensagemPinPad.Text
+            _TEF_Config.Tef_PinPadTipo = CboTipoPinpad.Text
+            _TEF_Config.Tef_PinPadPorta = PortaPinPad.Text
+            _TEF_Config.Tef_QRCodeColetarPeloPinPad = OptCDColetarPeloPinPad.Checked
+            _TEF_Config.Tef_MantemConexaoAtiva = OptConexaoAtiva.Checked
+            ' A non-numeric timeout makes CInt throw. The catch then shows the error and returns
+            ' False, and both files are left as they were.
+            _TEF_Config.Tef_TimeOutConexao = CInt(TimeOutConexao.Text)
+            _TEF_Config.Tef_Ambiente_Teste = OptAmbienteTeste.Checked
+            _TEF_Config.Tef_Inicio_Ambiente_Teste = DataInicioTeste.Text
+            _TEF_Config.Tef_TransacoesHabilitadas = TransacoesHabilitadas.Text
+            _TEF_Config.Tef_HabilitarCodBarra = OptHabilitarCodBarra.Checked
+            _TEF_Config.Tef_DescontoSemAlterarPDV = OptDescontoSemAlterarPDV.Checked
+            _TEF_Config.Tef_Recarga_TipoConfirmacao = CboRecargaCelular.Text
+            _TEF_Config.Tef_RecargaMulticoncessionaria = OptRecargaMulti.Checked
+            _TEF_Config.Tef_TipoComunicacaoExterna = TipoComunicacaoExterna.Text
+            _TEF_Config.Tef_TipoProxy = TipoProxy.Text
+            _TEF_Config.Tef_EnderecoProxy = EnderecoProxy.Text
+            _TEF_Config.Tef_Token = Token.Text
+            _TEF_Config.Tef_URLTLS = URLTLS.Text
 
-                ' NomeProjeto and Sistema_Implementado both read the shared globals.
-                Dim objSitef As New AdoTEF_Clisitef(NomeProjeto, Sistema_Implementado)
-                _Result = objSitef.Incluir_Terminal(_TEF_Config)
+            ' NomeProjeto and Sistema_Implementado both read the shared globals.
+            Dim objSitef As New AdoTEF_Clisitef(NomeProjeto, Sistema_Implementado)
+            _Result = objSitef.Incluir_Terminal(_TEF_Config)
 
-                ' _Result is True only when both the database insert and the configuration-file
-                ' check succeed.
-                If _Result Then
-                    Dim objClisitef As New Class_SITEF
-                    _Result = objClisitef.Verifica_Arquivo_Configuracao_Clisitef(_TEF_Config)
+            ' _Result is True only when both the database insert and the configuration-file
+            ' check succeed.
+            If _Result Then
+                ' Both configuration files are deleted only now that the terminal is stored, so a
+                ' failed save keeps them. Verifica_Arquivo_Configuracao_Clisitef writes each file
+                ' only when it is missing, so both are written again from these values.
+                Dim CaminhoArquivo As String = AppDomain.CurrentDomain.BaseDirectory & "CONFITLS.INI"
+                If File.Exists(CaminhoArquivo) Then
+                    File.Delete(CaminhoArquivo)
                 End If
+                CaminhoArquivo = AppDomain.CurrentDomain.BaseDirectory & "CliSiTef.ini"
+                If File.Exists(CaminhoArquivo) Then
+                    File.Delete(CaminhoArquivo)
+                End If
+                Dim objClisitef As New Class_SITEF
+                _Result = objClisitef.Verifica_Arquivo_Configuracao_Clisitef(_TEF_Config)
             End If
 
         Catch ex As Exception

@@ -1,11 +1,15 @@
+Imports System.IO
 Imports BeltaRex
+Imports ComunicaoSefaz
 Imports MySql.Data.MySqlClient
 Imports Xunit
 
 ''' <summary>
 ''' The NFC-e/TEF settings, saved as Configuração's NFC-e tab (FrmConfiguracao.CertificadoNFCe) saves them:
 ''' BeltaRex.ADO.AdoTEFConfig.Gravar into TblTEFConfig, against the local MariaDB (BancoLocal). A save that
-''' can't be written is refused and leaves the stored settings as they were.
+''' can't be written is refused and leaves the stored settings as they were. A TEF terminal's settings
+''' (FrmConfiguracao_Terminal) that can't be saved leave CliSiTef's files beside the program as they were;
+''' saved, they rewrite both files.
 ''' </summary>
 Public Class ConfiguracaoNFCeTests
 
@@ -37,6 +41,52 @@ Public Class ConfiguracaoNFCeTests
                 End Using
             End Try
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub TerminalNaoSalvoMantemOsArquivosDoCliSiTef()
+        BancoLocal.Prepara()
+        Dim Arquivos = {"CONFITLS.INI", "CliSiTef.ini"}.Select(Function(N) AppDomain.CurrentDomain.BaseDirectory & N).ToArray()
+        For Each Arquivo In Arquivos
+            File.WriteAllText(Arquivo, "[SiTef]" & vbCrLf & "TempoEsperaConexao=10" & vbCrLf)
+        Next
+        ' The window's messages (the error, then "Salvo com sucesso!") are answered.
+        Dim Guarda As New Timer With {.Interval = 200}
+        AddHandler Guarda.Tick, Sub()
+                                    For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name.Contains("MessageBox")).ToList()
+                                        Caixa.DialogResult = DialogResult.OK
+                                    Next
+                                End Sub
+        Guarda.Start()
+        Try
+            Using Janela As New FrmConfiguracao_Terminal
+                Janela.Show()
+                DirectCast(Janela.Controls.Find("Terminal", True)(0), ComboBox).SelectedItem = "PV000019"
+                Dim Salva = DirectCast(Janela.Controls.Find("CmdSalvaConfig", True)(0), Button)
+                ' A timeout typed as a word is refused.
+                Janela.Controls.Find("TimeOutConexao", True)(0).Text = "dez"
+                Salva.PerformClick()
+                For Each Arquivo In Arquivos
+                    Assert.Equal("[SiTef]" & vbCrLf & "TempoEsperaConexao=10" & vbCrLf, File.ReadAllText(Arquivo))
+                Next
+                Janela.Controls.Find("TimeOutConexao", True)(0).Text = "20"
+                Salva.PerformClick()
+                For Each Arquivo In Arquivos
+                    Assert.Contains("TempoEsperaConexao=20", File.ReadAllText(Arquivo))
+                Next
+            End Using
+        Finally
+            Guarda.Dispose()
+            For Each Arquivo In Arquivos
+                File.Delete(Arquivo)
+            Next
+            Using Conexao As New MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso)
+                Conexao.Open()
+                Using Comando As New MySqlCommand("DELETE FROM tblTefClisitef WHERE terminal = 'PV000019'", Conexao)
+                    Comando.ExecuteNonQuery()
+                End Using
+            End Using
+        End Try
     End Sub
 
 End Class
