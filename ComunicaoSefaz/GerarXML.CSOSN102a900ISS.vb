@@ -105,11 +105,11 @@ Partial Friend Class GerarXML
 
 
                 ' Only a base above zero writes the three FCP tags; zero or negative leaves all
-                ' three out. Rate and value are always written as zero.
+                ' three out.
                 If .Produtos(i).ICMS.BaseCalculoFCP > 0 Then
                     Texto += "<vBCFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(i).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</pFCPSTRet>"
-                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</vFCPSTRet>"
+                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(i).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(i).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
 
                 Texto += "</ICMSSN500>"

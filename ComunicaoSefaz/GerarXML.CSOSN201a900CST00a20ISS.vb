@@ -101,8 +101,8 @@ Partial Friend Class GerarXML
                     ' The FCP retention group is written only when BaseCalculoFCP is above zero. A
                     ' zero or negative base leaves out all three tags.
                     Texto &= "<vBCFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    Texto &= "<pFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</pFCPSTRet>"
-                    Texto &= "<vFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</vFCPSTRet>"
+                    Texto &= "<pFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto &= "<vFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos.Item(i).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
 
                 Texto &= "</ICMSSN500>"

@@ -157,8 +157,8 @@ Partial Friend Class GerarXML
                 ' negative base leaves the whole set out.
                 If .Produtos(I).ICMS.BaseCalculoFCP > 0 Then
                     Texto += "<vBCFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</pFCPSTRet>"
-                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</vFCPSTRet>"
+                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
 
                 Texto += "</ICMS60>"

@@ -129,8 +129,8 @@ Partial Friend Class GerarXML
                 ' Otherwise none of them appear.
                 If .Produtos(I).ICMS.BaseCalculoFCP > 0 Then
                     Texto += "<vBCFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(0, 2) & "</pFCPSTRet>"
-                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(0, 2) & "</vFCPSTRet>"
+                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(I).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
 
                 Texto += "</ICMS60>"

@@ -64,7 +64,7 @@ Partial Friend Class GerarXML
                 Texto += "<vBCST>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoIcmsST, 2).Replace(",", ".") & "</vBCST>"
                 Texto += "<vST>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalValorIcmsST, 2).Replace(",", ".") & "</vST>"
                 Texto += "<vFCPST>0.00</vFCPST>"
-                Texto += "<vFCPSTRet>0.00</vFCPSTRet>"
+                Texto += "<vFCPSTRet>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalFCPSTRetido, 2) & "</vFCPSTRet>"
                 Texto += "<vProd>" & AcertarNumero(LCTotal_PRoduto, 2).Replace(",", ".") & "</vProd>"
                 Texto += "<vFrete>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalFrete, 2).Replace(",", ".") & "</vFrete>"
                 Texto += "<vSeg>" & AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalSeguro, 2).Replace(",", ".") & "</vSeg>"

@@ -118,10 +118,8 @@ Partial Friend Class GerarXML_NFCe
                 ' negative omits all three.
                 If .Produtos(i).ICMS.BaseCalculoFCP > 0 Then
                     Texto += "<vBCFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(i).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    ' pFCPSTRet and vFCPSTRet are always written as zero whenever the FCP base is
-                    ' present.
-                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</pFCPSTRet>"
-                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</vFCPSTRet>"
+                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(i).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos(i).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
                 Texto += "</ICMSSN500>"
             End With

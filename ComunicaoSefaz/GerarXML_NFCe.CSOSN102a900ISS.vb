@@ -120,10 +120,8 @@ Partial Friend Class GerarXML_NFCe
                 ' or less leaves all three out.
                 If .Produtos(i).ICMS.BaseCalculoFCP > 0 Then
                     Texto += "<vBCFCPSTRet>" & AcertarNumero(.Produtos(i).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    ' Only the base comes from the item; the rate and the value are always written
-                    ' as zero.
-                    Texto += "<pFCPSTRet>" & AcertarNumero(0D, 2) & "</pFCPSTRet>"
-                    Texto += "<vFCPSTRet>" & AcertarNumero(0D, 2) & "</vFCPSTRet>"
+                    Texto += "<pFCPSTRet>" & AcertarNumero(.Produtos(i).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto += "<vFCPSTRet>" & AcertarNumero(.Produtos(i).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
                 Texto += "</ICMSSN500>"
 

@@ -132,13 +132,11 @@ Partial Friend Class GerarXML_NFCe
                 Texto += "<vICMSSubstituto>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.vICMSSubstituto, 2) & "</vICMSSubstituto>"
                 Texto += "<vICMSSTRet>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.vICMSSTRet, 2) & "</vICMSSTRet>"
                 ' The three FCP retention tags are written together, and only when BaseCalculoFCP
-                ' is positive. pFCPSTRet and vFCPSTRet are always written as zero and are not read
-                ' from the item. For example, a base of 100 with any rate still gives zero in
-                ' both.
+                ' is positive.
                 If .Produtos.Item(I).ICMS.BaseCalculoFCP > 0 Then
                     Texto += "<vBCFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</pFCPSTRet>"
-                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(0D, 2) & "</vFCPSTRet>"
+                    Texto += "<pFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
 
                 End If
 

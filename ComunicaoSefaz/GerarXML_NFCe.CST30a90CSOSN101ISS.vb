@@ -206,9 +206,9 @@ Partial Friend Class GerarXML_NFCe
 
                     Texto &= "<vBCFCPSTRet>" & AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
                     ' When an FCP base is present, the three retained-FCP tags are written
-                    ' together, and the rate and value are always zero whatever the item holds.
-                    Texto &= "<pFCPSTRet>" & AcertarNumero(0D, 2) & "</pFCPSTRet>"
-                    Texto &= "<vFCPSTRet>" & AcertarNumero(0D, 2) & "</vFCPSTRet>"
+                    ' together, with the item's rate and value.
+                    Texto &= "<pFCPSTRet>" & AcertarNumero(.Produtos.Item(I).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto &= "<vFCPSTRet>" & AcertarNumero(.Produtos.Item(I).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
 
 

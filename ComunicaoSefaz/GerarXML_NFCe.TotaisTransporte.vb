@@ -62,9 +62,9 @@ Partial Friend Class GerarXML_NFCe
 
                 Texto += "<vBCST>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalBaseCalculoIcmsST, 2).Replace(",", ".") & "</vBCST>"
                 Texto += "<vST>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalValorIcmsST, 2).Replace(",", ".") & "</vST>"
-                ' These are fixed zeros whatever the items contain.
+                ' vFCPST is a fixed zero whatever the items contain.
                 Texto += "<vFCPST>0.00</vFCPST>"
-                Texto += "<vFCPSTRet>0.00</vFCPSTRet>"
+                Texto += "<vFCPSTRet>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalFCPSTRetido, 2) & "</vFCPSTRet>"
                 Texto += "<vProd>" & Utilitarios.AcertarNumero(LCTotal_PRoduto, 2).Replace(",", ".") & "</vProd>"
                 Texto += "<vFrete>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalFrete, 2).Replace(",", ".") & "</vFrete>"
                 Texto += "<vSeg>" & Utilitarios.AcertarNumero(Dados_Nfe.TotaisNotaFiscal.TotalSeguro, 2).Replace(",", ".") & "</vSeg>"

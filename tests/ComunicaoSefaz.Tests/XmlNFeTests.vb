@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports System.Xml
 Imports BeltaRex
 Imports ComunicaoSefaz
@@ -136,6 +137,37 @@ Public Class XmlNFeTests
         Assert.Equal("10.00", documento.SelectSingleNode("/n:NFe/n:infNFe/n:det[1]/n:imposto/n:IPI/n:IPITrib/n:pIPI", ns)?.InnerText)
         ' CST 41 keeps its own code in the shared ICMS40 group.
         Assert.Equal("41", documento.SelectSingleNode("/n:NFe/n:infNFe/n:det[2]/n:imposto/n:ICMS/n:ICMS40/n:CST", ns)?.InnerText)
+    End Sub
+
+    ' The Texto-built generators (GerarXML for NF-e, GerarXML_NFCe for NFC-e) are Friend: a group
+    ' method is run by name on a note holding the one item, and the text it appended is returned.
+    Private Shared Function Grupo(classe As String, metodo As String, nota As Percistencia.NotaFiscal, ParamArray argumentos As Object()) As String
+        Dim tipo = GetType(ContextoNFe).Assembly.GetType("ComunicaoSefaz." & classe)
+        BancoLocal.Prepara()
+        Dim construtor = tipo.GetConstructors(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)(0)
+        Dim gerador = construtor.Invoke(construtor.GetParameters().Select(Function(p) p.DefaultValue).ToArray())
+        tipo.GetField("Dados_Nfe", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(gerador, nota)
+        tipo.GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(gerador, argumentos)
+        Return CStr(tipo.GetField("Texto", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(gerador))
+    End Function
+
+    Private Shared Function NotaDeUmItem(icms As Percistencia.DadosICMS) As Percistencia.NotaFiscal
+        Return New Percistencia.NotaFiscal With {
+            .TotaisNotaFiscal = New Percistencia.DadosTotalizacaoNota,
+            .Produtos = New List(Of Percistencia.DadosProdutos) From {New Percistencia.DadosProdutos With {
+                .ICMS = icms, .ISS = New Percistencia.DadosISS, .PIS = New Percistencia.DadosPIS, .Cofins = New Percistencia.DadosCofins}}}
+    End Function
+
+    <Fact>
+    Public Sub Cst60ComFcpRetidoLevaAliquotaEValorDoItem()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Dim nota = NotaDeUmItem(New Percistencia.DadosICMS With {.CST = "60", .BaseCalculoFCP = 100D, .AliquotaFCP = 2D, .ValorFCP = 2D})
+        nota.TotaisNotaFiscal.TotalFCPSTRetido = 2D
+        For Each classe In {"GerarXML", "GerarXML_NFCe"}
+            Assert.Contains("<vBCFCPSTRet>100.00</vBCFCPSTRet><pFCPSTRet>2.00</pFCPSTRet><vFCPSTRet>2.00</vFCPSTRet>", Grupo(classe, "Gera_CST_60", nota, CShort(0)))
+        Next
+        ' The note's total is the note's retained FCP, not a fixed zero.
+        Assert.Contains("<vFCPSTRet>2.00</vFCPSTRet>", Grupo("GerarXML", "Grupo_W", nota, 100D, 0D))
     End Sub
 
 End Class
