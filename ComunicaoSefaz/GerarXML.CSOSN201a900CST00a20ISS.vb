@@ -156,7 +156,7 @@ Partial Friend Class GerarXML
     End Sub
 
     ''' <summary>
-    ''' Here orig is always 0, and CST comes from the item's ISS data rather than its ICMS data.
+    ''' Here orig is always 0, and CST comes from the item's ICMS data.
     ''' Rates use 2 decimal places here, not 4.
     ''' </summary>
     Private Sub Gera_CST_00_ISS(ByVal I As Short)
@@ -168,7 +168,7 @@ Partial Friend Class GerarXML
 
                 Texto &= "<ICMS00>"
                 Texto &= "<orig>0</orig>"
-                Texto &= "<CST>" & .Produtos.Item(I).ISS.CST & "</CST>"
+                Texto &= "<CST>" & .Produtos.Item(I).ICMS.CST & "</CST>"
                 Texto &= "<modBC>" & .Produtos.Item(I).ICMS.ModalidadeBaseCalculo & "</modBC>"
                 Texto &= "<vBC>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculo, 2) & "</vBC>"
                 Texto &= "<pICMS>" & Utilitarios.AcertarNumero(.Produtos.Item(I).ICMS.AliquotaICMS, 2) & "</pICMS>"

@@ -170,4 +170,10 @@ Public Class XmlNFeTests
         Assert.Contains("<vFCPSTRet>2.00</vFCPSTRet>", Grupo("GerarXML", "Grupo_W", nota, 100D, 0D))
     End Sub
 
+    <Fact>
+    Public Sub Cst00DaNotaConjugadaLevaOCstDoIcms()
+        Dim nota = NotaDeUmItem(New Percistencia.DadosICMS With {.CST = "00"})
+        Assert.Contains("<CST>00</CST>", Grupo("GerarXML", "Gera_CST_00_ISS", nota, CShort(0)))
+    End Sub
+
 End Class
