@@ -309,9 +309,9 @@ Partial Friend Class GerarXML
             Dim Lc_ValorICMSUFDestino As Decimal = 0
             Dim Lc_Icms As Decimal = 0
             For i = 0 To Dados_Nfe.Produtos.Count - 1
-                Lc_TotalFCPUFDest += AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorFCP, 2)
-                Lc_ValorICMSUFDestino += AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFDestino, 2)
-                Lc_Icms += AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFRemetente, 2)
+                Lc_TotalFCPUFDest += CDec(AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorFCP, 2).Replace(".", ","))
+                Lc_ValorICMSUFDestino += CDec(AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFDestino, 2).Replace(".", ","))
+                Lc_Icms += CDec(AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFRemetente, 2).Replace(".", ","))
             Next
             Texto += "<vFCPUFDest>" & AcertarNumero(Lc_TotalFCPUFDest, 2).ToString.Replace(",", ".") & "</vFCPUFDest>"
             Texto += "<vICMSUFDest>" & AcertarNumero(Lc_ValorICMSUFDestino, 2).ToString.Replace(",", ".") & "</vICMSUFDest>"

@@ -176,4 +176,13 @@ Public Class XmlNFeTests
         Assert.Contains("<CST>00</CST>", Grupo("GerarXML", "Gera_CST_00_ISS", nota, CShort(0)))
     End Sub
 
+    <Fact>
+    Public Sub TotaisDoDifalSomamOsValoresDosItens()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Dim nota = NotaDeUmItem(New Percistencia.DadosICMS With {.ValorFCP = 12.34D, .ValorIcmsUFDestino = 33.33D, .ValorIcmsUFRemetente = 0.5D})
+        For Each classe In {"GerarXML", "GerarXML_NFCe"}
+            Assert.Equal("<vFCPUFDest>12.34</vFCPUFDest><vICMSUFDest>33.33</vICMSUFDest><vICMSUFRemet>0.50</vICMSUFRemet><vFCP>0</vFCP>", Grupo(classe, "Tota_ST_InsterEstadual", nota))
+        Next
+    End Sub
+
 End Class
