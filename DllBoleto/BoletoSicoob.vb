@@ -141,7 +141,7 @@ Public Class BoletoSicoob
                         End If
                     End If
                 Else
-                    L.Instrucao1 = L.Lista_Emitente.Instrucao3
+                    L.Instrucao3 = L.Lista_Emitente.Instrucao3
 
                 End If
 

@@ -51,4 +51,28 @@ Public Class SicoobCodigoBarrasTests
         Assert.Equal("1", gerado.LinhaDigitavel.Split(" "c)(3))
     End Sub
 
+    ''' <summary>
+    ''' An account with a first instruction and no second: the first stays in slot 1 and the third,
+    ''' when there is one, takes the free slot 2.
+    ''' </summary>
+    <Theory>
+    <InlineData(Nothing)>
+    Public Sub PrimeiraInstrucaoMantidaComATerceira(Terceira As String)
+        UsaCulturaBrasileira()
+        Dim cedente = Dados.Cedente(PastaTemporaria())
+        cedente.CodInstrucao1 = "1-Valor por dia"
+        cedente.Instrucao1 = "01-COBRAR JUROS"
+        cedente.ValorInstrucao1 = 0.5D
+        cedente.Instrucao3 = Terceira
+        Dim gerador As New BoletoSicoob
+
+        Using New FechaJanelas()
+            gerador.GeraBoleto(New List(Of PBoleto) From {Dados.Boleto(cedente, Pagador("98.765.432/0001-10"), "1234", 150.25D, "1-Valor por dia", 0.5D)})
+        End Using
+
+        Dim gerado = Assert.Single(gerador.Lista_de_Boleto)
+        Assert.Equal("COBRAR JUROS - Valor ao dia  R$ 0,50", gerado.Instrucao1)
+        Assert.Equal(Terceira, gerado.Instrucao2)
+    End Sub
+
 End Class
