@@ -131,7 +131,7 @@ Public Class BoletoSicoob
                 If L.Lista_Emitente.Instrucao3 IsNot Nothing Then
                     If L.Lista_Emitente.Instrucao3.Length > 0 Then
                         If L.Instrucao1.Length > 0 Then
-                            If L.Instrucao2.Length > 0 Then
+                            If Len(L.Instrucao2) > 0 Then
                                 L.Instrucao3 = L.Lista_Emitente.Instrucao3
                             Else
                                 L.Instrucao2 = L.Lista_Emitente.Instrucao3
@@ -147,8 +147,8 @@ Public Class BoletoSicoob
 
                 If L.Lista_Emitente.Instrucao4.Length > 0 Then
                     If L.Instrucao1.Length > 0 Then
-                        If L.Instrucao2.Length > 0 Then
-                            If L.Instrucao3.Length > 0 Then
+                        If Len(L.Instrucao2) > 0 Then
+                            If Len(L.Instrucao3) > 0 Then
                                 L.Instrucao4 = L.Lista_Emitente.Instrucao4
                             Else
                                 L.Instrucao3 = L.Lista_Emitente.Instrucao4

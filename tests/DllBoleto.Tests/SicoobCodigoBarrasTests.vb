@@ -57,6 +57,7 @@ Public Class SicoobCodigoBarrasTests
     ''' </summary>
     <Theory>
     <InlineData(Nothing)>
+    <InlineData("PROTESTAR APOS 5 DIAS")>
     Public Sub PrimeiraInstrucaoMantidaComATerceira(Terceira As String)
         UsaCulturaBrasileira()
         Dim cedente = Dados.Cedente(PastaTemporaria())
