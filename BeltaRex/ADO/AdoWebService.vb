@@ -217,6 +217,12 @@ Namespace ADO
                     If RetValue.Count = 0 Then
                         Call DR.Close()
                         DR = Nothing
+                        ' K is 0 on the first empty result and 1 on the second. Exiting on K = 1
+                        ' stops the defaults being inserted twice when the re-query still finds
+                        ' nothing.
+                        If K = 1 Then
+                            Exit Do
+                        End If
                         ' Each default block writes a pair of rows for one service. The first row
                         ' is flagged Homologacao=1, Producao=0 and the second Homologacao=0,
                         ' Producao=1, so both environments get an address. A service with no block
@@ -304,12 +310,6 @@ Namespace ADO
                             Afetados = ClAcesso.ExecutaSql(Sql, False, 0, False)
                             Sql = "INSERT  into webservicesefaz(Homologacao,endereco,Estado,Producao,Servico)VALUES (0,'https://www.nfe.fazenda.gov.br/NFeRecepcaoEvento4/NFeRecepcaoEvento4.asmx','MG', 1, 12)"
                             Afetados = ClAcesso.ExecutaSql(Sql, False, 0, False)
-                        End If
-                        ' K is 0 on the first empty result and 1 on the second. Exiting on K = 1
-                        ' stops the defaults being inserted twice when the re-query still finds
-                        ' nothing.
-                        If K = 1 Then
-                            Exit Do
                         End If
                         K = 1
                     Else
