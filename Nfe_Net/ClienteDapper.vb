@@ -332,9 +332,9 @@ Public Class ClienteDapper
             Parametros.Add("Servico", Cliente.Servico)
             Parametros.Add("ValorServico", Cliente.ValorServico)
             Parametros.Add("ObsServico", Cliente.ObsServico)
-            ' A value that is not a date is not converted; only valid dates reach the DataNasc
-            ' column as a Date.
-            Parametros.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CDate(Cliente.DataNascimento), Nothing))
+            ' A value that is not a date is not converted and DataNasc gets NULL; only valid dates
+            ' reach the column as a Date.
+            Parametros.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CObj(CDate(Cliente.DataNascimento)), Nothing))
             Parametros.Add("Contato", Cliente.Contato)
             Parametros.Add("rg", Cliente.rg)
             Parametros.Add("fone1", Cliente.fone1)
@@ -411,7 +411,7 @@ Public Class ClienteDapper
             Parametros.Add("TipoContribuinte", Cliente.TipoContribuinte)
             Parametros.Add("ValorServico", Cliente.ValorServico)
             Parametros.Add("ObsServico", Cliente.ObsServico)
-            Parametros.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CDate(Cliente.DataNascimento), Nothing))
+            Parametros.Add("DataNascimento", If(IsDate(Cliente.DataNascimento), CObj(CDate(Cliente.DataNascimento)), Nothing))
             Parametros.Add("EmailFinanceiro", Cliente.EmailFinanceiro)
             Parametros.Add("Contato", Cliente.Contato)
             Parametros.Add("rg", Cliente.rg)

@@ -102,6 +102,23 @@ Public Class CadastroTests
     End Sub
 
     <Fact>
+    Public Sub ClienteDapperSemNascimentoGravaSemData()
+        Prepara()
+        Call New Nfe_Net.Util().IniciaBase()
+        Dim Nome = "Cliente sem nascimento " & Now.Ticks
+        Dim Conexao = Cytanex.NFE.Variaveis.GetConexao()
+        ' Disposing the DAO rolls the insert back.
+        Using Dao As New ClienteDapper(Conexao.Item1, Conexao.Item2)
+            Assert.True(Dao.Incluir(New cliente With {.Nome = Nome, .TipoCliente = "Jurídico", .CNPJ = "11222333000181", .CPF = "", .Endereco = "", .InscricaoEstadual = "",
+                                                       .Numero = "", .Complemento = "", .Bairro = "", .Cidade = "", .Estado = "", .CEP = "", .Email = "", .Contato = "",
+                                                       .rg = "", .fone1 = "", .fone2 = "", .fax = "", .foneC = "", .enderecoC = "", .complementoC = "", .bairroC = "",
+                                                       .cidadeC = "", .estadoC = "", .cepC = "", .Tempo = "", .fantasia = "", .Pais = "", .CodigoIBGEPais = "",
+                                                       .CodCidade = "", .TipoContribuinte = "", .EmailFinanceiro = "", .inscricaosuframa = "", .DataNascimento = ""}), Dao.Erro)
+            Assert.Equal("", Assert.Single(Dao.Lista(0, Nome)).DataNascimento)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FornecedorAlteradoGuardaAObservacao()
         Prepara()
         Dim Nome = "Fornecedor com nota " & Now.Ticks
