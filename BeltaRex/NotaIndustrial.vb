@@ -1122,6 +1122,7 @@ Public Class NotaIndustrial
             End Using
             ' Item lines are written under the header's Nota.Codigo. On the insert path that value
             ' has only just been set from LAST_INSERT_ID.
+            Retorno = True
             If Not Grava_Dados_Nota(DadosNota, Nota) Then
                 Retorno = False
             End If

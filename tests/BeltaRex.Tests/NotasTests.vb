@@ -1,0 +1,56 @@
+Imports System.Reflection
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports BeltaRex
+
+''' <summary>
+''' The note classes of the FABRICA (NotaIndustrial) and SELVINIX (NotaSelvinixDapper) editions on
+''' the MariaDB base named in the ini beside the test host. Each case works in a transaction that is
+''' rolled back, so the counter row and the tables keep what they held.
+''' </summary>
+Public Class NotasTests
+
+    ''' <summary>Every text property left Nothing becomes "", as the invoice window fills them.</summary>
+    Private Shared Function Preenche(Of T)(Objeto As T) As T
+        For Each P In GetType(T).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite AndAlso Not X.Name.StartsWith("Vencimento"))
+            If P.GetValue(Objeto) Is Nothing Then P.SetValue(Objeto, "")
+        Next
+        Return Objeto
+    End Function
+
+    Private Shared Function Executa(Cn As MySqlConnection, Tx As MySqlTransaction, Sql As String, ParamArray Valores() As Object) As Object
+        Using Cmd As New MySqlCommand(Sql, Cn, Tx)
+            For i = 0 To Valores.Length - 1
+                Cmd.Parameters.AddWithValue("@p" & i, Valores(i))
+            Next
+            Return Cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Private Shared Function Item() As NotaFiscalDados
+        Return Preenche(New NotaFiscalDados With {.Item = 1, .CodProduto = 1, .Quantidade = 2, .ValorUnitario = 10, .NomeProduto = "Produto novo", .Unidade = "UN"})
+    End Function
+
+    ''' <summary>FABRICA: saving an existing note with one item writes the item and reports success.</summary>
+    <Fact>
+    Public Sub Nota_FABRICA_gravada_retorna_verdadeiro()
+        BancoLocal.Prepara("FABRICA")
+        Dim Serie = Variaveis.ConfigSoma.SerieNfe
+        Variaveis.ConfigSoma.SerieNfe = "1"
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Using Tx = Cn.BeginTransaction()
+                Try
+                    Dim Id = CLng(Executa(Cn, Tx, "insert into NotaFiscalSaida (codnota) values (0); select LAST_INSERT_ID()"))
+                    Dim Nota = Preenche(New Percistencia.NotaFiscal With {.Codigo = Id, .NumeroNota = "1", .Emissao = Date.Today, .Cliente = 1, .FomaEmissao = "1 - Normal"})
+
+                    Assert.True(New NotaIndustrial(Cn, Tx).Grava_Nota(Nota, New List(Of NotaFiscalDados) From {Item()}))
+                    Assert.Equal(1L, CLng(Executa(Cn, Tx, "select count(*) from dadosNfSaida where codnota=@p0", Id)))
+                Finally
+                    Variaveis.ConfigSoma.SerieNfe = Serie
+                End Try
+            End Using
+        End Using
+    End Sub
+
+End Class
