@@ -833,9 +833,9 @@ Public Class NotaIndustrial
         Dim separado As String() = Nota.FomaEmissao.Split("-")
         Dim StSql As String = ""
         ' This conversion runs before the Try. A FomaEmissao whose text before the first "-" is
-        ' not an integer therefore throws straight to the caller. Any nonzero prefix makes
-        ' GeraNumeroNota draw from the NumeroNFEScan counter instead of NumeroNFE.
-        If CInt(separado(0)) <> 0 Then
+        ' not an integer therefore throws straight to the caller. Any prefix other than 1 (normal
+        ' emission) makes GeraNumeroNota draw from the NumeroNFEScan counter instead of NumeroNFE.
+        If CInt(separado(0)) <> 1 Then
             Contigencia = True
         End If
         Try

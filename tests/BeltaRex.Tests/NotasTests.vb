@@ -53,4 +53,27 @@ Public Class NotasTests
         End Using
     End Sub
 
+    ''' <summary>FABRICA: a new note of the normal emission form ("1 - Normal") with no number takes the
+    ''' next number of the normal NF-e counter, not of the contingency one.</summary>
+    <Fact>
+    Public Sub Nota_FABRICA_normal_nova_toma_o_numero_do_contador_normal()
+        BancoLocal.Prepara("FABRICA")
+        Dim Serie = Variaveis.ConfigSoma.SerieNfe
+        Variaveis.ConfigSoma.SerieNfe = "1"
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Using Tx = Cn.BeginTransaction()
+                Try
+                    Executa(Cn, Tx, "update numeronota set NumeroNFE=4100, NumeroNFEScan=7300")
+                    Dim Nota = Preenche(New Percistencia.NotaFiscal With {.Emissao = Date.Today, .Cliente = 1, .FomaEmissao = "1 - Normal"})
+
+                    Call New NotaIndustrial(Cn, Tx).Grava_Nota(Nota, New List(Of NotaFiscalDados) From {Item()})
+                    Assert.Equal("4101", Nota.NumeroNota)
+                Finally
+                    Variaveis.ConfigSoma.SerieNfe = Serie
+                End Try
+            End Using
+        End Using
+    End Sub
+
 End Class
