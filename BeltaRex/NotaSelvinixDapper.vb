@@ -1288,12 +1288,12 @@ Public Class NotaSelvinixDapper
                 End If
             End If
 
-            ' The items are fully replaced: every alid052 row with this NUMNF is deleted, then the
-            ' list is inserted again. The delete keys on the number and not on CodigoNota, so
-            ' items tied to any header that shares the number are removed as well.
-            ComandoSQL = "Delete from alid052 where NUMNF=@NumeroNota"
+            ' The items are fully replaced: every alid052 row of this header (CodigoNota) is
+            ' deleted, then the list is inserted again. Items of another header that shares the
+            ' number (another series or form) are left alone.
+            ComandoSQL = "Delete from alid052 where CodigoNota=@CodigoNota"
 
-            conn.Execute(ComandoSQL, New With {.NumeroNota = Nota.NumeroNota}, transaction)
+            conn.Execute(ComandoSQL, New With {.CodigoNota = Nota.Codigo}, transaction)
 
 
             For Contador = 0 To DadosNota.Count - 1

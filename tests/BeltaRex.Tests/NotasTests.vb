@@ -76,4 +76,27 @@ Public Class NotasTests
         End Using
     End Sub
 
+    ''' <summary>SELVINIX: saving the items of a note leaves the items of another note with the same
+    ''' number in another series. (The items are saved by the private Grava_Dados_Nota: the header
+    ''' update of Grava_Nota names columns that the shipped Alid050 lacks.)</summary>
+    <Fact>
+    Public Sub Nota_SELVINIX_gravar_itens_mantem_os_da_nota_de_outra_serie()
+        BancoLocal.Prepara("SELVINIX")
+        Dim Numero = 900000000L + Now.Ticks Mod 99999999L
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Using Tx = Cn.BeginTransaction()
+                Dim Id = CLng(Executa(Cn, Tx, "insert into Alid050 (NUMNF, Serie) values (@p0, '1'); select LAST_INSERT_ID()", Numero))
+                Dim Outra = CLng(Executa(Cn, Tx, "insert into Alid050 (NUMNF, Serie) values (@p0, '2'); select LAST_INSERT_ID()", Numero))
+                Executa(Cn, Tx, "insert into alid052 (CodigoNota, NUMNF, descricao) values (@p0, @p2, 'antigo'), (@p1, @p2, 'da outra serie')", Id, Outra, Numero)
+                Dim Nota As New Percistencia.NotaFiscal With {.Codigo = Id, .NumeroNota = Numero.ToString, .Emissao = Date.Today}
+                Dim Dao As New NotaSelvinixDapper(Cn, Tx)
+
+                Assert.True(CBool(GetType(NotaSelvinixDapper).GetMethod("Grava_Dados_Nota", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Dao, {New List(Of NotaFiscalDados) From {Item()}, Nota})))
+                Assert.Equal("da outra serie", Executa(Cn, Tx, "select group_concat(descricao) from alid052 where CodigoNota=@p0", Outra).ToString)
+                Assert.Equal("Produto novo", Executa(Cn, Tx, "select group_concat(descricao) from alid052 where CodigoNota=@p0", Id).ToString)
+            End Using
+        End Using
+    End Sub
+
 End Class
