@@ -1069,9 +1069,9 @@ Friend Class GerarXMLCTe
             Dim Lc_ValorIcmsRemetente As Decimal = 0.0
 
             For I = 0 To Dados_Nfe.Produtos.Count - 1
-                Vfcp += AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorFCP, 2)
-                Lc_ValorIcmsUfDestino += AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFDestino, 2)
-                Lc_ValorIcmsRemetente += AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFRemetente, 2)
+                Vfcp += CDec(AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorFCP, 2).Replace(".", ","))
+                Lc_ValorIcmsUfDestino += CDec(AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFDestino, 2).Replace(".", ","))
+                Lc_ValorIcmsRemetente += CDec(AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFRemetente, 2).Replace(".", ","))
             Next
             Texto &= "<vFCPUFDest>" & AcertarNumero(Vfcp, 2).ToString.Replace(",", ".") & "</vFCPUFDest>"
             Texto &= "<vICMSUFDest>" & AcertarNumero(Lc_ValorIcmsUfDestino, 2).ToString.Replace(",", ".") & "</vICMSUFDest>"
@@ -1278,9 +1278,9 @@ Friend Class GerarXMLCTe
                 If .Produtos.Item(I).ICMS.BaseCalculoFCP > 0.0 Then
                     Texto &= "<vBCFCPSTRet>" & AcertarNumero(.Produtos.Item(I).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
                     '<pFCPSTRet>
-                    Texto &= "<pFCPSTRet>" & AcertarNumero(0.0, 2) & "</pFCPSTRet>"
+                    Texto &= "<pFCPSTRet>" & AcertarNumero(.Produtos.Item(I).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
                     '<vFCPSTRet>
-                    Texto &= "<vFCPSTRet>" & AcertarNumero(0.0, 2) & "</vFCPSTRet>"
+                    Texto &= "<vFCPSTRet>" & AcertarNumero(.Produtos.Item(I).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
 
                 End If
 
@@ -1566,12 +1566,12 @@ Friend Class GerarXMLCTe
 
                 Texto += "<vICMSSTRet>" & AcertarNumero(.Produtos.Item(i).ICMS.vICMSSTRet, 2) & "</vICMSSTRet>"
 
-                ' Same rule as CST 60: a positive BaseCalculoFCP adds the group, with rate and
-                ' value at 0.00.
+                ' Same rule as CST 60: a positive BaseCalculoFCP adds the group, with the item's
+                ' FCP rate and value.
                 If .Produtos.Item(i).ICMS.BaseCalculoFCP > 0.0 Then
                     Texto += "<vBCFCPSTRet>" & AcertarNumero(.Produtos.Item(i).ICMS.BaseCalculoFCP, 2) & "</vBCFCPSTRet>"
-                    Texto += "<pFCPSTRet>" & AcertarNumero(0.0, 2) & "</pFCPSTRet>"
-                    Texto += "<vFCPSTRet>" & AcertarNumero(0.0, 2) & "</vFCPSTRet>"
+                    Texto += "<pFCPSTRet>" & AcertarNumero(.Produtos.Item(i).ICMS.AliquotaFCP, 2) & "</pFCPSTRet>"
+                    Texto += "<vFCPSTRet>" & AcertarNumero(.Produtos.Item(i).ICMS.ValorFCP, 2) & "</vFCPSTRet>"
                 End If
                 Texto += "</ICMSSN500>"
             End With

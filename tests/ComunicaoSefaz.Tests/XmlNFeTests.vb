@@ -139,8 +139,9 @@ Public Class XmlNFeTests
         Assert.Equal("41", documento.SelectSingleNode("/n:NFe/n:infNFe/n:det[2]/n:imposto/n:ICMS/n:ICMS40/n:CST", ns)?.InnerText)
     End Sub
 
-    ' The Texto-built generators (GerarXML for NF-e, GerarXML_NFCe for NFC-e) are Friend: a group
-    ' method is run by name on a note holding the one item, and the text it appended is returned.
+    ' The Texto-built generators (GerarXML for NF-e, GerarXML_NFCe for NFC-e, GerarXMLCTe for CT-e) are
+    ' Friend: a group method is run by name on a note holding the one item, and the text it appended is
+    ' returned.
     Private Shared Function Grupo(classe As String, metodo As String, nota As Percistencia.NotaFiscal, ParamArray argumentos As Object()) As String
         Dim tipo = GetType(ContextoNFe).Assembly.GetType("ComunicaoSefaz." & classe)
         BancoLocal.Prepara()
@@ -152,7 +153,7 @@ Public Class XmlNFeTests
     End Function
 
     Private Shared Function NotaDeUmItem(icms As Percistencia.DadosICMS) As Percistencia.NotaFiscal
-        Return New Percistencia.NotaFiscal With {
+        Return New NotaFiscalCTE With {
             .TotaisNotaFiscal = New Percistencia.DadosTotalizacaoNota,
             .Produtos = New List(Of Percistencia.DadosProdutos) From {New Percistencia.DadosProdutos With {
                 .ICMS = icms, .ISS = New Percistencia.DadosISS, .PIS = New Percistencia.DadosPIS, .Cofins = New Percistencia.DadosCofins}}}
@@ -163,7 +164,7 @@ Public Class XmlNFeTests
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         Dim nota = NotaDeUmItem(New Percistencia.DadosICMS With {.CST = "60", .BaseCalculoFCP = 100D, .AliquotaFCP = 2D, .ValorFCP = 2D})
         nota.TotaisNotaFiscal.TotalFCPSTRetido = 2D
-        For Each classe In {"GerarXML", "GerarXML_NFCe"}
+        For Each classe In {"GerarXML", "GerarXML_NFCe", "GerarXMLCTe"}
             Assert.Contains("<vBCFCPSTRet>100.00</vBCFCPSTRet><pFCPSTRet>2.00</pFCPSTRet><vFCPSTRet>2.00</vFCPSTRet>", Grupo(classe, "Gera_CST_60", nota, CShort(0)))
         Next
         ' The note's total is the note's retained FCP, not a fixed zero.
@@ -180,7 +181,7 @@ Public Class XmlNFeTests
     Public Sub TotaisDoDifalSomamOsValoresDosItens()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
         Dim nota = NotaDeUmItem(New Percistencia.DadosICMS With {.ValorFCP = 12.34D, .ValorIcmsUFDestino = 33.33D, .ValorIcmsUFRemetente = 0.5D})
-        For Each classe In {"GerarXML", "GerarXML_NFCe"}
+        For Each classe In {"GerarXML", "GerarXML_NFCe", "GerarXMLCTe"}
             Assert.Equal("<vFCPUFDest>12.34</vFCPUFDest><vICMSUFDest>33.33</vICMSUFDest><vICMSUFRemet>0.50</vICMSUFRemet><vFCP>0</vFCP>", Grupo(classe, "Tota_ST_InsterEstadual", nota))
         Next
     End Sub
