@@ -302,16 +302,17 @@ Public Class ClienteFenroTroDapper
             lcSql = "Select * from alid005 order by cod"
             Dim lcResult As IEnumerable(Of Object)
             lcResult = Dapper.SqlMapper.Query(_conn, lcSql, Nothing, _transaction)
+            ' Columns are read by name without regard to case; Municipios' names hold spaces.
             For Each o In lcResult
-                r1.Cod = o.Cod.ToString()
+                r1.Cod = UtilNFe.GetValorString(o, "Cod")
                 ' Only the uppercase accented letters listed here are replaced. Lowercase
                 ' accents and Ç stay as they are.
-                r1.Nome = o.nome.ToString().Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
+                r1.Nome = UtilNFe.GetValorString(o, "nome").Replace("Ã", "A").Replace("Á", "A").Replace("Â", "A")
                 r1.Nome = r1.Nome.Replace("É", "E").Replace("Ê", "E")
                 r1.Nome = r1.Nome.Replace("Í", "I").Replace("Î", "I")
                 r1.Nome = r1.Nome.Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O")
                 r1.Nome = r1.Nome.Replace("Ú", "U").Replace("Û", "U")
-                r1.Estado = o.estado.ToString()
+                r1.Estado = UtilNFe.GetValorString(o, "estado")
                 lista.Add(r1)
             Next
             lcSql = "select * from Municipios order by Municipio"
@@ -330,7 +331,7 @@ Public Class ClienteFenroTroDapper
                 ' and by state (or a row with no state yet). The first alid005 row in cod order
                 ' that matches is the one updated.
                 For X As Integer = 0 To lista.Count - 1
-                    If Util.SemAcentos(lcNome).Equals(Util.SemAcentos(lista(X).Nome)) AndAlso (lista(X).Estado & "" = "" OrElse lista(X).Estado.ToUpper = o.UnidadeFederativa.ToString.ToUpper) Then
+                    If Util.SemAcentos(lcNome).Equals(Util.SemAcentos(lista(X).Nome)) AndAlso (lista(X).Estado & "" = "" OrElse lista(X).Estado.ToUpper = UtilNFe.GetValorString(o, "Unidade Federativa").ToUpper) Then
                         lcCod = lista(X).Cod.ToString
                         lcAchou = True
                         Exit For
@@ -341,16 +342,16 @@ Public Class ClienteFenroTroDapper
                 For X As Integer = 0 To Variaveis.Estados.Count - 1
                     ' When no state name matches, lcEstado1 and lcEstado2 stay empty. An empty
                     ' string is then written as CodigoIBGEEstado.
-                    If o.UnidadeFederativa.Equals(Variaveis.Estados(X).Nome.ToUpper) Then
-                        lcEstado1 = o.UnidadeFederativa.ToString
+                    If UtilNFe.GetValorString(o, "Unidade Federativa").Equals(Variaveis.Estados(X).Nome.ToUpper) Then
+                        lcEstado1 = UtilNFe.GetValorString(o, "Unidade Federativa")
                         lcEstado2 = Variaveis.Estados(X).Codigo
                         Exit For
                     End If
                 Next
                 If lcAchou Then
                     Dim lcParams2 As New DynamicParameters
-                    lcParams2.Add("@estado", o.UnidadeFederativa.ToString)
-                    lcParams2.Add("@codigoIBGE", o.CodigoDoMunicipio.ToString)
+                    lcParams2.Add("@estado", UtilNFe.GetValorString(o, "Unidade Federativa"))
+                    lcParams2.Add("@codigoIBGE", UtilNFe.GetValorString(o, "Codigo do Municipio"))
                     lcParams2.Add("@codigoUF", lcEstado2)
                     lcParams2.Add("@cod", lcCod)
                     lcSql = "Update alid005 set ESTADO=@estado, CodigoIBGEMunicipio=@codigoIBGE, CodigoIBGEEstado=@codigoUF Where cod=@cod"
@@ -360,8 +361,8 @@ Public Class ClienteFenroTroDapper
                     ' "0042" and 9999 + 1 gives "0000".
                     lcCod = Right("0000" & (CLng(lista(0).Cod) + 1).ToString, 4)
                     Dim lcParams2 As New DynamicParameters
-                    lcParams2.Add("@estado", o.UnidadeFederativa.ToString)
-                    lcParams2.Add("@codigoIBGE", o.CodigoDoMunicipio.ToString)
+                    lcParams2.Add("@estado", UtilNFe.GetValorString(o, "Unidade Federativa"))
+                    lcParams2.Add("@codigoIBGE", UtilNFe.GetValorString(o, "Codigo do Municipio"))
                     lcParams2.Add("@codigoUF", lcEstado2)
                     lcParams2.Add("@cod", lcCod)
                     lcParams2.Add("@nome", o.Municipio.ToString.Replace("'", "''"))
