@@ -295,6 +295,8 @@ Public Class ClienteFenroTroDapper
         Try
             Dim lista As New List(Of DadosCidade)
             Dim r1 As DadosCidade
+            ' The highest code read or inserted so far; a new city takes the next one.
+            Dim lcMaiorCod As Long
             Dim lcSql As String
             Cursor.Current = Cursors.WaitCursor
             ' Runs before Variaveis.Estados is read in the loop below.
@@ -313,6 +315,7 @@ Public Class ClienteFenroTroDapper
                 r1.Nome = r1.Nome.Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O")
                 r1.Nome = r1.Nome.Replace("Ú", "U").Replace("Û", "U")
                 r1.Estado = UtilNFe.GetValorString(o, "estado")
+                lcMaiorCod = Math.Max(lcMaiorCod, CLng(r1.Cod))
                 lista.Add(r1)
             Next
             lcSql = "select * from Municipios order by Municipio"
@@ -357,9 +360,10 @@ Public Class ClienteFenroTroDapper
                     lcSql = "Update alid005 set ESTADO=@estado, CodigoIBGEMunicipio=@codigoIBGE, CodigoIBGEEstado=@codigoUF Where cod=@cod"
                     Dapper.SqlMapper.Execute(_conn, lcSql, lcParams2, _transaction)
                 Else
-                    ' Pads to four digits and keeps only the last four, e.g. 41 + 1 gives
-                    ' "0042" and 9999 + 1 gives "0000".
-                    lcCod = Right("0000" & (CLng(lista(0).Cod) + 1).ToString, 4)
+                    ' The highest code so far plus one, padded to four digits and kept to the
+                    ' last four, e.g. 41 + 1 gives "0042" and 9999 + 1 gives "0000".
+                    lcMaiorCod += 1
+                    lcCod = Right("0000" & lcMaiorCod.ToString, 4)
                     Dim lcParams2 As New DynamicParameters
                     lcParams2.Add("@estado", UtilNFe.GetValorString(o, "Unidade Federativa"))
                     lcParams2.Add("@codigoIBGE", UtilNFe.GetValorString(o, "Codigo do Municipio"))
@@ -549,7 +553,7 @@ Public Class ClienteFenroTroDapper
             Dim lcProximo As Integer
             lcResult = Dapper.SqlMapper.QueryFirstOrDefault(_conn, lcSql, Nothing, _transaction)
             If lcResult IsNot Nothing Then
-                lcProximo = CInt(lcResult.Cod) + 1
+                lcProximo = CInt(lcResult.cod) + 1
             Else
                 lcProximo = 1
             End If

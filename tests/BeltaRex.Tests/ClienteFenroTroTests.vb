@@ -58,4 +58,36 @@ Public Class ClienteFenroTroTests
         End Using
     End Sub
 
+    ''' <summary>Two municipalities missing from alid005 get two new city codes, each above every code there,
+    ''' and a city added after them the next one (the run's message box answered by a timer; all of it rolled back).</summary>
+    <Fact>
+    Public Sub AcertarCidadesDaCodigosNovosDistintos()
+        BancoLocal.Prepara("FENROTRO")
+        Using Cn As New MySqlConnection(BancoLocal.Conexao), Guarda As New Timer With {.Interval = 200}
+            Cn.Open()
+            Dim Tr = Cn.BeginTransaction()
+            Dim Executa = Function(Sql As String) As Object
+                              Using Cmd As New MySqlCommand(Sql, Cn, Tr)
+                                  Return Cmd.ExecuteScalar()
+                              End Using
+                          End Function
+            AddHandler Guarda.Tick, Sub()
+                                        For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.GetType().Name.Contains("MessageBox")).ToList()
+                                            Caixa.DialogResult = DialogResult.OK
+                                        Next
+                                    End Sub
+            Try
+                Executa("insert into Municipios (Municipio, `Unidade Federativa`, `Codigo do Municipio`) values ('CIDADE TESTE UM','MG','3100001'), ('CIDADE TESTE DOIS','MG','3100002')")
+                Dim Maior = CLng(Executa("select max(cod) from alid005"))
+                Guarda.Start()
+                Call New ClienteFenroTroDapper(Cn, Tr).AcertaTbCidade_Selvinix()
+                Guarda.Stop()
+                Assert.Equal((Maior + 1) & "," & (Maior + 2), CStr(Executa("select group_concat(cod order by cod) from alid005 where nome like 'CIDADE TESTE %'")))
+                Assert.Equal(CStr(Maior + 3), New ClienteFenroTroDapper(Cn, Tr).IncluirCidade(New Percistencia.Cidade With {.Nome = "CIDADE TESTE TRES", .Estado = "MG", .IBGECidade = "3100003", .IBGEEstado = "31"}))
+            Finally
+                Tr.Rollback()
+            End Try
+        End Using
+    End Sub
+
 End Class
