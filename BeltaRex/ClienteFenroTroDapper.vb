@@ -369,7 +369,7 @@ Public Class ClienteFenroTroDapper
                     lcParams2.Add("@codigoIBGE", UtilNFe.GetValorString(o, "Codigo do Municipio"))
                     lcParams2.Add("@codigoUF", lcEstado2)
                     lcParams2.Add("@cod", lcCod)
-                    lcParams2.Add("@nome", o.Municipio.ToString.Replace("'", "''"))
+                    lcParams2.Add("@nome", o.Municipio.ToString)
                     lcSql = "Insert into alid005 (Estado,CodigoIBGEMunicipio,CodigoIBGEEstado,cod,Nome) values(@estado,@codigoIBGE,@codigoUF,@cod,@nome)"
                     Dapper.SqlMapper.Execute(_conn, lcSql, lcParams2, _transaction)
                     r1.Cod = lcCod
@@ -559,7 +559,7 @@ Public Class ClienteFenroTroDapper
             End If
             Dim lcParams As New DynamicParameters
             lcParams.Add("@cod", lcProximo)
-            lcParams.Add("@nome", cidade.Nome.Replace("'", "''"))
+            lcParams.Add("@nome", cidade.Nome)
             lcParams.Add("@estado", cidade.Estado)
             lcParams.Add("@ibgecidade", cidade.IBGECidade)
             lcParams.Add("@ibgeestado", cidade.IBGEEstado)

@@ -59,7 +59,7 @@ Public Class ClienteFenroTroTests
     End Sub
 
     ''' <summary>Two municipalities missing from alid005 get two new city codes, each above every code there,
-    ''' and a city added after them the next one (the run's message box answered by a timer; all of it rolled back).</summary>
+    ''' and a city added after them the next one, each with its name as given (the run's message box answered by a timer; all of it rolled back).</summary>
     <Fact>
     Public Sub AcertarCidadesDaCodigosNovosDistintos()
         BancoLocal.Prepara("FENROTRO")
@@ -77,13 +77,14 @@ Public Class ClienteFenroTroTests
                                         Next
                                     End Sub
             Try
-                Executa("insert into Municipios (Municipio, `Unidade Federativa`, `Codigo do Municipio`) values ('CIDADE TESTE UM','MG','3100001'), ('CIDADE TESTE DOIS','MG','3100002')")
+                Executa("insert into Municipios (Municipio, `Unidade Federativa`, `Codigo do Municipio`) values ('CIDADE TESTE D''OESTE','MG','3100001'), ('CIDADE TESTE DOIS','MG','3100002')")
                 Dim Maior = CLng(Executa("select max(cod) from alid005"))
                 Guarda.Start()
                 Call New ClienteFenroTroDapper(Cn, Tr).AcertaTbCidade_Selvinix()
                 Guarda.Stop()
-                Assert.Equal((Maior + 1) & "," & (Maior + 2), CStr(Executa("select group_concat(cod order by cod) from alid005 where nome like 'CIDADE TESTE %'")))
-                Assert.Equal(CStr(Maior + 3), New ClienteFenroTroDapper(Cn, Tr).IncluirCidade(New Percistencia.Cidade With {.Nome = "CIDADE TESTE TRES", .Estado = "MG", .IBGECidade = "3100003", .IBGEEstado = "31"}))
+                Assert.Equal(CStr(Maior + 3), New ClienteFenroTroDapper(Cn, Tr).IncluirCidade(New Percistencia.Cidade With {.Nome = "CIDADE TESTE D'AGUA", .Estado = "MG", .IBGECidade = "3100003", .IBGEEstado = "31"}))
+                Assert.Equal($"{Maior + 1} CIDADE TESTE D'OESTE,{Maior + 2} CIDADE TESTE DOIS,{Maior + 3} CIDADE TESTE D'AGUA",
+                             CStr(Executa("select group_concat(cod, ' ', nome order by cod) from alid005 where nome like 'CIDADE TESTE %'")))
             Finally
                 Tr.Rollback()
             End Try
