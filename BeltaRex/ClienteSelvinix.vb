@@ -57,6 +57,8 @@ Partial Public Class ClienteSelvinix
 
         Try
             Dim lsCidade As New List(Of DadosCidade)
+            ' The highest code read or inserted so far; a new city takes the next one.
+            Dim MaiorCodigo As Long = 0
             Dim str As String = ""
             Windows.Forms.Cursor.Current = Cursors.WaitCursor
 
@@ -80,6 +82,7 @@ Partial Public Class ClienteSelvinix
                         dt.Nome = dt.Nome.ToString.Replace("Õ", "O").Replace("Ó", "O").Replace("Ô", "O")
                         dt.Nome = dt.Nome.ToString.Replace("Ú", "U").Replace("Û", "U")
                         dt.Estado = DsCidade.Tables(0).Rows(x)("estado").ToString()
+                        MaiorCodigo = Math.Max(MaiorCodigo, CLng(dt.Cod))
                         lsCidade.Add(dt)
 
                     Next
@@ -118,10 +121,10 @@ Partial Public Class ClienteSelvinix
                             str = "Update alid005 set ESTADO='" + DrMunicipios.Tables(0).Rows(I)("Unidade Federativa").ToString() + "',CodigoIBGEMunicipio='" +
                         DrMunicipios.Tables(0).Rows(I)("Codigo do Municipio").ToString() + "',CodigoIBGEEstado='" + codIbgeEstado + "' Where cod='" + Codigo + "'"
                         Else
-                            ' The new code is the first list entry's code plus one, padded to four
-                            ' digits: "0041" gives 42 and then "0042". If alid005 starts empty,
-                            ' Item(0) throws and the catch ends the whole run.
-                            Dim NovoCodigo = Right("0000" & (CLng(lsCidade.Item(0).Cod) + 1), 4)
+                            ' The new code is the highest code so far plus one, padded to four
+                            ' digits: "0041" gives 42 and then "0042".
+                            MaiorCodigo += 1
+                            Dim NovoCodigo = Right("0000" & MaiorCodigo, 4)
                             str = "Insert into alid005 (Estado,CodigoIBGEMunicipio,CodigoIBGEEstado,cod,Nome) values('" + DrMunicipios.Tables(0).Rows(I)("Unidade Federativa").ToString() +
                             "','" + DrMunicipios.Tables(0).Rows(I)("Codigo do Municipio").ToString() + "','" +
                             codIbgeEstado + "','" + NovoCodigo + "','" + DrMunicipios.Tables(0).Rows(I)("Municipio").ToString().Replace("'", "''") + "')"
