@@ -489,7 +489,7 @@ Public Class ProdutoAutoPecasDapper
     ''' logged to the product's file.
     ''' </summary>
     Private Function BaixaEstoque(Dadosnota As Percistencia.NotaFiscal, Quantidade As Decimal, CodProduto As Long, ValorUnitario As Decimal, Unidade As String, NumeroPedido As String, Item As Integer, CodigoAutoItem As Integer) As Boolean
-        Dim successo As Boolean = True
+        Dim successo As Boolean = False
         Try
             Dim EstoqueAtual As Decimal = 0
             Dim NovoEstoque As Decimal
@@ -535,8 +535,8 @@ Public Class ProdutoAutoPecasDapper
                 EscreveLogBaixa(CodigoManual, Quantidade, EstoqueAtual, NovoEstoque, Dadosnota.NumeroNota, "S - NFe")
             Else
                 EscreveLogGeral(CodigoManual, "Falha Buscando o Produto")
+                successo = True
             End If
-            successo = True
         Catch ex As Exception
             Erro = ex.Message
         End Try
@@ -585,9 +585,9 @@ Public Class ProdutoAutoPecasDapper
                 EscreveLogBaixa(CodigoManual, Quantidade, EstoqueAtual, NovoEstoque, Dadosnota.NumeroNota, "S - NFe")
             Else
                 EscreveLogGeral(CodigoManual, "Falha Buscando o Produto")
+                successo = True
             End If
 
-            successo = True
         Catch ex As Exception
             Erro = ex.Message
         End Try
@@ -686,9 +686,9 @@ Public Class ProdutoAutoPecasDapper
                 EscreveLogBaixa(CodigoManual, Quantidade, EstoqueAtual, NovoEstoque, Dadosnota.NumeroNota, "S - NFe")
             Else
                 EscreveLogGeral(CodigoManual, "Falha Buscando o Produto")
+                successo = True
             End If
 
-            successo = True
         Catch ex As Exception
             Erro = ex.Message
         End Try
