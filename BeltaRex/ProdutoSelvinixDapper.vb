@@ -1074,18 +1074,18 @@ Public Class ProdutoSelvinixDapper
                     ianterior = dadosProduto.QuantEstoque
                 End If
 
-                If IsNumeric(dadosProduto.Santa2.ToString()) Then
-                    Santa2 = dadosProduto.Santa2.ToString()
+                If IsNumeric(dadosProduto.santa2.ToString()) Then
+                    Santa2 = dadosProduto.santa2.ToString()
                 End If
 
                 ' Santa1 and California keep their stock. isant1 is kept apart from Santa1, which
                 ' only picks the history column below.
-                If IsNumeric(dadosProduto.Santa1.ToString()) Then
-                    isant1 = dadosProduto.Santa1
+                If IsNumeric(dadosProduto.santa1.ToString()) Then
+                    isant1 = dadosProduto.santa1
                 End If
 
-                If IsNumeric(dadosProduto.California.ToString()) Then
-                    cali = dadosProduto.California
+                If IsNumeric(dadosProduto.california.ToString()) Then
+                    cali = dadosProduto.california
                 End If
 
                 Nome = dadosProduto.nome
