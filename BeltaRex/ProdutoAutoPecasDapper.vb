@@ -1274,6 +1274,17 @@ Public Class ProdutoAutoPecasDapper
                         ItemCopia.AliquotaInternaOrigem = preencher(itens).AliquotaInternaOrigem
                         ItemCopia.ValorIcmsDesoneracao = preencher(itens).ValorIcmsDesoneracao
                         ItemCopia.MotivoDesoneracao = preencher(itens).MotivoDesoneracao
+                        ItemCopia.PercentualReducaoBaseCalculo = preencher(itens).PercentualReducaoBaseCalculo
+                        ItemCopia.SituacaoTributariaIPI = preencher(itens).SituacaoTributariaIPI
+                        ItemCopia.ClasseEnquadramentoIPI = preencher(itens).ClasseEnquadramentoIPI
+                        ItemCopia.CodigoEnquadramentoIPI = preencher(itens).CodigoEnquadramentoIPI
+                        ItemCopia.CNPJProdutorIPI = preencher(itens).CNPJProdutorIPI
+                        ItemCopia.CodigoSeloControloIPI = preencher(itens).CodigoSeloControloIPI
+                        ItemCopia.QuantidadeSeloControle = preencher(itens).QuantidadeSeloControle
+                        ItemCopia.TipoCalculoIPI = preencher(itens).TipoCalculoIPI
+                        ItemCopia.AliquotaIPI = preencher(itens).AliquotaIPI
+                        ItemCopia.ValorPorUnidade = preencher(itens).ValorPorUnidade
+                        ItemCopia.Padrao = preencher(itens).Padrao
 
                         ' An existing rule on the target with the same state, Origem and CFOP is
                         ' updated rather than duplicated. Running the copy again therefore

@@ -294,10 +294,10 @@ Public Class produtoFenravanDapper
                 icms.Codigo = row.Codigo
                 icms.AliquotaICMS = row.AliquotaIcms
                 icms.AliquotaIcmsSubstituicao = row.AliquotaIcmsSubstituicao
-                icms.CFOP = row.cfop.ToString
+                icms.CFOP = row.CFOP.ToString
                 icms.CodigoProduto = row.CodigoProduto
                 icms.CST = row.TipoTributacao.ToString
-                icms.Origem = row.origem.ToString
+                icms.Origem = row.Origem.ToString
                 icms.PercentualMargemvalorAgregadoIcmsSubstituicao = row.PercentualMargemvalorAgregadoIcmsSubstituicao
                 icms.PercentualReducaoBaseCalculo = row.PercentualReducaoBaseCalculo
                 icms.PercentualReducaoBaseCalculoSubstituicao = row.PercentualReducaoBaseCalculoSubstituicao
@@ -305,12 +305,12 @@ Public Class produtoFenravanDapper
                 icms.InformacaoComplementar = row.InformacaoComplementar.ToString
                 icms.AliquotaIcmsConsumidor = row.AliquotaIcmsConsumidor.ToString
                 icms.AliquotaConfins = row.AliquotaConfins.ToString
-                icms.AliquotaConfinsSt = row.AliquotaConfinsst.ToString
-                icms.AliquotaPis = row.Aliquotapis.ToString
+                icms.AliquotaConfinsSt = row.AliquotaConfinsST.ToString
+                icms.AliquotaPis = row.AliquotaPIs.ToString
                 icms.AliquotaPisST = row.AliquotaPisST.ToString
                 icms.SituacaoTributariaPIS = row.SituacaoTributariaPIS.ToString
                 icms.SituacaoTributariaConfins = row.SituacaoTributariaConfins.ToString
-                icms.OrigemProduto = row.origemproduto.ToString
+                icms.OrigemProduto = row.origemProduto.ToString
                 icms.SituacaoTributariaIPI = row.SituacaoTributariaIPI.ToString
                 icms.ClasseEnquadramentoIPI = row.ClasseEnquadramentoIPI.ToString
                 icms.CodigoEnquadramentoIPI = row.CodigoEnquadramentoIPI.ToString
@@ -524,6 +524,7 @@ Public Class produtoFenravanDapper
                         NewIcmsProduto.ValorPorUnidade = ListIcms(loja).ValorPorUnidade
                         NewIcmsProduto.Padrao = ListIcms(loja).Padrao
                         NewIcmsProduto.ModalidadeBcST = ListIcms(loja).ModalidadeBcST
+                        NewIcmsProduto.ModalidadeST = ListIcms(loja).ModalidadeST
                         NewIcmsProduto.OrigemProduto = ListIcms(loja).OrigemProduto
 
                         Dim ExisteIcms As List(Of IcmsProduto) = IcmsProduto(Produtos(i).Codigo, ListIcms(loja).Estado, , ListIcms(loja).Origem, ListIcms(loja).CFOP, "")
@@ -1060,11 +1061,11 @@ Public Class produtoFenravanDapper
                     ' A blank unit is shown as "UN", which also feeds Embalagem below.
                     If Novo.Unidade.Length = 0 Then Novo.Unidade = "UN"
                     Novo.Embalagem = Novo.Unidade & " C/ " & CStr(Novo.Com)
-                    Novo.ClassificacaoFiscal = row.classificacaofiscal.ToString
+                    Novo.ClassificacaoFiscal = row.ClassificacaoFiscal.ToString
                     Novo.Base = ""
                     Novo.Prefixo = ""
                     Novo.Sufixo = ""
-                    Novo.CEST = row.CEST.ToString
+                    Novo.CEST = If(row.CEST, "").ToString
                     Novo.Barra = ""
                     ' A DBNull value stores 0 for each of these four ST fields.
                     If Not IsDBNull(row.vBCSTRet) Then
@@ -1087,9 +1088,9 @@ Public Class produtoFenravanDapper
                     Else
                         Novo.vICMSSTRet = 0
                     End If
-                    Novo.CodANP = If(row.CodANP.ToString, "")
-                    Novo.DescricaoANP = If(row.DescricaoANP.ToString, "")
-                    Novo.UFANP = If(row.UFANP.ToString, "")
+                    Novo.CodANP = If(row.CodANP, "").ToString
+                    Novo.DescricaoANP = If(row.DescricaoANP, "").ToString
+                    Novo.UFANP = If(row.UFANP, "").ToString
                     Novo.Custo_NFentrada = 0
                     If IsNumeric(row.CBS.ToString) Then
                         Novo.CBS = row.CBS

@@ -39,4 +39,37 @@ Public Class ProdutosTests
         End Using
     End Sub
 
+    ''' <summary>A tax rule copied to another product keeps its ST modality.</summary>
+    <Fact>
+    Public Sub ReplicarRegraFenravanCopiaAModalidadeST()
+        BancoLocal.Prepara("FENRAVAN")
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Using Tr = Cn.BeginTransaction()
+                Dim Executa = Function(Sql As String) As Long
+                                  Using Cmd As New MySqlCommand(Sql, Cn, Tr)
+                                      Cmd.ExecuteNonQuery()
+                                      Return Cmd.LastInsertedId
+                                  End Using
+                              End Function
+                ' The products as the invoice window adds them (produtoFenravan.IncluirProduto),
+                ' the rule as Grava_Icms_Produto saves it.
+                Dim Origem = Executa("insert into tblmercadoria (Descricao, CodFabricante, Unidade, ClassificacaoFiscal, cCLASStRIB, CSTIbsCbs) values ('Parafuso', 'PR1', 'UN', '73181500', '', '')")
+                Dim Destino = Executa("insert into tblmercadoria (Descricao, CodFabricante, Unidade, ClassificacaoFiscal, cCLASStRIB, CSTIbsCbs) values ('Porca', 'PR2', 'UN', '73181600', '', '')")
+                Dim Regra = Executa("insert into produtoimposto (CodigoProduto, Origem, TipoTributacao, Estado, CFOP, InformacaoComplementar, SituacaoTributariaPIS, SituacaoTributariaConfins, " &
+                                    "SituacaoTributariaIPI, ClasseEnquadramentoIPI, CodigoEnquadramentoIPI, CNPJProdutorIPI, CodigoSeloControloIPI, TipoCalculoIPI, origemProduto, ModalidadeBcST, ModalidadeST, " &
+                                    "DescricaoCFOP, MotivoDesoneracao) values (" & Origem & ", 'Saida', '10', 'ZZ', '5405', '', '01', '01', '', '', '', '', '', '', '0', '4', '5', '', '')")
+                Try
+                    Assert.True(New produtoFenravanDapper(Cn, Tr).Replica_Icms(Origem, Regra))
+                    Using Cmd As New MySqlCommand("select ModalidadeST from produtoimposto where CodigoProduto = @destino and Estado = 'ZZ'", Cn, Tr)
+                        Cmd.Parameters.AddWithValue("@destino", Destino)
+                        Assert.Equal("5", Cmd.ExecuteScalar().ToString)
+                    End Using
+                Finally
+                    Tr.Rollback()
+                End Try
+            End Using
+        End Using
+    End Sub
+
 End Class
