@@ -393,7 +393,7 @@ Public Class ProdutoAutoPecasDapper
             Dim p As Produto = _conn.QueryFirstOrDefault(Of Produto)(sqlSelect, New With {.Codigo = CodigoProduto}, _trans)
 
             If p IsNot Nothing Then
-                If CDec(p.Estoque.ToString) = QuantidadeQueDeveEstar Then
+                If CDec(p.QuantEstoque.ToString) = QuantidadeQueDeveEstar Then
                     ret = True
                 End If
             End If
@@ -512,8 +512,8 @@ Public Class ProdutoAutoPecasDapper
                 ' and a ledger row with Anterior 10 and Saldo 7.
                 EstoqueAtual = BuscaSaldoAnteriorFicha(CodProduto, DataMov, encontrou)
                 If encontrou = False Then
-                    If IsNumeric(p.Estoque.ToString) Then
-                        EstoqueAtual = CDec(p.Estoque.ToString)
+                    If IsNumeric(p.QuantEstoque.ToString) Then
+                        EstoqueAtual = CDec(p.QuantEstoque.ToString)
                     Else
                         EstoqueAtual = 0
                     End If
@@ -565,8 +565,8 @@ Public Class ProdutoAutoPecasDapper
                 Dim dataMov As Date
                 EstoqueAtual = BuscaSaldoAnteriorFicha(CodProduto, dataMov, encontrou)
                 If encontrou = False Then
-                    If IsNumeric(p.Estoque.ToString) Then
-                        EstoqueAtual = CDec(p.Estoque.ToString)
+                    If IsNumeric(p.QuantEstoque.ToString) Then
+                        EstoqueAtual = CDec(p.QuantEstoque.ToString)
                     Else
                         EstoqueAtual = 0
                     End If
@@ -617,8 +617,8 @@ Public Class ProdutoAutoPecasDapper
                 Dim dataMov As Date
                 EstoqueAtual = BuscaSaldoAnteriorFicha(CodProduto, dataMov, encontrou)
                 If encontrou = False Then
-                    If IsNumeric(p.Estoque.ToString) Then
-                        EstoqueAtual = CDec(p.Estoque.ToString)
+                    If IsNumeric(p.QuantEstoque.ToString) Then
+                        EstoqueAtual = CDec(p.QuantEstoque.ToString)
                     Else
                         EstoqueAtual = 0
                     End If
@@ -669,8 +669,8 @@ Public Class ProdutoAutoPecasDapper
                 Dim DataMov As Date
                 EstoqueAtual = BuscaSaldoAnteriorFicha(CodProduto, DataMov, encontrou)
                 If encontrou = False Then
-                    If IsNumeric(p.Estoque.ToString) Then
-                        EstoqueAtual = CDec(p.Estoque.ToString)
+                    If IsNumeric(p.QuantEstoque.ToString) Then
+                        EstoqueAtual = CDec(p.QuantEstoque.ToString)
                     Else
                         EstoqueAtual = 0
                     End If
@@ -712,7 +712,7 @@ Public Class ProdutoAutoPecasDapper
                     Produto.Codigo = CLng(ln)
                     Produto.Nome = ifor.Nome.ToString
                     Produto.CodigoManual = ifor.CodigoManual.ToString
-                    Dim e1 As String = ifor.Estoque.ToString
+                    Dim e1 As String = ifor.QuantEstoque.ToString
                     ' Assigning the number 0 to a String stores "0", so the CSng below always gets
                     ' numeric text.
                     If e1.Length = 0 Then
@@ -1347,8 +1347,8 @@ Public Class ProdutoAutoPecasDapper
             If p IsNot Nothing Then
                 ' Unlike BaixaEstoque and the other regular-ledger methods, this path starts from
                 ' QuantEstoque on the product row and never reads the last ledger Saldo.
-                If IsNumeric(p.Estoque) Then
-                    EstoqueAtual = p.Estoque
+                If IsNumeric(p.QuantEstoque) Then
+                    EstoqueAtual = p.QuantEstoque
                 Else
                     EstoqueAtual = 0
                 End If
@@ -1511,7 +1511,7 @@ Public Class ProdutoAutoPecasDapper
             Dim p As Produto = _conn.QueryFirstOrDefault(Of Produto)(sqlSelect, New With {.Codigo = Codigo}, _trans)
 
             If p IsNot Nothing Then
-                estoque = p.Estoque
+                estoque = p.QuantEstoque
             End If
         Catch ex As Exception
             Erro = ex.Message
@@ -1531,7 +1531,7 @@ Public Class ProdutoAutoPecasDapper
             Dim p As Produto = _conn.QueryFirstOrDefault(Of Produto)(sqlSelect, New With {.Codigo = Codigo_Produto}, _trans)
 
             If p IsNot Nothing Then
-                EstoqueAtual = p.Estoque
+                EstoqueAtual = p.QuantEstoque
                 CodigoManual = p.CodigoManual
             End If
 
@@ -1666,7 +1666,7 @@ Public Class ProdutoAutoPecasDapper
             Dim p As Produto = _conn.QueryFirstOrDefault(Of Produto)(sqlSelect, New With {.Codigo = Codigo_Produto}, _trans)
 
             If p IsNot Nothing Then
-                EstoqueAtual = p.Estoque
+                EstoqueAtual = p.QuantEstoque
                 CodigoManual = p.CodigoManual
             End If
 

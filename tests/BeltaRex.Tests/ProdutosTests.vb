@@ -11,6 +11,35 @@ Imports BeltaRex
 ''' </summary>
 Public Class ProdutosTests
 
+    ''' <summary>
+    ''' A sale of 3 takes the product from its 10 in stock to 7, when the product has no ledger
+    ''' entry yet.
+    ''' </summary>
+    <Fact>
+    Public Sub VendaAutoPecasBaixaDoEstoqueDoProduto()
+        BancoLocal.Prepara("AUTOPECAS")
+        Using Cn As New SqlConnection("Server=127.0.0.1;Database=nfe;User Id=nfe;Password=nfe;MultipleActiveResultSets=True")
+            Cn.Open()
+            Using Tr = Cn.BeginTransaction()
+                Dim Executa = Function(Sql As String, Codigo As Long) As Object
+                                  Using Cmd As New SqlCommand(Sql, Cn, Tr)
+                                      Cmd.Parameters.AddWithValue("@cod", Codigo)
+                                      Return Cmd.ExecuteScalar()
+                                  End Using
+                              End Function
+                Dim Produto = CLng(Executa("insert into Alid009 (NOME, codigopesquisa, QuantEstoque) values ('Pastilha de freio', 'PF1', 10); select LAST_INSERT_ID()", 0))
+                Try
+                    Dim Nota As New Percistencia.NotaFiscal With {.NumeroNota = "901", .NomeCliente = "Cliente", .NomeVendedor = "Vendedor"}
+                    Dim Itens As New List(Of NotaFiscalDados) From {New NotaFiscalDados With {.CodProduto = Produto, .Quantidade = 3, .ValorUnitario = 10, .Item = 1, .Unidade = "UN"}}
+                    Assert.True(New ProdutoAutoPecasDapper(Cn, Tr).Baixa_Estoque(Nota, Itens))
+                    Assert.Equal(7.0, CDbl(Executa("select QuantEstoque from Alid009 where Codigo = @cod", Produto)))
+                Finally
+                    Tr.Rollback()
+                End Try
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>A received quantity goes to santa2; santa1 and california keep their stock.</summary>
     <Fact>
     Public Sub EntradaSelvinixMantemSanta1ECalifornia()
