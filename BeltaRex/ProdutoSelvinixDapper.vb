@@ -843,10 +843,10 @@ Public Class ProdutoSelvinixDapper
 
             If dadosProduto IsNot Nothing Then
                 ianterior = If(IsNumeric(dadosProduto.QuantEstoque.ToString()), dadosProduto.QuantEstoque, 0)
-                Santa1 = If(IsNumeric(dadosProduto.Santa1.ToString()), dadosProduto.Santa1, 0)
+                Santa1 = If(IsNumeric(dadosProduto.santa1.ToString()), dadosProduto.santa1, 0)
                 Santa2 = If(IsNumeric(dadosProduto.santa2.ToString()), dadosProduto.santa2.ToString(), "0")
-                cali = If(IsNumeric(dadosProduto.California.ToString()), dadosProduto.California, 0)
-                Nome = dadosProduto.NOME
+                cali = If(IsNumeric(dadosProduto.california.ToString()), dadosProduto.california, 0)
+                Nome = dadosProduto.nome
             End If
 
             ' Obter histórico para o NF específico
@@ -861,7 +861,7 @@ Public Class ProdutoSelvinixDapper
                 saida = If(IsNumeric(produto_hs.santa.ToString()), produto_hs.santa, 0)
                 saida2 = If(IsNumeric(produto_hs.santa2.ToString()), produto_hs.santa2, 0)
                 saidaCali = If(IsNumeric(produto_hs.california.ToString()), produto_hs.california, 0)
-                Unid = produto_hs.Unidade.ToString()
+                Unid = produto_hs.unidade.ToString()
                 ClienteFornecedor = produto_hs.ClienteForn.ToString()
             Else
                 ' With no matching sale row, the whole quantity to reverse is added back to
