@@ -1168,7 +1168,7 @@ Public Class ProdutoSelvinixDapper
             Dim sql As String = "SELECT * FROM NCM WHERE Ncm = @ncm"
             Dim Item As Object = _conn.QueryFirstOrDefault(Of Object)(sql, New With {.ncm = Ncm2}, _trans)
             If Item IsNot Nothing Then
-                Descricao = Item.Descricao.ToString()
+                Descricao = Item.descricao.ToString()
                 CEST = Item.CEST.ToString()
             Else
                 ' CEST is left as the caller passed it when the NCM is not found.

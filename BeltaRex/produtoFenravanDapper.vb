@@ -955,7 +955,7 @@ Public Class produtoFenravanDapper
             Dim Sql As String = "SELECT * FROM NCM WHERE Ncm = @ncm"
             Dim ncm_ As Object = _conn.QueryFirstOrDefault(Of Object)(Sql, New With {.NCM = Limpo}, _trans)
             If ncm_ IsNot Nothing Then
-                Descricao = ncm_.Descricao.ToString
+                Descricao = ncm_.descricao.ToString
                 CEST = ncm_.CEST.ToString
             Else
                 Descricao = "NCM não encontrado no cadastro."

@@ -100,6 +100,29 @@ Public Class ProdutosTests
         End Using
     End Sub
 
+    ''' <summary>The NCM lookup of FENRAVAN and SELVINIX gives the code's description and CEST.</summary>
+    <Fact>
+    Public Sub NcmFenravanESelvinixTrazemDescricaoECest()
+        BancoLocal.Prepara("FENRAVAN")
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Using Tr = Cn.BeginTransaction()
+                Using Cmd As New MySqlCommand("insert into ncm (Ncm, descricao, CEST) values ('99887766', 'Parafusos do teste', '0100100')", Cn, Tr)
+                    Cmd.ExecuteNonQuery()
+                End Using
+                Try
+                    For Each Dao As IProduto In {New produtoFenravanDapper(Cn, Tr), New ProdutoSelvinixDapper(Cn, Tr)}
+                        Dim Descricao As String = "", Cest As String = ""
+                        Dao.RecuperaInformacaoNCM("9988.77.66", Descricao, Cest)
+                        Assert.Equal({"Parafusos do teste", "0100100"}, {Descricao, Cest})
+                    Next
+                Finally
+                    Tr.Rollback()
+                End Try
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>A tax rule copied to another product keeps its ST modality.</summary>
     <Fact>
     Public Sub ReplicarRegraFenravanCopiaAModalidadeST()
