@@ -889,8 +889,7 @@ Public Class produtoFenravan
     Public Function Replica_Icms(ByVal Codigo_Produto As Long, ByVal CodigoTributo As Long) As Boolean Implements IProduto.Replica_Icms
         Dim Lista_Produto As List(Of Produto) = Me.Pesquisaprodutos_Todos(True)
 
-        ' One instance is reused for every save. Fields not assigned below, such as
-        ' ModalidadeST, keep the values this new instance starts with.
+        ' One instance is reused for every save; the fields below are set again for each rule.
         Dim ProdutoICMS As New IcmsProduto
         Dim Retorno As Boolean = False
         Try
@@ -941,6 +940,7 @@ Public Class produtoFenravan
                         ProdutoICMS.ValorPorUnidade = TribImposto(item).ValorPorUnidade
                         ProdutoICMS.Padrao = TribImposto(item).Padrao
                         ProdutoICMS.ModalidadeBcST = TribImposto(item).ModalidadeBcST
+                        ProdutoICMS.ModalidadeST = TribImposto(item).ModalidadeST
                         ProdutoICMS.OrigemProduto = TribImposto(item).OrigemProduto
 
                         ' Looks up the target product's rule by Estado, Origem and CFOP. Codigo 0

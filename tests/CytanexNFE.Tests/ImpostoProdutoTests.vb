@@ -86,8 +86,8 @@ Public Class ImpostoProdutoTests
     End Sub
 
     ''' <summary>
-    ''' Replicar (CmdReplica): the selected rule of one product, with its product origin, base reduction and
-    ''' IPI CST, copied to another product as the window hands it on (the product's code and the rule's code).
+    ''' Replicar (CmdReplica): the selected rule of one product, with its product origin, base reduction,
+    ''' IPI CST and ST modality, copied to another product as the window hands it on (the product's code and the rule's code).
     ''' </summary>
     <Fact>
     Public Sub RegraReplicadaChegaAoOutroProdutoComOrigemReducaoEIpi()
@@ -116,9 +116,9 @@ Public Class ImpostoProdutoTests
             End Using
             ' The rule as the window saves it (CmdLancar): the origin combo's text up to its first comma.
             Using Comando As New MySqlCommand("INSERT INTO produtoimposto (CodigoProduto, Origem, TipoTributacao, AliquotaIcms, PercentualReducaoBaseCalculo, Estado, CFOP, " &
-                                              "InformacaoComplementar, SituacaoTributariaPIS, SituacaoTributariaConfins, SituacaoTributariaIPI, origemProduto, ModalidadeBcST, DescricaoCFOP) " &
+                                              "InformacaoComplementar, SituacaoTributariaPIS, SituacaoTributariaConfins, SituacaoTributariaIPI, origemProduto, ModalidadeBcST, ModalidadeST, DescricaoCFOP) " &
                                               "VALUES (@Produto, 'Saida', 'ICMS 20 - Com redução de base de cálculo', 18, 33.33, 'MG', '5102', @Marca, " &
-                                              "'01 - Operação Tributável', '01 - Operação Tributável', 'IPI 50 - Saída Tributada', '2 - Estrangeira - Adquirida no mercado interno', '3', '')", Conexao)
+                                              "'01 - Operação Tributável', '01 - Operação Tributável', 'IPI 50 - Saída Tributada', '2 - Estrangeira - Adquirida no mercado interno', '3', '4', '')", Conexao)
                 Comando.Parameters.AddWithValue("@Produto", Origem)
                 Comando.Parameters.AddWithValue("@Marca", Marca)
                 Comando.ExecuteNonQuery()
@@ -128,7 +128,7 @@ Public Class ImpostoProdutoTests
                 ' What CmdReplica hands on for the ticked rule, after its confirmation box.
                 Dim Dao As New BeltaRex.DAOProduto
                 Dao.Replica_Icms(Origem, Regra)
-                Using Comando As New MySqlCommand("SELECT Estado, CFOP, origemProduto, PercentualReducaoBaseCalculo, SituacaoTributariaIPI FROM produtoimposto WHERE CodigoProduto = @Produto", Conexao)
+                Using Comando As New MySqlCommand("SELECT Estado, CFOP, origemProduto, PercentualReducaoBaseCalculo, SituacaoTributariaIPI, ModalidadeST FROM produtoimposto WHERE CodigoProduto = @Produto", Conexao)
                     Comando.Parameters.AddWithValue("@Produto", Destino)
                     Using Linhas = Comando.ExecuteReader()
                         Assert.True(Linhas.Read(), "the other product got no rule")
@@ -137,6 +137,7 @@ Public Class ImpostoProdutoTests
                         Assert.Equal("2 - Estrangeira - Adquirida no mercado interno", Linhas.GetString(2))
                         Assert.Equal(33.33, Linhas.GetDouble(3), 2)
                         Assert.Equal("IPI 50 - Saída Tributada", Linhas.GetString(4))
+                        Assert.Equal("4", Linhas.GetString(5))
                         Assert.False(Linhas.Read())
                     End Using
                 End Using
