@@ -572,7 +572,7 @@ Public Class NotaAutoPecas
             Sql &= "dadosNfSaida.PerPartilhaInterestadual,dadosNfSaida.VIcmsFCPDestino,dadosNfSaida.VIcmsDestino,dadosNfSaida.VIcmsRemetente,dadosNfSaida.CodigoImposto,dadosNfSaida.CEST,dadosNfSaida.AliquotaInternaDestino,dadosNfSaida.AliquotaInternaOrigem,"
             Sql &= "dadosNfSaida.ValorIcmsDesoneracao,dadosNfSaida.MotivoDesoneracao,dadosNfSaida.CodANP,dadosNfSaida.DescricaoANP,dadosNfSaida.UFANP,dadosNfSaida.ModoCalculo"
             Sql &= " FROM dadosNfSaida LEFT JOIN alid009 ON dadosNfSaida.codproduto = alid009.Codigo "
-            Sql &= " where codnota=" & Codigo_Nota
+            Sql &= " where dadosNfSaida.codnota=" & Codigo_Nota
             Using lAcesso = Variaveis.IniciaBase(Nothing)
                 Using ds = lAcesso.ObtemDataset(Sql, "")
                     Lista = CriaListaDados(ds)

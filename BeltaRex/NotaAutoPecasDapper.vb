@@ -499,7 +499,7 @@ Public Class NotaAutoPecasDapper
             List_Vendedor = Dao_Vendedor.PesquisaVendedor_Todos()
 
             Dim sql As String
-            sql = "SELECT *, dadosNfSaida.AliquotaIcmsSubst AS AliquotaICMSST, dadosNfSaida.ValorBaseCalculoIcmsSubst AS BaseCalculoICMSST, dadosNfSaida.ValorIcmsSubst AS ValorIcmsST, dadosNfSaida.Codigo AS Codigo FROM dadosNfSaida LEFT JOIN alid009 ON dadosNfSaida.codproduto = alid009.Codigo WHERE codnota = @codnota"
+            sql = "SELECT *, dadosNfSaida.AliquotaIcmsSubst AS AliquotaICMSST, dadosNfSaida.ValorBaseCalculoIcmsSubst AS BaseCalculoICMSST, dadosNfSaida.ValorIcmsSubst AS ValorIcmsST, dadosNfSaida.Codigo AS Codigo FROM dadosNfSaida LEFT JOIN alid009 ON dadosNfSaida.codproduto = alid009.Codigo WHERE dadosNfSaida.codnota = @codnota"
 
             Return conn.Query(Of NotaFiscalDados)(sql, New With {.codnota = Codigo_Nota}, trans, buffered:=True).ToList()
 

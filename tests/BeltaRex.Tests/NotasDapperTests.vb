@@ -1,0 +1,70 @@
+Imports System.Data.SqlClient
+Imports MySql.Data.MySqlClient
+Imports Xunit
+Imports BeltaRex
+
+''' <summary>
+''' The note classes of the AUTOPECAS and FENRAVAN editions on SQL Server (the local stand-in on
+''' 127.0.0.1:1433): the Dapper ones get its connection, the ADO one Variaveis.ClAcesso.
+''' </summary>
+Public Class NotasDapperTests
+
+    Private Shared Function SqlServer() As AcessoDados.AcessoDadosST
+        Return Variaveis.IniciaBase(AcessoDados.AcessoDadosST.CriaInstancia("SqlServer", AcessoDados.AcessoDadosST.TipodoBanco.SqlServer, "127.0.0.1", "nfe", "nfe", "nfe"))
+    End Function
+
+    Private Shared Function NotaNova() As Percistencia.NotaFiscal
+        Dim Nota As New Percistencia.NotaFiscal With {.NumeroNota = "", .Emissao = Date.Today, .Natureza = "VENDA", .Cliente = 1,
+            .NomeCliente = "CLIENTE CONTADOR NFE", .FomaEmissao = "1- Normal", .FinalidadeEmissao = "1", .Modelo = "55", .Status = "Digitacao"}
+        For Each P In GetType(Percistencia.NotaFiscal).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite AndAlso Not X.Name.StartsWith("Vencimento"))
+            If P.GetValue(Nota) Is Nothing Then P.SetValue(Nota, "")
+        Next
+        Return Nota
+    End Function
+
+    Private Shared Function Itens() As List(Of NotaFiscalDados)
+        Dim Item As New NotaFiscalDados With {.CodProduto = 1, .NomeProduto = "TECLADO", .Quantidade = 1, .ValorUnitario = 10D, .ValorTotal = 10D, .CST = "00", .CFOP = "5102"}
+        For Each P In GetType(NotaFiscalDados).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite)
+            If P.GetValue(Item) Is Nothing Then P.SetValue(Item, "")
+        Next
+        Return New List(Of NotaFiscalDados) From {Item}
+    End Function
+
+    ''' <summary>The AUTOPECAS note classes, Dapper and ADO alike, save a note with an item and read the item
+    ''' back, though the product table they join (alid009) has a codnota column too.</summary>
+    <Fact>
+    Public Sub Nota_AUTOPECAS_grava_e_le_os_itens_da_nota()
+        BancoLocal.Prepara("AUTOPECAS")
+        Dim Serie = Variaveis.ConfigSoma.SerieNfe
+        Variaveis.ConfigSoma.SerieNfe = "1"
+        Dim Nota = NotaNova()
+        Nota.NumeroNota = "998866"
+        Nota.NomeCliente = "CLIENTE ITENS H5"
+        Dim Acesso = SqlServer()
+        Try
+            Using Sq As New SqlConnection(Acesso.StringAcesso)
+                Sq.Open()
+                Dim DaoAdo = FabricaNota.CriaNotaFiscal()
+                Assert.True(DaoAdo.Grava_Nota(Nota, Itens()), DaoAdo.Erro)
+                For Each Dao In {FabricaNotaFiscalDapper.CriaNotaFiscal(Sq, Nothing), DaoAdo}
+                    Assert.Equal({"TECLADO"}, Dao.Busca_Dados_Nota(Nota.Codigo).Select(Function(I) I.NomeProduto))
+                Next
+            End Using
+        Finally
+            ' The next cases read the ini's MYSQL engine again.
+            Variaveis.ClAcesso = Nothing
+            Variaveis.ConfigSoma.SerieNfe = Serie
+            Using Cn As New MySqlConnection(BancoLocal.Conexao)
+                Cn.Open()
+                For Each Comando In {"delete from dadosNfSaida where codnota in (select codigo from NotaFiscalSaida where NomeCliente=@cliente)",
+                                 "delete from NotaFiscalSaida where NomeCliente=@cliente"}
+                    Using Cmd As New MySqlCommand(Comando, Cn)
+                        Cmd.Parameters.AddWithValue("@cliente", Nota.NomeCliente)
+                        Cmd.ExecuteNonQuery()
+                    End Using
+                Next
+            End Using
+        End Try
+    End Sub
+
+End Class
