@@ -1228,11 +1228,32 @@ Public Class NotaAutoPecas
                 Where &= " And  "
                 Where &= " (emissao Between '" & Format(CDate(DataI), "yyyy-MM-dd") & "' And '" & Format(CDate(dataF), "yyyy-MM-dd") & "')"
             End If
-            If FalhaComunicacao Then
+            If SomenteAutorizadas Then
                 Where &= " And "
-                Where &= " (Status = 'Falha de Comunicação' And 'Em Lançamento')"
+                Where &= " (Status like 'AUTORIZ%')"
             End If
-            If Rejeitadas Then
+            If SomenteInutilizadas Then
+                Where &= " And "
+                Where &= " (Status like '%INUTILIZ%')"
+            End If
+            ' 'CANCELADA' is the text Cancela_Nota writes.
+            If SomenteCanceladas Then
+                Where &= " And "
+                Where &= " (Status='CANCELADA')"
+            ElseIf SoNaoCancelada Then
+                Where &= " And "
+                Where &= " (Status <> 'CANCELADA')"
+            End If
+            ' With both flags, a note of either status group is returned.
+            If FalhaComunicacao And Rejeitadas Then
+                Where &= " And ("
+                Where &= " (Status = 'Falha de Comunicação' Or Status ='Em Lançamento')"
+                Where &= " Or "
+                Where &= " (Status like 'Rejeitada%'))"
+            ElseIf FalhaComunicacao Then
+                Where &= " And "
+                Where &= " (Status = 'Falha de Comunicação' Or Status ='Em Lançamento')"
+            ElseIf Rejeitadas Then
                 Where &= " And "
                 Where &= " (Status like 'Rejeitada%')"
             End If

@@ -767,7 +767,10 @@ Public Class NotaAutoPecasDapper
     ''' <summary>
     ''' Each filter is added only when given. Number, client and key match by prefix, and dates
     ''' apply only when both parse. SoNF keeps rows saved with TipoNota 'Nfe'. Rejeitadas keeps
-    ''' statuses starting with "Rejeitada". Results come highest number first.
+    ''' statuses starting with "Rejeitada", FalhaComunicacao those of a failed or unsent note, and
+    ''' both together the notes of either group. SomenteAutorizadas, SomenteInutilizadas and
+    ''' SomenteCanceladas keep their status; SoNaoCancelada, used only without SomenteCanceladas,
+    ''' leaves the cancelled out. Results come highest number first.
     ''' </summary>
     Public Function Pesquisa_Nota_Geral(Optional NumeroNota As String = "", Optional CLiente As String = "", Optional DataI As String = "", Optional dataF As String = "", Optional SoNF As Boolean = False, Optional Chave As String = "", Optional SoNaoCancelada As Boolean = False, Optional FalhaComunicacao As Boolean = False, Optional Rejeitadas As Boolean = False, Optional SomenteAutorizadas As Boolean = False, Optional SomenteInutilizadas As Boolean = False, Optional SomenteCanceladas As Boolean = False) As List(Of NotaFiscal) Implements INotaFiscal.Pesquisa_Nota_Geral
         Try
@@ -802,7 +805,35 @@ Public Class NotaAutoPecasDapper
                 sql &= " AND tiponota = 'Nfe'"
             End If
 
-            If Rejeitadas Then
+            If SomenteAutorizadas Then
+                sql &= " AND Status LIKE @autorizadas"
+                parameters.Add("autorizadas", "AUTORIZ%")
+            End If
+
+            If SomenteInutilizadas Then
+                sql &= " AND Status LIKE @inutilizadas"
+                parameters.Add("inutilizadas", "%INUTILIZ%")
+            End If
+
+            ' 'CANCELADA' is the text Cancela_Nota writes.
+            If SomenteCanceladas Then
+                sql &= " AND Status = @cancelada"
+                parameters.Add("cancelada", "CANCELADA")
+            ElseIf SoNaoCancelada Then
+                sql &= " AND Status <> @cancelada"
+                parameters.Add("cancelada", "CANCELADA")
+            End If
+
+            If FalhaComunicacao Then
+                parameters.Add("falha", "Falha de Comunicação")
+                parameters.Add("lancamento", "Em Lançamento")
+            End If
+
+            If FalhaComunicacao And Rejeitadas Then
+                sql &= " AND (Status IN (@falha, @lancamento) OR Status LIKE 'Rejeitada%')"
+            ElseIf FalhaComunicacao Then
+                sql &= " AND Status IN (@falha, @lancamento)"
+            ElseIf Rejeitadas Then
                 sql &= " AND Status LIKE 'Rejeitada%'"
             End If
 

@@ -30,6 +30,53 @@ Public Class NotasDapperTests
         Return New List(Of NotaFiscalDados) From {Item}
     End Function
 
+    ''' <summary>The general note search of the AUTOPECAS edition, Dapper and ADO classes alike, keeps
+    ''' only the notes of the status each flag asks for; with both FalhaComunicacao and Rejeitadas
+    ''' (as the search window's "em lançamento" option passes them) the notes of either group.</summary>
+    <Fact>
+    Public Sub Nota_AUTOPECAS_pesquisa_geral_filtra_pela_situacao()
+        BancoLocal.Prepara("AUTOPECAS")
+        Dim Cliente = "CLIENTE FILTRO SITUACAO H5"
+        Dim Situacoes = {"AUTORIZADA", "CANCELADA", "Em Lançamento", "Falha de Comunicação", "INUTILIZADA", "Rejeitada: 539"}
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Dim Executa = Sub(Sql As String, Situacao As String)
+                              Using Cmd As New MySqlCommand(Sql, Cn)
+                                  Cmd.Parameters.AddWithValue("@cliente", Cliente)
+                                  Cmd.Parameters.AddWithValue("@situacao", Situacao)
+                                  Cmd.Parameters.AddWithValue("@emissao", Date.Today)
+                                  Cmd.ExecuteNonQuery()
+                              End Using
+                          End Sub
+            Executa("delete from NotaFiscalSaida where NomeCliente=@cliente", "")
+            For Each Situacao In Situacoes
+                Executa("insert into NotaFiscalSaida (codnota,emissao,NomeCliente,status,Vendedor) values (0,@emissao,@cliente,@situacao,'0')", Situacao)
+            Next
+            Dim Acesso = SqlServer()
+            Try
+                Using Sq As New SqlConnection(Acesso.StringAcesso)
+                    Sq.Open()
+                    For Each Dao In {FabricaNotaFiscalDapper.CriaNotaFiscal(Sq, Nothing), FabricaNota.CriaNotaFiscal()}
+                        Dim Busca = Function(SoNaoCancelada As Boolean, Falha As Boolean, Rejeitadas As Boolean, Autorizadas As Boolean, Inutilizadas As Boolean, Canceladas As Boolean) _
+                            String.Join("|", Dao.Pesquisa_Nota_Geral("", Cliente, "", "", False, "", SoNaoCancelada, Falha, Rejeitadas, Autorizadas, Inutilizadas, Canceladas).Select(Function(N) N.Status).OrderBy(Function(S) S, StringComparer.Ordinal))
+
+                        Assert.Equal(String.Join("|", Situacoes), Busca(False, False, False, False, False, False))
+                        Assert.Equal("AUTORIZADA", Busca(False, False, False, True, False, False))
+                        Assert.Equal("INUTILIZADA", Busca(False, False, False, False, True, False))
+                        Assert.Equal("CANCELADA", Busca(True, False, False, False, False, True))
+                        Assert.Equal(String.Join("|", Situacoes.Where(Function(S) S <> "CANCELADA")), Busca(True, False, False, False, False, False))
+                        Assert.Equal("Em Lançamento|Falha de Comunicação", Busca(False, True, False, False, False, False))
+                        Assert.Equal("Em Lançamento|Falha de Comunicação|Rejeitada: 539", Busca(False, True, True, False, False, False))
+                    Next
+                End Using
+            Finally
+                ' The next cases read the ini's MYSQL engine again.
+                Variaveis.ClAcesso = Nothing
+                Executa("delete from NotaFiscalSaida where NomeCliente=@cliente", "")
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>The AUTOPECAS note classes, Dapper and ADO alike, save a note with an item and read the item
     ''' back, though the product table they join (alid009) has a codnota column too.</summary>
     <Fact>
