@@ -594,7 +594,7 @@ Public Class NotaAutoPecas
     Public Function Grava_Nota(Nota As Percistencia.NotaFiscal, DadosNota As List(Of NotaFiscalDados)) As Boolean Implements INotaFiscal.Grava_Nota
         Dim Retorno As Boolean = False
         Dim Contigencia As Boolean = False
-        If CSng(Nota.FomaEmissao.Split("-"c)(0)) <> 0 Then
+        If CSng(Nota.FomaEmissao.Split("-"c)(0)) <> 1 Then
             Contigencia = True
         End If
 

@@ -848,12 +848,13 @@ Partial Public Class NotaFenravanDapper
         Dim incluido As Boolean = False
 
         ' This runs before the Try. A FomaEmissao that is Nothing, or whose text before the first
-        ' "-" is not numeric, throws straight to the caller instead of being logged. Any nonzero
-        ' prefix selects the contingency counter, e.g. "1 - Normal" gives 1, so EhScan is True.
+        ' "-" is not numeric, throws straight to the caller instead of being logged. Any prefix
+        ' other than 1 (normal issue) selects the contingency counter, e.g. "6 - Contingência"
+        ' gives 6, so EhScan is True; "1 - Normal" keeps the NumeroNFE counter.
         Dim Emissao() As String = Nota.FomaEmissao.Split("-")
         Dim P As String = ""
         Dim EhScan As Boolean = False
-        If CSng(Emissao(0)) <> 0 Then EhScan = True
+        If CSng(Emissao(0)) <> 1 Then EhScan = True
 
         Try
 

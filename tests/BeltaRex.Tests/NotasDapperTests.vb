@@ -114,4 +114,69 @@ Public Class NotasDapperTests
         End Try
     End Sub
 
+    ''' <summary>A new note of normal issue ("1- Normal") with no number typed takes the next number of the
+    ''' NF-e counter (NumeroNFE), not of the contingency one (NumeroNFEScan): in the FENRAVAN Dapper
+    ''' class and in the AUTOPECAS ADO class.</summary>
+    <Fact>
+    Public Sub Nota_normal_nova_toma_o_numero_do_contador_da_NFe()
+        Dim Serie = Variaveis.ConfigSoma.SerieNfe
+        Variaveis.ConfigSoma.SerieNfe = "1"
+        Using Cn As New MySqlConnection(BancoLocal.Conexao)
+            Cn.Open()
+            Dim Executa = Function(Sql As String) As Object
+                              Using Cmd As New MySqlCommand(Sql, Cn)
+                                  Cmd.Parameters.AddWithValue("@cliente", "CLIENTE CONTADOR NFE")
+                                  Return Cmd.ExecuteScalar()
+                              End Using
+                          End Function
+            Dim Contador As New List(Of Object())
+            Using Cmd As New MySqlCommand("select numeroMDF,NumeroNFE,NumeroNFEScan,numeronota,numerosd from numeronota", Cn), Dr = Cmd.ExecuteReader()
+                While Dr.Read()
+                    Dim Linha(4) As Object
+                    Dr.GetValues(Linha)
+                    Contador.Add(Linha)
+                End While
+            End Using
+            Executa("delete from numeronota")
+            Executa("insert into numeronota (numeroMDF,NumeroNFE,NumeroNFEScan,numeronota,numerosd) values (0,41,7,0,0)")
+            Try
+                BancoLocal.Prepara("FENRAVAN")
+                Dim Acesso = SqlServer()
+                Using Sq As New SqlConnection(Acesso.StringAcesso)
+                    Sq.Open()
+                    Using Tr = Sq.BeginTransaction()
+                        Dim Dao = FabricaNotaFiscalDapper.CriaNotaFiscal(Sq, Tr)
+                        Assert.IsType(Of NotaFenravanDapper)(Dao)
+                        Dim Nota = NotaNova()
+                        Assert.True(Dao.Grava_Nota(Nota, Itens()), Dao.Erro)
+                        Assert.Equal("42", Nota.NumeroNota)
+                        Tr.Rollback()
+                    End Using
+                End Using
+
+                BancoLocal.Prepara("AUTOPECAS")
+                SqlServer()
+                Dim DaoAdo = FabricaNota.CriaNotaFiscal()
+                Assert.IsType(Of NotaAutoPecas)(DaoAdo)
+                Dim NotaAdo = NotaNova()
+                Assert.True(DaoAdo.Grava_Nota(NotaAdo, Itens()), DaoAdo.Erro)
+                Assert.Equal("42", NotaAdo.NumeroNota)
+            Finally
+                Variaveis.ClAcesso = Nothing
+                Variaveis.ConfigSoma.SerieNfe = Serie
+                Executa("delete from dadosNfSaida where codnota in (select codigo from NotaFiscalSaida where NomeCliente=@cliente)")
+                Executa("delete from NotaFiscalSaida where NomeCliente=@cliente")
+                Executa("delete from numeronota")
+                For Each Linha In Contador
+                    Using Cmd As New MySqlCommand("insert into numeronota (numeroMDF,NumeroNFE,NumeroNFEScan,numeronota,numerosd) values (@a,@b,@c,@d,@e)", Cn)
+                        For I = 0 To 4
+                            Cmd.Parameters.AddWithValue("@" & ChrW(AscW("a"c) + I), Linha(I))
+                        Next
+                        Cmd.ExecuteNonQuery()
+                    End Using
+                Next
+            End Try
+        End Using
+    End Sub
+
 End Class
