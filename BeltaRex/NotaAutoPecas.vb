@@ -857,6 +857,9 @@ Public Class NotaAutoPecas
                     For Pos = 0 To ListaDadosNota.Count - 1
                         If DadosNota.FindAll(Function(p) p.CodProduto = ListaDadosNota(Pos).CodProduto).Count = 0 Then
                             Dim SqlDeleta = "Delete From dadosNfSaida where codigo=" & ListaDadosNota(Pos).Codigo
+                            Using lAcesso = Variaveis.IniciaBase(Nothing)
+                                lAcesso.ExecutaSql(SqlDeleta, False, 0, False)
+                            End Using
                         End If
                     Next
                 End If

@@ -78,7 +78,8 @@ Public Class NotasDapperTests
     End Sub
 
     ''' <summary>The AUTOPECAS note classes, Dapper and ADO alike, save a note with an item and read the item
-    ''' back, though the product table they join (alid009) has a codnota column too.</summary>
+    ''' back, though the product table they join (alid009) has a codnota column too; an item taken out
+    ''' of the saved note, saved again through the ADO class, is gone from it.</summary>
     <Fact>
     Public Sub Nota_AUTOPECAS_grava_e_le_os_itens_da_nota()
         BancoLocal.Prepara("AUTOPECAS")
@@ -96,6 +97,15 @@ Public Class NotasDapperTests
                 For Each Dao In {FabricaNotaFiscalDapper.CriaNotaFiscal(Sq, Nothing), DaoAdo}
                     Assert.Equal({"TECLADO"}, Dao.Busca_Dados_Nota(Nota.Codigo).Select(Function(I) I.NomeProduto))
                 Next
+
+                Dim Dois = Itens()
+                Dois.Add(Itens()(0))
+                Dois(1).CodProduto = 2
+                Dois(1).NomeProduto = "MOUSE"
+                Assert.True(DaoAdo.Grava_Nota(Nota, Dois), DaoAdo.Erro)
+                Assert.Equal({"MOUSE", "TECLADO"}, DaoAdo.Busca_Dados_Nota(Nota.Codigo).Select(Function(I) I.NomeProduto).OrderBy(Function(X) X))
+                Assert.True(DaoAdo.Grava_Nota(Nota, Itens()), DaoAdo.Erro)
+                Assert.Equal({"TECLADO"}, DaoAdo.Busca_Dados_Nota(Nota.Codigo).Select(Function(I) I.NomeProduto))
             End Using
         Finally
             ' The next cases read the ini's MYSQL engine again.
