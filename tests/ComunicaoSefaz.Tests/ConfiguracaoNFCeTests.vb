@@ -11,6 +11,7 @@ Imports Xunit
 ''' (FrmConfiguracao_Terminal) that can't be saved leave CliSiTef's files beside the program as they were;
 ''' saved, they rewrite both files.
 ''' </summary>
+<Collection("Janelas")>
 Public Class ConfiguracaoNFCeTests
 
     <Fact>

@@ -7,6 +7,7 @@ Imports Xunit
 ''' which Nfe_Net.ini points at the SQL Server stand-in (127.0.0.1:1433). A CFOP typed and launched is
 ''' saved in table Cfop and listed when the window opens again.
 ''' </summary>
+<Collection("Janelas")>
 Public Class ImpostoTests
 
     <Fact>
