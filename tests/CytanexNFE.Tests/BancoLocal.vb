@@ -7,7 +7,9 @@ Imports System.IO
 ''' </summary>
 Public Module BancoLocal
 
+    ''' <summary>Gl_SistemaImplementado keeps its first value, so it is cleared before the edition is set.</summary>
     Public Sub Prepara(Edicao As String)
+        GetType(BeltaRex.UtilNFe).GetField("varSistemaImplementado", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
         BeltaRex.UtilNFe.Gl_SistemaImplementado = Edicao
         BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
         AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"

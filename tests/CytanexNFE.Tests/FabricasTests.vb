@@ -11,7 +11,7 @@ Public Class FabricasTests
 
     <Fact>
     Public Sub Edicao_FENRAVAN_escolhe_as_classes_Fenravan()
-        UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        Edicao("FENRAVAN")
         Assert.Equal("FENRAVAN", UtilNFe.Gl_SistemaImplementado)
 
         Assert.IsType(Of ContasReceberFenravan)(FabricaContasReceber.CriaContasReceber())

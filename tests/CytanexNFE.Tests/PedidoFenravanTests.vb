@@ -50,9 +50,7 @@ Public Class PedidoFenravanTests
     ''' Server stand-in, as the program runs it.
     ''' </summary>
     Private Shared Sub NaVenda(Preparo As String, Limpeza As String, Verifica As Action(Of Long))
-        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
-        BeltaRex.UtilNFe.Gl_NomeProjeto = "CytanexNFETestes"
-        AcessoDados.Utilitarios.NomeProjeto = "CytanexNFETestes"
+        BancoLocal.Prepara("FENRAVAN")
         ' The project's ini (its name is set once per process) and the shared connection point at the
         ' SQL Server stand-in for this test only; afterwards back at MariaDB, as the other tests read them.
         Dim Ini = Path.Combine(Application.StartupPath, "CytanexNFETestes.ini")
