@@ -40,9 +40,12 @@ Public Class ProdutosTests
         End Using
     End Sub
 
-    ''' <summary>A received quantity goes to santa2; santa1 and california keep their stock.</summary>
+    ''' <summary>
+    ''' A received quantity goes to santa2; santa1 and california keep their stock. A cancelled sale
+    ''' then puts its quantity back (to santa1 when no sale history row matches).
+    ''' </summary>
     <Fact>
-    Public Sub EntradaSelvinixMantemSanta1ECalifornia()
+    Public Sub EntradaEEstornoSelvinixMantemSanta1ECalifornia()
         BancoLocal.Prepara("SELVINIX")
         Using Cn As New MySqlConnection(BancoLocal.Conexao)
             Cn.Open()
@@ -52,47 +55,22 @@ Public Class ProdutosTests
                     Cmd.ExecuteNonQuery()
                     Produto = Cmd.LastInsertedId
                 End Using
+                Dim Estoque = Function() As Double()
+                                  Using Cmd As New MySqlCommand("select santa1, santa2, california, QuantEstoque from Produtos where Codigo = @cod", Cn, Tr)
+                                      Cmd.Parameters.AddWithValue("@cod", Produto)
+                                      Using Linha = Cmd.ExecuteReader()
+                                          Assert.True(Linha.Read())
+                                          Return {Linha.GetDouble(0), Linha.GetDouble(1), Linha.GetDouble(2), Linha.GetDouble(3)}
+                                      End Using
+                                  End Using
+                              End Function
                 Try
                     Assert.True(New ProdutoSelvinixDapper(Cn, Tr).Entra_Item(Produto, "902", Now, 2))
-                    Using Cmd As New MySqlCommand("select santa1, santa2, california, QuantEstoque from Produtos where Codigo = @cod", Cn, Tr)
-                        Cmd.Parameters.AddWithValue("@cod", Produto)
-                        Using Linha = Cmd.ExecuteReader()
-                            Assert.True(Linha.Read())
-                            Assert.Equal({5.0, 6.0, 3.0, 14.0}, {Linha.GetDouble(0), Linha.GetDouble(1), Linha.GetDouble(2), Linha.GetDouble(3)})
-                        End Using
-                    End Using
-                Finally
-                    Tr.Rollback()
-                End Try
-            End Using
-        End Using
-    End Sub
-
-    ''' <summary>
-    ''' A cancelled sale puts its quantity back (to santa1 when no sale history row matches).
-    ''' </summary>
-    <Fact>
-    Public Sub EstornoDeVendaSelvinixDevolveAoEstoque()
-        BancoLocal.Prepara("SELVINIX")
-        Using Cn As New MySqlConnection(BancoLocal.Conexao)
-            Cn.Open()
-            Using Tr = Cn.BeginTransaction()
-                Dim Produto As Long
-                Using Cmd As New MySqlCommand("insert into Produtos (nome, santa1, santa2, california, QuantEstoque, UnidMedida) values ('Linha', 0, 4, 3, 7, '1')", Cn, Tr)
-                    Cmd.ExecuteNonQuery()
-                    Produto = Cmd.LastInsertedId
-                End Using
-                Try
+                    Assert.Equal({5.0, 6.0, 3.0, 14.0}, Estoque())
                     Dim Nota As New Percistencia.NotaFiscal With {.NumeroNota = "903", .NomeCliente = "Cliente", .Emissao = Today}
                     Dim Itens As New List(Of NotaFiscalDados) From {New NotaFiscalDados With {.CodProduto = Produto, .Quantidade = 2, .ValorUnitario = 10}}
                     Call New ProdutoSelvinixDapper(Cn, Tr).Estorna_Venda(Nota, Itens)
-                    Using Cmd As New MySqlCommand("select santa1, QuantEstoque from Produtos where Codigo = @cod", Cn, Tr)
-                        Cmd.Parameters.AddWithValue("@cod", Produto)
-                        Using Linha = Cmd.ExecuteReader()
-                            Assert.True(Linha.Read())
-                            Assert.Equal({2.0, 9.0}, {Linha.GetDouble(0), Linha.GetDouble(1)})
-                        End Using
-                    End Using
+                    Assert.Equal({7.0, 6.0, 3.0, 16.0}, Estoque())
                 Finally
                     Tr.Rollback()
                 End Try
