@@ -31,32 +31,11 @@ Public Class NotasTests
         Return Preenche(New NotaFiscalDados With {.Item = 1, .CodProduto = 1, .Quantidade = 2, .ValorUnitario = 10, .NomeProduto = "Produto novo", .Unidade = "UN"})
     End Function
 
-    ''' <summary>FABRICA: saving an existing note with one item writes the item and reports success.</summary>
-    <Fact>
-    Public Sub Nota_FABRICA_gravada_retorna_verdadeiro()
-        BancoLocal.Prepara("FABRICA")
-        Dim Serie = Variaveis.ConfigSoma.SerieNfe
-        Variaveis.ConfigSoma.SerieNfe = "1"
-        Using Cn As New MySqlConnection(BancoLocal.Conexao)
-            Cn.Open()
-            Using Tx = Cn.BeginTransaction()
-                Try
-                    Dim Id = CLng(Executa(Cn, Tx, "insert into NotaFiscalSaida (codnota) values (0); select LAST_INSERT_ID()"))
-                    Dim Nota = Preenche(New Percistencia.NotaFiscal With {.Codigo = Id, .NumeroNota = "1", .Emissao = Date.Today, .Cliente = 1, .FomaEmissao = "1 - Normal"})
-
-                    Assert.True(New NotaIndustrial(Cn, Tx).Grava_Nota(Nota, New List(Of NotaFiscalDados) From {Item()}))
-                    Assert.Equal(1L, CLng(Executa(Cn, Tx, "select count(*) from dadosNfSaida where codnota=@p0", Id)))
-                Finally
-                    Variaveis.ConfigSoma.SerieNfe = Serie
-                End Try
-            End Using
-        End Using
-    End Sub
-
     ''' <summary>FABRICA: a new note of the normal emission form ("1 - Normal") with no number takes the
-    ''' next number of the normal NF-e counter, not of the contingency one.</summary>
+    ''' next number of the normal NF-e counter, not of the contingency one; its item is written and the
+    ''' save reports success.</summary>
     <Fact>
-    Public Sub Nota_FABRICA_normal_nova_toma_o_numero_do_contador_normal()
+    Public Sub Nota_FABRICA_normal_nova_toma_o_numero_do_contador_normal_e_retorna_verdadeiro()
         BancoLocal.Prepara("FABRICA")
         Dim Serie = Variaveis.ConfigSoma.SerieNfe
         Variaveis.ConfigSoma.SerieNfe = "1"
@@ -67,8 +46,9 @@ Public Class NotasTests
                     Executa(Cn, Tx, "update numeronota set NumeroNFE=4100, NumeroNFEScan=7300")
                     Dim Nota = Preenche(New Percistencia.NotaFiscal With {.Emissao = Date.Today, .Cliente = 1, .FomaEmissao = "1 - Normal"})
 
-                    Call New NotaIndustrial(Cn, Tx).Grava_Nota(Nota, New List(Of NotaFiscalDados) From {Item()})
+                    Assert.True(New NotaIndustrial(Cn, Tx).Grava_Nota(Nota, New List(Of NotaFiscalDados) From {Item()}))
                     Assert.Equal("4101", Nota.NumeroNota)
+                    Assert.Equal(1L, CLng(Executa(Cn, Tx, "select count(*) from dadosNfSaida where codnota=@p0", Nota.Codigo)))
                 Finally
                     Variaveis.ConfigSoma.SerieNfe = Serie
                 End Try
