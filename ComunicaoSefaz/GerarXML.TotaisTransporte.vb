@@ -309,9 +309,9 @@ Partial Friend Class GerarXML
             Dim Lc_ValorICMSUFDestino As Decimal = 0
             Dim Lc_Icms As Decimal = 0
             For i = 0 To Dados_Nfe.Produtos.Count - 1
-                Lc_TotalFCPUFDest += CDec(AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorFCP, 2).Replace(".", ","))
-                Lc_ValorICMSUFDestino += CDec(AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFDestino, 2).Replace(".", ","))
-                Lc_Icms += CDec(AcertarNumero(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFRemetente, 2).Replace(".", ","))
+                Lc_TotalFCPUFDest += Math.Round(Dados_Nfe.Produtos(i).ICMS.ValorFCP, 2, MidpointRounding.AwayFromZero)
+                Lc_ValorICMSUFDestino += Math.Round(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFDestino, 2, MidpointRounding.AwayFromZero)
+                Lc_Icms += Math.Round(Dados_Nfe.Produtos(i).ICMS.ValorIcmsUFRemetente, 2, MidpointRounding.AwayFromZero)
             Next
             Texto += "<vFCPUFDest>" & AcertarNumero(Lc_TotalFCPUFDest, 2).ToString.Replace(",", ".") & "</vFCPUFDest>"
             Texto += "<vICMSUFDest>" & AcertarNumero(Lc_ValorICMSUFDestino, 2).ToString.Replace(",", ".") & "</vICMSUFDest>"

@@ -1069,9 +1069,9 @@ Friend Class GerarXMLCTe
             Dim Lc_ValorIcmsRemetente As Decimal = 0.0
 
             For I = 0 To Dados_Nfe.Produtos.Count - 1
-                Vfcp += CDec(AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorFCP, 2).Replace(".", ","))
-                Lc_ValorIcmsUfDestino += CDec(AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFDestino, 2).Replace(".", ","))
-                Lc_ValorIcmsRemetente += CDec(AcertarNumero(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFRemetente, 2).Replace(".", ","))
+                Vfcp += Math.Round(Dados_Nfe.Produtos.Item(I).ICMS.ValorFCP, 2, MidpointRounding.AwayFromZero)
+                Lc_ValorIcmsUfDestino += Math.Round(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFDestino, 2, MidpointRounding.AwayFromZero)
+                Lc_ValorIcmsRemetente += Math.Round(Dados_Nfe.Produtos.Item(I).ICMS.ValorIcmsUFRemetente, 2, MidpointRounding.AwayFromZero)
             Next
             Texto &= "<vFCPUFDest>" & AcertarNumero(Vfcp, 2).ToString.Replace(",", ".") & "</vFCPUFDest>"
             Texto &= "<vICMSUFDest>" & AcertarNumero(Lc_ValorIcmsUfDestino, 2).ToString.Replace(",", ".") & "</vICMSUFDest>"

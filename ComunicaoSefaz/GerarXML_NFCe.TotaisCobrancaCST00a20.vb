@@ -14,9 +14,9 @@ Partial Friend Class GerarXML_NFCe
             For I As Integer = 0 To Dados_Nfe.Produtos.Count - 1
                 ' Each item is rounded to two places before it is added. The total is therefore
                 ' the sum of rounded values, and it is rounded once more when written.
-                VlrXProdIcmsFcpDestino += CDec(Utilitarios.AcertarNumero(Dados_Nfe.Produtos(I).ICMS.ValorFCP, 2).Replace(".", ","))
-                vIcmsUFDest += CDec(Utilitarios.AcertarNumero(Dados_Nfe.Produtos(I).ICMS.ValorIcmsUFDestino, 2).Replace(".", ","))
-                vIcmsUFRemet += CDec(Utilitarios.AcertarNumero(Dados_Nfe.Produtos(I).ICMS.ValorIcmsUFRemetente, 2).Replace(".", ","))
+                VlrXProdIcmsFcpDestino += Math.Round(Dados_Nfe.Produtos(I).ICMS.ValorFCP, 2, MidpointRounding.AwayFromZero)
+                vIcmsUFDest += Math.Round(Dados_Nfe.Produtos(I).ICMS.ValorIcmsUFDestino, 2, MidpointRounding.AwayFromZero)
+                vIcmsUFRemet += Math.Round(Dados_Nfe.Produtos(I).ICMS.ValorIcmsUFRemetente, 2, MidpointRounding.AwayFromZero)
             Next
             ' ToString follows the current culture and may write a decimal comma, so the comma is
             ' turned into a dot.
