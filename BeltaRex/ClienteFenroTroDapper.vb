@@ -326,15 +326,17 @@ Public Class ClienteFenroTroDapper
             Dim lcEstado1 As String
             Dim lcEstado2 As String
             Dim lcCod As String
+            Dim lcUF As String
             For Each o In lcResult2
                 lcAchou = False
                 lcNome = o.Municipio.ToString
+                lcUF = UtilNFe.GetValorString(o, "Unidade Federativa")
                 lcCod = ""
                 ' Matching is by name, ignoring case and upper-case accented vowels on both sides,
                 ' and by state (or a row with no state yet). The first alid005 row in cod order
                 ' that matches is the one updated.
                 For X As Integer = 0 To lista.Count - 1
-                    If Util.SemAcentos(lcNome).Equals(Util.SemAcentos(lista(X).Nome)) AndAlso (lista(X).Estado & "" = "" OrElse lista(X).Estado.ToUpper = UtilNFe.GetValorString(o, "Unidade Federativa").ToUpper) Then
+                    If Util.SemAcentos(lcNome).Equals(Util.SemAcentos(lista(X).Nome)) AndAlso (lista(X).Estado & "" = "" OrElse lista(X).Estado.ToUpper = lcUF.ToUpper) Then
                         lcCod = lista(X).Cod.ToString
                         lcAchou = True
                         Exit For
@@ -345,15 +347,15 @@ Public Class ClienteFenroTroDapper
                 For X As Integer = 0 To Variaveis.Estados.Count - 1
                     ' When no state name matches, lcEstado1 and lcEstado2 stay empty. An empty
                     ' string is then written as CodigoIBGEEstado.
-                    If UtilNFe.GetValorString(o, "Unidade Federativa").Equals(Variaveis.Estados(X).Nome.ToUpper) Then
-                        lcEstado1 = UtilNFe.GetValorString(o, "Unidade Federativa")
+                    If lcUF.Equals(Variaveis.Estados(X).Nome.ToUpper) Then
+                        lcEstado1 = lcUF
                         lcEstado2 = Variaveis.Estados(X).Codigo
                         Exit For
                     End If
                 Next
                 If lcAchou Then
                     Dim lcParams2 As New DynamicParameters
-                    lcParams2.Add("@estado", UtilNFe.GetValorString(o, "Unidade Federativa"))
+                    lcParams2.Add("@estado", lcUF)
                     lcParams2.Add("@codigoIBGE", UtilNFe.GetValorString(o, "Codigo do Municipio"))
                     lcParams2.Add("@codigoUF", lcEstado2)
                     lcParams2.Add("@cod", lcCod)
@@ -365,7 +367,7 @@ Public Class ClienteFenroTroDapper
                     lcMaiorCod += 1
                     lcCod = Right("0000" & lcMaiorCod.ToString, 4)
                     Dim lcParams2 As New DynamicParameters
-                    lcParams2.Add("@estado", UtilNFe.GetValorString(o, "Unidade Federativa"))
+                    lcParams2.Add("@estado", lcUF)
                     lcParams2.Add("@codigoIBGE", UtilNFe.GetValorString(o, "Codigo do Municipio"))
                     lcParams2.Add("@codigoUF", lcEstado2)
                     lcParams2.Add("@cod", lcCod)
