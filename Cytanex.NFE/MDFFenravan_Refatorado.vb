@@ -12,7 +12,6 @@ Public Class MDFFenravan_Refatorado
   Protected GlNomeProjeto As String
   Protected SistemaImplementado As String
 
-  Private mdfDao As Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper
   Private mdfDadosDao As Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDadosDapper
 
   Public Property NomeProjeto As String Implements IMDF.NomeProjeto
@@ -107,7 +106,7 @@ Public Class MDFFenravan_Refatorado
         ' header insert or update.
         Dim Trans As IDbTransaction = conn.BeginTransaction()
         Try
-          mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(conn, Trans)
+          Dim mdfDao As New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(conn, Trans)
 
           If MDF.Codigo = 0 Then
             Dim IDVenda As Integer = mdfDao.Insere(MDF)
@@ -191,7 +190,7 @@ Public Class MDFFenravan_Refatorado
   ''' </summary>
   Public Function GravaChaveAcesso(ByVal ID_MDF As Integer, ByVal Chave As String) As Boolean Implements IMDF.GravaChaveAcesso
     Try
-      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      Dim mdfDao As New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaChaveAcesso = mdfDao.GravaChaveAcesso(ID_MDF, Chave)
       mdfDao.Commit()
@@ -205,7 +204,7 @@ Public Class MDFFenravan_Refatorado
     Lista = New List(Of MDF)
 
     Try
-      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      Dim mdfDao As New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Lista = mdfDao.Lista(IDNota, Chave, EmissaoI, EmissaoF, Cliente)
 
@@ -216,7 +215,7 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function GravaProtocoloAutorizacao(ByVal ID_MDF As Integer, ByVal Protocolo As String) As Boolean Implements IMDF.GravaProtocoloAutorizacao
     Try
-      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      Dim mdfDao As New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaProtocoloAutorizacao = mdfDao.GravaProtocoloAutorizacao(ID_MDF, Protocolo)
       mdfDao.Commit()
@@ -228,7 +227,7 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function GravaStatus(ByVal ID_MDF As Integer, ByVal Status As String) As Boolean Implements IMDF.GravaStatus
     Try
-      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      Dim mdfDao As New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       GravaStatus = mdfDao.GravaStatus(ID_MDF, Status)
       mdfDao.Commit()
@@ -243,7 +242,7 @@ Public Class MDFFenravan_Refatorado
   ''' </summary>
   Public Function Busca_Numero_MDF() As Integer Implements IMDF.Busca_Numero_MDF
     Try
-      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      Dim mdfDao As New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Busca_Numero_MDF = mdfDao.BuscaNumeroMDF()
 
@@ -254,7 +253,7 @@ Public Class MDFFenravan_Refatorado
   End Function
   Public Function Grava_Numero_MDF(ByVal Numero As Integer) As Boolean Implements IMDF.Grava_Numero_MDF
     Try
-      mdfDao = New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
+      Dim mdfDao As New Global.Cytanex.NFE.Decisao.NFE.DAO.Dapper.DAOMDFDapper(GlNomeProjeto, SistemaImplementado)
 
       Grava_Numero_MDF = mdfDao.GravaNumeroMDF(Numero)
       mdfDao.Commit()
