@@ -14,20 +14,12 @@ Public Class NotasDapperTests
     End Function
 
     Private Shared Function NotaNova() As Percistencia.NotaFiscal
-        Dim Nota As New Percistencia.NotaFiscal With {.NumeroNota = "", .Emissao = Date.Today, .Natureza = "VENDA", .Cliente = 1,
-            .NomeCliente = "CLIENTE CONTADOR NFE", .FomaEmissao = "1- Normal", .FinalidadeEmissao = "1", .Modelo = "55", .Status = "Digitacao"}
-        For Each P In GetType(Percistencia.NotaFiscal).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite AndAlso Not X.Name.StartsWith("Vencimento"))
-            If P.GetValue(Nota) Is Nothing Then P.SetValue(Nota, "")
-        Next
-        Return Nota
+        Return NotasTests.Preenche(New Percistencia.NotaFiscal With {.NumeroNota = "", .Emissao = Date.Today, .Natureza = "VENDA", .Cliente = 1,
+            .NomeCliente = "CLIENTE CONTADOR NFE", .FomaEmissao = "1- Normal", .FinalidadeEmissao = "1", .Modelo = "55", .Status = "Digitacao"})
     End Function
 
     Private Shared Function Itens() As List(Of NotaFiscalDados)
-        Dim Item As New NotaFiscalDados With {.CodProduto = 1, .NomeProduto = "TECLADO", .Quantidade = 1, .ValorUnitario = 10D, .ValorTotal = 10D, .CST = "00", .CFOP = "5102"}
-        For Each P In GetType(NotaFiscalDados).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite)
-            If P.GetValue(Item) Is Nothing Then P.SetValue(Item, "")
-        Next
-        Return New List(Of NotaFiscalDados) From {Item}
+        Return New List(Of NotaFiscalDados) From {NotasTests.Preenche(New NotaFiscalDados With {.CodProduto = 1, .NomeProduto = "TECLADO", .Quantidade = 1, .ValorUnitario = 10D, .ValorTotal = 10D, .CST = "00", .CFOP = "5102"})}
     End Function
 
     ''' <summary>The general note search of the AUTOPECAS edition, Dapper and ADO classes alike, keeps

@@ -11,7 +11,7 @@ Imports BeltaRex
 Public Class NotasTests
 
     ''' <summary>Every text property left Nothing becomes "", as the invoice window fills them.</summary>
-    Private Shared Function Preenche(Of T)(Objeto As T) As T
+    Friend Shared Function Preenche(Of T)(Objeto As T) As T
         For Each P In GetType(T).GetProperties().Where(Function(X) X.PropertyType Is GetType(String) AndAlso X.CanWrite AndAlso Not X.Name.StartsWith("Vencimento"))
             If P.GetValue(Objeto) Is Nothing Then P.SetValue(Objeto, "")
         Next
