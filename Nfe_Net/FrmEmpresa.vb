@@ -298,8 +298,7 @@ Public Class FrmEmpresa
 
             End Try
             If Not IO.Directory.Exists(PastaEmpresa) Then IO.Directory.CreateDirectory(PastaEmpresa)
-            ' The whole file is deleted and rewritten with this single company, so any Registro
-            ' entries it held before are dropped.
+            ' The file is rewritten with the companies it already held and this one.
             CriaArquivoEmpresa(CnpjEmpresa, Nome, "C:\Unimake\UniNFe\")
             ' The config is written only when the company folder has none yet. Registering the
             ' same CNPJ again keeps the existing UniNfeConfig.xml, and without the template file
@@ -375,6 +374,15 @@ Public Class FrmEmpresa
         Dim Aspas As String = ControlChars.Quote
         Dim Linha As String = "<?xml version=" & Aspas & "1.0" & Aspas & " encoding=" & Aspas & "UTF-8" & Aspas & " ?>"
         Linha += "<Empresa>"
+        ' Companies registered before stay monitored; an earlier entry for this CNPJ gives way to
+        ' the new one.
+        If System.IO.File.Exists(Arquivo) Then
+            Dim Existente As New System.Xml.XmlDocument
+            Existente.Load(Arquivo)
+            For Each Registro As System.Xml.XmlElement In Existente.DocumentElement.SelectNodes("Registro")
+                If Registro.GetAttribute("CNPJ") <> Cnpj Then Linha += Registro.OuterXml
+            Next
+        End If
         Linha += "<Registro CNPJ=" & Aspas & Cnpj & Aspas & ">"
         Linha += "<Nome>" & System.Security.SecurityElement.Escape(Nome) & "</Nome>"
         Linha += "</Registro>"

@@ -4,6 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' Nfe_Net's incoming-note window, which FenravanNet.exe opens for code 12 (NFe's menu Fiscal > Nota
 ''' Fiscal Entrada): a note typed in is saved through AdoNotaFiscalEntrada and comes back with its key.
+''' The company window's UniNFe company list keeps the companies registered before a new one.
 ''' </summary>
 Public Class JanelasTests
 
@@ -33,5 +34,23 @@ Public Class JanelasTests
             Assert.Equal(Today, Nota.Emissao.Date)
             Dao.Excluir(CLng(Codigo))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SegundaEmpresaMantemAPrimeiraNaUnife()
+        Prepara()
+        Dim Pasta = IO.Path.Combine(IO.Path.GetTempPath(), "Unife" & Now.Ticks) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(Pasta)
+        Try
+            Using Janela As New FrmEmpresa
+                Janela.CriaArquivoEmpresa("11222333000181", "PRIMEIRA", Pasta)
+                Janela.CriaArquivoEmpresa("44555666000199", "SEGUNDA", Pasta)
+            End Using
+            Dim Lista As New Xml.XmlDocument
+            Lista.Load(Pasta & "UniNfeEmpresa.xml")
+            Assert.Equal({"11222333000181", "44555666000199"}, Lista.SelectNodes("/Empresa/Registro/@CNPJ").Cast(Of Xml.XmlNode)().Select(Function(N) N.Value))
+        Finally
+            IO.Directory.Delete(Pasta, True)
+        End Try
     End Sub
 End Class
