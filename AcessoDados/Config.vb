@@ -203,8 +203,8 @@ Public Class Config
     End Sub
 
     ''' <summary>
-    ''' CheckedChanged fires on both check and uncheck, and this handler doesn't test Checked, so
-    ''' both selecting and leaving SQL Server reset the fields to these defaults.
+    ''' CheckedChanged fires on both check and uncheck; only selecting SQL Server resets the fields
+    ''' to these defaults, and leaving it keeps what they hold.
     ''' </summary>
     Private Sub OptSqlServer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptSqlServer.CheckedChanged
         Try
@@ -222,6 +222,7 @@ Public Class Config
             CmdLocaliza.Enabled = False
 
 
+            If Not OptSqlServer.Checked Then Exit Sub
             BancoDados.Text = "FENRAVAN"
             Servidor.Text = "."
             Porta.Text = "1433"

@@ -5,7 +5,8 @@ Imports Xunit
 
 ''' <summary>
 ''' The database settings that the Config window saves (GrvaIni, through ProcessaArquivosIni) are
-''' what AcessoDadosST.LerConfiguracao reads back, written plain or encrypted.
+''' what AcessoDadosST.LerConfiguracao reads back, written plain or encrypted; leaving SQL Server for
+''' another engine keeps the fields typed.
 ''' </summary>
 Public Class ConfiguracaoBancoTests
 
@@ -46,5 +47,16 @@ Public Class ConfiguracaoBancoTests
         Assert.Equal("s3nh@", acesso.Senha)
         Assert.Equal("base", acesso.BancoDados)
         File.Delete(Utilitarios.NomeArquivoIni())
+    End Sub
+
+    <Fact>
+    Public Sub SairDoSqlServerMantemOsCampos()
+        Using janela As New Config With {.NomeProjeto = "TesteAcessoDados"}
+            Controle(Of RadioButton)(janela, "OptSqlServer").Checked = True
+            Controle(Of TextBox)(janela, "Servidor").Text = "127.0.0.1"
+            Controle(Of TextBox)(janela, "BancoDados").Text = "base"
+            Controle(Of RadioButton)(janela, "OptMySql").Checked = True
+            Assert.Equal({"127.0.0.1", "base"}, {Controle(Of TextBox)(janela, "Servidor").Text, Controle(Of TextBox)(janela, "BancoDados").Text})
+        End Using
     End Sub
 End Class
