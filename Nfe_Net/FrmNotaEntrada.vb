@@ -14,7 +14,7 @@ Public Class FrmNotaEntrada
     Private DaoCst As New AdoCst
     Private DaoTipoDoc As New AdoTipoDoc
 
-    Public Sub LimpaCampos(ByVal controlPai As Form)
+    Public Sub LimpaCampos(ByVal controlPai As Control)
         ' Container controls are cleared recursively, but only when they are none of the types
         ' above.
         For Each Controle As Control In controlPai.Controls

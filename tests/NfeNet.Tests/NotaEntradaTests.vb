@@ -5,7 +5,7 @@ Imports Xunit
 ''' Cadastro > Nota fiscal entrada (FenravanNet.exe 12): FrmNotaEntrada, as FENRAVAN on the local SQL
 ''' Server stand-in, saves a note with two items: Lançar Item includes the header and each item
 ''' (tblNFEProduto, each with its own CodCompra), Salvar alters the header with its totals and the
-''' window shows the note and its items back.
+''' window shows the note and its items back. Nova clears the fields inside a panel too.
 ''' </summary>
 Public Class NotaEntradaTests
 
@@ -39,6 +39,22 @@ Public Class NotaEntradaTests
             Finally
                 Linhas("DELETE p, n FROM tblnotafiscalentrada n LEFT JOIN tblnfeproduto p ON p.CodNFE = n.CodNFE WHERE n.NumNFE = @Valor", Numero)
             End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NovaLimpaCamposDeUmPainel()
+        Ambiente.Prepara()
+        BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"
+        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        Using Janela As New FrmNotaEntrada
+            Janela.Show()
+            Dim Campo As New TextBox With {.Text = "123"}
+            Dim Painel As New Panel
+            Painel.Controls.Add(Campo)
+            Janela.Controls.Add(Painel)
+            Controle(Of Button)(Janela, "CmdNova").PerformClick()
+            Assert.Equal("", Campo.Text)
         End Using
     End Sub
 End Class
