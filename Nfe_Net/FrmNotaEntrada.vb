@@ -179,10 +179,10 @@ Public Class FrmNotaEntrada
                 SalvarNota = DaoNFE.Alterar(Nota)
             End If
 
-            ' The first entry of the reloaded list is shown as the saved note. If the list comes
-            ' back empty, indexing throws and the function returns False even though Incluir or
-            ' Alterar already ran.
-            ListaNFE = DaoNFE.Lista(0, "", "", "", 0, True)
+            ' The saved note is reloaded by its key; a new note (key 0) is the first of the list,
+            ' the newest. If the list comes back empty, indexing throws and the function returns
+            ' False even though Incluir or Alterar already ran.
+            ListaNFE = DaoNFE.Lista(Nota.CodNFE, "", "", "", 0, True)
 
             Nota = ListaNFE(0)
             CarregaNota(Nota)

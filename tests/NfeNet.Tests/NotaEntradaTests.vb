@@ -5,7 +5,8 @@ Imports Xunit
 ''' Cadastro > Nota fiscal entrada (FenravanNet.exe 12): FrmNotaEntrada, as FENRAVAN on the local SQL
 ''' Server stand-in, saves a note with two items: Lançar Item includes the header and each item
 ''' (tblNFEProduto, each with its own CodCompra), Salvar alters the header with its totals and the
-''' window shows the note and its items back. Nova clears the fields inside a panel too.
+''' window shows the note and its items back. Saving a note after a newer one was saved keeps that
+''' note and its items. Nova clears the fields inside a panel too.
 ''' </summary>
 Public Class NotaEntradaTests
 
@@ -36,6 +37,37 @@ Public Class NotaEntradaTests
                 Assert.Equal({"1|13|2|10.5|21|1102|1", "2|14|3|4.25|12.75|1102|1"}, Itens)
                 Assert.Equal(2, Controle(Of DataGridView)(Janela, "gridprodutosnota").RowCount)
                 Assert.Equal("33,75", Controle(Of Control)(Janela, "TotalNota").Text)
+            Finally
+                Linhas("DELETE p, n FROM tblnotafiscalentrada n LEFT JOIN tblnfeproduto p ON p.CodNFE = n.CodNFE WHERE n.NumNFE = @Valor", Numero)
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NotaSalvaDepoisDeOutraMaisNovaFicaComSeusItens()
+        Ambiente.Prepara()
+        BeltaRex.UtilNFe.Gl_NomeProjeto = "FENRAVAN"
+        BeltaRex.UtilNFe.Gl_SistemaImplementado = "FENRAVAN"
+        Call New Util().IniciaBase()
+        Dim Numero = (Now.Ticks Mod 1000000).ToString
+        Using Janela As New FrmNotaEntrada, Outra As New FrmNotaEntrada
+            Try
+                Janela.Show()
+                Controle(Of TextBox)(Janela, "numeronota").Text = Numero
+                Controle(Of Control)(Janela, "CodFornecedor").Text = "1"
+                Controle(Of Control)(Janela, "CodProduto").Text = "13"
+                Controle(Of Control)(Janela, "Quantidade").Text = "2"
+                Controle(Of Control)(Janela, "PrCompra").Text = "10,50"
+                Janela.CalculaValorCompra()
+                Controle(Of Button)(Janela, "CmdLancar").PerformClick()
+                Dim Codigo = Controle(Of Control)(Janela, "CodNFE").Text
+                Outra.Show()
+                Controle(Of TextBox)(Outra, "numeronota").Text = Numero
+                Controle(Of Control)(Outra, "CodFornecedor").Text = "1"
+                Controle(Of Button)(Outra, "CmdSalvar").PerformClick()
+                Controle(Of Button)(Janela, "CmdSalvar").PerformClick()
+                Assert.Equal(Codigo, Controle(Of Control)(Janela, "CodNFE").Text)
+                Assert.Equal({Codigo}, Linhas("SELECT CAST(p.CodNFE AS CHAR) FROM tblnfeproduto p JOIN tblnotafiscalentrada n ON n.CodNFE = p.CodNFE WHERE n.NumNFE = @Valor", Numero))
             Finally
                 Linhas("DELETE p, n FROM tblnotafiscalentrada n LEFT JOIN tblnfeproduto p ON p.CodNFE = n.CodNFE WHERE n.NumNFE = @Valor", Numero)
             End Try
