@@ -804,10 +804,9 @@ Public Class FrmCancelaNFe
         Try
             Dim DaoNota = New DAONotaFiscal(TransacaoAdo.conexao, TransacaoAdo.Trans)
             ListaProdutos = DaoNota.Busca_Dados_Nota(Codigo, "")
-            ' EVenda disposes the connection it is given, so it reads through its own
-            ' connection, before the writes below.
+            ' EVenda reads through this transaction, before the writes below.
             Dim eFornecedor = False
-            Dim EhVenda As Boolean = EVenda(Codigo, eFornecedor, GetConexao())
+            Dim EhVenda As Boolean = EVenda(Codigo, eFornecedor, TransacaoAdo)
             Me.Text = "Marcando nota como cancelada..."
             Application.DoEvents()
             'Cancela a Nota Fiscal 
@@ -946,6 +945,7 @@ Public Class FrmCancelaNFe
         Dim eFornecedor As Boolean = False
         Dim Conex = GetConexao()
         EVenda(LcCodigo, eFornecedor, Conex)
+        Conex.conexao.Dispose()
         If eFornecedor Then
             ListaCliente = New DAOFornecedor().PesquisaFornecedor_Para_Emissao_Nota(LcCliente, "")
         Else
@@ -1027,10 +1027,9 @@ Public Class FrmCancelaNFe
                                 ListaProdutos = Dao.Busca_Dados_Nota(Codigo, "")
                             End If
                         End If
-                        ' EVenda disposes the connection it is given, so it reads through its own
-                        ' connection, before the writes below.
+                        ' EVenda reads through this transaction, before the writes below.
                         Dim eFornecedor As Boolean = False
-                        Dim EhVenda As Boolean = EVenda(Codigo, eFornecedor, GetConexao())
+                        Dim EhVenda As Boolean = EVenda(Codigo, eFornecedor, CON)
                         ' The event number and the status are recorded before the cancel mark,
                         ' inside the same transaction.
                         Dao.GravaNumeroEvento(0, Evento.Text, TxtChave.Text)

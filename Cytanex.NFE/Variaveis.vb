@@ -698,9 +698,9 @@ Public Module Variaveis
     Public Function EVenda(CodigoNota As Long, ByRef eFornecedor As Boolean, Conexoes As (IDbConnection, IDbTransaction)) As Boolean
         Dim Saida As Boolean = True
         Try
-            ' This Using disposes the connection passed in by the caller. After EVenda returns,
-            ' Conexoes.Item1 can no longer be used for the caller's own transaction.
-            Using Conexao = Conexoes.Item1
+            ' The connection and transaction stay the caller's: they are used, not closed, so the
+            ' caller can go on with its own transaction after EVenda returns.
+            Dim Conexao = Conexoes.Item1
                 Dim _Notas As New List(Of BeltaRex.Percistencia.NotaFiscal)
                 Using daoNotas As New BeltaRex.DAONotaFiscalDapper(Conexao, Conexoes.Item2)
                     _Notas = daoNotas.Pesquisa_Codigo(CodigoNota)
@@ -717,7 +717,6 @@ Public Module Variaveis
                         End Using
                     End If
                 End Using
-            End Using
         Catch ex As Exception
         End Try
         ' True means an outgoing note. On any exception, or when the note or natureza is not
