@@ -1250,8 +1250,7 @@ Public Class BoletosBancario
         ListaConta = Daoemitente.Recupera_Dados_Conta(0, "CEF")
         If ListaConta Is Nothing Then
             ListaConta = Daoemitente.Recupera_Dados_Conta(0, "CEF")
-        End If
-        If ListaConta.Count = 0 Then
+        ElseIf ListaConta.Count = 0 Then
             ListaConta = Daoemitente.Recupera_Dados_Conta(0, "CEF")
         End If
         If ListaConta Is Nothing Then
@@ -1441,8 +1440,7 @@ Public Class BoletosBancario
         ListaConta = Daoemitente.Recupera_Dados_Conta(0, "CEF")
         If ListaConta Is Nothing Then
             ListaConta = Daoemitente.Recupera_Dados_Conta(0, "CEF")
-        End If
-        If ListaConta.Count = 0 Then
+        ElseIf ListaConta.Count = 0 Then
             ListaConta = Daoemitente.Recupera_Dados_Conta(0, "CEF")
         End If
         If ListaConta Is Nothing Then
@@ -2358,8 +2356,7 @@ Public Class BoletosBancario
             ListaConta = DaoEmitente.Recupera_Dados_Conta(0, "ITAU")
             If ListaConta Is Nothing Then
                 ListaConta = DaoEmitente.Recupera_Dados_Conta(0, "ITAÚ")
-            End If
-            If ListaConta.Count = 0 Then
+            ElseIf ListaConta.Count = 0 Then
                 ListaConta = DaoEmitente.Recupera_Dados_Conta(0, "ITAÚ")
             End If
             If ListaConta Is Nothing Then

@@ -121,7 +121,7 @@ Public Class EmitenteSelvinix
 
     ''' <summary>
     ''' Reads bank-slip settings for each matching ContaBancaria row. Each result field is either
-    ''' copied, defaulted or fixed as described below.
+    ''' copied, defaulted or fixed as described below. Any failure returns Nothing, after a message.
     ''' </summary>
     Public Function Recupera_Dados_Conta(ID As Long, Conta As String) As List(Of PContaBanco) Implements IEmitente.Recupera_Dados_Conta
         Dim ClDadosBanco As PContaBanco
@@ -174,7 +174,7 @@ Public Class EmitenteSelvinix
                         ClDadosBanco.Instrucao5 = (DrTmp.Item("Instrucao5").ToString)
 
                         ' NossoNumero must hold numeric text. A null becomes "" and CLng("")
-                        ' throws, which stops reading any further rows.
+                        ' throws, which stops reading and fails the whole read.
                         ClDadosBanco.NossoNumero = CLng(DrTmp.Item("NossoNumero").ToString)
                         If Not IsDBNull(DrTmp.Item("NumRemessa")) Then
                             ClDadosBanco.NumRemessa = (DrTmp.Item("NumRemessa"))
@@ -226,7 +226,8 @@ Public Class EmitenteSelvinix
             End Using
 
         Catch ex As Exception
-
+            lstContas = Nothing
+            MsgBox("Ocorreu o seguinte erro buscando os dados da Conta Bancária:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro buscando a Conta Bancária")
         Finally
             ' The shared ClAcesso is disposed and cleared on every exit from the method, whether
             ' or not the read succeeded.

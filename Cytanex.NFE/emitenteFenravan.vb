@@ -145,8 +145,8 @@ Public Class emitenteFenravan
 
     Public Function Recupera_Dados_Conta(ID As Long, ByVal Conta As String) As List(Of PContaBanco) Implements IEmitente.Recupera_Dados_Conta
 
-        ' The list is created before the Try, and errors are swallowed without logging. A failure
-        ' mid-read returns the rows added so far, which may be none.
+        ' The list is created before the Try. A failure mid-read shows a message and returns
+        ' Nothing, not the rows added so far.
         Recupera_Dados_Conta = New List(Of PContaBanco)
 
         Try
@@ -228,7 +228,8 @@ Public Class emitenteFenravan
             End Using
 
         Catch ex As Exception
-            'Setor de Erro
+            Recupera_Dados_Conta = Nothing
+            MsgBox("Ocorreu o seguinte erro buscando os dados da Conta Bancária:" & vbCr & ex.Message, MsgBoxStyle.Critical, "Erro buscando a Conta Bancária")
         Finally
             If Variaveis.ClAcesso IsNot Nothing Then Variaveis.ClAcesso.Dispose()
             Variaveis.ClAcesso = Nothing

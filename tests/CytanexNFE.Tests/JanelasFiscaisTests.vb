@@ -170,6 +170,30 @@ Public Class JanelasFiscaisTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A SELVINIX bank account whose NossoNumero is still empty cannot be read for the slips: the
+    ''' error is shown and the slip jobs get Nothing, not an account list as if it were read.
+    ''' </summary>
+    <Fact>
+    Public Sub ContaSelvinixComErroDeLeituraMostraOErro()
+        Dim Banco = "TesteConta" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Using Conexao As New MySql.Data.MySqlClient.MySqlConnection(AcessoDados.AcessoDadosST.GetClasseConexao(False).StringAcesso)
+            Conexao.Open()
+            Dim Executa = Sub(Sql As String)
+                              Using Comando As New MySql.Data.MySqlClient.MySqlCommand(Sql, Conexao)
+                                  Comando.Parameters.AddWithValue("@Banco", Banco)
+                                  Comando.ExecuteNonQuery()
+                              End Using
+                          End Sub
+            Executa("INSERT INTO ContaBancaria (Banco, Agencia, Conta, Carteira, PadraoBoleto) VALUES (@Banco, '1234', '56789', '1', '1')")
+            Try
+                Assert.Null(New EmitenteSelvinix().Recupera_Dados_Conta(0, Banco))
+            Finally
+                Executa("DELETE FROM ContaBancaria WHERE Banco = @Banco")
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>An alphanumeric CNPJ typed in the tester is normalised, formatted and checked.</summary>
     <Fact>
     Public Sub TesterCNPJAlfanumericoValidaEFormata()
