@@ -37,7 +37,7 @@ Public Class AssinaturaDigitalClass
             Dim vNumeroSerialDoCertificado As String = ""
 
             'Abre o Certificado para leitura
-            vNumeroSerialDoCertificado = pCertificado.Subject.ToString
+            vNumeroSerialDoCertificado = pCertificado.Thumbprint
 
             'Seleciona o certificado para a assinatura
             cert = New X509Certificate2
@@ -48,11 +48,12 @@ Public Class AssinaturaDigitalClass
             ' code 1.
             store.Open(OpenFlags.OpenExistingOnly)
 
-            ' The key used for signing comes from the matching CurrentUser certificate, not from
-            ' pCertificado itself. When several certificates share the subject, the first one
-            ' returned is used.
-            Dim collection1 As X509Certificate2Collection = store.Certificates.Find(X509FindType.FindBySubjectDistinguishedName, vNumeroSerialDoCertificado, False)
+            ' The key used for signing comes from the CurrentUser certificate with pCertificado's
+            ' thumbprint, that is the same certificate, even when others share its subject. One
+            ' that is not in the store signs with its own key, when it carries it (a PFX file).
+            Dim collection1 As X509Certificate2Collection = store.Certificates.Find(X509FindType.FindByThumbprint, vNumeroSerialDoCertificado, False)
             store.Close()
+            If collection1.Count = 0 AndAlso pCertificado.HasPrivateKey Then collection1.Add(pCertificado)
 
             If collection1.Count = 0 Then
                 vResultado = 2
