@@ -61,10 +61,9 @@ Public Class FRMListaPedidosCliente
                 If ClienteAnterior.Length = 0 Then
                     ClienteAnterior = Linha.cells("Cliente").value
                 Else
-                    ' Names are compared case-insensitively by containment: a later client counts
-                    ' as the same when its name occurs inside the first ticked client's name, so
-                    ' "ANA" matches "ANA MARIA".
-                    If ClienteAnterior.ToUpper.LastIndexOf(Linha.cells("Cliente").value.ToUpper) = -1 Then
+                    ' Names are compared case-insensitively and whole: "ANA" and "ANA MARIA" are
+                    ' different clients.
+                    If ClienteAnterior.ToUpper <> Linha.cells("Cliente").value.ToUpper Then
                         'CLIENTE DIFERENTE
                         ClienteDiferente = True
                         ' Stops at the first different client; the partly built code list is then

@@ -171,6 +171,30 @@ Public Class JanelasFiscaisTests
     End Sub
 
     ''' <summary>
+    ''' Orders of two clients ticked in the client orders list (ANA MARIA, then ANA, whose name is
+    ''' part of the first) are not invoiced together: the window says so and sends no order.
+    ''' </summary>
+    <Fact>
+    Public Sub PedidosDeClientesDiferentesNaoFaturamJuntos()
+        Using Janela As New FRMListaPedidosCliente
+            Dim Liberados As String = Nothing
+            AddHandler Janela.Numero_Pedido_Liberado, Sub(Numero) Liberados = Numero
+            Janela.Show()
+            Dim Grade = Controle(Of DataGridView)(Janela, "Itens")
+            Grade.AutoGenerateColumns = False
+            Grade.DataSource = New List(Of PedidoCliente) From {
+                New PedidoCliente With {.Codigo = 1, .NumeroOrcamento = "1", .Cliente = 1, .NomeCliente = "ANA MARIA"},
+                New PedidoCliente With {.Codigo = 2, .NumeroOrcamento = "2", .Cliente = 2, .NomeCliente = "ANA"}}
+            For Each Linha As DataGridViewRow In Grade.Rows
+                Linha.Cells("Selecao").Value = True
+            Next
+            Controle(Of Button)(Janela, "CmdConfirma").PerformClick()
+            Assert.Null(Liberados)
+            Assert.Contains(Avisos, Function(A) A.Contains("o cliente dos pedidos tem que ser o mesmo"))
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A SELVINIX bank account whose NossoNumero is still empty cannot be read for the slips: the
     ''' error is shown and the slip jobs get Nothing, not an account list as if it were read.
     ''' </summary>
