@@ -15,7 +15,8 @@ Public Class FRMPesquisaNotaSaida
     Dim Lista As New List(Of NotaFiscal)()
 
     Sub Finaliza()
-        ' Requires a current cell in the grid.
+        ' Without a current cell in the grid (no rows found) there is nothing to return.
+        If Itens.CurrentCell Is Nothing Then Exit Sub
         Dim Linha As Integer = Itens.CurrentCell.RowIndex
         Dim Prossegue As Integer = 1
         Dim CodigoNota As String

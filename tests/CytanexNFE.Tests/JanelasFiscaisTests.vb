@@ -194,6 +194,19 @@ Public Class JanelasFiscaisTests
         End Using
     End Sub
 
+    ''' <summary>Enter in the issued invoices search after a search that found none does nothing.</summary>
+    <Fact>
+    Public Sub PesquisaNotaSemResultadoAceitaEnter()
+        Using Janela As New FRMPesquisaNotaSaida
+            Dim Selecionada As String = Nothing
+            AddHandler Janela.Nota_Fiscal_Selecionada, Sub(Numero, Duplicar) Selecionada = Numero
+            ' What Filtrar shows when the search finds no note.
+            Campo(Of DataGridView)(Janela, "Itens").DataSource = New List(Of BeltaRex.Percistencia.NotaFiscal)()
+            Janela.Finaliza()
+            Assert.Null(Selecionada)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' A SELVINIX bank account whose NossoNumero is still empty cannot be read for the slips: the
     ''' error is shown and the slip jobs get Nothing, not an account list as if it were read.
