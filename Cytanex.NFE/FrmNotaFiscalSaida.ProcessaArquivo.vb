@@ -46,10 +46,9 @@ Partial Public Class FrmNotaFiscalSaida
                                 Acao = "DIFAL"
                             Case Else
                                 Dim FimBloco As Boolean = False
-                                ' Any line that contains "Fim" anywhere ends the current block,
-                                ' not only a line equal to it. A data value holding that text
-                                ' triggers the save step instead of being parsed.
-                                If linha.LastIndexOf("Fim") > -1 Then
+                                ' A line that starts with "Fim" ends the current block. A data
+                                ' value holding that text further on is parsed as any other.
+                                If linha.StartsWith("Fim") Then
                                     FimBloco = True
                                 End If
                                 If FimBloco = False Then

@@ -37,4 +37,28 @@ Public Class NotaTxtTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A value holding "Fim" after its key is read as a value: only a line that starts with "Fim"
+    ''' ends the block.
+    ''' </summary>
+    <Fact>
+    Public Sub ValorComFimNaoEncerraOBloco()
+        BancoLocal.Prepara("FENRAVAN")
+        BancoLocal.CopiaConfiguracaoSoma()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+
+        Dim Arquivo = Path.GetTempFileName()
+        File.WriteAllLines(Arquivo, {"Informacoes Nota", "InformacoesComplementares=Fim de obra, entregar no portao", "Fim Informacoes Nota"},
+                           Text.Encoding.GetEncoding("ISO-8859-1"))
+        Try
+            Using Janela As New FrmNotaFiscalSaida("FENRAVAN")
+                Janela.ProcessaArquivo(Arquivo)
+                Dim DadosNF = GetType(FrmNotaFiscalSaida).GetField("DadosNF", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Janela)
+                Assert.Equal("Fim de obra, entregar no portao", CStr(DadosNF.GetType().GetField("InformacoesComplementares").GetValue(DadosNF)))
+            End Using
+        Finally
+            File.Delete(Arquivo)
+        End Try
+    End Sub
+
 End Class
