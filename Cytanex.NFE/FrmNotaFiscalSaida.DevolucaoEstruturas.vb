@@ -11,8 +11,8 @@ Partial Public Class FrmNotaFiscalSaida
     ''' <summary>
     ''' Fills the screen as a return NF-e from the supplier invoice in Lista. It sets the header
     ''' fields, picks a return nature, sets the supplier as recipient, launches each item and adds a
-    ''' reference to the supplier's invoice. Any exception stops the fill where it happened, and the
-    ''' fields and items already set stay on the screen.
+    ''' reference to the supplier's invoice. Any exception stops the fill where it happened and its
+    ''' message is shown; the fields and items already set stay on the screen.
     ''' </summary>
     Private Function Lanca_Itens_Devolucao_Automatico(Lista As BeltaRex.Percistencia.PDevolucaoNFe) As Boolean
         Dim Cp_retorno As Boolean = False
@@ -86,7 +86,7 @@ Partial Public Class FrmNotaFiscalSaida
             List_NotaRef.Add(NotaRef)
             PesquisarFornecedor.Text = "SIM"
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erros Encontrados.")
         End Try
         Return Cp_retorno
     End Function

@@ -4,7 +4,8 @@ Imports Xunit
 Imports Cytanex.NFE
 
 ''' <summary>
-''' An order brought as a TXT into the invoice window (Buscar Pedido TXT: FrmNotaFiscalSaida.ProcessaArquivo).
+''' An order brought as a TXT into the invoice window (Buscar Pedido TXT: FrmNotaFiscalSaida.ProcessaArquivo),
+''' and the window's other automatic fills.
 ''' </summary>
 <Collection("Janelas")>
 Public Class NotaTxtTests
@@ -60,5 +61,49 @@ Public Class NotaTxtTests
             File.Delete(Arquivo)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' A supplier's invoice handed back for a return (Devolução XML) while the window holds no
+    ''' company to compare the supplier's state with: the fill stops and the error is shown.
+    ''' </summary>
+    <Fact>
+    Public Sub DevolucaoSemEmitenteMostraOErro()
+        BancoLocal.Prepara("FENRAVAN")
+        BancoLocal.CopiaConfiguracaoSoma()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Dim Avisos = RespondeCaixas(DialogResult.OK,
+                                    Sub()
+                                        Using Janela As New FrmNotaFiscalSaida("FENRAVAN")
+                                            Dim Devolucao As New BeltaRex.Percistencia.PDevolucaoNFe With {.ChaveAcesso = "35260112345678000195550010000001231000001234", .NumeroNota = "123", .UF = "SP", .IdFornecedor = 1,
+                                                .Itens = New List(Of BeltaRex.Percistencia.DevolucaoItemNFe) From {New BeltaRex.Percistencia.DevolucaoItemNFe With {.CodMercadoria = 1, .Quantidade = 2, .ValorUnitario = 10, .ValorTotal = 20, .CFOP = "5202"}}}
+                                            GetType(FrmNotaFiscalSaida).GetMethod("FrmDev_Event_Lista_Itens_Devolucao", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Janela, {Devolucao})
+                                        End Using
+                                    End Sub)
+        Assert.Contains(Avisos, Function(A) A.StartsWith("Erros Encontrados."))
+    End Sub
+
+    ''' <summary>
+    ''' Runs Acao while a guard answers the message boxes (Yes) and the other dialogs (Resposta);
+    ''' returns each message box as "title: text".
+    ''' </summary>
+    Private Shared Function RespondeCaixas(Resposta As DialogResult, Acao As Action) As List(Of String)
+        Dim Avisos As New List(Of String)
+        Using Guarda As New Timer With {.Interval = 200}
+            AddHandler Guarda.Tick, Sub()
+                                        For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
+                                            Dim Texto = Caixa.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                            If Texto Is Nothing Then
+                                                Caixa.DialogResult = Resposta
+                                            Else
+                                                Avisos.Add(Caixa.Text & ": " & CStr(Texto.GetValue(Caixa)))
+                                                Caixa.DialogResult = DialogResult.Yes
+                                            End If
+                                        Next
+                                    End Sub
+            Guarda.Start()
+            Acao()
+        End Using
+        Return Avisos
+    End Function
 
 End Class
