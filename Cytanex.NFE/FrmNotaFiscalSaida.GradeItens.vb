@@ -11,6 +11,7 @@ Partial Public Class FrmNotaFiscalSaida
 #Region "Modo Lançamento automatico"
 
     Private Sub LançarItensComEstoqueAutomáticoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LançarItensComEstoqueAutomáticoToolStripMenuItem.Click
+        Dim Msg = Me.Text
         Try
             ' Automatic entry runs only while NumeroNota holds no number.
             If IsNumeric(NumeroNota.Text) Then Exit Sub
@@ -19,7 +20,6 @@ Partial Public Class FrmNotaFiscalSaida
             Dim DAO_Produto As New BeltaRex.DAOProduto
 
 
-            Dim Msg = Me.Text
             Dim CFOP_DEFAULT As String = ""
 
             Dim op As Integer = MsgBox("Considerar Estoque Fiscal ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Atenção")
@@ -100,7 +100,9 @@ Partial Public Class FrmNotaFiscalSaida
             Me.Text = Msg
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Erros Encontrados.")
+            CalculaValoresNota()
+            Me.Text = Msg
         End Try
 
     End Sub

@@ -63,6 +63,27 @@ Public Class NotaTxtTests
     End Sub
 
     ''' <summary>
+    ''' Lançar itens com estoque automático, with the initial order number's box cancelled: the
+    ''' error is shown and the window keeps its title.
+    ''' </summary>
+    <Fact>
+    Public Sub LancamentoAutomaticoCanceladoMostraOErro()
+        BancoLocal.Prepara("FENRAVAN")
+        BancoLocal.CopiaConfiguracaoSoma()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Dim Avisos = RespondeCaixas(DialogResult.Cancel,
+                                    Sub()
+                                        Using Janela As New FrmNotaFiscalSaida("FENRAVAN")
+                                            Janela.Show()
+                                            Dim Titulo = Janela.Text
+                                            DirectCast(GetType(FrmNotaFiscalSaida).GetProperty("LançarItensComEstoqueAutomáticoToolStripMenuItem", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Janela), ToolStripMenuItem).PerformClick()
+                                            Assert.Equal(Titulo, Janela.Text)
+                                        End Using
+                                    End Sub)
+        Assert.Contains(Avisos, Function(A) A.StartsWith("Erros Encontrados."))
+    End Sub
+
+    ''' <summary>
     ''' A supplier's invoice handed back for a return (Devolução XML) while the window holds no
     ''' company to compare the supplier's state with: the fill stops and the error is shown.
     ''' </summary>
