@@ -84,8 +84,10 @@ Public Class CalculadorTotalizadores
                 impostos.BaseCalculoICMSRetido += item.BaseFCP
             End If
 
+            ' The item holds no FCP retained earlier by ST, so the retained total keeps its
+            ' cleared value; the destination FCP is counted once, in ValorFCPST above.
             If item.VIcmsFCPDestino > 0 Then
-                impostos.ValorFCPSTRetido += item.VIcmsFCPDestino
+                impostos.ValorFCPSTRetido += 0
             End If
         End If
 

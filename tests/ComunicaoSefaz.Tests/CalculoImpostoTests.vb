@@ -68,4 +68,19 @@ Public Class CalculoImpostoTests
         Assert.Equal(100D * 0.1D / 100D + 200D * (0.1D * 0.2D) / 100D, totais.ValorTotalIBS)
     End Sub
 
+    <Fact>
+    Public Sub FcpDoDestinoEntraUmaVezSoNoFcpST()
+        Dim contexto As New ContextoNFe()
+        contexto.Dados.Nota = New Percistencia.NotaFiscal With {.ValorProduto = 1000D, .ConsumidorFinal = "1"}
+        contexto.Dados.Itens = New List(Of NotaFiscalDados) From {
+            New NotaFiscalDados With {.ValorTotal = 1000D, .BaseFCP = 1000D, .pFCPUFDest = 2D, .VIcmsFCPDestino = 20D}
+        }
+
+        Dim totais = New CalculadorTotalizadores(New LoggerConsole(), New EstrategiaNFe400()).Calcular(contexto)
+
+        Assert.Equal(20D, totais.ValorFCPST)
+        ' No item holds an FCP retained earlier by ST.
+        Assert.Equal(0D, totais.ValorFCPSTRetido)
+    End Sub
+
 End Class
