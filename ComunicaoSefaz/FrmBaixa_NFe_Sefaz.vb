@@ -288,7 +288,7 @@ Public Class FrmBaixa_NFe_Sefaz
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox("Ocorreu o seguinte erro salvando o XML:" & ex.Message, MsgBoxStyle.Information, "Aviso")
         End Try
         Text = wCaption
     End Sub
@@ -296,11 +296,12 @@ Public Class FrmBaixa_NFe_Sefaz
     Private Sub Salva_Arquivo_XML(StrXML As String, Local As String)
         Try
             Dim ArquivoXML As New System.Xml.XmlDocument
-            ' Text that is not valid XML makes LoadXml throw, so no file is written for that row.
+            ' Text that is not valid XML makes LoadXml throw, so no file is written for that row
+            ' and the caller stops and shows the error.
             ArquivoXML.LoadXml(StrXML)
             ArquivoXML.Save(Local)
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 

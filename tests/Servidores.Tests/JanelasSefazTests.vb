@@ -100,6 +100,44 @@ Public Class JanelasSefazTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Fiscal > Baixar NF-e Sefaz, "Salvar XML": a header whose stored XML is cut short can't be
+    ''' saved, and the window says so instead of reporting every file saved.
+    ''' </summary>
+    <Fact>
+    Public Sub SalvarXmlInvalidoAvisaOErro()
+        Dim Chave = "31" & Format(Date.Now, "yyMM") & "45997418000153" & "55" & "001" & "000007007" & "1" & "12345678"
+        Chave &= CStr(DigitoChave(Chave))
+        Dim Destino = Path.Combine(Path.GetTempPath(), "salvarxml-" & Guid.NewGuid().ToString("N"))
+        Using Conexao = ServidorLocal.Banco()
+            Using Comando As New MySql.Data.MySqlClient.MySqlCommand("DELETE FROM CabecalhoNFe WHERE ChaveAcesso = @Chave; " &
+                "INSERT INTO CabecalhoNFe (Arquivo, ChaveAcesso, CNPJ, CPF, cStat, DataAutorizacao, Emissao, IE, NumeroNF, Protocolo, RazaoSocial, Situacao, Tipo_Manifesto, ValorTotal) " &
+                "VALUES (@Arquivo, @Chave, '45997418000153', '', '100', NOW(), NOW(), '', 7007, '', 'FORNECEDOR DOS SERVIDORES LTDA', '1', '', 80)", Conexao)
+                Comando.Parameters.AddWithValue("@Chave", Chave)
+                Comando.Parameters.AddWithValue("@Arquivo", Text.Encoding.UTF8.GetBytes("<nfeProc><NFe><infNFe Id=""NFe" & Chave & """>"))
+                Comando.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim Antes = ServidorLocal.Avisos.Count
+        Try
+            Using Janela As New FrmBaixa_NFe_Sefaz With {.NomeProjeto = ServidorLocal.NomeProjeto, .Sistema_Implementado = ServidorLocal.Sistema, .CaminhoSalvar = Destino}
+                Janela.Show()
+                Controle(Of TextBox)(Janela, "Chave").Text = Chave
+                Controle(Of Button)(Janela, "CmdFiltrar").PerformClick()
+                Dim Grade = Controle(Of DataGridView)(Janela, "GridC")
+                Assert.Equal(1, Grade.Rows.Count)
+                Grade.Rows(0).Cells(1).Value = True
+                Controle(Of Button)(Janela, "CmdSalvarXML").PerformClick()
+            End Using
+            Dim Vistos = String.Join(" | ", ServidorLocal.Avisos.Skip(Antes))
+            Assert.DoesNotContain("gerados com sucesso", Vistos)
+            Assert.Contains("erro salvando o XML", Vistos)
+        Finally
+            ServidorLocal.Executa("DELETE FROM CabecalhoNFe WHERE ChaveAcesso = @Valor", Chave)
+            If Directory.Exists(Destino) Then Directory.Delete(Destino, True)
+        End Try
+    End Sub
+
     ''' <summary>Fiscal > Download XML de Entrada: a note fetched by its key is saved where the window says.</summary>
     <Fact>
     Public Sub DownloadGravaOXmlDaChave()
