@@ -13,9 +13,11 @@ Public Class ClienteFenroTroTests
             .Endereco = "Rua do teste", .Complemento = "", .contato = "", .Fantasia = "", .Pai = "", .mae = ""}
     End Function
 
-    ''' <summary>Saving a customer that has a code changes that customer's row.</summary>
-    <Fact>
-    Public Sub GravarClienteExistenteAlteraARazaoSocial()
+    ''' <summary>Saving a customer that has a code changes that customer's row, through the ADO class and the Dapper one.</summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub GravarClienteExistenteAlteraARazaoSocial(Dapper As Boolean)
         BancoLocal.Prepara("FENROTRO")
         Dim Codigo = 800000000L + Now.Ticks Mod 99999999L
         Using Cn As New MySqlConnection(BancoLocal.Conexao)
@@ -28,7 +30,7 @@ Public Class ClienteFenroTroTests
                           End Function
             Executa("insert into Alid001 (Codigo, CodCliente, RAZAOSOC) values (@cod, 0, 'Nome antigo')")
             Try
-                Assert.True(New DAOCliente(BancoLocal.NomeProjeto, "FENROTRO").Gravar(Cliente(Codigo.ToString, "Nome novo", "1")))
+                Assert.True(If(Dapper, New DAOClienteDapper(Cn, Nothing).Gravar(Cliente(Codigo.ToString, "Nome novo", "1")), New DAOCliente(BancoLocal.NomeProjeto, "FENROTRO").Gravar(Cliente(Codigo.ToString, "Nome novo", "1"))))
                 Assert.Equal("Nome novo", Executa("select RAZAOSOC from Alid001 where Codigo=@cod"))
             Finally
                 Executa("delete from Alid001 where Codigo=@cod")
