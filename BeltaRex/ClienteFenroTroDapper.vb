@@ -754,7 +754,7 @@ Public Class ClienteFenroTroDapper
             ' The limit is sent as Decimal rather than the property's own type.
             lcParams.Add("@limitecredito", CDec(Cliente.LimiteCredito))
             If Cliente.Codigo = 0 Then
-                lcSql = "insert into alid001(RAZAOSOC,CGC,CPF,Bairro,End,CEP,ESTADO,Complemento,INSCEST,rg,CIDADE,Fone1,Fone2,Fax,email,Contato,fantasia,Pai,mae,LimiteCredito) Values(@nome,@cnpj,@cpf,@bairro,@endereco,@cep,@estado,@complemento,@inscricao,@rg,@codcidade,@telefone,@telefone2,@fax,@email,@contato,@fantasia,@pai,@mae,@limitecredito)"
+                lcSql = "insert into alid001(RAZAOSOC,CGC,CPF,Bairro,End,CEP,ESTADO,Complemento,INSCEST,rg,codcidade,Fone1,Fone2,Fax,email,Contato,fantasia,Pai,mae,LimiteCredito) Values(@nome,@cnpj,@cpf,@bairro,@endereco,@cep,@estado,@complemento,@inscricao,@rg,@codcidade,@telefone,@telefone2,@fax,@email,@contato,@fantasia,@pai,@mae,@limitecredito)"
             Else
                 lcParams.Add("@codigo", Cliente.Codigo)
                 lcSql = "Update alid001 set RAZAOSOC=@nome,CGC=@cnpj,CPF=@cpf,Bairro=@bairro,End=@endereco,CEP=@cep,Estado=@estado,Complemento=@complemento,INSCEST=@inscricao,rg=@rg,codcidade=@codcidade,Fone1=@telefone,Fone2=@telefone2,Fax=@fax,email=@email,Contato=@contato,fantasia=@fantasia,Pai=@pai,mae=@mae,LimiteCredito=@limitecredito Where Codigo=@codigo"

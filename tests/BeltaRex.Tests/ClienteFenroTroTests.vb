@@ -38,9 +38,11 @@ Public Class ClienteFenroTroTests
         End Using
     End Sub
 
-    ''' <summary>A new customer keeps the city code it was saved with.</summary>
-    <Fact>
-    Public Sub GravarClienteNovoGuardaOCodigoDaCidade()
+    ''' <summary>A new customer keeps the city code it was saved with, through the ADO class and the Dapper one.</summary>
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub GravarClienteNovoGuardaOCodigoDaCidade(Dapper As Boolean)
         BancoLocal.Prepara("FENROTRO")
         Dim Nome = "Cliente novo " & (Now.Ticks Mod 100000000L)
         Using Cn As New MySqlConnection(BancoLocal.Conexao)
@@ -52,7 +54,7 @@ Public Class ClienteFenroTroTests
                               End Using
                           End Function
             Try
-                Assert.True(New DAOCliente(BancoLocal.NomeProjeto, "FENROTRO").Gravar(Cliente("0", Nome, "123")))
+                Assert.True(If(Dapper, New DAOClienteDapper(Cn, Nothing).Gravar(Cliente("0", Nome, "123")), New DAOCliente(BancoLocal.NomeProjeto, "FENROTRO").Gravar(Cliente("0", Nome, "123"))))
                 Assert.Equal(123L, CLng(Executa("select CodCidade from Alid001 where RAZAOSOC=@nome")))
             Finally
                 Executa("delete from Alid001 where RAZAOSOC=@nome")
