@@ -245,6 +245,7 @@ Public Class FrmGeraBoleto
 
     Function GeraBoleto(NumeroNota As String) As String
         GeraBoleto = ""
+        LcNomeBoleto = ""
         Try
             Dim DAOContas As New DAOContasReceber
             DAOContas.Nome_Projeto = LcProjeto.ToUpper
@@ -272,9 +273,9 @@ Public Class FrmGeraBoleto
             LcNomeBoleto = ""
         End If
 
-        ' LcNomeBoleto holds the file from the most recent ImprimeBoleto call, so this must run
-        ' right after GeraBoleto for the same row; with no file name nothing is sent and the
-        ' result is empty.
+        ' LcNomeBoleto holds the file from the last ImprimeBoleto call of the most recent
+        ' GeraBoleto (empty when it made none), so this must run right after GeraBoleto for the
+        ' same row; with no file name nothing is sent and the result is empty.
         If ((LcNomeBoleto.Length) > 0 And Chk_Envia_Email.Checked) Then
             Dim Email_Destino As String = Get_Email_Destino(CodigoCliente)
             Dim Email_Financeiro As String = Get_Email_Financeiro(CodigoCliente)

@@ -76,6 +76,22 @@ Public Class BoletoAutomaticoTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' A note with no receivables, processed with e-mail on after a row that made a slip: it yields "OK" with no slip,
+    ''' and the earlier row's slip is not sent to this row's client (nothing is sent, so the result is empty).
+    ''' </summary>
+    <Fact>
+    Public Sub NotaSemReceitasNaoEnviaOBoletoDaLinhaAnterior()
+        Prepara()
+        Using Janela As New FrmGeraBoleto
+            Controle(Of CheckBox)(Janela, "Chk_Envia_Email").Checked = True
+            ' The slip the previous row's note made.
+            GetType(FrmGeraBoleto).GetField("LcNomeBoleto", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Janela, Path.Combine(Path.GetTempPath(), "4321-1-01042025.pdf"))
+            Assert.Equal("OK", Janela.GeraBoleto(CStr(CInt(Now.Ticks Mod 100000) + 700000)))
+            Assert.Equal("", Janela.Enviar_Email(1))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub BoletosEnviadosPorEmailComOsPdfsDoDocumento()
         Prepara()
