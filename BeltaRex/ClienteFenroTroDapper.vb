@@ -729,17 +729,14 @@ Public Class ClienteFenroTroDapper
             'Nome,CNPJ,CPF,Bairro,Endereco,CEP,Cidade,Estado,Complemento,InscricaoEstadual,RG,CodCidade,Telefone1,Telefone2,Fax,Email,Contato,Fantasia,Pai,Mae,LimiteCredito
             Dim lcParams As New DynamicParameters
             Dim lcSql As String
-            ' Nome, Bairro, Endereco, Complemento, contato, Fantasia, Pai and mae must not be
-            ' Nothing. Replace on Nothing throws, which raises AdoCliente_Erro and returns
-            ' False.
-            lcParams.Add("@nome", Cliente.Nome.Replace("'", "''"))
+            lcParams.Add("@nome", Cliente.Nome)
             lcParams.Add("@cnpj", Cliente.CNPJ)
             lcParams.Add("@cpf", Cliente.CPF)
-            lcParams.Add("@bairro", Cliente.Bairro.Replace("'", "''"))
-            lcParams.Add("@endereco", Cliente.Endereco.Replace("'", "''"))
+            lcParams.Add("@bairro", Cliente.Bairro)
+            lcParams.Add("@endereco", Cliente.Endereco)
             lcParams.Add("@cep", Cliente.CEP)
             lcParams.Add("@estado", Cliente.Estado)
-            lcParams.Add("@complemento", Cliente.Complemento.Replace("'", "''"))
+            lcParams.Add("@complemento", Cliente.Complemento)
             lcParams.Add("@inscricao", Cliente.InscricaoEstadual)
             lcParams.Add("@rg", Cliente.rg)
             lcParams.Add("@codcidade", Cliente.CodCidade)
@@ -747,10 +744,10 @@ Public Class ClienteFenroTroDapper
             lcParams.Add("@telefone2", Cliente.Fone2)
             lcParams.Add("@fax", Cliente.Fax)
             lcParams.Add("@email", Cliente.Email)
-            lcParams.Add("@contato", Cliente.contato.Replace("'", "''"))
-            lcParams.Add("@fantasia", Cliente.Fantasia.Replace("'", "''"))
-            lcParams.Add("@pai", Cliente.Pai.Replace("'", "''"))
-            lcParams.Add("@mae", Cliente.mae.Replace("'", "''"))
+            lcParams.Add("@contato", Cliente.contato)
+            lcParams.Add("@fantasia", Cliente.Fantasia)
+            lcParams.Add("@pai", Cliente.Pai)
+            lcParams.Add("@mae", Cliente.mae)
             ' The limit is sent as Decimal rather than the property's own type.
             lcParams.Add("@limitecredito", CDec(Cliente.LimiteCredito))
             If Cliente.Codigo = 0 Then

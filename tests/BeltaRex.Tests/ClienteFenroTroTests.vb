@@ -13,11 +13,13 @@ Public Class ClienteFenroTroTests
             .Endereco = "Rua do teste", .Complemento = "", .contato = "", .Fantasia = "", .Pai = "", .mae = ""}
     End Function
 
-    ''' <summary>Saving a customer that has a code changes that customer's row, through the ADO class and the Dapper one.</summary>
+    ''' <summary>Saving a customer that has a code changes that customer's row, through the ADO class and the Dapper one;
+    ''' a name with an apostrophe is kept as given.</summary>
     <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Public Sub GravarClienteExistenteAlteraARazaoSocial(Dapper As Boolean)
+    <InlineData(False, "Nome novo")>
+    <InlineData(True, "Nome novo")>
+    <InlineData(True, "Copo D'Água")>
+    Public Sub GravarClienteExistenteAlteraARazaoSocial(Dapper As Boolean, Nome As String)
         BancoLocal.Prepara("FENROTRO")
         Dim Codigo = 800000000L + Now.Ticks Mod 99999999L
         Using Cn As New MySqlConnection(BancoLocal.Conexao)
@@ -30,8 +32,8 @@ Public Class ClienteFenroTroTests
                           End Function
             Executa("insert into Alid001 (Codigo, CodCliente, RAZAOSOC) values (@cod, 0, 'Nome antigo')")
             Try
-                Assert.True(If(Dapper, New DAOClienteDapper(Cn, Nothing).Gravar(Cliente(Codigo.ToString, "Nome novo", "1")), New DAOCliente(BancoLocal.NomeProjeto, "FENROTRO").Gravar(Cliente(Codigo.ToString, "Nome novo", "1"))))
-                Assert.Equal("Nome novo", Executa("select RAZAOSOC from Alid001 where Codigo=@cod"))
+                Assert.True(If(Dapper, New DAOClienteDapper(Cn, Nothing).Gravar(Cliente(Codigo.ToString, Nome, "1")), New DAOCliente(BancoLocal.NomeProjeto, "FENROTRO").Gravar(Cliente(Codigo.ToString, Nome, "1"))))
+                Assert.Equal(Nome, Executa("select RAZAOSOC from Alid001 where Codigo=@cod"))
             Finally
                 Executa("delete from Alid001 where Codigo=@cod")
             End Try
