@@ -9,7 +9,7 @@ Imports Cytanex.NFE
 ''' </summary>
 <Collection("Janelas")>
 Public Class JanelasFiscaisTests
-    Private Shared ReadOnly Avisos As New Concurrent.ConcurrentQueue(Of String)
+    Friend Shared ReadOnly Avisos As New Concurrent.ConcurrentQueue(Of String)
     <ThreadStatic> Private Shared Guarda As Timer
 
     ''' <summary>

@@ -105,10 +105,13 @@ Public Class NotaTxtTests
 
     ''' <summary>
     ''' Runs Acao while a guard answers the message boxes (Yes) and the other dialogs (Resposta);
-    ''' returns each message box as "title: text".
+    ''' returns each message box as "title: text". Once JanelasFiscaisTests has run, its guard,
+    ''' still ticking on this thread, may answer a box first; what it keeps is taken too.
     ''' </summary>
     Private Shared Function RespondeCaixas(Resposta As DialogResult, Acao As Action) As List(Of String)
         Dim Avisos As New List(Of String)
+        While JanelasFiscaisTests.Avisos.TryDequeue(Nothing)
+        End While
         Using Guarda As New Timer With {.Interval = 200}
             AddHandler Guarda.Tick, Sub()
                                         For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
@@ -124,6 +127,7 @@ Public Class NotaTxtTests
             Guarda.Start()
             Acao()
         End Using
+        Avisos.AddRange(JanelasFiscaisTests.Avisos)
         Return Avisos
     End Function
 
