@@ -247,6 +247,7 @@ Public Class FrmBaixa_NFe_Sefaz
             End If
 
             Dim Local As String = ""
+            Dim Erros As String = ""
 
             If Caminho_Salvar.Length > 0 Then
                 Local = Caminho_Salvar
@@ -280,15 +281,21 @@ Public Class FrmBaixa_NFe_Sefaz
                         If Not System.IO.Directory.Exists(System.IO.Directory.Exists(Local & IO.Path.DirectorySeparatorChar & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy"))) Then
                             System.IO.Directory.CreateDirectory(Local & IO.Path.DirectorySeparatorChar & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy"))
                         End If
-                        Salva_Arquivo_XML(Lista_NFe(c).Arquivo, Local & IO.Path.DirectorySeparatorChar & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy") & IO.Path.DirectorySeparatorChar & Lista_NFe(c).ChaveAcesso & ".xml")
+                        Try
+                            Salva_Arquivo_XML(Lista_NFe(c).Arquivo, Local & IO.Path.DirectorySeparatorChar & Format(CDate(Lista_NFe(c).DataAutorizacao), "MMyyyy") & IO.Path.DirectorySeparatorChar & Lista_NFe(c).ChaveAcesso & ".xml")
+                        Catch ex As Exception
+                            Erros &= vbLf & "NF " & Lista_NFe(c).NumeroNF & ": " & ex.Message
+                        End Try
                     End If
                 Next c
-                If MsgBox("Arquivos XML gerados com sucesso em: " & Local & vbLf & vbLf & "Abrir Local do Arquivo ? ", MsgBoxStyle.YesNo, "Atenção") = vbYes Then
+                If Erros.Length > 0 Then
+                    MsgBox("Ocorreu o seguinte erro salvando o XML:" & Erros, MsgBoxStyle.Information, "Aviso")
+                ElseIf MsgBox("Arquivos XML gerados com sucesso em: " & Local & vbLf & vbLf & "Abrir Local do Arquivo ? ", MsgBoxStyle.YesNo, "Atenção") = vbYes Then
                     System.Diagnostics.Process.Start("explorer.exe", "/," & Local)
                 End If
             End If
         Catch ex As Exception
-            MsgBox("Ocorreu o seguinte erro salvando o XML:" & ex.Message, MsgBoxStyle.Information, "Aviso")
+
         End Try
         Text = wCaption
     End Sub
@@ -297,7 +304,7 @@ Public Class FrmBaixa_NFe_Sefaz
         Try
             Dim ArquivoXML As New System.Xml.XmlDocument
             ' Text that is not valid XML makes LoadXml throw, so no file is written for that row
-            ' and the caller stops and shows the error.
+            ' and the caller shows the error once the other rows are saved.
             ArquivoXML.LoadXml(StrXML)
             ArquivoXML.Save(Local)
         Catch ex As Exception
