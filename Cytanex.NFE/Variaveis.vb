@@ -701,22 +701,22 @@ Public Module Variaveis
             ' The connection and transaction stay the caller's: they are used, not closed, so the
             ' caller can go on with its own transaction after EVenda returns.
             Dim Conexao = Conexoes.Item1
-                Dim _Notas As New List(Of BeltaRex.Percistencia.NotaFiscal)
-                Using daoNotas As New BeltaRex.DAONotaFiscalDapper(Conexao, Conexoes.Item2)
-                    _Notas = daoNotas.Pesquisa_Codigo(CodigoNota)
-                    If _Notas.Count > 0 Then
-                        Dim nomenatureza As String = _Notas(0).Natureza
-                        Using Daonatureza As New DAONaturezaDapper(Conexao, Conexoes.Item2)
-                            Dim NaturezaLista As List(Of NaturezaOperacao) = Daonatureza.PesquisaNatureza_Nome(nomenatureza)
-                            If NaturezaLista.Count > 0 Then
-                                If NaturezaLista(0).Origem.ToUpper = "ENTRADA" Then
-                                    Saida = False
-                                End If
-                                eFornecedor = NaturezaLista(0).UsarFornecedor
+            Dim _Notas As New List(Of BeltaRex.Percistencia.NotaFiscal)
+            Using daoNotas As New BeltaRex.DAONotaFiscalDapper(Conexao, Conexoes.Item2)
+                _Notas = daoNotas.Pesquisa_Codigo(CodigoNota)
+                If _Notas.Count > 0 Then
+                    Dim nomenatureza As String = _Notas(0).Natureza
+                    Using Daonatureza As New DAONaturezaDapper(Conexao, Conexoes.Item2)
+                        Dim NaturezaLista As List(Of NaturezaOperacao) = Daonatureza.PesquisaNatureza_Nome(nomenatureza)
+                        If NaturezaLista.Count > 0 Then
+                            If NaturezaLista(0).Origem.ToUpper = "ENTRADA" Then
+                                Saida = False
                             End If
-                        End Using
-                    End If
-                End Using
+                            eFornecedor = NaturezaLista(0).UsarFornecedor
+                        End If
+                    End Using
+                End If
+            End Using
         Catch ex As Exception
         End Try
         ' True means an outgoing note. On any exception, or when the note or natureza is not
