@@ -20,6 +20,11 @@ Public Class JanelasFiscaisTests
         BancoLocal.Prepara("FENRAVAN")
         BancoLocal.CopiaConfiguracaoSoma()
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("pt-BR")
+        Vigia()
+    End Sub
+
+    ''' <summary>Empties Avisos and starts this thread's guard, once.</summary>
+    Friend Shared Sub Vigia()
         While Avisos.TryDequeue(Nothing)
         End While
         If Guarda Is Nothing Then

@@ -81,31 +81,22 @@ Public Class NotaTxtTests
     End Sub
 
     ''' <summary>
-    ''' Runs Acao while a guard answers the message boxes (Yes) and the other dialogs (Resposta);
-    ''' returns each message box as "title: text". Once JanelasFiscaisTests has run, its guard,
-    ''' still ticking on this thread, may answer a box first; what it keeps is taken too.
+    ''' Runs Acao while JanelasFiscaisTests' guard answers the message boxes (Yes) and keeps their
+    ''' text, and this one answers the other dialogs (Resposta); returns each message box as
+    ''' "title: text".
     ''' </summary>
     Private Shared Function RespondeCaixas(Resposta As DialogResult, Acao As Action) As List(Of String)
-        Dim Avisos As New List(Of String)
-        While JanelasFiscaisTests.Avisos.TryDequeue(Nothing)
-        End While
+        JanelasFiscaisTests.Vigia()
         Using Guarda As New Timer With {.Interval = 200}
             AddHandler Guarda.Tick, Sub()
-                                        For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal).ToList()
-                                            Dim Texto = Caixa.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                            If Texto Is Nothing Then
-                                                Caixa.DialogResult = Resposta
-                                            Else
-                                                Avisos.Add(Caixa.Text & ": " & CStr(Texto.GetValue(Caixa)))
-                                                Caixa.DialogResult = DialogResult.Yes
-                                            End If
+                                        For Each Caixa In Application.OpenForms.Cast(Of Form)().Where(Function(F) F.Modal AndAlso Not F.GetType().Name.Contains("MessageBox")).ToList()
+                                            Caixa.DialogResult = Resposta
                                         Next
                                     End Sub
             Guarda.Start()
             Acao()
         End Using
-        Avisos.AddRange(JanelasFiscaisTests.Avisos)
-        Return Avisos
+        Return JanelasFiscaisTests.Avisos.ToList()
     End Function
 
 End Class
