@@ -316,9 +316,10 @@ Public Class ClienteSelvinixDapper
     Public Function Alterar(cliente As Cliente) As Boolean Implements Icliente.Alterar
         Dim resultado As Boolean = False
         Try
-            ' Ativo is not touched on update. The row is matched by Codigo as given.
+            ' Ativo is not touched on update. The row is matched by Codigo zero-padded to five
+            ' characters, as it is stored, so a code read back as "42" finds "00042".
             Dim sql As String = "UPDATE Alid001 SET RAZAOSOC = @nome, cgc = @cnpj, CPF = @cpf, BAIRRO = @bairro, Telefone = @fone1, CEP = @cep, Estado = @estado, NumeroEndereco = @numero, ENDERECO = @endereco, CODMUN = @codCidade, Email = @email, TipoContribuinte = @tipoContribuinte WHERE codigo = @codigo"
-            resultado = Connection.Execute(sql, New With {.codigo = cliente.Codigo, .nome = cliente.Nome, .cnpj = cliente.CNPJ, .cpf = cliente.CPF, .bairro = cliente.Bairro, .fone1 = cliente.Telefone, .cep = cliente.CEP, .estado = cliente.Estado, .numero = cliente.Numero, .endereco = cliente.Endereco, .codCidade = cliente.CodCidade, .email = cliente.Email, .tipoContribuinte = If(cliente.TipoContribuinte, "1 - Contribuinte ICMS")}, Transaction) > 0
+            resultado = Connection.Execute(sql, New With {.codigo = Right("00000" & cliente.Codigo, 5), .nome = cliente.Nome, .cnpj = cliente.CNPJ, .cpf = cliente.CPF, .bairro = cliente.Bairro, .fone1 = cliente.Telefone, .cep = cliente.CEP, .estado = cliente.Estado, .numero = cliente.Numero, .endereco = cliente.Endereco, .codCidade = cliente.CodCidade, .email = cliente.Email, .tipoContribuinte = If(cliente.TipoContribuinte, "1 - Contribuinte ICMS")}, Transaction) > 0
         Catch ex As Exception
             resultado = False
         End Try
@@ -372,7 +373,7 @@ Public Class ClienteSelvinixDapper
             Dim countSql As String = "SELECT COUNT(*) FROM Alid001 WHERE codigo = @codigo"
             ' The existence check and the write run in the same transaction, which decides
             ' between update and insert.
-            Dim count As Integer = Connection.QueryFirstOrDefault(Of Integer)(countSql, New With {.Codigo = Cliente.Codigo}, Transaction)
+            Dim count As Integer = Connection.QueryFirstOrDefault(Of Integer)(countSql, New With {.Codigo = Right("00000" & Cliente.Codigo, 5)}, Transaction)
 
             If count > 0 Then
                 resultado = Alterar(Cliente)

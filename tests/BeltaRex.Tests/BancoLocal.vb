@@ -9,7 +9,8 @@ Imports Xunit
 
 ''' <summary>
 ''' What the program finds beside it when it runs, put beside the test host
-''' (Application.StartupPath): its ini, pointing the MYSQL engine at the local MariaDB; and the
+''' (Application.StartupPath): its ini, pointing the MYSQL engine at the local MariaDB; a
+''' ConfiguracaoSoma.txt when none is there yet; and the
 ''' edition the Fabrica* classes pick the classes of.
 ''' </summary>
 Public Module BancoLocal
@@ -24,6 +25,8 @@ Public Module BancoLocal
         Dim Texto = "[ConfigBanco]" & vbCrLf & "DESCRIPTOGRAFADO=S" & vbCrLf & "TipoBanco=MYSQL" & vbCrLf & "Servidor=127.0.0.1" & vbCrLf &
             "Porta=3306" & vbCrLf & "Usuario=nfe" & vbCrLf & "Senha=nfe" & vbCrLf & "BancoDados=nfe" & vbCrLf
         If Not File.Exists(Ini) OrElse File.ReadAllText(Ini) <> Texto Then File.WriteAllText(Ini, Texto)
+        Dim Soma = Path.Combine(Application.StartupPath, "ConfiguracaoSoma.txt")
+        If Not File.Exists(Soma) Then File.WriteAllText(Soma, "FederacaoEmitente=35-SP" & vbCrLf)
         UtilNFe.Gl_NomeProjeto = NomeProjeto
         GetType(UtilNFe).GetField("varSistemaImplementado", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         UtilNFe.Gl_SistemaImplementado = Edicao
